@@ -1,0 +1,10 @@
+''' <summary>
+''' One shared instance per library global, created on first use of this module.
+''' </summary>
+Friend Module UpgradeSupport
+    Friend GBasicGBGlobal_definst As New GBasic.GBGlobal
+    Friend GDataGDGlobal_definst As New GData.GDGlobal
+    Friend GUIGUIGlobal_definst As New GUI.GUIGlobal
+    Friend GSafeGSGlobal_definst As New GSafe.GSGlobal
+    Friend GGPLApplication_definst As New GPLApplication.GGPLApplication
+End Module

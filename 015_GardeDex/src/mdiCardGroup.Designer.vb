@@ -1,0 +1,56 @@
+Partial Friend Class mdiCardGroup
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents lblClient As System.Windows.Forms.Label
+    Public WithEvents lblMaxDebitForCard As System.Windows.Forms.Label
+    Public WithEvents lblCalendar As System.Windows.Forms.Label
+    Public WithEvents lblManagementModel As System.Windows.Forms.Label
+    Public WithEvents lblinitialcredit As System.Windows.Forms.Label
+    Public WithEvents lblcurrency As System.Windows.Forms.Label
+    Public WithEvents fraOK As System.Windows.Forms.Panel
+    Public WithEvents _SSTabGroup_TabPage0 As System.Windows.Forms.TabPage
+    Public WithEvents GNumNumberOfCard As GXNumeric.GNumeric
+    Public WithEvents GNumLastNumber As GXNumeric.GNumeric
+    Public WithEvents GNumFirstNumber As GXNumeric.GNumeric
+    Public WithEvents lblFirstNumber As System.Windows.Forms.Label
+    Public WithEvents lblNumberOfCard As System.Windows.Forms.Label
+    Public WithEvents lblLastNumber As System.Windows.Forms.Label
+    Public WithEvents fraInterval As System.Windows.Forms.Panel
+    Public WithEvents _optNumberingType_2 As System.Windows.Forms.RadioButton
+    Public WithEvents _optNumberingType_1 As System.Windows.Forms.RadioButton
+    Public WithEvents cmdSaveFile As System.Windows.Forms.Button
+    Public WithEvents cmdLoadFile As System.Windows.Forms.Button
+    Public WithEvents cmdReadNum As System.Windows.Forms.Button
+    Public WithEvents lstCardNumbers As System.Windows.Forms.ListBox
+    Public WithEvents cmdAddNum As System.Windows.Forms.Button
+    Public WithEvents cmdDeleteNum As System.Windows.Forms.Button
+    Public WithEvents mskCardNumber As GXMask.GMask
+    Public WithEvents mskChipID As GXMask.GMask
+    Public WithEvents mskCheckNumber As GXMask.GMask
+    Public WithEvents Label1 As System.Windows.Forms.Label
+    Public WithEvents lblSep1 As System.Windows.Forms.Label
+    Public WithEvents lblNbNumbers As System.Windows.Forms.Label
+    Public WithEvents fraEnum As System.Windows.Forms.Panel
+    Public WithEvents _SSTabGroup_TabPage1 As System.Windows.Forms.TabPage
+    Public WithEvents _SSTabGroup_TabPage2 As System.Windows.Forms.TabPage
+    Public WithEvents SSTabGroup As System.Windows.Forms.TabControl
+    Public WithEvents optNumberingType As Microsoft.VisualBasic.Compatibility.VB6.RadioButtonArray
+    Friend WithEvents TableLayoutPanelTab2 As System.Windows.Forms.TableLayoutPanel
+    Public WithEvents FraCDM As System.Windows.Forms.GroupBox
+    Friend WithEvents TableLayoutPanelPointsVente As System.Windows.Forms.TableLayoutPanel
+    Public WithEvents lblCDM As System.Windows.Forms.Label
+    Public WithEvents lblCDMIn As System.Windows.Forms.Label
+    Public WithEvents cmdDeleteCDM As System.Windows.Forms.Button
+    Public WithEvents cmdAddCDM As System.Windows.Forms.Button
+    Public WithEvents ListOutCDM As System.Windows.Forms.ListBox
+    Public WithEvents ListInCDM As System.Windows.Forms.ListBox
+    Public WithEvents FraCD As System.Windows.Forms.GroupBox
+    Friend WithEvents TableLayoutPanelCaisse As System.Windows.Forms.TableLayoutPanel
+    Public WithEvents lblCD As System.Windows.Forms.Label
+    Public WithEvents ListOutCD As System.Windows.Forms.ListBox
+    Public WithEvents lblCDIn As System.Windows.Forms.Label
+    Public WithEvents cmdDeleteCD As System.Windows.Forms.Button
+    Public WithEvents cmdAddCD As System.Windows.Forms.Button
+    Public WithEvents ListInCD As System.Windows.Forms.ListBox
+    Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
+End Class

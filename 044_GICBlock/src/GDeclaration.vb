@@ -1,0 +1,10 @@
+Public Class GDeclaration
+    ''' <summary>
+    ''' Members take values 0, 1, 2 in declaration order; inserting one renumbers those after it.
+    ''' </summary>
+    Public Enum EGICBDDomain
+        EGICBContractFollowup
+        EGICBfrmConfig
+        EfrmTicketList
+    End Enum
+End Class
