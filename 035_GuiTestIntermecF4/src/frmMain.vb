@@ -193,6 +193,7 @@ Friend Class frmMain
 
         ' Initialisation
         CheckForIllegalCrossThreadCalls = False
+        If PortName Is Nothing Then PortName = Command()
         If OpenPort(PortName) Then
             ' Reboot du terminal
             Send("^[^*GOODBYE^]")

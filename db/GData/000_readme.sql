@@ -1,0 +1,1 @@
+-- The suite's general database (DSN GData): tables come with the issue whose job first needs them.

@@ -1,0 +1,15 @@
+#!/usr/bin/env bash
+# Installs what the suite needs to build, run and test on Debian (run as root), then starts the
+# display (Xvfb with a window manager) and the database stand-in.
+set -euo pipefail
+cd "$(dirname "$0")"
+export DEBIAN_FRONTEND=noninteractive
+apt-get update -qq
+apt-get install -y -qq mono-complete xvfb openbox postgresql unixodbc odbc-postgresql socat gcc >/dev/null
+gcc -shared -fPIC -O2 -o stubs/serial/libptymodem.so stubs/serial/ptymodem.c -ldl
+if ! pgrep -x Xvfb >/dev/null; then
+  Xvfb :99 -screen 0 1280x1024x24 >/dev/null 2>&1 &
+  sleep 2
+fi
+pgrep -x openbox >/dev/null || (DISPLAY=:99 openbox >/dev/null 2>&1 &)
+stubs/sqlserver/start.sh

@@ -1,0 +1,66 @@
+Imports System.Threading
+
+''' <summary>
+''' Runs a form on its own STA thread with a message loop, as a program's Application.Run does, so
+''' that its Load, Activated and serial events happen as they do for a user; the test reaches the
+''' form's controls through Invoke.
+''' </summary>
+Public NotInheritable Class FormHost
+    Implements IDisposable
+
+    Private ReadOnly thread As Thread
+    Private ReadOnly ready As New ManualResetEventSlim()
+    Private failure As Exception
+    Public Form As Form
+
+    Public Sub New(ByVal create As Func(Of Form))
+        thread = New Thread(Sub()
+                                Try
+                                    Form = create()
+                                    AddHandler Form.Shown, Sub() ready.Set()
+                                    Application.Run(Form)
+                                Catch ex As Exception
+                                    failure = ex
+                                    ready.Set()
+                                End Try
+                            End Sub)
+        thread.SetApartmentState(ApartmentState.STA)
+        thread.IsBackground = True
+        thread.Start()
+        If Not ready.Wait(30000) Then Throw New TimeoutException("the form did not show")
+        If failure IsNot Nothing Then Throw failure
+    End Sub
+
+    Public Function Invoke(Of T)(ByVal f As Func(Of T)) As T
+        Return CType(Form.Invoke(f), T)
+    End Function
+
+    Public Sub Invoke(ByVal a As Action)
+        Form.Invoke(a)
+    End Sub
+
+    Public ReadOnly Property Closed() As Boolean
+        Get
+            Return Not thread.IsAlive
+        End Get
+    End Property
+
+    ''' <summary>Waits until the condition, asked on the form's thread, holds.</summary>
+    Public Sub WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal timeoutMs As Integer = 10000)
+        Dim limit As Date = Now.AddMilliseconds(timeoutMs)
+        Do Until Invoke(condition)
+            If Now > limit Then Throw New TimeoutException("condition not met on the form")
+            Thread.Sleep(50)
+        Loop
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If thread.IsAlive Then
+            Try
+                Form.BeginInvoke(New Action(AddressOf Form.Close))
+            Catch ex As InvalidOperationException
+            End Try
+            thread.Join(10000)
+        End If
+    End Sub
+End Class
