@@ -210,7 +210,7 @@ namespace Torvozo.Helpers
             // After configuration is loaded, the SoapExtensionTypes collection is read-only. Its
             // private bReadOnly field is cleared through reflection so an entry can be added from
             // code. If the field is absent, GetField returns null and this line throws.
-            typeof(ConfigurationElementCollection).GetField("bReadOnly", BindingFlags.Instance | BindingFlags.NonPublic).SetValue(section.SoapExtensionTypes, false);
+            (typeof(ConfigurationElementCollection).GetField("bReadOnly", BindingFlags.Instance | BindingFlags.NonPublic) ?? typeof(ConfigurationElement).GetField("readOnly", BindingFlags.Instance | BindingFlags.NonPublic)).SetValue(section.SoapExtensionTypes, false);
 
             section.SoapExtensionTypes.Add(new SoapExtensionTypeElement(typeof(WebServiceTraceExtension), 1, PriorityGroup.Low));
 
@@ -240,13 +240,14 @@ namespace Torvozo.Helpers
                 return;
             }
 
-            typeof(ConfigurationElementCollection).GetField("bReadOnly", BindingFlags.Instance | BindingFlags.NonPublic).SetValue(section.SoapExtensionTypes, false);
+            (typeof(ConfigurationElementCollection).GetField("bReadOnly", BindingFlags.Instance | BindingFlags.NonPublic) ?? typeof(ConfigurationElement).GetField("readOnly", BindingFlags.Instance | BindingFlags.NonPublic)).SetValue(section.SoapExtensionTypes, false);
 
             foreach (SoapExtensionTypeElement soapExtensionTypeElement in section.SoapExtensionTypes)
             {
                 if (soapExtensionTypeElement.Type == typeof(WebServiceTraceExtension))
                 {
                     section.SoapExtensionTypes.Remove(soapExtensionTypeElement);
+                    break;
                 }
             }
 
