@@ -22,6 +22,7 @@ done
 : > /etc/odbc.ini
 for dir in "$db"/*/; do
   name=$(basename "$dir")
+  [ "$name" = mdb ] && continue   # the Access databases: stubs/DAO/make-mdb.sh
   lower=$(echo "$name" | tr '[:upper:]' '[:lower:]')
   psql_ "-d postgres -c 'DROP DATABASE IF EXISTS $lower WITH (FORCE)' -c 'CREATE DATABASE $lower OWNER g7'"
   psql_ "-d $lower -f '$here/sqlserver.sql'"

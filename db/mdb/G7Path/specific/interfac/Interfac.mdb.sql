@@ -1,0 +1,29 @@
+-- Interfac.mdb: the accounting interface's settings and work table, read and written through DAO by
+-- 003_facvt and 089_regvt (BaseInter.vb). facvt.ini/regvt.ini key path_db names its folder.
+CREATE TABLE General (
+  Nom VARCHAR(50) NOT NULL PRIMARY KEY,
+  Valeur VARCHAR(255) NULL
+);
+CREATE TABLE DescPV (
+  NumPV INTEGER NOT NULL,
+  CodeG7 VARCHAR(5) NOT NULL,
+  CodeInter VARCHAR(10) NULL
+);
+CREATE TABLE DescMode (
+  NumReg INTEGER NOT NULL,
+  CodeG7 VARCHAR(5) NOT NULL,
+  CdeDev VARCHAR(5) NULL,
+  CodeInter VARCHAR(10) NULL,
+  DevInter VARCHAR(5) NULL
+);
+CREATE TABLE TabTmp (
+  NumPV INTEGER NOT NULL,
+  NumReg INTEGER NOT NULL,
+  CodeCaisse VARCHAR(5) NOT NULL,
+  DateRem DATETIME NOT NULL,
+  Montant DOUBLE NULL,
+  CodePv VARCHAR(10) NULL,
+  CodeReg VARCHAR(5) NOT NULL,
+  DevInter VARCHAR(5) NOT NULL,
+  MontDev DOUBLE NULL
+);
