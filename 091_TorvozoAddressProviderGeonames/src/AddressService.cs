@@ -222,8 +222,10 @@ namespace Torvozo.AddressProviderGeonames
             string newCountry = country.Trim();
             string newPostalCode = postalCode.Trim();
 
-            // At most 20 results are requested, so at most 20 cities can come back.
-            string postalcodesearchURL = _cGeonamesSearchWebServiceURL + "&maxRows=20";
+            // At most 20 results are requested, so at most 20 cities can come back. The setting
+            // GeonamesSearchWebServiceURL of this assembly's config file replaces the public address.
+            var urlSetting = System.Configuration.ConfigurationManager.OpenExeConfiguration(typeof(AddressService).Assembly.Location).AppSettings.Settings["GeonamesSearchWebServiceURL"];
+            string postalcodesearchURL = (urlSetting != null ? urlSetting.Value : _cGeonamesSearchWebServiceURL) + "&maxRows=20";
 
             // Empty parts are left out of the query rather than sent as empty parameters.
             if (string.IsNullOrEmpty(newCountry) == false)

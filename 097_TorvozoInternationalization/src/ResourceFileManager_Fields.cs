@@ -16,7 +16,7 @@ namespace Torvozo.Internationalization
         /// exceeded.
         /// </summary>
         private readonly List<string> _mdbFileNames = new List<string>(_cMaxOpenedResources);
-        private readonly Dictionary<string,OleDbConnection> _mdbConnections = new Dictionary<string,OleDbConnection>(_cMaxOpenedResources);
+        private readonly Dictionary<string,System.Data.Odbc.OdbcConnection> _mdbConnections = new Dictionary<string,System.Data.Odbc.OdbcConnection>(_cMaxOpenedResources);
         /// <summary>
         /// Kept in the order opened, with no limit applied.
         /// </summary>

@@ -104,8 +104,9 @@ namespace Torvozo.Internationalization
                     if (resourceFileName.EndsWith(".mdb"))
                     {
                         // The connection is stored before it is opened; if Open fails it stays in
-                        // the dictionary while the name is not added to the list.
-                        _mdbConnections[resourceFileName] = new OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + resourceFilePath + ";");
+                        // the dictionary while the name is not added to the list. The Jet stand-in's
+                        // mdb files are SQLite files, reached through the SQLite ODBC driver.
+                        _mdbConnections[resourceFileName] = new System.Data.Odbc.OdbcConnection("Driver=SQLite3;Database=" + resourceFilePath + ";");
                         try
                         {
                             _mdbConnections[resourceFileName].Open();
@@ -204,7 +205,7 @@ namespace Torvozo.Internationalization
         /// <summary>
         /// Returns null when the database cannot be opened.
         /// </summary>
-        internal OleDbConnection GetOleDbConnectionFor(string resourceFileName)
+        internal System.Data.Odbc.OdbcConnection GetOleDbConnectionFor(string resourceFileName)
         {
             if (!_mdbConnections.ContainsKey(resourceFileName))
                 OpenResourceFile(resourceFileName);

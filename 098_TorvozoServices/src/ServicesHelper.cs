@@ -96,6 +96,8 @@ namespace Torvozo.Services
                         BindingFlags.Public | BindingFlags.Instance,
                         (Binder)null, methodParameterTypes.ToArray(),
                         (ParameterModifier[])null);
+                        // A service without the method is skipped like one the invoker rejects.
+                        if (methodInfo == null) throw new TargetException();
                         if (Torvozo.Helpers.TraceHelper.UseMethodCallTracking)
                         {
                             Torvozo.Helpers.TraceHelper.TraceMethodAdditionalInfo(MethodBase.GetCurrentMethod(), string.Format("Call method invokes {0} for service {1}", methodInfo.Name, registeredService.GetType().FullName));
@@ -199,6 +201,8 @@ namespace Torvozo.Services
                         BindingFlags.Public | BindingFlags.Instance,
                         (Binder)null, methodParameterTypes.ToArray(),
                         (ParameterModifier[])null);
+                        // A service without the method is skipped like one the invoker rejects.
+                        if (methodInfo == null) throw new TargetException();
                         if (Torvozo.Helpers.TraceHelper.UseMethodCallTracking)
                         {
                             Torvozo.Helpers.TraceHelper.TraceMethodAdditionalInfo(MethodBase.GetCurrentMethod(), string.Format("Call method invokes {0} for service {1}", methodInfo.Name, registeredService.GetType().FullName));
@@ -383,6 +387,8 @@ namespace Torvozo.Services
                         BindingFlags.Public | BindingFlags.Instance,
                         (Binder)null, methodParameterTypes.ToArray(),
                         (ParameterModifier[])null);
+                        // A service without the method is skipped like one the invoker rejects.
+                        if (methodInfo == null) throw new TargetException();
                         if (Torvozo.Helpers.TraceHelper.UseMethodCallTracking)
                         {
                             Torvozo.Helpers.TraceHelper.TraceMethodAdditionalInfo(MethodBase.GetCurrentMethod(), string.Format("Call method invokes {0} for service {1}", methodInfo.Name, registeredService.GetType().FullName));
