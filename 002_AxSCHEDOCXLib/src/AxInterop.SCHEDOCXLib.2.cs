@@ -1,6 +1,6 @@
 namespace AxSCHEDOCXLib {
 
-    public partial class AxSchedOCX : System.Windows.Forms.AxHost {
+    public partial class AxSchedOCX : ActiveX.AxHost {
 
         /// <summary>
         /// Each event keeps its subscribers in a private multicast delegate field, and the

@@ -4,6 +4,7 @@ namespace AxSCHEDOCXLib {
     using System.ComponentModel;
     using System.Drawing;
     using System.Windows.Forms;
+    using AxHost = ActiveX.AxHost;
     
     
     public partial class AxSchedOCX : AxHost {

@@ -3,6 +3,7 @@ namespace AxSCHEDOCXLib
     using System;
     using System.ComponentModel;
     using System.Windows.Forms;
+    using AxHost = ActiveX.AxHost;
     using System.Drawing;
     using System.Runtime.InteropServices;
     using SCHEDOCXLib;

@@ -1,7 +1,7 @@
 namespace AxSCHEDOCXLib {
     
     
-    public partial class AxSchedOCX : System.Windows.Forms.AxHost {
+    public partial class AxSchedOCX : ActiveX.AxHost {
         
         /// <summary>
         /// Every accessor in this class follows the same pattern. It throws
@@ -141,7 +141,7 @@ namespace AxSCHEDOCXLib {
             throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("get_TSRulerColor", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
         }
         uint RetVal = this.ocx.get_TSRulerColor(index);
-        return System.Windows.Forms.AxHost.GetColorFromOleColor(RetVal);
+        return ActiveX.AxHost.GetColorFromOleColor(RetVal);
     }
     
     /// <summary>
@@ -275,7 +275,7 @@ namespace AxSCHEDOCXLib {
             throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("get_BarColor", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
         }
         uint RetVal = this.ocx.get_BarColor(index);
-        return System.Windows.Forms.AxHost.GetColorFromOleColor(RetVal);
+        return ActiveX.AxHost.GetColorFromOleColor(RetVal);
     }
     
     /// <summary>
@@ -390,7 +390,7 @@ namespace AxSCHEDOCXLib {
             throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("get_BarFontColor", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
         }
         uint RetVal = this.ocx.get_BarFontColor(index);
-        return System.Windows.Forms.AxHost.GetColorFromOleColor(RetVal);
+        return ActiveX.AxHost.GetColorFromOleColor(RetVal);
     }
     
     /// <summary>
@@ -477,7 +477,7 @@ namespace AxSCHEDOCXLib {
             throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("get_TSBackColor", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
         }
         uint RetVal = this.ocx.get_TSBackColor(index);
-        return System.Windows.Forms.AxHost.GetColorFromOleColor(RetVal);
+        return ActiveX.AxHost.GetColorFromOleColor(RetVal);
     }
     
     /// <summary>
@@ -513,7 +513,7 @@ namespace AxSCHEDOCXLib {
             throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("get_TSGridColor", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
         }
         uint RetVal = this.ocx.get_TSGridColor(index);
-        return System.Windows.Forms.AxHost.GetColorFromOleColor(RetVal);
+        return ActiveX.AxHost.GetColorFromOleColor(RetVal);
     }
     
     /// <summary>
@@ -646,7 +646,7 @@ namespace AxSCHEDOCXLib {
             throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("get_TSMajorFontColor", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
         }
         uint RetVal = this.ocx.get_TSMajorFontColor(index);
-        return System.Windows.Forms.AxHost.GetColorFromOleColor(RetVal);
+        return ActiveX.AxHost.GetColorFromOleColor(RetVal);
     }
     
     /// <summary>
@@ -747,7 +747,7 @@ namespace AxSCHEDOCXLib {
             // The cookie holds the connection-point link and is what DetachSink later disconnects.
             // If the multicaster constructor throws, this line never runs and the cookie keeps its
             // earlier value.
-            this.cookie = new System.Windows.Forms.AxHost.ConnectionPointCookie(this.ocx, this.eventMulticaster, typeof(SCHEDOCXLib._DSchedOCXEvents));
+            this.cookie = new ActiveX.AxHost.ConnectionPointCookie(this.ocx, this.eventMulticaster, typeof(SCHEDOCXLib._DSchedOCXEvents));
         }
         catch (System.Exception ) {
         }

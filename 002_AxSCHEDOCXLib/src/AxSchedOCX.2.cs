@@ -3,6 +3,7 @@ namespace AxSCHEDOCXLib
     using System;
     using System.Runtime.InteropServices;
     using System.Windows.Forms;
+    using AxHost = ActiveX.AxHost;
     using System.ComponentModel;
     using System.Drawing;
     

@@ -8,7 +8,7 @@ namespace AxSCHEDOCXLib {
     [System.Windows.Forms.AxHost.ClsidAttribute("{cd01d844-3472-11cf-99e4-00006e22dd91}")]
     [System.ComponentModel.DefaultEvent("BarBegDoubleClick")]
     [System.ComponentModel.DesignTimeVisible(true)]
-    public partial class AxSchedOCX : System.Windows.Forms.AxHost {
+    public partial class AxSchedOCX : ActiveX.AxHost {
         /// <summary>
         /// Each RaiseOn method passes one grid event, with the same sender and argument object, to
         /// the handlers attached to the matching field. When no handler is attached, the field is

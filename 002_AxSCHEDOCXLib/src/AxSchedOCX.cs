@@ -6,8 +6,8 @@ namespace AxSCHEDOCXLib
     using System.Drawing;
     using System.Runtime.InteropServices;
     using System.Windows.Forms;
+    using AxHost = ActiveX.AxHost;
 
-    [DesignTimeVisible(true), DefaultEvent("BarBegDoubleClick"), AxHost.ClsidAttribute("{cd01d844-3472-11cf-99e4-00006e22dd91}")]
     public partial class AxSchedOCX : AxHost
     {
         /// <summary>
