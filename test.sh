@@ -4,4 +4,5 @@ set -euo pipefail
 cd "$(dirname "$0")"
 export DISPLAY=${DISPLAY:-:99} MONO_IOMAP=all LD_PRELOAD=$PWD/stubs/serial/libptymodem.so
 dotnet build Enterprise.sln
-dotnet test Enterprise.sln --no-build
+# One test project at a time: their forms share the display.
+dotnet test Enterprise.sln --no-build -m:1
