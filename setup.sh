@@ -14,3 +14,5 @@ fi
 pgrep -x openbox >/dev/null || (DISPLAY=:99 openbox >/dev/null 2>&1 &)
 stubs/sqlserver/start.sh
 stubs/geonames/start.sh
+data/register.sh
+stubs/DAO/make-mdb.sh "$PWD/data" "$PWD/data"

@@ -1,0 +1,344 @@
+Option Strict Off
+Option Explicit On
+
+Imports System.Data.Odbc
+
+''' <summary>
+''' A connection to one of the suite's databases, opened by its ODBC DSN. Its BaseType tells the
+''' SQL dialect to write: an Access (Jet) source is EAccess, any other source is taken as SQL
+''' Server, whose SQL the suite writes. Failures are recorded on GB.Error (ErrNumber 10 when the
+''' connection itself is lost) and answered with False.
+''' </summary>
+Public Class GMDB
+    Implements IDisposable
+
+    Public Const ERR_CONNECTION As Integer = 10
+
+    Private mvarConnection As OdbcConnection
+    Private mvarTransaction As OdbcTransaction
+    Private mvarTransactionDepth As Integer
+    Private mvarTransactionOK As Boolean
+    Private mvarDSN As String = ""
+
+    Public Property BaseType() As EDBDriverType = EDBDriverType.ESQLServer
+
+    Public ReadOnly Property IsConnected() As Boolean
+        Get
+            Return mvarConnection IsNot Nothing AndAlso mvarConnection.State = ConnectionState.Open
+        End Get
+    End Property
+
+    Public ReadOnly Property DSN() As String
+        Get
+            Return mvarDSN
+        End Get
+    End Property
+
+    ''' <summary>True for a SQL Server database: its text columns take Unicode (N'...') literals.</summary>
+    Public ReadOnly Property IsSQLServerUnicode() As Boolean
+        Get
+            Return BaseType = EDBDriverType.ESQLServer
+        End Get
+    End Property
+
+    Private Shared ReadOnly Property [Error]() As GError
+        Get
+            Return GBGlobal.Instance.Error
+        End Get
+    End Property
+
+    Private Sub Fail(ByVal Method As String, ByVal Query As String, ByVal ex As Exception)
+        Dim number As Integer = 1
+        Dim oex As OdbcException = TryCast(ex, OdbcException)
+        If mvarConnection Is Nothing OrElse mvarConnection.State <> ConnectionState.Open Then
+            number = ERR_CONNECTION
+        ElseIf oex IsNot Nothing AndAlso oex.Errors.Count > 0 Then
+            If oex.Errors(0).SQLState.StartsWith("08") Then number = ERR_CONNECTION Else If oex.Errors(0).NativeError <> 0 Then number = oex.Errors(0).NativeError
+        End If
+        [Error].InitWithString(ex.Message, EErrorLevel.EError, "GMDB", Method, Query, ex.Message, number, mvarDSN)
+    End Sub
+
+    ''' <summary>Opens the DSN with the suite's database user (GB.UserName, GB.Password).</summary>
+    Public Function Init(ByVal DSN As String) As Boolean
+        Dispose()
+        mvarDSN = If(DSN, "")
+        Dim cs As String = "DSN=" & mvarDSN
+        Dim gb As GGBasic = GBGlobal.Instance
+        If gb.UserName <> "" Then cs &= ";UID=" & gb.UserName & ";PWD=" & gb.Password
+        Try
+            mvarConnection = New OdbcConnection(cs)
+            mvarConnection.Open()
+            Dim driver As String = mvarConnection.Driver.ToLowerInvariant()
+            BaseType = If(driver.Contains("odbcjt") OrElse driver.Contains("aceodbc"), EDBDriverType.EAccess, EDBDriverType.ESQLServer)
+            Return True
+        Catch ex As Exception
+            [Error].InitWithString(ex.Message, EErrorLevel.EError, "GMDB", "Init", mvarDSN, ex.Message, ERR_CONNECTION, mvarDSN)
+            mvarConnection = Nothing
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>True while the connection answers a trivial query.</summary>
+    Public Function TestConnection() As Boolean
+        Dim rs As GMDBResultSet = Nothing
+        Return mvarConnection IsNot Nothing AndAlso ExecuteQueryWithResultNoNbr("SELECT 1", rs)
+    End Function
+
+    ''' <summary>
+    ''' Starts a transaction. Transactions nest: only the outermost EndTransaction ends it, with a
+    ''' commit only if every level asked for one.
+    ''' </summary>
+    Public Function BeginTransaction() As Boolean
+        If mvarTransactionDepth > 0 Then
+            mvarTransactionDepth += 1
+            Return True
+        End If
+        Try
+            mvarTransaction = mvarConnection.BeginTransaction()
+            mvarTransactionDepth = 1
+            mvarTransactionOK = True
+            Return True
+        Catch ex As Exception
+            Fail("BeginTransaction", "", ex)
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>Commits when GCommit is True, rolls back otherwise. Returns False when that fails.</summary>
+    Public Function EndTransaction(ByVal GCommit As Boolean) As Boolean
+        If mvarTransactionDepth = 0 Then Return False
+        mvarTransactionOK = mvarTransactionOK AndAlso GCommit
+        mvarTransactionDepth -= 1
+        If mvarTransactionDepth > 0 Then Return True
+        Try
+            If mvarTransactionOK Then mvarTransaction.Commit() Else mvarTransaction.Rollback()
+            Return True
+        Catch ex As Exception
+            Fail("EndTransaction", "", ex)
+            Return False
+        Finally
+            mvarTransaction = Nothing
+        End Try
+    End Function
+
+    Private Function NewCommand(ByVal Query As String) As OdbcCommand
+        Dim cmd As New OdbcCommand(Query, mvarConnection)
+        cmd.Transaction = mvarTransaction
+        Return cmd
+    End Function
+
+    ''' <summary>Runs a statement that returns no rows.</summary>
+    Public Function ExecuteQuery(ByVal Query As String) As Boolean
+        Try
+            Using cmd As OdbcCommand = NewCommand(Query)
+                cmd.ExecuteNonQuery()
+            End Using
+            Return True
+        Catch ex As Exception
+            Fail("ExecuteQuery", Query, ex)
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>Runs a query; Result holds its rows and Nbr their count.</summary>
+    Public Function ExecuteQueryWithResult(ByVal Query As String, ByRef Result As GMDBResultSet, ByRef Nbr As Integer) As Boolean
+        Dim table As DataTable = Nothing
+        Nbr = 0
+        If Not ExecuteQueryWithResultNoNbr(Query, table) Then Return False
+        Result = New GMDBResultSet(table)
+        Nbr = table.Rows.Count
+        Return True
+    End Function
+    Public Function ExecuteQueryWithResultNoNbr(ByVal Query As String, ByRef Result As GMDBResultSet) As Boolean
+        Dim nbr As Integer
+        Return ExecuteQueryWithResult(Query, Result, nbr)
+    End Function
+    Public Function ExecuteQueryWithResultNoNbr(ByVal Query As String, ByRef Result As DataTable) As Boolean
+        Try
+            Using cmd As OdbcCommand = NewCommand(Query), adapter As New OdbcDataAdapter(cmd)
+                Result = New DataTable()
+                adapter.Fill(Result)
+            End Using
+            Return True
+        Catch ex As Exception
+            Fail("ExecuteQueryWithResult", Query, ex)
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>Inserts the rows of Table into the table TableName (columns matched by name).</summary>
+    Public Function InsertDataTable(ByVal Table As DataTable, ByVal TableName As String) As Boolean
+        Dim cols As New List(Of String)
+        For Each c As DataColumn In Table.Columns
+            cols.Add(c.ColumnName)
+        Next
+        Dim query As String = "INSERT INTO " & TableName & " (" & String.Join(",", cols.ToArray()) & ") VALUES (" & String.Join(",", cols.ConvertAll(Function(c) "?").ToArray()) & ")"
+        Try
+            For Each row As DataRow In Table.Rows
+                Using cmd As OdbcCommand = NewCommand(query)
+                    For Each c As DataColumn In Table.Columns
+                        cmd.Parameters.AddWithValue(c.ColumnName, row(c))
+                    Next
+                    cmd.ExecuteNonQuery()
+                End Using
+            Next
+            Return True
+        Catch ex As Exception
+            Fail("InsertDataTable", query, ex)
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>Writes Data into the binary column Column of the rows of Table that WhereClause selects.</summary>
+    Public Function UpdateBlob(ByVal Table As String, ByVal Column As String, ByVal WhereClause As String, ByVal Data As Byte()) As Boolean
+        Dim query As String = "UPDATE " & Table & " SET " & Column & "=? " & WhereClause
+        Try
+            Using cmd As OdbcCommand = NewCommand(query)
+                cmd.Parameters.Add("data", OdbcType.VarBinary).Value = If(Data Is Nothing, CObj(DBNull.Value), Data)
+                cmd.ExecuteNonQuery()
+            End Using
+            Return True
+        Catch ex As Exception
+            Fail("UpdateBlob", query, ex)
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>Marks the query's text literals as Unicode (N'...') on a Unicode SQL Server database.</summary>
+    Public Function MakeQueryUnicode(ByVal Query As String) As String
+        If Not IsSQLServerUnicode OrElse Query Is Nothing Then Return Query
+        Dim r As New System.Text.StringBuilder(Query.Length + 8)
+        Dim inText As Boolean = False
+        For i As Integer = 0 To Query.Length - 1
+            Dim c As Char = Query(i)
+            If c = "'"c AndAlso Not inText Then
+                If i = 0 OrElse Not Char.IsLetterOrDigit(Query(i - 1)) Then r.Append("N"c)
+                inText = True
+            ElseIf c = "'"c Then
+                If i + 1 < Query.Length AndAlso Query(i + 1) = "'"c Then
+                    r.Append("''")
+                    i += 1
+                    Continue For
+                End If
+                inText = False
+            End If
+            r.Append(c)
+        Next
+        Return r.ToString()
+    End Function
+
+    ''' <summary>Keeps other sessions from writing to Table until UnLockTable (or the transaction's end).</summary>
+    Public Function LockTable(ByVal Table As String) As Boolean
+        If BaseType = EDBDriverType.EAccess Then Return True
+        Dim rs As GMDBResultSet = Nothing
+        Return ExecuteQueryWithResultNoNbr("SELECT COUNT(*) FROM " & Table & " WITH (TABLOCKX, HOLDLOCK)", rs)
+    End Function
+    Public Function UnLockTable(ByVal Table As String) As Boolean
+        Return True
+    End Function
+    ''' <summary>Starts the transaction that holds the locks taken while the database is locked.</summary>
+    Public Function LockDatabase() As Boolean
+        Return BeginTransaction()
+    End Function
+    Public Function UnLockDatabase() As Boolean
+        Return EndTransaction(True)
+    End Function
+
+    ''' <summary>Ends an open transaction (rolled back) and closes the connection.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Try
+            If mvarTransaction IsNot Nothing Then mvarTransaction.Rollback()
+        Catch
+        End Try
+        mvarTransaction = Nothing
+        mvarTransactionDepth = 0
+        If mvarConnection IsNot Nothing Then
+            mvarConnection.Dispose()
+            mvarConnection = Nothing
+        End If
+    End Sub
+End Class
+
+''' <summary>One column of a result set's current row.</summary>
+Public Class GMDBColumn
+    Private ReadOnly mvarRS As GMDBResultSet
+    Private ReadOnly mvarIndex As Integer
+
+    Friend Sub New(ByVal rs As GMDBResultSet, ByVal index As Integer)
+        mvarRS = rs
+        mvarIndex = index
+    End Sub
+    Public ReadOnly Property Name() As String
+        Get
+            Return mvarRS.Table.Columns(mvarIndex).ColumnName
+        End Get
+    End Property
+    ''' <summary>The value in the current row; DBNull.Value for NULL.</summary>
+    Public ReadOnly Property Value() As Object
+        Get
+            Return mvarRS.Table.Rows(mvarRS.Position)(mvarIndex)
+        End Get
+    End Property
+    Public Overrides Function ToString() As String
+        Return GBString.ConvertFromSQL(Value)
+    End Function
+End Class
+
+''' <summary>The rows a query returned, read forward from the first (EOF past the last).</summary>
+Public Class GMDBResultSet
+    Private mvarTable As DataTable
+    Private mvarPosition As Integer
+
+    Public Sub New()
+        mvarTable = New DataTable()
+    End Sub
+    Public Sub New(ByVal Table As DataTable)
+        mvarTable = Table
+    End Sub
+
+    Friend ReadOnly Property Table() As DataTable
+        Get
+            Return mvarTable
+        End Get
+    End Property
+    Friend ReadOnly Property Position() As Integer
+        Get
+            Return mvarPosition
+        End Get
+    End Property
+
+    ''' <summary>The column of the current row by name or by position (from 0).</summary>
+    Public ReadOnly Property rdoColumns(ByVal Key As Object) As GMDBColumn
+        Get
+            Dim index As Integer
+            If TypeOf Key Is String Then
+                index = mvarTable.Columns.IndexOf(CStr(Key))
+                If index < 0 Then Throw New ArgumentException("Column not found: " & CStr(Key))
+            Else
+                index = CInt(Key)
+            End If
+            If EOF Then Throw New InvalidOperationException("No current row")
+            Return New GMDBColumn(Me, index)
+        End Get
+    End Property
+
+    Public ReadOnly Property EOF() As Boolean
+        Get
+            Return mvarPosition >= mvarTable.Rows.Count
+        End Get
+    End Property
+    Public ReadOnly Property RowCount() As Integer
+        Get
+            Return mvarTable.Rows.Count
+        End Get
+    End Property
+    Public Sub MoveNext()
+        If Not EOF Then mvarPosition += 1
+    End Sub
+    Public Sub MoveFirst()
+        mvarPosition = 0
+    End Sub
+    Public Sub Close()
+        mvarPosition = mvarTable.Rows.Count
+    End Sub
+End Class
