@@ -444,7 +444,7 @@ Public Class frmMain
             Dim sqlDb As New GBasic.GMDBAdoSql
 
             ' Init database
-            sqlDb.Init("172.21.4.1\G7", "GDTA10", False)
+            sqlDb.Init(System.Configuration.ConfigurationManager.AppSettings("SQLServer"), "GDTA10", False)
 
             Dim sqlTable As GBasic.GMDBResultSet = Nothing
             ' Type 'U' limits the list to user tables.

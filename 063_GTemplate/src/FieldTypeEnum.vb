@@ -15,4 +15,13 @@ Public Enum FieldTypeEnum
     dbImage = 11
     dbMemo = 12
     dbDecimal = 20
+    ' The application's names for the types GUIChangeCompany reads from SQL Server.
+    [Boolean] = dbBoolean
+    [Byte] = dbByte
+    [Short] = dbInteger
+    [Integer] = dbLong
+    [Double] = dbDouble
+    [Date] = dbDate
+    [String] = dbString
+    Binary = dbImage
 End Enum

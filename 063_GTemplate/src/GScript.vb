@@ -178,7 +178,7 @@ Public Class GScript
             sr = New StreamReader(scriptFile, Encoding.Default)
         Catch ex As System.Exception
             MyTrace.Print(TraceLevel.Error, "Error loading <" & scriptFile & "> : " & TraceLevel.Error, GB.Error.ToString)
-            GB.Error.InitWithString(ex.Message, GDeclaration.EErrorLevel.Normal, Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, scriptFile)
+            GB.Error.InitWithString(ex.Message, GDeclaration.EErrorLevel.EError, Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, scriptFile)
             Return False
         End Try
 

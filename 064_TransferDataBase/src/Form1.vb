@@ -150,16 +150,16 @@ Public Class Form1
 
                         Case DataTypeEnum.dbBoolean
                             Dim tempLogic As New GBasic.GBBoolean
-                            tempLogic.SQLToVB(val, GBasic.GDeclaration.EDBDriverType.dbJet)
-                            insertQuery &= tempLogic.VBtoSQL(GBasic.GDeclaration.EDBDriverType.dbJet)
+                            tempLogic.SQLToVB(val, GBasic.GDeclaration.EDBDriverType.EAccess)
+                            insertQuery &= tempLogic.VBtoSQL(GBasic.GDeclaration.EDBDriverType.EAccess)
 
                         Case DataTypeEnum.dbDate, DataTypeEnum.dbTime, DataTypeEnum.dbTimeStamp
                             Dim tempDate As New GBasic.GBDate
                             tempDate.SQLToVB(val)
                             If tempDate.TimeIsNull Then
-                                insertQuery &= tempDate.DateVBtoSQL(GBasic.GDeclaration.EDBDriverType.dbJet)
+                                insertQuery &= tempDate.DateVBtoSQL(GBasic.GDeclaration.EDBDriverType.EAccess)
                             Else
-                                insertQuery &= tempDate.DateTimeVBtoSQL(GBasic.GDeclaration.EDBDriverType.dbJet)
+                                insertQuery &= tempDate.DateTimeVBtoSQL(GBasic.GDeclaration.EDBDriverType.EAccess)
                             End If
 
                         Case Else
@@ -245,7 +245,7 @@ Public Class Form1
 
         '' REG MODEL BD
         Dim modelDbPath As String
-        modelDbPath = IO.Path.Combine(MyGbasic.GB.G7Path, "modelDB\" & srcDatabaseName & ".mdb")
+        modelDbPath = IO.Path.Combine(MyGbasic.GB.G7Path, "ModelDB\" & srcDatabaseName & ".mdb")
 
         Display("Table List : {0}", g7Path)
         Display("ModelDb    : {0}", modelDbPath)

@@ -12,9 +12,9 @@ Module Convert_15_00_00
         Dim GContolSale As String
         'Database selection
         If code = "" Then
-            GContolSale = GLocalPath & "\LOCALDB\GControlSale.MDB"
+            GContolSale = GLocalPath & "\LOCALDB\GControlSale.mdb"
         Else
-            GContolSale = GLocalPath & "\LOCALDB\" & code & "\GControlSale.MDB"
+            GContolSale = GLocalPath & "\LOCALDB\" & code & "\GControlSale.mdb"
         End If
         ' A missing database is skipped without error, so installs without this file still
         ' convert.

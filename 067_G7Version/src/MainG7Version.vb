@@ -265,7 +265,7 @@ Module MainG7Version
         ' previous versions of G7Version.log are not removed
         ' because each install or upgrade is an occasion to create a new log , therein lies a strong similarity of 2 but different things
 
-        FirstInstall = Not File.Exists(GLocalPath & "\LocalINI\GDevice.INI")
+        FirstInstall = Not File.Exists(GLocalPath & "\LOCALINI\GDevice.INI")
 
         If FirstInstall Then
             WriteLog("Première installation")
@@ -352,7 +352,7 @@ Module MainG7Version
             ' Create Admin\GAdmin.mdb if not exists
             CopyModelAdminToCurrentPath()
 
-            SourcePath = G7Path & "\MODELLOCALDB"
+            SourcePath = G7Path & "\ModelLocalDB"
             DestinPath = GLocalPath & "\LOCALDB"
             CopyAll(SourcePath, DestinPath)
 
@@ -375,10 +375,10 @@ Module MainG7Version
         ' is no season code or that file is missing.
         NewVersion = ReadVersion(G7Path & "\MODELLOCALINI")
         If MySeasonCode <> "" Then
-            OldVersion = ReadVersion(GLocalPath & "\LocalINI\" & MySeasonCode)
+            OldVersion = ReadVersion(GLocalPath & "\LOCALINI\" & MySeasonCode)
         End If
         If OldVersion = "" Then
-            OldVersion = ReadVersion(GLocalPath & "\LocalINI")
+            OldVersion = ReadVersion(GLocalPath & "\LOCALINI")
         End If
 
         WriteLog("Season <" & MySeasonCode & "> : " & OldVersion & " -> " & NewVersion & vbCrLf)
@@ -456,7 +456,7 @@ Module MainG7Version
         ' including admin-database and group
         ' and IMPORTANT :Numbers of tables could grow with newer version, whitch are not taken into account in this step.
         '
-        SourcePath = GCurrentPath & "\ADMIN"
+        SourcePath = GCurrentPath & "\Admin"
         ' Admin databases live under GCurrentPath, while the admin INI files further down live
         ' under GLocalPath.
         UpdateVersionMDB(SourcePath, False)
@@ -471,7 +471,7 @@ Module MainG7Version
             UpdateVersionINI(SourcePath, True)
         End If
 
-        SourcePath = GLocalPath & "\ADMIN"
+        SourcePath = GLocalPath & "\Admin"
         UpdateVersionINI(SourcePath, False)
 
         WriteLog("================")
@@ -507,8 +507,8 @@ TheEnd:
                 Dim d2 As New GBasic.GBDate(Now.Date.AddYears(1))
 
                 Dim strSQL As String
-                strSQL = "UPDATE Season SET StartDate=" & d1.DateVBtoSQL(GBasic.GDeclaration.EDBDriverType.Access)
-                strSQL &= ", EndDate=" & d2.DateTimeVBtoSQL(GBasic.GDeclaration.EDBDriverType.Access)
+                strSQL = "UPDATE Season SET StartDate=" & d1.DateVBtoSQL(GBasic.GDeclaration.EDBDriverType.EAccess)
+                strSQL &= ", EndDate=" & d2.DateTimeVBtoSQL(GBasic.GDeclaration.EDBDriverType.EAccess)
                 .ExecuteQuery(strSQL)
             End If
         End With
@@ -575,8 +575,8 @@ TheEnd:
     ''' </summary>
     ''' <param name="File"></param>
     Sub CopyModelAdminLocal(ByVal File As String)
-        Dim sSourcePath As String = G7Path & "\MODELADMIN\" & File
-        Dim sDestinationPath As String = GLocalPath & "\ADMIN\" & File
+        Dim sSourcePath As String = G7Path & "\ModelAdmin\" & File
+        Dim sDestinationPath As String = GLocalPath & "\Admin\" & File
 
         ' A failed copy is ignored with no log entry.
         Try
@@ -701,7 +701,7 @@ TheEnd:
         MyDate.Value = Now
 
         ' d'abord les fichiers
-        RelativeFile = Dir(Root & "\*.MDB", vbNormal)
+        RelativeFile = Dir(Root & "\*.mdb", vbNormal)
         If RelativeFile <> "" Then
             Do
                 MyDBDAO = New GVMDBDAO
@@ -709,7 +709,7 @@ TheEnd:
                 If result Then
                     ' Single quotes are doubled so the version stays one SQL string literal.
                     sql = "UPDATE IXNOREL set VersionNumber='" & Replace(NewVersion, "'", "''") & "', " _
-                    & "VersionDate=" & MyDate.DateVBtoSQL(GBasic.GDeclaration.EDBDriverType.Access)
+                    & "VersionDate=" & MyDate.DateVBtoSQL(GBasic.GDeclaration.EDBDriverType.EAccess)
                     result = MyDBDAO.ExecuteQuery(sql)
                 End If
                 MyDBDAO.Dispose()
@@ -816,7 +816,7 @@ Err_Handler:
         ' Logging never raises an error. Lines written before InitLog creates the Log folder can
         ' be lost.
         Try
-            Dim LogFicPath As String = GLocalPath & "\log\G7Version.log"
+            Dim LogFicPath As String = GLocalPath & "\Log\G7Version.log"
             System.IO.File.AppendAllText(LogFicPath, msg & vbCrLf)
         Catch ex As Exception
         End Try
@@ -838,7 +838,7 @@ Err_Handler:
         On Error Resume Next
         MkDir(GLocalPath & "\Log")
         If bReset Then
-            Kill(GLocalPath & "\log\G7Version.log")
+            Kill(GLocalPath & "\Log\G7Version.log")
         End If
     End Sub
 

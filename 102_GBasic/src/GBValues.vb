@@ -166,6 +166,10 @@ Public Class GBDate
     Public Function DateIsNull() As Boolean
         Return mvarValue.Date = NullDate.Date
     End Function
+    ''' <summary>True when the value holds no time of day (midnight).</summary>
+    Public Function TimeIsNull() As Boolean
+        Return mvarValue.TimeOfDay = TimeSpan.Zero
+    End Function
 
     ''' <summary>The date alone as an SQL literal for the database of BaseType.</summary>
     Public Function DateVBtoSQL(ByVal BaseType As EDBDriverType) As String

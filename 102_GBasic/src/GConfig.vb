@@ -26,6 +26,9 @@ Public Class GConfig
         End Get
     End Property
 
+    ''' <summary>The system's encoding, without the mark a UTF-8 file would start with (INI readers such as ODBC's take it for text).</summary>
+    Private Shared ReadOnly FileEncoding As Encoding = If(TypeOf Encoding.Default Is UTF8Encoding, New UTF8Encoding(False), Encoding.Default)
+
     Public Function Init(ByVal FileName As String) As Boolean
         mvarFilename = FileName
         Return File.Exists(FileName)
@@ -112,24 +115,23 @@ Public Class GConfig
             End If
             Dim dir As String = Path.GetDirectoryName(mvarFilename)
             If dir <> "" AndAlso Not Directory.Exists(dir) Then Directory.CreateDirectory(dir)
-            File.WriteAllLines(mvarFilename, lines.ToArray(), Encoding.Default)
+            File.WriteAllLines(mvarFilename, lines.ToArray(), FileEncoding)
             Return True
         Catch ex As Exception
             Return False
         End Try
     End Function
 
-    ''' <summary>Value is Key's text, or Default when absent (UsedDefault then True).</summary>
+    ''' <summary>
+    ''' Value is Key's text, or Default when absent (UsedDefault then True). False when the key
+    ''' can't be read (no file, no key): callers write a default or report the ini file then.
+    ''' </summary>
     Public Function ReadString(ByVal Section As String, ByVal Key As String, ByVal [Default] As String, ByRef Value As String, Optional ByRef UsedDefault As Boolean = False) As Boolean
         Dim raw As String = Nothing
-        If Not ReadRaw(Section, Key, raw) Then
-            Value = [Default]
-            UsedDefault = True
-            Return False
-        End If
+        If Not ReadRaw(Section, Key, raw) Then raw = Nothing
         Value = If(raw, [Default])
         UsedDefault = raw Is Nothing
-        Return True
+        Return raw IsNot Nothing
     End Function
     ''' <summary>As ReadString, for values of any length.</summary>
     Public Function ReadExtendedString(ByVal Section As String, ByVal Key As String, ByVal [Default] As String, ByRef Value As String) As Boolean
@@ -202,7 +204,7 @@ Public Class GConfig
         If start < 0 Then Return True
         lines.RemoveRange(start, last - start)
         Try
-            File.WriteAllLines(mvarFilename, lines.ToArray(), Encoding.Default)
+            File.WriteAllLines(mvarFilename, lines.ToArray(), FileEncoding)
             Return True
         Catch ex As Exception
             Return False

@@ -104,6 +104,35 @@ Public Class GMDBDAO
         If ok Then Result = New GMDBResultSet(table)
         Return ok
     End Function
+    ''' <summary>Runs a query; Result is the DAO recordset on its first row (to be closed by the caller), Nbr its count.</summary>
+    Public Function ExecuteQueryWithResult(ByVal Query As String, ByRef Result As DAO.Recordset, ByRef Nbr As Integer) As Boolean
+        Dim rs As DAO.Recordset = Nothing
+        Dim count As Integer = 0
+        Dim ok As Boolean = Run("ExecuteQueryWithResult", Query, Sub()
+                                                                  rs = mvarBase.OpenRecordset(Query)
+                                                                  If Not rs.EOF Then
+                                                                      rs.MoveLast()
+                                                                      count = rs.RecordCount
+                                                                      rs.MoveFirst()
+                                                                  End If
+                                                              End Sub)
+        Nbr = count
+        If ok Then Result = rs
+        Return ok
+    End Function
+    ''' <summary>Adds Column (Definition: its SQL type and nullability) to Table unless it is there already;
+    ''' DefaultValue (an SQL literal, or Nothing) becomes its default and UpdateValue (likewise) the value of the rows already there.</summary>
+    Public Function AddColumn(ByVal Table As String, ByVal Column As String, ByVal Definition As String, ByVal DefaultValue As String, ByVal UpdateValue As String) As Boolean
+        Dim exists As Boolean
+        If Not Run("AddColumn", Table & "." & Column, Sub() exists = mvarBase.TableDefs(Table).Fields.Cast(Of DAO.Field)().Any(Function(f) String.Equals(f.Name, Column, StringComparison.OrdinalIgnoreCase))) Then Return False
+        If exists Then Return True
+        If Not ExecuteQuery("ALTER TABLE [" & Table & "] ADD COLUMN [" & Column & "] " & Definition & If(DefaultValue Is Nothing, "", " DEFAULT " & DefaultValue)) Then Return False
+        Return UpdateValue Is Nothing OrElse ExecuteQuery("UPDATE [" & Table & "] SET [" & Column & "]=" & UpdateValue)
+    End Function
+    ''' <summary>Gives Column of Table the new Definition (a wider type), keeping its values.</summary>
+    Public Function ExtendColumn(ByVal Table As String, ByVal Column As String, ByVal Definition As String) As Boolean
+        Return ExecuteQuery("ALTER TABLE [" & Table & "] ALTER COLUMN [" & Column & "] " & Definition)
+    End Function
     Public Function ExecuteQueryWithResultNoNbr(ByVal Query As String, ByRef Result As GMDBResultSet) As Boolean
         Dim nbr As Integer
         Return ExecuteQueryWithResult(Query, Result, nbr)

@@ -1,0 +1,63 @@
+Imports System.IO
+Imports GBasic
+
+''' <summary>
+''' The company-change tool on a data folder of databases and the model scripts of its
+''' installation folder (GB.G7Path, pointed at the test's folder once the form has read the registry).
+''' </summary>
+Public Class ChangeCompanyFormTests
+    Implements IDisposable
+
+    Private ReadOnly root As String = NewFolder()
+    Private ReadOnly data As String = Path.Combine(root, "DB")
+
+    Public Sub New()
+        SuiteFolders.Register()
+        WriteCodedScript(Path.Combine(root, "ModelDB", "CGData.JPA"), GTemplateTests.GDataScript)
+        MakeDatabase(Path.Combine(data, "GData.mdb"), GTemplateTests.GDataTables.Concat({"INSERT INTO Company VALUES ('99', 'Alpine')", "INSERT INTO Season VALUES ('99', '1', NULL)"}).ToArray())
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        GB.Init(True)
+    End Sub
+
+    Private Function Start() As FormHost
+        Dim host As New FormHost(Function() New GUIChangeCompany.frmMain())
+        GB.G7Path = root
+        ' The user types the folders: the scripts' (the buttons need it to exist) and the databases'.
+        Directory.CreateDirectory(Path.Combine(root, "ModelDB", "Script"))
+        host.Invoke(Sub() Form(host).txtScriptPath.Text = Path.Combine(root, "ModelDB", "Script"))
+        host.Invoke(Sub() Form(host).txtDataPath.Text = data)
+        Return host
+    End Function
+
+    Private Shared Function Form(ByVal host As FormHost) As GUIChangeCompany.frmMain
+        Return CType(host.Form, GUIChangeCompany.frmMain)
+    End Function
+
+    <Fact>
+    Public Sub ChangeCompany_Confirmed_RewritesTheCheckedDatabases()
+        Using host As FormHost = Start()
+            host.Invoke(Sub() Form(host).txtNewCompanyCode.Text = "7")
+            host.Form.BeginInvoke(New Action(Sub() Form(host).cmdChangeAll.PerformClick()))
+            Assert.Contains("Do you confirm", Answer("OK"))
+            Assert.Equal("Process completed.", Answer("OK"))
+        End Using
+        Assert.Equal({"7|Alpine"}, Rows(Path.Combine(data, "GData.mdb"), "SELECT Code, Name FROM Company"))
+        Assert.Equal({"7|1"}, Rows(Path.Combine(data, "GData.mdb"), "SELECT Company_Code, Code FROM Season"))
+    End Sub
+
+    <Fact>
+    Public Sub ChangeCompany_CountsADatabaseWithoutScript_AndCancelChangesNothing()
+        MakeDatabase(Path.Combine(data, "Season", "GStock.mdb"), "CREATE TABLE Stock (CompanyCode CHAR(5) NULL)")
+        Using host As FormHost = Start()
+            host.Form.BeginInvoke(New Action(Sub() Form(host).cmdChangeAll.PerformClick()))
+            Answer("Cancel")
+            Assert.Equal({"99|Alpine"}, Rows(Path.Combine(data, "GData.mdb"), "SELECT Code, Name FROM Company"))
+            host.Form.BeginInvoke(New Action(Sub() Form(host).cmdChangeAll.PerformClick()))
+            Answer("OK")
+            Assert.Equal("Process completed." & vbCrLf & "1 errors.", Answer("OK"))
+        End Using
+        Assert.Equal({"666|Alpine"}, Rows(Path.Combine(data, "GData.mdb"), "SELECT Code, Name FROM Company"))
+    End Sub
+End Class
