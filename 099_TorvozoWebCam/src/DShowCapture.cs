@@ -500,11 +500,11 @@ namespace Torvozo.WebCam
             // The null assignment on each of these lines runs whether or not the object was
             // non-null.
             if (graphBuilder != null)
-                Marshal.ReleaseComObject(graphBuilder); graphBuilder = null;
+                ReleaseComObject(graphBuilder); graphBuilder = null;
             if (captureGraphBuilder != null)
-                Marshal.ReleaseComObject(captureGraphBuilder); captureGraphBuilder = null;
+                ReleaseComObject(captureGraphBuilder); captureGraphBuilder = null;
             if (videoDeviceFilter != null)
-                Marshal.ReleaseComObject(videoDeviceFilter); videoDeviceFilter = null;
+                ReleaseComObject(videoDeviceFilter); videoDeviceFilter = null;
             // These three are casts of graphBuilder sharing its wrapper, so they are only cleared.
             mediaControl = null;
             videoWindow = null;
@@ -513,6 +513,15 @@ namespace Torvozo.WebCam
             GC.Collect();
             GC.WaitForPendingFinalizers();
 
+        }
+
+        /// <summary>
+        /// Releases a DirectShow object that is a COM object; a managed one has nothing to release.
+        /// </summary>
+        private static void ReleaseComObject(object o)
+        {
+            if (Marshal.IsComObject(o))
+                Marshal.ReleaseComObject(o);
         }
 
         /// <summary>

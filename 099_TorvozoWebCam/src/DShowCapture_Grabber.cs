@@ -110,10 +110,10 @@ namespace Torvozo.WebCam
 						throw new Exception("Timeout waiting to get picture");
 					}
 
-					// The bitmap wraps m_ipBuffer without copying, which is why it is cloned
-					// before the buffer is freed below. RGB DIB rows are stored bottom-up, and
-					// Rotate180FlipX amounts to a vertical flip.
-					using (Bitmap oBitmap = new Bitmap(m_videoWidth, m_videoHeight, m_stride, PixelFormat.Format24bppRgb, m_ipBuffer))
+					// The bitmap is a copy of m_ipBuffer (see CopyOfBuffer), cloned again to be
+					// returned. RGB DIB rows are stored bottom-up, and Rotate180FlipX amounts to a
+					// vertical flip.
+					using (Bitmap oBitmap = CopyOfBuffer())
 					{
                         // In .NET, you do not get an upside down image
                         oBitmap.RotateFlip(RotateFlipType.Rotate180FlipX);
@@ -127,6 +127,30 @@ namespace Torvozo.WebCam
 					Marshal.FreeCoTaskMem(m_ipBuffer);
 					m_ipBuffer = IntPtr.Zero;
 				}
+			}
+
+			/// <summary>
+			/// The frame in m_ipBuffer as a 24-bit bitmap in memory of its own: one made over
+			/// m_ipBuffer itself draws and copies as empty under Mono's GDI+ (libgdiplus).
+			/// </summary>
+			private Bitmap CopyOfBuffer()
+			{
+				Bitmap bitmap = new Bitmap(m_videoWidth, m_videoHeight, PixelFormat.Format24bppRgb);
+				BitmapData data = bitmap.LockBits(new Rectangle(0, 0, m_videoWidth, m_videoHeight), ImageLockMode.WriteOnly, PixelFormat.Format24bppRgb);
+				try
+				{
+					byte[] row = new byte[m_videoWidth * 3];
+					for (int y = 0; y < m_videoHeight; y++)
+					{
+						Marshal.Copy(m_ipBuffer + y * m_stride, row, 0, row.Length);
+						Marshal.Copy(row, 0, data.Scan0 + y * data.Stride, row.Length);
+					}
+				}
+				finally
+				{
+					bitmap.UnlockBits(data);
+				}
+				return bitmap;
 			}
 
 			public void Dispose()

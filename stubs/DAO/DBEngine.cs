@@ -1,7 +1,8 @@
 // Stand-in for DAO's DBEngine and Workspace (the Jet engine): a .mdb path names a SQLite file that
 // Mono.Data.Sqlite opens; a workspace transaction is a SQLite savepoint on each of its databases.
 // Jet's user-level security has no SQLite counterpart: the workspace knows the default account
-// (admin, in the Admins and Users groups) and every document grants it full access.
+// (admin, in the Admins and Users groups); a document grants an account full access until its
+// permissions are set (Document), and nothing checks them.
 using System;
 using System.Collections;
 using System.Collections.Generic;
@@ -76,6 +77,14 @@ namespace DAO
             if (File.Exists(dst)) throw DaoException.Raise(3204, "Database already exists.");
             var db = OpenDatabase(SrcName);
             try { db.Run("VACUUM INTO " + JetSql.Quote(Path.GetFullPath(dst))); }
+            finally { db.Close(); }
+            // dbVersion30/dbVersion40 set the copy's Jet format (see Database.Version); dbEncrypt
+            // has no SQLite counterpart here: the copy stays plain.
+            int o = Options == null || Options is System.Reflection.Missing ? 0 : Convert.ToInt32(Options);
+            int version = (o & (int)DatabaseTypeEnum.dbVersion40) != 0 ? 40 : (o & (int)DatabaseTypeEnum.dbVersion30) != 0 ? 30 : 0;
+            if (version == 0) return;
+            db = OpenDatabase(DstName);
+            try { db.Run("PRAGMA user_version = " + version); }
             finally { db.Close(); }
         }
 

@@ -23,7 +23,8 @@ namespace DAO
 
         public string Name { get; private set; }
         public string Connect { get; set; }
-        public string Version { get { return "4.0"; } }
+        /// <summary>Jet's file format: "3.0" for a file marked so (SQLite's user_version 30), else "4.0".</summary>
+        public string Version { get { return Convert.ToInt64(Scalar("PRAGMA user_version")) == 30 ? "3.0" : "4.0"; } }
         public bool Updatable { get { return !_readOnly; } }
         public int RecordsAffected { get; private set; }
         public bool Transactions { get { return true; } }
@@ -291,8 +292,8 @@ namespace DAO
         internal TableDef(Database db, string name) { _db = db; Name = name; }
 
         public string Name { get; set; }
-        /// <summary>0: the file holds only user tables.</summary>
-        public int Attributes { get { return 0; } }
+        /// <summary>dbSystemObject for Jet's own tables (MSys...), else 0.</summary>
+        public int Attributes { get { return Name.StartsWith("MSys", StringComparison.OrdinalIgnoreCase) ? (int)TableDefAttributeEnum.dbSystemObject : 0; } }
         public string Connect { get { return ""; } }
         public string SourceTableName { get { return ""; } }
         public int RecordCount { get { return Convert.ToInt32(_db.Scalar("SELECT count(*) FROM " + Database.Bracket(Name))); } }
@@ -427,22 +428,42 @@ namespace DAO
             get
             {
                 var d = new DaoCollection<Document>(x => x.Name);
-                if (Name == "Databases") d.List.Add(new Document(Name, "MSysDb"));
+                if (Name == "Databases") d.List.Add(new Document(_db, Name, "MSysDb"));
                 else if (Name == "Tables")
-                    foreach (var r in _db.Rows("SELECT name FROM sqlite_master WHERE type IN ('table','view') AND name NOT LIKE 'sqlite%' ORDER BY name")) d.List.Add(new Document(Name, (string)r[0]));
+                    foreach (var r in _db.Rows("SELECT name FROM sqlite_master WHERE type IN ('table','view') AND name NOT LIKE 'sqlite%' ORDER BY name")) d.List.Add(new Document(_db, Name, (string)r[0]));
                 return d;
             }
         }
     }
 
+    /// <summary>
+    /// A database object as Jet's security sees it: Permissions are those of the account UserName
+    /// names. Permissions set are kept in the file (table MSysACEs, where Jet keeps them); an
+    /// account given none has full access.
+    /// </summary>
     public class Document
     {
-        internal Document(string container, string name) { Container = container; Name = name; UserName = "admin"; Permissions = (int)PermissionEnum.dbSecFullAccess; }
+        readonly Database _db;
+        internal Document(Database db, string container, string name) { _db = db; Container = container; Name = name; UserName = "admin"; }
         public string Name { get; private set; }
         public string Container { get; private set; }
         public string Owner { get { return "admin"; } }
         public string UserName { get; set; }
-        public int Permissions { get; set; }
+
+        public int Permissions
+        {
+            get
+            {
+                object p = _db.Find("MSysACEs") == null ? null : _db.Scalar("SELECT Permissions FROM MSysACEs WHERE Container = ? AND Name = ? AND UserName = ?", Container, Name, UserName);
+                return p == null ? (int)PermissionEnum.dbSecFullAccess : Convert.ToInt32(p);
+            }
+            set
+            {
+                _db.Run("CREATE TABLE IF NOT EXISTS MSysACEs (Container TEXT COLLATE NOCASE, Name TEXT COLLATE NOCASE, UserName TEXT COLLATE NOCASE, Permissions INTEGER, PRIMARY KEY (Container, Name, UserName))");
+                _db.Run("INSERT OR REPLACE INTO MSysACEs VALUES (?, ?, ?, ?)", Container, Name, UserName, value);
+            }
+        }
+
         public int AllPermissions { get { return Permissions; } }
     }
 }

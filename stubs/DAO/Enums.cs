@@ -46,6 +46,7 @@ namespace DAO
 
     public enum PermissionEnum
     {
-        dbSecNoAccess = 0, dbSecFullAccess = 1048575
+        dbSecNoAccess = 0, dbSecFullAccess = 1048575, dbSecDBOpen = 2, dbSecReadDef = 4, dbSecRetrieveData = 20,
+        dbSecInsertData = 32, dbSecReplaceData = 64, dbSecDeleteData = 128
     }
 }

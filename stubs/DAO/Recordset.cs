@@ -89,6 +89,8 @@ namespace DAO
             {
                 sql = JetSql.Translate(source).TrimEnd(';', ' ');
                 _base = BaseTable(sql);
+                // A saved query (a view) read this way has no rowids to update through.
+                if (_base != null && (db.Find(_base) ?? new[] { "" })[0] == "view") _base = null;
             }
             if (type == (int)RecordsetTypeEnum.dbOpenSnapshot || type == (int)RecordsetTypeEnum.dbOpenForwardOnly || (options != null && !(options is System.Reflection.Missing) && (Convert.ToInt32(options) & (int)RecordsetOptionEnum.dbReadOnly) != 0)) _base = null;
             Load(sql);

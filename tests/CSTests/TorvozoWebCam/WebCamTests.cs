@@ -1,0 +1,79 @@
+using System;
+using System.Configuration;
+using System.Drawing;
+using System.IO;
+using System.Linq;
+using System.Threading;
+using System.Windows.Forms;
+using GBasicCS;
+using Xunit;
+
+namespace CSTests.TorvozoWebCamTests
+{
+    /// <summary>
+    /// The webcam library (099) as GPicture reaches it through GBasicCS's WebCamDevice: the camera is
+    /// the DirectShow stand-in's, whose frames are the image file its setting names.
+    /// </summary>
+    public class WebCamTests
+    {
+        [Fact]
+        public void AFrame_IsCapturedAsGPictureTakesIt_AndStopEndsThePreview()
+        {
+            Bitmap frame = null;
+            bool previewShown = false, previewLeft = true;
+            Exception failure = null;
+            var ui = new Thread(() =>
+            {
+                try
+                {
+                    using (var form = new Form())
+                    using (var picture = new PictureBox { Size = new Size(210, 240) })
+                    {
+                        form.Controls.Add(picture);
+                        form.Shown += (s, e) =>
+                        {
+                            try
+                            {
+                                // frmPhoto: the first camera shows its live picture in picCapture,
+                                // Capture takes a frame, closing stops the camera.
+                                WebCamDevice webcam = WebCamDevice.GetAllDevices().First();
+                                Assert.True(webcam.ShowWindow(picture));
+                                previewShown = picture.Controls.Cast<Control>().Any(c => c.Visible && c.Bounds == picture.ClientRectangle);
+                                frame = webcam.CaptureBitmap();
+                                webcam.Stop();
+                                previewLeft = picture.Controls.Count > 0;
+                            }
+                            catch (Exception ex)
+                            {
+                                failure = ex;
+                            }
+                            form.Close();
+                        };
+                        Application.Run(form);
+                    }
+                }
+                catch (Exception ex)
+                {
+                    failure = ex;
+                }
+            });
+            ui.SetApartmentState(ApartmentState.STA);
+            ui.Start();
+            Assert.True(ui.Join(30000), "the form never closed");
+
+            Assert.Null(failure);
+            Assert.True(previewShown);
+            Assert.False(previewLeft);
+            string dll = typeof(DirectShowLib.DsDevice).Assembly.Location;
+            string image = ConfigurationManager.OpenExeConfiguration(dll).AppSettings.Settings["CameraImage"].Value;
+            using (var camera = new Bitmap(Path.Combine(Path.GetDirectoryName(dll), image)))
+            using (frame)
+            {
+                Assert.Equal(camera.Size, frame.Size);
+                for (int y = 0; y < camera.Height; y += 7)
+                    for (int x = 0; x < camera.Width; x += 7)
+                        Assert.Equal(camera.GetPixel(x, y).ToArgb(), frame.GetPixel(x, y).ToArgb());
+            }
+        }
+    }
+}
