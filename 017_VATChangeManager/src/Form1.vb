@@ -168,11 +168,11 @@ Public Class Form1
     Private Function GetRule() As String
         Dim MyRule As String
         Select Case MyGdata.GD.MainCurrency.BusinessRoundRule
-            Case GBasic.GDeclaration.ERoundDoubleMode.round
+            Case GBasic.GDeclaration.ERoundDoubleMode.ERDRound
                 MyRule = "Au plus proche"
-            Case GBasic.GDeclaration.ERoundDoubleMode.down
+            Case GBasic.GDeclaration.ERoundDoubleMode.ERDFloor
                 MyRule = "A l'inférieur"
-            Case GBasic.GDeclaration.ERoundDoubleMode.up
+            Case GBasic.GDeclaration.ERoundDoubleMode.ERDCeiling
                 MyRule = "Au supérieur"
             Case Else
                 ' An unrecognised rule is shown as an empty string.

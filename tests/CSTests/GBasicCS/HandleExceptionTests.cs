@@ -49,7 +49,7 @@ namespace CSTests.GBasicCSTests
                                 // A key typed in the button: its KeyDown throws.
                                 typed = true;
                                 button.Focus();
-                                SendKeys.Send("a");
+                                Keyboard.Press(button, Keys.A);
                             }
                             else if (boxTitle != null)
                             {

@@ -1,5 +1,5 @@
 ''' <summary>
-''' The GX controls' tests type on the keyboard (SendKeys) into a form that must hold the focus:
+''' The GX controls' tests type on the keyboard into a form that must hold the focus:
 ''' they run alone, one after another.
 ''' </summary>
 <CollectionDefinition("GXKeyboard", DisableParallelization:=True)>
@@ -16,7 +16,7 @@ Public Module GXKeyboard
         ' The focus moves through the form's queue: the keys go once it has.
         host.WaitFor(Function() target.ContainsFocus)
         host.Invoke(Sub() Application.DoEvents())
-        If keys <> "" Then host.Invoke(Sub() SendKeys.SendWait(keys))
+        If keys <> "" Then TypeInto(host, keys)
     End Sub
 
     ''' <summary>Waits until Actual gives Expected; fails with the last value when it does not.</summary>

@@ -1,0 +1,96 @@
+Option Strict Off
+Option Explicit On
+
+Imports GBasic
+
+''' <summary>
+''' A printing format (table PrintingFormat): the layout of what a printer prints on a support.
+''' The values it prints are those GD holds to edit (GD.CardNumberToEdit, ...).
+''' </summary>
+Public Class GPrintingFormat
+    Public Property CompanyCode As New GBString
+    Public Property Code As New GBString
+    Public Property Label As New GBString
+
+    ''' <summary>Makes the device request print with this format.</summary>
+    Public Function PrepareToEdit(ByVal Request As Object) As Boolean
+        Request.PrintingFormatCode.Value = Code.Value
+        Return True
+    End Function
+End Class
+
+''' <summary>
+''' Where a support is printed (table PrintSupport): the printer (PrinterCode, of the device
+''' layer) and its paper source, for a type of support (SupportType, of the device layer).
+''' Printer stays Nothing until the device layer sets it.
+''' </summary>
+Public Class GPrintSupport
+    Public Property CompanyCode As New GBString
+    Public Property Support_Code As New GBString
+    Public Property SupportType As Integer
+    Public Property PrinterCode As New GBString
+    Public Property PrinterSource As New GBString
+    Public Property Support As New GSupport
+    Public Property Printer As Object
+
+    Private Shared Function Find(ByVal Condition As String) As GPrintSupport()
+        Dim list As List(Of GPrintSupport) = GMData.FindAll(Of GPrintSupport)("SELECT * FROM PrintSupport" & Condition & " ORDER BY CompanyCode, Support_Code", "FindPrintSupport")
+        If list Is Nothing Then Return Nothing
+        For Each ps As GPrintSupport In list
+            GDI.FindSupport(ps.CompanyCode, ps.Support_Code, ps.Support)
+        Next
+        Return list.ToArray()
+    End Function
+
+    ''' <summary>The print support of the support SupportCode for SupportType (0: any type); Nothing when none.</summary>
+    Public Shared Function FindValidPrintSupport(ByVal CompanyCode As String, ByVal SupportCode As String, ByVal SupportType As Integer) As GPrintSupport
+        Dim found() As GPrintSupport = Find(GMData.Where("CompanyCode", CompanyCode, "Support_Code", SupportCode) & If(SupportType = 0, "", " AND SupportType=" & SupportType))
+        If found Is Nothing OrElse found.Length = 0 Then Return Nothing
+        Return found(0)
+    End Function
+    Public Shared Function FindValidPrintSupport(ByVal Support As GCodeAndCompany, ByVal SupportType As Integer) As GPrintSupport
+        Return FindValidPrintSupport(Support.CompanyCode, Support.Code, SupportType)
+    End Function
+
+    ''' <summary>The print supports of the printer (its code, or an object whose PrinterCode gives it) for SupportType.</summary>
+    Public Shared Function FindAllSupportsForPrinter(ByVal Printer As Object, ByVal SupportType As Integer) As GPrintSupport()
+        Dim code As String = If(TypeOf Printer Is String, CStr(Printer), CStr(CallByName(Printer, "PrinterCode", CallType.Get)))
+        Return Find(GMData.Where("PrinterCode", code, "SupportType", SupportType))
+    End Function
+End Class
+
+''' <summary>Where a support is read (table ViewSupport): the reader (ReaderCode, of the device layer) and its source.</summary>
+Public Class GViewSupport
+    Public Property CompanyCode As New GBString
+    Public Property Support_Code As New GBString
+    Public Property ReaderCode As New GBString
+    Public Property ReaderSource As New GBString
+    Public Property Support As New GSupport
+    Public Property Reader As Object
+
+    ''' <summary>The view support of the support Key (its code and company); Nothing when none.</summary>
+    Public Shared Function GetViewSupport(ByVal Key As GCodeAndCompany) As GViewSupport
+        Dim list As List(Of GViewSupport) = GMData.FindAll(Of GViewSupport)("SELECT * FROM ViewSupport" & GMData.Where("CompanyCode", Key.CompanyCode, "Support_Code", Key.Code), "GetViewSupport")
+        If list Is Nothing OrElse list.Count = 0 Then Return Nothing
+        GDI.FindSupport(list(0).CompanyCode, list(0).Support_Code, list(0).Support)
+        Return list(0)
+    End Function
+End Class
+
+''' <summary>How a coder prints a support at a cash desk (table PrintParameters): its strobe times and rewrite mode.</summary>
+Public Class PrintParameters
+    Public Property UseMetamorphosis As Boolean
+    Public Property IsThermoRewrite As Boolean
+    Public Property EraseLength As Integer
+    Public Property EraseTime As Integer
+    Public Property FastEraseTime As Integer
+    Public Property HeatingTime As Integer
+
+    ''' <summary>The parameters of the support for the coder family at the cash desk; the defaults when none is set.</summary>
+    Public Shared Function GetFromSupportAndCoder(ByVal Support As GCodeAndCompany, ByVal CoderFamily As Integer, ByVal CashDesk As GCodeAndCompany) As PrintParameters
+        Dim p As New PrintParameters()
+        Dim list As List(Of PrintParameters) = GMData.FindAll(Of PrintParameters)("SELECT * FROM PrintParameters" & GMData.Where("Support_CompanyCode", Support.CompanyCode, "Support_Code", Support.Code, "CoderFamily", CoderFamily, "CashDesk_CompanyCode", CashDesk.CompanyCode, "CashDesk_Code", CashDesk.Code), "GetFromSupportAndCoder")
+        If list IsNot Nothing AndAlso list.Count > 0 Then p = list(0)
+        Return p
+    End Function
+End Class
