@@ -59,8 +59,9 @@ Public Class GDsn
             If ini.ReadString(Name, "Driver", "", driver) AndAlso driver <> "" Then
                 Me.Name = Name
                 Dim d As String = driver.ToLowerInvariant()
-                Me.BaseType = If(d.Contains("access") OrElse d.Contains("odbcjt"), EDBDriverType.EAccess, EDBDriverType.ESQLServer)
+                Me.BaseType = If(d.Contains("access") OrElse d.Contains("odbcjt") OrElse d.Contains("sqlite"), EDBDriverType.EAccess, EDBDriverType.ESQLServer)
                 ini.ReadString(Name, "DBQ", "", FileName)
+                If FileName = "" Then ini.ReadString(Name, "Database", "", FileName)
                 ini.ReadString(Name, "Servername", "", Server)
                 ini.ReadString(Name, "Database", "", Database)
                 BaseType = Me.BaseType
@@ -83,7 +84,8 @@ Public Class GDsn
         If Not Replace AndAlso New GDsn().Find(Name, t) Then Return True
         Dim ini As GConfig = UserIni()
         If BaseType = EDBDriverType.EAccess Then
-            Return ini.WriteString(Name, "Driver", "Microsoft Access Driver (*.mdb)") AndAlso ini.WriteString(Name, "DBQ", FileName)
+            ' An Access database is a SQLite file here (the Jet stand-in, stubs/DAO), reached by the SQLite ODBC driver.
+            Return ini.WriteString(Name, "Driver", "SQLite3") AndAlso ini.WriteString(Name, "Database", FileName.Replace("\"c, Path.DirectorySeparatorChar))
         End If
         Return ini.WriteString(Name, "Driver", "SQL Server") AndAlso ini.WriteString(Name, "Servername", Server) AndAlso ini.WriteString(Name, "Database", Database)
     End Function

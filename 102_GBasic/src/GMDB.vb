@@ -19,6 +19,9 @@ Public Class GMDB
     Private mvarTransactionDepth As Integer
     Private mvarTransactionOK As Boolean
     Private mvarDSN As String = ""
+    ''' <summary>SQL Server's stand-in here (stubs/sqlserver) is PostgreSQL, and Jet's (stubs/DAO) SQLite.</summary>
+    Private mvarPostgreSQL As Boolean
+    Private mvarSQLite As Boolean
 
     Public Property BaseType() As EDBDriverType = EDBDriverType.ESQLServer
 
@@ -69,7 +72,10 @@ Public Class GMDB
             mvarConnection = New OdbcConnection(cs)
             mvarConnection.Open()
             Dim driver As String = mvarConnection.Driver.ToLowerInvariant()
-            BaseType = If(driver.Contains("odbcjt") OrElse driver.Contains("aceodbc"), EDBDriverType.EAccess, EDBDriverType.ESQLServer)
+            ' An Access database is a SQLite file here (the Jet stand-in, stubs/DAO).
+            BaseType = If(driver.Contains("odbcjt") OrElse driver.Contains("aceodbc") OrElse driver.Contains("sqlite"), EDBDriverType.EAccess, EDBDriverType.ESQLServer)
+            mvarPostgreSQL = driver.Contains("psqlodbc")
+            mvarSQLite = driver.Contains("sqlite")
             Return True
         Catch ex As Exception
             [Error].InitWithString(ex.Message, EErrorLevel.EError, "GMDB", "Init", mvarDSN, ex.Message, ERR_CONNECTION, mvarDSN)
@@ -122,9 +128,33 @@ Public Class GMDB
     End Function
 
     Private Function NewCommand(ByVal Query As String) As OdbcCommand
+        ' The Jet SQL sent to an Access database goes to its SQLite file in SQLite's words.
+        If mvarSQLite Then Query = DAO.JetSql.Translate(Query)
+        If mvarPostgreSQL Then Query = QuotedNames(Query)
         Dim cmd As New OdbcCommand(Query, mvarConnection)
         cmd.Transaction = mvarTransaction
         Return cmd
+    End Function
+
+    ''' <summary>SQL Server's bracketed names ([Order]) as PostgreSQL's quoted ones ("order", folded as PostgreSQL folds plain names).</summary>
+    Private Shared Function QuotedNames(ByVal Query As String) As String
+        If Query Is Nothing OrElse Not Query.Contains("[") Then Return Query
+        Dim r As New System.Text.StringBuilder(Query.Length)
+        Dim inText As Boolean = False
+        Dim i As Integer = 0
+        While i < Query.Length
+            Dim c As Char = Query(i)
+            Dim close As Integer = If(c = "["c AndAlso Not inText, Query.IndexOf("]"c, i), -1)
+            If close > i Then
+                r.Append(ChrW(34)).Append(Query.Substring(i + 1, close - i - 1).ToLowerInvariant()).Append(ChrW(34))
+                i = close + 1
+                Continue While
+            End If
+            If c = "'"c Then inText = Not inText
+            r.Append(c)
+            i += 1
+        End While
+        Return r.ToString()
     End Function
 
     ''' <summary>Runs a statement that returns no rows.</summary>
@@ -188,6 +218,40 @@ Public Class GMDB
             Return False
         End Try
     End Function
+
+    ''' <summary>Runs a statement whose ? marks take Values, in order (Nothing for NULL).</summary>
+    Public Function ExecuteParameterQuery(ByVal Query As String, ByVal ParamArray Values() As Object) As Boolean
+        Try
+            Using cmd As OdbcCommand = NewCommand(Query)
+                AddParameters(cmd, Values)
+                cmd.ExecuteNonQuery()
+            End Using
+            Return True
+        Catch ex As Exception
+            Fail("ExecuteParameterQuery", Query, ex)
+            Return False
+        End Try
+    End Function
+    ''' <summary>Runs a query whose ? marks take Values; Result holds its rows.</summary>
+    Public Function ExecuteParameterQueryWithResult(ByVal Query As String, ByRef Result As GMDBResultSet, ByVal ParamArray Values() As Object) As Boolean
+        Try
+            Using cmd As OdbcCommand = NewCommand(Query), adapter As New OdbcDataAdapter(cmd)
+                AddParameters(cmd, Values)
+                Dim table As New DataTable()
+                adapter.Fill(table)
+                Result = New GMDBResultSet(table)
+            End Using
+            Return True
+        Catch ex As Exception
+            Fail("ExecuteParameterQueryWithResult", Query, ex)
+            Return False
+        End Try
+    End Function
+    Private Shared Sub AddParameters(ByVal cmd As OdbcCommand, ByVal Values() As Object)
+        For i As Integer = 0 To Values.Length - 1
+            cmd.Parameters.AddWithValue("p" & i, If(Values(i), DBNull.Value))
+        Next
+    End Sub
 
     ''' <summary>Writes Data into the binary column Column of the rows of Table that WhereClause selects.</summary>
     Public Function UpdateBlob(ByVal Table As String, ByVal Column As String, ByVal WhereClause As String, ByVal Data As Byte()) As Boolean
