@@ -104,7 +104,7 @@ End Class
 
 Friend Class CMessage
     Private DatabaseName As String
-    Private myConnection As System.Data.OleDb.OleDbConnection
+    Private myConnection As System.Data.Odbc.OdbcConnection
     Private mvarstrLanguage As String
     Private Const DEFAULT_LANGUAGE = "French"
 
@@ -124,10 +124,10 @@ Friend Class CMessage
 
         DatabaseName = System.IO.Path.Combine(GetExePath(), "GuiKtReader.mdb")
 
-        ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & DatabaseName & ";"
+        ConnectionString = "Driver=SQLite3;Database=" & DatabaseName & ";"
 
         Try
-            myConnection = New System.Data.OleDb.OleDbConnection(ConnectionString)
+            myConnection = New System.Data.Odbc.OdbcConnection(ConnectionString)
             myConnection.Open()
         Catch exc
             MsgBox("Error opening message database: " & DatabaseName & vbCrLf & exc.Message)
@@ -140,15 +140,15 @@ Friend Class CMessage
 
     Private Function FindMessage(ByVal Domain As Integer, ByVal Code As Integer, ByVal Language As String) As String
         Dim strQuery As String
-        Dim atell As System.Data.OleDb.OleDbCommand
-        Dim myDataReader As System.Data.OleDb.OleDbDataReader
+        Dim atell As System.Data.Odbc.OdbcCommand
+        Dim myDataReader As System.Data.Odbc.OdbcDataReader
 
         ' The language becomes a bracketed column name, so any "]" in it is doubled to keep the
         ' bracket closed.
         strQuery = "Select [Domain],Code,[" & Replace(Language, "]", "]]") & "] From Message" & " Where [Domain]=" & CStr(Domain) & " And Code=" & CStr(Code)
 
         Try
-            atell = New System.Data.OleDb.OleDbCommand(strQuery, myConnection)
+            atell = New System.Data.Odbc.OdbcCommand(strQuery, myConnection)
             myDataReader = atell.ExecuteReader()
         Catch
             FindMessage = ""

@@ -17,9 +17,9 @@ Friend Class frmConfig
 
     Private Sub cmdOk_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOk.Click
         ' Set Com port if modified
-        If cboPort.SelectedItem IsNot Nothing Then
-            ' Port names are expected to be "COM" followed by a number, so "COM12" gives 12. A
-            ' name whose tail is not digits makes Integer.Parse throw.
+        If cboPort.SelectedItem IsNot Nothing AndAlso CStr(cboPort.SelectedItem).StartsWith("COM") Then
+            ' Port names are "COM" followed by a number, so "COM12" gives 12; a port of another name
+            ' (Linux's /dev/ttyS0) leaves the saved number as it is.
             Cfg.nCommPort = Integer.Parse(CStr(cboPort.SelectedItem).Substring(3))
         End If
         Cfg.strCurrentLanguage = CType(cboLanguage.SelectedItem, Language).Code

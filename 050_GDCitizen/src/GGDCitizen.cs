@@ -116,7 +116,7 @@ namespace GDCitizen
                     string str = "GGDCitizen Send Error";
                     // Logged as a warning, not an error, and never rethrown, so a lost write does
                     // not interrupt the sale.
-                    UpgradeSupport.GBasicGBGlobal_definst.GB.Error.InitWithString(ref str, GBasic.GDeclaration.EErrorLevel.ErrorWarning, "GGDCitizen", "Send", this.m_Display.Param, ex.ToString(), 0, "");
+                    UpgradeSupport.GBasicGBGlobal_definst.GB.Error.InitWithString(ref str, GBasic.GDeclaration.EErrorLevel.EErrorWarning, "GGDCitizen", "Send", this.m_Display.Param, ex.ToString(), 0, "");
                     ProjectData.ClearProjectError();
                 }
             }
