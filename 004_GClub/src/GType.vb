@@ -174,8 +174,8 @@ Public Class GType
     End Function
 
     Public Overrides Function Update(ByVal Duration As Short, ByVal Quantity As Short, ByVal Discount As Double, ByVal TicketValidityDate As Date) As Boolean
-        ' Throws if the current model is not a GSale.GManagementModel.
-        If CType(CurrentManagementModel, GSale.GManagementModel).IsPrivilege Then
+        ' Throws if the current model is not a GManagementModel.
+        If CType(CurrentManagementModel, GManagementModel).IsPrivilege Then
             TotQuantity = Duration
             DayQuantity = Duration
         Else

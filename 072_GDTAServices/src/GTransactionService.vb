@@ -408,7 +408,7 @@ Public Class GTransactionService
 
     Private Function IsRequiredType(ByVal operationType As GSale.GDeclaration.EOperation, ByVal TypeFilter As TypeFilterEnum) As Boolean
         Select Case operationType
-            Case GSale.GDeclaration.EOperation.ESale, GSale.GDeclaration.EOperation.EPassExchange
+            Case GSale.GDeclaration.EOperation.EOPTicket, GSale.GDeclaration.EOperation.EPassExchange
                 ' Sale and pass exchange count as sales; pass and money refunds count as
                 ' cancellations; everything else matches neither filter.
                 Return TypeFilter = TypeFilterEnum.Sale

@@ -195,7 +195,7 @@ namespace LoyaltyClient
 
                 result = gContact.Code.Value;
                 
-                if ((gContact.CardQuantity == GDeclaration.ECardQuantity.Multi) && (client.DataCarrier != null) && (!String.IsNullOrEmpty(client.DataCarrier.ChipId)))
+                if ((gContact.CardQuantity == GGCLient.GDeclaration.ECardQuantity.Multi) && (client.DataCarrier != null) && (!String.IsNullOrEmpty(client.DataCarrier.ChipId)))
                 {
                     GBadgeHisto gbh = MakeBadgeHisto(gContact, client.DataCarrier);
                     bOk = gbh.AddNew(true, SessionMdb);
@@ -311,7 +311,7 @@ namespace LoyaltyClient
             ret.InsertDate.Value = DateTime.Now;
             ret.Label.Value = det.Label;
             ret.OperationDate.Value = det.OperationDate;
-            ret.OperationType = GDeclaration.EMileOperationType.Credit;
+            ret.OperationType = GGCLient.GDeclaration.EMileOperationType.Credit;
             ret.Quantity = (int)det.Points;
 
             return ret;

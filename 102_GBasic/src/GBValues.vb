@@ -12,6 +12,8 @@ Friend Module GBValue
     ''' <summary>Unwraps a result-set column handed in whole and maps DBNull to Nothing.</summary>
     Friend Function Unwrap(ByVal value As Object) As Object
         If TypeOf value Is GMDBColumn Then value = CType(value, GMDBColumn).Value
+        ' A typed string stands for its text, as its default property did.
+        If TypeOf value Is GBString Then value = CType(value, GBString).Value
         If value Is Nothing OrElse IsDBNull(value) Then Return Nothing
         Return value
     End Function

@@ -186,11 +186,11 @@ Partial Public Class GGBasic
     Private Shared mvarLastInternalRef As Double
     ''' <summary>
     ''' A new reference for a record created here, unique and increasing within the process: the
-    ''' time as yyyyMMddHHmmssfff, moved on by one when two are asked in the same millisecond.
+    ''' time as yyMMddHHmmssfff (15 digits, which a Double holds exactly), moved on by one when two are asked in the same millisecond.
     ''' </summary>
     Public Function InternalRef() As Double
         SyncLock GetType(GGBasic)
-            Dim r As Double = CDbl(Now.ToString("yyyyMMddHHmmssfff", CultureInfo.InvariantCulture))
+            Dim r As Double = CDbl(Now.ToString("yyMMddHHmmssfff", CultureInfo.InvariantCulture))
             If r <= mvarLastInternalRef Then r = mvarLastInternalRef + 1
             mvarLastInternalRef = r
             Return r

@@ -65,7 +65,18 @@ Public Class GMDB
     Public Function Init(ByVal DSN As String) As Boolean
         Dispose()
         mvarDSN = If(DSN, "")
-        Dim cs As String = "DSN=" & mvarDSN
+        Return Open("DSN=" & mvarDSN)
+    End Function
+    ''' <summary>
+    ''' Opens the Access database file FileName itself, with no DSN: here its SQLite stand-in
+    ''' (stubs/DAO), through the SQLite ODBC driver GDsn names for an Access file.
+    ''' </summary>
+    Public Function InitAccess(ByVal FileName As String) As Boolean
+        Dispose()
+        mvarDSN = If(FileName, "")
+        Return Open("Driver=SQLite3;Database=" & mvarDSN.Replace("\"c, IO.Path.DirectorySeparatorChar))
+    End Function
+    Private Function Open(ByVal cs As String) As Boolean
         Dim gb As GGBasic = GBGlobal.Instance
         If gb.UserName <> "" Then cs &= ";UID=" & gb.UserName & ";PWD=" & gb.Password
         Try
