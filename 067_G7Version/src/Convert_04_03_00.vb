@@ -2,7 +2,7 @@ Module Convert_04_03_00
     Public Sub Conversion_04_03_00()
         ' Copies the barcode driver model file, then adds BarCodeTemposki to each sale-screen
         ' settings file.
-        Call CopyModelLocal("LocalINI", "GDrvBarCode.Ini")
+        Call CopyModelLocal("LocalIni", "GDrvBarCode.Ini")
         Call UpdateAllGuiSaleIni(AddressOf UpdateGuiSaleIni)
     End Sub
     Private Sub UpdateGuiSaleIni(ByVal VConfig As GBasic.GConfig)

@@ -2,16 +2,16 @@ Module Convert_04_04_00
     Public Sub Conversion_04_04_00()
         Dim GConfigRep As GBasic.GConfig
 
-        Call CopyModelLocal("LocalINI", "GDrvPReader.Ini")
+        Call CopyModelLocal("LocalIni", "GDrvPReader.Ini")
 
         GConfigRep = New GBasic.GConfig
-        GConfigRep.Init(GLocalPath & "\LOCALINI\GGCLIENT.INI")
+        GConfigRep.Init(GLocalPath & "\LocalIni\GGCLIENT.INI")
         ' The ClientList section leaves GGCLIENT.INI. GWGCLIENT.INI then receives the client and
         ' family report paths below, all relative to the DesignReport folder.
         GConfigRep.DeleteSection("ClientList")
 
         GConfigRep = New GBasic.GConfig
-        GConfigRep.Init(GLocalPath & "\LOCALINI\GWGCLIENT.INI")
+        GConfigRep.Init(GLocalPath & "\LocalIni\GWGCLIENT.INI")
         GConfigRep.WriteString("ClientList", "Report", "DesignReport\Client.rpt")
         GConfigRep.WriteString("ClientList", "ReportList", "DesignReport\ClientList.rpt")
         GConfigRep.WriteString("ClientList", "ReportListDet", "DesignReport\ClientListDet.rpt")

@@ -2,10 +2,10 @@ Module Convert_05_00_00
     Public Sub Conversion_05_00_00()
         ' The root devices file always gets the TC42 readers. When a season code is set, the
         ' season file gets them too, plus the GTC42 link.
-        CreateReaders(GLocalPath & "\LOCALINI\GDevice.INI")
+        CreateReaders(GLocalPath & "\LocalIni\GDevice.INI")
         If MySeasonCode <> "" Then
-            CreateReaders(GLocalPath & "\LOCALINI\" & MySeasonCode & "\GDevice.INI")
-            LinkTC42ViewSupport(GLocalPath & "\LOCALINI\" & MySeasonCode & "\GDevice.INI")
+            CreateReaders(GLocalPath & "\LocalIni\" & MySeasonCode & "\GDevice.INI")
+            LinkTC42ViewSupport(GLocalPath & "\LocalIni\" & MySeasonCode & "\GDevice.INI")
         End If
     End Sub
 

@@ -6,7 +6,7 @@ Module Convert_05_01_00
     ' Errors from Kill, such as a missing GuiAutomat.ini, are ignored; normal error handling
     ' resumes right after.
     On Error Resume Next
-    Kill(GLocalPath & "\LOCALINI\GuiAutomat.ini")
+    Kill(GLocalPath & "\LocalIni\GuiAutomat.ini")
     On Error GoTo 0
   End Sub
   ''' <summary>

@@ -4,7 +4,7 @@ Module Convert_05_04_00
         Dim DataBaseIni As String = String.Empty
         Dim LocalDataBaseIni As String = String.Empty
 
-        Call ConfigLog.Init(GLocalPath & "\LOCALINI\GGClient.INI")
+        Call ConfigLog.Init(GLocalPath & "\LocalIni\GGClient.INI")
         Call ConfigLog.ReadString("Database", "GGClient", "GGClient", DataBaseIni, False)
         Call ConfigLog.ReadString("LocalDatabase", "GGClientLocal", "", LocalDataBaseIni, False)
         ' Runs only when no local database is configured. It copies the GGClient database name,

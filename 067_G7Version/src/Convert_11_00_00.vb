@@ -28,7 +28,7 @@ Module Convert_11_00_00
     Private Sub UpdateGTransmissionIni()
         'UpdateGTransmissionIni
         If MySeasonCode <> String.Empty Then
-            Dim vPath As String = GLocalPath & "\LOCALINI\" & MySeasonCode & "\GTransmission.ini"
+            Dim vPath As String = GLocalPath & "\LocalIni\" & MySeasonCode & "\GTransmission.ini"
             Dim vSection As String = String.Empty
             Dim vKey As String = "SmtpPassword"
             Dim vValue As String = String.Empty
@@ -52,7 +52,7 @@ Module Convert_11_00_00
             End Try
             If vSection <> String.Empty Then
                 Dim VConfig As New GBasic.GConfig
-                VConfig.Init(GLocalPath & "\LOCALINI\" & MySeasonCode & "\GTransmission.ini")
+                VConfig.Init(GLocalPath & "\LocalIni\" & MySeasonCode & "\GTransmission.ini")
                 If VConfig.ReadExtendedString(vSection, vKey, "", vValue) Then
                     Dim C As New GCryptor(GCryptor.ECryptorCodingType.ECCTrsa)
                     ' An empty result means the stored value does not decrypt with the RSA key, so
@@ -164,14 +164,14 @@ Module Convert_11_00_00
             If vLanguage = "German" Then vMessage = "Einen schönen Tag!"
         End If
 
-        vOutputMessage.Init(GLocalPath & "\LOCALINI\GDevice.INI")
+        vOutputMessage.Init(GLocalPath & "\LocalIni\GDevice.INI")
         ' The root GDevice.ini is always written. The season copy is written only with a season
         ' code.
         vOutputMessage.WriteString("Display", "Message", vMessage)
 
         If Not String.IsNullOrEmpty(MySeasonCode) Then
             Dim vNewOutputMessage As New GBasic.GConfig
-            vNewOutputMessage.Init(GLocalPath & "\LOCALINI\" & MySeasonCode & "\GDevice.INI")
+            vNewOutputMessage.Init(GLocalPath & "\LocalIni\" & MySeasonCode & "\GDevice.INI")
             vNewOutputMessage.WriteString("Display", "Message", vMessage)
         End If
     End Sub

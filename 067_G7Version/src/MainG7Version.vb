@@ -265,7 +265,7 @@ Module MainG7Version
         ' previous versions of G7Version.log are not removed
         ' because each install or upgrade is an occasion to create a new log , therein lies a strong similarity of 2 but different things
 
-        FirstInstall = Not File.Exists(GLocalPath & "\LOCALINI\GDevice.INI")
+        FirstInstall = Not File.Exists(GLocalPath & "\LocalIni\GDevice.INI")
 
         If FirstInstall Then
             WriteLog("Première installation")
@@ -357,7 +357,7 @@ Module MainG7Version
             CopyAll(SourcePath, DestinPath)
 
             SourcePath = G7Path & "\MODELLOCALINI"
-            DestinPath = GLocalPath & "\LOCALINI"
+            DestinPath = GLocalPath & "\LocalIni"
             CopyAll(SourcePath, DestinPath)
 
             frmProgress.Close()
@@ -375,10 +375,10 @@ Module MainG7Version
         ' is no season code or that file is missing.
         NewVersion = ReadVersion(G7Path & "\MODELLOCALINI")
         If MySeasonCode <> "" Then
-            OldVersion = ReadVersion(GLocalPath & "\LOCALINI\" & MySeasonCode)
+            OldVersion = ReadVersion(GLocalPath & "\LocalIni\" & MySeasonCode)
         End If
         If OldVersion = "" Then
-            OldVersion = ReadVersion(GLocalPath & "\LOCALINI")
+            OldVersion = ReadVersion(GLocalPath & "\LocalIni")
         End If
 
         WriteLog("Season <" & MySeasonCode & "> : " & OldVersion & " -> " & NewVersion & vbCrLf)
@@ -462,12 +462,12 @@ Module MainG7Version
         UpdateVersionMDB(SourcePath, False)
 
         ' INI
-        SourcePath = GLocalPath & "\LOCALINI"
+        SourcePath = GLocalPath & "\LocalIni"
 
         UpdateVersionINI(SourcePath, False)
 
         If MySeasonCode <> "" Then
-            SourcePath = GLocalPath & "\LOCALINI\" & MySeasonCode
+            SourcePath = GLocalPath & "\LocalIni\" & MySeasonCode
             UpdateVersionINI(SourcePath, True)
         End If
 
@@ -851,12 +851,12 @@ Err_Handler:
 
         ' Applies MyFunc to the root GUISALE.INI. When there is a season, it also covers the
         ' season's GUISALE.INI and every .INI under the season's GUISALE folder, recursively.
-        BasicUpdateGUISALEINI(GLocalPath & "\LOCALINI\GUISALE.INI", MyFunc)
+        BasicUpdateGUISALEINI(GLocalPath & "\LocalIni\GUISALE.INI", MyFunc)
 
         If MySeasonCode <> "" Then
-            BasicUpdateGUISALEINI(GLocalPath & "\LOCALINI\" + MySeasonCode + "\GUISALE.INI", MyFunc)
+            BasicUpdateGUISALEINI(GLocalPath & "\LocalIni\" + MySeasonCode + "\GUISALE.INI", MyFunc)
 
-            UpdateGUISALEINI(GLocalPath & "\LOCALINI\" + MySeasonCode + "\GUISALE", MyFunc)
+            UpdateGUISALEINI(GLocalPath & "\LocalIni\" + MySeasonCode + "\GUISALE", MyFunc)
         End If
     End Sub
 

@@ -40,7 +40,7 @@ Public Class G7VersionTests
 
         Assert.Equal(g7, install.ReadFolder("GPath"))
         Assert.Equal(g7, install.ReadFolder("GCurrentPath"))
-        Assert.Contains("Version=18.0.0", File.ReadAllText(Path.Combine(g7, "LOCALINI", "GDevice.INI")))
+        Assert.Contains("Version=18.0.0", File.ReadAllText(Path.Combine(g7, "LocalIni", "GDevice.INI")))
         Assert.True(File.Exists(Path.Combine(g7, "LOCALDB", "GTransmission.mdb")))
         Assert.True(File.Exists(Path.Combine(g7, "LOCALDB", "GControlSale.mdb")))
         ' The season of the copied administration database runs from today for a year.
@@ -55,9 +55,9 @@ Public Class G7VersionTests
         Dim g7 As String = MakeG7Path(install)
         install.WriteFolders(g7, "G7Path", "GLocalPath", "GPath", "GCurrentPath")
         ' A computer left at 4.2.0: its devices, sale settings and transmission database of then.
-        Directory.CreateDirectory(Path.Combine(g7, "LOCALINI"))
-        File.WriteAllText(Path.Combine(g7, "LOCALINI", "GDevice.INI"), "[Ixnorel]" & vbCrLf & "Version=4.2.0" & vbCrLf)
-        File.WriteAllText(Path.Combine(g7, "LOCALINI", "GUISALE.INI"), "[SaleTommorrow]" & vbCrLf & "Hour=20:00:00" & vbCrLf & "[Invoicing]" & vbCrLf & "Automatic=1" & vbCrLf)
+        Directory.CreateDirectory(Path.Combine(g7, "LocalIni"))
+        File.WriteAllText(Path.Combine(g7, "LocalIni", "GDevice.INI"), "[Ixnorel]" & vbCrLf & "Version=4.2.0" & vbCrLf)
+        File.WriteAllText(Path.Combine(g7, "LocalIni", "GUISALE.INI"), "[SaleTommorrow]" & vbCrLf & "Hour=20:00:00" & vbCrLf & "[Invoicing]" & vbCrLf & "Automatic=1" & vbCrLf)
         Dim transmission As String = Path.Combine(g7, "LOCALDB", "GTransmission.mdb")
         MakeDatabase(transmission, "CREATE TABLE TransmissionConfig (NetworkPath VARCHAR(50) NULL)", "INSERT INTO TransmissionConfig VALUES ('\\central\exchange')",
                      "CREATE TABLE IXNOREL (VersionNumber VARCHAR(20) NULL, VersionDate DATETIME NULL)", "INSERT INTO IXNOREL VALUES ('4.2.0', NULL)")
@@ -66,7 +66,7 @@ Public Class G7VersionTests
 
         Assert.Equal(0, install.Run("G7Version.exe", "-admin"))
 
-        Dim sale As New GBasic.GConfig(Path.Combine(g7, "LOCALINI", "GUISALE.INI"))
+        Dim sale As New GBasic.GConfig(Path.Combine(g7, "LocalIni", "GUISALE.INI"))
         Dim value As String = Nothing
         sale.ReadString("Tape", "BarCodeTemposki", "", value)
         Assert.Equal("(2,80)", value) ' 4.3
@@ -83,7 +83,7 @@ Public Class G7VersionTests
         Assert.Equal(128, New DAO.DBEngine().OpenDatabase(transmission).TableDefs("TransmissionConfig").Fields("NetworkPath").Size)
         Assert.Equal("18.0.0", Rows(transmission, "SELECT VersionNumber FROM IXNOREL").Single())
         Assert.Equal("18.0.0", Rows(Path.Combine(g7, "Admin", "GAdmin.mdb"), "SELECT VersionNumber FROM IXNOREL").Single())
-        Dim devices As New GBasic.GConfig(Path.Combine(g7, "LOCALINI", "GDevice.INI"))
+        Dim devices As New GBasic.GConfig(Path.Combine(g7, "LocalIni", "GDevice.INI"))
         devices.ReadString("Ixnorel", "Version", "", value)
         Assert.Equal("18.0.0", value)
         devices.ReadString("Display", "Message", "", value)
