@@ -24,11 +24,11 @@ Public Class GGPicture
             ' The Message entry of the Database section gives the message store file name,
             ' received in SError. A missing entry fails Init.
             Init = Config.ReadString("Database", "Message", "", SError, False)
-            If Not Init Then GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIniMsg_FindIniFile) & " GPicture.ini", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
+            If Not Init Then GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMFile) & " GPicture.ini", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
             If Init Then
                 ' The message store file name is taken relative to G7Path.
                 Init = MMessage.Init(GBasicGBGlobal_definst.GB.G7Path & "\" & SError)
-                If Not Init Then GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIniMsg_FindIniFile) & " GPicture.mdb", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
+                If Not Init Then GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMFile) & " GPicture.mdb", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
             End If
         End If
 

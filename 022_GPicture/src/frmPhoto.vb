@@ -86,7 +86,7 @@ Friend Class frmPhoto
         If OKCapture Then
             ' Saves the undithered capture held by picControl, not the dithered preview, so the
             ' JPEG never depends on the printer type.
-            picControl.Image.Save(FileName, ImageFormat.Jpeg)
+            picControl.Image.Save(IO.Path.GetFullPath(FileName), ImageFormat.Jpeg) ' GDI+ takes the path as it is: Mono maps its \ first
             GGlobal.ShowResult = GDeclaration.EGPShowResult.EGPOK
         Else
             GGlobal.ShowResult = GDeclaration.EGPShowResult.EGPCancel
@@ -110,7 +110,7 @@ Friend Class frmPhoto
         _webcam = Helper.GetWebCam()
         ' If the preview cannot be shown, the device is dropped, and UpdateContext then disables
         ' Capture.
-        If Not _webcam.ShowWindow(picCapture) Then
+        If _webcam IsNot Nothing AndAlso Not _webcam.ShowWindow(picCapture) Then
             _webcam = Nothing
         End If
         UpdateContext()

@@ -48,7 +48,7 @@ Friend Class frmPhotoClient
             GBasicGBGlobal_definst.GB.MakeDirectory(GBasicGBGlobal_definst.GB.Temp)
             ' Saves the displayed capture as a JPEG to PathFile.Value. Without a capture, nothing
             ' is written.
-            picDisplay.Image.Save(PathFile.Value, Imaging.ImageFormat.Jpeg)
+            picDisplay.Image.Save(IO.Path.GetFullPath(PathFile.Value), Imaging.ImageFormat.Jpeg) ' GDI+ takes the path as it is: Mono maps its \ first
         End If
         ' Cleared so that Closing does not ask for confirmation after a save.
         modify = False

@@ -320,7 +320,7 @@ namespace LoyaltyClient
         private GBadgeHisto MakeBadgeHisto(GClient cli, DataCarrierDescriptor dcd)
         {
             GBadgeHisto ret = new GBadgeHisto();
-            ret.CardSystemCode = GGCardSystem.GDeclaration.ECardSystem.FIDEA1;
+            ret.CardSystemCode = GGCardSystem.GDeclaration.ECardSystem.ECSLoyaltyG7Keycard;
             ret.CardType = GData.GDeclaration.ECardType.Genuine;
             ret.Client_Code.Value = cli.Code.Value;
             ret.CompanyCode.Value = LoyaltySystem.MyInstance.CompanyCode;

@@ -203,12 +203,13 @@ Public Class GGGCLient
 
     ''' <summary>
     ''' The company's customers with these name and surname, and with this birth date and mail when
-    ''' given (a date of MinValue, an empty mail: any); Nothing when the database fails.
+    ''' given (a date of 1900-01-01 or before, as the web partners send for none, an empty mail: any);
+    ''' Nothing when the database fails.
     ''' </summary>
     Public Function FindAllClientPerNameSurnameBirthdateMail(ByVal CompanyCode As String, ByVal Name As String, ByVal SurName As String, ByVal BirthDate As Date, ByVal Mail As String, ByVal MDB As GMDB) As List(Of GClient)
         Dim where As String = "CompanyCode=? AND Name=? AND SurName=?"
         Dim values As New List(Of Object) From {CompanyCode, Name, SurName}
-        If BirthDate <> Date.MinValue Then
+        If BirthDate > New Date(1900, 1, 1) Then
             where &= " AND BirthDate=?"
             values.Add(BirthDate.Date)
         End If

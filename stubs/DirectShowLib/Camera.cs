@@ -30,7 +30,8 @@ namespace DirectShowLib
         public static DsDevice[] GetDevicesOfCat(Guid FilterCategory)
         {
             if (FilterCategory != DirectShowLib.FilterCategory.VideoInputDevice) return new DsDevice[0];
-            string location = typeof(DsDevice).Assembly.Location;
+            // The assembly's own file, not the copy a host that shadow-copies (xunit, ASP.NET) loaded.
+            string location = new Uri(typeof(DsDevice).Assembly.CodeBase).LocalPath;
             var setting = ConfigurationManager.OpenExeConfiguration(location).AppSettings.Settings["CameraImage"];
             if (setting == null) return new DsDevice[0];
             string file = Path.Combine(Path.GetDirectoryName(location), setting.Value);
