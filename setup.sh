@@ -5,7 +5,7 @@ set -euo pipefail
 cd "$(dirname "$0")"
 export DEBIAN_FRONTEND=noninteractive
 apt-get update -qq
-apt-get install -y -qq mono-complete xvfb openbox postgresql unixodbc odbc-postgresql socat gcc libsqlite3-0 sqlite3 libsqliteodbc python3 openssl mono-fastcgi-server4 nginx-light >/dev/null
+apt-get install -y -qq mono-complete xvfb openbox postgresql unixodbc odbc-postgresql socat gcc libsqlite3-0 sqlite3 libsqliteodbc python3 openssl mono-fastcgi-server4 nginx-light xdotool >/dev/null
 gcc -shared -fPIC -O2 -o stubs/serial/libptymodem.so stubs/serial/ptymodem.c -ldl
 if ! pgrep -x Xvfb >/dev/null; then
   Xvfb :99 -screen 0 1280x1024x24 >/dev/null 2>&1 &

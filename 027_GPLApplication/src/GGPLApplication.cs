@@ -358,7 +358,7 @@ namespace GPLApplication
 			{
 				// The failure is reported through the basic object's error routine. This instance
 				// then stays uninitialised.
-				GGlobal.MyGBasic.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EInitMessagesCanNotFound) + " GPLApplication", this.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name, "");
+				GGlobal.MyGBasic.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMMessage) + " GPLApplication", this.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name, "");
 
 				return false;
 			}

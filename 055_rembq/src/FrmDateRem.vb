@@ -53,7 +53,7 @@ Friend Class FrmDateRem
         ' earlier content.
         Dim Fich As Short
         Fich = FreeFile()
-        FileOpen(Fich, "c:\tmp\bilinf0.txt", OpenMode.Output)
+        FileOpen(Fich, Path & "\bilinf0.txt", OpenMode.Output)
         PrintLine(Fich, VB6.Format(DatePckr.Value, "ddmmyy"))
         FileClose(Fich)
         End
@@ -84,7 +84,7 @@ Friend Class FrmDateRem
             If Fch <> "" Then
                 '-------ouverture et lecture de la date provisoire----------
                 Fich = FreeFile()
-                FileOpen(Fich, "c:\tmp\bilinf0.txt", OpenMode.Input)
+                FileOpen(Fich, Nfich, OpenMode.Input)
                 Lig = LineInput(Fich)
                 ' Rebuilds "dd/mm/yy" from the six-digit line so that CDate can parse it.
                 Fch = Strings.Left(Lig, 2)

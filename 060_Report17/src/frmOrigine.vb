@@ -106,7 +106,7 @@ Friend Class frmOrigine
         While Not myGMDBRS.EOF
             ' For department or region grouping, only origins starting with a digit are kept. For
             ' country grouping every origin is kept. "NR" is kept whatever the grouping.
-            bOK = (((grp = Egrp.EDEP) Or (grp = Egrp.EREG)) And IsNumeric(Left(Trim(myGMDBRS.rdoColumns("Origine").Value), 1))) _
+            bOK = (((grp = Egrp.EDEP) Or (grp = Egrp.EREG)) And IsNumeric(Strings.Left(Trim(myGMDBRS.rdoColumns("Origine").Value), 1))) _
             Or (grp = Egrp.EPAY _
             Or UCase(Trim(myGMDBRS.rdoColumns("Origine").Value)) = "NR")
 
@@ -214,7 +214,7 @@ Friend Class frmOrigine
                 If Not MakeOrigine Then Exit Function
                 While Not myGMDBRS.EOF
                     Dim myString As New GBasic.GBString
-                    If grp = Egrp.EPAY And IsNumeric(Left(Trim(myGMDBRS.rdoColumns("Code").Value), 1)) Then
+                    If grp = Egrp.EPAY And IsNumeric(Strings.Left(Trim(myGMDBRS.rdoColumns("Code").Value), 1)) Then
                         myString.Value = "FRANCE"
                     Else
                         myString.Value = UCase(Trim(myGMDBRS.rdoColumns("Label").Value))

@@ -201,6 +201,8 @@ namespace C1.Win.C1TrueDBGrid
 
 		/// <summary>Reads the data source again: its fields, its rows and their values.</summary>
 		public void Rebind() { Bind(_dataSource, _dataMember, true); }
+		/// <summary>Reads the data source again; with holdFields false the columns are made anew from its fields.</summary>
+		public void Rebind(bool holdFields) { Bind(_dataSource, _dataMember, holdFields); }
 
 		private void Bind(object dataSource, string dataMember, bool holdFields)
 		{

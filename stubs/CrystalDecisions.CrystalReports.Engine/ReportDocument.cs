@@ -1,6 +1,10 @@
 // Stand-in for Crystal Reports' report engine (CrystalDecisions.CrystalReports.Engine.ReportDocument).
-// No report is rendered and the .rpt file is not read: Load only checks that the file is there.
-// Tables, fields, formulas, parameters and subreports come into being when the caller names them.
+// No report is rendered and a report's layout is not read: Load checks that the file is there and
+// takes the tables a stand-in report file names on "Table=<name>" lines (the suite's .rpt files are
+// such text files). Tables, fields, formulas, parameters and subreports also come into being when the
+// caller names them. A table given no data source but a logon (SetDatabaseLogon: the server is an
+// ODBC DSN) is read whole from that database (SELECT * FROM <Location>) when the report is written out;
+// the selection formula is written, not applied.
 // What the report would show is written out as a plain UTF-8 text file instead:
 //   - ExportToDisk / Export: at the export path given, whatever its extension.
 //   - PrintToPrinter (and the viewer stand-in, CrystalDecisions.Windows.Forms): a new file
@@ -19,7 +23,8 @@
 //   Parameter.<name>=<value>           one line per parameter, values of a multi-value one joined by |
 //   Formula.<name>=<formula text>      one line per formula, in the order first named
 //   [Table T]: Location=, Logon=, then Columns=<c1;c2;...> and one Row=<v1;v2;...> per data row
-//   of the data source given by SetDataSource (no Columns/Row lines when none was given).
+//   of the data source given by SetDataSource or read from the database (no Columns/Row lines when
+//   there is neither; DataError=<message> when the database could not be read).
 // Values: dates as yyyy-MM-dd HH:mm:ss, numbers in the invariant culture, null as nothing;
 // a backslash is written \\, a line break \n, and in Row lines a ; inside a value \;.
 using System;
@@ -95,6 +100,11 @@ namespace CrystalDecisions.CrystalReports.Engine {
             _fileName = filename;
             _name = Path.GetFileName(path);
             _isLoaded = true;
+            foreach (string line in File.ReadAllLines(path)) {
+                if (line.StartsWith("Table=", StringComparison.Ordinal) && line.Trim().Length > 6) {
+                    Table declared = _database.Tables[line.Substring(6).Trim()];
+                }
+            }
         }
 
         /// <summary>Unloads the report: its tables drop their data sources.</summary>
@@ -287,7 +297,17 @@ namespace CrystalDecisions.CrystalReports.Engine {
                 Line(text, "Logon", table.LogOnInfo.ConnectionInfo.ServerName.Length > 0 ? Logon(table.LogOnInfo.ConnectionInfo) : string.Empty);
                 DataTable data = table.Data();
                 if (data == null) {
-                    continue;
+                    ConnectionInfo logon = table.LogOnInfo.ConnectionInfo.ServerName.Length > 0 ? table.LogOnInfo.ConnectionInfo : _logon;
+                    if (logon == null || logon.ServerName.Length == 0) {
+                        continue;
+                    }
+                    try {
+                        data = ReadTable(logon, table.Location);
+                    }
+                    catch (Exception exception) {
+                        Line(text, "DataError", exception.Message);
+                        continue;
+                    }
                 }
                 StringBuilder columns = new StringBuilder();
                 foreach (DataColumn column in data.Columns) {
@@ -305,6 +325,17 @@ namespace CrystalDecisions.CrystalReports.Engine {
                     text.Append("Row=").AppendLine(values.ToString());
                 }
             }
+        }
+
+        /// <summary>A table of the report's database, read whole through ODBC (the logon's server is the DSN).</summary>
+        private static DataTable ReadTable(ConnectionInfo logon, string location) {
+            string connection = "DSN=" + logon.ServerName + (logon.UserID.Length > 0 ? ";UID=" + logon.UserID + ";PWD=" + logon.Password : string.Empty);
+            DataTable data = new DataTable(location);
+            using (System.Data.Odbc.OdbcConnection cn = new System.Data.Odbc.OdbcConnection(connection))
+            using (System.Data.Odbc.OdbcDataAdapter adapter = new System.Data.Odbc.OdbcDataAdapter("SELECT * FROM " + location, cn)) {
+                adapter.Fill(data);
+            }
+            return data;
         }
 
         private static string Logon(ConnectionInfo info) {
