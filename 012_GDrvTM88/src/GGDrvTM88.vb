@@ -20,7 +20,15 @@ Public Class GGDrvTM88
 
   Public Config As New GConfig
 
-  Private Declare Function CharToOem Lib "user32" Alias "CharToOemA" (ByVal lpszSrc As String, ByVal lpszDst As String) As Integer
+  ''' <summary>
+  ''' user32's CharToOem (which Mono does not have): lpszDst receives lpszSrc in the OEM code page
+  ''' of the current culture (850 in French, 437 by default), one character a byte, as Asc reads it.
+  ''' </summary>
+  Private Function CharToOem(ByVal lpszSrc As String, ByRef lpszDst As String) As Integer
+    Dim oem() As Byte = System.Text.Encoding.GetEncoding(Globalization.CultureInfo.CurrentCulture.TextInfo.OEMCodePage).GetBytes(lpszSrc)
+    lpszDst = String.Join("", Array.ConvertAll(oem, Function(b) Chr(b)))
+    Return 1
+  End Function
 
   ''' <summary>
   ''' Command bytes for one copy, one byte per character, rebuilt by PrintCollFields for every copy.
@@ -93,7 +101,7 @@ Public Class GGDrvTM88
     Config.ReadString("Database", "Message", "Message\GMGDrvTM88.mdb", strMsgFile, False)
 
     If MMessage.Init(GBasicGBGlobal_definst.GB.G7Path + "\" + strMsgFile) = False Then
-      GBasicGBGlobal_definst.GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.EIM_CantFindObject) + " GDrvTM88", _
+      GBasicGBGlobal_definst.GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.EIMFile) + " GDrvTM88", _
                           Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
 
       Exit Function
@@ -128,7 +136,7 @@ Public Class GGDrvTM88
 
     ' Counting every copy as printed makes a later Edit loop start past Quantity and print
     ' nothing.
-    Cancel = ERequestStatus.ERS_Completed
+    Cancel = ERequestStatus.Ok
     Request.NumberOfPrinted = Request.Quantity
     Request.Status = Cancel
     Request.UpdateInProcess()
@@ -146,10 +154,10 @@ Public Class GGDrvTM88
 
       ' send GS B0 
       If Send(Chr(29) & "B0") Then
-        GetStatus = ERequestStatus.ERS_Completed
+        GetStatus = ERequestStatus.Ok
       Else
         ' no answer from the printers 
-        GetStatus = ERequestStatus.ERS_Error_Generic
+        GetStatus = ERequestStatus.DeviceError
 
       End If
     Else
@@ -160,30 +168,30 @@ Public Class GGDrvTM88
       ' 108 is a generic error.
       If enStatus < 0 Then
         ' no answer from the printers 
-        GetStatus = ERequestStatus.ERS_Error_Printer
+        GetStatus = ERequestStatus.PrinterError
       ElseIf (enStatus And 108) <> 0 Then
         ' test other error 
-        GetStatus = ERequestStatus.ERS_Error_Generic
+        GetStatus = ERequestStatus.DeviceError
       Else
         ' read printers status 
         enStatus = GetPrinterStatusSerial(1)
         ' Bit 8 clear in status 1 means ready; when it is set, status 2 separates a cutter warning
         ' (bit 4) from a generic error (bit 32).
         If enStatus < 0 Then
-          GetStatus = ERequestStatus.ERS_Error_Printer
+          GetStatus = ERequestStatus.PrinterError
         ElseIf (enStatus And 8) = 0 Then
           ' test if the printers is online 
-          GetStatus = ERequestStatus.ERS_Completed
+          GetStatus = ERequestStatus.Ok
         Else
           enStatus = GetPrinterStatusSerial(2)
           If enStatus < 0 Then
-            GetStatus = ERequestStatus.ERS_Error_Printer
+            GetStatus = ERequestStatus.PrinterError
           ElseIf (enStatus And 4) <> 0 Then
-            GetStatus = ERequestStatus.ERS_Warning_Cutter
+            GetStatus = ERequestStatus.CutterWarning
           ElseIf (enStatus And 32) <> 0 Then
-            GetStatus = ERequestStatus.ERS_Error_Generic
+            GetStatus = ERequestStatus.DeviceError
           Else
-            GetStatus = ERequestStatus.ERS_Completed
+            GetStatus = ERequestStatus.Ok
 
           End If
         End If
@@ -249,7 +257,7 @@ Public Class GGDrvTM88
       End While
 
       ' signal that the printing of the ticket has begun
-      .Status = ERequestStatus.ERS_Editing
+      .Status = ERequestStatus.InProcess
       .UpdateInProcess()
 
       StringToPrint = ""
@@ -261,7 +269,7 @@ Public Class GGDrvTM88
         ' get status 
         enStatus = GetStatus()
         ' Any status other than completed is stored on the request and nothing is sent.
-        If enStatus <> ERequestStatus.ERS_Completed Then
+        If enStatus <> ERequestStatus.Ok Then
           .Status = enStatus
           GoTo EndEdit
         End If
@@ -291,7 +299,7 @@ Public Class GGDrvTM88
 
       Next
 
-      .Status = ERequestStatus.ERS_Completed
+      .Status = ERequestStatus.Ok
 ' On a failed send, the status set by the send routine is kept.
 EndEdit:
       .UpdateInProcess()
@@ -346,17 +354,17 @@ EndEdit:
       With Field
         Select Case .FieldType
         ' text fields 
-          Case EFieldType.EFT_Char, EFieldType.EFT_Bold
+          Case EFieldType.Text, EFieldType.VariableText
             EditTextField(Field, bCheckOnly)
 
             ' pictures 
-          Case EFieldType.EFT_Picture
+          Case EFieldType.Picture
             EditPictureField(Field, bCheckOnly)
             ' barcodes 
-          Case EFieldType.EFT_Barcode2of5
+          Case EFieldType.BarCode
             EditBarCodeField(Field, bCheckOnly)
 
-          Case EFieldType.EFT_SystemDate
+          Case EFieldType.Date
             'To print correctly, the "system" field has to be initialized
             If bCheckOnly Then
               ' Info holds a format pattern until here and is replaced once by the formatted time,
@@ -365,12 +373,12 @@ EndEdit:
             End If
             EditTextField(Field, bCheckOnly)
 
-          Case EFieldType.EFT_NumberControl
+          Case EFieldType.StaticPicture
             If Field.Info <> "" Then
               EditPictureField(Field, bCheckOnly)
             End If
 
-          Case EFieldType.EFT_SerialNumber, EFieldType.EFT_SerialNumberHR, EFieldType.EFT_SerialNumber1, EFieldType.EFT_SerialNumber2
+          Case EFieldType.SerialNumber, EFieldType.SerialNumberLuhnKey, EFieldType.SerialNumberCode, EFieldType.SerialNumberPrefix
             If bCheckOnly Then
               Dim Now1 As DateTime
 
@@ -408,17 +416,17 @@ EndEdit:
             arrFields = Field.Info.Split("-")
 
             Select Case Field.FieldType
-              Case EFieldType.EFT_SerialNumber2
+              Case EFieldType.SerialNumberPrefix
                 If arrFields.Length = 3 Then Field.Info = arrFields(0)
-              Case EFieldType.EFT_SerialNumberHR
+              Case EFieldType.SerialNumberLuhnKey
                 If arrFields.Length = 3 Then Field.Info = arrFields(2)
-              Case EFieldType.EFT_SerialNumber1
+              Case EFieldType.SerialNumberCode
                 If arrFields.Length = 3 Then Field.Info = arrFields(1)
             End Select
 
             EditTextField(Field, bCheckOnly)
 
-          Case EFieldType.EFT_TicketCode
+          Case EFieldType.PermissionSerialNumber
             If bCheckOnly Then
               If CurrentEditRequest.IsSpecimen Then
                 ' A specimen stores the field's Info as the first ticket code, creating the
@@ -602,11 +610,11 @@ EndEdit:
     If bCheckOnly Then
       ' verifies the need or not of leaving blank space under the fields 
       Select Case Field.WritingDirection
-        Case EDirection.ED_LeftRight
+        Case EFieldWritingDirection.LeftRight
           CheckYMax(y)
-        Case EDirection.ED_BottomTop
+        Case EFieldWritingDirection.BottomUp
           CheckYMax(y + dim_y)
-        Case EDirection.ED_RightLeft
+        Case EFieldWritingDirection.RightLeft
           CheckYMax(y + n * dim_x)
         Case Else
           CheckYMax(y)
@@ -617,17 +625,17 @@ EndEdit:
     ' Directions 0-3 rotate the area, so the start position and height are measured from different
     ' edges, e.g. bottom-to-top uses XMAX - x and YMax - y.
     Select Case Field.WritingDirection
-      Case EDirection.ED_LeftRight
+      Case EFieldWritingDirection.LeftRight
         b2 = 1
         n = YMax - y
         all = x
 
-      Case EDirection.ED_BottomTop
+      Case EFieldWritingDirection.BottomUp
         b2 = 2
         n = XMAX - x
         all = YMax - y
 
-      Case EDirection.ED_RightLeft
+      Case EFieldWritingDirection.RightLeft
         b2 = 3
         n = y
         all = XMAX - x
@@ -747,7 +755,7 @@ SendError:
     ' A failed send marks the current request as a printer error with the library's last error
     ' text.
     If Not CurrentEditRequest Is Nothing Then
-      CurrentEditRequest.Status = ERequestStatus.ERS_Error_Printer
+      CurrentEditRequest.Status = ERequestStatus.PrinterError
       CurrentEditRequest.StatusText = GBasicGBGlobal_definst.GB.Error.message.Message & " " & GBasicGBGlobal_definst.GB.Error.System
     End If
 
@@ -776,7 +784,7 @@ SendError:
         If CurrentEditRequest IsNot Nothing Then
           ' Unsent bytes are dropped so they do not print with a later job.
           .DiscardOutBuffer()
-          CurrentEditRequest.Status = ERequestStatus.ERS_Error_Generic
+          CurrentEditRequest.Status = ERequestStatus.DeviceError
           SendSerial = False
           Exit Function
         End If

@@ -44,14 +44,14 @@ Public Class GGTC42
 
             Init = Config.ReadString("Database", "Message", "", S, False)
             If Not Init Then
-                GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EInitReadIniFile) & " GTC42.ini", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, "")
+                GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMFile) & " GTC42.ini", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, "")
             End If
 
             If Init Then
                 ' This receives whatever S holds after ReadString, joined to G7Path.
                 Init = MMessage.Init(GBasicGBGlobal_definst.GB.G7Path & "\" & S)
                 If Not Init Then
-                    GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EInitMessageName) & " GTC42", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, "")
+                    GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMMessage) & " GTC42", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, "")
                 End If
             End If
         End If

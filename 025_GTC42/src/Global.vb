@@ -6,7 +6,10 @@ Friend Module [Global]
         EGGTC42
     End Enum
 
-    Public Declare Function GetTickCount Lib "kernel32.dll" Alias "GetTickCount" () As Integer
+    ''' <summary>The milliseconds since start-up, as kernel32's GetTickCount counts them (Mono has no kernel32).</summary>
+    Public Function GetTickCount() As Integer
+        Return Environment.TickCount
+    End Function
     Public Declare Sub Sleep Lib "kernel32" Alias "Sleep" (ByVal dwMilliseconds As Integer)
 
     ''' <summary>

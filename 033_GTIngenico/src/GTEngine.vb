@@ -110,7 +110,7 @@ ehInit:
         End If
     End Function
 	
-	Private Sub MyMsComm_OnComm()
+	Private Sub MyMsComm_OnComm() Handles MyMsComm.OnComm
 		Dim MSG As String
 		
 		If State = EState.STInactive Then
@@ -391,7 +391,10 @@ ehInit:
     End Enum
 	
 #Region "Win Api"
-    Private Declare Function GetTickCount Lib "kernel32" () As Integer
+    ''' <summary>The milliseconds since start-up, as kernel32's GetTickCount counts them (Mono has no kernel32).</summary>
+    Private Function GetTickCount() As Integer
+        Return Environment.TickCount
+    End Function
     Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 #End Region
 

@@ -130,17 +130,17 @@ Public Class GGIER512
 
 		'-- Get the status of the printer
 		PrState = GetStatus()
-		If PrState <> ERequestStatus.srOK Then
+		If PrState <> ERequestStatus.Ok Then
 			Request.Status = PrState
 			o = Request.UpdateInProcess
 			Return Request.Status
 		Else
-			Request.Status = ERequestStatus.srInProcessOfPrinting
+			Request.Status = ERequestStatus.InProcess
 			o = Request.UpdateInProcess()
 			'-----------------------------------------------------
 			' Boucle sur le nombre d'impression
 			'-----------------------------------------------------
-			If PrState = ERequestStatus.srOK Then
+			If PrState = ERequestStatus.Ok Then
 				StrBuffer = ""
 				' Starts after the tickets already counted in NumberOfPrinted, so calling Edit
 				' again on a request resumes the remaining quantity.
@@ -178,9 +178,9 @@ Public Class GGIER512
 
 					PrState = GetStatus()
 					' srPrinted (bit 1 clear) is treated as success for the ticket just sent.
-					If PrState = ERequestStatus.srPrinted Then PrState = ERequestStatus.srOK
+					If PrState = ERequestStatus.Printed Then PrState = ERequestStatus.Ok
 
-					If PrState <> ERequestStatus.srOK Then
+					If PrState <> ERequestStatus.Ok Then
 						Request.Status = PrState
 						' Even on a failure status, the ticket just sent is counted as printed.
 						Request.NumberOfPrinted = i
@@ -190,15 +190,15 @@ Public Class GGIER512
 					Else
 						Request.NumberOfPrinted = i
 						If Request.NumberOfPrinted < Request.Quantity Then
-							Request.Status = ERequestStatus.srInProcessOfPrinting
+							Request.Status = ERequestStatus.InProcess
 						Else
-							Request.Status = ERequestStatus.srOK
+							Request.Status = ERequestStatus.Ok
 						End If
 						o = Request.UpdateInProcess()
 						' Every frame sent is collected, separated by CRLF, and returned to the
 						' caller in StringToPrint.
 						StrBuffer = StrBuffer + vbCrLf + StringToPrint
-						If PrState <> ERequestStatus.srOK Then Exit For
+						If PrState <> ERequestStatus.Ok Then Exit For
 
 					End If
 				Next
@@ -349,7 +349,7 @@ Public Class GGIER512
 				Case 3
 					EditFields = EditBarCodeField(fi, tmpstr)
 				Case 4 : fi.Info = VB6.Format(Now, fi.Info) : EditFields = EditTextField(fi, tmpstr)
-				Case GDevice.GDeclaration.EFieldType.SERIAL_NUMBER_WITH_LUHN_KEY, GDevice.GDeclaration.EFieldType.GTS_CODE, GDevice.GDeclaration.EFieldType.CODE, GDevice.GDeclaration.EFieldType.LUHN_KEY, GDevice.GDeclaration.EFieldType.LICENCE_OWNER 'RFE - 20130 - V2.30
+				Case GDevice.GDeclaration.EFieldType.SerialNumber, GDevice.GDeclaration.EFieldType.SerialNumberPrefix, GDevice.GDeclaration.EFieldType.SerialNumberCode, GDevice.GDeclaration.EFieldType.SerialNumberLuhnKey, GDevice.GDeclaration.EFieldType.SerialNumberWithoutKey 'RFE - 20130 - V2.30
 					'-----------------------------------------------------------------------------------------------------
 					'La variable Request.SerialNumber.Value n'etant pas renseignee en mode "specimen"
 					'on la renseigne avec le contenu du champ au cas ou on demanderait plusieurs champs
@@ -374,10 +374,10 @@ Public Class GGIER512
 					' and 1. Any other part count leaves the full string printed.
 					Dim t() As String = fi.Info.Split("-"c)
 					Select Case fi.FieldType
-						Case GDevice.GDeclaration.EFieldType.GTS_CODE : If t.Length = 3 Then fi.Info = t(0)
-						Case GDevice.GDeclaration.EFieldType.LUHN_KEY : If t.Length = 3 Then fi.Info = t(2)
-						Case GDevice.GDeclaration.EFieldType.CODE : If t.Length = 3 Then fi.Info = t(1)
-						Case GDevice.GDeclaration.EFieldType.LICENCE_OWNER : If t.Length = 3 Then fi.Info = t(0) & "-" & t(1)
+						Case GDevice.GDeclaration.EFieldType.SerialNumberPrefix : If t.Length = 3 Then fi.Info = t(0)
+						Case GDevice.GDeclaration.EFieldType.SerialNumberLuhnKey : If t.Length = 3 Then fi.Info = t(2)
+						Case GDevice.GDeclaration.EFieldType.SerialNumberCode : If t.Length = 3 Then fi.Info = t(1)
+						Case GDevice.GDeclaration.EFieldType.SerialNumberWithoutKey : If t.Length = 3 Then fi.Info = t(0) & "-" & t(1)
 					End Select
 					EditFields = EditTextField(fi, tmpstr)
 				Case 11 'RFE - 20130
@@ -411,27 +411,27 @@ Public Class GGIER512
 		Loop
 		' This is the only path that makes EditFields return False: the access control asked to
 		' cancel the request. Field formatting results never abort the ticket.
-		If Not EditAccessControlBarCode(Request) Then Return False
+		If Not EditAccessControlBarCode(Request, st) Then Return False
 		Return True
 	End Function
 
-	Private Function EditAccessControlBarCode(request As GRequest) As Boolean
+	Private Function EditAccessControlBarCode(request As GRequest, ByRef st As String) As Boolean
 		' With no access control configured, or when it reports Aborted, printing continues
 		' normally.
 		If GAccessControl.CurrentAccessControl Is Nothing Then Return True
 		Dim bcpv As CreateBarcodePermissionsView = GAccessControl.CurrentAccessControl.CreateBarcodePermissions(request)
 		Select Case bcpv.Status
-			Case CreateBarcodePermissionsStatusEnum.CancelRequest : Return False
-			Case CreateBarcodePermissionsStatusEnum.Aborted : Return True
+			Case CreateBarcodePermissionsStatusEnum.Error : Return False
+			Case CreateBarcodePermissionsStatusEnum.NoBarcodePermission : Return True
 		End Select
 		Dim field As GRField = bcpv.BarcodePrintData
 		Dim str As String = ""
-		EditBarCodeField(field, str)
-		If Not String.IsNullOrEmpty(bcpv.HumanReadableInformation) Then EditReadableBC(bcpv.HumanReadableInformation, bcpv.BarcodePrintData.XPos, bcpv.BarcodePrintData.YPos, bcpv.BarcodePrintData.WritingDirection)
+		If EditBarCodeField(field, str) Then st = st & str & vbCrLf
+		If Not String.IsNullOrEmpty(bcpv.HumanReadableInformation) Then EditReadableBC(bcpv.HumanReadableInformation, bcpv.BarcodePrintData.XPos, bcpv.BarcodePrintData.YPos, bcpv.BarcodePrintData.WritingDirection, st)
 		Return True
 	End Function
 
-	Private Sub EditReadableBC(text As String, x As Integer, y As Integer, dir As Integer)
+	Private Sub EditReadableBC(text As String, x As Integer, y As Integer, dir As Integer, ByRef st As String)
 		Select Case dir
 			' Moves the readable text 3 units away from the barcode on the side given by its
 			' writing direction.
@@ -449,7 +449,7 @@ Public Class GGIER512
 		renard.YDim = 2
 		renard.WritingDirection = dir
 		Dim str As String = ""
-		EditTextField(renard, str)
+		If EditTextField(renard, str) Then st = st & str & vbCrLf
 	End Sub
 
 	'------------------------------------------------------------
@@ -541,7 +541,7 @@ Public Class GGIER512
 		End Select
 
 		strPictureName = UpgradeSupport.GBasicGBGlobal_definst.GB.ConcatDirectoryFile(UpgradeSupport.GBasicGBGlobal_definst.GB.FSystem.GetTempDir(), Field.Info & ".PCX")
-		GGBasic.ConvertPicture(filename, strPictureName, GBasic.GDeclaration.EPictureFormat.pfPCX, lng, haut, 0)
+		GGBasic.ConvertPicture(filename, strPictureName, GBasic.GDeclaration.EPictureFormat.EPFPcx, lng, haut, 0)
 
 
 		rr = SendImage(strPictureName)
@@ -733,7 +733,7 @@ LoadPictureError:
 		MyMsComm.InputLen = 1
 		MyMsComm.Output = Chr(5)
 
-		GetStatusIER = ERequestStatus.srReady
+		GetStatusIER = ERequestStatus.Ready
 
 		'-- Recuperation de l'etat
 		tc = GetTickCount()
@@ -746,13 +746,13 @@ LoadPictureError:
 				v = Asc(s)
 				' The bit tests run in priority order and the first match wins. For example, bits
 				' 1 and 4 together mean in process even if bit 2 (error) is also set.
-				If (TestBit(v, 1) And TestBit(v, 4)) Then GetStatusIER = ERequestStatus.srInProcessOfPrinting : Exit Function
-				If TestBit(v, 0) Then GetStatusIER = ERequestStatus.srPrinting : Exit Function
-				If Not TestBit(v, 1) Then GetStatusIER = ERequestStatus.srPrinted : Exit Function
-				If TestBit(v, 2) Then GetStatusIER = ERequestStatus.srPrinterError : Exit Function
-				If TestBit(v, 5) Then GetStatusIER = ERequestStatus.srDoorOpen : Exit Function
-				If TestBit(v, 6) Then GetStatusIER = ERequestStatus.srInProcessOfPrinting : Exit Function
-				GetStatusIER = ERequestStatus.srOK : Exit Function
+				If (TestBit(v, 1) And TestBit(v, 4)) Then GetStatusIER = ERequestStatus.InProcess : Exit Function
+				If TestBit(v, 0) Then GetStatusIER = ERequestStatus.Printing : Exit Function
+				If Not TestBit(v, 1) Then GetStatusIER = ERequestStatus.Printed : Exit Function
+				If TestBit(v, 2) Then GetStatusIER = ERequestStatus.PrinterError : Exit Function
+				If TestBit(v, 5) Then GetStatusIER = ERequestStatus.DoorOpen : Exit Function
+				If TestBit(v, 6) Then GetStatusIER = ERequestStatus.InProcess : Exit Function
+				GetStatusIER = ERequestStatus.Ok : Exit Function
 			End If
 		Loop
 
@@ -774,7 +774,7 @@ LoadPictureError:
 			If ss <> oldss Then 'status changed 
 			End If
 			oldss = ss
-			If ss <> ERequestStatus.srOK And ss <> ERequestStatus.srReady Then
+			If ss <> ERequestStatus.Ok And ss <> ERequestStatus.Ready Then
 				Exit Do
 			End If
 			Sleep(50)
@@ -800,11 +800,11 @@ LoadPictureError:
 			End If
 			oldss = ss
 			Select Case ss
-				Case ERequestStatus.srInProcessOfPrinting
+				Case ERequestStatus.InProcess
 					' Polling continues while the printer reports in process. After 10 s it gives
 					' up and returns srReady.
-					If GetTickCount() - tc > 10000 Then ss = ERequestStatus.srReady : Exit Do
-				Case ERequestStatus.srReady
+					If GetTickCount() - tc > 10000 Then ss = ERequestStatus.Ready : Exit Do
+				Case ERequestStatus.Ready
 					' srReady returns only once at least three polls have been made. Because cpt
 					' counts every poll, the three need not be consecutive.
 					If cpt >= 3 Then Exit Do
@@ -845,10 +845,10 @@ LoadPictureError:
 		'-- ACCES FICHIER MESSAGE()
 		If o Then
 			o = Config.ReadString("Database", "Message", "", str, bEdpFile)
-			If Not o Then UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.FILE_NOT_FOUND) & " GIER512.ini", MyBase.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
+			If Not o Then UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.EIMFile) & " GIER512.ini", MyBase.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
 			If o Then
 				o = MMessage.Init(UpgradeSupport.GBasicGBGlobal_definst.GB.G7Path & "\" & str)
-				If Not o Then UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.MESSAGE_NOT_INITIALIZED) & " GIER512", MyBase.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
+				If Not o Then UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.EIMMessage) & " GIER512", MyBase.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
 			End If
 		End If
 

@@ -20,7 +20,7 @@ Class GGDrvXML
     Public Overrides Function Cancel(ByVal Request As GDevice.GRequest) As GDeclaration.ERequestStatus
         Dim StrResult As GDeclaration.ERequestStatus
 
-        StrResult = GDeclaration.ERequestStatus.RequestCancel
+        StrResult = GDeclaration.ERequestStatus.Cancelled
         ' Marking every copy as printed leaves nothing for Edit to resume.
         Request.NumberOfPrinted = Request.Quantity
         Request.Status = StrResult
@@ -71,7 +71,7 @@ Class GGDrvXML
 
         StringToPrint = ""
         PrPrinterState = GetStatus()
-        bFirstTime = (PrPrinterState = GDeclaration.ERequestStatus.PrinterReady)
+        bFirstTime = (PrPrinterState = GDeclaration.ERequestStatus.Ready)
         If Not bFirstTime Then
             Request.Status = PrPrinterState
             bRes = Request.UpdateInProcess()
@@ -79,7 +79,7 @@ Class GGDrvXML
             Exit Function
         End If
 
-        Request.Status = GDeclaration.ERequestStatus.Encoding
+        Request.Status = GDeclaration.ERequestStatus.InProcess
         bRes = Request.UpdateInProcess()
         If bFirstTime Then
             ' Starts after the copies already recorded, so a resumed request does not save them
@@ -123,7 +123,7 @@ Class GGDrvXML
                     ' unreachable, NumberOfPrinted already includes this copy, so a retry resumes
                     ' after it.
                     PrPrinterState = GetStatus()
-                    bFirstTime = (PrPrinterState = GDeclaration.ERequestStatus.PrinterReady)
+                    bFirstTime = (PrPrinterState = GDeclaration.ERequestStatus.Ready)
                     If Not bFirstTime Then
                         Request.Status = PrPrinterState
                         Request.NumberOfPrinted = i
@@ -133,16 +133,16 @@ Class GGDrvXML
                     End If
                     Request.NumberOfPrinted = i
                     If Request.NumberOfPrinted < Request.Quantity Then
-                        Request.Status = GDeclaration.ERequestStatus.Encoding
+                        Request.Status = GDeclaration.ERequestStatus.InProcess
                     Else
-                        Request.Status = GDeclaration.ERequestStatus.PrintedOK
+                        Request.Status = GDeclaration.ERequestStatus.Ok
                     End If
                     bRes = Request.UpdateInProcess()
                 Else
                     Request.Status = StrResult
                     bRes = Request.UpdateInProcess()
                 End If
-                If PrPrinterState <> GDeclaration.ERequestStatus.PrinterReady Then Exit For
+                If PrPrinterState <> GDeclaration.ERequestStatus.Ready Then Exit For
             Next i
         End If
         Edit = Request.Status
@@ -166,9 +166,9 @@ Class GGDrvXML
             strFile = strFile & ".xml"
             bRes = Request.Save(strFile)
             If Not bRes Then
-                Result = GDeclaration.ERequestStatus.ErrorSpooler
+                Result = GDeclaration.ERequestStatus.SpoolerError
             Else
-                Result = GDeclaration.ERequestStatus.PrintedOK
+                Result = GDeclaration.ERequestStatus.Ok
             End If
             StringToPrint = ""
         End If
@@ -183,9 +183,9 @@ Class GGDrvXML
         ' Any folder that is not accessible, including an empty SaveDirectory setting, makes the
         ' driver report the printer as off.
         If GBasicGBGlobal_definst.GB.DirIsAccessible(SaveDirectory, True) Then
-            GetStatus = GDeclaration.ERequestStatus.PrinterReady
+            GetStatus = GDeclaration.ERequestStatus.Ready
         Else
-            GetStatus = GDeclaration.ERequestStatus.ErrorPrinterOff
+            GetStatus = GDeclaration.ERequestStatus.PrinterOff
         End If
 
     End Function
@@ -233,13 +233,13 @@ Class GGDrvXML
         If bRes Then
             bRes = Config.ReadString("Database", "Message", "", strDatabaseIni, False)
             If Not bRes Then
-                GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.MessageIniFileError) & " GDrvXML.ini", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
+                GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMFile) & " GDrvXML.ini", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
             End If
             If bRes Then
                 ' The message database path in the ini is relative to G7Path.
                 bRes = MMessage.Init(GBasicGBGlobal_definst.GB.ConcatDirectoryFile(GBasicGBGlobal_definst.GB.G7Path, strDatabaseIni))
                 If Not bRes Then
-                    GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.InizializzaErrGMessage) & " GDrvXML", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
+                    GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMMessage) & " GDrvXML", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
                 End If
             End If
         End If

@@ -126,11 +126,11 @@ Public Class GGIER411 : Inherits GDevice.GPrinterDriver
         Dim i, j As Short
         ' If the printer is not free before starting, nothing is sent and the request takes the
         ' printer state.
-        If PrState <> ERequestStatus.ERqStFree Then
+        If PrState <> ERequestStatus.Ok Then
             Request.Status = PrState
             Ret = Request.UpdateInProcess()
         Else
-            Request.Status = ERequestStatus.ERqStInProcess
+            Request.Status = ERequestStatus.InProcess
             Ret = Request.UpdateInProcess()
             Dim resBC As String = ""
             ' Starts after the copies already counted, so a request stopped part way resumes at
@@ -171,14 +171,14 @@ Public Class GGIER411 : Inherits GDevice.GPrinterDriver
                     PrState = GetStatus()
                     ' An error reply is counted as free here, so only paused, busy, offline, no
                     ' roll or unknown stop the request.
-                    If PrState = ERequestStatus.ERrStError Then
-                        PrState = ERequestStatus.ERqStFree
+                    If PrState = ERequestStatus.PrinterError Then
+                        PrState = ERequestStatus.Ok
                     End If
-                    If PrState = ERequestStatus.ERqStFree Then
+                    If PrState = ERequestStatus.Ok Then
                         Exit For
                     End If
                 Next i
-                If PrState <> ERequestStatus.ERqStFree Then
+                If PrState <> ERequestStatus.Ok Then
                     Request.Status = PrState
                     ' The copy was already sent, so it is counted as printed even though the
                     ' printer did not report free.
@@ -189,15 +189,15 @@ Public Class GGIER411 : Inherits GDevice.GPrinterDriver
                 End If
                 Request.NumberOfPrinted = j
                 If Request.NumberOfPrinted < Request.Quantity Then
-                    Request.Status = ERequestStatus.ERqStInProcess
+                    Request.Status = ERequestStatus.InProcess
                 Else
-                    Request.Status = ERequestStatus.ERqStFree
+                    Request.Status = ERequestStatus.Ok
                 End If
                 Ret = Request.UpdateInProcess()
                 ' Every copy's stream is collected and returned through StringToPrint, one per
                 ' line.
                 resBC &= ControlChars.CrLf & StringToPrint
-                If PrState <> ERequestStatus.ERqStFree Then
+                If PrState <> ERequestStatus.Ok Then
                     Exit For
                 End If
             Next j
@@ -258,13 +258,13 @@ Public Class GGIER411 : Inherits GDevice.GPrinterDriver
 
         ' Directions other than 2, 3 and 4 return False and leave returnstr as it was.
         Select Case Field.WritingDirection
-            Case 2 'GDevice.GDeclaration.EFieldWritingDirection.EFWriteTopDown
+            Case 2 'GDevice.GDeclaration.EFieldWritingDirection.TopDown
                 out = "^B"
 
-            Case 3 'GDevice.GDeclaration.EFieldWritingDirection.EFWriteLeftRight
+            Case 3 'GDevice.GDeclaration.EFieldWritingDirection.LeftRight
                 out = "^D"
 
-            Case 4 'GDevice.GDeclaration.EFieldWritingDirection.EFWriteRightLeft
+            Case 4 'GDevice.GDeclaration.EFieldWritingDirection.RightLeft
                 ' Right to left printing moves the start back by the barcode height.
                 XPos -= MmToInch(Field.YDim)
                 out = "^C"
@@ -293,7 +293,7 @@ Public Class GGIER411 : Inherits GDevice.GPrinterDriver
         returnstr = returnstr & out
 
 
-        If (Field.Style And GDevice.GDeclaration.EFieldStyle.EFStyleReversed) = GDevice.GDeclaration.EFieldStyle.EFStyleReversed Then
+        If (Field.Style And GDevice.GDeclaration.EFieldStyle.Reversed) = GDevice.GDeclaration.EFieldStyle.Reversed Then
             out = "Y"
         Else
             out = "N"
@@ -301,15 +301,15 @@ Public Class GGIER411 : Inherits GDevice.GPrinterDriver
         returnstr = returnstr & out
 
         Select Case Field.Format
-            Case GDevice.GDeclaration.EFieldFormat.EFCode128
+            Case GDevice.GDeclaration.EFieldFormat.Code128
                 out = "B"
-            Case GDevice.GDeclaration.EFieldFormat.EFITFCode
+            Case GDevice.GDeclaration.EFieldFormat.Code2of5Interleaved
                 out = "D"
-            Case GDevice.GDeclaration.EFieldFormat.EFCode39
+            Case GDevice.GDeclaration.EFieldFormat.Code39
                 out = "F"
-            Case GDevice.GDeclaration.EFieldFormat.EFBCDCode
+            Case GDevice.GDeclaration.EFieldFormat.BCDCode
                 out = "H"
-            Case GDevice.GDeclaration.EFieldFormat.EFEAN8
+            Case GDevice.GDeclaration.EFieldFormat.EAN8
                 out = "I"
             Case Else
                 ' Any other format is sent with the same code as ITF.
@@ -340,29 +340,29 @@ Public Class GGIER411 : Inherits GDevice.GPrinterDriver
                 Field.Info = Trim(Str(copy))
             End If
             Select Case Field.FieldType
-                Case GDevice.GDeclaration.EFieldType.EFFix, GDevice.GDeclaration.EFieldType.ERecup
+                Case GDevice.GDeclaration.EFieldType.Text, GDevice.GDeclaration.EFieldType.VariableText
                     '-----------------------------------------------------------------------
                     FindField = EditTextField(Field, ret)
 
-                Case GDevice.GDeclaration.EFieldType.EFGraphic
+                Case GDevice.GDeclaration.EFieldType.Picture
                     '-----------------------------------------------------------------------
                     FindField = EditPictureField(Field, ret)
 
-                Case GDevice.GDeclaration.EFieldType.EFBarCode
+                Case GDevice.GDeclaration.EFieldType.BarCode
                     '-----------------------------------------------------------------------
                     FindField = EditBarCodeField(Field, ret)
 
-                Case GDevice.GDeclaration.EFieldType.EFDate
+                Case GDevice.GDeclaration.EFieldType.Date
                     ' Info holds the date format pattern and is replaced by the current date in
                     ' that pattern.
                     Field.Info = VB6.Format(Now, Field.Info)
                     FindField = EditTextField(Field, ret)
 
-                Case GDevice.GDeclaration.EFieldType.EFStNumber,
-                        GDevice.GDeclaration.EFieldType.EFStNumberProvD,
-                        GDevice.GDeclaration.EFieldType.EFStNumberProvDD,
-                        GDevice.GDeclaration.EFieldType.EFStNumberProvDDNoSpc,
-                    GDevice.GDeclaration.EFieldType.EFStNumberNoSpc
+                Case GDevice.GDeclaration.EFieldType.SerialNumberPrefix,
+                        GDevice.GDeclaration.EFieldType.SerialNumberCode,
+                        GDevice.GDeclaration.EFieldType.SerialNumberWithoutKey,
+                        GDevice.GDeclaration.EFieldType.SerialNumber,
+                    GDevice.GDeclaration.EFieldType.SerialNumberLuhnKey
                     ' A specimen prints the text of the field itself as its serial number.
                     If Request.IsSpecimen Then
                         Request.SerialNumber.Value = Field.Info
@@ -388,19 +388,19 @@ Public Class GGIER411 : Inherits GDevice.GPrinterDriver
                     ' number.
                     Dim nbPartData As String() = Field.Info.Split("-"c)
                     Select Case Field.FieldType
-                        Case GDevice.GDeclaration.EFieldType.EFStNumber 'ksnoprovnk
+                        Case GDevice.GDeclaration.EFieldType.SerialNumberPrefix 'ksnoprovnk
                             If nbPartData.Length = 3 Then
                                 Field.Info = nbPartData(0)
                             End If
-                        Case GDevice.GDeclaration.EFieldType.EFStNumberNoSpc 'ksnoprov
+                        Case GDevice.GDeclaration.EFieldType.SerialNumberLuhnKey 'ksnoprov
                             If nbPartData.Length = 3 Then
                                 Field.Info = nbPartData(2)
                             End If
-                        Case GDevice.GDeclaration.EFieldType.EFStNumberProvD 'gniernk
+                        Case GDevice.GDeclaration.EFieldType.SerialNumberCode 'gniernk
                             If nbPartData.Length = 3 Then
                                 Field.Info = nbPartData(1)
                             End If
-                        Case GDevice.GDeclaration.EFieldType.EFStNumberProvDD 'ksforadd ou gnierksnk
+                        Case GDevice.GDeclaration.EFieldType.SerialNumberWithoutKey 'ksforadd ou gnierksnk
                             If nbPartData.Length = 3 Then
                                 Field.Info = String.Concat(nbPartData(0), "-", nbPartData(1))
                             End If
@@ -408,7 +408,7 @@ Public Class GGIER411 : Inherits GDevice.GPrinterDriver
                     FindField = EditTextField(Field, ret)
 
 
-                Case GDevice.GDeclaration.EFieldType.ETypeStxTicketAccessControl
+                Case GDevice.GDeclaration.EFieldType.PermissionSerialNumber
                     ' A specimen gets one ticket code holding the field text, so the lookup below
                     ' finds a value.
                     If Request.IsSpecimen Then
@@ -444,13 +444,13 @@ Public Class GGIER411 : Inherits GDevice.GPrinterDriver
             End If
             FindField = Request.FindNextField(Field)
         End While
-        If Not EditAccessControlBarCode(Request) Then
+        If Not EditAccessControlBarCode(Request, st) Then
             Return False
         End If
         Return True
     End Function
 
-    Private Function EditAccessControlBarCode(ByVal request As GDevice.GRequest) As Boolean
+    Private Function EditAccessControlBarCode(ByVal request As GDevice.GRequest, ByRef st As String) As Boolean
         ' With no access control active, there is no extra barcode and the copy goes ahead.
         If GSDControl.GAccessControl.CurrentAccessControl Is Nothing Then
             Return True
@@ -458,35 +458,35 @@ Public Class GGIER411 : Inherits GDevice.GPrinterDriver
 
         Dim bcPrintView As GSDControl.CreateBarcodePermissionsView = GSDControl.GAccessControl.CurrentAccessControl.CreateBarcodePermissions(request)
         Select Case bcPrintView.Status
-            Case GSDControl.CreateBarcodePermissionsStatusEnum.cbpError
+            Case GSDControl.CreateBarcodePermissionsStatusEnum.Error
                 Return False
-            Case GSDControl.CreateBarcodePermissionsStatusEnum.cbpNoAccessControl
+            Case GSDControl.CreateBarcodePermissionsStatusEnum.NoBarcodePermission
                 Return True
         End Select
 
         Dim ret As String = ""
-        EditBarCodeField(bcPrintView.BarcodePrintData, ret)
+        If EditBarCodeField(bcPrintView.BarcodePrintData, ret) Then st &= ret & ControlChars.CrLf
         If Not String.IsNullOrEmpty(bcPrintView.HumanReadableInformation) Then
             ' The readable text is placed 3 mm from the barcode position, in a direction that
             ' depends on how it is written, and uses a 2 by 2 text field.
-            EditReadableBC(bcPrintView.HumanReadableInformation, bcPrintView.BarcodePrintData.XPos, bcPrintView.BarcodePrintData.YPos, bcPrintView.BarcodePrintData.WritingDirection)
+            EditReadableBC(bcPrintView.HumanReadableInformation, bcPrintView.BarcodePrintData.XPos, bcPrintView.BarcodePrintData.YPos, bcPrintView.BarcodePrintData.WritingDirection, st)
         End If
         Return True
     End Function
 
-    Private Sub EditReadableBC(text As String, x As Integer, y As Integer, dir As Integer)
+    Private Sub EditReadableBC(text As String, x As Integer, y As Integer, dir As Integer, ByRef st As String)
         Select Case dir
-            Case GDevice.GDeclaration.EFieldWritingDirection.EFWriteTopDown
+            Case GDevice.GDeclaration.EFieldWritingDirection.TopDown
                 y += 3
-            Case GDevice.GDeclaration.EFieldWritingDirection.EFWriteBottomUp
+            Case GDevice.GDeclaration.EFieldWritingDirection.BottomUp
                 y -= 3
-            Case GDevice.GDeclaration.EFieldWritingDirection.EFWriteRightLeft
+            Case GDevice.GDeclaration.EFieldWritingDirection.RightLeft
                 x += 3
-            Case GDevice.GDeclaration.EFieldWritingDirection.EFWriteLeftRight
+            Case GDevice.GDeclaration.EFieldWritingDirection.LeftRight
                 x -= 3
         End Select
         Dim field As GDevice.GRField = New GDevice.GRField
-        field.FieldType = GDevice.GDeclaration.EFieldType.EFFix
+        field.FieldType = GDevice.GDeclaration.EFieldType.Text
         field.Info = text
         field.XPos = x
         field.YPos = y
@@ -494,7 +494,7 @@ Public Class GGIER411 : Inherits GDevice.GPrinterDriver
         field.YDim = 2
         field.WritingDirection = dir
         Dim ret As String = ""
-        EditTextField(field, ret)
+        If EditTextField(field, ret) Then st &= ret & ControlChars.CrLf
     End Sub
 
     '------------------------------------------------------------------
@@ -531,43 +531,43 @@ Public Class GGIER411 : Inherits GDevice.GPrinterDriver
 
         ' A stretched font only sends a rotation command ^O0 to ^O3, with no size, so dimW and
         ' dimH stay 0.
-        If (Field.Style And GDevice.GDeclaration.EFieldStyle.EFStyleStretchedFont) = GDevice.GDeclaration.EFieldStyle.EFStyleStretchedFont Then
+        If (Field.Style And GDevice.GDeclaration.EFieldStyle.StretchedFont) = GDevice.GDeclaration.EFieldStyle.StretchedFont Then
             Select Case Field.WritingDirection
-                Case GDevice.GDeclaration.EFieldWritingDirection.EFWriteBottomUp
+                Case GDevice.GDeclaration.EFieldWritingDirection.BottomUp
                     out = "^O1"
                 ' A direction of 0 is handled as top down.
-                Case 0, GDevice.GDeclaration.EFieldWritingDirection.EFWriteTopDown
+                Case 0, GDevice.GDeclaration.EFieldWritingDirection.TopDown
                     out = "^O0"
-                Case GDevice.GDeclaration.EFieldWritingDirection.EFWriteLeftRight
+                Case GDevice.GDeclaration.EFieldWritingDirection.LeftRight
                     out = "^O3"
-                Case GDevice.GDeclaration.EFieldWritingDirection.EFWriteRightLeft
+                Case GDevice.GDeclaration.EFieldWritingDirection.RightLeft
                     out = "^O2"
             End Select
             returnstr &= out
         Else
             Select Case Field.WritingDirection
-                Case GDevice.GDeclaration.EFieldWritingDirection.EFWriteBottomUp
+                Case GDevice.GDeclaration.EFieldWritingDirection.BottomUp
                     out = "^U"
-                Case 0, GDevice.GDeclaration.EFieldWritingDirection.EFWriteTopDown
+                Case 0, GDevice.GDeclaration.EFieldWritingDirection.TopDown
                     out = "^E"
-                Case GDevice.GDeclaration.EFieldWritingDirection.EFWriteRightLeft
+                Case GDevice.GDeclaration.EFieldWritingDirection.RightLeft
                     out = "^M"
-                Case GDevice.GDeclaration.EFieldWritingDirection.EFWriteLeftRight
+                Case GDevice.GDeclaration.EFieldWritingDirection.LeftRight
                     out = "^V"
             End Select
             returnstr &= out
 
             Select Case Field.WritingDirection
                 Case 0,
-                    GDevice.GDeclaration.EFieldWritingDirection.EFWriteBottomUp,
-                    GDevice.GDeclaration.EFieldWritingDirection.EFWriteTopDown
+                    GDevice.GDeclaration.EFieldWritingDirection.BottomUp,
+                    GDevice.GDeclaration.EFieldWritingDirection.TopDown
                     ' Sizes are the field sizes divided by 1.66 and 2.5, with the divisors swapped
                     ' for horizontal text. Assigning to a Short rounds the result, so YDim 10 and
                     ' XDim 10 give 6 and 4.
                     dimH = Field.YDim / 1.66
                     dimW = Field.XDim / 2.5
-                Case GDevice.GDeclaration.EFieldWritingDirection.EFWriteLeftRight,
-                    GDevice.GDeclaration.EFieldWritingDirection.EFWriteRightLeft
+                Case GDevice.GDeclaration.EFieldWritingDirection.LeftRight,
+                    GDevice.GDeclaration.EFieldWritingDirection.RightLeft
                     dimH = Field.YDim / 2.5
                     dimW = Field.XDim / 1.66
                 Case Else
@@ -604,7 +604,7 @@ Public Class GGIER411 : Inherits GDevice.GPrinterDriver
         End If
 
         CheckStr(out)
-        If (Field.Style And GDevice.GDeclaration.EFieldStyle.EFStyleReversed) = GDevice.GDeclaration.EFieldStyle.EFStyleReversed Then
+        If (Field.Style And GDevice.GDeclaration.EFieldStyle.Reversed) = GDevice.GDeclaration.EFieldStyle.Reversed Then
             ' The text is wrapped in ^R on both sides to print it reversed.
             out = "^R" & out & "^R"
         End If
@@ -642,11 +642,11 @@ Public Class GGIER411 : Inherits GDevice.GPrinterDriver
         MyMsComm.InputLen = 1
         MyMsComm.Output = ControlChars.Enq
 
-        GetStatus = ERequestStatus.ERrStUnknown
+        GetStatus = ERequestStatus.UnknownStatus
         Dim d1 As Integer = GetTickCount
         ' Polls for up to Printer.TimeOut seconds and leaves early only on free. Otherwise the
         ' last state decoded, or unknown if there was none, is returned.
-        While GetStatus <> ERequestStatus.ERqStFree And (GetTickCount - d1) <= 1000 * Printer.TimeOut
+        While GetStatus <> ERequestStatus.Ok And (GetTickCount - d1) <= 1000 * Printer.TimeOut
             If MyMsComm.InBufferCount > 0 Then
                 Dim strRead As String = MyMsComm.Input
                 If strRead <> "" Then
@@ -657,21 +657,21 @@ Public Class GGIER411 : Inherits GDevice.GPrinterDriver
                     oldval = newval
                     ' 50 is bits 2, 16 and 32 together. Only a reply of exactly 2 is free.
                     If (newval And 50) = 50 Then
-                        GetStatus = ERequestStatus.ERrStError
+                        GetStatus = ERequestStatus.PrinterError
                     ElseIf (newval And 1) = 1 Then
-                        GetStatus = ERequestStatus.ERqStPaused
+                        GetStatus = ERequestStatus.Paused
                     ElseIf (newval And 2) <> 2 Then
-                        GetStatus = ERequestStatus.ERrStError
+                        GetStatus = ERequestStatus.PrinterError
                     ElseIf (newval And 4) = 4 Then 'xxxxx1xx
-                        GetStatus = ERequestStatus.ERqStBusy
+                        GetStatus = ERequestStatus.Printing
                     ElseIf (newval And 32) = 32 Then 'xx1xxxxx
-                        GetStatus = ERequestStatus.ERrStOffline
+                        GetStatus = ERequestStatus.PrinterOff
                     ElseIf (newval And 64) = 64 Then
-                        GetStatus = ERequestStatus.ERrStNoRoll
+                        GetStatus = ERequestStatus.NoPaper
                     ElseIf newval = 2 Then
-                        GetStatus = ERequestStatus.ERqStFree
+                        GetStatus = ERequestStatus.Ok
                     Else
-                        GetStatus = ERequestStatus.ERrStUnknown
+                        GetStatus = ERequestStatus.UnknownStatus
                     End If
                 End If
             End If
@@ -707,14 +707,14 @@ Public Class GGIER411 : Inherits GDevice.GPrinterDriver
             ' reported through ErrorInitMessage.
             ret = Config.ReadString("Database", "Message", "", v, False)
             If Not ret Then
-                GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EGMsgConfigFileReadingIsImpossible) & " GIER411.ini", MyBase.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
+                GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMFile) & " GIER411.ini", MyBase.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
             End If
 
             If ret Then
                 ' The Message entry is the name of the message file, relative to G7Path.
                 ret = MMessage.Init(GBasicGBGlobal_definst.GB.G7Path & "\" & v)
                 If Not ret Then
-                    GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EGMsgMessagesFileInitIsImpossible) & " GIER411", MyBase.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
+                    GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMMessage) & " GIER411", MyBase.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
                 End If
             End If
         End If

@@ -35,16 +35,25 @@ Module GGlobal
     Public Config As New GBasic.GConfig
     Public MMessage As New GBasic.GMMessage
     '------------------------------------ Functions
-    <DllImport("kernel32.dll", SetLastError:=True)> _
     Public Sub Sleep(ByVal dwMilliseconds As Integer)
-
+        Threading.Thread.Sleep(dwMilliseconds)
     End Sub
 
     '------------------------------------ Functions
-    <DllImport("kernel32.dll", SetLastError:=True)> _
     Public Function GetTickCount() As Integer
-
+        Return Environment.TickCount
     End Function
 
 
 End Module
+
+''' <summary>
+''' Visual Basic's ControlChars, with the transmission control characters the driver frames its
+''' commands with (STX, ETX) and asks the printer's status with (ENQ).
+''' </summary>
+Friend NotInheritable Class ControlChars
+    Public Const CrLf As String = Microsoft.VisualBasic.ControlChars.CrLf
+    Public Const Stx As Char = ChrW(2)
+    Public Const Etx As Char = ChrW(3)
+    Public Const Enq As Char = ChrW(5)
+End Class

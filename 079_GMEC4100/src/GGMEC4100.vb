@@ -132,7 +132,7 @@ Public Class GGMEC4100
 		Stat2 = False
 		For i = 1 To Printer.Retry
 			PrState = GetStatus()
-			okstatus = (PrState = GDevice.GDeclaration.ERequestStatus.rsPrinting)
+			okstatus = (PrState = GDevice.GDeclaration.ERequestStatus.Ok)
 			If okstatus Then Exit For
 		Next 
 		
@@ -143,7 +143,7 @@ Public Class GGMEC4100
 			Exit Function
 		End If
 		
-		Request.Status = GDevice.GDeclaration.ERequestStatus.rsToPrinting
+		Request.Status = GDevice.GDeclaration.ERequestStatus.InProcess
 		okprinter = Request.UpdateInProcess
 		If okstatus Then
 			st1 = ""
@@ -191,16 +191,16 @@ Public Class GGMEC4100
 				For i = 1 To Printer.Retry
 					PrState = GetStatus()
 					
-					okstatus = (PrState = GDevice.GDeclaration.ERequestStatus.rsPrinting)
+					okstatus = (PrState = GDevice.GDeclaration.ERequestStatus.Ok)
 					If okstatus Then Exit For
 				Next 
 				Stat2 = False
-				okstatus = (PrState = GDevice.GDeclaration.ERequestStatus.rsFeedErrorStamp) Or (PrState = GDevice.GDeclaration.ERequestStatus.rsPrinting)
+				okstatus = (PrState = GDevice.GDeclaration.ERequestStatus.FeedError) Or (PrState = GDevice.GDeclaration.ERequestStatus.Ok)
 				If Not okstatus Then 
-					If PrState = GDevice.GDeclaration.ERequestStatus.rsNotDefinedError Then
+					If PrState = GDevice.GDeclaration.ERequestStatus.NoAnswer Then
 						PrState = GetStatus()
-						If PrState = GDevice.GDeclaration.ERequestStatus.rsLoadError Or (PrState = GDevice.GDeclaration.ERequestStatus.rsCutError) Or (PrState = GDevice.GDeclaration.ERequestStatus.rsPrinting) Then
-							PrState = GDevice.GDeclaration.ERequestStatus.rsPrinting
+						If PrState = GDevice.GDeclaration.ERequestStatus.LoadError Or (PrState = GDevice.GDeclaration.ERequestStatus.CutError) Or (PrState = GDevice.GDeclaration.ERequestStatus.Ok) Then
+							PrState = GDevice.GDeclaration.ERequestStatus.Ok
 							Request.NumberOfPrinted = icount
 						End If
 					Else
@@ -214,9 +214,9 @@ Public Class GGMEC4100
 				End If
 				Request.NumberOfPrinted = icount
 				If Request.NumberOfPrinted < Request.Quantity Then
-					Request.Status = GDevice.GDeclaration.ERequestStatus.rsToPrinting
+					Request.Status = GDevice.GDeclaration.ERequestStatus.InProcess
 				Else
-					Request.Status = GDevice.GDeclaration.ERequestStatus.rsPrinting
+					Request.Status = GDevice.GDeclaration.ERequestStatus.Ok
 				End If
 				
 				okprinter = Request.UpdateInProcess
@@ -277,19 +277,19 @@ Public Class GGMEC4100
 			End If
 			IndChamp = IndChamp + 1
 			Select Case FieldInst.FieldType
-				Case GDevice.GDeclaration.EFieldType.ftText, GDevice.GDeclaration.EFieldType.ftPermanentText
+				Case GDevice.GDeclaration.EFieldType.VariableText, GDevice.GDeclaration.EFieldType.Text
 					ok = EditTextField(FieldInst, returnstr)
-				Case GDevice.GDeclaration.EFieldType.ftLoadedPicture
+				Case GDevice.GDeclaration.EFieldType.LoadedPicture
 					ok = False
-				Case GDevice.GDeclaration.EFieldType.ftDownloadedPicture
+				Case GDevice.GDeclaration.EFieldType.Picture
 					ok = False
-				Case GDevice.GDeclaration.EFieldType.ftBarCode
+				Case GDevice.GDeclaration.EFieldType.BarCode
 					ok = EditBarCodeField(FieldInst, returnstr)
-				Case GDevice.GDeclaration.EFieldType.ftDate
+				Case GDevice.GDeclaration.EFieldType.Date
 					FieldInst.Info = VB6.Format(Now, FieldInst.Info)
 					ok = EditTextField(FieldInst, returnstr)
 					
-				Case GDevice.GDeclaration.EFieldType.ftSerialNumber, GDevice.GDeclaration.EFieldType.ftSerialNumberSeason, GDevice.GDeclaration.EFieldType.ftSerialNumberId, GDevice.GDeclaration.EFieldType.ftSerialNumberSeasonLuhn, GDevice.GDeclaration.EFieldType.ftSerialNumberIdLuhn
+				Case GDevice.GDeclaration.EFieldType.SerialNumber, GDevice.GDeclaration.EFieldType.SerialNumberPrefix, GDevice.GDeclaration.EFieldType.SerialNumberCode, GDevice.GDeclaration.EFieldType.SerialNumberLuhnKey, GDevice.GDeclaration.EFieldType.SerialNumberWithoutKey
 					
 					If Request.IsSpecimen Then
 						Request.SerialNumber.Value = FieldInst.Info
@@ -312,23 +312,23 @@ Public Class GGMEC4100
 					Dim serialNumberArray() As String = s.Split("-"c)
 					
 					Select Case FieldInst.FieldType
-						Case GDevice.GDeclaration.EFieldType.ftSerialNumberSeason
+						Case GDevice.GDeclaration.EFieldType.SerialNumberPrefix
 							If serialNumberArray.Length = 3 Then FieldInst.Info = serialNumberArray(0)
 							
-						Case GDevice.GDeclaration.EFieldType.ftSerialNumberSeasonLuhn
+						Case GDevice.GDeclaration.EFieldType.SerialNumberLuhnKey
 							If serialNumberArray.Length = 3 Then FieldInst.Info = serialNumberArray(2)
 							
-						Case GDevice.GDeclaration.EFieldType.ftSerialNumberId
+						Case GDevice.GDeclaration.EFieldType.SerialNumberCode
 							If serialNumberArray.Length = 3 Then FieldInst.Info = serialNumberArray(1)
 							
-						Case GDevice.GDeclaration.EFieldType.ftSerialNumberIdLuhn
+						Case GDevice.GDeclaration.EFieldType.SerialNumberWithoutKey
 							If serialNumberArray.Length = 3 Then FieldInst.Info = serialNumberArray(0) & "-" & serialNumberArray(1)
 							
 					End Select
 					
 					ok = EditTextField(FieldInst, returnstr)
 					
-				Case GDevice.GDeclaration.EFieldType.ftSerialNumberPermission
+				Case GDevice.GDeclaration.EFieldType.PermissionSerialNumber
 					If Request.IsSpecimen Then
 						If Request.RTicketsCodes Is Nothing Then Request.RTicketsCodes = New GDevice.GCollectionGRTicketCode
 						If Request.RTicketsCodes.Count = 0 Then Request.RTicketsCodes.Add(New GDevice.GRTicketCode, , , )
@@ -435,7 +435,7 @@ Public Class GGMEC4100
 		Dim codeError As GDevice.GDeclaration.ERequestStatus
 		
 		codeBegin = -1
-		codeError = GDevice.GDeclaration.ERequestStatus.rsNotDefinedError
+		codeError = GDevice.GDeclaration.ERequestStatus.NoAnswer
 		If Not Stat2 Then
 			MyMsComm.InBufferCount = 0
 			MyMsComm.InputMode = MSCommLib.InputModeConstants.comInputModeBinary
@@ -446,16 +446,16 @@ Public Class GGMEC4100
 				tab = MyMsComm.Input
 				i = tab(UBound(tab))
 				If i = 1 Then
-					codeError = GDevice.GDeclaration.ERequestStatus.rsPrinting
+					codeError = GDevice.GDeclaration.ERequestStatus.Ok
 				Else
-					codeError = GDevice.GDeclaration.ERequestStatus.rsNotDefinedError
+					codeError = GDevice.GDeclaration.ERequestStatus.NoAnswer
 				End If
             End If
         End If
         Sleep(150)
         Dim T2Read As DateTime
         T2Read = Now
-        While (codeError <> GDevice.GDeclaration.ERequestStatus.rsPrinting) And (codeError <> GDevice.GDeclaration.ERequestStatus.rsFeedErrorStamp) And (DateDiff(Microsoft.VisualBasic.DateInterval.Second, T2Read, Now) <= Printer.TimeOut)
+        While (codeError <> GDevice.GDeclaration.ERequestStatus.Ok) And (codeError <> GDevice.GDeclaration.ERequestStatus.FeedError) And (DateDiff(Microsoft.VisualBasic.DateInterval.Second, T2Read, Now) <= Printer.TimeOut)
             If MyMsComm.InBufferCount > 0 Then
                 tab = MyMsComm.Input
                 i = tab(0)
@@ -463,17 +463,17 @@ Public Class GGMEC4100
                     codeBegin = i
                     Select Case tab(UBound(tab))
                         Case 1
-                            codeError = GDevice.GDeclaration.ERequestStatus.rsPrinting
+                            codeError = GDevice.GDeclaration.ERequestStatus.Ok
                         Case 25
-                            codeError = GDevice.GDeclaration.ERequestStatus.rsCutError
+                            codeError = GDevice.GDeclaration.ERequestStatus.CutError
                         Case 31
-                            codeError = GDevice.GDeclaration.ERequestStatus.rsLoadError
+                            codeError = GDevice.GDeclaration.ERequestStatus.LoadError
                         Case 18
-                            codeError = GDevice.GDeclaration.ERequestStatus.rsPrinting
+                            codeError = GDevice.GDeclaration.ERequestStatus.Ok
                         Case 14
-                            codeError = GDevice.GDeclaration.ERequestStatus.rsMotorRunError
+                            codeError = GDevice.GDeclaration.ERequestStatus.MotorError
                         Case Else
-                            codeError = GDevice.GDeclaration.ERequestStatus.rsUnknownError
+                            codeError = GDevice.GDeclaration.ERequestStatus.UnknownStatus
                     End Select
                 End If
             End If
@@ -512,12 +512,12 @@ Public Class GGMEC4100
 		If Found Then
 			Found = Config.ReadString("Database", "Message", "", sMessage, False)
 			If Not Found Then
-				UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.ciMAccessConfig) & " GMEC4100.ini", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
+				UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMFile) & " GMEC4100.ini", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
 			End If
 			If Found Then
 				Found = MMessage.Init(UpgradeSupport.GBasicGBGlobal_definst.GB.G7Path & "\" & sMessage)
 				If Not Found Then
-					UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.ciMAccessMessage) & " GMEC4100", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
+					UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMMessage) & " GMEC4100", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
 				End If
 			End If
 		End If
@@ -821,7 +821,7 @@ Public Class GGMEC4100
 		Dim ok As Boolean
 		Dim data1 As String
 		st = GetStatus()
-		ok = (st <> GDevice.GDeclaration.ERequestStatus.rsNotReach) And (st <> GDevice.GDeclaration.ERequestStatus.rsNotDefinedError)
+		ok = (st <> GDevice.GDeclaration.ERequestStatus.NoAnswer) And (st <> GDevice.GDeclaration.ERequestStatus.NoAnswer)
 		If ok Then
 			PortClose()
 			
@@ -1133,13 +1133,13 @@ Public Class GGMEC4100
 		ok = re.FindFirstField(FieldInst)
 		Do While ok
 			Select Case FieldInst.FieldType
-				Case GDevice.GDeclaration.EFieldType.ftText, GDevice.GDeclaration.EFieldType.ftDate, GDevice.GDeclaration.EFieldType.ftPermanentText
+				Case GDevice.GDeclaration.EFieldType.VariableText, GDevice.GDeclaration.EFieldType.Date, GDevice.GDeclaration.EFieldType.Text
 					ok = PrepareTextField(FieldInst, returnstr)
-				Case GDevice.GDeclaration.EFieldType.ftLoadedPicture
+				Case GDevice.GDeclaration.EFieldType.LoadedPicture
 					ok = PrepareLoadedPictureField(FieldInst, returnstr)
-				Case GDevice.GDeclaration.EFieldType.ftBarCode
+				Case GDevice.GDeclaration.EFieldType.BarCode
 					ok = PrepareBarCodeField(FieldInst, returnstr)
-				Case GDevice.GDeclaration.EFieldType.ftSerialNumber, GDevice.GDeclaration.EFieldType.ftSerialNumberSeason, GDevice.GDeclaration.EFieldType.ftSerialNumberId, GDevice.GDeclaration.EFieldType.ftSerialNumberSeasonLuhn
+				Case GDevice.GDeclaration.EFieldType.SerialNumber, GDevice.GDeclaration.EFieldType.SerialNumberPrefix, GDevice.GDeclaration.EFieldType.SerialNumberCode, GDevice.GDeclaration.EFieldType.SerialNumberLuhnKey
 					ok = PrepareTextField(FieldInst, returnstr)
 				Case Else
 					ok = False
@@ -1511,7 +1511,7 @@ Public Class GGMEC4100
             If (pause) And (iblock > 20) Then
                 Do While ok
                     ReadDataFromSerialPort(Code, 1)
-                    ok = (Code <> GDevice.GDeclaration.ERequestStatus.rsReady)
+                    ok = (Code <> GDevice.GDeclaration.ERequestStatus.Ready)
                 Loop
             End If
             oldpos = pos + 1

@@ -52,7 +52,16 @@ Module GGlobal
         EGTestBackground9
     End Enum
 
-    Public Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Int32)
+    ''' <summary>Waits, as kernel32's Sleep (which Mono does not have).</summary>
+    Public Sub Sleep(ByVal dwMilliseconds As Int32)
+        Threading.Thread.Sleep(dwMilliseconds)
+    End Sub
+
+    ''' <summary>The frames of the printer's commands: STX a character code, ETX, CR and LF texts.</summary>
+    Public Const STX As Short = 2
+    Public Const ETX As String = ChrW(3)
+    Public Const CR As String = ControlChars.Cr
+    Public Const LF As String = ControlChars.Lf
 
     Public Config As New GConfig
     Public MMessage As New GMMessage
@@ -64,7 +73,7 @@ Module GGlobal
     End Structure
 
     Public Structure Masque 'structure qui décrit les differents triangles
-        Dim Row As Short 'numero de ligne du masque courant
+        Dim lig As Short 'numero de ligne du masque courant
         Dim col As Short 'numero de colonne du masque courant
         Dim sens As Short 'sens (droite, bas gauche, bas droite) du masque courant
     End Structure
@@ -158,7 +167,7 @@ Module GGlobal
         Dim lig, col As Short
 
         z = ""
-        lig = Champ.Row
+        lig = Champ.lig
         col = Champ.col
 
         Pas = IIf(bDemi, 1, 2)

@@ -300,7 +300,7 @@ Public Class GGUBI401
         m_PrinterState = GetStatus()
 
         ' To avoid trouble with VB6 compiler
-        b = (m_PrinterState = GDevice.GDeclaration.ERequestStatus.itReady)
+        b = (m_PrinterState = GDevice.GDeclaration.ERequestStatus.Ok)
         ' Not ready: the request takes the printer status and is saved before anything is built or
         ' sent.
         If Not (b) Then
@@ -309,7 +309,7 @@ Public Class GGUBI401
             Edit = Request.Status
             Exit Function
         Else
-            Request.Status = GDevice.GDeclaration.ERequestStatus.itInProcess
+            Request.Status = GDevice.GDeclaration.ERequestStatus.InProcess
             ret = Request.UpdateInProcess()
         End If
 
@@ -363,12 +363,12 @@ Public Class GGUBI401
                     If Not bBatchPrint Then
                         ' Outside batch mode, an invalid barcode or a not-separated ticket does
                         ' not stop the run. In batch mode they do.
-                        If m_PrinterState = GDevice.GDeclaration.ERequestStatus.itInvalidBarCode Or m_PrinterState = GDevice.GDeclaration.ERequestStatus.itNotSeparate Then
-                            m_PrinterState = GDevice.GDeclaration.ERequestStatus.itReady
+                        If m_PrinterState = GDevice.GDeclaration.ERequestStatus.InvalidBarCode Or m_PrinterState = GDevice.GDeclaration.ERequestStatus.NotSeparated Then
+                            m_PrinterState = GDevice.GDeclaration.ERequestStatus.Ok
                         End If
                     End If
                     ' To avoid trouble with VB6 compiler
-                    b = (m_PrinterState = GDevice.GDeclaration.ERequestStatus.itReady)
+                    b = (m_PrinterState = GDevice.GDeclaration.ERequestStatus.Ok)
                     If b Then
                         Exit For
                     End If
@@ -389,9 +389,9 @@ Public Class GGUBI401
                     Request.NumberOfPrinted = j
                 End If
                 If Request.NumberOfPrinted < Request.Quantity Then
-                    Request.Status = GDevice.GDeclaration.ERequestStatus.itInProcess
+                    Request.Status = GDevice.GDeclaration.ERequestStatus.InProcess
                 Else
-                    Request.Status = GDevice.GDeclaration.ERequestStatus.itReady
+                    Request.Status = GDevice.GDeclaration.ERequestStatus.Ok
                 End If
 
                 ' 8.2) Update the database by the evolution of the printing
@@ -493,13 +493,13 @@ Public Class GGUBI401
         ' --- Write writing direction ---
 
         Select Case Field.WritingDirection
-            Case GDevice.GDeclaration.EFieldWritingDirection.itDirectionNormal
+            Case GDevice.GDeclaration.EFieldWritingDirection.TopDown
                 st = "^T2"
-            Case GDevice.GDeclaration.EFieldWritingDirection.itDirectionRTL
+            Case GDevice.GDeclaration.EFieldWritingDirection.RightLeft
                 st = "^T4"
-            Case GDevice.GDeclaration.EFieldWritingDirection.itDirectionLTR
+            Case GDevice.GDeclaration.EFieldWritingDirection.LeftRight
                 st = "^T1"
-            Case GDevice.GDeclaration.EFieldWritingDirection.itDirectionInverse
+            Case GDevice.GDeclaration.EFieldWritingDirection.BottomUp
                 st = "^T3"
             ' Direction 0 prints like RTL.
             Case 0 ' Default
@@ -511,26 +511,26 @@ Public Class GGUBI401
         ' Select font
 
         Select Case Field.Format
-            Case GDevice.GDeclaration.EBarCodeFormat.itCode128
+            Case GDevice.GDeclaration.EFieldFormat.Code128
                 st = "^BCODE128,6,2,1,"
-            Case GDevice.GDeclaration.EBarCodeFormat.itCode2of5indusrial
+            Case GDevice.GDeclaration.EFieldFormat.Code2of5Industrial
                 st = "^BC2OF5IND,6,2,1,"
-            Case GDevice.GDeclaration.EBarCodeFormat.itCode2of5interleaving
+            Case GDevice.GDeclaration.EFieldFormat.Code2of5Interleaved
                 st = "^BINT2OF5,6,2,1,"
-            Case GDevice.GDeclaration.EBarCodeFormat.itCode39
+            Case GDevice.GDeclaration.EFieldFormat.Code39
                 st = "^BCODE39,4,2,1,"
-            Case GDevice.GDeclaration.EBarCodeFormat.itQRCode
+            Case GDevice.GDeclaration.EFieldFormat.QRCode
                 ' A QR code takes the data right after ^G, with no height or human-readable flag.
                 st = "^G"
-            Case GDevice.GDeclaration.EBarCodeFormat.itEAN128
+            Case GDevice.GDeclaration.EFieldFormat.EAN128
                 st = "^BEAN128,6,2,1,"
-            Case GDevice.GDeclaration.EBarCodeFormat.itEAN13
+            Case GDevice.GDeclaration.EFieldFormat.EAN13
                 st = "^BEAN13,6,2,1,"
-            Case GDevice.GDeclaration.EBarCodeFormat.itEAN8
+            Case GDevice.GDeclaration.EFieldFormat.EAN8
                 st = "^BEAN8,6,2,1,"
-            Case GDevice.GDeclaration.EBarCodeFormat.itUPCA
+            Case GDevice.GDeclaration.EFieldFormat.UPCA
                 st = "^BUPCA,6,2,1,"
-            Case GDevice.GDeclaration.EBarCodeFormat.itUPCE
+            Case GDevice.GDeclaration.EFieldFormat.UPCE
                 st = "^BUPCE,6,2,1,"
             Case Else
                 ' An unknown format makes the method return False.
@@ -540,7 +540,7 @@ Public Class GGUBI401
         returnstr = returnstr & st    ' close font
 
         ' Height is YDim × 8, so YDim 5 gives 40.
-        If Field.Format <> GDevice.GDeclaration.EBarCodeFormat.itQRCode Then
+        If Field.Format <> GDevice.GDeclaration.EFieldFormat.QRCode Then
 
             'Print the heigth
             st = Trim(Str(Field.YDim * 2 * 4))
@@ -592,30 +592,30 @@ Public Class GGUBI401
 
             Select Case Field.FieldType
 
-                Case GDevice.GDeclaration.EFieldType.itFieldIsText, GDevice.GDeclaration.EFieldType.itFieldIsDate
+                Case GDevice.GDeclaration.EFieldType.Text, GDevice.GDeclaration.EFieldType.VariableText
                     b = EditTextField(Field, returnstr)
 
-                Case GDevice.GDeclaration.EFieldType.itFieldIsLoadedPictureFile
+                Case GDevice.GDeclaration.EFieldType.LoadedPicture
                     b = EditLoadedPictureField(Field, returnstr)
 
-                Case GDevice.GDeclaration.EFieldType.itFieldIsPictureFile
+                Case GDevice.GDeclaration.EFieldType.Picture
                     b = EditPictureField(Field, returnstr)
 
-                Case GDevice.GDeclaration.EFieldType.itFieldIsPictureFileSerialNumber
+                Case GDevice.GDeclaration.EFieldType.StaticPicture
                     If Field.Info <> "" Then
                         b = EditPictureField(Field, returnstr)
                     End If
 
-                Case GDevice.GDeclaration.EFieldType.itFieldIsBarCode
+                Case GDevice.GDeclaration.EFieldType.BarCode
                     b = EditBarCodeField(Field, returnstr, False)
 
-                Case GDevice.GDeclaration.EFieldType.itFieldIsDateWithFormat
+                Case GDevice.GDeclaration.EFieldType.Date
                     ' Info holds the format pattern and is replaced by the current time formatted
                     ' with it.
                     Field.Info = VB6.Format(Now, Field.Info)
                     b = EditTextField(Field, returnstr)
 
-                Case GDevice.GDeclaration.EFieldType.itFieldIsSerialNumber
+                Case GDevice.GDeclaration.EFieldType.SerialNumber
                     ' For a specimen, the serial number is taken from the field itself.
                     If Request.IsSpecimen Then
                         Request.SerialNumber.Value = Field.Info
@@ -649,7 +649,7 @@ Public Class GGUBI401
 
         ' Only a barcode that cannot be created fails the ticket. No access control or no barcode
         ' configured counts as success.
-        If Not EditAccessControlBarCode(Request) Then Return False
+        If Not EditAccessControlBarCode(Request, st) Then Return False
 
         EditFields = True
 
@@ -658,23 +658,23 @@ Public Class GGUBI401
     ''' <summary>
     ''' edits the access control barcode
     ''' </summary>
-    Private Function EditAccessControlBarCode(ByVal request As GDevice.GRequest) As Boolean
+    Private Function EditAccessControlBarCode(ByVal request As GDevice.GRequest, ByRef st As String) As Boolean
         ' Without an access control configured, there is nothing to add.
         If GAccessControl.CurrentAccessControl Is Nothing Then Return True
 
         Dim bcview As CreateBarcodePermissionsView = GAccessControl.CurrentAccessControl.CreateBarcodePermissions(request)
         Select Case bcview.Status
-            Case CreateBarcodePermissionsStatusEnum.BarcodeCreationNotPossible  ' this is an error -> return false
+            Case CreateBarcodePermissionsStatusEnum.Error  ' this is an error -> return false
                 Return False
-            Case CreateBarcodePermissionsStatusEnum.NoBarcodeCreationSet   ' nothing to do -> return true
+            Case CreateBarcodePermissionsStatusEnum.NoBarcodePermission   ' nothing to do -> return true
                 Return True
         End Select
 
         Dim Field As GRField = bcview.BarcodePrintData
         Dim returnstr As String = ""
-        EditBarCodeField(Field, returnstr, False)
+        If EditBarCodeField(Field, returnstr, False) Then st = st & returnstr
         If Not String.IsNullOrEmpty(bcview.HumanReadableInformation) Then ' edit readable text 
-            EditReadableBC(bcview.HumanReadableInformation, bcview.BarcodePrintData.XPos, bcview.BarcodePrintData.YPos, bcview.BarcodePrintData.WritingDirection)
+            EditReadableBC(bcview.HumanReadableInformation, bcview.BarcodePrintData.XPos, bcview.BarcodePrintData.YPos, bcview.BarcodePrintData.WritingDirection, st)
         End If
         Return True
     End Function
@@ -683,24 +683,24 @@ Public Class GGUBI401
     ''' <summary>
     ''' edits a readable information nearby the barcode (just pretends it is a textfield)
     ''' </summary>
-    Private Sub EditReadableBC(ByVal text As String, ByVal x As Integer, ByVal y As Integer, ByVal dir As Integer)
+    Private Sub EditReadableBC(ByVal text As String, ByVal x As Integer, ByVal y As Integer, ByVal dir As Integer, ByRef st As String)
         ' adjust position according to writing direction
         Select Case CType(dir, GDevice.GDeclaration.EFieldWritingDirection)
             ' Shifts the text 3 units in Y for RTL and Normal and in X for Inverse and LTR. Any
             ' other direction leaves the position unchanged.
-            Case GDevice.GDeclaration.EFieldWritingDirection.itDirectionRTL
+            Case GDevice.GDeclaration.EFieldWritingDirection.RightLeft
                 y += 3
-            Case GDevice.GDeclaration.EFieldWritingDirection.itDirectionNormal
+            Case GDevice.GDeclaration.EFieldWritingDirection.TopDown
                 y -= 3
-            Case GDevice.GDeclaration.EFieldWritingDirection.itDirectionInverse
+            Case GDevice.GDeclaration.EFieldWritingDirection.BottomUp
                 x += 3
-            Case GDevice.GDeclaration.EFieldWritingDirection.itDirectionLTR
+            Case GDevice.GDeclaration.EFieldWritingDirection.LeftRight
                 x -= 3
         End Select
 
         ' Create text field ...
         Dim RField As New GRField
-        RField.FieldType = GDevice.GDeclaration.EFieldType.itFieldIsText  ' text field
+        RField.FieldType = GDevice.GDeclaration.EFieldType.Text  ' text field
         RField.Info = text 'data
         RField.XPos = CShort(x) '  position
         RField.YPos = CShort(y)
@@ -709,7 +709,7 @@ Public Class GGUBI401
         RField.YDim = 2 ' document says 2 or an other number
         RField.WritingDirection = CShort(dir) ' direction 
         Dim returnstr As String = ""
-        EditTextField(RField, returnstr)
+        If EditTextField(RField, returnstr) Then st = st & returnstr
     End Sub
 
     ' edit a loaded picture field
@@ -789,7 +789,7 @@ Public Class GGUBI401
         ' The temporary PCX is named after Info. A failed delete is ignored and leaves the file in
         ' the temp folder.
         strFilename2 = UpgradeSupport.GBasicGBGlobal_definst.GB.ConcatDirectoryFile(UpgradeSupport.GBasicGBGlobal_definst.GB.FSystem.GetTempDir(), Field.Info & ".PCX")
-        GGBasic.ConvertPicture(strFilename, strFilename2, GBasic.GDeclaration.EPictureFormat.itPictureFormatPCX, dX, dY, sTemp)
+        GGBasic.ConvertPicture(strFilename, strFilename2, GBasic.GDeclaration.EPictureFormat.EPFPcx, dX, dY, sTemp)
         SendImage(strFilename2, returnstr)
         Try
             File.Delete(strFilename2)
@@ -902,13 +902,13 @@ fin:
         '
         ' --- Write writing direction ---
         Select Case Field.WritingDirection
-            Case GDevice.GDeclaration.EFieldWritingDirection.itDirectionNormal
+            Case GDevice.GDeclaration.EFieldWritingDirection.TopDown
                 st = "^T2"
-            Case GDevice.GDeclaration.EFieldWritingDirection.itDirectionRTL
+            Case GDevice.GDeclaration.EFieldWritingDirection.RightLeft
                 st = "^T4"
-            Case GDevice.GDeclaration.EFieldWritingDirection.itDirectionLTR
+            Case GDevice.GDeclaration.EFieldWritingDirection.LeftRight
                 st = "^T1"
-            Case GDevice.GDeclaration.EFieldWritingDirection.itDirectionInverse
+            Case GDevice.GDeclaration.EFieldWritingDirection.BottomUp
                 st = "^T3"
             Case 0 ' Default
                 st = "^T4"
@@ -1021,13 +1021,13 @@ fin:
         MyMsComm.Output = Chr(5)
 
         '
-        GetStatus = GDevice.GDeclaration.ERequestStatus.itNoCom
+        GetStatus = GDevice.GDeclaration.ERequestStatus.NoAnswer
         ' Polls for up to 6000 ms and leaves early only on a ready byte. Any other status keeps it
         ' listening until the timeout, so a printer that is not ready costs about 6 s per call. If
         ' no byte arrives, the result stays itNoCom.
         i = CType(GetTickCount(), Integer)
         '
-        While GetStatus <> GDevice.GDeclaration.ERequestStatus.itReady And CType(GetTickCount(), Integer) - i <= 6000
+        While GetStatus <> GDevice.GDeclaration.ERequestStatus.Ok And CType(GetTickCount(), Integer) - i <= 6000
             If (MyMsComm.InBufferCount > 0) Then
                 MyMsComm.InputMode = MSCommLib.InputModeConstants.comInputModeBinary
                 temp = MyMsComm.Input
@@ -1040,19 +1040,19 @@ fin:
                     statusdone = returnStatus
                     Select Case returnStatus
                         Case &H0
-                            GetStatus = GDevice.GDeclaration.ERequestStatus.itReady
+                            GetStatus = GDevice.GDeclaration.ERequestStatus.Ok
                         Case &H9
-                            GetStatus = GDevice.GDeclaration.ERequestStatus.itInvalidBarCode
+                            GetStatus = GDevice.GDeclaration.ERequestStatus.InvalidBarCode
                         Case &HE
-                            GetStatus = GDevice.GDeclaration.ERequestStatus.itPrinterError
+                            GetStatus = GDevice.GDeclaration.ERequestStatus.PrinterError
                         Case &H1E
-                            GetStatus = GDevice.GDeclaration.ERequestStatus.itMissingBarCode
+                            GetStatus = GDevice.GDeclaration.ERequestStatus.MissingBarCode
                         Case &H1F
-                            GetStatus = GDevice.GDeclaration.ERequestStatus.itNotSeparate
+                            GetStatus = GDevice.GDeclaration.ERequestStatus.NotSeparated
                         Case &H20
-                            GetStatus = GDevice.GDeclaration.ERequestStatus.itNotInstalled
+                            GetStatus = GDevice.GDeclaration.ERequestStatus.NotInstalled
                         Case Else
-                            GetStatus = GDevice.GDeclaration.ERequestStatus.itNoCom
+                            GetStatus = GDevice.GDeclaration.ERequestStatus.NoAnswer
                     End Select
                 End If
             End If
@@ -1061,7 +1061,7 @@ fin:
         ' Runs once per driver instance, on the first ready reply. Printer.cut -1, 0 and 1 send
         ' C=0, C=1 and C=2, the same mapping as ParameterSet, and any other value sends nothing.
         ' bInitPrinterDone is never reset, so a later reconnect does not resend the cutter mode.
-        If (GetStatus = GDevice.GDeclaration.ERequestStatus.itReady And Not (bInitPrinterDone)) Then
+        If (GetStatus = GDevice.GDeclaration.ERequestStatus.Ok And Not (bInitPrinterDone)) Then
             bInitPrinterDone = True
             ' init the cutter
             Select Case Printer.cut
@@ -1135,12 +1135,12 @@ fin:
         If ret Then
             ret = Config.ReadString("Database", "Message", "", buf, False)
             If Not ret Then
-                UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage((GGBasic.MessageForInit(GGBasic.EInitMessages.itIniMessage)) & " GUBI401.ini", MyBase.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, "")
+                UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage((GGBasic.MessageForInit(GGBasic.EInitMessages.EIMFile)) & " GUBI401.ini", MyBase.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, "")
             End If
             If ret Then
                 ret = MMessage.Init(UpgradeSupport.GBasicGBGlobal_definst.GB.G7Path & "\" & buf)
                 If Not ret Then
-                    UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage((GGBasic.MessageForInit(GGBasic.EInitMessages.itErrorInitMessage)) & " GUBI401", MyBase.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, "")
+                    UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage((GGBasic.MessageForInit(GGBasic.EInitMessages.EIMMessage)) & " GUBI401", MyBase.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, "")
                 End If
             End If
         End If
@@ -1173,7 +1173,7 @@ fin:
 
         ' Without a reachable printer, the method returns False and leaves all outputs untouched.
         Select Case Me.GetStatus()
-            Case GDevice.GDeclaration.ERequestStatus.itNotInstalled, GDevice.GDeclaration.ERequestStatus.itNoCom
+            Case GDevice.GDeclaration.ERequestStatus.NotInstalled, GDevice.GDeclaration.ERequestStatus.NoAnswer
                 Exit Function
         End Select
 

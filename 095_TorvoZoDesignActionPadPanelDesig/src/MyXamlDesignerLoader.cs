@@ -289,7 +289,7 @@ namespace TorvoZo.Design.ActionPadPanelDesigner
          writer.WriteAttributeString(@"TabIndex", control.TabIndex.ToString());
 
          // Free is the default size type and is left out of the markup.
-         if (ActionButton.SizeType.Free != control.PredefinedSize)
+         if (ActionButton.SizeType.SizeTypeCustom != control.PredefinedSize)
          {
             writer.WriteAttributeString(@"PredefinedSize", control.PredefinedSize.ToString());
          }

@@ -819,7 +819,8 @@ namespace TorvoZo.Windows.Forms {
 				}
 				// This block initializes dropdown for preview button.
 				if (this.dropDownMenuPreviewReport.MenuItems == null || this.dropDownMenuPreviewReport.MenuItems.Count == 1) {
-					this.toolBarButtonPreview.DropDownMenu = null;
+					// An empty menu stands for none: Mono's ToolBarButton refuses a null DropDownMenu.
+					this.toolBarButtonPreview.DropDownMenu = new ContextMenu();
 					this.toolBarButtonPreview.Style = System.Windows.Forms.ToolBarButtonStyle.PushButton;
 				} else {
 					this.toolBarButtonPreview.DropDownMenu = this.dropDownMenuPreviewReport;
@@ -827,7 +828,7 @@ namespace TorvoZo.Windows.Forms {
 				}
 				// This block initializes dropdown for print button.
 				if (this.dropDownMenuPrintReport.MenuItems == null || this.dropDownMenuPrintReport.MenuItems.Count == 1) {
-					this.toolBarButtonPrint.DropDownMenu = null;
+					this.toolBarButtonPrint.DropDownMenu = new ContextMenu();
 					this.toolBarButtonPrint.Style = System.Windows.Forms.ToolBarButtonStyle.PushButton;
 				} else {
 					this.toolBarButtonPrint.DropDownMenu = this.dropDownMenuPrintReport;

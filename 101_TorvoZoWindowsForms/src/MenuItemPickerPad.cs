@@ -236,7 +236,7 @@ namespace TorvoZo.Windows.Forms
           // Advances the layout cursor so the next button is stacked directly below this one.
           location.Y     += button.Height;                    
 
-          button.PredefinedSize = ActionButton.SizeType.Normal; ;
+          button.PredefinedSize = ActionButton.SizeType.SizeTypeNormal; ;
           button.Font = _fontButton;
           _noActivationActionButton.Add((NoActivationActionButton)button);
 

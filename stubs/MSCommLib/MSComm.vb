@@ -6,8 +6,9 @@
 ' without it, /dev/ttyS(n-1). Mono opens a pty as a serial port only with
 ' LD_PRELOAD=stubs/serial/libptymodem.so.
 '
-' Text goes out and comes in as Latin-1, one byte a character. Mono's SerialPort raises no
-' DataReceived, so OnComm (comEvReceive) comes from a Windows Forms timer that watches the input
+' Text goes out and comes in in the ANSI code page (1252), one byte a character, as Chr and Asc
+' see it. Mono's SerialPort raises no DataReceived, so OnComm (comEvReceive) comes from a Windows
+' Forms timer that watches the input
 ' while RThreshold > 0: like the control's own window, it runs on the thread that opened the port,
 ' from that thread's message loop.
 Imports System.IO.Ports
@@ -45,7 +46,7 @@ End Enum
 Public Delegate Sub DMSCommEvents_OnCommEventHandler()
 
 Public Class MSComm
-    Private Shared ReadOnly Latin1 As Encoding = Encoding.GetEncoding(28591)
+    Private Shared ReadOnly Ansi As Encoding = Encoding.GetEncoding(1252)
 
     Private port As SerialPort
     Private WithEvents watch As System.Windows.Forms.Timer
@@ -186,14 +187,14 @@ Public Class MSComm
         End Set
     End Property
 
-    ''' <summary>Sends a String (as Latin-1) or a Byte array.</summary>
+    ''' <summary>Sends a String (in the ANSI code page) or a Byte array.</summary>
     Public WriteOnly Property Output As Object
         Set(ByVal value As Object)
             Dim data() As Byte
             If TypeOf value Is Byte() Then
                 data = DirectCast(value, Byte())
             Else
-                data = Latin1.GetBytes(CStr(value))
+                data = Ansi.GetBytes(CStr(value))
             End If
             OpenPort().Write(data, 0, data.Length)
         End Set
@@ -214,7 +215,7 @@ Public Class MSComm
                 got += p.Read(data, got, n - got)
             Loop
             If InputMode = InputModeConstants.comInputModeBinary Then Return data
-            Return Latin1.GetString(data)
+            Return Ansi.GetString(data)
         End Get
     End Property
 

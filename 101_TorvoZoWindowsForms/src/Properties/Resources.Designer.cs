@@ -55,5 +55,365 @@ namespace TorvoZo.Windows.Forms.Properties {
                 return ResourceManager.GetString("Today", resourceCulture);
             }
         }
+        
+        /// <summary>
+        ///   Looks up a localized string similar to Add.
+        /// </summary>
+        internal static string ControlObjectPad_Add {
+            get {
+                return ResourceManager.GetString("ControlObjectPad_Add", resourceCulture);
+            }
+        }
+        
+        /// <summary>
+        ///   Looks up a localized string similar to Additional filters.
+        /// </summary>
+        internal static string ControlObjectPad_AdditionalFilters {
+            get {
+                return ResourceManager.GetString("ControlObjectPad_AdditionalFilters", resourceCulture);
+            }
+        }
+        
+        /// <summary>
+        ///   Looks up a localized string similar to Filters on other conditions than the columns' values..
+        /// </summary>
+        internal static string ControlObjectPad_AdditionalFiltersDefinition {
+            get {
+                return ResourceManager.GetString("ControlObjectPad_AdditionalFiltersDefinition", resourceCulture);
+            }
+        }
+        
+        /// <summary>
+        ///   Looks up a localized string similar to Filter.
+        /// </summary>
+        internal static string ControlObjectPad_Filter {
+            get {
+                return ResourceManager.GetString("ControlObjectPad_Filter", resourceCulture);
+            }
+        }
+        
+        /// <summary>
+        ///   Looks up a localized string similar to Grid.
+        /// </summary>
+        internal static string ControlObjectPad_Grid {
+            get {
+                return ResourceManager.GetString("ControlObjectPad_Grid", resourceCulture);
+            }
+        }
+        
+        /// <summary>
+        ///   Looks up a localized string similar to Inventory.
+        /// </summary>
+        internal static string ControlObjectPad_Inventory {
+            get {
+                return ResourceManager.GetString("ControlObjectPad_Inventory", resourceCulture);
+            }
+        }
+        
+        /// <summary>
+        ///   Looks up a localized string similar to Only one object can be opened at a time..
+        /// </summary>
+        internal static string ControlObjectPad_NotMoreThanOne {
+            get {
+                return ResourceManager.GetString("ControlObjectPad_NotMoreThanOne", resourceCulture);
+            }
+        }
+        
+        /// <summary>
+        ///   Looks up a localized string similar to The selected objects are not all of the same type..
+        /// </summary>
+        internal static string ControlObjectPad_NotOfTheSameType {
+            get {
+                return ResourceManager.GetString("ControlObjectPad_NotOfTheSameType", resourceCulture);
+            }
+        }
+        
+        /// <summary>
+        ///   Looks up a localized string similar to Page.
+        /// </summary>
+        internal static string ControlObjectPad_Page {
+            get {
+                return ResourceManager.GetString("ControlObjectPad_Page", resourceCulture);
+            }
+        }
+        
+        /// <summary>
+        ///   Looks up a localized string similar to Preview.
+        /// </summary>
+        internal static string ControlObjectPad_Preview {
+            get {
+                return ResourceManager.GetString("ControlObjectPad_Preview", resourceCulture);
+            }
+        }
+        
+        /// <summary>
+        ///   Looks up a localized string similar to Print.
+        /// </summary>
+        internal static string ControlObjectPad_Print {
+            get {
+                return ResourceManager.GetString("ControlObjectPad_Print", resourceCulture);
+            }
+        }
+        
+        /// <summary>
+        ///   Looks up a localized string similar to Do you really want to delete the selected objects?.
+        /// </summary>
+        internal static string ControlObjectPad_ReallyDelete {
+            get {
+                return ResourceManager.GetString("ControlObjectPad_ReallyDelete", resourceCulture);
+            }
+        }
+        
+        /// <summary>
+        ///   Looks up a localized string similar to Report sheet.
+        /// </summary>
+        internal static string ControlObjectPad_ReportSheet {
+            get {
+                return ResourceManager.GetString("ControlObjectPad_ReportSheet", resourceCulture);
+            }
+        }
+        
+        /// <summary>
+        ///   Looks up a localized string similar to Selection.
+        /// </summary>
+        internal static string ControlObjectPad_Selection {
+            get {
+                return ResourceManager.GetString("ControlObjectPad_Selection", resourceCulture);
+            }
+        }
+        
+        /// <summary>
+        ///   Looks up a localized string similar to Total.
+        /// </summary>
+        internal static string ControlObjectPad_Total {
+            get {
+                return ResourceManager.GetString("ControlObjectPad_Total", resourceCulture);
+            }
+        }
+        
+        /// <summary>
+        ///   Looks up a localized string similar to View.
+        /// </summary>
+        internal static string ControlObjectPad_View {
+            get {
+                return ResourceManager.GetString("ControlObjectPad_View", resourceCulture);
+            }
+        }
+        
+        /// <summary>
+        ///   Looks up a localized string similar to Mass edition.
+        /// </summary>
+        internal static string ControlPropertySheet_MassiveModification {
+            get {
+                return ResourceManager.GetString("ControlPropertySheet_MassiveModification", resourceCulture);
+            }
+        }
+        
+        /// <summary>
+        ///   Looks up a localized string similar to Save the changes of the open property sheets?.
+        /// </summary>
+        internal static string FormObjectPad_SaveBeforeClose {
+            get {
+                return ResourceManager.GetString("FormObjectPad_SaveBeforeClose", resourceCulture);
+            }
+        }
+        
+        /// <summary>
+        ///   Looks up a localized string similar to Inventory.
+        /// </summary>
+        internal static string FormPropertySheet_Inventory {
+            get {
+                return ResourceManager.GetString("FormPropertySheet_Inventory", resourceCulture);
+            }
+        }
+        
+        /// <summary>
+        ///   Looks up a localized string similar to Preview.
+        /// </summary>
+        internal static string FormPropertySheet_Preview {
+            get {
+                return ResourceManager.GetString("FormPropertySheet_Preview", resourceCulture);
+            }
+        }
+        
+        /// <summary>
+        ///   Looks up a localized string similar to Print.
+        /// </summary>
+        internal static string FormPropertySheet_Print {
+            get {
+                return ResourceManager.GetString("FormPropertySheet_Print", resourceCulture);
+            }
+        }
+        
+        /// <summary>
+        ///   Looks up a localized string similar to (read only).
+        /// </summary>
+        internal static string FormPropertySheet_ReadOnly {
+            get {
+                return ResourceManager.GetString("FormPropertySheet_ReadOnly", resourceCulture);
+            }
+        }
+        
+        /// <summary>
+        ///   Looks up a localized string similar to Report sheet.
+        /// </summary>
+        internal static string FormPropertySheet_ReportSheet {
+            get {
+                return ResourceManager.GetString("FormPropertySheet_ReportSheet", resourceCulture);
+            }
+        }
+        
+        /// <summary>
+        ///   Looks up a localized string similar to Save the changes of {0}?.
+        /// </summary>
+        internal static string FormPropertySheet_Save {
+            get {
+                return ResourceManager.GetString("FormPropertySheet_Save", resourceCulture);
+            }
+        }
+        
+        /// <summary>
+        ///   Looks up a localized string similar to Save the changes of all the objects?.
+        /// </summary>
+        internal static string FormPropertySheet_SaveAll {
+            get {
+                return ResourceManager.GetString("FormPropertySheet_SaveAll", resourceCulture);
+            }
+        }
+        
+        /// <summary>
+        ///   Looks up a localized string similar to Additional filters specified.
+        /// </summary>
+        internal static string ObjectPadManager_AdditionalFiltersSpecified {
+            get {
+                return ResourceManager.GetString("ObjectPadManager_AdditionalFiltersSpecified", resourceCulture);
+            }
+        }
+        
+        /// <summary>
+        ///   Looks up a localized string similar to Opening the linked report....
+        /// </summary>
+        internal static string ReportViewerControl_AbortableTaskMessage {
+            get {
+                return ResourceManager.GetString("ReportViewerControl_AbortableTaskMessage", resourceCulture);
+            }
+        }
+        
+        /// <summary>
+        ///   Looks up a localized string similar to Copy.
+        /// </summary>
+        internal static string ReportViewerControl_ButtonCopy {
+            get {
+                return ResourceManager.GetString("ReportViewerControl_ButtonCopy", resourceCulture);
+            }
+        }
+        
+        /// <summary>
+        ///   Looks up a localized string similar to Export.
+        /// </summary>
+        internal static string ReportViewerControl_ButtonExport {
+            get {
+                return ResourceManager.GetString("ReportViewerControl_ButtonExport", resourceCulture);
+            }
+        }
+        
+        /// <summary>
+        ///   Looks up a localized string similar to First page.
+        /// </summary>
+        internal static string ReportViewerControl_ButtonFirstPage {
+            get {
+                return ResourceManager.GetString("ReportViewerControl_ButtonFirstPage", resourceCulture);
+            }
+        }
+        
+        /// <summary>
+        ///   Looks up a localized string similar to Last page.
+        /// </summary>
+        internal static string ReportViewerControl_ButtonLastPage {
+            get {
+                return ResourceManager.GetString("ReportViewerControl_ButtonLastPage", resourceCulture);
+            }
+        }
+        
+        /// <summary>
+        ///   Looks up a localized string similar to Next page.
+        /// </summary>
+        internal static string ReportViewerControl_ButtonNextPage {
+            get {
+                return ResourceManager.GetString("ReportViewerControl_ButtonNextPage", resourceCulture);
+            }
+        }
+        
+        /// <summary>
+        ///   Looks up a localized string similar to Page width.
+        /// </summary>
+        internal static string ReportViewerControl_ButtonPageWidth {
+            get {
+                return ResourceManager.GetString("ReportViewerControl_ButtonPageWidth", resourceCulture);
+            }
+        }
+        
+        /// <summary>
+        ///   Looks up a localized string similar to Previous page.
+        /// </summary>
+        internal static string ReportViewerControl_ButtonPreviousPage {
+            get {
+                return ResourceManager.GetString("ReportViewerControl_ButtonPreviousPage", resourceCulture);
+            }
+        }
+        
+        /// <summary>
+        ///   Looks up a localized string similar to Print.
+        /// </summary>
+        internal static string ReportViewerControl_ButtonPrint {
+            get {
+                return ResourceManager.GetString("ReportViewerControl_ButtonPrint", resourceCulture);
+            }
+        }
+        
+        /// <summary>
+        ///   Looks up a localized string similar to Print with settings....
+        /// </summary>
+        internal static string ReportViewerControl_ButtonPrintWithSettings {
+            get {
+                return ResourceManager.GetString("ReportViewerControl_ButtonPrintWithSettings", resourceCulture);
+            }
+        }
+        
+        /// <summary>
+        ///   Looks up a localized string similar to Whole page.
+        /// </summary>
+        internal static string ReportViewerControl_ButtonWholePage {
+            get {
+                return ResourceManager.GetString("ReportViewerControl_ButtonWholePage", resourceCulture);
+            }
+        }
+        
+        /// <summary>
+        ///   Looks up a localized string similar to Zoom in.
+        /// </summary>
+        internal static string ReportViewerControl_ButtonZoomIn {
+            get {
+                return ResourceManager.GetString("ReportViewerControl_ButtonZoomIn", resourceCulture);
+            }
+        }
+        
+        /// <summary>
+        ///   Looks up a localized string similar to Zoom out.
+        /// </summary>
+        internal static string ReportViewerControl_ButtonZoomOut {
+            get {
+                return ResourceManager.GetString("ReportViewerControl_ButtonZoomOut", resourceCulture);
+            }
+        }
+        
+        /// <summary>
+        ///   Looks up a localized string similar to Follow link.
+        /// </summary>
+        internal static string ReportViewerControl_MenuItemFollowLink {
+            get {
+                return ResourceManager.GetString("ReportViewerControl_MenuItemFollowLink", resourceCulture);
+            }
+        }
     }
 }

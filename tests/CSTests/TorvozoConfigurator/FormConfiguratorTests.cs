@@ -1,0 +1,44 @@
+using System.Linq;
+using System.Windows.Forms;
+using ConfiguratorExample;
+using CSTests.TorvoZoWindowsForms;
+using Torvozo.ConfiguratorPresentationLayer;
+using TorvoZo.Windows.Forms;
+using Xunit;
+
+namespace CSTests.TorvozoConfigurator
+{
+    /// <summary>The configurator window over the example's window manager.</summary>
+    public class FormConfiguratorTests
+    {
+        [Fact]
+        public void TaskOpensItsTopicWithTheTopicsObjectPad()
+        {
+            ExampleWindowManager manager = new ExampleWindowManager();
+            using (UiThread ui = new UiThread())
+            {
+                FormConfigurator form = ui.Invoke(() => { FormConfigurator f = new FormConfigurator(manager); f.Show(); return f; });
+                // The first topic is selected, its task pad shown; the menu's texts come from the localization database.
+                Assert.Equal("Tasks", manager.SelectedNode.Text);
+                Assert.Equal("Tasks", ui.Invoke(() => UiThread.Find<TorvoZo.Windows.Forms.GroupBox>(form).Text));
+                Assert.Equal("Application", ui.Invoke(() => ((MenuStrip)form.MainMenuStrip).Items[0].Text));
+                TaskPadControl taskPad = ui.Invoke(() => UiThread.Find<TaskPadControl>(form));
+
+                ui.Invoke(() => taskPad.OpenTask(UiThread.Find<ListView>(taskPad).Items[0]));
+                Assert.Equal("Articles", manager.SelectedNode.Text);
+                Assert.Equal("Articles", ui.Invoke(() => UiThread.Find<TopicTreeView>(form).SelectedNode.Text));
+                Assert.Equal("Articles", ui.Invoke(() => UiThread.Find<TorvoZo.Windows.Forms.GroupBox>(form).Text));
+                ObjectPadControl pad = ui.Invoke(() => UiThread.Find<ObjectPadControl>(form));
+                Assert.Same(manager.ObjectPad, pad);
+                Assert.Equal(3, pad.ObjectPadManager.ObjectTable.Rows.Count);
+
+                // Through the tasks back to the articles: a new object pad, the one it replaces disposed.
+                ui.Invoke(() => UiThread.Find<TopicTreeView>(form).SelectNodeFromPath("Tasks", "/"));
+                Assert.Equal("Tasks", manager.SelectedNode.Text);
+                ui.Invoke(() => UiThread.Find<TopicTreeView>(form).SelectNodeFromPath("Articles", "/"));
+                Assert.True(pad.IsDisposed);
+                Assert.Same(manager.ObjectPad, ui.Invoke(() => UiThread.Find<ObjectPadControl>(form)));
+            }
+        }
+    }
+}

@@ -1,0 +1,85 @@
+Imports GDevice
+
+''' <summary>
+''' The IER 411 roll printer (040_GIER411) on COM11, played by a pseudo-terminal: one framed command
+''' stream per copy (STX, ^K cut, ^? backgrounds, a line per field, ^, ETX), its status asked with
+''' ENQ and answered in one byte (2: free).
+''' </summary>
+<Collection("GDevice")>
+Public Class GIER411Tests
+    Inherits TicketPrinterTest
+
+    Private Const FREE As String = ChrW(2)
+
+    Public Sub New()
+        Environment.SetEnvironmentVariable("COM11", Pty.PortName)
+    End Sub
+
+    <Fact>
+    Public Sub Request_PrintsEachCopyAsAFrameOfItsBackgroundAndFields()
+        Configure(EPrinterType.IER411, "COM11,9600,n,8,1", "GIER411.ini")
+        Answers = Function(received) If(received.EndsWith(ChrW(5)), FREE, Nothing)
+        Dim r As GRequest = NewRequest(2,
+            New GRField With {.FieldType = EFieldType.Text, .Info = "Alice", .XPos = 10, .YPos = 5, .XDim = 10, .YDim = 10, .WritingDirection = EFieldWritingDirection.TopDown},
+            New GRField With {.FieldType = EFieldType.Text, .Info = "Été", .XPos = 30, .YPos = 5, .XDim = 2, .YDim = 2, .WritingDirection = EFieldWritingDirection.TopDown, .Style = EFieldStyle.Reversed},
+            New GRField With {.FieldType = EFieldType.SerialNumberCode, .XPos = 10, .YPos = 20, .XDim = 2, .YDim = 2, .WritingDirection = EFieldWritingDirection.TopDown})
+        r.Backgrounds.Add(New GRBackground With {.BackgroundCode = 3})
+
+        Assert.True(Print(r), GDev.Error.ToString())
+
+        Assert.Equal(ERequestStatus.Ok, r.Status)
+        Assert.Equal(2, r.NumberOfPrinted)
+        ' Sizes in tenths of an inch plus one, big text in capitals, accents dropped, the reversed text between ^R.
+        Dim ticket As String = ChrW(2) & "^K0^?03" &
+            "^T005^J03^E0604ALICE" & vbCrLf &
+            "^T013^J03^E0101^REte^R" & vbCrLf &
+            "^T005^J09^E0101345678" & vbCrLf & "^," & ChrW(3)
+        Assert.Equal({ticket, ticket}, Frames(ChrW(2), ChrW(3)))
+    End Sub
+
+    <Fact>
+    Public Sub TicketSellingPermissions_CarriesTheAccessControlBarcode()
+        Configure(EPrinterType.IER411, "COM11,9600,n,8,1", "GIER411.ini")
+        Answers = Function(received) If(received.EndsWith(ChrW(5)), FREE, Nothing)
+        PrintAccessControlBarcodes(20, 30)
+        Dim r As GRequest = NewRequest(1, New GRField With {.FieldType = EFieldType.Text, .Info = "ALICE", .XPos = 10, .YPos = 5, .XDim = 4, .YDim = 4, .WritingDirection = EFieldWritingDirection.TopDown})
+        r.RTicketsCodes.Add(New GRTicketCode With {.TicketCode = "JOUR", .CompanyCode = "1", .StartValidity = Today, .EndValidity = Today})
+
+        Assert.True(Print(r), GDev.Error.ToString())
+
+        Assert.NotEqual("", r.BarcodeData)
+        Dim readable As String = String.Join(" ", Enumerable.Range(0, (r.BarcodeData.Length + 3) \ 4).Select(Function(i) r.BarcodeData.Substring(i * 4, Math.Min(4, r.BarcodeData.Length - i * 4))))
+        ' The interleaved 2 of 5 barcode left to right, its text 3 mm before it.
+        Assert.Equal({ChrW(2) & "^K0" & "^T005^J03^E0202ALICE" & vbCrLf &
+                      "^T009^J13^D05ND" & r.BarcodeData & "^G" & vbCrLf &
+                      "^T008^J13^V0101" & readable & vbCrLf & "^," & ChrW(3)}, Frames(ChrW(2), ChrW(3)))
+    End Sub
+
+    <Fact>
+    Public Sub PrinterWithoutPaper_FailsTheRequest_AndPrintsNothing()
+        Configure(EPrinterType.IER411, "COM11,9600,n,8,1", "GIER411.ini", "TimeOut=3")
+        ' Bits 1 (ready) and 6 (no roll).
+        Answers = Function(received) If(received.EndsWith(ChrW(5)), ChrW(&H42), Nothing)
+        Dim r As GRequest = NewRequest(1, New GRField With {.FieldType = EFieldType.Text, .Info = "ALICE", .XPos = 10, .YPos = 5})
+
+        Assert.False(Print(r))
+
+        Assert.Equal(ERequestStatus.NoPaper, r.Status)
+        Assert.Equal(0, r.NumberOfPrinted)
+        Assert.Empty(Frames(ChrW(2), ChrW(3)))
+    End Sub
+
+    <Fact>
+    Public Sub ConfigureAndTest_PrintsTheHarlequinChosen()
+        Configure(EPrinterType.IER411, "COM11,9600,n,8,1", "GIER411.ini")
+
+        ConfigureAndTest(Of GIER411.frmConfigureAndTest)(
+            Sub(form)
+                Assert.Equal("Arlequin 5", form.cmbTest.Items(4))
+                form.cmbTest.SelectedIndex = 4
+                form.cmdTest.PerformClick()
+            End Sub)
+
+        Pty.WaitFor(ChrW(2) & "^K0^?05^," & ChrW(3))
+    End Sub
+End Class

@@ -1,0 +1,97 @@
+Imports GBasic
+Imports GDevice
+
+''' <summary>
+''' The UBI 401 printer (082_GUBI401) on COM14, played by a pseudo-terminal: one ^[ ... ^] block
+''' per copy (backgrounds, fields at doubled positions, ^z at a batch's end), its status asked with
+''' ENQ and answered in one byte (0: ready), its cutter set once it first answers ready.
+''' </summary>
+<Collection("GDevice")>
+Public Class GUBI401Tests
+    Inherits TicketPrinterTest
+
+    Private Const ENQ As String = ChrW(5)
+
+    Public Sub New()
+        Environment.SetEnvironmentVariable("COM14", Pty.PortName)
+        Answers = Function(received) If(received.EndsWith(ENQ), ChrW(0), Nothing)
+    End Sub
+
+    <Fact>
+    Public Sub Request_PrintsEachCopyAsABlockOfItsBackgroundAndFields()
+        Configure(EPrinterType.UBI401, "COM14,9600,n,8,1", "GUBI401.ini")
+        Dim r As GRequest = NewRequest(2,
+            New GRField With {.FieldType = EFieldType.Text, .Info = "Alice", .XPos = 10, .YPos = 5, .XDim = 2, .YDim = 2, .WritingDirection = EFieldWritingDirection.TopDown},
+            New GRField With {.FieldType = EFieldType.Text, .Info = "Été", .XPos = 30, .YPos = 5, .XDim = 4, .YDim = 4, .WritingDirection = EFieldWritingDirection.LeftRight, .Style = 1},
+            New GRField With {.FieldType = EFieldType.SerialNumber, .XPos = 10, .YPos = 20, .XDim = 1, .YDim = 1, .WritingDirection = EFieldWritingDirection.TopDown})
+        r.Backgrounds.Add(New GRBackground With {.BackgroundCode = 3})
+
+        Assert.True(Print(r), GDev.Error.ToString())
+
+        Assert.Equal(ERequestStatus.Ok, r.Status)
+        Assert.Equal(2, r.NumberOfPrinted)
+        ' Accents in the printer's character table (É 144, é 130), style 1 reversed between ^I and ^R,
+        ' the serial number with its Luhn key.
+        Dim ticket As String = "^[^X0^Y0^T40101^L3" &
+            "^X10^Y20^T20101Alice" &
+            "^I^X10^Y60^T10404" & ChrW(144) & "t" & ChrW(130) & "^R" &
+            "^X40^Y20^T2000112-345678-" & GGBasic.LuhnCheck("12", "345678") & "^z^]"
+        Assert.Equal({"^[^%C=1^]", ticket, ticket}, Frames("^[", "^]"))
+    End Sub
+
+    <Fact>
+    Public Sub TicketSellingPermissions_CarriesTheAccessControlBarcode()
+        Configure(EPrinterType.UBI401, "COM14,9600,n,8,1", "GUBI401.ini")
+        PrintAccessControlBarcodes(20, 30)
+        Dim r As GRequest = NewRequest(1, New GRField With {.FieldType = EFieldType.Text, .Info = "ALICE", .XPos = 10, .YPos = 5, .XDim = 2, .YDim = 2, .WritingDirection = EFieldWritingDirection.TopDown})
+        r.RTicketsCodes.Add(New GRTicketCode With {.TicketCode = "JOUR", .CompanyCode = "1", .StartValidity = Today, .EndValidity = Today})
+
+        Assert.True(Print(r), GDev.Error.ToString())
+
+        Assert.NotEqual("", r.BarcodeData)
+        Dim readable As String = String.Join(" ", Enumerable.Range(0, (r.BarcodeData.Length + 3) \ 4).Select(Function(i) r.BarcodeData.Substring(i * 4, Math.Min(4, r.BarcodeData.Length - i * 4))))
+        ' The interleaved 2 of 5 barcode left to right, its text 3 mm before it.
+        Assert.Equal({"^[^%C=1^]", "^[^X10^Y20^T20101ALICE" &
+                      "^X60^Y40^T10101^BINT2OF5,6,2,1,80,N," & r.BarcodeData &
+                      "^X60^Y34^T10101" & readable & "^z^]"}, Frames("^[", "^]"))
+    End Sub
+
+    <Fact>
+    Public Sub PrinterInError_FailsTheRequest_AndPrintsNothing()
+        Configure(EPrinterType.UBI401, "COM14,9600,n,8,1", "GUBI401.ini")
+        Answers = Function(received) If(received.EndsWith(ENQ), ChrW(&HE), Nothing)
+        Dim r As GRequest = NewRequest(1, New GRField With {.FieldType = EFieldType.Text, .Info = "ALICE", .XPos = 10, .YPos = 5})
+
+        Assert.False(Print(r))
+
+        Assert.Equal(ERequestStatus.PrinterError, r.Status)
+        Assert.Equal(0, r.NumberOfPrinted)
+        Assert.Empty(Frames("^[", "^]"))
+    End Sub
+
+    <Fact>
+    Public Sub ConfigureAndTest_ShowsThePrintersParameters_AndPrintsTheBackgroundChosen()
+        Configure(EPrinterType.UBI401, "COM14,9600,n,8,1", "GUBI401.ini")
+        Answers = Function(received)
+                      If received.EndsWith(ENQ) Then Return ChrW(0)
+                      If received.EndsWith("^[^?^]") Then Return String.Join(vbCrLf, "CONTRAST,6", "DETECTION,LSS ADJUST,110", "SERVICE,MEDIA SIZE,WIDTH,832",
+                          "SERVICE,MEDIA SIZE,LENGTH,1800", "SERVICE,MEDIA TYPE,TICKET (w MARK)", "SERVICE,PRINT DEFS,PAPER TYPE,UBI HP 20", "SERVICE,PERFORMANCE,HIGH", "")
+                      If received.EndsWith("^[^?P^]") Then Return "ID=UBI 401@DF=130@DK=130@DX=3@DY=4@C=1@DBG=0@LMIN=0"
+                      Return Nothing
+                  End Function
+
+        ConfigureAndTest(Of GUBI401.frmConfigureAndTest)(
+            Sub(form)
+                Assert.Equal("Configuration et test de l'imprimante UBI", form.Text)
+                Assert.Equal("UBI 401", form.txtID.Text)
+                Assert.Equal("3", form.txtDX.Text)
+                Assert.Equal("6", form.txtContrast.Text)
+                Assert.Equal("TICKET (w MARK)", form.cmbMediaType.Text)
+                Assert.Equal("Fond 1", form.cmbTest.Items(0))
+                form.cmbTest.SelectedIndex = 0
+                form.cmdTest.PerformClick()
+            End Sub)
+
+        Pty.WaitFor("^[^X0^Y0^T40101^LFOND1^z^]")
+    End Sub
+End Class
