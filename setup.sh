@@ -15,5 +15,6 @@ pgrep -x openbox >/dev/null || (DISPLAY=:99 openbox >/dev/null 2>&1 &)
 stubs/sqlserver/start.sh
 stubs/geonames/start.sh
 stubs/hs2/start.sh
+stubs/dta/start.sh
 data/register.sh
 stubs/DAO/make-mdb.sh "$PWD/data" "$PWD/data"

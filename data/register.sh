@@ -9,3 +9,15 @@ csharp -e "var k = Microsoft.Win32.Registry.Users.CreateSubKey(@\".Default\Softw
 foreach (var n in new[] { \"G7Path\", \"GPath\", \"GCurrentPath\", \"GLocalPath\" }) k.SetValue(n, \"$here\");
 k.SetValue(\"GHelpPath\", \"$here/Help\"); k.Close();"
 echo "suite folders: $here"
+# The Access data source GReportClient (080's work database DB/GReportClient.mdb, a SQLite file for
+# the Jet stand-in), as an install registers it: its DBQ under HKLM\Software\ODBC\ODBC.INI (which
+# GGReportClient.Init reads) and its entry in the user's odbc.ini (which the report engine opens).
+mdb="$here/DB/GReportClient.mdb"
+csharp -e "var k = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(@\"Software\ODBC\ODBC.INI\GReportClient\");
+k.SetValue(\"DBQ\", \"$mdb\"); k.SetValue(\"Driver\", \"SQLite3\"); k.Close();"
+ini="$HOME/.odbc.ini"; touch "$ini"
+awk '/^\[/{skip=($0=="[GReportClient]")} !skip' "$ini" > "$ini.tmp" && mv "$ini.tmp" "$ini"
+printf '[GReportClient]\nDriver=SQLite3\nDatabase=%s\n' "$mdb" >> "$ini"
+# regvt (089) and facvt (003) open the interface database Interfac.mdb (made by stubs/DAO/make-mdb.sh)
+# in the folder their ini's path_db names: this folder's specific/interfac.
+sed -i "s|^path_db=.*|path_db=$here/specific/interfac|" "$here/specific/interfac/regvt.ini"

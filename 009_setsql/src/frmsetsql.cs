@@ -19,7 +19,7 @@ namespace setsql
         [STAThread]
         public static void Main ()
         {
-            Application.Run(My.MyProject.Forms.frmsetsql);
+            Application.Run(frmsetsql.DefInstance);
             return;
         }
 
@@ -666,7 +666,7 @@ namespace setsql
 
             // Object initializations
             UpgradeSupport.GBasicGBGlobal_definst.GB.Init(true);
-            UpgradeSupport.GUIGUIGlobal_definst.GU.Init();
+            GUI.GUIGlobal.GU.Init();
 
             // This fills the list with the servers the helper can see. The combo stays editable,
             // so a server name can also be typed by hand.

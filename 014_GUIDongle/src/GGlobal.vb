@@ -15,6 +15,7 @@ Module GGlobal
     Sub main()
         Try
             If Not GUIGUIGlobal_definst.GU.Init() Then Exit Sub
+            If Not GDataGDGlobal_definst.GD.Init() Then Exit Sub
 
 
             Dim BasePath As String = GBasicGBGlobal_definst.GB.G7Path & "\Message\GMGuiDongle.mdb"

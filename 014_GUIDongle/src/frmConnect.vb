@@ -36,7 +36,7 @@ Friend Class frmConnect
             Me.Close()
             Exit Sub
         Else
-            MsgBox(GGlobal.MMessage.FindMessage(eMsgConnect.eMsgConnexion, ELabel.EBadPassword), MsgBoxStyle.Exclamation, GGlobal.MMessage.FindMessage(eMsgConnect.eMsgConnexion, ELabel.ETitle))
+            MsgBox(GGlobal.MMessage.FindMessage(EDomain.EfrmConnect, ELabel.EBadPassword), MsgBoxStyle.Exclamation, GGlobal.MMessage.FindMessage(EDomain.EfrmConnect, ELabel.ETitle))
             Exit Sub
         End If
     End Sub
@@ -46,9 +46,9 @@ Friend Class frmConnect
 	End Sub
 	
 	Private Sub LoadMessage()
-		Me.Text = GGlobal.MMessage.FindMessage(eMsgConnect.eMsgConnexion, ELabel.ETitle)
-		lblPassword.Text = GGlobal.MMessage.FindMessage(eMsgConnect.eMsgConnexion, ELabel.ElblPassword)
-        cmdOK.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.eGGUIDglobalmsg_OK)
-        cmdCancel.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.eGGUIDglobalmsg_Cancel)
+		Me.Text = GGlobal.MMessage.FindMessage(EDomain.EfrmConnect, ELabel.ETitle)
+		lblPassword.Text = GGlobal.MMessage.FindMessage(EDomain.EfrmConnect, ELabel.ElblPassword)
+        cmdOK.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EOK)
+        cmdCancel.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECancel)
 	End Sub
 End Class

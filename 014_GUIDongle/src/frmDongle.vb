@@ -101,7 +101,7 @@ Display_Error:
         Me.optNoSale.Text = MMessage.FindMessage(EDomain.EDomMain, ELabel.EoptNoSale)
         Me.cmdReadDongle.Text = MMessage.FindMessage(EDomain.EDomMain, ELabel.EcmdReadDongle)
         Me.cmdProgramDongle.Text = MMessage.FindMessage(EDomain.EDomMain, ELabel.EcmdProgramDongle)
-		Me.cmdClose.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EstrClose)
+		Me.cmdClose.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EClose)
     End Sub
 
 	Private Sub optNoSale_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles optNoSale.CheckedChanged

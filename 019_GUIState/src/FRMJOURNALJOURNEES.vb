@@ -155,7 +155,7 @@ Friend Class FrmJournalJournees
         Report.FFormulas(1) = "DateFin='" & DateF.Value & "'"
         Res = GGlobal.Config.ReadString("Parameters", "reportJournalJournee", "", PathFile)
         Report.ReportFileName = GBasicGBGlobal_definst.GB.G7Path & "\" & PathFile
-        Report.Destination = GUI.GReportViewer.DestinationEnum.GWTPreview
+        Report.Destination = GUI.GReportViewer.DestinationEnum.crptToWindow
         Report.Connect = "DSN=" & GSTATEGSGLobal_definst.GSTA.DSN & ";UID=" & GBasicGBGlobal_definst.GB.UserName & ";PWD=" & GBasicGBGlobal_definst.GB.Password & ";"
         Report.Action = 1
 
@@ -203,7 +203,7 @@ Friend Class FrmJournalJournees
         ' The left join keeps main sales that have no linked sale; for those, LinkedCode and
         ' LinkedQuantity are null. The linked sale must share the same cash state and company.
         CmdLine = CmdLine & " FROM CashState AS CS INNER JOIN (SaleOperation AS SO LEFT JOIN SaleOperation AS SO_1 ON"
-        CmdLine = CmdLine & " (SO.InternalRef = SO_1.MSaleOperation_InternalRef)"
+        CmdLine = CmdLine & " (SO.InternalRef = SO_1.MainInternalRef)"
         CmdLine = CmdLine & " AND (SO.CashState_InternalRef = SO_1.CashState_InternalRef)"
         CmdLine = CmdLine & " AND (SO.CompanyCode = SO_1.CompanyCode)) ON"
         CmdLine = CmdLine & " (CS.InternalRef = SO.CashState_InternalRef) AND"

@@ -533,7 +533,7 @@ Friend Class FrmJournal
 			LSqlQuery = LSqlQuery & " AND CS.AccountingDate>=" & LDateDebut.DateTimeVBtoSQL(UpgradeSupport.GAccountGAGlobal_definst.GA.BaseType)
 			LSqlQuery = LSqlQuery & " AND SO.TicketCode" & LNumMagasin.VBtoSQLEgal()
 			LSqlQuery = LSqlQuery & " AND SO.ContractCustomerCode IS NOT NULL"
-			LSqlQuery = LSqlQuery & " AND SO.ContractCustomerCode NOT LIKE " & LCategorieTrm.TranslateLikeCriteria(False)
+			LSqlQuery = LSqlQuery & " AND SO.ContractCustomerCode NOT LIKE " & LCategorieTrm.TranslateLikeCriteria(True)
 			LSqlQuery = LSqlQuery & " GROUP BY CS.CashDeskModelCode"
 			
 			bOK = UpgradeSupport.GAccountGAGlobal_definst.GA.ExecuteQueryWithResult(LSqlQuery, CashDeskList, LNbRecord)
@@ -570,7 +570,7 @@ Friend Class FrmJournal
 			LSqlQuery = LSqlQuery & " AND PO.PaymentTypeCode" & UpgradeSupport.GDataGDGlobal_definst.GD.GDConfig.TermPayment_Code.VBtoSQLDiff
 			LSqlQuery = LSqlQuery & " AND SO.TicketCode" & LNumMagasin.VBtoSQLEgal()
 			LSqlQuery = LSqlQuery & " AND SO.ContractCustomerCode IS NOT NULL"
-			LSqlQuery = LSqlQuery & " AND SO.ContractCustomerCode NOT LIKE " & LCategorieTrm.TranslateLikeCriteria(False)
+			LSqlQuery = LSqlQuery & " AND SO.ContractCustomerCode NOT LIKE " & LCategorieTrm.TranslateLikeCriteria(True)
 			LSqlQuery = LSqlQuery & " GROUP BY CS.CashDeskModelCode"
 			
 			bOK = UpgradeSupport.GAccountGAGlobal_definst.GA.ExecuteQueryWithResult(LSqlQuery, CashDeskList, LNbRecord)
@@ -701,7 +701,7 @@ Friend Class FrmJournal
 			LSqlQuery = LSqlQuery & " AND (CS.AccountingDate)>=" & LDateDebut.DateTimeVBtoSQL(UpgradeSupport.GAccountGAGlobal_definst.GA.BaseType)
 			LSqlQuery = LSqlQuery & " AND SO.TicketCode" & LNumMagasin.VBtoSQLEgal()
 			LSqlQuery = LSqlQuery & " AND SO.ContractCustomerCode IS NOT NULL"
-			LSqlQuery = LSqlQuery & " AND SO.ContractCustomerCode NOT LIKE " & LCategorieTrm.TranslateLikeCriteria(False)
+			LSqlQuery = LSqlQuery & " AND SO.ContractCustomerCode NOT LIKE " & LCategorieTrm.TranslateLikeCriteria(True)
 			LSqlQuery = LSqlQuery & " GROUP BY CS.CashDeskModelCode"
 			
 			bOK = UpgradeSupport.GAccountGAGlobal_definst.GA.ExecuteQueryWithResult(LSqlQuery, CashDeskList, LNbRecord)
@@ -798,7 +798,7 @@ Friend Class FrmJournal
 		bOK = GGlobal.Config.ReadString("Parameters", "reportJournal1", "", ModulePrincipal.PathFile)
 		reportCA1.ReportFileName = UpgradeSupport.GBasicGBGlobal_definst.GB.G7Path & "\" & ModulePrincipal.PathFile
 		'Definition de l'ecran
-		reportCA1.Destination = GReportViewer.DestinationEnum.crptToWindow1
+		reportCA1.Destination = GReportViewer.DestinationEnum.crptToWindow
 		' Report 1 shows only cash rows (COMPT).
 		reportCA1.SelectionFormula = "{JournalTmp.Section} = 'COMPT'"
 		'connexion a la base de donnees
@@ -829,7 +829,7 @@ Friend Class FrmJournal
 
         bOK = GGlobal.Config.ReadString("Parameters", "reportJournal2", "", ModulePrincipal.PathFile)
         reportCA2.ReportFileName = UpgradeSupport.GBasicGBGlobal_definst.GB.G7Path & "\" & ModulePrincipal.PathFile
-        reportCA2.Destination = GReportViewer.DestinationEnum.crptToWindow1
+        reportCA2.Destination = GReportViewer.DestinationEnum.crptToWindow
         ' Report 2 shows the cash and credit rows together.
         reportCA2.SelectionFormula = "{JournalTmp.Section} = 'COMPT' OR {JournalTmp.Section} = 'CREDI'"
         'connexion a la base de donnees
@@ -856,7 +856,7 @@ Friend Class FrmJournal
         bOK = GGlobal.Config.ReadString("PV_Group", "Label7", "", LValue)
         reportCA3.FFormulas(8) = "Liste7='" & LValue & "'"
         reportCA3.ReportFileName = UpgradeSupport.GBasicGBGlobal_definst.GB.G7Path & "\" & ModulePrincipal.PathFile
-        reportCA3.Destination = GReportViewer.DestinationEnum.crptToWindow1
+        reportCA3.Destination = GReportViewer.DestinationEnum.crptToWindow
         ' Report 3 takes every summary row except CATOT. With the sort below it prints ASSUR
         ' (ASCPT, ASCRE, ASTOT), then CANET, then DIVER (DICPT, DICRE, DITOT), then FANET.
         reportCA3.SelectionFormula = "{JournalTmp.Section} <> 'COMPT' AND {JournalTmp.Section} <> 'CREDI' AND {JournalTmp.Section} <> 'CATOT'"

@@ -22,7 +22,7 @@ Friend Class GGUIState
         If Init Then Init = GSTATEGSGLobal_definst.GSTA.Init
         If Not Init Then MsgBox("Erreur initialisation GSTATE")
 
-        If Init Then Config.Init(GBasicGBGlobal_definst.GB.GPath & "\ini\GUIState.ini")
+        If Init Then Config.Init(GBasicGBGlobal_definst.GB.GPath & "\INI\GUIState.ini")
         If Not Init Then MsgBox("Erreur initialisation Guistate.ini")
 
         If Init Then

@@ -58,7 +58,7 @@ Friend Class GGUIExport
 
         Status = UpgradeSupport.GUIGUIGlobal_definst.GU.Init()
 
-        UpgradeSupport.GUIGUIGlobal_definst.GU.ShowSplash(GPLApplication.ApplicationEnum.eGGExport)
+        UpgradeSupport.GUIGUIGlobal_definst.GU.ShowSplash(GPLApplication.ApplicationEnum.GuiGExport)
 
         If (Status) Then
             ' False selects the interactive initialisation.
@@ -81,7 +81,7 @@ Friend Class GGUIExport
             End If
             ' A missing message file is fatal; the user is told before Init returns False.
             If Not Status Then
-                UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.eIMMessageFileNotFound) & " GUIGExport", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
+                UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMMessage) & " GUIGExport", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
             End If
         End If
 

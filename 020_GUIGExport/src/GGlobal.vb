@@ -97,7 +97,7 @@ Friend Module GGlobal
         End If
 
         If OK Then
-            MyIcon.Text = UpgradeSupport.GGPLApplication_definst.GetApplicationName(GPLApplication.ApplicationEnum.eGGExport)
+            MyIcon.Text = UpgradeSupport.GGPLApplication_definst.GetApplicationName(GPLApplication.ApplicationEnum.GuiGExport)
 
             ' Unattended runs use a fixed "AUTO" cashier under the requested company; it is handed
             ' to GGEXP before the database connection.

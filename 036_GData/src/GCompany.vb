@@ -196,7 +196,7 @@ Public Class GCashDeskModel
         If t Is Nothing Then Return False
         If List Is Nothing Then List = New GCollectionGCodeAndCompany()
         For Each r As DataRow In t.Rows
-            List.Add(New GCodeAndCompany(GBString.ConvertFromSQL(r(0)), GBString.ConvertFromSQL(r(1))))
+            List.Add(New GCodeAndCompany(GBString.ConvertFromSQL(r(1)), GBString.ConvertFromSQL(r(0))))
         Next
         Return True
     End Function

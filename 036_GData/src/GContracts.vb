@@ -56,7 +56,7 @@ Public Class GContractCustomer
     Public Property DunningDate_CompanyCode As New GBString
     Public Property DunningDate_Code As New GBString
 
-    Public Function Update(ByRef GCommit As Boolean) As Boolean
+    Public Function Update(ByVal GCommit As Boolean) As Boolean
         If Not GMData.Mandatory(Me, "Code", "CompanyCode", "Name") Then Return False
         Return GMData.Execute(GCommit, "GContractCustomer", "Update", GMData.UpdateQuery("ContractCustomer", Me, "CompanyCode", "Code"))
     End Function

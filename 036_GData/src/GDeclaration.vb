@@ -45,28 +45,30 @@ Public Module GDeclaration
 
     ''' <summary>Card types: the card components (keyed by this number) and the card systems' types.</summary>
     Public Enum ECardType
-        EGDCCmq = 1
-        EGDCLubCard = 2
-        EGDCActionCard = 3
-        EGDCHobbiesCard = 4
+        EGDCCmq = 0
+        EGDCFreeTimeCard = 1
+        EGDCLubCard = 3
+        EGDCActionCard = 4
         EGDCSkiTimeCard = 5
         EGDCSTGMLoyaltyCard = 6
         EGDCLoyaltyMilesCard = 7
-        EGDCFreeTimeCard = 8
-        EMulti = 9
-        ELoyalty = 10
+        EGDCHobbiesCard = 8
+        EMulti = EGDCHobbiesCard
+        ELoyalty = EGDCSTGMLoyaltyCard
         Debit = 11
         Genuine = 12
         ALExchangeVoucher = 13
         CTPurchaseInvoice = 14
-        ECardTypeFreeCard = 20
-        ECardTypeSpecialPass = 21
-        ECardTypeIdentification = 22
-        ECardTypePrepayment = 23
-        ECardTypeSubscription = 24
-        ECardTypeCustomerLoyalty = 25
-        ECardTypeCustomerBadge = 26
-        ECardTypeCustomerPrepayment = 27
+        ' The kinds of card a card system takes (CardSystemCardType.CardType) are the card
+        ' components' own types.
+        ECardTypeFreeCard = EGDCActionCard
+        ECardTypeSpecialPass = EGDCCmq
+        ECardTypeIdentification = EGDCLubCard
+        ECardTypePrepayment = EGDCHobbiesCard
+        ECardTypeSubscription = EGDCSkiTimeCard
+        ECardTypeCustomerLoyalty = EGDCSTGMLoyaltyCard
+        ECardTypeCustomerBadge = EGDCLoyaltyMilesCard
+        ECardTypeCustomerPrepayment = EGDCFreeTimeCard
     End Enum
     Public Enum ETypeCard
         ETCNone = 0

@@ -121,10 +121,10 @@ Public Class GGData
     Public Property LoyaltyContractCodeToEdit As New GBString
     Public Property LoyaltyContractLabelToEdit As New GBString
     Public Property NumControlTicketToEdit As Long
-    Public Property ClientValuesToEdit As Collection
+    Public Property ClientValuesToEdit As GGenericCollection(Of String)
 
     ''' <summary>Keeps the client's values (keyed by field name) for the next edit.</summary>
-    Public Sub SetAllClientValues(ByVal Values As Collection)
+    Public Sub SetAllClientValues(ByVal Values As GGenericCollection(Of String))
         ClientValuesToEdit = Values
     End Sub
 
@@ -464,6 +464,8 @@ Public Class GGData
     End Function
     ''' <summary>The code stored in Group_Type columns for a group type.</summary>
     Public Function GetGroupTypeCode(ByVal GroupType As EGroupTypeCode) As GBString
+        ' The contingents' groups are stored under the code the stock library (030) selects them by.
+        If GroupType = EGroupTypeCode.EContingent Then Return New GBString("CNTGT")
         Return New GBString(GroupType.ToString().ToUpperInvariant())
     End Function
 

@@ -13,7 +13,7 @@ Public Class GPrintingFormat
     Public Property Label As New GBString
 
     ''' <summary>Makes the device request print with this format.</summary>
-    Public Function PrepareToEdit(ByVal Request As Object) As Boolean
+    Public Function PrepareToEdit(ByVal Request As Object, Optional ByVal Preview As Boolean = False) As Boolean
         Request.PrintingFormatCode.Value = Code.Value
         Return True
     End Function
@@ -22,7 +22,7 @@ End Class
 ''' <summary>
 ''' Where a support is printed (table PrintSupport): the printer (PrinterCode, of the device
 ''' layer) and its paper source, for a type of support (SupportType, of the device layer).
-''' Printer stays Nothing until the device layer sets it.
+''' Printer is the device layer's printer of PrinterCode.
 ''' </summary>
 Public Class GPrintSupport
     Public Property CompanyCode As New GBString
@@ -38,6 +38,7 @@ Public Class GPrintSupport
         If list Is Nothing Then Return Nothing
         For Each ps As GPrintSupport In list
             GDI.FindSupport(ps.CompanyCode, ps.Support_Code, ps.Support)
+            ps.Printer = GDevice.GPrinter.GetPrinter(CInt(Val(ps.PrinterCode.Value)))
         Next
         Return list.ToArray()
     End Function
@@ -73,6 +74,7 @@ Public Class GViewSupport
         Dim list As List(Of GViewSupport) = GMData.FindAll(Of GViewSupport)("SELECT * FROM ViewSupport" & GMData.Where("CompanyCode", Key.CompanyCode, "Support_Code", Key.Code), "GetViewSupport")
         If list Is Nothing OrElse list.Count = 0 Then Return Nothing
         GDI.FindSupport(list(0).CompanyCode, list(0).Support_Code, list(0).Support)
+        list(0).Reader = GDevice.GReader.GetReader(CInt(Val(list(0).ReaderCode.Value)))
         Return list(0)
     End Function
 End Class
@@ -85,6 +87,18 @@ Public Class PrintParameters
     Public Property EraseTime As Integer
     Public Property FastEraseTime As Integer
     Public Property HeatingTime As Integer
+
+    Public Sub New()
+    End Sub
+    ''' <summary>Parameters set by hand (a coder's test print).</summary>
+    Public Sub New(ByVal UseMetamorphosis As Boolean, ByVal HeatingTime As Integer, ByVal EraseTime As Integer, ByVal FastEraseTime As Integer, ByVal IsThermoRewrite As Boolean, ByVal EraseLength As Integer)
+        Me.UseMetamorphosis = UseMetamorphosis
+        Me.HeatingTime = HeatingTime
+        Me.EraseTime = EraseTime
+        Me.FastEraseTime = FastEraseTime
+        Me.IsThermoRewrite = IsThermoRewrite
+        Me.EraseLength = EraseLength
+    End Sub
 
     ''' <summary>The parameters of the support for the coder family at the cash desk; the defaults when none is set.</summary>
     Public Shared Function GetFromSupportAndCoder(ByVal Support As GCodeAndCompany, ByVal CoderFamily As Integer, ByVal CashDesk As GCodeAndCompany) As PrintParameters

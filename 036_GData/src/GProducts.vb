@@ -248,11 +248,11 @@ Public Class GGroup
     Public Property Label As New GBString
     Public Property ExternalRef As New GBString
 
-    Public Function AddNew(ByRef GCommit As Boolean) As Boolean
+    Public Function AddNew(ByVal GCommit As Boolean) As Boolean
         If Not GMData.Mandatory(Me, "Code", "CompanyCode", "Label", "GroupType_Code") Then Return False
         Return GMData.Execute(GCommit, "GGroup", "AddNew", GMData.InsertRecord("TGroup", Me))
     End Function
-    Public Function Update(ByRef GCommit As Boolean) As Boolean
+    Public Function Update(ByVal GCommit As Boolean) As Boolean
         If Not GMData.Mandatory(Me, "Code", "CompanyCode", "Label", "GroupType_Code") Then Return False
         Return GMData.Execute(GCommit, "GGroup", "Update", GMData.UpdateQuery("TGroup", Me, "CompanyCode", "GroupType_Code", "Code"))
     End Function
@@ -297,6 +297,11 @@ Public Class GCustomerType
     Public Property CompanyCode As New GBString
     Public Property Code As New GBString
     Public Property Label As New GBString
+    Public Property ExternalRef As New GBString
+
+    Public Function Find(ByVal CompanyCode As GBString, ByVal Code As GBString) As Boolean
+        Return GDI.FindCustomerType(CompanyCode, Code, Me)
+    End Function
 
     Public Shared Function MakeItemListWithoutCode(ByVal Company As GCompany, ByVal DisplaySuffix As Boolean) As GItemList
         Return GGData.MakeItemList(True, DisplaySuffix, "SELECT Code, CompanyCode, Label FROM CustomerType WHERE CompanyCode" & Company.ConfigCodeToSQLEgal(True), "Code", "CompanyCode", "Label")

@@ -43,7 +43,7 @@ Class GGUIImport
                 Init = MMessage.Init(LMessageDatabaseName)
             End If
             If Not Init Then
-                Call GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMDatabaseMessage) & " GUIGImport", Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, "")
+                Call GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMMessage) & " GUIGImport", Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, "")
             End If
         End If
         If Init Then

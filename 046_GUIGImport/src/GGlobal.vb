@@ -126,7 +126,7 @@ Module GGlobal
         End If
 
         If LAutomatic Then
-            Call GGImportGGImportGlobal_definst.GGIMP.RunAutomatic(Trim(LModeParam))
+            LResultat = GGImportGGImportGlobal_definst.GGIMP.RunAutomatic(Trim(LModeParam))
         End If
 
         Call LNotifier.Dispose()

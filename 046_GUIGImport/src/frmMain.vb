@@ -62,13 +62,13 @@ Friend Class frmMain
         '***********************************************************************************************************
         'Description : Put messages into menus and buttons captions
         '***********************************************************************************************************
-        mnuMain.Text = GGlobal.MMessage.FindMessage(GUI.GMessage.ETypeMessage.Menu, EfrmMain.EmnuMain)
-        mnuConfig.Text = GGlobal.MMessage.FindMessage(GUI.GMessage.ETypeMessage.Menu, EfrmMain.EmnuConfig)
-        mnuExit.Text = GGlobal.MMessage.FindMessage(GUI.GMessage.ETypeMessage.Menu, EfrmMain.EmnuExit)
-        mnuAbout.Text = GGlobal.MMessage.FindMessage(GUI.GMessage.ETypeMessage.Menu, EfrmMain.EmnuAbout)
+        mnuMain.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIExportDomain.EUIEDfrmMain, EfrmMain.EmnuMain)
+        mnuConfig.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIExportDomain.EUIEDfrmMain, EfrmMain.EmnuConfig)
+        mnuExit.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIExportDomain.EUIEDfrmMain, EfrmMain.EmnuExit)
+        mnuAbout.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIExportDomain.EUIEDfrmMain, EfrmMain.EmnuAbout)
         'mnuHelp
-        mnuHelpSummary.Text = GGlobal.MMessage.FindMessage(GUI.GMessage.ETypeMessage.Menu, EfrmMain.EmnuHelpSummary)
-        mnuDesign.Text = GGlobal.MMessage.FindMessage(GUI.GMessage.ETypeMessage.Menu, EfrmMain.EmnuDesign)
+        mnuHelpSummary.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIExportDomain.EUIEDfrmMain, EfrmMain.EmnuHelpSummary)
+        mnuDesign.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIExportDomain.EUIEDfrmMain, EfrmMain.EmnuDesign)
         ' The data-object menus take plural object names from GGIMP rather than from the message
         ' table.
         mnuBatch.Text = GGImportGGImportGlobal_definst.GGIMP.GetPluralObjectName(GGImport.GDeclaration.EObjectName.eoBatch)
@@ -76,8 +76,8 @@ Friend Class frmMain
         mnuLine.Text = GGImportGGImportGlobal_definst.GGIMP.GetPluralObjectName(GGImport.GDeclaration.EObjectName.eoLine)
         mnuBuilder.Text = GGImportGGImportGlobal_definst.GGIMP.GetPluralObjectName(GGImport.GDeclaration.EObjectName.eoBuilder)
         mnuTranslation.Text = GGImportGGImportGlobal_definst.GGIMP.GetPluralObjectName(GGImport.GDeclaration.EObjectName.eoTranslation)
-        ToolStripButtonConfig.ToolTipText = GGlobal.MMessage.FindMessage(GUI.GMessage.ETypeMessage.Menu, EfrmMain.EtttConfig)
-        ToolStripButtonBatch.ToolTipText = GGlobal.MMessage.FindMessage(GUI.GMessage.ETypeMessage.Menu, EfrmMain.EtttBatchList)
+        ToolStripButtonConfig.ToolTipText = GGlobal.MMessage.FindMessage(GDeclaration.EUIExportDomain.EUIEDfrmMain, EfrmMain.EtttConfig)
+        ToolStripButtonBatch.ToolTipText = GGlobal.MMessage.FindMessage(GDeclaration.EUIExportDomain.EUIEDfrmMain, EfrmMain.EtttBatchList)
     End Sub
 
     Private Sub frmMain_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
@@ -89,7 +89,7 @@ Friend Class frmMain
         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
         ' The icon is set before the captions and title are filled in, while the wait cursor is
         ' shown.
-        Icon = GGPLApplication_definst.GetApplicationIcon((GPLApplication.ApplicationEnum.eaGGImport))
+        Icon = GGPLApplication_definst.GetApplicationIcon((GPLApplication.ApplicationEnum.GuiGImport))
 
         ' This is set before DisplayTitle runs, because DisplayTitle calls myForm.Title.
         myForm.Frm = Me
@@ -122,9 +122,9 @@ Friend Class frmMain
         If (GGlobal.UI.Cashier.IsAdmin) Then
             ' Admins see their cashier code in the title; other cashiers see surname and name
             ' joined by one space.
-            myForm.Title(GPLApplication.ApplicationEnum.eaGGImport, GGlobal.UI.Company.Name.Value, GGlobal.UI.Cashier.Code.Value, "")
+            myForm.Title(GPLApplication.ApplicationEnum.GuiGImport, GGlobal.UI.Company.Name.Value, GGlobal.UI.Cashier.Code.Value, "")
         Else
-            myForm.Title(GPLApplication.ApplicationEnum.eaGGImport, GGlobal.UI.Company.Name.Value, GGlobal.UI.Cashier.Surname.Value & " " & GGlobal.UI.Cashier.Name.Value, "")
+            myForm.Title(GPLApplication.ApplicationEnum.GuiGImport, GGlobal.UI.Company.Name.Value, GGlobal.UI.Cashier.Surname.Value & " " & GGlobal.UI.Cashier.Name.Value, "")
         End If
 
     End Sub
@@ -142,7 +142,7 @@ Friend Class frmMain
         If (bUnloadBecauseDongle) Then
         Else
             'Display yes and No Button
-            Cancel = (GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.ctmbQuestion) = MsgBoxResult.No)
+            Cancel = (GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.Quitter) = MsgBoxResult.No)
         End If
         ' Cancel is a Short: True converts to -1 and False to 0, and any nonzero value converts
         ' back to True, so a No answer cancels the close.
@@ -168,7 +168,7 @@ Friend Class frmMain
 
     Public Sub mnuAbout_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuAbout.Click
         'Description : show information about IXNOREL
-        GUIGUIGlobal_definst.GU.ShowAbout((GPLApplication.ApplicationEnum.eaGGImport))
+        GUIGUIGlobal_definst.GU.ShowAbout((GPLApplication.ApplicationEnum.GuiGImport))
     End Sub
 
     Public Sub mnuConfig_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuConfig.Popup

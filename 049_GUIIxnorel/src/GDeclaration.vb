@@ -78,6 +78,21 @@ Public Module GDeclaration
         ERCNumMilesCard
 		ERCPartialyProducedOrder
         ERCOrderType
+        ERCTicketCode
+        ERCArcticleFamilyCode
+        ERCCustomerFamilyCode
+        ERCUnitCode
+        ERCCustomerSaleMode
+        ERCContractCustomerCode
+        ERCPaymentTypeCode
+        ERCEvolutionState
+        ERCCustomerCode
+        ERCCustomerName
+        ERCCustomerSurName
+        ERCBadgeNumBadge
+        ERCCurrentCmdNumOrder
+        ERCLoyaltyCard
+        ERCSponsorNumCard
     End Enum
     Public Enum EDurationLabel
         ''' <summary>

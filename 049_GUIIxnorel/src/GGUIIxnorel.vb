@@ -28,10 +28,10 @@ Public Class GGUIIxnorel
                 ' Message holds the messages file name, joined to G7Path below. A failed read is
                 ' reported and ends start-up.
                 Init = Config.ReadString("Database", "Message", "", Message, False)
-                If Not Init Then GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.Configuration_GUIIxnorel) & " GUIIxnorel.ini", Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, "")
+                If Not Init Then GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMFile) & " GUIIxnorel.ini", Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, "")
                 If Init Then
                     Init = MMessage.Init(GBasicGBGlobal_definst.GB.G7Path & "\" & Message)
-                    If Not Init Then GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.Chargement_Messages) & " GUIIxnorel", Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, "")
+                    If Not Init Then GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMMessage) & " GUIIxnorel", Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, "")
                 End If
             End If
 

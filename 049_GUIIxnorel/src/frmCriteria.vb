@@ -255,8 +255,8 @@ Friend Class frmCriteria
     End Sub
 
     Private Sub LoadMessage()
-        cmdOK.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGDOk)
-        cmdCancel.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGDCancel)
+        cmdOK.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EOK)
+        cmdCancel.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECancel)
 
         Me.Text = GGlobal.MMessage.FindMessage(5, EfrmCriteria.ETitle)
         LabelName.Text = GGlobal.MMessage.FindMessage(5, EfrmCriteria.ElblName)
@@ -908,6 +908,41 @@ Friend Class frmCriteria
             e.Handled = False
         End If
     End Sub
+    Private Sub GridViewSelected_CustomDrawCell(ByVal sender As Object, ByVal e As DevExpress.XtraGrid.Views.Base.RowCellCustomDrawEventArgs)
+        GridViewToSelect_CustomDrawCell(sender, e)
+    End Sub
+
+    ''' <summary>Selects the item of Combo whose value is Value (compared as text); none when there is none.</summary>
+    Private Sub SelectItem(ByVal Combo As ComboBox, ByVal Value As Object)
+        For Each item As TorvoZo.Windows.Forms.OneToOneRelationStruct In Combo.Items
+            If CStr(item.Value) = CStr(Value) Then
+                Combo.SelectedItem = item
+                Exit Sub
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' A criterion chosen by the user is written into Criteria, whose panel and lists are then
+    ''' prepared again for it.
+    ''' </summary>
+    Private Sub cmbCriteria_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+        If Criteria Is Nothing OrElse cmbCriteria.SelectedItem Is Nothing Then Exit Sub
+        Dim chosen As String = CStr(CType(cmbCriteria.SelectedItem, TorvoZo.Windows.Forms.OneToOneRelationStruct).Value)
+        If chosen = Criteria.Criteria.Value Then Exit Sub
+        Criteria.Criteria.Value = chosen
+        Criteria = Criteria
+        _modify = True
+        UpdateContext()
+    End Sub
+
+    Private Sub cmbEgality_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+        If Criteria Is Nothing OrElse cmbEgality.SelectedItem Is Nothing Then Exit Sub
+        Criteria.Egality.Value = (CStr(CType(cmbEgality.SelectedItem, TorvoZo.Windows.Forms.OneToOneRelationStruct).Value) = CStr(GDeclaration.EEgalCriteria.EEgal))
+        _modify = True
+        UpdateContext()
+    End Sub
+
     Private Sub GridViewToSelect_CustomDrawColumnHeader(ByVal sender As Object, ByVal e As DevExpress.XtraGrid.Views.Grid.ColumnHeaderCustomDrawEventArgs) Handles GridViewToSelect.CustomDrawColumnHeader
         GridView_CustomDrawColumnHeader(e)
     End Sub

@@ -37,6 +37,7 @@ Public Class GControlSale
 
     Public Sub New()
         MDBCS = New GBasic.GMDBDAO
+        MDBControlSale = MDBCS
     End Sub
 
     ''' <summary>
@@ -51,7 +52,7 @@ Public Class GControlSale
         bRes = config.ReadString("Database", "GControlSale", "", strFileName, False)
 
         If bRes Then
-            SeasonPath = GBGlobal.GB.GLocalPath & "\LocalDB\" & GBGlobal.GB.ActiveSeasonCode
+            SeasonPath = GBasicGlobal.GB.GLocalPath & "\LOCALDB\" & GBasicGlobal.GB.ActiveSeasonCode
 
             If Dir(SeasonPath, FileAttribute.Directory) = "" Then
                 MkDir(SeasonPath)
@@ -60,7 +61,7 @@ Public Class GControlSale
             ' The model database is copied only when no file exists yet, so existing control data
             ' for the season is never overwritten.
             If Dir(strPathControlSale) = "" Then
-                FileCopy(GBGlobal.GB.G7Path & "\ModelLocalDB\" & strFileName, strPathControlSale)
+                FileCopy(GBasicGlobal.GB.G7Path & "\ModelLocalDB\" & strFileName, strPathControlSale)
             End If
             bRes = MDBCS.Init(strPathControlSale)
 
@@ -383,7 +384,7 @@ Public Class GControlSale
 
 
             FileNames.Add(strPathControlSale, Nothing, Nothing, Nothing)
-            FileNames.Add(GBGlobal.GB.GPath & "\INI\GSeason.ini", Nothing, Nothing, Nothing)
+            FileNames.Add(GBasicGlobal.GB.GPath & "\INI\GSeason.ini", Nothing, Nothing, Nothing)
 
             SendControlSale = GB.ZIPFiles(ID_CONTROL_SALE, FileNames, ZipName, False, False, True, "", "", CType(5, GBasic.GDeclaration.EZipFactor), False)
 

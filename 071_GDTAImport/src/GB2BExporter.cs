@@ -80,7 +80,7 @@ namespace GDTAImport
 			} catch (Exception e) {
 				string ErrMessage = e.Message;
 				GGlobal.GDTAI.Error.InitWithString(ref ErrMessage,
-					GBasic.GDeclaration.EErrorLevel.LError,
+					GBasic.GDeclaration.EErrorLevel.EError,
 					GetType().Name,
 					System.Reflection.MethodBase.GetCurrentMethod().Name, "", "", 0, "");
 				GGlobal.Trace.Print(GBasicCS.TraceLevel.LError,
@@ -117,7 +117,7 @@ namespace GDTAImport
 			} catch (Exception e) {
 				string ErrMessage = e.Message;
 				GGlobal.GDTAI.Error.InitWithString(ref ErrMessage,
-					GBasic.GDeclaration.EErrorLevel.LError ,
+					GBasic.GDeclaration.EErrorLevel.EError ,
 					GetType().Name,
 					System.Reflection.MethodBase.GetCurrentMethod().Name, "", "", 0, "");
 				GGlobal.Trace.Print(GBasicCS.TraceLevel.LError,
@@ -160,7 +160,7 @@ namespace GDTAImport
 					} catch (Exception e) {
 						string ErrMessage = e.Message;
 						GGlobal.GDTAI.Error.InitWithString(ref ErrMessage,
-							GBasic.GDeclaration.EErrorLevel.LError,
+							GBasic.GDeclaration.EErrorLevel.EError,
 							GetType().Name,
 							System.Reflection.MethodBase.GetCurrentMethod().Name, "", "", 0, "");
 						GGlobal.Trace.Print(GBasicCS.TraceLevel.LError,
@@ -192,7 +192,7 @@ namespace GDTAImport
 				} catch (Exception e) {
 					string ErrMessage = e.Message;
 					GGlobal.GDTAI.Error.InitWithString(ref ErrMessage,
-						GBasic.GDeclaration.EErrorLevel.LError,
+						GBasic.GDeclaration.EErrorLevel.EError,
 						GetType().Name,
 						System.Reflection.MethodBase.GetCurrentMethod().Name, "", "", 0, "");
 					GGlobal.Trace.Print(GBasicCS.TraceLevel.LError,
@@ -300,7 +300,7 @@ namespace GDTAImport
 			} catch (Exception e) {
 				string ErrMessage = e.Message;
 				GGlobal.GDTAI.Error.InitWithString(ref ErrMessage,
-					GBasic.GDeclaration.EErrorLevel.LError,
+					GBasic.GDeclaration.EErrorLevel.EError,
 					GetType().Name,
 					System.Reflection.MethodBase.GetCurrentMethod().Name, "", "", 0, "");
 				GGlobal.Trace.Print(GBasicCS.TraceLevel.LError,
@@ -337,7 +337,7 @@ namespace GDTAImport
 			} catch (Exception e) {
 				string ErrMessage = e.Message;
 				GGlobal.GDTAI.Error.InitWithString(ref ErrMessage,
-					GBasic.GDeclaration.EErrorLevel.LError,
+					GBasic.GDeclaration.EErrorLevel.EError,
 					GetType().Name,
 					System.Reflection.MethodBase.GetCurrentMethod().Name, "", "", 0, "");
 				GGlobal.Trace.Print(GBasicCS.TraceLevel.LError,

@@ -1237,6 +1237,19 @@ Public Class GTransactionService
             Return MapperModule.GetAttributes(moreInfos)
         End Function
 
+        ''' <summary>
+        ''' The item's data carrier (its CTNUM "chip-serial"), or for a ticket printed on paper the
+        ''' barcode of its number.
+        ''' </summary>
+        Public Function GetIdentification() As GACDTA.SalesService.IdentificationDescriptor()
+            Dim carrier As New GSDControl.DataCarrierIdView(ctnum)
+            If identificationType = IdentificationTypeEnum.Barcode Then
+                Return New GACDTA.SalesService.IdentificationDescriptor() {New GACDTA.SalesService.BarcodeDescriptor() With {.Barcode = carrier.SerialNumber}}
+            End If
+            Return New GACDTA.SalesService.IdentificationDescriptor() {New GACDTA.SalesService.DataCarrierDescriptor() With {
+                .ChipId = CInt(carrier.ChipType).ToString(), .SerialNumber = carrier.SerialNumber, .LuhnNumber = carrier.LuhnNumber}}
+        End Function
+
         Public Enum IdentificationTypeEnum As Integer
             DataCarrier
             Barcode

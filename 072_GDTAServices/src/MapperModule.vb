@@ -548,7 +548,7 @@ Friend Module MapperModule
             Return Nothing
         End If
 
-        Return result
+        Return New SalesService.ImageAttributeValue() With {.Image = image}
     End Function
 
     Private Sub GetImageData(ByVal path As String, ByRef Data As Byte(), ByRef Length As ULong, ByRef Width As ULong, ByRef Height As ULong)

@@ -42,15 +42,15 @@ Public Class GGReportClient
                 ' then for the GReportClient DSN name, then for the DBQ path read from the ODBC
                 ' registry key.
                 Init = Config.ReadString("Database", "Message", "", DBF, False)
-                If Not Init Then UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMCanNotFind) & " GReportClient.ini", Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, "")
+                If Not Init Then UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMFile) & " GReportClient.ini", Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, "")
             End If
             If Init Then
                 Init = MMessage.Init(UpgradeSupport.GBasicGBGlobal_definst.GB.G7Path & "\" & DBF)
-                If Not Init Then UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMCanNotInit) & " GReportClient", Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, "")
+                If Not Init Then UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMInitComponent) & " GReportClient", Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, "")
             End If
             If Init Then
                 Init = Config.ReadString("Database", "GReportClient", "", DBF, False)
-                If Not Init Then UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMCanNotRead) & " GReportClient.mdb", Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, "")
+                If Not Init Then UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMFile) & " GReportClient.mdb", Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, "")
                 ' DSN must be copied before DBF is overwritten by the registry read below.
                 DSN = DBF
             End If
@@ -61,7 +61,7 @@ Public Class GGReportClient
                 ' source under HKEY_LOCAL_MACHINE, not from the INI file.
                 Init = Registry.ReadString("DBQ", DBF)
                 If Init Then Init = MDB.Init(DBF)
-                If Not Init Then UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMCanNotFind) & " GReportClient.mdb", Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, "")
+                If Not Init Then UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMFile) & " GReportClient.mdb", Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, "")
             End If
             DATEFORM = GBasic.GBDate.StringFormatOfDate
             InitOK = True

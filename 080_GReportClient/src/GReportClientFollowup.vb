@@ -62,18 +62,18 @@ Public Class GReportClientFollowup
                     OrdersFound = True
                     While (Not DoOrderRS.EOF) And Result
 
-                        Followup.CompanyCode.SQLToVB(DoOrderRS.get_rdoColumns("CompanyCode").Value)
-                        Followup.ClientCode.SQLToVB(DoOrderRS.get_rdoColumns("Client_Code").Value)
+                        Followup.CompanyCode.SQLToVB(DoOrderRS.rdoColumns("CompanyCode").Value)
+                        Followup.ClientCode.SQLToVB(DoOrderRS.rdoColumns("Client_Code").Value)
                         Result = GGCLientGGCGlobal_definst.GGC.FindClient(GGCLientGGCGlobal_definst.GGC.CompanyCode, ClientCode, Client)
                         If Result Then Followup.ClientName.SQLToVB(Client.Name.Value & " " & Client.SurName.Value)
-                        Followup.Code.SQLToVB(DoOrderRS.get_rdoColumns("Code").Value)
+                        Followup.Code.SQLToVB(DoOrderRS.rdoColumns("Code").Value)
                         ' OType 0 marks an order row, which is a debit. Payments use 1.
                         Followup.OType = 0
-                        Followup.ODate.Value = DoOrderRS.get_rdoColumns("OrderDate").Value
-                        Followup.Amount.Value = DoOrderRS.get_rdoColumns("TotalAmount").Value
-                        Followup.Comment.SQLToVB(DoOrderRS.get_rdoColumns("Comment").Value)
-                        Followup.ExternalRef.SQLToVB(DoOrderRS.get_rdoColumns("ExternalRef").Value)
-                        Followup.Status = DoOrderRS.get_rdoColumns("InternalStatus").Value
+                        Followup.ODate.Value = DoOrderRS.rdoColumns("OrderDate").Value
+                        Followup.Amount.Value = DoOrderRS.rdoColumns("TotalAmount").Value
+                        Followup.Comment.SQLToVB(DoOrderRS.rdoColumns("Comment").Value)
+                        Followup.ExternalRef.SQLToVB(DoOrderRS.rdoColumns("ExternalRef").Value)
+                        Followup.Status = DoOrderRS.rdoColumns("InternalStatus").Value
                         ' totauX sums orders from both tables. totauy2 sums completed orders
                         ' only and feeds the settled balance.
                         totauX = totauX + Followup.Amount.Value
@@ -106,17 +106,17 @@ Public Class GReportClientFollowup
                     While (Not DoPaymentRS.EOF) And Result
 
                         Followup.CompanyCode.SQLToVB(GGCLientGGCGlobal_definst.GGC.CompanyCode)
-                        Followup.ClientCode.SQLToVB(DoPaymentRS.get_rdoColumns("Client_Code").Value)
+                        Followup.ClientCode.SQLToVB(DoPaymentRS.rdoColumns("Client_Code").Value)
                         Result = GGCLientGGCGlobal_definst.GGC.FindClient(GGCLientGGCGlobal_definst.GGC.CompanyCode, ClientCode, Client)
                         If Result Then Followup.ClientName.SQLToVB(Client.Name.Value & " " & Client.SurName.Value)
-                        Followup.Code.SQLToVB(DoPaymentRS.get_rdoColumns("Code").Value)
+                        Followup.Code.SQLToVB(DoPaymentRS.rdoColumns("Code").Value)
                         ' OType 1 marks a payment row, which is a credit.
                         Followup.OType = 1
-                        Followup.ODate.Value = DoPaymentRS.get_rdoColumns("PaymentDate").Value
-                        Followup.Amount.Value = DoPaymentRS.get_rdoColumns("CurrencyAmount").Value
-                        Followup.Comment.SQLToVB(DoPaymentRS.get_rdoColumns("Comment").Value)
-                        Followup.ExternalRef.SQLToVB(DoPaymentRS.get_rdoColumns("ExternalRef").Value)
-                        Followup.Status = DoPaymentRS.get_rdoColumns("InternalStatus").Value
+                        Followup.ODate.Value = DoPaymentRS.rdoColumns("PaymentDate").Value
+                        Followup.Amount.Value = DoPaymentRS.rdoColumns("CurrencyAmount").Value
+                        Followup.Comment.SQLToVB(DoPaymentRS.rdoColumns("Comment").Value)
+                        Followup.ExternalRef.SQLToVB(DoPaymentRS.rdoColumns("ExternalRef").Value)
+                        Followup.Status = DoPaymentRS.rdoColumns("InternalStatus").Value
                         ' total2 sums all payments. TotalDoSolde sums completed payments only.
                         total2 = total2 + Followup.Amount.Value
                         If i = 2 Then TotalDoSolde = TotalDoSolde + Followup.Amount.Value

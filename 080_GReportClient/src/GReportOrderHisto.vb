@@ -396,7 +396,7 @@ Public Class GReportOrderHisto
                 ' SQL Server takes CASE, other drivers get IIF. Both yield the caption text under
                 ' the alias IsQuote, while RegroupBy groups on the raw CO.IsQuote. Zero means
                 ' order, any other value quote.
-                If GGCLientGGCGlobal_definst.GGC.BaseType = GBasic.GDeclaration.EDBDriverType.BTSQLServer Then
+                If GGCLientGGCGlobal_definst.GGC.BaseType = GBasic.GDeclaration.EDBDriverType.ESQLServer Then
                     Result += ", CASE CO.IsQuote WHEN 0 THEN " & labelOrder.VBtoSQL() & " ELSE " & labelQuote.VBtoSQL() & " END" &
                                " AS IsQuote"
                 Else
@@ -429,7 +429,7 @@ Public Class GReportOrderHisto
                         NeedUnion = True
                     End If
                 Case EJounalGrpCriteria.EJGCOrderType
-                    If GGCLientGGCGlobal_definst.GGC.BaseType = GBasic.GDeclaration.EDBDriverType.BTSQLServer Then
+                    If GGCLientGGCGlobal_definst.GGC.BaseType = GBasic.GDeclaration.EDBDriverType.ESQLServer Then
                         Result += ", CASE CO.IsQuote WHEN 0 THEN " & labelOrder.VBtoSQL() & " ELSE " & labelQuote.VBtoSQL() & " END" &
                                    " AS IsQuote"
                     Else
@@ -462,7 +462,7 @@ Public Class GReportOrderHisto
                         NeedUnion = True
                     End If
                 Case EJounalGrpCriteria.EJGCOrderType
-                    If GGCLientGGCGlobal_definst.GGC.BaseType = GBasic.GDeclaration.EDBDriverType.BTSQLServer Then
+                    If GGCLientGGCGlobal_definst.GGC.BaseType = GBasic.GDeclaration.EDBDriverType.ESQLServer Then
                         Result += ", CASE CO.IsQuote WHEN 0 THEN " & labelOrder.VBtoSQL() & " ELSE " & labelQuote.VBtoSQL() & " END" &
                                    " AS IsQuote"
                     Else

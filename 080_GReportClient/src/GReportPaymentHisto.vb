@@ -365,7 +365,7 @@ Public Class GReportPaymentHisto
                 Pt = UpgradeSupport.GBasicGBGlobal_definst.GB.FindColItem(Ps, TrimObj(RS.rdoColumns("PaymentTypeCode").Value))
                 B = Pt IsNot Nothing
                 If Not B Then
-                    GRCI.Error.Init(MMessage, EMessage.EMConsulting, Label.EErrPaymentNotFound, GBasic.GDeclaration.EErrorLevel.ELError, "GReportPaymentHisto", "Make", TrimObj(RS.rdoColumns("PaymentTypeCode").Value), "", 0, "")
+                    GRCI.Error.Init(MMessage, EMessage.EMConsulting, Label.EErrPaymentNotFound, GBasic.GDeclaration.EErrorLevel.EError, "GReportPaymentHisto", "Make", TrimObj(RS.rdoColumns("PaymentTypeCode").Value), "", 0, "")
                 End If
 
                 If B Then

@@ -297,7 +297,7 @@ Option Explicit On
 				' written so far are not removed here.
 				PaymentType = UpgradeSupport.GBasicGBGlobal_definst.GB.FindColItem(Ps, TrimObj(RS.rdoColumns("PaymentTypeCode").Value))
 				Found = Not (PaymentType Is Nothing)
-				If Not Found Then Call GRCI.Error.Init(MMessage, 11, 34, GBasic.GDeclaration.EErrorLevel.EEWarning, "GReportPaymentOrderHisto", "Make", TrimObj(RS.rdoColumns("PaymentTypeCode").Value), "", 0, "")
+				If Not Found Then Call GRCI.Error.Init(MMessage, 11, 34, GBasic.GDeclaration.EErrorLevel.EErrorWarning, "GReportPaymentOrderHisto", "Make", TrimObj(RS.rdoColumns("PaymentTypeCode").Value), "", 0, "")
 				If Found Then
 					' With a calendar, rows whose date falls in no sale period are skipped, and
 					' the loop goes on because Found stays True. Without a calendar, IsInCalendar

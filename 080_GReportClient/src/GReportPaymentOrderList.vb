@@ -299,7 +299,7 @@ Option Explicit On
                 ' lookup below.
                 Ret = Config.ReadString("PaymentOrderList", "ReportList", "", PathFile, False)
 
-            Case CStr(EOrderDetail.ERDEdit)
+            Case CStr(EOrderDetail.ERDTitle)
 
                 Ret = Config.ReadString("PaymentOrderList", "Report", "", PathFile, False)
 
@@ -356,7 +356,7 @@ Option Explicit On
                 ' The report receives the literal text "Before" or "After".
                 GRCI.CR.set_FFormulas(10, "FSymbolPlace='" & IIf(GD.MainCurrency.SymbolFirst.Value, "Before", "After") & "'")
 
-            Case CStr(EOrderDetail.ERDEdit) 'Pour le détaillé
+            Case CStr(EOrderDetail.ERDTitle) 'Pour le détaillé
 
                 GRCI.CR.WindowTitle = MMessage.FindMessage(5, 1)
 

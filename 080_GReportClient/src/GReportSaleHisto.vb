@@ -75,18 +75,18 @@ Public Class GReportSaleHisto
 
         ' On the compact driver these checks run before the history table is cleared, so a refused
         ' request leaves the previous report data in place.
-        If GGC.BaseType = EDBDriverType.EDBDCompact Then
+        If GGC.BaseType = EDBDriverType.EAccess Then
             If Me.IsFamily(grp1, grp2, grp3, Families) Then
                 ' 72 is ENoFamilyReportInAccess in the Label enum. Any family filter or any
                 ' grouping by family code or name triggers it.
-                GRCI.Error.InitWithString(MMessage.FindMessage(EMessageFiles.EMFTDLABeginsUp, 72), EErrorLevel.EELFatal, Me.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name, "", "", 0, "")
+                GRCI.Error.InitWithString(MMessage.FindMessage(EMessageFiles.EMFTDLABeginsUp, 72), EErrorLevel.EErrorFatal, Me.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name, "", "", 0, "")
                 Return False
             End If
             ' 77 is ENoBadgesAndCardReportInAccess. On other drivers a badge and card combination
             ' reaches MakeWithBadge, which adds the card limit through the second more-info alias
             ' MI1.
             If Me.IsBadgeAndCard(grp1, grp2, grp3, Badges, Cards) Then
-                GRCI.Error.InitWithString(MMessage.FindMessage(EMessageFiles.EMFTDLABeginsUp, 77), EErrorLevel.EELFatal, Me.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name, "", "", 0, "")
+                GRCI.Error.InitWithString(MMessage.FindMessage(EMessageFiles.EMFTDLABeginsUp, 77), EErrorLevel.EErrorFatal, Me.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name, "", "", 0, "")
                 Return False
             End If
         End If

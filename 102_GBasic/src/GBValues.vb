@@ -214,6 +214,14 @@ Public Class GBDate
     Public Function DateFormatString() As String
         Return FormatString(StringFormatOfDate())
     End Function
+    ''' <summary>The date and time as the user reads them (StringFormatOfDate hh:nn:ss).</summary>
+    Public Function DateTimeFormatString() As String
+        Return FormatString(StringFormatOfDate() & " hh:nn:ss")
+    End Function
+    ''' <summary>The date and time in ISO 8601 (yyyy-MM-ddTHH:mm:ss).</summary>
+    Public Function ConvertToISO8601DateTime() As String
+        Return Value.ToString("yyyy-MM-ddTHH:mm:ss", Globalization.CultureInfo.InvariantCulture)
+    End Function
     ''' <summary>The date as yyyyMMdd: sorts as text in date order.</summary>
     Public Function DateFormatStringDB() As String
         If DateIsNull() Then Return ""

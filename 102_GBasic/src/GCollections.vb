@@ -113,7 +113,7 @@ Public Class GCodeAndCompany
 
     Public Sub New()
     End Sub
-    Public Sub New(ByVal CompanyCode As String, ByVal Code As String)
+    Public Sub New(ByVal Code As String, ByVal CompanyCode As String)
         Me.CompanyCode = CompanyCode
         Me.Code = Code
     End Sub
@@ -123,25 +123,26 @@ Public Class GCollectionGCodeAndCompany
     Inherits GGenericCollection(Of GCodeAndCompany)
 
     ''' <summary>
-    ''' The condition selecting rows whose (CompanyField, CodeField) is one of the items:
-    ''' "((C='a' AND K='b') OR ...)"; Nothing selects nothing ("1=0").
+    ''' The condition, added to a WHERE clause (" AND ..."; with IsFirst, alone), selecting rows
+    ''' whose (CodeField, CompanyField) is one of the items: " AND ((K='b' AND C='a') OR ...)";
+    ''' with no items it selects nothing ("1=0").
     ''' </summary>
-    Public Function MakeSQLLimitEgal(ByVal CompanyField As String, ByVal CodeField As String, Optional ByVal WithAnd As Boolean = False) As String
+    Public Function MakeSQLLimitEgal(ByVal CodeField As String, ByVal CompanyField As String, Optional ByVal IsFirst As Boolean = False) As String
         Dim parts As New List(Of String)
         For Each i As GCodeAndCompany In Me
-            parts.Add("(" & CompanyField & GBString.VBtoSQLEgal(i.CompanyCode) & " AND " & CodeField & GBString.VBtoSQLEgal(i.Code) & ")")
+            parts.Add("(" & CodeField & GBString.VBtoSQLEgal(i.Code) & " AND " & CompanyField & GBString.VBtoSQLEgal(i.CompanyCode) & ")")
         Next
         Dim s As String = If(parts.Count = 0, "1=0", "(" & String.Join(" OR ", parts.ToArray()) & ")")
-        Return If(WithAnd, " AND " & s, s)
+        Return If(IsFirst, s, " AND " & s)
     End Function
-    ''' <summary>The condition excluding every item; with no items, one that keeps all rows ("1=1").</summary>
-    Public Function MakeSQLLimitDiff(ByVal CompanyField As String, ByVal CodeField As String, Optional ByVal WithAnd As Boolean = False) As String
+    ''' <summary>The condition excluding every item, added as MakeSQLLimitEgal's; with no items it keeps all rows ("1=1").</summary>
+    Public Function MakeSQLLimitDiff(ByVal CodeField As String, ByVal CompanyField As String, Optional ByVal IsFirst As Boolean = False) As String
         Dim parts As New List(Of String)
         For Each i As GCodeAndCompany In Me
-            parts.Add("NOT (" & CompanyField & GBString.VBtoSQLEgal(i.CompanyCode) & " AND " & CodeField & GBString.VBtoSQLEgal(i.Code) & ")")
+            parts.Add("NOT (" & CodeField & GBString.VBtoSQLEgal(i.Code) & " AND " & CompanyField & GBString.VBtoSQLEgal(i.CompanyCode) & ")")
         Next
         Dim s As String = If(parts.Count = 0, "1=1", "(" & String.Join(" AND ", parts.ToArray()) & ")")
-        Return If(WithAnd, " AND " & s, s)
+        Return If(IsFirst, s, " AND " & s)
     End Function
 End Class
 
@@ -189,6 +190,14 @@ Public Class GItemList
             End If
         End If
         MyBase.Add(Item)
+    End Sub
+
+    ''' <summary>Adds the entries of Items after (or, Sorted, among) those already there.</summary>
+    Public Sub AddRange(ByVal Items As GItemList)
+        If Items Is Nothing Then Return
+        For Each i As GItem In Items
+            Add(i)
+        Next
     End Sub
 
     ''' <summary>The position (from 1) of the entry Code with Suffix; -1 when absent.</summary>

@@ -195,6 +195,11 @@ Public Class GBasicFile
     Public Function GetName() As String
         Return IO.Path.GetFileName(Path.Replace("\", "/"))
     End Function
+    ''' <summary>The folder of the file (Path without its name).</summary>
+    Public Function GetDirPath() As String
+        Dim i As Integer = Path.LastIndexOfAny(New Char() {"\"c, "/"c})
+        Return If(i < 0, "", Path.Substring(0, i))
+    End Function
 End Class
 
 ''' <summary>A registry key (Hkey root and Path) read by value name.</summary>

@@ -366,6 +366,10 @@ Public Class GSQLConverter
     End Function
     ''' <summary>A number rounded to Decimals places.</summary>
     Public Function GFormatDouble(ByVal BaseType As EDBDriverType, ByVal Expression As String, ByVal Decimals As String) As String
+        ' Decimals: a count, or a number format ("0.00", quoted or not) whose decimals it counts.
+        Dim count As Integer, format As String = Decimals.Trim("'"c, " "c)
+        If Not Integer.TryParse(format, count) Then count = If(format.Contains("."), format.Substring(format.IndexOf("."c) + 1).Count(Function(c) c = "0"c OrElse c = "#"c), 0)
+        Decimals = CStr(count)
         If IsAccess(BaseType) Then Return "Round(" & Expression & "," & Decimals & ")"
         Return "ROUND(" & Expression & "," & Decimals & ")"
     End Function

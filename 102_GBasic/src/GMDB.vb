@@ -141,10 +141,20 @@ Public Class GMDB
     Private Function NewCommand(ByVal Query As String) As OdbcCommand
         ' The Jet SQL sent to an Access database goes to its SQLite file in SQLite's words.
         If mvarSQLite Then Query = DAO.JetSql.Translate(Query)
-        If mvarPostgreSQL Then Query = QuotedNames(Query)
+        If mvarPostgreSQL Then Query = UnionOrderBy(QuotedNames(Query))
         Dim cmd As New OdbcCommand(Query, mvarConnection)
         cmd.Transaction = mvarTransaction
         Return cmd
+    End Function
+
+    ''' <summary>
+    ''' The ORDER BY of a UNION naming its columns by a table of the queries (ORDER BY S.Code), as
+    ''' SQL Server takes it, as PostgreSQL takes it: by the columns of the result (ORDER BY Code).
+    ''' </summary>
+    Private Shared Function UnionOrderBy(ByVal Query As String) As String
+        Dim at As Integer = If(Query Is Nothing, -1, Query.LastIndexOf(" ORDER BY ", StringComparison.OrdinalIgnoreCase))
+        If at < 0 OrElse Query.IndexOf(" UNION ", StringComparison.OrdinalIgnoreCase) < 0 OrElse Query.IndexOf(")"c, at) >= 0 Then Return Query
+        Return Query.Substring(0, at) & Text.RegularExpressions.Regex.Replace(Query.Substring(at), "\b[A-Za-z_]\w*\.([A-Za-z_]\w*)", "$1")
     End Function
 
     ''' <summary>SQL Server's bracketed names ([Order]) as PostgreSQL's quoted ones ("order", folded as PostgreSQL folds plain names).</summary>
@@ -371,7 +381,7 @@ Public Class GMDBResultSet
         mvarTable = Table
     End Sub
 
-    Friend ReadOnly Property Table() As DataTable
+    Public ReadOnly Property Table() As DataTable
         Get
             Return mvarTable
         End Get

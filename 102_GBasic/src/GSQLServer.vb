@@ -5,7 +5,9 @@ Imports System.Data.SqlClient
 
 ''' <summary>
 ''' A SQL Server instance administered by name (Connect): its databases created from the
-''' modules' scripts, queried and changed, its logins' passwords changed.
+''' modules' scripts, queried and changed, its logins' passwords changed. The instance is reached
+''' by ODBC through the driver of the DSN master (Server as host[\instance][,port]); on SQL Server's
+''' stand-in (PostgreSQL, stubs/sqlserver) the T-SQL goes through TSql.ToPostgreSQL.
 ''' </summary>
 Public Class GSQLServer
     Private mvarServer As String = ""
@@ -13,13 +15,18 @@ Public Class GSQLServer
     Private mvarPassword As String = ""
     Private mvarVersion As String = ""
 
-    Private Function ConnectionString(ByVal Database As String) As String
-        Dim b As New SqlConnectionStringBuilder()
-        b.DataSource = mvarServer
-        b.InitialCatalog = Database
-        b.UserID = mvarUser
-        b.Password = mvarPassword
-        Return b.ConnectionString
+    Private Function Open(ByVal Database As String) As Odbc.OdbcConnection
+        Dim host As String = mvarServer.Split(","c)(0).Split("\"c)(0)
+        Dim cs As String = "DSN=master;Servername=" & host & ";Database=" & Database.ToLowerInvariant() & ";UID=" & mvarUser & ";PWD=" & mvarPassword
+        If mvarServer.Contains(",") Then cs &= ";Port=" & mvarServer.Split(","c)(1)
+        Dim c As New Odbc.OdbcConnection(cs)
+        c.Open()
+        Return c
+    End Function
+
+    Private Shared Function Command(ByVal c As Odbc.OdbcConnection, ByVal Query As String) As Odbc.OdbcCommand
+        If c.Driver.ToLowerInvariant().Contains("psqlodbc") Then Query = TSql.ToPostgreSQL(Query)
+        Return New Odbc.OdbcCommand(Query, c)
     End Function
 
     Private Function Fail(ByVal Method As String, ByVal Info As String, ByVal ex As Exception) As Boolean
@@ -33,8 +40,7 @@ Public Class GSQLServer
         mvarUser = UserName
         mvarPassword = Password
         Try
-            Using c As New SqlConnection(ConnectionString("master"))
-                c.Open()
+            Using c As Odbc.OdbcConnection = Open("master")
                 mvarVersion = c.ServerVersion
             End Using
             Return True
@@ -55,8 +61,7 @@ Public Class GSQLServer
 
     Public Function ExecuteQuery(ByVal Database As String, ByVal Query As String) As Boolean
         Try
-            Using c As New SqlConnection(ConnectionString(Database)), cmd As New SqlCommand(Query, c)
-                c.Open()
+            Using c As Odbc.OdbcConnection = Open(Database), cmd As Odbc.OdbcCommand = Command(c, Query)
                 cmd.ExecuteNonQuery()
             End Using
             Return True
@@ -66,7 +71,7 @@ Public Class GSQLServer
     End Function
     Public Function ExecuteQueryWithResult(ByVal Database As String, ByVal Query As String, ByRef Result As DataSet) As Boolean
         Try
-            Using c As New SqlConnection(ConnectionString(Database)), adapter As New SqlDataAdapter(Query, c)
+            Using c As Odbc.OdbcConnection = Open(Database), adapter As New Odbc.OdbcDataAdapter(Command(c, Query))
                 Result = New DataSet()
                 adapter.Fill(Result)
             End Using

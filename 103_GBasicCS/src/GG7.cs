@@ -25,6 +25,42 @@ namespace GBasicCS
         /// <summary>The data folder of the current season.</summary>
         public static string GetGCurrentPath() { return ReadGeneral("GCurrentPath"); }
 
+        /// <summary>
+        /// The installed programs' version: [Ixnorel] Version of G7Path\MODELLOCALINI\GDevice.INI, the
+        /// settings model shipped with them (G7Version reads it as the version it installs); 0.0.0
+        /// when it can't be read.
+        /// </summary>
+        public static FlexVersion GetInstalledVersion()
+        {
+            string file = System.IO.Path.Combine(GetG7Path(), "MODELLOCALINI", "GDevice.INI");
+            try
+            {
+                bool inSection = false;
+                foreach (string line in System.IO.File.ReadAllLines(file))
+                {
+                    string l = line.Trim();
+                    if (l.StartsWith("["))
+                        inSection = l.Equals("[Ixnorel]", StringComparison.OrdinalIgnoreCase);
+                    else if (inSection && l.StartsWith("Version=", StringComparison.OrdinalIgnoreCase))
+                        return FlexVersion.Parse(l.Substring("Version=".Length));
+                }
+            }
+            catch (Exception)
+            {
+            }
+            return new FlexVersion(0, 0, 0);
+        }
+
+        /// <summary>
+        /// The folder or share the update packages are put in: the registry value ServicePackPath
+        /// beside the folders, else G7Path\ServicePack.
+        /// </summary>
+        public static string GetServicePackFolder()
+        {
+            string folder = ReadGeneral("ServicePackPath");
+            return folder.Length != 0 ? folder : System.IO.Path.Combine(GetG7Path(), "ServicePack");
+        }
+
         internal static string ReadValue(string keyName, string valueName)
         {
             try

@@ -56,7 +56,10 @@ Public Class GMask
             mvarMask = If(Value, "")
             ApplyMaxLength()
             txt.CharacterCasing = If(mvarMask = "" AndAlso Not mvarUpperLower, CharacterCasing.Upper, CharacterCasing.Normal)
+            ' The text laid out anew under the mask is no change of the text: no Change.
+            mvarRebuilding = True
             txt.Text = If(mvarMask = "", old, LayOutText(old))
+            mvarRebuilding = False
         End Set
     End Property
 

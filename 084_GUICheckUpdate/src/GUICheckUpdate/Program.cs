@@ -134,7 +134,7 @@ namespace GUICheckUpdate
             if(!GPL.Init())
                 return false;
 
-            GU=(new GUI.GUIGlobal()).GU;
+            GU=GUI.GUIGlobal.GU;
             if(!GU.Init())
                 return false;
 
@@ -142,7 +142,7 @@ namespace GUICheckUpdate
             _MMessage=new GBasic.GMMessage();
             if(!_MMessage.Init(fileMsg))
             {
-                GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.DbAccessLayer)+" "+fileMsg,
+                GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.EIMDatabase)+" "+fileMsg,
                     "GUICheckUpdate", MethodBase.GetCurrentMethod().Name, "");
                 return false;
             }
@@ -179,7 +179,7 @@ namespace GUICheckUpdate
                 MsgUpdateDone=FindMsg(EMsg.MsgUpdateDone)+" "+LatestServicePack.Version,
                 MsgUpdating=FindMsg(EMsg.MsgUpdating),
                 MsgUpdateTitle=FindMsg(EMsg.MsgUpdateTitle),
-                MsgClose=GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.DIALOG_CANCEL)
+                MsgClose=GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECancel)
             };
             if (tskPhotoStarted)
             {

@@ -9,3 +9,12 @@ CREATE TABLE IXNOREL (
   VersionDate DATETIME NULL
 );
 INSERT INTO IXNOREL (VersionNumber, VersionDate) VALUES (NULL, NULL);
+-- The cash states sent to the central site (121_GTransmission: GT.FindAccountState), with the
+-- position and accounting date they were sent under.
+CREATE TABLE AccountState (
+  CompanyCode VARCHAR(5) NOT NULL,
+  InternalRef VARCHAR(20) NOT NULL,
+  PositionNumber INTEGER NULL,
+  AccountingDate DATETIME NULL,
+  PRIMARY KEY (CompanyCode, InternalRef)
+);

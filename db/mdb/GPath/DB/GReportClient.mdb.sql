@@ -1,6 +1,7 @@
 -- GReportClient.mdb, 080_GReportClient's local work database (found from the GReportClient DSN's
 -- DBQ): the report tables its GMR* writers fill and the Crystal reports read. MailingClient is
--- created at run time (CreateMailingClientTable).
+-- created at run time (CreateMailingClientTable). Valid: the badge state of a sale (GDeclaration.EValidState);
+-- OrderPaymentType: the payment type's display order.
 -- TMP_Periods, written by GGlobal.vb
 CREATE TABLE TMP_Periods (
   StartDate DATETIME NULL,
@@ -67,7 +68,7 @@ CREATE TABLE MileHisto (
   EuroPrice DOUBLE NULL,
   Amount DOUBLE NULL,
   EuroAmount DOUBLE NULL,
-  Valid BIT NULL,
+  Valid INTEGER NULL,
   Col1 VARCHAR(64) NULL,
   Col2 VARCHAR(64) NULL,
   Col3 VARCHAR(64) NULL,
@@ -150,7 +151,7 @@ CREATE TABLE SOOrderList (
 CREATE TABLE PaymentHisto (
   PaymentTypeCode VARCHAR(64) NULL,
   Label VARCHAR(64) NULL,
-  OrderPaymentType VARCHAR(64) NULL,
+  OrderPaymentType INTEGER NULL,
   NbOperation INTEGER NULL,
   Amount DOUBLE NULL,
   EuroAmount DOUBLE NULL,
@@ -177,7 +178,7 @@ CREATE TABLE PaymentOrderHisto (
   PaymentDate DATETIME NULL,
   PaymentTypeCode VARCHAR(64) NULL,
   Label VARCHAR(64) NULL,
-  OrderPaymentType VARCHAR(64) NULL,
+  OrderPaymentType INTEGER NULL,
   NbOperation INTEGER NULL,
   Amount DOUBLE NULL,
   EuroAmount DOUBLE NULL,
@@ -228,7 +229,7 @@ CREATE TABLE SaleHisto (
   EuroPrice DOUBLE NULL,
   Amount DOUBLE NULL,
   EuroAmount DOUBLE NULL,
-  Valid BIT NULL,
+  Valid INTEGER NULL,
   Col1 VARCHAR(64) NULL,
   Col2 VARCHAR(64) NULL,
   Col3 VARCHAR(64) NULL,

@@ -1,0 +1,104 @@
+using System;
+using System.Diagnostics;
+using System.IO;
+using System.Linq;
+using System.Threading;
+using Xunit;
+
+namespace CSTests.GUICheckUpdateTests
+{
+    /// <summary>
+    /// GUICheckUpdate.exe run as its user runs it, on a computer of its own (its registry a folder of
+    /// Mono's, MONO_REGISTRY_PATH): the installation is the repository's data folder (version 18.0.0),
+    /// the service pack folder the one the setting ServicePackPath names. The packages are scripts
+    /// that write down that they ran.
+    /// </summary>
+    public class GUICheckUpdateTests
+    {
+        private static readonly string Bin = Path.GetDirectoryName(typeof(GUICheckUpdateTests).Assembly.Location);
+        private readonly string folder = Path.Combine(Path.GetTempPath(), "GUICheckUpdate-" + Guid.NewGuid().ToString("N"));
+
+        private static string DataFolder()
+        {
+            var dir = new DirectoryInfo(Bin);
+            while (!Directory.Exists(Path.Combine(dir.FullName, "data", "INI")))
+                dir = dir.Parent;
+            return Path.Combine(dir.FullName, "data");
+        }
+
+        private void Package(string name)
+        {
+            string file = Path.Combine(folder, "sp", name);
+            File.WriteAllText(file, "#!/bin/sh\necho " + name + " >> " + Path.Combine(folder, "applied.txt") + "\n");
+            Process.Start("chmod", "+x " + file).WaitForExit();
+        }
+
+        /// <summary>Presses Enter in the window whose title holds title (its default button).</summary>
+        private static void PressEnter(string title)
+        {
+            var info = new ProcessStartInfo("xdotool", "search --sync --name \"" + title + "\" windowactivate --sync key Return") { UseShellExecute = false };
+            using (Process xdotool = Process.Start(info))
+                Assert.True(xdotool.WaitForExit(30000), "no window " + title);
+        }
+
+        private static bool WindowShown(string title)
+        {
+            using (Process xdotool = Process.Start(new ProcessStartInfo("xdotool", "search --name \"" + title + "\"") { UseShellExecute = false, RedirectStandardOutput = true }))
+            {
+                xdotool.StandardOutput.ReadToEnd();
+                xdotool.WaitForExit();
+                return xdotool.ExitCode == 0;
+            }
+        }
+
+        [Fact]
+        public void NewerUpdates_AreFound_AndGuiUpdateRunsThemInOrder()
+        {
+            string data = DataFolder();
+            string general = Path.Combine(folder, "registry", "Users", ".default", "software", "ixnorel", "general");
+            Directory.CreateDirectory(general);
+            Directory.CreateDirectory(Path.Combine(folder, "sp"));
+            Directory.CreateDirectory(Path.Combine(folder, "local"));
+            File.WriteAllText(Path.Combine(general, "values.xml"), "<values>" +
+                string.Concat(new[] { "G7Path", "GPath", "GCurrentPath" }.Select(n => "<value name=\"" + n + "\" type=\"string\">" + data + "</value>")) +
+                "<value name=\"GLocalPath\" type=\"string\">" + Path.Combine(folder, "local") + "</value>" +
+                "<value name=\"ServicePackPath\" type=\"string\">" + Path.Combine(folder, "sp") + "</value></values>");
+            // Installed 18.0.0: the service pack 18.0.1, the patch 18.0.2 and its hotfix b are the chain;
+            // hotfix a is older than b, and 17.0.5 is another version.
+            foreach (string p in new[] { "Flexible-ServicePack-V18.0.1.exe", "Flexible-Patch-V18.0.2.exe", "Flexible-HotFix-V18.0.2a.exe", "Flexible-HotFix-V18.0.2b.exe", "Flexible-ServicePack-V17.0.5.exe" })
+                Package(p);
+
+            var info = new ProcessStartInfo("mono", "\"" + Path.Combine(Bin, "GUICheckUpdate.exe") + "\" batch") { UseShellExecute = false };
+            info.EnvironmentVariables["MONO_IOMAP"] = "all";
+            info.EnvironmentVariables["MONO_REGISTRY_PATH"] = Path.Combine(folder, "registry");
+            using (Process program = Process.Start(info))
+            {
+                PressEnter("Recherche des mises");
+                Assert.True(program.WaitForExit(30000), "GUICheckUpdate did not end");
+            }
+
+            string applied = Path.Combine(folder, "applied.txt");
+            // GuiUpdate runs the packages, then its Close (Enter, enabled at the end) ends it.
+            PressEnter("jour de Flexible");
+            for (DateTime limit = DateTime.Now.AddSeconds(30); WindowShown("jour de Flexible"); Thread.Sleep(500))
+            {
+                Assert.True(DateTime.Now < limit, "GuiUpdate did not end");
+                PressEnter("jour de Flexible");
+            }
+            Assert.Equal(new[] { "Flexible-ServicePack-V18.0.1.exe", "Flexible-Patch-V18.0.2.exe", "Flexible-HotFix-V18.0.2b.exe" }, File.ReadAllLines(applied));
+            Assert.Contains("<string>" + Path.Combine(folder, "local", "G7Update", "Flexible-ServicePack-V18.0.1.exe") + "</string>",
+                File.ReadAllText(Path.Combine(folder, "local", "G7Update", "update.xml")));
+            Directory.Delete(folder, true);
+        }
+
+        [Fact]
+        public void ASkippedServicePack_StopsThePatchChain()
+        {
+            GUICheckUpdate.Program.Trace = new GBasicCS.GTrace(GBasicCS.TraceSourceEnum.GUICheckUpdate);
+            var found = GUICheckUpdate.FlexUpdate.FindUpdates(new[] { "Flexible-ServicePack-V18.0.1.exe", "Flexible-Patch-V18.0.3.exe", "Flexible-HotFix-V18.0.1a.exe" },
+                GBasicCS.FlexVersion.Parse("18.0.0"));
+            // 18.0.2 is missing: the patch 18.0.3 can't follow 18.0.1, whose hotfix a ends the chain.
+            Assert.Equal(new[] { "Flexible-ServicePack-V18.0.1.exe", "Flexible-HotFix-V18.0.1a.exe" }, found.Select(u => u.Path));
+        }
+    }
+}
