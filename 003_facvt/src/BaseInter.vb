@@ -364,7 +364,7 @@ Module BaseInter
 
         Dim retour As Boolean = True
         Sqll = "SELECT * FROM DescMode WHERE DescMode.CodeG7 = '" & Replace(CodeReg, "'", "''")
-        Sqll &= "' AND CdeDev = '" & Replace(Dev, "'", "''") & " ' "
+        Sqll &= "' AND CdeDev = '" & Replace(Dev, "'", "''") & "' "
         MyTbl = Interfac.OpenRecordset(Sqll)
 
         If MyTbl.RecordCount = 1 Then
@@ -405,7 +405,7 @@ Module BaseInter
     ''' On a match, every field of regCourant is overwritten from the stored row, and a NULL MontDev
     ''' is read back as 0.
     ''' </summary>
-    Public Function checkKeyTmp(ByRef regCourant As facvt.BaseInter.TabTemp) As Boolean
+    Public Function checkKeyTmp(ByRef regCourant As TabTemp) As Boolean
         Dim MyTab As Recordset
         Dim Sqll As String
 
@@ -505,7 +505,7 @@ Module BaseInter
     ''' A MontDev of exactly 0 is stored as NULL, which checkKeyTmp reads back as 0 and EcrisCaisse
     ''' writes as a zero field.
     ''' </summary>
-    Public Sub creatligtmp(ByRef tbt As facvt.BaseInter.TabTemp)
+    Public Sub creatligtmp(ByRef tbt As TabTemp)
         Dim Sqll As String
         If Not InterOpen Then
             OpenDbInt()
@@ -531,7 +531,7 @@ Module BaseInter
     ''' Only Montant and MontDev change. The key fields must match an existing row, otherwise
     ''' nothing is updated.
     ''' </summary>
-    Public Sub updatligtmp(ByRef tbt As facvt.BaseInter.TabTemp)
+    Public Sub updatligtmp(ByRef tbt As TabTemp)
         Dim Sqll As String
         If Not InterOpen Then
             OpenDbInt()

@@ -20,8 +20,9 @@ Friend Class FrmLoad
 
         General.Action = "Remi"
         ControlePV()
+        Me.Hide()
+        FrmPrcss.DefInstance.ShowDialog()
         Me.Close()
-        FrmPrcss.DefInstance.Show()
     End Sub
 
 	Private Sub FrmLoad_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
@@ -38,7 +39,7 @@ Friend Class FrmLoad
         End If
         GDataGDGlobal_definst.GD.Init()
         GGCLientGGCGlobal_definst.GGC.Init(False, "")
-        If NumExploit(IniPath) = False Then
+        If NumExploit(CCode.Value) = False Then
             MsgBox("code exploitant inconnu", MsgBoxStyle.OkOnly + MsgBoxStyle.OkOnly)
             CmdGo.Enabled = False
             Exit Sub

@@ -27,3 +27,13 @@ CREATE TABLE TabTmp (
   DevInter VARCHAR(5) NOT NULL,
   MontDev DOUBLE NULL
 );
+-- The interface's settings: the company whose payments go to the bank file (compagnie), the last day
+-- sent (derdate, dd/mm/yyyy), the password that lets the first day be changed (mdp), the ticket group
+-- of the credit notes (codeass) and the accounting company code that starts each day's total line
+-- (soccompta). DescPV and DescMode, the site's sale points and payment modes with their interface
+-- codes, are filled at installation.
+INSERT INTO General (Nom, Valeur) VALUES ('compagnie', '1');
+INSERT INTO General (Nom, Valeur) VALUES ('derdate', '31/12/2025');
+INSERT INTO General (Nom, Valeur) VALUES ('mdp', 'interfac');
+INSERT INTO General (Nom, Valeur) VALUES ('codeass', 'AVOIR');
+INSERT INTO General (Nom, Valeur) VALUES ('soccompta', '999');
