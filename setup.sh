@@ -5,7 +5,7 @@ set -euo pipefail
 cd "$(dirname "$0")"
 export DEBIAN_FRONTEND=noninteractive
 apt-get update -qq
-apt-get install -y -qq mono-complete xvfb openbox postgresql unixodbc odbc-postgresql socat gcc libsqlite3-0 sqlite3 libsqliteodbc python3 openssl mono-fastcgi-server4 nginx-light xdotool >/dev/null
+apt-get install -y -qq mono-complete xvfb openbox postgresql unixodbc odbc-postgresql socat gcc libsqlite3-0 sqlite3 libsqliteodbc python3 openssl mono-fastcgi-server4 nginx-light xdotool cups printer-driver-cups-pdf ghostscript >/dev/null
 gcc -shared -fPIC -O2 -o stubs/serial/libptymodem.so stubs/serial/ptymodem.c -ldl
 if ! pgrep -x Xvfb >/dev/null; then
   Xvfb :99 -screen 0 1280x1024x24 >/dev/null 2>&1 &
@@ -16,5 +16,8 @@ stubs/sqlserver/start.sh
 stubs/geonames/start.sh
 stubs/hs2/start.sh
 stubs/dta/start.sh
+# The Windows printer driver (070) prints to CUPS's PDF printer.
+pgrep -x cupsd >/dev/null || cupsd
+lpstat -p PDF >/dev/null 2>&1 || lpadmin -p PDF -E -v cups-pdf:/ -m lsb/usr/cups-pdf/CUPS-PDF_opt.ppd
 data/register.sh
 stubs/DAO/make-mdb.sh "$PWD/data" "$PWD/data"

@@ -21,3 +21,11 @@ printf '[GReportClient]\nDriver=SQLite3\nDatabase=%s\n' "$mdb" >> "$ini"
 # regvt (089) and facvt (003) open the interface database Interfac.mdb (made by stubs/DAO/make-mdb.sh)
 # in the folder their ini's path_db names: this folder's specific/interfac.
 sed -i "s|^path_db=.*|path_db=$here/specific/interfac|" "$here/specific/interfac/regvt.ini"
+# The Access data source GReportRental (075's rental-book database DB/GReportRental.mdb), as for
+# GReportClient: its DBQ (which GDrariRia.Init reads) and its entry in the user's odbc.ini.
+mdb="$here/DB/GReportRental.mdb"
+csharp -e "var k = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(@\"Software\ODBC\ODBC.INI\GReportRental\");
+k.SetValue(\"DBQ\", \"$mdb\"); k.SetValue(\"Driver\", \"SQLite3\"); k.Close();"
+awk '/^\[/{skip=($0=="[GReportRental]")} !skip' "$ini" > "$ini.tmp" && mv "$ini.tmp" "$ini"
+printf '[GReportRental]\nDriver=SQLite3\nDatabase=%s\n' "$mdb" >> "$ini"
+sed -i "s|^path_db=.*|path_db=$here/specific/interfac|" "$here/specific/interfac/facvt.ini"

@@ -56,8 +56,8 @@ Partial Friend Class FrmDeb
         Action = "Fact"
         CmdExport.Enabled = False
         traitfact()
-        Me.Close()
-        FrmPrcss.DefInstance.Show()
+        Me.Hide()
+        FrmPrcss.DefInstance.ShowDialog()
 	End Sub
 
     Private Sub FrmDeb_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
@@ -80,7 +80,7 @@ Partial Friend Class FrmDeb
         GDataGDGlobal_definst.GD.Init()
         GGCLientGGCGlobal_definst.GGC.Init(False, "")
 
-        If Not NumExploit(rep) Then
+        If Not NumExploit(CCode.Value) Then
             MsgBox("code exploitant inconnu")
             CmdExport.Enabled = False
             Exit Sub

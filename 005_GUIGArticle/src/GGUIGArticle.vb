@@ -42,7 +42,7 @@ Friend Class GGUIGArticle
         FResult = GUIGUIGlobal_definst.GU.Init
         ' The splash stays up through every init step and is unloaded at the end whatever the
         ' result.
-        GUIGUIGlobal_definst.GU.ShowSplash(GPLApplication.ApplicationEnum.EArticle)
+        GUIGUIGlobal_definst.GU.ShowSplash(GPLApplication.ApplicationEnum.GuiGArticle)
         If FResult Then
             'UPGRADE_WARNING: Couldn't resolve default property of object GData.Init(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
             FResult = GDataGDGlobal_definst.GD.Init
@@ -71,7 +71,7 @@ Friend Class GGUIGArticle
             ' Reached if either the Message entry or the message database fails; Init then returns
             ' False and main shows no login.
             If Not FResult Then
-                GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EConfig) & " GUIGArticle", Me.GetType.Name, Reflection.MethodInfo.GetCurrentMethod.Name, "")
+                GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMFile) & " GUIGArticle", Me.GetType.Name, Reflection.MethodInfo.GetCurrentMethod.Name, "")
             End If
         End If
 

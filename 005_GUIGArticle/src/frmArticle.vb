@@ -1,11 +1,11 @@
 Imports GGArticle.GArticle
 Imports GGArticle.GDeclaration
-Imports GGArticle.GGlobal
+Imports GGArticle.GArticleGlobal
 Imports GGArticle.GConstante
 Imports GBasic.GMDBConstante
 Imports GBasic.GMDBFieldType
 Imports GBasic.GDeclaration.ESendKeys
-Imports GBasic.GBGlobal
+Imports GBasic.GBasicGlobal
 Imports GUI
 Imports VB6 = Microsoft.VisualBasic.Compatibility.VB6
 
@@ -61,7 +61,7 @@ Imports VB6 = Microsoft.VisualBasic.Compatibility.VB6
 
     Private Sub frmArticle_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
-		Me.Icon = GetApplicationIcon(11)
+		Me.Icon = GGPLApplication_definst.GetApplicationIcon(11)
 
         Call LoadMessage()
 
@@ -89,7 +89,7 @@ Imports VB6 = Microsoft.VisualBasic.Compatibility.VB6
 
 		If Not bUnloadBecauseDongle Then
 			' Only an explicit No keeps the window open; any other answer lets it close.
-			If GMessageBox.Display(GDeclaration.ETypeMessageBox.AreUSure) = MsgBoxResult.No Then
+			If GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.QuestionDiscardChanges) = MsgBoxResult.No Then
 				Cancel = True
 			End If
 		End If
@@ -98,7 +98,7 @@ Imports VB6 = Microsoft.VisualBasic.Compatibility.VB6
 
 	'UPGRADE_WARNING: Event mnuAbout.Click may fire when form is initialized. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="88B12AE1-6DE0-48A0-86F1-60C0686C026A"'
 	Public Sub mnuAbout_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuAbout.Click
-		Call GU.ShowAbout(GPLApplication.ApplicationEnum.GArticle)
+		Call GUIGUIGlobal_definst.GU.ShowAbout(GPLApplication.ApplicationEnum.GuiGArticle)
 	End Sub
 
 	'UPGRADE_WARNING: Event mnuConfig.Click may fire when form is initialized. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="88B12AE1-6DE0-48A0-86F1-60C0686C026A"'
@@ -127,7 +127,7 @@ Imports VB6 = Microsoft.VisualBasic.Compatibility.VB6
 	'UPGRADE_WARNING: Event mnuReport.Popup may fire when form is initialized. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="88B12AE1-6DE0-48A0-86F1-60C0686C026A"'
 	Public Sub mnuReport_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuReport.Popup
         Dim Nbr As Integer
-        Call CountModels(GGArticle.GDeclaration.EReportType.ArticleTurnOver, Nbr)
+        Call CountModels(GGArticle.GDeclaration.EReportType.ERTArticleBook, Nbr)
         ' Rechecked each time the menu opens, so From model is enabled only while at least one
         ' ArticleTurnOver model exists for the current company.
         mnuReportFromModel.Enabled = (Nbr > 0)
@@ -177,23 +177,23 @@ Imports VB6 = Microsoft.VisualBasic.Compatibility.VB6
 	End Sub
 
     Private Sub LoadMessage()
-        mnuArticle.Text = MMessage.FindMessage(EMessageTable.MenuElement, EfrmArticle.EmnuArticle)
-        mnuConfig.Text = MMessage.FindMessage(EMessageTable.MenuElement, EfrmArticle.EmnuConfig)
-        mnuExit.Text = MMessage.FindMessage(EMessageTable.MenuElement, EfrmArticle.EmnuExit)
-        mnuArticleList.Text = MMessage.FindMessage(EMessageTable.MenuElement, EfrmArticle.EmnuArticleList)
-        mnuHeel.Text = MMessage.FindMessage(EMessageTable.MenuElement, EfrmArticle.EmnuHeel)
-        mnuReport.Text = MMessage.FindMessage(EMessageTable.MenuElement, EfrmArticle.EmnuReport)
-        mnuReportNew.Text = MMessage.FindMessage(EMessageTable.MenuElement, EfrmArticle.EReportNew)
+        mnuArticle.Text = MMessage.FindMessage(EUIArticleDomain.EUIADfrmArticle, EfrmArticle.EmnuArticle)
+        mnuConfig.Text = MMessage.FindMessage(EUIArticleDomain.EUIADfrmArticle, EfrmArticle.EmnuConfig)
+        mnuExit.Text = MMessage.FindMessage(EUIArticleDomain.EUIADfrmArticle, EfrmArticle.EmnuExit)
+        mnuArticleList.Text = MMessage.FindMessage(EUIArticleDomain.EUIADfrmArticle, EfrmArticle.EmnuArticleList)
+        mnuHeel.Text = MMessage.FindMessage(EUIArticleDomain.EUIADfrmArticle, EfrmArticle.EmnuHeel)
+        mnuReport.Text = MMessage.FindMessage(EUIArticleDomain.EUIADfrmArticle, EfrmArticle.EmnuReport)
+        mnuReportNew.Text = MMessage.FindMessage(EUIArticleDomain.EUIADfrmArticle, EfrmArticle.EReportNew)
         ' Only this entry gets the ellipsis suffix.
-        mnuReportFromModel.Text = MMessage.FindMessage(EMessageTable.MenuElement, EfrmArticle.EReportFromModel) & "..."
-        mnuHelpSummary.Text = MMessage.FindMessage(EMessageTable.MenuElement, EfrmArticle.EmnuHelp)
-        mnuAbout.Text = MMessage.FindMessage(EMessageTable.MenuElement, EfrmArticle.EmnuAbout)
+        mnuReportFromModel.Text = MMessage.FindMessage(EUIArticleDomain.EUIADfrmArticle, EfrmArticle.EReportFromModel) & "..."
+        mnuHelpSummary.Text = MMessage.FindMessage(EUIArticleDomain.EUIADfrmArticle, EfrmArticle.EmnuHelp)
+        mnuAbout.Text = MMessage.FindMessage(EUIArticleDomain.EUIADfrmArticle, EfrmArticle.EmnuAbout)
 
         ' These keys must match the button keys stored in the toolbar's OcxState and the cases in
         ' MyToolbar_ButtonClick.
-        MyToolbar.Buttons.ControlDefault("cmdConfig").ToolTipText = MMessage.FindMessage(EMessageTable.ToolTips, EfrmArticle.EtttConfig)
-        MyToolbar.Buttons.ControlDefault("cmdArticleList").ToolTipText = MMessage.FindMessage(EMessageTable.ToolTips, EfrmArticle.EtttArticles)
-        MyToolbar.Buttons.ControlDefault("cmdHeelList").ToolTipText = MMessage.FindMessage(EMessageTable.ToolTips, EfrmArticle.EtttHeels)
+        MyToolbar.Buttons.ControlDefault("cmdConfig").ToolTipText = MMessage.FindMessage(EUIArticleDomain.EUIADfrmArticle, EfrmArticle.EtttConfig)
+        MyToolbar.Buttons.ControlDefault("cmdArticleList").ToolTipText = MMessage.FindMessage(EUIArticleDomain.EUIADfrmArticle, EfrmArticle.EtttArticles)
+        MyToolbar.Buttons.ControlDefault("cmdHeelList").ToolTipText = MMessage.FindMessage(EUIArticleDomain.EUIADfrmArticle, EfrmArticle.EtttHeels)
     End Sub
 
     Private Sub MyToolbar_ButtonClick(ByVal eventSender As System.Object, ByVal eventArgs As AxMSComctlLib.IToolbarEvents_ButtonClickEvent) Handles MyToolbar.ButtonClick
@@ -244,9 +244,9 @@ Imports VB6 = Microsoft.VisualBasic.Compatibility.VB6
         If UI.Cashier.IsAdmin() Then
             ' Admins are titled with their code; other users are titled with surname and name
             ' separated by a space.
-            Call myForm.Title(GPLApplication.ApplicationEnum.GArticle, UI.Company.Name.Value, UI.Cashier.Code.Value, "")
+            Call myForm.Title(GPLApplication.ApplicationEnum.GuiGArticle, UI.Company.Name.Value, UI.Cashier.Code.Value, "")
         Else
-            Call myForm.Title(GPLApplication.ApplicationEnum.GArticle, UI.Company.Name.Value, (UI.Cashier.Surname.Value & " " & UI.Cashier.Name.Value), "")
+            Call myForm.Title(GPLApplication.ApplicationEnum.GuiGArticle, UI.Company.Name.Value, (UI.Cashier.Surname.Value & " " & UI.Cashier.Name.Value), "")
         End If
 
     End Sub

@@ -134,7 +134,7 @@ Friend Class frmArticleBook
 		On Error GoTo Error_Renamed
 		
 		L = List.Bookmark
-		If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.EClearConfirm) = MsgBoxResult.Yes Then
+		If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.EDeleteConfirm) = MsgBoxResult.Yes Then
 			nbList = nbList - 1
 			
 			If nbList <> 0 Then
@@ -194,7 +194,7 @@ Error_Renamed:
 		RReport.Make(GGlobal.UI.Company.Code, grp1, grp2, nbGrp, Types, Status, Models, Marques, Sizes, Sites, Suppliers, Groups)
 		RReport.Header(GGlobal.UI.Company, chkDetail.CheckState = System.Windows.Forms.CheckState.Checked, STypes, SStatus, SModels, SMarques, SSizes, SSites, SSuppliers, SGroups)
 		
-        RReport.Edit(GUI.GReportViewer.DestinationEnum.EScreen, chkDetail.CheckState = System.Windows.Forms.CheckState.Checked, grp1, grp2, _
+        RReport.Edit(GUI.GReportViewer.DestinationEnum.crptToWindow, chkDetail.CheckState = System.Windows.Forms.CheckState.Checked, grp1, grp2, _
           nbGrp, RModel.Label.Value)
 		
 		frmArticle.DefInstance.MyStatusBar.State(1, "")
@@ -273,14 +273,14 @@ Error_Renamed:
 		lstgrp1.Language = GBasicGBGlobal_definst.GB.Language
 		lstgrp1.DatabaseName = GGlobal.UI.MDataBaseName
 		
-		lstgrp1.Domain = CStr(GGArticle.GDeclaration.EReportDomain.EServer)
-		lstgrp1.BoundText = CStr(CShort(GGArticle.GDeclaration.EReportType.ENone))
+		lstgrp1.Domain = CStr(GDeclaration.EUIArticleDomain.EUIADReportCriteria)
+		lstgrp1.BoundText = CStr(CShort(GGArticle.GDeclaration.EReportType.ERTArticleBook))
 		
 		lstgrp2.Language = GBasicGBGlobal_definst.GB.Language
 		lstgrp2.DatabaseName = GGlobal.UI.MDataBaseName
 		
-		lstgrp2.Domain = CStr(GGArticle.GDeclaration.EReportDomain.EServer)
-		lstgrp2.BoundText = CStr(CShort(GGArticle.GDeclaration.EReportType.ENone))
+		lstgrp2.Domain = CStr(GDeclaration.EUIArticleDomain.EUIADReportCriteria)
+		lstgrp2.BoundText = CStr(CShort(GGArticle.GDeclaration.EReportType.ERTArticleBook))
 		
 	End Sub
 	
@@ -313,43 +313,43 @@ Error_Renamed:
 		VItems = List.Columns(0).ValueItems
 		
 		VItem = New C1.Win.C1TrueDBGrid.ValueItem
-		VItem.Value = CStr(GGArticle.GDeclaration.EReportCriteria.EGroup)
-		VItem.DisplayValue = GGlobal.MMessage.FindMessage(10, CInt(GGArticle.GDeclaration.EReportCriteria.EGroup))
+		VItem.Value = CStr(GGArticle.GDeclaration.EReportCriteria.ERCGroup)
+		VItem.DisplayValue = GGlobal.MMessage.FindMessage(10, CInt(GGArticle.GDeclaration.EReportCriteria.ERCGroup))
 		VItems.Values.Add(VItem)
 		
 		VItem = New C1.Win.C1TrueDBGrid.ValueItem
-		VItem.Value = CStr(GGArticle.GDeclaration.EReportCriteria.EMarque)
-		VItem.DisplayValue = GGlobal.MMessage.FindMessage(10, CInt(GGArticle.GDeclaration.EReportCriteria.EMarque))
+		VItem.Value = CStr(GGArticle.GDeclaration.EReportCriteria.ERCMarque)
+		VItem.DisplayValue = GGlobal.MMessage.FindMessage(10, CInt(GGArticle.GDeclaration.EReportCriteria.ERCMarque))
 		VItems.Values.Add(VItem)
 		
 		VItem = New C1.Win.C1TrueDBGrid.ValueItem
-		VItem.Value = CStr(GGArticle.GDeclaration.EReportCriteria.EModel)
-		VItem.DisplayValue = GGlobal.MMessage.FindMessage(10, CInt(GGArticle.GDeclaration.EReportCriteria.EModel))
+		VItem.Value = CStr(GGArticle.GDeclaration.EReportCriteria.ERCModel)
+		VItem.DisplayValue = GGlobal.MMessage.FindMessage(10, CInt(GGArticle.GDeclaration.EReportCriteria.ERCModel))
 		VItems.Values.Add(VItem)
 		
 		VItem = New C1.Win.C1TrueDBGrid.ValueItem
-		VItem.Value = CStr(GGArticle.GDeclaration.EReportCriteria.ESite)
-		VItem.DisplayValue = GGlobal.MMessage.FindMessage(10, CInt(GGArticle.GDeclaration.EReportCriteria.ESite))
+		VItem.Value = CStr(GGArticle.GDeclaration.EReportCriteria.ERCSite)
+		VItem.DisplayValue = GGlobal.MMessage.FindMessage(10, CInt(GGArticle.GDeclaration.EReportCriteria.ERCSite))
 		VItems.Values.Add(VItem)
 		
 		VItem = New C1.Win.C1TrueDBGrid.ValueItem
-		VItem.Value = CStr(GGArticle.GDeclaration.EReportCriteria.ESize)
-		VItem.DisplayValue = GGlobal.MMessage.FindMessage(10, CInt(GGArticle.GDeclaration.EReportCriteria.ESize))
+		VItem.Value = CStr(GGArticle.GDeclaration.EReportCriteria.ERCSize)
+		VItem.DisplayValue = GGlobal.MMessage.FindMessage(10, CInt(GGArticle.GDeclaration.EReportCriteria.ERCSize))
 		VItems.Values.Add(VItem)
 		
 		VItem = New C1.Win.C1TrueDBGrid.ValueItem
-		VItem.Value = CStr(GGArticle.GDeclaration.EReportCriteria.EStatus)
-		VItem.DisplayValue = GGlobal.MMessage.FindMessage(10, CInt(GGArticle.GDeclaration.EReportCriteria.EStatus))
+		VItem.Value = CStr(GGArticle.GDeclaration.EReportCriteria.ERCStatus)
+		VItem.DisplayValue = GGlobal.MMessage.FindMessage(10, CInt(GGArticle.GDeclaration.EReportCriteria.ERCStatus))
 		VItems.Values.Add(VItem)
 		
 		VItem = New C1.Win.C1TrueDBGrid.ValueItem
-		VItem.Value = CStr(GGArticle.GDeclaration.EReportCriteria.ESupplier)
-		VItem.DisplayValue = GGlobal.MMessage.FindMessage(10, CInt(GGArticle.GDeclaration.EReportCriteria.ESupplier))
+		VItem.Value = CStr(GGArticle.GDeclaration.EReportCriteria.ERCSupplier)
+		VItem.DisplayValue = GGlobal.MMessage.FindMessage(10, CInt(GGArticle.GDeclaration.EReportCriteria.ERCSupplier))
 		VItems.Values.Add(VItem)
 		
 		VItem = New C1.Win.C1TrueDBGrid.ValueItem
-		VItem.Value = CStr(GGArticle.GDeclaration.EReportCriteria.EType)
-		VItem.DisplayValue = GGlobal.MMessage.FindMessage(10, CInt(GGArticle.GDeclaration.EReportCriteria.EType))
+		VItem.Value = CStr(GGArticle.GDeclaration.EReportCriteria.ERCType)
+		VItem.DisplayValue = GGlobal.MMessage.FindMessage(10, CInt(GGArticle.GDeclaration.EReportCriteria.ERCType))
 		VItems.Values.Add(VItem)
 		
 		VItems.Translate = True
@@ -393,7 +393,7 @@ Error_Renamed:
 		
 		Dim i As Short = 0
 		For Each sel As GGArticle.GRModelCriteria In Types
-			X.Value(i, 0) = CLng(GGArticle.GDeclaration.EReportCriteria.EType)
+			X.Value(i, 0) = CLng(GGArticle.GDeclaration.EReportCriteria.ERCType)
 			' Egality true maps to EEgal (include) and false to ENoEgal (exclude); InitCollections
 			' maps it back the same way.
 			X.Value(i, 1) = CLng(IIf(sel.Egality.Value, GDeclaration.EEgalCriteria.EEgal, GDeclaration.EEgalCriteria.ENoEgal))
@@ -402,48 +402,48 @@ Error_Renamed:
 		Next 
 		
 		For Each sel As GGArticle.GRModelCriteria In Status
-			X.Value(i, 0) = CLng(GGArticle.GDeclaration.EReportCriteria.EStatus)
+			X.Value(i, 0) = CLng(GGArticle.GDeclaration.EReportCriteria.ERCStatus)
 			X.Value(i, 1) = CLng(IIf(sel.Egality.Value, GDeclaration.EEgalCriteria.EEgal, GDeclaration.EEgalCriteria.ENoEgal))
 			X.Value(i, 2) = sel.Value.Value
 			i = i + 1
 		Next 
 		
 		For Each sel As GGArticle.GRModelCriteria In Models
-			X.Value(i, 0) = CLng(GGArticle.GDeclaration.EReportCriteria.EModel)
+			X.Value(i, 0) = CLng(GGArticle.GDeclaration.EReportCriteria.ERCModel)
 			X.Value(i, 1) = CLng(IIf(sel.Egality.Value, GDeclaration.EEgalCriteria.EEgal, GDeclaration.EEgalCriteria.ENoEgal))
 			X.Value(i, 2) = sel.Value.Value
 			i = i + 1
 		Next 
 		
 		For Each sel As GGArticle.GRModelCriteria In Marques
-			X.Value(i, 0) = CLng(GGArticle.GDeclaration.EReportCriteria.EMarque)
+			X.Value(i, 0) = CLng(GGArticle.GDeclaration.EReportCriteria.ERCMarque)
 			X.Value(i, 1) = CLng(IIf(sel.Egality.Value, GDeclaration.EEgalCriteria.EEgal, GDeclaration.EEgalCriteria.ENoEgal))
 			X.Value(i, 2) = sel.Value.Value
 			i = i + 1
 		Next 
 		
 		For Each sel As GGArticle.GRModelCriteria In Sizes
-			X.Value(i, 0) = CLng(GGArticle.GDeclaration.EReportCriteria.ESize)
+			X.Value(i, 0) = CLng(GGArticle.GDeclaration.EReportCriteria.ERCSize)
 			X.Value(i, 1) = CLng(IIf(sel.Egality.Value, GDeclaration.EEgalCriteria.EEgal, GDeclaration.EEgalCriteria.ENoEgal))
 			X.Value(i, 2) = sel.Value.Value
 			i = i + 1
 		Next 
 		
 		For Each sel As GGArticle.GRModelCriteria In Sites
-			X.Value(i, 0) = CLng(GGArticle.GDeclaration.EReportCriteria.ESite)
+			X.Value(i, 0) = CLng(GGArticle.GDeclaration.EReportCriteria.ERCSite)
 			X.Value(i, 1) = CLng(IIf(sel.Egality.Value, GDeclaration.EEgalCriteria.EEgal, GDeclaration.EEgalCriteria.ENoEgal))
 			X.Value(i, 2) = sel.Value.Value
 			i = i + 1
 		Next 
 		
 		For Each sel As GGArticle.GRModelCriteria In Suppliers
-			X.Value(i, 0) = CLng(GGArticle.GDeclaration.EReportCriteria.ESupplier)
+			X.Value(i, 0) = CLng(GGArticle.GDeclaration.EReportCriteria.ERCSupplier)
 			X.Value(i, 1) = CLng(IIf(sel.Egality.Value, GDeclaration.EEgalCriteria.EEgal, GDeclaration.EEgalCriteria.ENoEgal))
 			X.Value(i, 2) = sel.Value.Value
 			i = i + 1
 		Next 
         For Each sel As GGArticle.GRModelCriteria In Groups
-            X.Value(i, 0) = CLng(GGArticle.GDeclaration.EReportCriteria.EGroup)
+            X.Value(i, 0) = CLng(GGArticle.GDeclaration.EReportCriteria.ERCGroup)
             X.Value(i, 1) = CLng(IIf(sel.Egality.Value, GDeclaration.EEgalCriteria.EEgal, GDeclaration.EEgalCriteria.ENoEgal))
             X.Value(i, 2) = sel.Value.Value
             i = i + 1
@@ -462,7 +462,7 @@ Error_Renamed:
 		
 		RModel = New GGArticle.GRModel
 		
-		Ok = RModel.Find(GGlobal.UI.Company.Code, GGArticle.GDeclaration.EReportType.ENone, RCode)
+		Ok = RModel.Find(GGlobal.UI.Company.Code, GGArticle.GDeclaration.EReportType.ERTArticleBook, RCode)
 		
 		If Ok Then
             ' 1 and 0 are CheckState.Checked and CheckState.Unchecked.
@@ -471,14 +471,14 @@ Error_Renamed:
 			lstgrp2.BoundText = RModel.CumulType2
 		End If
 		
-		If Ok Then Ok = RModel.LoadCriteria(GGArticle.GDeclaration.EReportCriteria.EMarque, Marques)
-		If Ok Then Ok = RModel.LoadCriteria(GGArticle.GDeclaration.EReportCriteria.EModel, Models)
-		If Ok Then Ok = RModel.LoadCriteria(GGArticle.GDeclaration.EReportCriteria.ESite, Sites)
-		If Ok Then Ok = RModel.LoadCriteria(GGArticle.GDeclaration.EReportCriteria.ESize, Sizes)
-		If Ok Then Ok = RModel.LoadCriteria(GGArticle.GDeclaration.EReportCriteria.EStatus, Status)
-		If Ok Then Ok = RModel.LoadCriteria(GGArticle.GDeclaration.EReportCriteria.ESupplier, Suppliers)
-		If Ok Then Ok = RModel.LoadCriteria(GGArticle.GDeclaration.EReportCriteria.EType, Types)
-        If Ok Then Ok = RModel.LoadCriteria(GGArticle.GDeclaration.EReportCriteria.EGroup, Groups)
+		If Ok Then Ok = RModel.LoadCriteria(GGArticle.GDeclaration.EReportCriteria.ERCMarque, Marques)
+		If Ok Then Ok = RModel.LoadCriteria(GGArticle.GDeclaration.EReportCriteria.ERCModel, Models)
+		If Ok Then Ok = RModel.LoadCriteria(GGArticle.GDeclaration.EReportCriteria.ERCSite, Sites)
+		If Ok Then Ok = RModel.LoadCriteria(GGArticle.GDeclaration.EReportCriteria.ERCSize, Sizes)
+		If Ok Then Ok = RModel.LoadCriteria(GGArticle.GDeclaration.EReportCriteria.ERCStatus, Status)
+		If Ok Then Ok = RModel.LoadCriteria(GGArticle.GDeclaration.EReportCriteria.ERCSupplier, Suppliers)
+		If Ok Then Ok = RModel.LoadCriteria(GGArticle.GDeclaration.EReportCriteria.ERCType, Types)
+        If Ok Then Ok = RModel.LoadCriteria(GGArticle.GDeclaration.EReportCriteria.ERCGroup, Groups)
 
     End Sub
 
@@ -518,7 +518,7 @@ Error_Renamed:
             ' as no filter.
             If Not (Trim(X.Value(i, 2)) = "" Or Trim(X.Value(i, 2)) = "*") Then
 
-                If X.Value(i, 0) = GGArticle.GDeclaration.EReportCriteria.EMarque Then
+                If X.Value(i, 0) = GGArticle.GDeclaration.EReportCriteria.ERCMarque Then
 
                     Dim M As New GGArticle.GRModelCriteria
                     M.Value.Value = Trim(X.Value(i, 2))
@@ -536,7 +536,7 @@ Error_Renamed:
 
                 End If
 
-                If X.Value(i, 0) = GGArticle.GDeclaration.EReportCriteria.EModel Then
+                If X.Value(i, 0) = GGArticle.GDeclaration.EReportCriteria.ERCModel Then
 
                     Dim M As New GGArticle.GRModelCriteria
                     M.Value.Value = Trim(X.Value(i, 2))
@@ -554,7 +554,7 @@ Error_Renamed:
 
                 End If
 
-                If X.Value(i, 0) = GGArticle.GDeclaration.EReportCriteria.ESite Then
+                If X.Value(i, 0) = GGArticle.GDeclaration.EReportCriteria.ERCSite Then
 
                     Dim M As New GGArticle.GRModelCriteria
                     M.Value.Value = Trim(X.Value(i, 2))
@@ -572,7 +572,7 @@ Error_Renamed:
 
                 End If
 
-                If X.Value(i, 0) = GGArticle.GDeclaration.EReportCriteria.ESize Then
+                If X.Value(i, 0) = GGArticle.GDeclaration.EReportCriteria.ERCSize Then
 
                     Dim M As New GGArticle.GRModelCriteria
                     M.Value.Value = Trim(X.Value(i, 2))
@@ -590,7 +590,7 @@ Error_Renamed:
 
                 End If
 
-                If X.Value(i, 0) = GGArticle.GDeclaration.EReportCriteria.EStatus Then
+                If X.Value(i, 0) = GGArticle.GDeclaration.EReportCriteria.ERCStatus Then
 
                     Dim M As New GGArticle.GRModelCriteria
                     M.Value.Value = Trim(X.Value(i, 2))
@@ -608,7 +608,7 @@ Error_Renamed:
 
                 End If
 
-                If X.Value(i, 0) = GGArticle.GDeclaration.EReportCriteria.ESupplier Then
+                If X.Value(i, 0) = GGArticle.GDeclaration.EReportCriteria.ERCSupplier Then
 
                     Dim M As New GGArticle.GRModelCriteria
                     M.Value.Value = Trim(X.Value(i, 2))
@@ -626,7 +626,7 @@ Error_Renamed:
 
                 End If
 
-                If X.Value(i, 0) = GGArticle.GDeclaration.EReportCriteria.EType Then
+                If X.Value(i, 0) = GGArticle.GDeclaration.EReportCriteria.ERCType Then
 
                     Dim M As New GGArticle.GRModelCriteria
                     M.Value.Value = Trim(X.Value(i, 2))
@@ -644,7 +644,7 @@ Error_Renamed:
 
                 End If
 
-                If X.Value(i, 0) = GGArticle.GDeclaration.EReportCriteria.EGroup Then
+                If X.Value(i, 0) = GGArticle.GDeclaration.EReportCriteria.ERCGroup Then
 
                     Dim M As New GGArticle.GRModelCriteria
                     M.Value.Value = Trim(X.Value(i, 2))
@@ -777,7 +777,7 @@ Error_Renamed:
             If Ok Then
 
                 RModel.CompanyCode.Value = GGlobal.UI.Company.Code.Value
-                RModel.RType = GGArticle.GDeclaration.EReportType.ENone
+                RModel.RType = GGArticle.GDeclaration.EReportType.ERTArticleBook
                 RModel.CumulType1 = CShort(lstgrp1.BoundText)
                 RModel.CumulType2 = CShort(lstgrp2.BoundText)
                 RModel.detail.Value = (chkDetail.CheckState = System.Windows.Forms.CheckState.Checked)
@@ -798,7 +798,7 @@ Error_Renamed:
             If Ok AndAlso Types IsNot Nothing Then
                 For Each sel As GGArticle.GRModelCriteria In Types
                     bres = False
-                    Ok = RModel.AddLinkCriteria(GGArticle.GDeclaration.EReportCriteria.EType, sel, bres)
+                    Ok = RModel.AddLinkCriteria(GGArticle.GDeclaration.EReportCriteria.ERCType, sel, bres)
                     If Not Ok Then
                         Exit For
                     End If
@@ -808,7 +808,7 @@ Error_Renamed:
             If Ok AndAlso Marques IsNot Nothing Then
                 For Each sel As GGArticle.GRModelCriteria In Marques
                     bres = False
-                    Ok = RModel.AddLinkCriteria(GGArticle.GDeclaration.EReportCriteria.EMarque, sel, bres)
+                    Ok = RModel.AddLinkCriteria(GGArticle.GDeclaration.EReportCriteria.ERCMarque, sel, bres)
                     If Not Ok Then
                         Exit For
                     End If
@@ -818,7 +818,7 @@ Error_Renamed:
             If Ok AndAlso Status IsNot Nothing Then
                 For Each sel As GGArticle.GRModelCriteria In Status
                     bres = False
-                    Ok = RModel.AddLinkCriteria(GGArticle.GDeclaration.EReportCriteria.EStatus, sel, bres)
+                    Ok = RModel.AddLinkCriteria(GGArticle.GDeclaration.EReportCriteria.ERCStatus, sel, bres)
                     If Not Ok Then
                         Exit For
                     End If
@@ -828,7 +828,7 @@ Error_Renamed:
             If Ok AndAlso Models IsNot Nothing Then
                 For Each sel As GGArticle.GRModelCriteria In Models
                     bres = False
-                    Ok = RModel.AddLinkCriteria(GGArticle.GDeclaration.EReportCriteria.EModel, sel, bres)
+                    Ok = RModel.AddLinkCriteria(GGArticle.GDeclaration.EReportCriteria.ERCModel, sel, bres)
                     If Not Ok Then
                         Exit For
                     End If
@@ -838,7 +838,7 @@ Error_Renamed:
             If Ok AndAlso Sites IsNot Nothing Then
                 For Each sel As GGArticle.GRModelCriteria In Sites
                     bres = False
-                    Ok = RModel.AddLinkCriteria(GGArticle.GDeclaration.EReportCriteria.ESite, sel, bres)
+                    Ok = RModel.AddLinkCriteria(GGArticle.GDeclaration.EReportCriteria.ERCSite, sel, bres)
                     If Not Ok Then
                         Exit For
                     End If
@@ -848,7 +848,7 @@ Error_Renamed:
             If Ok AndAlso Sizes IsNot Nothing Then
                 For Each sel As GGArticle.GRModelCriteria In Sizes
                     bres = False
-                    Ok = RModel.AddLinkCriteria(GGArticle.GDeclaration.EReportCriteria.ESize, sel, bres)
+                    Ok = RModel.AddLinkCriteria(GGArticle.GDeclaration.EReportCriteria.ERCSize, sel, bres)
                     If Not Ok Then
                         Exit For
                     End If
@@ -858,7 +858,7 @@ Error_Renamed:
             If Ok AndAlso Suppliers IsNot Nothing Then
                 For Each sel As GGArticle.GRModelCriteria In Suppliers
                     bres = False
-                    Ok = RModel.AddLinkCriteria(GGArticle.GDeclaration.EReportCriteria.ESupplier, sel, bres)
+                    Ok = RModel.AddLinkCriteria(GGArticle.GDeclaration.EReportCriteria.ERCSupplier, sel, bres)
                     If Not Ok Then
                         Exit For
                     End If
@@ -868,7 +868,7 @@ Error_Renamed:
             If Ok AndAlso Groups IsNot Nothing Then
                 For Each sel As GGArticle.GRModelCriteria In Groups
                     bres = False
-                    Ok = RModel.AddLinkCriteria(GGArticle.GDeclaration.EReportCriteria.EGroup, sel, bres)
+                    Ok = RModel.AddLinkCriteria(GGArticle.GDeclaration.EReportCriteria.ERCGroup, sel, bres)
                     If Not Ok Then
                         Exit For
                     End If

@@ -169,8 +169,8 @@ Friend Class frmConnect
         mContinue = False
 
         ' Replaces the designer title and icon with the article application's own.
-        Me.Text = GGPLApplication_definst.GetApplicationTitle(GPLApplication.ApplicationEnum.gplArticle)
-        Me.Icon = GGPLApplication_definst.GetApplicationIcon(GPLApplication.ApplicationEnum.gplArticle)
+        Me.Text = GGPLApplication_definst.GetApplicationTitle(GPLApplication.ApplicationEnum.GuiGArticle)
+        Me.Icon = GGPLApplication_definst.GetApplicationIcon(GPLApplication.ApplicationEnum.GuiGArticle)
 
         ' Charger les messages
         LoadMessage()

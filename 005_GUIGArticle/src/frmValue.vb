@@ -39,19 +39,19 @@ Friend Class frmValue
 		'UPGRADE_WARNING: Couldn't resolve default property of object GGlobal.FindMessage(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 		'UPGRADE_WARNING: Couldn't resolve default property of object TypeList. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 		Select Case TypeList
-			Case GGArticle.GDeclaration.EReportCriteria.ReportCritMarque
+			Case GGArticle.GDeclaration.EReportCriteria.ERCMarque
 				Text = GGlobal.MMessage.FindMessage(15, EfrmValue.ETMarque)
-			Case GGArticle.GDeclaration.EReportCriteria.ReportCritModel
+			Case GGArticle.GDeclaration.EReportCriteria.ERCModel
 				Text = GGlobal.MMessage.FindMessage(15, EfrmValue.ETModel)
-			Case GGArticle.GDeclaration.EReportCriteria.ReportCritSite
+			Case GGArticle.GDeclaration.EReportCriteria.ERCSite
 				Text = GGlobal.MMessage.FindMessage(15, EfrmValue.ETSite)
-			Case GGArticle.GDeclaration.EReportCriteria.ReportCritSize
+			Case GGArticle.GDeclaration.EReportCriteria.ERCSize
 				Text = GGlobal.MMessage.FindMessage(15, EfrmValue.ETSize)
-			Case GGArticle.GDeclaration.EReportCriteria.ReportCritStatus
+			Case GGArticle.GDeclaration.EReportCriteria.ERCStatus
 				Text = GGlobal.MMessage.FindMessage(15, EfrmValue.ETStatus)
-			Case GGArticle.GDeclaration.EReportCriteria.ReportCritSupplier
+			Case GGArticle.GDeclaration.EReportCriteria.ERCSupplier
 				Text = GGlobal.MMessage.FindMessage(15, EfrmValue.ETSupplier)
-			Case GGArticle.GDeclaration.EReportCriteria.ReportCritType
+			Case GGArticle.GDeclaration.EReportCriteria.ERCType
 				Text = GGlobal.MMessage.FindMessage(15, EfrmValue.ETType)
 			' ReportCritArticleLine and any other criterion get the default title.
 			Case Else
@@ -76,7 +76,7 @@ Friend Class frmValue
             val_Renamed.Value = Microsoft.VisualBasic.Compatibility.VB6.GetItemString(ListSorted, ListSorted.SelectedIndex)
         End If
         'UPGRADE_WARNING: Couldn't resolve default property of object TypeList. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-        If TypeList <> GGArticle.GDeclaration.EReportCriteria.ReportCritSize Then
+        If TypeList <> GGArticle.GDeclaration.EReportCriteria.ERCSize Then
             ' The code is everything before the first space in the item built by Formatlst; sizes
             ' are stored bare and returned whole.
             If Trim(val_Renamed.Value) <> "" Then
@@ -92,7 +92,7 @@ Friend Class frmValue
         Dim iNumeroRow As Integer
         Dim rsRep As GBasic.GMDBResultSet = Nothing
         'UPGRADE_WARNING: Couldn't resolve default property of object TypeList. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-        If TypeList = GGArticle.GDeclaration.EReportCriteria.ReportCritSize Then
+        If TypeList = GGArticle.GDeclaration.EReportCriteria.ERCSize Then
             ' Sizes go in the unsorted list so the order from the query's ORDER BY is kept; a
             ' sorted ListBox would reorder them as text.
             ListNotSorted.Visible = True
@@ -112,13 +112,13 @@ Friend Class frmValue
         Else
             ListSorted.Visible = True
             'UPGRADE_WARNING: Couldn't resolve default property of object TypeList. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-            If TypeList = GGArticle.GDeclaration.EReportCriteria.ReportCritType Or TypeList = GGArticle.GDeclaration.EReportCriteria.ReportCritArticleLine Then
+            If TypeList = GGArticle.GDeclaration.EReportCriteria.ERCType Or TypeList = GGArticle.GDeclaration.EReportCriteria.ERCGroup Then
                 ' Type and article line read tmpGroupTicket through GART; the other lists read
                 ' InfoListItem, narrowed to the list code configured for that criterion.
                 Select Case TypeList
-                    Case GGArticle.GDeclaration.EReportCriteria.ReportCritType
+                    Case GGArticle.GDeclaration.EReportCriteria.ERCType
                         StrSQL = "SELECT Ticket_Code AS Code, Ticket_Label AS Label"
-                    Case GGArticle.GDeclaration.EReportCriteria.ReportCritArticleLine
+                    Case GGArticle.GDeclaration.EReportCriteria.ERCGroup
                         StrSQL = "SELECT DISTINCT Group_Code AS Code, TGroup_Label AS Label"
                 End Select
 
@@ -133,23 +133,23 @@ Friend Class frmValue
                 StrSQL = StrSQL & " WHERE CompanyCode" & GGlobal.UI.Company.Code.VBtoSQLEgal
                 Select Case TypeList
                     'UPGRADE_WARNING: Couldn't resolve default property of object TypeList. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-                    Case GGArticle.GDeclaration.EReportCriteria.ReportCritMarque
+                    Case GGArticle.GDeclaration.EReportCriteria.ERCMarque
                         'UPGRADE_WARNING: Couldn't resolve default property of object VBtoSQLEgal(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                         StrSQL = StrSQL & " AND InfoList_Code" & GGArticleGArticleGlobal_definst.GART.ConfMarques.VBtoSQLEgal
                     'UPGRADE_WARNING: Couldn't resolve default property of object TypeList. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-                    Case GGArticle.GDeclaration.EReportCriteria.ReportCritModel
+                    Case GGArticle.GDeclaration.EReportCriteria.ERCModel
                         'UPGRADE_WARNING: Couldn't resolve default property of object VBtoSQLEgal(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                         StrSQL = StrSQL & " AND InfoList_Code" & GGArticleGArticleGlobal_definst.GART.ConfModels.VBtoSQLEgal
                         'UPGRADE_WARNING: Couldn't resolve default property of object TypeList. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-                    Case GGArticle.GDeclaration.EReportCriteria.ReportCritSite
+                    Case GGArticle.GDeclaration.EReportCriteria.ERCSite
                         'UPGRADE_WARNING: Couldn't resolve default property of object VBtoSQLEgal(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                         StrSQL = StrSQL & " AND InfoList_Code" & GGArticleGArticleGlobal_definst.GART.ConfSites.VBtoSQLEgal
                         'UPGRADE_WARNING: Couldn't resolve default property of object TypeList. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-                    Case GGArticle.GDeclaration.EReportCriteria.ReportCritStatus
+                    Case GGArticle.GDeclaration.EReportCriteria.ERCStatus
                         'UPGRADE_WARNING: Couldn't resolve default property of object VBtoSQLEgal(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                         StrSQL = StrSQL & " AND InfoList_Code" & GGArticleGArticleGlobal_definst.GART.ConfStatus.VBtoSQLEgal
                         'UPGRADE_WARNING: Couldn't resolve default property of object TypeList. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-                    Case GGArticle.GDeclaration.EReportCriteria.ReportCritSupplier
+                    Case GGArticle.GDeclaration.EReportCriteria.ERCSupplier
                         'UPGRADE_WARNING: Couldn't resolve default property of object VBtoSQLEgal(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                         StrSQL = StrSQL & " AND InfoList_Code" & GGArticleGArticleGlobal_definst.GART.ConfSuppliers.VBtoSQLEgal
                     ' Leaving here also skips the read loop below, which would otherwise run with

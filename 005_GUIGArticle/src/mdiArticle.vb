@@ -440,7 +440,7 @@ Partial Friend Class mdiArticle
 		' Asks only when something changed and the user may save; answering No keeps the dialog
 		' open. Save paths clear modify before Close to skip this question.
 		If modify And AllowUpd Then
-			If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.EBquestionYesNo) = MsgBoxResult.No Then
+			If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.QuestionDiscardChanges) = MsgBoxResult.No Then
 				e.Cancel = True
 			End If
 		End If
@@ -712,11 +712,11 @@ Partial Friend Class mdiArticle
 			' The bound value joins the trimmed ticket code and the min unit as text;
 			' UpdateDefaultLabel and initArticle both depend on this layout.
 			sSQL = "SELECT RTRIM(Ticket.Code) + " & UpgradeSupport.GBasicGBGlobal_definst.GB.SQLConverter.GCStr(UpgradeSupport.GDataGDGlobal_definst.GD.BaseType, "Ticket_MinUnit")
-			sSQL = sSQL & " AS SCode, SCode + ' ' +  Ticket.Label AS SLabel"
+			sSQL = sSQL & " AS SCode, RTRIM(Ticket.Code) + " & UpgradeSupport.GBasicGBGlobal_definst.GB.SQLConverter.GCStr(UpgradeSupport.GDataGDGlobal_definst.GD.BaseType, "Ticket_MinUnit") & " + ' ' +  Ticket.Label AS SLabel"
 			sSQL = sSQL & " FROM GroupTicket, Ticket"
 			sSQL = sSQL & " WHERE GroupTicket.CompanyCode" & GGlobal.UI.Company.Code.VBtoSQLEgal
 			sSQL = sSQL & " AND GroupTicket.CompanyCode=Ticket.CompanyCode"
-			sSQL = sSQL & " AND GroupTicket.Group_Type" & UpgradeSupport.GDataGDGlobal_definst.GD.GetGroupTypeCode(GData.GDeclaration.EGroupTypeCode.ETicket).VBtoSQLEgal
+			sSQL = sSQL & " AND GroupTicket.Group_Type" & UpgradeSupport.GDataGDGlobal_definst.GD.GetGroupTypeCode(GData.GDeclaration.EGroupTypeCode.EGTCTicket).VBtoSQLEgal
 			sSQL = sSQL & " AND Ticket.Code=GroupTicket.Ticket_Code"
 			sSQL = sSQL & " AND Ticket.MinUnit=GroupTicket.Ticket_MinUnit"
 			

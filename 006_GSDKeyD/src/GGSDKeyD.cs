@@ -49,17 +49,17 @@ public class GGSDKeyD
         }
 
         // The ini path is built from GB.GPath, so GB must be initialised before this line.
-        GGlobal.Config.Init(UpgradeSupport.GBasicGBGlobal_definst.GB.GPath + $@"\ini\{"GSDKeyD.ini"}");
+        GGlobal.Config.Init(UpgradeSupport.GBasicGBGlobal_definst.GB.GPath + $@"\INI\{"GSDKeyD.ini"}");
         if (!GGlobal.Config.ReadString("Database", "Message", "", ref sMessageFile, ref bUsedDefault))
         {
-            UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.IniFile) + @" " + "GSDKeyD.ini", GetType().Name, MethodBase.GetCurrentMethod().Name);
+            UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.EIMFile) + @" " + "GSDKeyD.ini", GetType().Name, MethodBase.GetCurrentMethod().Name);
             return func;
         }
 
         // The message file named in the ini is resolved against G7Path, not GPath.
         if (!GGlobal.MMessage.Init(UpgradeSupport.GBasicGBGlobal_definst.GB.G7Path + @"\" + sMessageFile))
         {
-            UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.MessageFile) + " " + "GSDKeyD", GetType().Name, MethodBase.GetCurrentMethod().Name);
+            UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.EIMMessage) + " " + "GSDKeyD", GetType().Name, MethodBase.GetCurrentMethod().Name);
             return func;
         }
 

@@ -237,7 +237,7 @@ Public Class GMCommContract
             ' reported as EFindContract and return False.
             If Result <> 1 Then
                 'errors
-                GDCCI.Error_Renamed.Init(MMessage, 1, Error_Renamed.EFindContract, GBasic.GDeclaration.EErrorLevel.Error, "GMContract", "FindContract", CompanyCode.Value & " " & Code.Value, "", 0, "")
+                GDCCI.Error_Renamed.Init(MMessage, 1, Error_Renamed.EFindContract, GBasic.GDeclaration.EErrorLevel.EError, "GMContract", "FindContract", CompanyCode.Value & " " & Code.Value, "", 0, "")
                 RetVal = False
             Else
                 ' A fresh GContract is created so no field from an earlier object survives into
@@ -262,11 +262,11 @@ Public Class GMCommContract
         contract.Label.SQLToVB(myresult.rdoColumns("Label"))
         contract.InsertDate.Value = myresult.rdoColumns("InsertDate").Value()
         contract.UpdateDate.Value = myresult.rdoColumns("UpdateDate").Value()
-        contract.StartCommDate.Value = myresult.rdoColumns("StartCommDate").Value()
-        contract.Turnover.Value = myresult.rdoColumns("Turnover").Value()
+        contract.StartCommDate.SQLToVB(myresult.rdoColumns("StartCommDate"))
+        contract.Turnover.SQLToVB(myresult.rdoColumns("Turnover"))
         contract.Currency_CompanyCode.SQLToVB(myresult.rdoColumns("Currency_CompanyCode"))
         contract.CurrencyCode.SQLToVB(myresult.rdoColumns("CurrencyCode"))
-        contract.Discount.Value = myresult.rdoColumns("Discount").Value()
+        contract.Discount.SQLToVB(myresult.rdoColumns("Discount"))
         contract.Calendar_CompanyCode.SQLToVB(myresult.rdoColumns("Calendar_CompanyCode"))
         contract.Calendar_Code.SQLToVB(myresult.rdoColumns("Calendar_Code"))
         contract.SGroupTicket_CompanyCode.SQLToVB(myresult.rdoColumns("SGroupTicket_CompanyCode"))
@@ -425,7 +425,7 @@ Public Class GMCommContract
             ' False with EFindTaxInPeriod, and DiscountRate keeps its previous value.
             If Result <> 1 Then
                 'errors
-                GDCCI.Error_Renamed.Init(MMessage, 1, Error_Renamed.EFindTaxInPeriod, GBasic.GDeclaration.EErrorLevel.Error, "GMContract", "FindTaxInPeriod", CompanyCode.Value & " " & ContractCode.Value & " " & PeriodTypeCode.Value, "", 0, "")
+                GDCCI.Error_Renamed.Init(MMessage, 1, Error_Renamed.EFindTaxInPeriod, GBasic.GDeclaration.EErrorLevel.EError, "GMContract", "FindTaxInPeriod", CompanyCode.Value & " " & ContractCode.Value & " " & PeriodTypeCode.Value, "", 0, "")
                 RetVal = False
             Else
                 DiscountRate.Value = ContractSet.rdoColumns("DiscountRate").Value()
@@ -476,7 +476,7 @@ Public Class GMCommContract
         ' A filtered list gets an extra label appended to its title, so the window and the printed
         ' title show that it is not the full list.
         If (ContractFilter <> "*") Then
-            Message = Message & " " & GBasicGBGlobal_definst.GB.VBtoCR(GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.koontractValue)))
+            Message = Message & " " & GBasicGBGlobal_definst.GB.VBtoCR(GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EFiltre)))
         End If
         Report.WindowTitle = Message
         Report.ReportTitle = Message
@@ -514,7 +514,7 @@ Public Class GMCommContract
     ''' Always sends the list to the contract view destination.
     ''' </summary>
     Public Sub PrintReport(ByVal Company As GData.GCompany, ByVal ContractCodes As GBasic.GCollectionGCodeAndCompany, ByVal ContractFilter As String, ByVal ReportSort As String)
-        PrintContractList(Company, ContractFilter, ReportSort, GUI.GReportViewer.DestinationEnum.EDToContractView)
+        PrintContractList(Company, ContractFilter, ReportSort, GUI.GReportViewer.DestinationEnum.crptToWindow)
     End Sub
 
     ''' <summary>

@@ -90,9 +90,9 @@ Friend Class mdiContract
         MyCompany = Company
 
         'Manage Mdis by using merlin form
-        MDIKey = Trim(Str(frmMain.MDIKey))
-        frmMain.MDIs.Add(Me, MDIKey)
-        frmMain.MDIKey = MDIKey + 1
+        MDIKey = Trim(Str(CObj(frmMain).MDIKey))
+        CObj(frmMain).MDIs.Add(Me, MDIKey)
+        CObj(frmMain).MDIKey = MDIKey + 1
 
         Contract = pContract
         Cashier = pCashier
@@ -115,7 +115,7 @@ Friend Class mdiContract
         If GCreate Then
 
             lblCodevalue.Visible = False
-            Title = Title & GU.Translator.GetCleanMessage(GU.Translator.GetGlobalMessage(IIf(GCreateFrom, EGGUIDglobalMessages.EGDGMNewFrom, EGGUIDglobalMessages.EGDGMNew))) & " "
+            Title = Title & GU.Translator.GetCleanMessage(GU.Translator.GetGlobalMessage(IIf(GCreateFrom, EGGUIDglobalMessages.GCreateFrom, EGGUIDglobalMessages.EMenuCreate))) & " "
             lblCompanyCode.Visible = False
             lblCompanyCodeValue.Visible = False
         Else
@@ -378,28 +378,28 @@ Friend Class mdiContract
     Private Sub LoadMessage()
 
         Me.Text = Title & Contract.Code.Value
-        If Not AllowUpd Then Me.Text = Me.Text & " " & GU.Translator.GetGlobalMessage(EGGUIDglobalMessages.EGDGMReadOnly)
+        If Not AllowUpd Then Me.Text = Me.Text & " " & GU.Translator.GetGlobalMessage(EGGUIDglobalMessages.EReadOnly)
 
         fraId.Text = MMessage.FindMessage(EGDGContractMessages.EGDGCMContractMain, ELabel.ELFraId)
-        lblCode.Text = GU.Translator.GetGlobalMessage(EGGUIDglobalMessages.EGDGMCode)
-        lblCompanyCode.Text = GU.Translator.GetGlobalMessage(EGGUIDglobalMessages.EGDGMStoreCompany)
+        lblCode.Text = GU.Translator.GetGlobalMessage(EGGUIDglobalMessages.ECode)
+        lblCompanyCode.Text = GU.Translator.GetGlobalMessage(EGGUIDglobalMessages.ECompanyCode)
 
-        lblLabel.Text = GU.Translator.GetGlobalMessage(EGGUIDglobalMessages.EGDGMLabel)
+        lblLabel.Text = GU.Translator.GetGlobalMessage(EGGUIDglobalMessages.ELabel)
 
         'SSTab1
         SSTab1.TabPages(0).Text = MMessage.FindMessage(EGDGContractMessages.EGDGCMContractMain, ELabel.ELssTab0)
 
         lblPG.Text = MMessage.FindMessage(EGDGContractMessages.EGDGCMContractMain, ELabel.ELlblPG)
-        ToolTip1.SetToolTip(cmdAddPG, GU.Translator.GetCleanMessage(GU.Translator.GetGlobalMessage(EGGUIDglobalMessages.EGDGMPriceGroupsAdd)))
-        ToolTip1.SetToolTip(cmdDeletePG, GU.Translator.GetCleanMessage(GU.Translator.GetGlobalMessage(EGGUIDglobalMessages.EGDGMPriceGroupsDel)))
+        ToolTip1.SetToolTip(cmdAddPG, GU.Translator.GetCleanMessage(GU.Translator.GetGlobalMessage(EGGUIDglobalMessages.EAdd)))
+        ToolTip1.SetToolTip(cmdDeletePG, GU.Translator.GetCleanMessage(GU.Translator.GetGlobalMessage(EGGUIDglobalMessages.EDelete)))
 
         lblPGCustomer.Text = MMessage.FindMessage(EGDGContractMessages.EGDGCMContractMain, ELabel.ELlblPGCustomer)
         'SSTab1
         SSTab1.TabPages(1).Text = MMessage.FindMessage(EGDGContractMessages.EGDGCMContractMain, ELabel.ELssTab1)
         lblStartAccountingDate.Text = MMessage.FindMessage(EGDGContractMessages.EGDGCMContractMain, ELabel.ELlblStartAccountingDate)
         lblPGI.Text = MMessage.FindMessage(EGDGContractMessages.EGDGCMContractMain, ELabel.ELlblPGI)
-        ToolTip1.SetToolTip(cmdAddPGI, GU.Translator.GetCleanMessage(GU.Translator.GetGlobalMessage(EGGUIDglobalMessages.EGDGMPriceGroupsAdd)))
-        ToolTip1.SetToolTip(cmdDeletePGI, GU.Translator.GetCleanMessage(GU.Translator.GetGlobalMessage(EGGUIDglobalMessages.EGDGMPriceGroupsDel)))
+        ToolTip1.SetToolTip(cmdAddPGI, GU.Translator.GetCleanMessage(GU.Translator.GetGlobalMessage(EGGUIDglobalMessages.EAdd)))
+        ToolTip1.SetToolTip(cmdDeletePGI, GU.Translator.GetCleanMessage(GU.Translator.GetGlobalMessage(EGGUIDglobalMessages.EDelete)))
         lblPGISelected.Text = MMessage.FindMessage(EGDGContractMessages.EGDGCMContractMain, ELabel.ELlblPGICustomer)
         'SSTab1
         SSTab1.TabPages(2).Text = MMessage.FindMessage(EGDGContractMessages.EGDGCMContractMain, ELabel.ELssTab2)
@@ -413,9 +413,9 @@ Friend Class mdiContract
         lblDiscount.Text = MMessage.FindMessage(EGDGContractMessages.EGDGCMContractMain, ELabel.ELlblDiscount)
         lblRate.Text = MMessage.FindMessage(EGDGContractMessages.EGDGCMContractMain, ELabel.ELlblRate)
 
-        cmdHelp.Text = GU.Translator.GetGlobalMessage(EGGUIDglobalMessages.EGDGMBHelp)
-        cmdOK.Text = GU.Translator.GetGlobalMessage(EGGUIDglobalMessages.EGDGMOk)
-        cmdCancel.Text = GU.Translator.GetGlobalMessage(EGGUIDglobalMessages.EGDGMBCan)
+        cmdHelp.Text = GU.Translator.GetGlobalMessage(EGGUIDglobalMessages.EHelp)
+        cmdOK.Text = GU.Translator.GetGlobalMessage(EGGUIDglobalMessages.EOK)
+        cmdCancel.Text = GU.Translator.GetGlobalMessage(EGGUIDglobalMessages.ECancel)
     End Sub
 
     Private Sub UpdateContext()
@@ -465,7 +465,7 @@ Friend Class mdiContract
             sCode = rsInfo.rdoColumns("CPCode").Value
             Z.Value(j, CPCODE) = Trim(sCode)
 
-            vPG.Value = rsInfo.rdoColumns("DiscountRate").Value
+            vPG.SQLToVB(rsInfo.rdoColumns("DiscountRate").Value)
             If vPG.DoubleIsNull() Then
                 Z.Value(j, CPDISCOUNT) = ""
             Else
@@ -500,7 +500,7 @@ Friend Class mdiContract
         sSQL = sSQL & " FROM PeriodType AS P"
 
         sSQL = sSQL & " WHERE CompanyCode " & PriceGroupCompCode.VBtoSQLEgal()
-        sSQL = sSQL & " AND Calendar_Type=" & CStr(GData.EPeriod.EPPeriodTypeTab)
+        sSQL = sSQL & " AND Calendar_Type=" & CStr(GData.ECalendarType.ECT_Period)
         sSQL = sSQL & " AND Calendar_Code " & PriceGroupCode.VBtoSQLEgal()
 
 
@@ -536,7 +536,7 @@ Friend Class mdiContract
         sSQL = "SELECT Code, CompanyCode, Label"
         sSQL = sSQL & " FROM TGroup"
         sSQL = sSQL & " WHERE CompanyCode " & MyCompany.ConfigCodeToSQLEgal(True)
-        sSQL = sSQL & " AND GroupType_Code " & GD.GetGroupTypeCode(GData.GDeclaration.EGroupTypeCode.ETicket).VBtoSQLEgal()
+        sSQL = sSQL & " AND GroupType_Code " & GD.GetGroupTypeCode(GData.GDeclaration.EGroupTypeCode.EGTCTicket).VBtoSQLEgal()
         sSQL = sSQL & " ORDER BY Code, CompanyCode"
 
         GComboTG.SetItemList(GData.GGData.MakeItemList(True, MyCompany.IsOtherConfigSuppliers(), sSQL, "Code", "CompanyCode", "Label"))
@@ -546,7 +546,7 @@ Friend Class mdiContract
 
     Private Sub LoadComboCal()
 
-        Dim Typ As Short = GData.EPeriod.EPPeriodTypeTab
+        Dim Typ As Short = GData.ECalendarType.ECT_Period
         Dim sSQL As String
 
         sSQL = "SELECT Code, CompanyCode, Label"
@@ -825,7 +825,7 @@ error_handler:
 
         On Error GoTo error_handler
 
-        If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.Default) = MsgBoxResult.Yes Then
+        If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.EDeleteConfirm) = MsgBoxResult.Yes Then
 
             Modify = True
 
@@ -883,7 +883,7 @@ error_handler:
 
         On Error GoTo error_handler
 
-        If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.Default) = MsgBoxResult.Yes Then
+        If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.EDeleteConfirm) = MsgBoxResult.Yes Then
 
             Modify = True
 
@@ -909,7 +909,7 @@ error_handler:
     Private Sub mdiContract_Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
 
         If Modify And AllowUpd Then
-            If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.YesNo) = MsgBoxResult.No Then
+            If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.QuestionDiscardChanges) = MsgBoxResult.No Then
                 e.Cancel = True
                 Exit Sub
             End If
@@ -917,9 +917,9 @@ error_handler:
 
         'Manage Mdi form by using merlin form
         If Not frmMain Is Nothing Then
-            frmMain.MDIs.Remove(CStr(MDIKey))
+            CObj(frmMain).MDIs.Remove(CStr(MDIKey))
 
-            If Not frmMain.IsOpen(Me.GetType()) And Not frmList Is Nothing Then
+            If Not CObj(frmMain).IsOpen(Me.GetType()) And Not frmList Is Nothing Then
                 Me.Hide()
                 frmList.ShowDialog()
 

@@ -101,7 +101,7 @@ Friend Class mdiContract
 
 		If GCreate Then
 			lblCodevalue.Visible = False
-            Title = Title & GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(IIf(GCreateFrom, GUI.GDeclaration.EGGUIDglobalMessages.ECoCrtFrom, GUI.GDeclaration.EGGUIDglobalMessages.ECoCreate))) & " "
+            Title = Title & GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(IIf(GCreateFrom, GUI.GDeclaration.EGGUIDglobalMessages.GCreateFrom, GUI.GDeclaration.EGGUIDglobalMessages.EMenuCreate))) & " "
             lblCompanyCode.Visible = False
             lblCompanyCodeValue.Visible = False
         Else
@@ -281,16 +281,16 @@ Friend Class mdiContract
 	Private Sub LoadMessage()
 		Text = Title & Contract.Code.Value
         If Not AllowUpd Then
-            Text = Text & " " & GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGGVerUpdate)
+            Text = Text & " " & GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EReadOnly)
         End If
 
-        cmdHelp.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGGButHelp)
-        cmdOK.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGGButOK)
-        cmdCancel.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGGButCancel)
+        cmdHelp.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EHelp)
+        cmdOK.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EOK)
+        cmdCancel.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECancel)
 
-        lblLabel.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGGCoLabel)
-        lblCode.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGGCoCode)
-        lblCompanyCode.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGGCoCompanyCode)
+        lblLabel.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ELabel)
+        lblCode.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECode)
+        lblCompanyCode.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECompanyCode)
         lblSalePG.Text = MMessage.FindMessage(4, ELabel.ELlblSalePG)
 		SSTab1.TabPages(0).Text = MMessage.FindMessage(4, ELabel.ELssTab0)
 		SSTab1.TabPages(1).Text = MMessage.FindMessage(4, ELabel.ELssTab1)
@@ -301,7 +301,7 @@ Friend Class mdiContract
 		lblUnitTime.Text = MMessage.FindMessage(4, ELabel.ElblUnitTime)
 		lblInvoicePG.Text = MMessage.FindMessage(4, ELabel.ElblInvoicePG)
 
-        fraId.Text = GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EMoName))
+        fraId.Text = GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EIdentification))
 
     End Sub
 
@@ -431,7 +431,7 @@ Friend Class mdiContract
 		' The prompt appears only for edits the user may save. Answering No cancels the close.
 		If Modify And AllowUpd Then
 
-            If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.EMBYesNo) = MsgBoxResult.No Then
+            If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.QuestionDiscardChanges) = MsgBoxResult.No Then
                 e.Cancel = True
                 Exit Sub
             End If

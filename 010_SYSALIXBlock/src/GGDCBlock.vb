@@ -35,20 +35,20 @@ Public Class GGDCBlock
             If Init Then Init = UpgradeSupport.GGPLApplication_definst.Init()
             If Init Then Init = UpgradeSupport.GUIGUIGlobal_definst.GU.Init()
             If Init Then
-                Config.Init(UpgradeSupport.GBasicGBGlobal_definst.GB.GPath & "\ini\SYSALIXBlock.ini")
+                Config.Init(UpgradeSupport.GBasicGBGlobal_definst.GB.GPath & "\INI\SYSALIXBlock.ini")
             End If
 
             If Init Then
                 Init = Config.ReadString("Database", "Message", "", MessageFileName)
                 If Not Init Then
-                    UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.IMConfig) & " SYSALIXBlock.ini", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
+                    UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMFile) & " SYSALIXBlock.ini", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
                 End If
 
                 If Init Then
                     ' The message file name from the ini is resolved against G7Path, not GPath.
                     Init = MMessage.Init(UpgradeSupport.GBasicGBGlobal_definst.GB.G7Path & "\" & MessageFileName)
                     If Not Init Then
-                        UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.IMLMessageText) & " SYSALIXBlock", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
+                        UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMMessage) & " SYSALIXBlock", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
                     End If
                 End If
             End If
@@ -56,7 +56,7 @@ Public Class GGDCBlock
             If Init Then
                 Init = Config.ReadString("Database", "SYSALIXBlock", "", DBFileName)
                 If Not Init Then
-                    UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.IMConfig) & " SYSALIXBlock.ini", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
+                    UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMFile) & " SYSALIXBlock.ini", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
                 End If
                 ' ConnectDB opens the database from Me.DSN, so this assignment must come before
                 ' that call.
@@ -65,7 +65,7 @@ Public Class GGDCBlock
                 If Init Then
                     Init = ConnectDB()
                     If Not Init Then
-                        UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.IMOpenFile) & " SYSALIXBlock.mdb", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
+                        UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMFile) & " SYSALIXBlock.mdb", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
                     End If
                 End If
             End If
@@ -113,8 +113,8 @@ Public Class GGDCBlock
         Return New GContract
     End Function
 
-    Public Overrides Function GetContractType() As GDeclaration.EContractCUType
-        Return GDeclaration.EContractCUType.PCBlock
+    Public Overrides Function GetContractType() As GData.GDeclaration.EContractCUType
+        Return GData.GDeclaration.EContractCUType.iContractBlock
     End Function
 
     Public Overrides Function GetContractTypeName() As String

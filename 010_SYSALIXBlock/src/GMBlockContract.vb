@@ -226,7 +226,7 @@ Friend Class GMBlockContract
 			' nbr is the row count. Both zero rows and more than one row fail with EFindContract,
 			' and in that case contract is left as it was.
 			If nbr <> 1 Then
-                GGlobal.GDCBI.Error_Renamed.Init(GGlobal.MMessage, 1, Error_Renamed.EFindContract, GBasic.GDeclaration.EErrorLevel.ELNothing, "GMContract", "FindContract", CompanyCode.Value & " " & Code.Value, "", 0, "")
+                GGlobal.GDCBI.Error_Renamed.Init(GGlobal.MMessage, 1, Error_Renamed.EFindContract, GBasic.GDeclaration.EErrorLevel.ENone, "GMContract", "FindContract", CompanyCode.Value & " " & Code.Value, "", 0, "")
 				Result = False
 			Else
                 contract = New GContract
@@ -582,7 +582,7 @@ Friend Class GMBlockContract
 
 		ReportDoc.WindowState = System.Windows.Forms.FormWindowState.Maximized
 
-        ReportDoc.Destination = GUI.GReportViewer.DestinationEnum.EDToWindows
+        ReportDoc.Destination = GUI.GReportViewer.DestinationEnum.crptToWindow
 
 		'selection formula
 		SelectionFormula = "{Contract.CompanyCode} " & Company.ConfigCodeToSQLEgal(True)
@@ -599,7 +599,7 @@ Friend Class GMBlockContract
 		Str = GGlobal.MMessage.FindMessage(4, EBlockContractList.ERTitle)
 		' The title receives the contract filter message only when a filter is active.
 		If ContractFilter <> "*" Then
-			Str = Str & " " & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGGMContractFilter)))
+			Str = Str & " " & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EFiltre)))
 		End If
 		ReportDoc.WindowTitle = Str
 		ReportDoc.ReportTitle = Str
@@ -643,7 +643,7 @@ Friend Class GMBlockContract
 	''' Always sends the contract list to a window.
 	''' </summary>
 	Public Sub PrintReport(ByVal Company As GData.GCompany, ByVal ContractCodes As GBasic.GCollectionGCodeAndCompany, ByVal ContractFilter As String, ByVal ReportSort As String)
-		PrintContractList(Company, ContractFilter, ReportSort, GUI.GReportViewer.DestinationEnum.EDToWindows)
+		PrintContractList(Company, ContractFilter, ReportSort, GUI.GReportViewer.DestinationEnum.crptToWindow)
 	End Sub
 	
 End Class

@@ -112,7 +112,7 @@ Friend Class mdiContract
 		With Contract
 			If GCreate Then
                 lblCodevalue.Visible = False
-                Title = Title & UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(CType(IIf(GCreateFrom, 13, 12), GUI.GDeclaration.EGGUIDglobalMessages))) & " "
+                Title = Title & UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(IIf(GCreateFrom, GUI.GDeclaration.EGGUIDglobalMessages.GCreateFrom, GUI.GDeclaration.EGGUIDglobalMessages.EMenuCreate))) & " "
                 lblCompanyCode.Visible = False
                 lblCompanyCodeValue.Visible = False
 			Else
@@ -428,7 +428,7 @@ Err_cmdDeletePG:
 		
 		fraId.Text = GGlobal.MMessage.FindMessage(3, 4)
 		lblCode.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECode)
-		lblCompanyCode.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECompany)
+		lblCompanyCode.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECompanyCode)
         lblLabel.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ELabel)
 		
 		lblPG.Text = GGlobal.MMessage.FindMessage(3, 12)
@@ -500,14 +500,14 @@ Err_cmdDeletePG:
             XXX.Value(J, CLABEL) = sGBString7.Value
             TempInternalRef = CDbl(QueryResults1.rdoColumns("InternalRef").Value)
             XXX.Value(J, CREF) = TempInternalRef
-            GTempDouble.Value = CDbl(QueryResults1.rdoColumns("MaximumPrice").Value)
+            GTempDouble.SQLToVB(QueryResults1.rdoColumns("MaximumPrice").Value)
             ' A null price or rate is shown as an empty cell and saved back as null.
             If GTempDouble.DoubleIsNull Then
                 XXX.Value(J, CPRICE) = ""
             Else
                 XXX.Value(J, CPRICE) = GTempDouble.Value
             End If
-            GTempDouble.Value = CDbl(QueryResults1.rdoColumns("Rate").Value)
+            GTempDouble.SQLToVB(QueryResults1.rdoColumns("Rate").Value)
             If GTempDouble.DoubleIsNull Then
                 XXX.Value(J, CRATE) = ""
             Else
@@ -959,7 +959,7 @@ Err_cmdDeletePG:
         ' Answering No to the save prompt keeps the window open; any other answer closes without
         ' saving, since nothing is written here.
         If Modify And AllowUpd Then
-            If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.ESaveCancel) = MsgBoxResult.No Then
+            If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.QuestionDiscardChanges) = MsgBoxResult.No Then
                 e.Cancel = True
                 Exit Sub
             End If

@@ -97,7 +97,7 @@ Public Class frmMain
     End Sub
 
     Private Sub TestComm()
-        Dim resp As GHandShake.GResponseView = GRequest.Test(GetHs2Config())
+        Dim resp As GHandShake.GResponseView = GHandShake.GRequest.Test(GetHs2Config())
         If resp.Status = GHandShake.GResponseView.StatusEnum.ERR_SUCCESS Then
             Display("Communication  OK")
         Else
@@ -106,7 +106,7 @@ Public Class frmMain
     End Sub
 
     Private Sub cmdIsAlive_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdIsAlive.Click
-        Dim hsconfig As GConfig = GetHs2Config()
+        Dim hsconfig As GHandShake.GConfig = GetHs2Config()
 
         Dim resp As GHandShake.GResponseView = GHandShake.GGlobal.IsAlive(hsconfig.HS2ServerName.Value, hsconfig.HS2ServerPort)
         If resp.Status = GHandShake.GResponseView.StatusEnum.ERR_SUCCESS Then
@@ -132,10 +132,12 @@ Public Class frmMain
             Me.Close()
         End If
 
+        ' The server comes from GPath\INI\TestHandshake.ini [HS2] ServerName, ServerPort.
         ' DisplayHSConfig copies these defaults into the controls. From then on the controls are
         ' the source for every request.
-        MyHSConfig.HS2ServerName.Value = "172.21.3.224"
-        MyHSConfig.HS2ServerPort = 5200
+        Dim settings As New GBasic.GConfig(GGlobal.GB.ConcatDirectoryFile(GGlobal.GB.GPath, "INI\TestHandshake.ini"))
+        settings.ReadString("HS2", "ServerName", "", MyHSConfig.HS2ServerName.Value)
+        settings.ReadInteger("HS2", "ServerPort", 5200, MyHSConfig.HS2ServerPort)
         MyHSConfig.HS2IssuerID = 1 : MyHSConfig.HS2ReceiverID = 1
 
         ' Fills the combo with the enum constants. IsLiteral skips the enum's non-constant value__
@@ -171,7 +173,7 @@ Public Class frmMain
             If .ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
             Dim strSend As String = IO.File.ReadAllText(.FileName)
             Dim strResponse As String = Nothing
-            Dim conf As GConfig
+            Dim conf As GHandShake.GConfig
             Dim socket As GSocket
             Dim gberror As New GError
 
@@ -226,7 +228,7 @@ Public Class frmMain
             If bUTIDWithChipIdAndCheckDigit Then
                 ' ChipId is converted to Integer and then to EChipType to build the serial number
                 ' with check digit.
-                txtSerialNumber.Text = GGDevice.MakeSerialNumberWithCheckDigit(CType(CInt(desc.ChipId), GDeclaration.EChipType), desc.SerialNumber.ToString)
+                txtSerialNumber.Text = GGDevice.MakeSerialNumberWithCheckDigit(CType(CInt(desc.ChipId), GDevice.GDeclaration.EChipType), desc.SerialNumber.ToString)
             Else
                 txtSerialNumber.Text = desc.SerialNumber.ToString
             End If
@@ -255,21 +257,21 @@ Public Class frmMain
             ' TryParse sets ct to 0 on failure, so empty or non-numeric text gives chip type 0,
             ' not -1.
             Integer.TryParse(txtChipId.Text, ct)
-            myCoding = GHandShake.GGlobal.MakeCoding(CType(ct, GDeclaration.EChipType))
+            myCoding = GHandShake.GGlobal.MakeCoding(CType(ct, GDevice.GDeclaration.EChipType))
             myUTID = txtSerialNumber.Text
         End If
         Return New CodingAndUTID(myCoding, myUTID)
     End Function
 
     Public Function DisplayAllPermissions(ByVal cid As CodingAndUTID) As Boolean
-        Dim hsconfig As GConfig
-        Dim requestHsh As GRequest
+        Dim hsconfig As GHandShake.GConfig
+        Dim requestHsh As GHandShake.GRequest
         Dim pstatus As EACHS2InquiryPermissionStatus
         Dim inqoption As EACHS2InquiryOption
         Dim response As GResponseView
 
         hsconfig = GetHs2Config()
-        requestHsh = New GRequest(hsconfig.HS2IssuerID, hsconfig.HS2ReceiverID)
+        requestHsh = New GHandShake.GRequest(hsconfig.HS2IssuerID, hsconfig.HS2ReceiverID)
 
         pstatus = cboPermissionStatus.SelectedItem
         ' This is the base option. Each checked box below ORs one suppress flag into it.
@@ -347,7 +349,7 @@ Public Class frmMain
         updReceiver.Value = MyHSConfig.HS2ReceiverID
     End Sub
 
-    Private Function GetHs2Config() As GConfig
+    Private Function GetHs2Config() As GHandShake.GConfig
         MyHSConfig.HS2TransmitType = GHandShake.GGlobal.EACHS2TransmitType.Https
         MyHSConfig.HS2TransmitType = GHandShake.GGlobal.EACHS2TransmitType.Https
         ' The trim keeps stray spaces out of the host name. The up-down controls limit port,
@@ -429,14 +431,14 @@ Public Class frmMain
 #End Region
 
     Private Sub cmdInquiryTransaction_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdInquiryTransaction.Click
-        Dim hsconfig As GConfig
-        Dim request As GRequest
+        Dim hsconfig As GHandShake.GConfig
+        Dim request As GHandShake.GRequest
         Dim cid As CodingAndUTID
         Dim response As GResponseView
         Dim inquiryOption As EACHS2InquiryOption
 
         hsconfig = GetHs2Config()
-        request = New GRequest(hsconfig.HS2IssuerID, hsconfig.HS2ReceiverID)
+        request = New GHandShake.GRequest(hsconfig.HS2IssuerID, hsconfig.HS2ReceiverID)
         cid = GetCodingAndUTID()
         ' Inquiryoption = 16384 (0x4000) Suppress inquiry counter
         inquiryOption = CInt(EACHS2InquiryOption.SUPPRESSCOUNTER) Or 128
@@ -457,13 +459,13 @@ Public Class frmMain
     End Sub
 
     Private Sub cmdInquiryCounter_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdInquiryCounter.Click
-        Dim hsconfig As GConfig
-        Dim request As GRequest
+        Dim hsconfig As GHandShake.GConfig
+        Dim request As GHandShake.GRequest
         Dim inquiryOption As EACHS2InquiryOption
         Dim response As GResponseView
 
         hsconfig = GetHs2Config()
-        request = New GRequest(hsconfig.HS2IssuerID, hsconfig.HS2ReceiverID)
+        request = New GHandShake.GRequest(hsconfig.HS2IssuerID, hsconfig.HS2ReceiverID)
         GetCodingAndUTID()
         inquiryOption = EACHS2InquiryOption.BasicPermissionFromLiftTrackSystem
         If Me.chkWithUserCounter.Checked Then inquiryOption = inquiryOption Or EACHS2InquiryOption.Option_InquiryUserCounter

@@ -248,7 +248,7 @@ Public Class GAdjuster
         With Flow
 
             .Quantity = Quantity
-            .Type = GStock.GDeclaration.EFlowType.Adjustment
+            .Type = GStock.GDeclaration.EFlowType.ESale
             .ReasonCode.Value = ReasonCode.Value
             ' The movement is dated on the session's accounting date, not on the run date.
             .FlowDate.Value = cs.AccountingDate.Value

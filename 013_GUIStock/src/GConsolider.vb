@@ -15,7 +15,7 @@ Public Class GConsolider
         ' each stock.
         flow = New GStock.GFlow
         For Each stock In stockList
-            ret = GStock.GGStock.GetFlowQuantity(stock, GStock.GDeclaration.EFlowType.Consolidation, startDate, endDate, q)
+            ret = GStock.GGStock.GetFlowQuantity(stock, GStock.GDeclaration.EFlowType.ESale, startDate, endDate, q)
             If Not ret Then Continue For
             ' A zero quantity opens no transaction and leaves the existing consolidation flows in
             ' place.
@@ -23,7 +23,7 @@ Public Class GConsolider
                 GStock.GGStock.BeginTransaction()
                 ' The delete and the add share one transaction. ret is False if either step
                 ' failed, and that value goes to EndTransaction.
-                ret = GStock.GGStock.DeleteFlowInPeriod(stock, GStock.GDeclaration.EFlowType.Consolidation, startDate, endDate, False)
+                ret = GStock.GGStock.DeleteFlowInPeriod(stock, GStock.GDeclaration.EFlowType.ESale, startDate, endDate, False)
                 If ret Then
                     InitFlow(q, reasonCode, endDate, flow)
                     ret = stock.AddNewFlow(flow, False)
@@ -45,7 +45,7 @@ Public Class GConsolider
         flow.InsertCashDeskCode.Value = GGlobal.UI.CashDesk.Code.Value
 
         ' The new flow is dated at the end of the period.
-        flow.Type = GStock.GDeclaration.EFlowType.Consolidation
+        flow.Type = GStock.GDeclaration.EFlowType.ESale
         'DO NOT SET CASHDESKID OR USERID BECAUSE CONSOLIDATION IS DONE WITHOUT CASHDESK CONNECTION
         flow.FlowDate.Value = endDate.Value
 

@@ -23,6 +23,7 @@ Public Class GDeclaration
         EAlreadyCreated
         EToBeUpdated
         EToBeCreated
+        EToBeDeleted
     End Enum
 
 

@@ -29,7 +29,7 @@ Public Class GGUIStock
 
         ' The splash is shown before the success check, so it appears even when startup then
         ' fails.
-        GGlobal.GUIGUIGlobal_definst.GU.ShowSplash(GPLApplication.ApplicationEnum.EStock)
+        GGlobal.GUIGUIGlobal_definst.GU.ShowSplash(GPLApplication.ApplicationEnum.GuiStock)
 
         ' Stock services must be up before the data layer, the message tables and the work
         ' database are started.
@@ -53,7 +53,7 @@ Public Class GGUIStock
             Res = GGlobal.MMessage.Init(GGlobal.UI.Config.DBMessagePath)
 
             If Not Res Then
-                GGlobal.GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EMessages) + " GuiStock", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
+                GGlobal.GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMMessage) + " GuiStock", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
             End If
         End If
 
@@ -64,7 +64,7 @@ Public Class GGUIStock
             Res = Me.InitWorkDB()
 
             If Not Res Then
-                GGlobal.GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EInitWDB) & " (DSN=" & GGlobal.UI.Config.WDSN & ")", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
+                GGlobal.GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMDatabase) & " (DSN=" & GGlobal.UI.Config.WDSN & ")", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
             End If
         End If
 
@@ -108,7 +108,7 @@ Public Class GGUIStock
         GetGlobalMessage = GGlobal.MMessage.FindMessage(9, CShort(Code))
     End Function
     Friend Function GetCriteriaTypeLabel(ByVal criteriaType As GStock.GDeclaration.EReportCriteriaType) As String
-        GetCriteriaTypeLabel = GStock.GGStock.MMessage.FindMessage(GStock.GDeclaration.GStockGlobalMessage.ECriteria, criteriaType)
+        GetCriteriaTypeLabel = GStock.GGStock.MMessage.FindMessage(GStock.GDeclaration.EDomain.EFlowBookCriteria, criteriaType)
     End Function
 
 End Class

@@ -18,6 +18,9 @@ Module GGlobal
     Friend GAccountGAGlobal_definst As New GAccount.GAGlobal
     Friend GSaleGSLGlobal_definst As New GSale.GSLGlobal
     Friend GGPLApplication_definst As New GPLApplication.GGPLApplication
+    Friend GU As GUI.GGUI = GUIGUIGlobal_definst.GU
+    Friend GB As GBasic.GGBasic = GBasicGBGlobal_definst.GB
+    Friend GD As GData.GGData = GDataGDGlobal_definst.GD
     Public MMessage As New GBasic.GMMessage
     Public WMDB As New GBasic.GMDB
     Public MHelp As New GBasic.GMHelp
@@ -96,9 +99,9 @@ Module GGlobal
                     If RepCrit.Type = type Then
                         CritLabel = New GBasic.gBString(filterLabel)
                         Select Case RepCrit.Comparison
-                            Case GStock.GDeclaration.EReportComparison.Equal
+                            Case GStock.GDeclaration.EReportComparison.EEgal
                                 comparisonType = ""
-                            Case GStock.GDeclaration.EReportComparison.Not_Equal
+                            Case GStock.GDeclaration.EReportComparison.EDiff
                                 comparisonType = "[-] "
                             Case Else
                                 ' Comparisons other than Equal and Not_Equal use the text of
@@ -149,7 +152,7 @@ Module GGlobal
                 If InStr(tmp.Value, ",") = 0 Then ' Test sur la prise ne compte $% dans le cas où on a une seule valeur
                     tmp.Value = tmp.TranslateLikeCriteria(False) 'False car on veut LIKE (on accepte la sous-chaine)
                 End If
-                If Crit.Comparison = GStock.GDeclaration.EReportComparison.Equal Then
+                If Crit.Comparison = GStock.GDeclaration.EReportComparison.EEgal Then
                     Deb = True
                     If cpt > 1 Then
                         Rest = Rest & " OR "
@@ -198,7 +201,7 @@ Module GGlobal
             If crit.Type = type Then
                 cpt = cpt + 1
                 tmp.Value = crit.Val.Value
-                If crit.Comparison = GStock.GDeclaration.EReportComparison.Equal Then
+                If crit.Comparison = GStock.GDeclaration.EReportComparison.EEgal Then
                     deb = True
                     If cpt = 1 Then
                         rest = rest & " AND ("
@@ -232,20 +235,20 @@ Module GGlobal
         ' "field<NULL".
         If Not IsNumeric(Value) Then Value = "NULL"
 
-        If comparison = GStock.GDeclaration.EReportComparison.Equal Then
+        If comparison = GStock.GDeclaration.EReportComparison.EEgal Then
             sSQL = field & "=" & Value
         Else
             ' A comparison not listed here yields "".
             Select Case comparison
-                Case GStock.GDeclaration.EReportComparison.Not_Equal
+                Case GStock.GDeclaration.EReportComparison.EDiff
                     sSQL = sSQL & field & "<>" & Value
-                Case GStock.GDeclaration.EReportComparison.Greater_Than
+                Case GStock.GDeclaration.EReportComparison.EGreater
                     sSQL = sSQL & field & ">" & Value
-                Case GStock.GDeclaration.EReportComparison.Less_Than
+                Case GStock.GDeclaration.EReportComparison.ELower
                     sSQL = sSQL & field & "<" & Value
-                Case GStock.GDeclaration.EReportComparison.Greater_Than_or_Equal
+                Case GStock.GDeclaration.EReportComparison.EGreaterEgal
                     sSQL = sSQL & field & ">=" & Value
-                Case GStock.GDeclaration.EReportComparison.Less_Than_or_Equal
+                Case GStock.GDeclaration.EReportComparison.ELowerEgal
                     sSQL = sSQL & field & "<=" & Value
             End Select
         End If
@@ -278,7 +281,7 @@ Module GGlobal
 
         Select Case grp
 
-            Case GStock.GDeclaration.EReportLevel.EArticleLabel
+            Case GStock.GDeclaration.EReportLevel.EArticle
                 sSQL = "SELECT ltrim(rtrim(Code)) as [Key],Label"
                 sSQL = sSQL & " FROM Article"
                 sSQL = sSQL & " WHERE CompanyCode " & GGlobal.UI.Company.Code.VBtoSQLEgal
@@ -286,30 +289,30 @@ Module GGlobal
 
             ' The label level and the plain level run the same query. The keys still differ
             ' because they start with the level number passed in.
-            Case GStock.GDeclaration.EReportLevel.ECashDeskLabel, GStock.GDeclaration.EReportLevel.ECashDesk
+            Case GStock.GDeclaration.EReportLevel.EOwnerCashDeskCode, GStock.GDeclaration.EReportLevel.EInsertCashDeskCode
                 sSQL = "SELECT ltrim(rtrim(Code)) as Key,Label"
                 sSQL = sSQL & " FROM CashDesk"
                 sSQL = sSQL & " WHERE CompanyCode " & GGlobal.UI.Company.Code.VBtoSQLEgal
                 Result = GDataGDGlobal_definst.GD.ExecuteQueryWithResultNoNbr(sSQL, Rs)
 
-            Case GStock.GDeclaration.EReportLevel.ECashDeskModelLabel, GStock.GDeclaration.EReportLevel.ECashDeskModel
+            Case GStock.GDeclaration.EReportLevel.EOwnerCashDeskModelCode, GStock.GDeclaration.EReportLevel.EInsertCashDeskModelCode
                 sSQL = "SELECT ltrim(rtrim(Code)) as Key,Label"
                 sSQL = sSQL & " FROM CashDeskModel"
                 sSQL = sSQL & " WHERE CompanyCode " & GGlobal.UI.Company.Code.VBtoSQLEgal
                 Result = GDataGDGlobal_definst.GD.ExecuteQueryWithResultNoNbr(sSQL, Rs)
 
-            Case GStock.GDeclaration.EReportLevel.ECompanyLabel, GStock.GDeclaration.EReportLevel.ECompany
+            Case GStock.GDeclaration.EReportLevel.EOwnerCompanyCode, GStock.GDeclaration.EReportLevel.EInsertCompanyCode
                 sSQL = "SELECT ltrim(rtrim(Code)) as Key,Name As Label"
                 sSQL = sSQL & " FROM Company"
                 Result = GDataGDGlobal_definst.GD.ExecuteQueryWithResultNoNbr(sSQL, Rs)
 
-            Case GStock.GDeclaration.EReportLevel.EUserLabel, GStock.GDeclaration.EReportLevel.EUser
+            Case GStock.GDeclaration.EReportLevel.EOwnerUserCode, GStock.GDeclaration.EReportLevel.EInsertUserCode
                 sSQL = "SELECT ltrim(rtrim(Code)) as Key, Name as Label"
                 sSQL = sSQL & " FROM Cashier"
                 sSQL = sSQL & " WHERE CompanyCode " & GGlobal.UI.Company.Code.VBtoSQLEgal
                 Result = GDataGDGlobal_definst.GD.ExecuteQueryWithResultNoNbr(sSQL, Rs)
 
-            Case GStock.GDeclaration.EReportLevel.EReason
+            Case GStock.GDeclaration.EReportLevel.EReasonCode
                 ' Reason labels come from the InfoListItem rows of the configured flow-reason
                 ' list.
                 If GGlobal.StockConfig.FlowReasonListCode.Value <> "" Then
@@ -386,11 +389,11 @@ Module GGlobal
         Select Case grp
             ' The *Label levels read the Owner* columns, while ECashDesk, ECashDeskModel, ECompany
             ' and EUser read the Insert* columns.
-            Case GStock.GDeclaration.EReportLevel.EArticleLabel
+            Case GStock.GDeclaration.EReportLevel.EArticle
                 level.SQLToVB(result.rdoColumns("Article_Code").Value)
                 label.Value = Getlabel(grp, level.Value, colLabel)
 
-            Case GStock.GDeclaration.EReportLevel.EDate
+            Case GStock.GDeclaration.EReportLevel.EFlowDate
                 Dim d As New GBasic.gBDate
 
                 d.SQLToVB(result.rdoColumns("FlowDate").Value)
@@ -399,39 +402,39 @@ Module GGlobal
                 level.Value = d.DateFormatStringRevDB
                 label.Value = d.DateFormatString
 
-            Case GStock.GDeclaration.EReportLevel.ECashDeskLabel
+            Case GStock.GDeclaration.EReportLevel.EOwnerCashDeskCode
                 level.SQLToVB(result.rdoColumns("OwnerCashDeskCode").Value)
                 label.Value = Getlabel(grp, level.Value, colLabel)
 
-            Case GStock.GDeclaration.EReportLevel.ECashDeskModelLabel
+            Case GStock.GDeclaration.EReportLevel.EOwnerCashDeskModelCode
                 level.SQLToVB(result.rdoColumns("OwnerCashDeskModelCode").Value)
                 label.Value = Getlabel(grp, level.Value, colLabel)
 
-            Case GStock.GDeclaration.EReportLevel.ECompanyLabel
+            Case GStock.GDeclaration.EReportLevel.EOwnerCompanyCode
                 level.SQLToVB(result.rdoColumns("OwnerCompanyCode").Value)
                 label.Value = Getlabel(grp, level.Value, colLabel)
 
-            Case GStock.GDeclaration.EReportLevel.EUserLabel
+            Case GStock.GDeclaration.EReportLevel.EOwnerUserCode
                 level.SQLToVB(result.rdoColumns("OwnerUserCode").Value)
                 label.Value = Getlabel(grp, level.Value, colLabel)
 
-            Case GStock.GDeclaration.EReportLevel.EReason
+            Case GStock.GDeclaration.EReportLevel.EReasonCode
                 level.SQLToVB(result.rdoColumns("ReasonCode").Value)
                 label.Value = Getlabel(grp, level.Value, colLabel)
 
-            Case GStock.GDeclaration.EReportLevel.ECashDesk
+            Case GStock.GDeclaration.EReportLevel.EInsertCashDeskCode
                 level.SQLToVB(result.rdoColumns("InsertCashDeskCode").Value)
                 label.Value = Getlabel(grp, level.Value, colLabel)
 
-            Case GStock.GDeclaration.EReportLevel.ECashDeskModel
+            Case GStock.GDeclaration.EReportLevel.EInsertCashDeskModelCode
                 level.SQLToVB(result.rdoColumns("InsertCashDeskModelCode").Value)
                 label.Value = Getlabel(grp, level.Value, colLabel)
 
-            Case GStock.GDeclaration.EReportLevel.ECompany
+            Case GStock.GDeclaration.EReportLevel.EInsertCompanyCode
                 level.SQLToVB(result.rdoColumns("InsertCompanyCode").Value)
                 label.Value = Getlabel(grp, level.Value, colLabel)
 
-            Case GStock.GDeclaration.EReportLevel.EUser
+            Case GStock.GDeclaration.EReportLevel.EInsertUserCode
                 level.SQLToVB(result.rdoColumns("InsertUserCode").Value)
                 label.Value = Getlabel(grp, level.Value, colLabel)
 

@@ -70,16 +70,16 @@ Module MReportContingent
         ' 1 when there is no second level, otherwise 2.
         cr.FFormulas(3) = "FNbGrp=" & IIf(report.Level2 = EReportLevel.ENone, 1, 2)
         cr.FFormulas(4) = "FWithDetail='" & IIf(report.WithDetail.Value, "1", "0") & "'"
-        cr.FFormulas(5) = "FIsDate1='" & IIf(report.Level1 = EReportLevel.EDate, "1", "0") & "'"
-        cr.FFormulas(6) = "FIsDate2='" & IIf(report.Level2 = EReportLevel.EDate, "1", "0") & "'"
+        cr.FFormulas(5) = "FIsDate1='" & IIf(report.Level1 = EReportLevel.EFlowDate, "1", "0") & "'"
+        cr.FFormulas(6) = "FIsDate2='" & IIf(report.Level2 = EReportLevel.EFlowDate, "1", "0") & "'"
         cr.FFormulas(7) = "FLTotal='" & GGlobal.UI.GetGlobalMessage(GDeclaration.EGlobalMessage.ETotal) & "'"
         cr.FFormulas(8) = "FLNone='" & _
                 GetMessage(EContingentBook.ENone) & "'"
         With GGlobal.GUIGUIGlobal_definst.GU.Translator
             ' The padding width 27 is the same one used for the filter labels below, so the colons
             ' line up.
-            cr.FFormulas(9) = "FRHStartDate='" & GGlobal.GBasicGBGlobal_definst.GB.Tabul(.GetCleanMessage(.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EStart)), 27) & ": " & report.startDate.DateFormatString & "'"
-            cr.FFormulas(10) = "FRHEndDate='" & .GetCleanMessage(.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EEnd)) & " :  " & report.endDate.DateFormatString & "'"
+            cr.FFormulas(9) = "FRHStartDate='" & GGlobal.GBasicGBGlobal_definst.GB.Tabul(.GetCleanMessage(.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EStartDate)), 27) & ": " & report.startDate.DateFormatString & "'"
+            cr.FFormulas(10) = "FRHEndDate='" & .GetCleanMessage(.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EEndDate)) & " :  " & report.endDate.DateFormatString & "'"
         End With
 
         ' The detail layout needs more header labels and uses its own report file. In the summary
@@ -106,32 +106,32 @@ Module MReportContingent
         GGlobal.ClearReportFilter()
 
         GGlobal.MakeReportFilter(GGlobal.GBasicGBGlobal_definst.GB.Tabul(GStock.GGStock.MMessage.FindMessage(9, _
-                                 GStock.GDeclaration.EReportCriteriaType.EEntityCode), 27) & ": ", _
-                                 EReportCriteriaType.EEntityCode, report)
+                                 GStock.GDeclaration.EReportCriteriaType.EContingent), 27) & ": ", _
+                                 EReportCriteriaType.EContingent, report)
         GGlobal.MakeReportFilter(GGlobal.GBasicGBGlobal_definst.GB.Tabul(GStock.GGStock.MMessage.FindMessage(9, _
-                                 GStock.GDeclaration.EReportCriteriaType.ECashDeskCode), 27) & ": ", _
-                                 EReportCriteriaType.ECashDeskCode, report)
+                                 GStock.GDeclaration.EReportCriteriaType.EInsertCashDeskCode), 27) & ": ", _
+                                 EReportCriteriaType.EInsertCashDeskCode, report)
         GGlobal.MakeReportFilter(GGlobal.GBasicGBGlobal_definst.GB.Tabul(GStock.GGStock.MMessage.FindMessage(9, _
-                                 GStock.GDeclaration.EReportCriteriaType.ECashDeskModelCode), 27) & ": ", _
-                                 EReportCriteriaType.ECashDeskModelCode, report)
+                                 GStock.GDeclaration.EReportCriteriaType.EInsertCashDeskModelCode), 27) & ": ", _
+                                 EReportCriteriaType.EInsertCashDeskModelCode, report)
         GGlobal.MakeReportFilter(GGlobal.GBasicGBGlobal_definst.GB.Tabul(GStock.GGStock.MMessage.FindMessage(9, _
-                                 GStock.GDeclaration.EReportCriteriaType.EUserCode), 27) & ": ", _
-                                 EReportCriteriaType.EUserCode, report)
+                                 GStock.GDeclaration.EReportCriteriaType.EInsertUserCode), 27) & ": ", _
+                                 EReportCriteriaType.EInsertUserCode, report)
         GGlobal.MakeReportFilter(GGlobal.GBasicGBGlobal_definst.GB.Tabul(GStock.GGStock.MMessage.FindMessage(9, _
-                                 GStock.GDeclaration.EReportCriteriaType.ECompanyCode), 27) & ": ", _
-                                 EReportCriteriaType.ECompanyCode, report)
+                                 GStock.GDeclaration.EReportCriteriaType.EInsertCompanyCode), 27) & ": ", _
+                                 EReportCriteriaType.EInsertCompanyCode, report)
         GGlobal.MakeReportFilter(GGlobal.GBasicGBGlobal_definst.GB.Tabul(GStock.GGStock.MMessage.FindMessage(9, _
-                        GStock.GDeclaration.EReportCriteriaType.EB2BCode), 27) & ": ", _
-                        EReportCriteriaType.EB2BCode, report)
+                        GStock.GDeclaration.EReportCriteriaType.EB2B), 27) & ": ", _
+                        EReportCriteriaType.EB2B, report)
         GGlobal.MakeReportFilter(GGlobal.GBasicGBGlobal_definst.GB.Tabul(GStock.GGStock.MMessage.FindMessage(9, _
-                        GStock.GDeclaration.EReportCriteriaType.EPlanningCode), 27) & ": ", _
-                        EReportCriteriaType.EPlanningCode, report)
+                        GStock.GDeclaration.EReportCriteriaType.ECalendar), 27) & ": ", _
+                        EReportCriteriaType.ECalendar, report)
         GGlobal.MakeReportFilter(GGlobal.GBasicGBGlobal_definst.GB.Tabul(GStock.GGStock.MMessage.FindMessage(9, _
-                        GStock.GDeclaration.EReportCriteriaType.EGroupCode), 27) & ": ", _
-                        EReportCriteriaType.EGroupCode, report)
+                        GStock.GDeclaration.EReportCriteriaType.EGroup), 27) & ": ", _
+                        EReportCriteriaType.EGroup, report)
         GGlobal.MakeReportFilter(GGlobal.GBasicGBGlobal_definst.GB.Tabul(GStock.GGStock.MMessage.FindMessage(9, _
-                        GStock.GDeclaration.EReportCriteriaType.EPriceCategoryCode), 27) & ": ", _
-                        EReportCriteriaType.EPriceCategoryCode, report)
+                        GStock.GDeclaration.EReportCriteriaType.EPriceCat), 27) & ": ", _
+                        EReportCriteriaType.EPriceCat, report)
         ' All formulas, the file name and the filters must be set before Action starts the report.
         GGlobal.connectCR(cr)
         cr.Action = 1
@@ -187,15 +187,15 @@ Module MReportContingent
                 " AND (D.CompanyCode = C.ContingentCompanyCode)" & _
                 " WHERE D.CompanyCode" & GGlobal.UI.Company.Code.VBtoSQLEgal & _
                 " AND C.InsertDate >= " & Report.startDate.DateTimeVBtoSQL(GStock.GGStock.BaseType) & _
-                " AND C.InsertDate <= " & Report.endDate.DateTimeVBtoSQL(GStock.GGStock.BaseType) & MakeQueryLimitWithNull(Report, EReportCriteriaType.EEntityCode, "D.Code") & _
-                MakeQueryLimitWithNull(Report, EReportCriteriaType.ECashDeskCode, "C.InsertCashDeskCode") & _
-                MakeQueryLimitWithNull(Report, EReportCriteriaType.ECashDeskModelCode, "C.InsertCashDeskModelCode") & _
-                MakeQueryLimitWithNull(Report, EReportCriteriaType.EUserCode, "C.InsertUserCode") & _
-                MakeQueryLimitWithNull(Report, EReportCriteriaType.ECompanyCode, "C.InsertCompanyCode") & _
-                MakeQueryLimitWithNull(Report, EReportCriteriaType.EB2BCode, "D.B2BCode") & _
-                MakeQueryLimitWithNull(Report, EReportCriteriaType.EPlanningCode, "D.CalendarCode") & _
-                MakeQueryLimitWithNull(Report, EReportCriteriaType.EGroupCode, "D.GroupCode") & _
-                MakeQueryLimitWithNull(Report, EReportCriteriaType.EPriceCategoryCode, "D.PriceCategoryCode")
+                " AND C.InsertDate <= " & Report.endDate.DateTimeVBtoSQL(GStock.GGStock.BaseType) & MakeQueryLimitWithNull(Report, EReportCriteriaType.EContingent, "D.Code") & _
+                MakeQueryLimitWithNull(Report, EReportCriteriaType.EInsertCashDeskCode, "C.InsertCashDeskCode") & _
+                MakeQueryLimitWithNull(Report, EReportCriteriaType.EInsertCashDeskModelCode, "C.InsertCashDeskModelCode") & _
+                MakeQueryLimitWithNull(Report, EReportCriteriaType.EInsertUserCode, "C.InsertUserCode") & _
+                MakeQueryLimitWithNull(Report, EReportCriteriaType.EInsertCompanyCode, "C.InsertCompanyCode") & _
+                MakeQueryLimitWithNull(Report, EReportCriteriaType.EB2B, "D.B2BCode") & _
+                MakeQueryLimitWithNull(Report, EReportCriteriaType.ECalendar, "D.CalendarCode") & _
+                MakeQueryLimitWithNull(Report, EReportCriteriaType.EGroup, "D.GroupCode") & _
+                MakeQueryLimitWithNull(Report, EReportCriteriaType.EPriceCat, "D.PriceCategoryCode")
 
     End Function
     ''' <summary>

@@ -315,15 +315,15 @@ Friend Module MReportFlowBook
 		' WithDetail, FIsDate1 and FIsDate2 are passed as the quoted strings "1" or "0", not
 		' as booleans.
 		cr.FFormulas(6) = "FWithDetail='" & CStr(IIf(report.WithDetail.Value, "1", "0")) & "'"
-		cr.FFormulas(7) = "FIsDate1='" & CStr(IIf(report.Level1 = GStock.GDeclaration.EReportLevel.EDate, "1", "0")) & "'"
-		cr.FFormulas(8) = "FIsDate2='" & CStr(IIf(report.Level2 = GStock.GDeclaration.EReportLevel.EDate, "1", "0")) & "'"
+		cr.FFormulas(7) = "FIsDate1='" & CStr(IIf(report.Level1 = GStock.GDeclaration.EReportLevel.EFlowDate, "1", "0")) & "'"
+		cr.FFormulas(8) = "FIsDate2='" & CStr(IIf(report.Level2 = GStock.GDeclaration.EReportLevel.EFlowDate, "1", "0")) & "'"
 		cr.FFormulas(9) = "FLTotal='" & UI.GetGlobalMessage(GDeclaration.EGlobalMessage.ETotal) & "'"
 
 		cr.FFormulas(10) = "FLNone='" & GetMessage(EFlowBook.ENone) & "'"
 		' The two flow type labels are codes 1 and 2 of the EFlowLabel message family.
-		cr.FFormulas(11) = "FFlowType" & 1 & "='" & GGStock.MMessage.FindMessage(GStock.GDeclaration.EMessageFamily.EFlowLabel, _
+		cr.FFormulas(11) = "FFlowType" & 1 & "='" & GGStock.MMessage.FindMessage(GStock.GDeclaration.EDomain.EFlowType, _
 																			1) & "'"
-		cr.FFormulas(12) = "FFlowType" & 2 & "='" & GGStock.MMessage.FindMessage(GStock.GDeclaration.EMessageFamily.EFlowLabel, _
+		cr.FFormulas(12) = "FFlowType" & 2 & "='" & GGStock.MMessage.FindMessage(GStock.GDeclaration.EDomain.EFlowType, _
 																			2) & "'"
 
 		With GUIGUIGlobal_definst.GU.Translator
@@ -347,21 +347,21 @@ Friend Module MReportFlowBook
 		ClearReportFilter()
 		' Each EFilter message code, from 1 to 14, is paired with the criteria type on the
 		' same line. Changing one side without the other gives a filter the wrong label.
-		MakeReportFilter(GBasicGBGlobal_definst.GB.Tabul(GGStock.MMessage.FindMessage(GStock.GDeclaration.EMessageFamily.EFilter, 1), 27) & ": ", GStock.GDeclaration.EReportCriteriaType.EStockFamily, report)
-		MakeReportFilter(GBasicGBGlobal_definst.GB.Tabul(GGStock.MMessage.FindMessage(GStock.GDeclaration.EMessageFamily.EFilter, 2), 27) & ": ", GStock.GDeclaration.EReportCriteriaType.EArticle, report)
-		MakeReportFilter(GBasicGBGlobal_definst.GB.Tabul(GGStock.MMessage.FindMessage(GStock.GDeclaration.EMessageFamily.EFilter, 3), 27) & ": ", GStock.GDeclaration.EReportCriteriaType.EReason, report)
-		MakeReportFilter(GBasicGBGlobal_definst.GB.Tabul(GGStock.MMessage.FindMessage(GStock.GDeclaration.EMessageFamily.EFilter, 4), 27) & ": ", GStock.GDeclaration.EReportCriteriaType.EUser, report)
-		MakeReportFilter(GBasicGBGlobal_definst.GB.Tabul(GGStock.MMessage.FindMessage(GStock.GDeclaration.EMessageFamily.EFilter, 5), 27) & ": ", GStock.GDeclaration.EReportCriteriaType.ECashDesk, report)
-		MakeReportFilter(GBasicGBGlobal_definst.GB.Tabul(GGStock.MMessage.FindMessage(GStock.GDeclaration.EMessageFamily.EFilter, 6), 27) & ": ", GStock.GDeclaration.EReportCriteriaType.ECashDeskModel, report)
-		MakeReportFilter(GBasicGBGlobal_definst.GB.Tabul(GGStock.MMessage.FindMessage(GStock.GDeclaration.EMessageFamily.EFilter, 7), 27) & ": ", GStock.GDeclaration.EReportCriteriaType.ECompany, report)
+		MakeReportFilter(GBasicGBGlobal_definst.GB.Tabul(GGStock.MMessage.FindMessage(GStock.GDeclaration.EDomain.EFlowBookCriteria, 1), 27) & ": ", GStock.GDeclaration.EReportCriteriaType.EStock, report)
+		MakeReportFilter(GBasicGBGlobal_definst.GB.Tabul(GGStock.MMessage.FindMessage(GStock.GDeclaration.EDomain.EFlowBookCriteria, 2), 27) & ": ", GStock.GDeclaration.EReportCriteriaType.EArticle, report)
+		MakeReportFilter(GBasicGBGlobal_definst.GB.Tabul(GGStock.MMessage.FindMessage(GStock.GDeclaration.EDomain.EFlowBookCriteria, 3), 27) & ": ", GStock.GDeclaration.EReportCriteriaType.EReason, report)
+		MakeReportFilter(GBasicGBGlobal_definst.GB.Tabul(GGStock.MMessage.FindMessage(GStock.GDeclaration.EDomain.EFlowBookCriteria, 4), 27) & ": ", GStock.GDeclaration.EReportCriteriaType.EInsertUserCode, report)
+		MakeReportFilter(GBasicGBGlobal_definst.GB.Tabul(GGStock.MMessage.FindMessage(GStock.GDeclaration.EDomain.EFlowBookCriteria, 5), 27) & ": ", GStock.GDeclaration.EReportCriteriaType.EInsertCashDeskCode, report)
+		MakeReportFilter(GBasicGBGlobal_definst.GB.Tabul(GGStock.MMessage.FindMessage(GStock.GDeclaration.EDomain.EFlowBookCriteria, 6), 27) & ": ", GStock.GDeclaration.EReportCriteriaType.EInsertCashDeskModelCode, report)
+		MakeReportFilter(GBasicGBGlobal_definst.GB.Tabul(GGStock.MMessage.FindMessage(GStock.GDeclaration.EDomain.EFlowBookCriteria, 7), 27) & ": ", GStock.GDeclaration.EReportCriteriaType.EInsertCompanyCode, report)
 
-		MakeReportFilter(GBasicGBGlobal_definst.GB.Tabul(GGStock.MMessage.FindMessage(GStock.GDeclaration.EMessageFamily.EFilter, 8), 27) & ": ", GStock.GDeclaration.EReportCriteriaType.EOwnerUser, report)
-		MakeReportFilter(GBasicGBGlobal_definst.GB.Tabul(GGStock.MMessage.FindMessage(GStock.GDeclaration.EMessageFamily.EFilter, 9), 27) & ": ", GStock.GDeclaration.EReportCriteriaType.EOwnerCashDesk, report)
-		MakeReportFilter(GBasicGBGlobal_definst.GB.Tabul(GGStock.MMessage.FindMessage(GStock.GDeclaration.EMessageFamily.EFilter, 10), 27) & ": ", GStock.GDeclaration.EReportCriteriaType.EOwnerCashDeskModel, report)
-		MakeReportFilter(GBasicGBGlobal_definst.GB.Tabul(GGStock.MMessage.FindMessage(GStock.GDeclaration.EMessageFamily.EFilter, 11), 27) & ": ", GStock.GDeclaration.EReportCriteriaType.EOwnerCompany, report)
-		MakeReportFilter(GBasicGBGlobal_definst.GB.Tabul(GGStock.MMessage.FindMessage(GStock.GDeclaration.EMessageFamily.EFilter, 12), 27) & ": ", GStock.GDeclaration.EReportCriteriaType.EQuantity, report)
-		MakeReportFilter(GBasicGBGlobal_definst.GB.Tabul(GGStock.MMessage.FindMessage(GStock.GDeclaration.EMessageFamily.EFilter, 13), 27) & ": ", GStock.GDeclaration.EReportCriteriaType.ELinkedStock, report)
-		MakeReportFilter(GBasicGBGlobal_definst.GB.Tabul(GGStock.MMessage.FindMessage(GStock.GDeclaration.EMessageFamily.EFilter, 14), 27) & ": ", GStock.GDeclaration.EReportCriteriaType.EType, report)
+		MakeReportFilter(GBasicGBGlobal_definst.GB.Tabul(GGStock.MMessage.FindMessage(GStock.GDeclaration.EDomain.EFlowBookCriteria, 8), 27) & ": ", GStock.GDeclaration.EReportCriteriaType.EOwnerUserCode, report)
+		MakeReportFilter(GBasicGBGlobal_definst.GB.Tabul(GGStock.MMessage.FindMessage(GStock.GDeclaration.EDomain.EFlowBookCriteria, 9), 27) & ": ", GStock.GDeclaration.EReportCriteriaType.EOwnerCashDeskCode, report)
+		MakeReportFilter(GBasicGBGlobal_definst.GB.Tabul(GGStock.MMessage.FindMessage(GStock.GDeclaration.EDomain.EFlowBookCriteria, 10), 27) & ": ", GStock.GDeclaration.EReportCriteriaType.EOwnerCashDeskModelCode, report)
+		MakeReportFilter(GBasicGBGlobal_definst.GB.Tabul(GGStock.MMessage.FindMessage(GStock.GDeclaration.EDomain.EFlowBookCriteria, 11), 27) & ": ", GStock.GDeclaration.EReportCriteriaType.EOwnerCompanyCode, report)
+		MakeReportFilter(GBasicGBGlobal_definst.GB.Tabul(GGStock.MMessage.FindMessage(GStock.GDeclaration.EDomain.EFlowBookCriteria, 12), 27) & ": ", GStock.GDeclaration.EReportCriteriaType.EQuantity, report)
+		MakeReportFilter(GBasicGBGlobal_definst.GB.Tabul(GGStock.MMessage.FindMessage(GStock.GDeclaration.EDomain.EFlowBookCriteria, 13), 27) & ": ", GStock.GDeclaration.EReportCriteriaType.ELinkedStock, report)
+		MakeReportFilter(GBasicGBGlobal_definst.GB.Tabul(GGStock.MMessage.FindMessage(GStock.GDeclaration.EDomain.EFlowBookCriteria, 14), 27) & ": ", GStock.GDeclaration.EReportCriteriaType.EFlowType, report)
 
 		cr.ReportFileName = UI.Config.Report_FlowBookPath
 		connectCR(cr)
@@ -381,9 +381,9 @@ Friend Module MReportFlowBook
 			'make the title depending of the criterias
 			Dim Title As String = UI.GetSingleObjectTypeName(GDeclaration.EObjectType.EFlowBook)
 			' The level enum value is used directly as the message code in the ELevel family.
-			Title &= " " & LCase(GGStock.MMessage.FindMessage(GStock.GDeclaration.EMessageFamily.ELevel, CShort(report.Level1)))
+			Title &= " " & LCase(GGStock.MMessage.FindMessage(GStock.GDeclaration.EDomain.EFlowBookLevel, CShort(report.Level1)))
 			If report.Level2 <> GStock.GDeclaration.EReportLevel.ENone Then
-				Title &= "/ " & LCase(GGStock.MMessage.FindMessage(GStock.GDeclaration.EMessageFamily.ELevel, CShort(report.Level2)))
+				Title &= "/ " & LCase(GGStock.MMessage.FindMessage(GStock.GDeclaration.EDomain.EFlowBookLevel, CShort(report.Level2)))
 			End If
 			GetReportTitle = Title
 		End If
@@ -408,14 +408,14 @@ Friend Module MReportFlowBook
 		GetCriteriaString = Nothing
 		For Each rCrit As GStock.GReportCriteria In report.criteriaList
 			If rCrit.Type = type Then
-				GetCriteriaString &= CStr(IIf(GetCriteriaString = "", "", ",")) & CStr(IIf(rCrit.Comparison = GStock.GDeclaration.EReportComparison.ENotIncluded, "(-)", "")) & rCrit.Val.Value
+				GetCriteriaString &= CStr(IIf(GetCriteriaString = "", "", ",")) & CStr(IIf(rCrit.Comparison = GStock.GDeclaration.EReportComparison.EDiff, "(-)", "")) & rCrit.Val.Value
 			End If
 		Next
 		If GetCriteriaString = "" Then GetCriteriaString = "*"
 	End Function
 
 	Private Function GetMessage(ByVal code As EFlowBook) As String
-		GetMessage = MMessage.FindMessage(GStock.GDeclaration.EMessageFamily.EFlowBook, CShort(code))
+		GetMessage = MMessage.FindMessage(GDeclaration.EGUIStockDomain.EFlowBook, CShort(code))
 	End Function
 
 	''' <summary>
@@ -458,19 +458,19 @@ Friend Module MReportFlowBook
 			" WHERE S.CompanyCode" & UI.Company.Code.VBtoSQLEgal & _
 			" AND F.FlowDate>= " & report.startDate.DateTimeVBtoSQL(GStock.GGStock.BaseType) & _
 			" AND F.FlowDate<= " & report.endDate.DateTimeVBtoSQL(GStock.GGStock.BaseType) & _
-			MakeQueryLimitWithNull(report, GStock.GDeclaration.EReportCriteriaType.EStockFamily, "S.Code") & _
+			MakeQueryLimitWithNull(report, GStock.GDeclaration.EReportCriteriaType.EStock, "S.Code") & _
 			MakeQueryLimitWithNull(report, GStock.GDeclaration.EReportCriteriaType.EArticle, "S.Article_Code") & _
 			MakeQueryLimitWithNull(report, GStock.GDeclaration.EReportCriteriaType.EReason, "F.ReasonCode") & _
-			MakeQueryLimitWithNull(report, GStock.GDeclaration.EReportCriteriaType.ECashDesk, "F.InsertCashDeskCode") & _
-			MakeQueryLimitWithNull(report, GStock.GDeclaration.EReportCriteriaType.ECashDeskModel, "F.InsertCashDeskModelCode") & _
-			MakeQueryLimitWithNull(report, GStock.GDeclaration.EReportCriteriaType.EUser, "F.InsertUserCode") & _
-			MakeQueryLimitWithNull(report, GStock.GDeclaration.EReportCriteriaType.ECompany, "F.InsertCompanyCode") & _
-			MakeQueryLimitWithNull(report, GStock.GDeclaration.EReportCriteriaType.EOwnerCashDesk, "S.OwnerCashDeskCode") & _
-			MakeQueryLimitWithNull(report, GStock.GDeclaration.EReportCriteriaType.EOwnerCashDeskModel, "S.OwnerCashDeskModelCode") & _
-			MakeQueryLimitWithNull(report, GStock.GDeclaration.EReportCriteriaType.EOwnerUser, "S.OwnerUserCode") & _
-			MakeQueryLimitWithNull(report, GStock.GDeclaration.EReportCriteriaType.EOwnerCompany, "S.OwnerCompanyCode") & _
+			MakeQueryLimitWithNull(report, GStock.GDeclaration.EReportCriteriaType.EInsertCashDeskCode, "F.InsertCashDeskCode") & _
+			MakeQueryLimitWithNull(report, GStock.GDeclaration.EReportCriteriaType.EInsertCashDeskModelCode, "F.InsertCashDeskModelCode") & _
+			MakeQueryLimitWithNull(report, GStock.GDeclaration.EReportCriteriaType.EInsertUserCode, "F.InsertUserCode") & _
+			MakeQueryLimitWithNull(report, GStock.GDeclaration.EReportCriteriaType.EInsertCompanyCode, "F.InsertCompanyCode") & _
+			MakeQueryLimitWithNull(report, GStock.GDeclaration.EReportCriteriaType.EOwnerCashDeskCode, "S.OwnerCashDeskCode") & _
+			MakeQueryLimitWithNull(report, GStock.GDeclaration.EReportCriteriaType.EOwnerCashDeskModelCode, "S.OwnerCashDeskModelCode") & _
+			MakeQueryLimitWithNull(report, GStock.GDeclaration.EReportCriteriaType.EOwnerUserCode, "S.OwnerUserCode") & _
+			MakeQueryLimitWithNull(report, GStock.GDeclaration.EReportCriteriaType.EOwnerCompanyCode, "S.OwnerCompanyCode") & _
 			MakeQueryLimitWithNull(report, GStock.GDeclaration.EReportCriteriaType.ELinkedStock, "F.LinkedStock_Code") & _
-			MakeQueryLimitNumeric(report, GStock.GDeclaration.EReportCriteriaType.EType, "F.Type") & _
+			MakeQueryLimitNumeric(report, GStock.GDeclaration.EReportCriteriaType.EFlowType, "F.Type") & _
 			MakeQueryLimitNumeric(report, GStock.GDeclaration.EReportCriteriaType.EQuantity, "F.Quantity")
 
 	End Function

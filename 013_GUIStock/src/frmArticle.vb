@@ -132,7 +132,7 @@ Public Partial Class frmArticle
         If Modify And AllowUpd Then
 
             'Ask the user for the modification he wants to do
-            If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.EQuestionYesNoCancel) = MsgBoxResult.No Then
+            If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.QuestionDiscardChanges) = MsgBoxResult.No Then
 
                 ' Only a No answer keeps the form open. Yes and Cancel let it close.
                 e.Cancel = True
@@ -155,16 +155,16 @@ Public Partial Class frmArticle
         TR = GGlobal.GUIGUIGlobal_definst.GU.Translator
 
         'Set the name of buttons
-        Me.cmdOK.Text = TR.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EOKMessage)
-        Me.cmdCancel.Text = TR.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECancelMessage)
+        Me.cmdOK.Text = TR.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EOK)
+        Me.cmdCancel.Text = TR.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECancel)
 
         Me.fraTicketList.Text = GGlobal.UI.GetGlobalMessage(GDeclaration.EGlobalMessage.ETickets)
         Me.cmdEdit.Text = TR.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EEditMessage)
-        Me.cmdAdd.Text = TR.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EAddMessage)
+        Me.cmdAdd.Text = TR.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EAdd)
 
-        Me.fraIdentification.Text = TR.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECommonPropertiesMessage)
-        Me.lblCode.Text = TR.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECodeMessage)
-        Me.lblLabel.Text = TR.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ELabelMessage)
+        Me.fraIdentification.Text = TR.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EIdentification)
+        Me.lblCode.Text = TR.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECode)
+        Me.lblLabel.Text = TR.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ELabel)
 
         Me.TL.Columns(CSFTYE).Caption = GGlobal.UI.GetGlobalMessage(GDeclaration.EGlobalMessage.ESaleFlowType)
         Me.TL.Columns(CTKCODE).Caption = GGlobal.UI.GetGlobalMessage(GDeclaration.EGlobalMessage.ETicket)

@@ -47,7 +47,7 @@ Friend Class frmArticleList
 		Dim row As Integer
 		
 		Valid = True
-		If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.EDelete) = MsgBoxResult.Yes Then
+		If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.EDeleteConfirm) = MsgBoxResult.Yes Then
 			Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
 			' Deletion stops at the first failure, and rows already deleted stay deleted. The
 			' error is shown once and the list is refreshed in every case.
@@ -227,8 +227,8 @@ Friend Class frmArticleList
 	Private Sub InitGrid()
 		Dim VIA As C1.Win.C1TrueDBGrid.ValueItem
 		
-		MyList.MultipleSelect = True
 		MyList.List = TDBGrid1
+		MyList.MultipleSelect = True
 		TL = MyList.List
 		MyList.Req = GStock.GGStock.MakeQueryUnicode(MakeReq)
 		

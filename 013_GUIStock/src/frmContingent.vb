@@ -163,12 +163,12 @@ Public Class frmContingent
         Dim mVarMsg As GUI.GTranslator
         Me.Text = GGlobal.UI.GetFormTitle(GData.GDeclaration.EObjectType.EContingent, contingent.Code.Value)
         mVarMsg = GGlobal.GU.Translator
-        Me.cmdOK.Text = mVarMsg.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.GBCOK)
-        Me.cmdCancel.Text = mVarMsg.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.GBCCancel)
-        Me.CmdDelete.Text = mVarMsg.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.GBCDelete)
-        Me.fraIdentification.Text = mVarMsg.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.GBFIdentification)
-        Me.lblCode.Text = mVarMsg.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.GBLCode)
-        Me.lblLabel.Text = mVarMsg.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.GBLLabel)
+        Me.cmdOK.Text = mVarMsg.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EOK)
+        Me.cmdCancel.Text = mVarMsg.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECancel)
+        Me.CmdDelete.Text = mVarMsg.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EDelete)
+        Me.fraIdentification.Text = mVarMsg.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EIdentification)
+        Me.lblCode.Text = mVarMsg.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECode)
+        Me.lblLabel.Text = mVarMsg.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ELabel)
         Me.lblB2B.Text = GetMessage(EContingent.ElblB2B)
         Me.lblCalendar.Text = GetMessage(EContingent.ElblCalendar)
         Me.lblGroup.Text = GetMessage(EContingent.ElblGroup)
@@ -179,7 +179,7 @@ Public Class frmContingent
         Me.BtnDay.Text = GetMessage(EContingent.EbtnDay)
         Me.BtnPeriod.Text = GetMessage(EContingent.EbtnPeriod)
         Me.BtnPerformance.Text = GetMessage(EContingent.EbtnPerformance)
-        Me.TabControl1.TabPages(0).Text = mVarMsg.GetCleanMessage(mVarMsg.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.GBTStandard))
+        Me.TabControl1.TabPages(0).Text = mVarMsg.GetCleanMessage(mVarMsg.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGeneral))
         Me.TabControl1.TabPages(1).Text = GetMessage(EContingent.ETabFlow)
 
         Me.TdbGrid1.Columns(CFLOWDATE).Caption = GetMessage(EContingent.ECFLOWDATE)
@@ -469,7 +469,7 @@ Public Class frmContingent
         Dim vD As Date
         ' A negative Bookmark means no row is selected.
         If TdbGrid1.Bookmark >= 0 Then
-            If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.EMDeleteElement) = MsgBoxResult.Yes Then
+            If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.EDeleteConfirm) = MsgBoxResult.Yes Then
 
                 ' The date is parsed back from the text written by CStr in LoadGrid. Both
                 ' conversions use the current culture.

@@ -52,15 +52,15 @@ Public Class frmContingentList
     End Sub
     Private Sub LoadMessage()
         Me.Text = GGlobal.UI.GetFormListTitle(GDeclaration.EObjectType.EContingent)
-        Me.cmdOpen.Text = GGlobal.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.GOpenMenu)
-        Me.cmdNew.Text = GGlobal.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.GNewMenu)
-        Me.CmdDelete.Text = GGlobal.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.GDeleteMenu)
-        Me.cmdClose.Text = GGlobal.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.GClose)
+        Me.cmdOpen.Text = GGlobal.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EOpen)
+        Me.cmdNew.Text = GGlobal.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ENew)
+        Me.CmdDelete.Text = GGlobal.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EDelete)
+        Me.cmdClose.Text = GGlobal.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EClose)
         Me.cmdCreateFrom.Text = GGlobal.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.GCreateFrom)
          
          
-        Me.TDBGrid1.Columns(CCODE).Caption = GGlobal.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(GGlobal.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.GCodeLabel))
-        Me.TDBGrid1.Columns(CLABEL).Caption = GGlobal.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(GGlobal.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.GLabelLabel))
+        Me.TDBGrid1.Columns(CCODE).Caption = GGlobal.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(GGlobal.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECode))
+        Me.TDBGrid1.Columns(CLABEL).Caption = GGlobal.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(GGlobal.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ELabel))
 
         Me.TDBGrid1.Columns(CQUANTITY).Caption = GGlobal.UI.GetGlobalMessage(GDeclaration.EGlobalMessage.EQuantity)
 
@@ -78,8 +78,8 @@ Public Class frmContingentList
         Return GGlobal.MMessage.FindMessage(13, CShort(code))
     End Function
     Private Sub InitGrid()
-        MyList.MultipleSelect = True
         MyList.List = Me.TDBGrid1
+        MyList.MultipleSelect = True
         TL = MyList.List
         ' On first load ColOrder is 0 and DescOrder is False, so the list opens sorted by Code
         ' ascending.

@@ -8,9 +8,9 @@ Imports VB = Microsoft.VisualBasic
 Imports GUI.GUIGlobal
 Imports System.ComponentModel
 
-Imports GStock.GGlobal
+Imports GStock.GGStock
 Imports GUI.GGlobal
-Imports GData.GGlobal
+Imports GData.GDataGlobal
 
 
 
@@ -41,15 +41,15 @@ Public Class frmContingentReport
 
     Private Sub LoadMessage()
 
-        Me.Text = UI.GetFormTitle(EObjectType.EContingentBook, report.Code.Value)
+        Me.Text = UI.GetFormTitle(GDeclaration.EObjectType.EContingentBook, report.Code.Value)
         With GU.Translator
-            fraPeriod.Text = .GetCleanMessage(.GetGlobalMessage(EGGUIDglobalMessages.ESalesPeriode))
+            fraPeriod.Text = .GetCleanMessage(.GetGlobalMessage(EGGUIDglobalMessages.EPeriodField))
             cmdDisplay.Text = .GetGlobalMessage(EGGUIDglobalMessages.ECmdDisplay)
-            cmdCancel.Text = .GetGlobalMessage(EGGUIDglobalMessages.ECmdCancel)
+            cmdCancel.Text = .GetGlobalMessage(EGGUIDglobalMessages.ECancel)
             cmdSave.Text = .GetGlobalMessage(EGGUIDglobalMessages.ECmdSave)
-            cmdNew.Text = .GetGlobalMessage(EGGUIDglobalMessages.ECmdNew)
-            cmdDelete.Text = .GetGlobalMessage(EGGUIDglobalMessages.ECmdDelete)
-            cmdOpen.Text = .GetGlobalMessage(EGGUIDglobalMessages.ECmdOpen)
+            cmdNew.Text = .GetGlobalMessage(EGGUIDglobalMessages.ENew)
+            cmdDelete.Text = .GetGlobalMessage(EGGUIDglobalMessages.EDelete)
+            cmdOpen.Text = .GetGlobalMessage(EGGUIDglobalMessages.EOpen)
             lblStartDate.Text = .GetGlobalMessage(EGGUIDglobalMessages.EStartDate)
             lblEndDate.Text = .GetGlobalMessage(EGGUIDglobalMessages.EEndDate)
             chkWithDetail.Text = GetMessage(EfrmContingentBook.EchkWithDetail)
@@ -137,7 +137,7 @@ Public Class frmContingentReport
         ' never moved, and the Equal items end up in reverse order.
         For i As Integer = 2 To criteriaCollection.Count
             criteria = criteriaCollection.Item(i)
-            If criteria.Comparison = GStock.GDeclaration.EReportComparison.EEqual Then
+            If criteria.Comparison = GStock.GDeclaration.EReportComparison.EEgal Then
                 criteriaCollection.Remove(i)
                 criteriaCollection.Add(criteria, , 1)
             End If
@@ -172,7 +172,7 @@ Public Class frmContingentReport
             .ValueItems.Validate = False
             .ValueItems.CycleOnClick = False
             .ValueItems.Presentation = C1.Win.C1TrueDBGrid.PresentationEnum.Normal
-            TCode = GStock.GGStock.MMessage.FindFirstMessage(EGStockMessageType.ECriteriaComparison, aa)
+            TCode = GStock.GGStock.MMessage.FindFirstMessage(EDomain.EReportComparison, aa)
             Do While TCode
                 item = New C1.Win.C1TrueDBGrid.ValueItem
                 ' Codes are stored as strings to match the CStr values written by FillGridLine, so
@@ -187,7 +187,7 @@ Public Class frmContingentReport
 
         With List.Columns([CTYPE]).ValueItems
             .Translate = True
-            TCode = GStock.GGStock.MMessage.FindFirstMessage(EGStockMessageType.ReportCriteriaType, aa)
+            TCode = GStock.GGStock.MMessage.FindFirstMessage(EDomain.EContingentBookCriteria, aa)
             Do While TCode
                 item = New C1.Win.C1TrueDBGrid.ValueItem
                 item.Value = CStr(aa.Code)
@@ -206,14 +206,14 @@ Public Class frmContingentReport
         With lstLevel1
             .DatabaseName = GStock.GGStock.MMessage.Source
             .Language = GB.Language
-            .Domain = CStr(EGStockMessageType.EReportLevel)
-            .BoundText = CStr(EReportLevel.ESeller)
+            .Domain = CStr(EDomain.EContingentBookLevel)
+            .BoundText = CStr(EReportLevel.EInsertUserCode)
         End With
         With lstLevel2
             .DatabaseName = GStock.GGStock.MMessage.Source
             .Language = GB.Language
-            .Domain = CStr(EGStockMessageType.EReportLevel)
-            .BoundText = CStr(EReportLevel.ESeller)
+            .Domain = CStr(EDomain.EContingentBookLevel)
+            .BoundText = CStr(EReportLevel.EInsertUserCode)
         End With
 
 
@@ -233,8 +233,8 @@ Public Class frmContingentReport
 
     Private Sub cmdNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdNew.Click
         Dim reportCriteria As New GStock.GReportCriteria
-        reportCriteria.Type = EReportCriteriaType.ENothing
-        reportCriteria.Comparison = GStock.GDeclaration.EReportComparison.EEqual
+        reportCriteria.Type = EReportCriteriaType.ENone
+        reportCriteria.Comparison = GStock.GDeclaration.EReportComparison.EEgal
         reportCriteria.Val.Value = ""
         reportCriteria.Name.Value = ""
 
@@ -285,7 +285,7 @@ Public Class frmContingentReport
         On Error GoTo Err
 
         index = List.Bookmark
-        If GMessageBox.Display(ETypeMessageBox.EInformation) = MsgBoxResult.Yes Then
+        If GUI.GMessageBox.Display(ETypeMessageBox.EDeleteConfirm) = MsgBoxResult.Yes Then
             nbList = nbList - 1
             If nbList <> 0 Then
                 Call List.Update()
@@ -354,15 +354,15 @@ Err:
         rowColor = System.Drawing.ColorTranslator.ToOle(System.Drawing.Color.Blue)
         ' Equal and any unlisted comparison keep the default blue.
         Select Case CInt(XTab.Value(e.Row, CCOMPARISON))
-            Case EReportComparison.ELess
+            Case EReportComparison.ELower
                 rowColor = System.Drawing.ColorTranslator.ToOle(System.Drawing.Color.Red)
             Case EReportComparison.EGreater
                 rowColor = System.Drawing.ColorTranslator.ToOle(System.Drawing.Color.Magenta)
-            Case EReportComparison.EEqualLess
+            Case EReportComparison.ELowerEgal
                 rowColor = System.Drawing.ColorTranslator.ToOle(System.Drawing.Color.FromArgb(-4177920))
-            Case EReportComparison.EEqualGreater
+            Case EReportComparison.EGreaterEgal
                 rowColor = System.Drawing.ColorTranslator.ToOle(System.Drawing.Color.FromArgb(-16744448))
-            Case EReportComparison.ENoEqual
+            Case EReportComparison.EDiff
                 rowColor = System.Drawing.ColorTranslator.ToOle(System.Drawing.Color.FromArgb(-16744320))
         End Select
         e.CellStyle.ForeColor = System.Drawing.ColorTranslator.FromOle(rowColor)

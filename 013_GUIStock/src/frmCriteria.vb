@@ -108,8 +108,8 @@ Friend Class frmCriteria
 	Private Sub LoadMessage()
 		' Description :
 		' Chargement des messages uniques
-        cmdOK.Text = GGlobal.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EUIGma_OK)
-        cmdCancel.Text = GGlobal.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EUIGma_Cancel)
+        cmdOK.Text = GGlobal.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EOK)
+        cmdCancel.Text = GGlobal.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECancel)
 
 
 		Me.Text = GGlobal.MMessage.FindMessage(4, frmCriteria.EfrmCriteria.ETitle)
@@ -117,8 +117,8 @@ Friend Class frmCriteria
 		LabelValue.Text = GGlobal.MMessage.FindMessage(4, frmCriteria.EfrmCriteria.ElblVal)
 		LabelCriteria.Text = GGlobal.MMessage.FindMessage(4, frmCriteria.EfrmCriteria.ElblCriteria)
 
-        _trueMessage = GGlobal.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(GGlobal.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EUIGma_True))
-        _falseMessage = GGlobal.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(GGlobal.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EUIGma_False))
+        _trueMessage = GGlobal.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(GGlobal.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGDTrue))
+        _falseMessage = GGlobal.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(GGlobal.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGDFalse))
 
         _colCodeMessage = GGlobal.MMessage.FindMessage(4, EfrmCriteria.EColCode)
         _colNameMessage = GGlobal.MMessage.FindMessage(4, EfrmCriteria.EColName)
@@ -142,16 +142,16 @@ Friend Class frmCriteria
         Dim obj As OneToOneRelationStruct
         obj = New OneToOneRelationStruct(GStock.GDeclaration.EReportComparison.EEgal, GGStock.MMessage.FindMessage(4, 1))
         cmbEgality.Items.Add(obj)
-        obj = New OneToOneRelationStruct(GStock.GDeclaration.EReportComparison.ENone, GGStock.MMessage.FindMessage(4, 2))
+        obj = New OneToOneRelationStruct(GStock.GDeclaration.EReportComparison.EDiff, GGStock.MMessage.FindMessage(4, 2))
         cmbEgality.Items.Add(obj)
-        If (type = GStock.GDeclaration.EReportCriteriaType.ENumeric) Then
-            obj = New OneToOneRelationStruct(GStock.GDeclaration.EReportComparison.EInfAndEgal, GGStock.MMessage.FindMessage(4, 3))
+        If (type = GStock.GDeclaration.EReportCriteriaType.EQuantity) Then
+            obj = New OneToOneRelationStruct(GStock.GDeclaration.EReportComparison.ELowerEgal, GGStock.MMessage.FindMessage(4, 6))
             cmbEgality.Items.Add(obj)
-            obj = New OneToOneRelationStruct(GStock.GDeclaration.EReportComparison.ESupAndEgal, GGStock.MMessage.FindMessage(4, 5))
+            obj = New OneToOneRelationStruct(GStock.GDeclaration.EReportComparison.EGreaterEgal, GGStock.MMessage.FindMessage(4, 5))
             cmbEgality.Items.Add(obj)
-            obj = New OneToOneRelationStruct(GStock.GDeclaration.EReportComparison.EInf, GGStock.MMessage.FindMessage(4, 4))
+            obj = New OneToOneRelationStruct(GStock.GDeclaration.EReportComparison.ELower, GGStock.MMessage.FindMessage(4, 4))
             cmbEgality.Items.Add(obj)
-            obj = New OneToOneRelationStruct(GStock.GDeclaration.EReportComparison.ESup, GGStock.MMessage.FindMessage(4, 6))
+            obj = New OneToOneRelationStruct(GStock.GDeclaration.EReportComparison.EGreater, GGStock.MMessage.FindMessage(4, 3))
             cmbEgality.Items.Add(obj)
         End If
     End Sub
@@ -291,14 +291,14 @@ Friend Class frmCriteria
         ' Description :
         ' Retourne la valeur du premier code boolean (Vrai ou "Recette")
 
-        Return If(Criteria.Type = GStock.GDeclaration.EReportCriteriaType.EBoolean, CStr(GStock.GDeclaration.EBoolean.EVrai), String.Empty)
+        Return If(Criteria.Type = GStock.GDeclaration.EReportCriteriaType.EFlowType, CStr(GStock.GDeclaration.EFlowType.ESale), String.Empty)
     End Function
     '-------------------------------------------------------------------------------------------------------------
     Private Function GetSecondBooleanCode() As String
         ' Description :
         ' Retourne la valeur du deuxieme code boolean (Faux ou "Dépense")
 
-        Return If(Criteria.Type = GStock.GDeclaration.EReportCriteriaType.EBoolean, CStr(GStock.GDeclaration.EBoolean.EFaux), String.Empty)
+        Return If(Criteria.Type = GStock.GDeclaration.EReportCriteriaType.EFlowType, CStr(GStock.GDeclaration.EFlowType.EManagement), String.Empty)
     End Function
     Private Property Criteria() As GReportCriteria
         Get
@@ -334,14 +334,14 @@ Friend Class frmCriteria
             code = Nothing
 
             Select Case Criteria.Type
-                Case GStock.GDeclaration.EReportCriteriaType.ENumeric 'Valeur
+                Case GStock.GDeclaration.EReportCriteriaType.EQuantity 'Valeur
                     ' An empty numeric value is shown as "0".
                     code = "0"
                     If Not String.IsNullOrEmpty(Criteria.Val.Value) Then
                         code = Criteria.Val.Value
                     End If
                     mskNumeric.Text = code
-                Case GStock.GDeclaration.EReportCriteriaType.EBoolean 'Recette, Depense
+                Case GStock.GDeclaration.EReportCriteriaType.EFlowType 'Recette, Depense
                     code = GetFirstBooleanCode()
                     If Not String.IsNullOrEmpty(Criteria.Val.Value) Then
                         code = Criteria.Val.Value
@@ -355,7 +355,7 @@ Friend Class frmCriteria
                     RadioButtonChoiceOne.Checked = Not RadioButtonChoiceTwo.Checked
 
 
-                    If Criteria.Type = GStock.GDeclaration.EReportCriteriaType.EBoolean Then
+                    If Criteria.Type = GStock.GDeclaration.EReportCriteriaType.EFlowType Then
                         RadioButtonChoiceOne.Text = GGStock.MMessage.FindMessage(5, 1)
                         RadioButtonChoiceTwo.Text = GGStock.MMessage.FindMessage(5, 2)
                     Else
@@ -400,22 +400,22 @@ Friend Class frmCriteria
 
         Dim itemList As GItemList = Nothing
         Select Case Criteria.Type
-            Case GStock.GDeclaration.EReportCriteriaType.EActivity, GStock.GDeclaration.EReportCriteriaType.EShift 'Activité, horaire
+            Case GStock.GDeclaration.EReportCriteriaType.EInsertCashDeskCode, GStock.GDeclaration.EReportCriteriaType.EOwnerCashDeskCode 'Activité, horaire
                 itemList = GData.GCashDesk.MakeItemListWithoutCode(GGlobal.UI.Company, False)
-            Case GStock.GDeclaration.EReportCriteriaType.EActivityRef, GStock.GDeclaration.EReportCriteriaType.EShiftRef 'Typologie Activité, horaire
+            Case GStock.GDeclaration.EReportCriteriaType.EInsertCashDeskModelCode, GStock.GDeclaration.EReportCriteriaType.EOwnerCashDeskModelCode 'Typologie Activité, horaire
                 itemList = GData.GCashDeskModel.MakeItemListWithoutCode(GGlobal.UI.Company, False)
-            Case GStock.GDeclaration.EReportCriteriaType.EPerson, GStock.GDeclaration.EReportCriteriaType.EPersonRef 'Personnel, typologie Personnel
+            Case GStock.GDeclaration.EReportCriteriaType.EInsertUserCode, GStock.GDeclaration.EReportCriteriaType.EOwnerUserCode 'Personnel, typologie Personnel
                 itemList = GData.GCashier.MakeItemListWithoutCode(GGlobal.UI.Company.Code, False)
-            Case GStock.GDeclaration.EReportCriteriaType.ECustomer
+            Case GStock.GDeclaration.EReportCriteriaType.EB2B
                 itemList = GData.GContractCustomer.MakeItemListWithoutCode(GGlobal.UI.Company, False)
-            Case GStock.GDeclaration.EReportCriteriaType.EPeriod
+            Case GStock.GDeclaration.EReportCriteriaType.ECalendar
                 ' Work-day entries come first, followed by the calendar entries appended to the
                 ' same list.
                 itemList = GData.GCalendar.MakeItemList(GGlobal.UI.Company, GData.GDeclaration.ECalendarType.EWorkDay)
                 itemList.AddRange(GData.GCalendar.MakeItemList(GGlobal.UI.Company, GData.GDeclaration.ECalendarType.ECalendar))
-            Case GStock.GDeclaration.EReportCriteriaType.ECustomerGroup
+            Case GStock.GDeclaration.EReportCriteriaType.EGroup
                 itemList = GData.GGroup.MakeItemListWithoutCode(GGlobal.UI.Company, GData.GDeclaration.EGroupTypeCode.EContractRule, False)
-            Case GStock.GDeclaration.EReportCriteriaType.EPriceGroup
+            Case GStock.GDeclaration.EReportCriteriaType.EPriceCat
                 itemList = GData.GPriceGroup.MakeItemListWithoutCode(GGlobal.UI.Company, False)
             Case Else
                 itemList = MakeItemListStock()
@@ -435,7 +435,7 @@ Friend Class frmCriteria
         Dim itemList As New GItemList(False)
 
         Select Case Criteria.Type
-            Case GStock.GDeclaration.EReportCriteriaType.EStock, GStock.GDeclaration.EReportCriteriaType.EStockSimulation 'article
+            Case GStock.GDeclaration.EReportCriteriaType.EStock, GStock.GDeclaration.EReportCriteriaType.ELinkedStock 'article
                 ' Codes are trimmed in SQL so they match the trimmed codes read back from
                 ' Criteria.Val.
                 sql = "SELECT ltrim(rtrim(Code)) as tCode, Label as TLabel"
@@ -443,7 +443,7 @@ Friend Class frmCriteria
                 sql = sql & " WHERE CompanyCode" & GGlobal.UI.Company.Code.VBtoSQLEgal
                 ret = GGStock.ExecuteQueryWithResultNoNbr(sql, rs)
 
-            Case GStock.GDeclaration.EReportCriteriaType.EFlowReason 'raison mouvement
+            Case GStock.GDeclaration.EReportCriteriaType.EReason 'raison mouvement
                 sql = "SELECT ltrim(rtrim(Code)) as tCode, Label As tLabel"
                 sql = sql & " FROM InfoListItem"
                 sql = sql & " WHERE CompanyCode" & GGlobal.StockConfig.FlowReasonListCompanyCode.VBtoSQLEgal
@@ -457,7 +457,7 @@ Friend Class frmCriteria
                 ret = GGStock.ExecuteQueryWithResultNoNbr(sql, rs)
 
             ' Lists every company, with no company filter.
-            Case GStock.GDeclaration.EReportCriteriaType.ECompany, GStock.GDeclaration.EReportCriteriaType.ECompanyWithHeading 'société, famille
+            Case GStock.GDeclaration.EReportCriteriaType.EInsertCompanyCode, GStock.GDeclaration.EReportCriteriaType.EOwnerCompanyCode 'société, famille
                 sql = "SELECT ltrim(rtrim(Code)) as tCode, Name As tLabel"
                 sql = sql & " FROM Company"
                 ret = GGlobal.GDataGDGlobal_definst.GD.ExecuteQueryWithResultNoNbr(sql, rs)
@@ -468,7 +468,7 @@ Friend Class frmCriteria
                 sql = sql & " WHERE CompanyCode" & GGlobal.UI.Company.Code.VBtoSQLEgal
                 ret = GGStock.ExecuteQueryWithResultNoNbr(sql, rs)
 
-            Case GStock.GDeclaration.EReportCriteriaType.EPerson, GStock.GDeclaration.EReportCriteriaType.EActivity, GStock.GDeclaration.EReportCriteriaType.EActivityRef, GStock.GDeclaration.EReportCriteriaType.ENumeric, GStock.GDeclaration.EReportCriteriaType.EBoolean  '  Ces cases  à ignorer 
+            Case GStock.GDeclaration.EReportCriteriaType.EInsertUserCode, GStock.GDeclaration.EReportCriteriaType.EInsertCashDeskCode, GStock.GDeclaration.EReportCriteriaType.EInsertCashDeskModelCode, GStock.GDeclaration.EReportCriteriaType.EQuantity, GStock.GDeclaration.EReportCriteriaType.EFlowType  '  Ces cases  à ignorer 
 
         End Select
 
@@ -769,13 +769,54 @@ Friend Class frmCriteria
     Private Function GetCriteriaType(ByVal reportCriteria As String) As EfrmType
         Dim res As EfrmType = EfrmType.EBoolean
         Select Case reportCriteria
-            Case CStr(GStock.GDeclaration.EReportCriteriaType.ENumeric)
+            Case CStr(GStock.GDeclaration.EReportCriteriaType.EQuantity)
                 res = EfrmType.ENumeric
-            Case CStr(GStock.GDeclaration.EReportCriteriaType.EBoolean)
+            Case CStr(GStock.GDeclaration.EReportCriteriaType.EFlowType)
                 res = EfrmType.EBoolean
             Case Else
                 res = EfrmType.EList
         End Select
         Return res
     End Function
+
+    ''' <summary>
+    ''' Selects the entry of the combo whose value is value (a criterion type or a comparison); none
+    ''' when the combo has no such entry.
+    ''' </summary>
+    Private Sub SelectItem(ByVal combo As ComboBox, ByVal value As Object)
+        For Each item As OneToOneRelationStruct In combo.Items
+            If CInt(item.Value) = CInt(value) Then
+                combo.SelectedItem = item
+                Return
+            End If
+        Next
+        combo.SelectedIndex = -1
+    End Sub
+
+    ''' <summary>
+    ''' Another criterion type drops the value entered for the former one and shows the editor and
+    ''' the comparisons of the new type.
+    ''' </summary>
+    Private Sub cmbCriteria_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+        If _firstPresentation OrElse cmbCriteria.SelectedItem Is Nothing Then Return
+        Dim type As GStock.GDeclaration.EReportCriteriaType = CInt(CType(cmbCriteria.SelectedItem, OneToOneRelationStruct).Value)
+        If type = Criteria.Type Then Return
+        Criteria.Type = type
+        Criteria.Val.Value = String.Empty
+        Call LoadcmbEgality(type)
+        Criteria = Criteria
+    End Sub
+
+    Private Sub cmbEgality_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+        If Criteria Is Nothing OrElse cmbEgality.SelectedItem Is Nothing Then Return
+        Criteria.Comparison = CInt(CType(cmbEgality.SelectedItem, OneToOneRelationStruct).Value)
+        Call UpdateContext()
+    End Sub
+
+    ''' <summary>
+    ''' The selected rows are greyed like the source rows while PanelLists is disabled.
+    ''' </summary>
+    Private Sub GridViewSelected_CustomDrawCell(ByVal sender As Object, ByVal e As DevExpress.XtraGrid.Views.Base.RowCellCustomDrawEventArgs)
+        GridViewToSelect_CustomDrawCell(sender, e)
+    End Sub
 End Class

@@ -36,8 +36,8 @@ Public Class frmFlow
 
         Sql = "SELECT ltrim(rtrim(Code)) as CCode,Code+' '+Label As CodeLabel"
         Sql &= " FROM InfoListItem"
-        Sql &= " WHERE CompanyCode" & VBtoSQLEgal(GGlobal.StockConfig.FlowReasonListCompanyCode)
-        Sql &= " AND InfoList_Code" & VBtoSQLEgal(GGlobal.StockConfig.FlowReasonListCode)
+        Sql &= " WHERE CompanyCode" & GGlobal.StockConfig.FlowReasonListCompanyCode.VBtoSQLEgal
+        Sql &= " AND InfoList_Code" & GGlobal.StockConfig.FlowReasonListCode.VBtoSQLEgal
 
         GcmbReason.DSN = GGlobal.GDataGDGlobal_definst.GD.DSN
         GcmbReason.SQL = Sql
@@ -49,11 +49,11 @@ Public Class frmFlow
 
         Sql = "SELECT ltrim(rtrim(Code)) as CCode,Code+' '+Label As CodeLabel"
         Sql &= " FROM Stock"
-        Sql &= " WHERE CompanyCode" & VbToSqlEgal(GGlobal.UI.Company.Code)
+        Sql &= " WHERE CompanyCode" & GGlobal.UI.Company.Code.VBtoSQLEgal
         ' Offers only other stocks of the same article in the current company.
-        Sql &= " AND Code" & VBtoSQLDiff(stock.Code)
-        Sql &= " AND Stock.Article_CompanyCode" & VBtoSQLEgal(stock.Article_CompanyCode)
-        Sql &= " AND Stock.Article_Code" & VBtoSQLEgal(stock.Article_Code)
+        Sql &= " AND Code" & stock.Code.VBtoSQLDiff
+        Sql &= " AND Stock.Article_CompanyCode" & stock.Article_CompanyCode.VBtoSQLEgal
+        Sql &= " AND Stock.Article_Code" & stock.Article_Code.VBtoSQLEgal
 
         GcmbLinkedStock.DSN = GStock.GGStock.DSN
         GcmbLinkedStock.SQL = GStock.GGStock.MakeQueryUnicode(Sql)
@@ -133,7 +133,7 @@ Public Class frmFlow
                 flow.InsertUserCode.Value = GGlobal.UI.Cashier.Code.Value
                 flow.InsertCashDeskCompanyCode.Value = GGlobal.UI.CashDesk.CompanyCode.Value
                 flow.InsertCashDeskCode.Value = GGlobal.UI.CashDesk.Code.Value
-                flow.Type = GStock.GDeclaration.EFlowType.EInsert
+                flow.Type = GStock.GDeclaration.EFlowType.EManagement
                 flow.FlowDate.Value = Now
             End If
             DialogResult = Windows.Forms.DialogResult.OK

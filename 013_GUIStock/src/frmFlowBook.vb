@@ -59,11 +59,11 @@ Public Class frmFlowBook
             fraPeriod.Text = .GetCleanMessage(.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EPeriodField))
 
             cmdDisplay.Text = .GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECmdDisplay)
-            cmdCancel.Text = .GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECmdCancel)
+            cmdCancel.Text = .GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECancel)
             cmdSave.Text = .GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECmdSave)
-            cmdNew.Text = .GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECmdNew)
-            cmdDelete.Text = .GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECmdDelete)
-            cmdOpen.Text = .GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECmdOpen)
+            cmdNew.Text = .GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ENew)
+            cmdDelete.Text = .GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EDelete)
+            cmdOpen.Text = .GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EOpen)
 
             lblStartDate.Text = .GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EStartDate)
             lblEndDate.Text = .GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EEndDate)
@@ -117,7 +117,7 @@ Public Class frmFlowBook
             Me.lstLevel1.BoundText = .Level1
             ' A stored NoLevel is shown as level 1, so saving unchanged stores NoLevel again
             ' through InitReport.
-            Me.lstLevel2.BoundText = VB.IIf(.Level2 = GStock.GDeclaration.EReportLevel.NoLevel, .Level1, .Level2)
+            Me.lstLevel2.BoundText = VB.IIf(.Level2 = GStock.GDeclaration.EReportLevel.ENone, .Level1, .Level2)
             Me.mskStartDate.Text = .startDate.DateFormatString
             Me.mskEndDate.Text = .endDate.DateFormatString
         End With
@@ -163,7 +163,7 @@ Public Class frmFlowBook
             .Level2 = CType(lstLevel2.BoundText, GStock.GDeclaration.EReportLevel)
 
             .WithDetail.Value = chkWithDetail.Checked
-            .Type = GStock.GDeclaration.EReportType.FlowBook
+            .Type = GStock.GDeclaration.EReportType.EFlowBook
             .startDate.Value = mskStartDate.Text
             .endDate.Value = mskEndDate.Text
 
@@ -174,7 +174,7 @@ Public Class frmFlowBook
 
             ' When both levels are equal, the second level is stored as NoLevel. The load step
             ' maps it back in the other direction.
-            If .Level1 = .Level2 Then .Level2 = GStock.GDeclaration.EReportLevel.NoLevel
+            If .Level1 = .Level2 Then .Level2 = GStock.GDeclaration.EReportLevel.ENone
 
         End With
     End Sub
@@ -191,7 +191,7 @@ Public Class frmFlowBook
         ' EqualTo items end up in reverse order: [B, A=, C=] becomes [C, A, B].
         For i = 2 To criteriaList.Count
             criteria = criteriaList.Item(i)
-            If criteria.Comparison = GStock.GDeclaration.EReportComparison.EqualTo Then
+            If criteria.Comparison = GStock.GDeclaration.EReportComparison.EEgal Then
                 criteriaList.Remove(i)
                 criteriaList.Add(criteria, , 1)
             End If
@@ -244,7 +244,7 @@ Public Class frmFlowBook
 			.ValueItems.Presentation = C1.Win.C1TrueDBGrid.PresentationEnum.Normal
             ' Value items map the code string held in XTab to its message text. FillGridLine must
             ' keep writing codes with CStr so the lookup matches.
-            ret = GStock.GGStock.MMessage.FindFirstMessage(GStock.GDeclaration.EStkDomain.EReportComparison, msg)
+            ret = GStock.GGStock.MMessage.FindFirstMessage(GStock.GDeclaration.EDomain.EReportComparison, msg)
             While ret
                 valueItem = New C1.Win.C1TrueDBGrid.ValueItem
                 valueItem.Value = CStr(msg.Code)
@@ -256,7 +256,7 @@ Public Class frmFlowBook
 
         With Me.List.Columns([CTYPE]).ValueItems
             .Translate = True
-            ret = GStock.GGStock.MMessage.FindFirstMessage(GStock.GDeclaration.EStkDomain.EReportCriteriaType, msg)
+            ret = GStock.GGStock.MMessage.FindFirstMessage(GStock.GDeclaration.EDomain.EFlowBookCriteria, msg)
             While ret
                 valueItem = New C1.Win.C1TrueDBGrid.ValueItem
                 valueItem.Value = CStr(msg.Code)
@@ -278,14 +278,14 @@ Public Class frmFlowBook
         With Me.lstLevel1
 			.DatabaseName = GStock.GGStock.MMessage.Source
             .Language = GGlobal.GBasicGBGlobal_definst.GB.Language
-			.Domain = GStock.GDeclaration.EStkDomain.EReportLevel
+			.Domain = GStock.GDeclaration.EDomain.EFlowBookLevel
             .BoundText = CStr(1)
         End With
 
         With Me.lstLevel2
 			.DatabaseName = GStock.GGStock.MMessage.Source
             .Language = GGlobal.GBasicGBGlobal_definst.GB.Language
-			.Domain = GStock.GDeclaration.EStkDomain.EReportLevel
+			.Domain = GStock.GDeclaration.EDomain.EFlowBookLevel
             .BoundText = CStr(1)
         End With
 
@@ -318,8 +318,8 @@ Public Class frmFlowBook
         Dim criteria As GStock.GReportCriteria = New GStock.GReportCriteria
 
 
-        criteria.Type = GStock.GDeclaration.EReportCriteriaType.Name
-        criteria.Comparison = GStock.GDeclaration.EReportComparison.EqualTo
+        criteria.Type = GStock.GDeclaration.EReportCriteriaType.ENone
+        criteria.Comparison = GStock.GDeclaration.EReportComparison.EEgal
         criteria.Val.Value = System.String.Empty
         criteria.Name.Value = System.String.Empty
 
@@ -467,15 +467,15 @@ ExitSub:
  		    TypeIcp = System.Drawing.ColorTranslator.ToOle(System.Drawing.Color.Blue)
  		    iType = Me.XTab.Value(e.Row, CCOMPARISON)
 
-    		If iType = GStock.GDeclaration.EReportComparison.Different Then
+    		If iType = GStock.GDeclaration.EReportComparison.EDiff Then
     		    TypeIcp = System.Drawing.ColorTranslator.ToOle(System.Drawing.Color.Red)
-    		ElseIf iType = GStock.GDeclaration.EReportComparison.LessThan Then
+    		ElseIf iType = GStock.GDeclaration.EReportComparison.ELower Then
     		    TypeIcp = System.Drawing.ColorTranslator.ToOle(System.Drawing.Color.Magenta)
-    		ElseIf iType = GStock.GDeclaration.EReportComparison.LessOrEqualThan Then
+    		ElseIf iType = GStock.GDeclaration.EReportComparison.ELowerEgal Then
     		    TypeIcp = System.Drawing.ColorTranslator.ToOle(System.Drawing.Color.FromArgb(192, 64, 0))
-    		ElseIf iType = GStock.GDeclaration.EReportComparison.GreaterThan Then
+    		ElseIf iType = GStock.GDeclaration.EReportComparison.EGreater Then
     		    TypeIcp = System.Drawing.ColorTranslator.ToOle(System.Drawing.Color.FromArgb(0, 128, 0))
-    		ElseIf iType = GStock.GDeclaration.EReportComparison.GreaterOrEqualThan Then
+    		ElseIf iType = GStock.GDeclaration.EReportComparison.EGreaterEgal Then
     		    TypeIcp = System.Drawing.ColorTranslator.ToOle(System.Drawing.Color.FromArgb(0, 128, 128))
     		End If
 

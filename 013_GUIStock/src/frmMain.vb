@@ -66,7 +66,7 @@ Friend Class frmMain
     End Sub
 
     Public Sub mnuAbout_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuAbout.Click
-        GGlobal.GUIGUIGlobal_definst.GU.ShowAbout(GPLApplication.ApplicationEnum.STKApplication)
+        GGlobal.GUIGUIGlobal_definst.GU.ShowAbout(GPLApplication.ApplicationEnum.GuiStock)
     End Sub
 
     Public Sub mnuConfig_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuConfig.Popup
@@ -91,11 +91,11 @@ Friend Class frmMain
         mnuFlowBook.Text = GGlobal.MMessage.FindMessage(1, EfrmMain.EmnuFlowBook)
         ' Both report submenus share the BookModel message.
         mnuFlowBookModel.Text = GGlobal.MMessage.FindMessage(1, EfrmMain.EmnuBookModel)
-        mnuFlowBookNew.Text = GGlobal.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ENewMessage)
+        mnuFlowBookNew.Text = GGlobal.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ENew)
         mnuContingent.Text = GGlobal.UI.GetPluralObjectTypeName(GDeclaration.EObjectType.EContingent)
         mnuContingentBook.Text = GGlobal.MMessage.FindMessage(1, EfrmMain.EmnuContBook)
         mnuContBookModel.Text = GGlobal.MMessage.FindMessage(1, EfrmMain.EmnuBookModel)
-        mnuContBookNew.Text = GGlobal.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ENewMessage)
+        mnuContBookNew.Text = GGlobal.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ENew)
 
         ' This is the same message as the Config menu caption, passed through GetCleanMessage
         ' before it becomes a tooltip.
@@ -118,16 +118,16 @@ Friend Class frmMain
         ' space.
         If GGlobal.UI.Cashier.IsAdmin Then
             'APPLICATION NAME , COMPANY ,USER
-            myForm.Title(GPLApplication.ApplicationEnum.STKApplication, GGlobal.UI.Company.Name.Value, GGlobal.UI.Cashier.Code.Value, "")
+            myForm.Title(GPLApplication.ApplicationEnum.GuiStock, GGlobal.UI.Company.Name.Value, GGlobal.UI.Cashier.Code.Value, "")
         Else
-            myForm.Title(GPLApplication.ApplicationEnum.STKApplication, GGlobal.UI.Company.Name.Value, GGlobal.UI.Cashier.Surname.Value + " " + GGlobal.UI.Cashier.Name.Value, "")
+            myForm.Title(GPLApplication.ApplicationEnum.GuiStock, GGlobal.UI.Company.Name.Value, GGlobal.UI.Cashier.Surname.Value + " " + GGlobal.UI.Cashier.Name.Value, "")
         End If
     End Sub
 
     Private Sub frmMain_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         Me.Cursor = Cursors.WaitCursor
 
-        Me.Icon = GGlobal.GGPLApplication_definst.GetApplicationIcon(GPLApplication.ApplicationEnum.STKApplication)
+        Me.Icon = GGlobal.GGPLApplication_definst.GetApplicationIcon(GPLApplication.ApplicationEnum.GuiStock)
 
         ' The quota menu and its toolbar button share one permission, so they are enabled or
         ' disabled together.
@@ -164,7 +164,7 @@ Friend Class frmMain
         ' arrived with.
         If Not bUnloadBecauseDongle Then
             ' Answering No cancels the close, and any other answer lets it proceed.
-            Cancel = CShort((GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.EBYesNo)) = MsgBoxResult.No)
+            Cancel = CShort((GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.Quitter)) = MsgBoxResult.No)
         End If
 
         eventArgs.Cancel = Cancel
@@ -179,7 +179,14 @@ Friend Class frmMain
     End Sub
 
     Private Sub tmrDongle_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles tmrDongle.Tick
-
+        ' Every second, for a non-admin user of a company with a dongle: without the dongle the
+        ' program closes, without the question of the Closing handler.
+        If Not GGlobal.UI.Cashier.IsAdmin() And GGlobal.UI.Company.WithDongle.Value Then
+            If Not GGlobal.GB.Dongle.CheckDongleMsgBox(GGlobal.UI.Company.Code.Value, False, 120) Then
+                bUnloadBecauseDongle = True
+                Me.Close()
+            End If
+        End If
     End Sub
 
     Private Sub mnuArticle_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuArticle.Click
@@ -203,8 +210,8 @@ Friend Class frmMain
         With oReport
             .WithDetail.Value = True
             ' Both levels are set to stock for a new flow report, with detail on.
-            .Level1 = GStock.GDeclaration.EReportLevel.EStock
-            .Level2 = GStock.GDeclaration.EReportLevel.EStock
+            .Level1 = GStock.GDeclaration.EReportLevel.EArticle
+            .Level2 = GStock.GDeclaration.EReportLevel.EArticle
 
             'Variable not initialised so must be default value - here the default is 0, which is not valid for dates
             .startDate.Value = GGlobal.UI.Config.Report_DefaultStartDate
@@ -257,10 +264,10 @@ Friend Class frmMain
     Private Sub mnuContBookNew_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuContBookNew.Click
         Dim oReport As New GStock.GReport
 
-        oReport.Type = GStock.GDeclaration.EReportType.EFlowBook
+        oReport.Type = GStock.GDeclaration.EReportType.EContingentBook
         With oReport
             .WithDetail.Value = True
-            ' Both levels are set to contingent, while the report type stays EFlowBook.
+            ' Both levels are set to contingent.
             .Level1 = GStock.GDeclaration.EReportLevel.EContingent
             .Level2 = GStock.GDeclaration.EReportLevel.EContingent
             'Variable not initialised so must be default value - here the default is 0, which is not valid for dates

@@ -21,13 +21,13 @@ Partial Public Class frmReportModelList
     Private AllowUpd As Boolean
 
     Private Sub LoadMessage()
-        Me.Text = UI.GetFormListTitle(GStock.GDeclaration.EObjectType.EReportModel)
-        cmdOpen.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.GGUID_OPEN)
-        cmdNew.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.GGUID_NEW)
-        CmdDelete.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.GGUID_DELETE)
-        cmdClose.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.GGUID_CLOSE)
-        TL.Columns.Item(CCODE).Caption = GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.GGUID_CODE))
-        TL.Columns.Item(CLABEL).Caption = GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.GGUID_LABEL))
+        Me.Text = UI.GetFormListTitle(GDeclaration.EObjectType.EReportModel)
+        cmdOpen.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EOpen)
+        cmdNew.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ENew)
+        CmdDelete.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EDelete)
+        cmdClose.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EClose)
+        TL.Columns.Item(CCODE).Caption = GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECode))
+        TL.Columns.Item(CLABEL).Caption = GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ELabel))
     End Sub
 
 
@@ -43,7 +43,7 @@ Partial Public Class frmReportModelList
 
         res = True
         Dim row As Integer
-        If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.EMBQuestionDeleteItem) = MsgBoxResult.Yes Then
+        If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.EDeleteConfirm) = MsgBoxResult.Yes Then
             Cursor = System.Windows.Forms.Cursors.WaitCursor
             ' Deletion stops at the first row that cannot be found or deleted, so earlier rows
             ' stay deleted and the list is refreshed either way. With no rows selected, the loop
@@ -80,13 +80,13 @@ Partial Public Class frmReportModelList
 
         Cursor = System.Windows.Forms.Cursors.WaitCursor
         Select Case type
-            Case GStock.GDeclaration.EReportType.EFlowReport
+            Case GStock.GDeclaration.EReportType.EFlowBook
                 Flow = New frmFlowBook(NewRep)
-                NewRep.Type = GStock.GDeclaration.EReportType.EFlowReport
+                NewRep.Type = GStock.GDeclaration.EReportType.EFlowBook
                 With NewRep
                     .WithDetail.Value = True
-                    .Level1 = GStock.GDeclaration.EReportLevel.EFRLDay
-                    .Level2 = GStock.GDeclaration.EReportLevel.EFRLDay
+                    .Level1 = GStock.GDeclaration.EReportLevel.EFlowDate
+                    .Level2 = GStock.GDeclaration.EReportLevel.EFlowDate
                     .startDate.Value = UI.Config.Report_DefaultStartDate
                     .endDate.Value = UI.Config.Report_DefaultEndDate
                 End With
@@ -96,13 +96,13 @@ Partial Public Class frmReportModelList
                 Me.Top = -100 * 800
                 Flow.ShowDialog()
                 Me.Top = Topsave
-            Case GStock.GDeclaration.EReportType.EContingent
+            Case GStock.GDeclaration.EReportType.EContingentBook
                 cont = New frmContingentReport(NewRep)
-                NewRep.Type = GStock.GDeclaration.EReportType.EContingent
+                NewRep.Type = GStock.GDeclaration.EReportType.EContingentBook
                 With NewRep
                     .WithDetail.Value = True
-                    .Level1 = GStock.GDeclaration.EReportLevel.EContingentModel
-                    .Level2 = GStock.GDeclaration.EReportLevel.EContingentModel
+                    .Level1 = GStock.GDeclaration.EReportLevel.EContingent
+                    .Level2 = GStock.GDeclaration.EReportLevel.EContingent
                     .startDate.Value = UI.Config.Report_DefaultStartDate
                     .endDate.Value = UI.Config.Report_DefaultEndDate
                 End With
@@ -159,14 +159,14 @@ Partial Public Class frmReportModelList
             ToOpen.endDate.Value = UI.Config.Report_DefaultEndDate
 
             Select Case type
-                Case GStock.GDeclaration.EReportType.EFlowReport
+                Case GStock.GDeclaration.EReportType.EFlowBook
                     Dim FlowForm As New frmFlowBook(ToOpen)
                     Dim topsave As Integer
                     topsave = Me.Top
                     Me.Top = -100 * 800
                     FlowForm.ShowDialog()
                     Me.Top = topsave
-                Case GStock.GDeclaration.EReportType.EContingent
+                Case GStock.GDeclaration.EReportType.EContingentBook
                     Dim ContingentForm As New frmContingentReport(ToOpen)
                     Dim topsave As Integer
                     topsave = Me.Top
@@ -297,8 +297,8 @@ Partial Public Class frmReportModelList
 
 
     Private Sub InitGrid()
-        MyList.MultipleSelect = True
         MyList.List = TL
+        MyList.MultipleSelect = True
         TL = MyList.List
         MyList.Req = GStock.GGStock.MakeQueryUnicode(MakeReq)
         MyList.Init(GStock.GGStock.DSN, NBCOL, 30 / 100)

@@ -183,7 +183,7 @@ Public Class frmStock
         ' The user is asked to confirm only when there are changes and the user has update rights.
         ' Answering No cancels the close.
         If Modify And AllowUpd Then
-            If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.ErrorConfirmation) = MsgBoxResult.No Then
+            If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.QuestionDiscardChanges) = MsgBoxResult.No Then
                 e.Cancel = True
             End If
         End If
@@ -273,8 +273,8 @@ Public Class frmStock
             End If
             ' Only manual flows can be opened or deleted. Double-click follows the same rule
             ' through cmdOpenFlow.Enabled.
-            Me.cmdDeleteFlow.Enabled = (nbFlow > 0) And AllowUpd And flowType = GStock.GDeclaration.EFlowType.EManuel
-            Me.cmdOpenFlow.Enabled = (nbFlow > 0) And AllowUpd And flowType = GStock.GDeclaration.EFlowType.EManuel
+            Me.cmdDeleteFlow.Enabled = (nbFlow > 0) And AllowUpd And flowType = GStock.GDeclaration.EFlowType.EManagement
+            Me.cmdOpenFlow.Enabled = (nbFlow > 0) And AllowUpd And flowType = GStock.GDeclaration.EFlowType.EManagement
             Me.cmdNewFlow.Enabled = AllowUpd
         End If
 
@@ -631,7 +631,7 @@ Public Class frmStock
         ' Any runtime error jumps to the end of the handler without a message.
         On Error GoTo Error_Renamed
         ' Inventory flows are never removed from the grid.
-        If XFlow.Value(TL.Bookmark, CTYPE_HIDDEN) = GStock.GDeclaration.EFlowType.EInventory Then
+        If XFlow.Value(TL.Bookmark, CTYPE_HIDDEN) = GStock.GDeclaration.EFlowType.ESale Then
             GoTo Exit_Sub
         End If
 
@@ -663,7 +663,7 @@ Error_Renamed:
     End Sub
 
     Private Sub TL_FetchRowStyle(ByVal sender As Object, ByVal e As C1.Win.C1TrueDBGrid.FetchRowStyleEventArgs) Handles TL.FetchRowStyle
-        If XFlow.Value(e.Row, CTYPE_HIDDEN) = GStock.GDeclaration.EFlowType.EInventory Then
+        If XFlow.Value(e.Row, CTYPE_HIDDEN) = GStock.GDeclaration.EFlowType.ESale Then
             ' Inventory flows are shown on a grey background.
             e.CellStyle.BackColor = Color.FromArgb(&HF0, &HF0, &HF0)
         End If

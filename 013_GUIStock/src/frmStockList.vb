@@ -61,7 +61,7 @@ Friend Class frmStockList
 
 
 	Private Sub LoadMessage()
-        Me.Text = UI.GetFormListTitle(EObjectType.EStock)
+        Me.Text = UI.GetFormListTitle(GDeclaration.EObjectType.EStock)
         Me.cmdOpen.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EOpen)
         Me.cmdNew.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ENew)
         Me.cmdDelete.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EDelete)
@@ -70,7 +70,7 @@ Friend Class frmStockList
         Me.cmdConsolid.Text = GetMessage(EfrmStockList.EcmdConsolid)
         TDBGrid1.Columns(0).Caption = GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECode))
         TDBGrid1.Columns(1).Caption = GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ELabel))
-        TDBGrid1.Columns(7).Caption = UI.GetGlobalMessage(EGlobalMessage.EQuantity)
+        TDBGrid1.Columns(7).Caption = UI.GetGlobalMessage(GDeclaration.EGlobalMessage.EQuantity)
         TDBGrid1.Columns(2).Caption = GetMessage(EfrmStockList.ECARTICLE)
         TDBGrid1.Columns(6).Caption = GetMessage(EfrmStockList.ECUSER)
         TDBGrid1.Columns(3).Caption = GetMessage(EfrmStockList.ECCOMP)
@@ -81,7 +81,7 @@ Friend Class frmStockList
 	End Sub
 
 	Private Function GetMessage(ByVal code As EfrmStockList) As String
-        Return MMessage.FindMessage(EDatabaseMessage.EMUserMessage, CShort(code))
+        Return MMessage.FindMessage(GDeclaration.EGUIStockDomain.EfrmStockList, CShort(code))
     End Function
 
 
@@ -99,7 +99,7 @@ Friend Class frmStockList
 
 
 		ok = True
-        emb = GUI.GDeclaration.ETypeMessageBox.EYesNoQuestion
+        emb = GUI.GDeclaration.ETypeMessageBox.EDeleteConfirm
         RetVal = GUI.GMessageBox.Display(emb)
 		If RetVal = MsgBoxResult.Yes Then
 			Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
@@ -142,7 +142,7 @@ Friend Class frmStockList
 
         found = stock.FindFirstStockLinked(st)
         While found
-            c.Add(UI.GetSingleObjectTypeName(EObjectType.EStock) + " " + st.Code.Value + " " + st.Label.Value)
+            c.Add(UI.GetSingleObjectTypeName(GDeclaration.EObjectType.EStock) + " " + st.Code.Value + " " + st.Label.Value)
             found = stock.FindNextStockLinked(st)
         End While
 
@@ -343,8 +343,8 @@ Friend Class frmStockList
 	End Sub
 
 	Private Sub InitGrid()
-        MyList.MultipleSelect = True
 		MyList.List = TDBGrid1
+        MyList.MultipleSelect = True
 		TL = MyList.List
 		MyList.Req = GStock.GGStock.MakeQueryUnicode(MakeReq())
         MyList.Init(GStock.GGStock.DSN, NBCOL, 0.3)
@@ -403,7 +403,7 @@ Friend Class frmStockList
         msg.Value = UI.Config.Adjust_DefaultReasonCode
         startDate.Value = UI.Config.Adjust_DefaultStartDate
         endDate.Value = Now
-        operation.Text = UI.GetGlobalMessage(EGlobalMessage.EAdjustment)
+        operation.Text = UI.GetGlobalMessage(GDeclaration.EGlobalMessage.EAdjustment)
         operation.Icon = Me.Icon
 
         If operation.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
@@ -412,7 +412,7 @@ Friend Class frmStockList
             Dim done As Boolean = Ad.Adjust(stockList, startDate, endDate, msg)
             Me.Cursor = System.Windows.Forms.Cursors.Default
             If done Then
-                MsgBox(GetMessage(EfrmStockList.EAdjustmentDone), MsgBoxStyle.Information, UI.GetGlobalMessage(EGlobalMessage.EAdjustment))
+                MsgBox(GetMessage(EfrmStockList.EAdjustmentDone), MsgBoxStyle.Information, UI.GetGlobalMessage(GDeclaration.EGlobalMessage.EAdjustment))
                 RefreshList()
             Else
                 GErrorMessage.Display(GBasicGBGlobal_definst.GB.Error, True, "")
@@ -438,7 +438,7 @@ Friend Class frmStockList
         ' is written back.
         startDate.Value = GDataGDGlobal_definst.GD.GDConfig.StartDate.Value
         endDate.Value = GDataGDGlobal_definst.GD.GDConfig.EndDate.Value
-        operation.Text = UI.GetGlobalMessage(EGlobalMessage.EConsolidation)
+        operation.Text = UI.GetGlobalMessage(GDeclaration.EGlobalMessage.EConsolidation)
 
 
         If operation.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
@@ -447,7 +447,7 @@ Friend Class frmStockList
             Dim done As Boolean = Co.Consolid(stockList, startDate, endDate, msg)
             Me.Cursor = System.Windows.Forms.Cursors.Default
             If done Then
-                MsgBox(GetMessage(EfrmStockList.EConsolidDone), MsgBoxStyle.Information, UI.GetGlobalMessage(EGlobalMessage.EConsolidation))
+                MsgBox(GetMessage(EfrmStockList.EConsolidDone), MsgBoxStyle.Information, UI.GetGlobalMessage(GDeclaration.EGlobalMessage.EConsolidation))
                 RefreshList()
             Else
                 GErrorMessage.Display(GBasicGBGlobal_definst.GB.Error, True, "")

@@ -528,7 +528,7 @@ Public Class GContingent
             libelle = Me.GroupCode.Value
             If String.IsNullOrEmpty(Me.B2BCode.Value) = False Then libelle += " " + Me.B2BCode.Value
             If String.IsNullOrEmpty(Me.PriceCategoryCode.Value) = False Then libelle += " " + Me.PriceCategoryCode.Value
-            GGlobal.GBasicGBGlobal_definst.GB.Error.InitWithString(GGlobal.MMessage.FindMessage(10, 0), GBasic.GDeclaration.EErrorLevel.ERReject, Me.GetType.Name, MethodInfo.GetCurrentMethod.Name, libelle, "", 0, "")
+            GGlobal.GBasicGBGlobal_definst.GB.Error.InitWithString(GGlobal.MMessage.FindMessage(10, 0), GBasic.GDeclaration.EErrorLevel.EError, Me.GetType.Name, MethodInfo.GetCurrentMethod.Name, libelle, "", 0, "")
             Return False
         Else
             Return True

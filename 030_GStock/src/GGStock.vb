@@ -125,7 +125,7 @@ Public Class GGStock
             If (ret = False) Then
                 ' This reports only a failure of the message database; an InitBase failure returns
                 ' False without a message here.
-                [Error].InitWithString(GGBasic.MessageForInit(GGBasic.EInitMessages.EErrorDuringInit) & " GStock", EErrorLevel.EError, _
+                [Error].InitWithString(GGBasic.MessageForInit(GGBasic.EInitMessages.EIMInitComponent) & " GStock", EErrorLevel.EError, _
                 "GGStock", Reflection.MethodInfo.GetCurrentMethod.Name, "", "", 0, "")
             End If
             If (ret) Then
@@ -158,6 +158,16 @@ Public Class GGStock
     Public Shared Function ExecuteQueryWithResultNoNbr(ByRef req As String, ByRef result As GBasic.GMDBResultSet) As Boolean
         ExecuteQueryWithResultNoNbr = MDB.ExecuteQueryWithResultNoNbr(req, result) 'retourne si erreur
         If ExecuteQueryWithResultNoNbr = False And [Error].ErrNumber = 10 Then _isConnected = False
+    End Function
+
+    Friend Shared Function ExecuteParameterQuery(ByVal req As String, ByVal ParamArray values() As Object) As Boolean
+        ExecuteParameterQuery = MDB.ExecuteParameterQuery(req, values)
+        If ExecuteParameterQuery = False And [Error].ErrNumber = 10 Then _isConnected = False
+    End Function
+
+    Friend Shared Function ExecuteParameterQueryWithResult(ByVal req As String, ByRef result As GBasic.GMDBResultSet, ByVal ParamArray values() As Object) As Boolean
+        ExecuteParameterQueryWithResult = MDB.ExecuteParameterQueryWithResult(req, result, values)
+        If ExecuteParameterQueryWithResult = False And [Error].ErrNumber = 10 Then _isConnected = False
     End Function
 
     Public Shared Function ExecuteQuery(ByRef req As String) As Boolean

@@ -18,6 +18,7 @@ Module GGlobal
     ''' </summary>
     Friend GSTK As New GGStock
 	Friend GBasicGBGlobal As New GBasic.GBGlobal
+	Friend GBasicGBGlobal_definst As GBasic.GBGlobal = GBasicGBGlobal
     Private GDataGDGlobal As New GData.GDGlobal
 	Friend GD As GData.GGData = GDataGDGlobal.GD
 	

@@ -12,52 +12,52 @@ Module MFlow
     ''' </summary>
     Private Function Mandatory(ByVal flow As GFlow) As Boolean
         Mandatory = True
-        If flow.Type = GDeclaration.EFlowType.EFlowType_Nothing Then
-            Call GGlobal.GBasicGBGlobal_definst.GB.Error.InitWithString("Invalid Type", GBasic.GDeclaration.EErrorLevel.ErrorLevel_MIN, "GMFlow", System.Reflection.MethodBase.GetCurrentMethod().Name, flow.Type, "", 0, "")
+        If flow.Type = GDeclaration.EFlowType.ENone Then
+            Call GGlobal.GBasicGBGlobal_definst.GB.Error.InitWithString("Invalid Type", GBasic.GDeclaration.EErrorLevel.EErrorWarning, "GMFlow", System.Reflection.MethodBase.GetCurrentMethod().Name, flow.Type, "", 0, "")
             Return False
         Else
             ' Linked stock, cash desk and cash desk model each need both the code and the company
             ' code, or neither.
             If (flow.LinkedStock_Code.Value <> "") And (flow.LinkedStock_CompanyCode.Value = "") Then
-                Call GGlobal.GBasicGBGlobal_definst.GB.Error.InitWithString("LinkedStock_CompanyCode missing", GBasic.GDeclaration.EErrorLevel.ErrorLevel_MIN, "GMFlow", System.Reflection.MethodBase.GetCurrentMethod().Name, "", "", 0, "")
+                Call GGlobal.GBasicGBGlobal_definst.GB.Error.InitWithString("LinkedStock_CompanyCode missing", GBasic.GDeclaration.EErrorLevel.EErrorWarning, "GMFlow", System.Reflection.MethodBase.GetCurrentMethod().Name, "", "", 0, "")
                 Return False
             Else
                 If (flow.LinkedStock_Code.Value = "") And (flow.LinkedStock_CompanyCode.Value <> "") Then
-                    Call GGlobal.GBasicGBGlobal_definst.GB.Error.InitWithString("LinkedStock_Code missing", GBasic.GDeclaration.EErrorLevel.ErrorLevel_MIN, "GMFlow", System.Reflection.MethodBase.GetCurrentMethod().Name, "", "", 0, "")
+                    Call GGlobal.GBasicGBGlobal_definst.GB.Error.InitWithString("LinkedStock_Code missing", GBasic.GDeclaration.EErrorLevel.EErrorWarning, "GMFlow", System.Reflection.MethodBase.GetCurrentMethod().Name, "", "", 0, "")
                     Return False
                 Else
                     If (flow.InsertCashDeskCode.Value <> "") And (flow.InsertCashDeskCompanyCode.Value = "") Then
-                        Call GGlobal.GBasicGBGlobal_definst.GB.Error.InitWithString("InsertCashDeskCompanyCode missing", GBasic.GDeclaration.EErrorLevel.ErrorLevel_MIN, "GMFlow", System.Reflection.MethodBase.GetCurrentMethod().Name, "", "", 0, "")
+                        Call GGlobal.GBasicGBGlobal_definst.GB.Error.InitWithString("InsertCashDeskCompanyCode missing", GBasic.GDeclaration.EErrorLevel.EErrorWarning, "GMFlow", System.Reflection.MethodBase.GetCurrentMethod().Name, "", "", 0, "")
                         Return False
                     Else
                         If (flow.InsertCashDeskCompanyCode.Value <> "") And (flow.InsertCashDeskCode.Value = "") Then
-                            Call GGlobal.GBasicGBGlobal_definst.GB.Error.InitWithString("InsertCashDeskCode missing", GBasic.GDeclaration.EErrorLevel.ErrorLevel_MIN, "GMFlow", System.Reflection.MethodBase.GetCurrentMethod().Name, "", "", 0, "")
+                            Call GGlobal.GBasicGBGlobal_definst.GB.Error.InitWithString("InsertCashDeskCode missing", GBasic.GDeclaration.EErrorLevel.EErrorWarning, "GMFlow", System.Reflection.MethodBase.GetCurrentMethod().Name, "", "", 0, "")
                             Return False
                         Else
                             If (flow.InsertCashDeskModelCode.Value <> "") And (flow.InsertCashDeskModelCompanyCode.Value = "") Then
-                                Call GGlobal.GBasicGBGlobal_definst.GB.Error.InitWithString("InsertCashDeskModelCompanyCode missing", GBasic.GDeclaration.EErrorLevel.ErrorLevel_MIN, "GMFlow", System.Reflection.MethodBase.GetCurrentMethod().Name, "", "", 0, "")
+                                Call GGlobal.GBasicGBGlobal_definst.GB.Error.InitWithString("InsertCashDeskModelCompanyCode missing", GBasic.GDeclaration.EErrorLevel.EErrorWarning, "GMFlow", System.Reflection.MethodBase.GetCurrentMethod().Name, "", "", 0, "")
                                 Return False
                             Else
                                 If (flow.InsertCashDeskModelCompanyCode.Value <> "") And (flow.InsertCashDeskModelCode.Value = "") Then
-                                    Call GGlobal.GBasicGBGlobal_definst.GB.Error.InitWithString("InsertCashDeskModelCode missing", GBasic.GDeclaration.EErrorLevel.ErrorLevel_MIN, "GMFlow", System.Reflection.MethodBase.GetCurrentMethod().Name, "", "", 0, "")
+                                    Call GGlobal.GBasicGBGlobal_definst.GB.Error.InitWithString("InsertCashDeskModelCode missing", GBasic.GDeclaration.EErrorLevel.EErrorWarning, "GMFlow", System.Reflection.MethodBase.GetCurrentMethod().Name, "", "", 0, "")
                                     Return False
                                 Else
                                     ' Rejects a flow whose linked stock is its own stock. An empty
                                     ' linked pair passes as long as the flow's own stock fields
                                     ' are not both empty too.
                                     If (flow.LinkedStock_Code.Value = flow.Stock_Code.Value) And (flow.LinkedStock_CompanyCode.Value = flow.Stock_CompanyCode.Value) Then
-                                        Call GGlobal.GBasicGBGlobal_definst.GB.Error.InitWithString("Circular flow invalid", GBasic.GDeclaration.EErrorLevel.ErrorLevel_MIN, "GMFlow", System.Reflection.MethodBase.GetCurrentMethod().Name, "", "", 0, "")
+                                        Call GGlobal.GBasicGBGlobal_definst.GB.Error.InitWithString("Circular flow invalid", GBasic.GDeclaration.EErrorLevel.EErrorWarning, "GMFlow", System.Reflection.MethodBase.GetCurrentMethod().Name, "", "", 0, "")
                                         Return False
                                     Else
                                         ' Only zero is refused; a negative quantity is accepted.
                                         If flow.Quantity = 0 Then
-                                            Call GGlobal.GBasicGBGlobal_definst.GB.Error.InitWithString("Quantity invalid", GBasic.GDeclaration.EErrorLevel.ErrorLevel_MIN, "GMFlow", System.Reflection.MethodBase.GetCurrentMethod().Name, "", "", 0, "")
+                                            Call GGlobal.GBasicGBGlobal_definst.GB.Error.InitWithString("Quantity invalid", GBasic.GDeclaration.EErrorLevel.EErrorWarning, "GMFlow", System.Reflection.MethodBase.GetCurrentMethod().Name, "", "", 0, "")
                                             Return False
                                         Else
                                             ' At least one of user, cash desk, cash desk model or
                                             ' company must be recorded as the inserter.
                                             If (flow.InsertUserCode.Value = "") And (flow.InsertCashDeskCode.Value = "") And (flow.InsertCashDeskModelCode.Value = "") And (flow.InsertCompanyCode.Value = "") Then
-                                                Call GGlobal.GBasicGBGlobal_definst.GB.Error.InitWithString("Flow assigned to nobody", GBasic.GDeclaration.EErrorLevel.ErrorLevel_MIN, "GMFlow", System.Reflection.MethodBase.GetCurrentMethod().Name, "", "", 0, "")
+                                                Call GGlobal.GBasicGBGlobal_definst.GB.Error.InitWithString("Flow assigned to nobody", GBasic.GDeclaration.EErrorLevel.EErrorWarning, "GMFlow", System.Reflection.MethodBase.GetCurrentMethod().Name, "", "", 0, "")
                                                 Return False
                                             End If
 
@@ -326,7 +326,7 @@ Module MFlow
     End Sub
 
     ''' <summary>
-    ''' Sums Quantity for one stock between startDate and endDate, both inclusive. EFlowType_Nothing
+    ''' Sums Quantity for one stock between startDate and endDate, both inclusive. ENone
     ''' means every type. Quantities are signed, so the total is net: flows of 5, -2 and 3 give 6.
     ''' </summary>
     Public Function GetFlowQuantity(ByVal stock As GStock, ByVal Type As GDeclaration.EFlowType, ByVal startDate As GBasic.GBDate, ByVal endDate As GBasic.GBDate, ByRef quantity As Integer) As Boolean
@@ -344,7 +344,7 @@ Module MFlow
         request = request & " AND Stock_Code" & stock.Code.VBtoSQLEgal
         request = request & " AND FlowDate >= " & startDate.DateTimeVBtoSQL(GGStock.BaseType)
         request = request & " AND FlowDate <= " & endDate.DateTimeVBtoSQL(GGStock.BaseType)
-        If Type <> GDeclaration.EFlowType.EFlowType_Nothing Then request = request & " AND Type=" & Type
+        If Type <> GDeclaration.EFlowType.ENone Then request = request & " AND Type=" & Type
 
         GetFlowQuantity = GGStock.ExecuteQueryWithResult(request, result, rowaffected)
         If GetFlowQuantity Then
@@ -374,7 +374,7 @@ Module MFlow
             request = request & " AND Stock_Code" & stock.Code.VBtoSQLEgal
             request = request & " AND FlowDate >= " & startDate.DateTimeVBtoSQL(GGStock.BaseType)
             request = request & " AND FlowDate <= " & endDate.DateTimeVBtoSQL(GGStock.BaseType)
-            If Type <> GDeclaration.EFlowType.EFlowType_Nothing Then request = request & " AND Type=" & Type
+            If Type <> GDeclaration.EFlowType.ENone Then request = request & " AND Type=" & Type
             DeleteFlowInPeriod = GGStock.ExecuteQuery(request)
         End If
 
@@ -383,7 +383,7 @@ Module MFlow
     End Function
 
     ''' <summary>
-    ''' Deletes flows by stock company only, across all its stocks; EFlowType_Nothing removes every
+    ''' Deletes flows by stock company only, across all its stocks; ENone removes every
     ''' type. Flows under other stock companies that link to these stocks keep their LinkedStock
     ''' fields.
     ''' </summary>
@@ -398,7 +398,7 @@ Module MFlow
             ' Wrapped in GBString to build the same comparison text the other filters use.
             compCode = New GBasic.GBString(CompanyCode)
             request = "DELETE FROM Flow WHERE Stock_CompanyCode" & compCode.VBtoSQLEgal
-            If Type <> GDeclaration.EFlowType.EFlowType_Nothing Then
+            If Type <> GDeclaration.EFlowType.ENone Then
                 request = request & " AND Type=" & Type
             End If
             ResetAll = GGStock.ExecuteQuery(request)

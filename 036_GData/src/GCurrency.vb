@@ -99,6 +99,12 @@ Public Class GCurrency
         Rate = ExchangeRate.Value / Currency.ExchangeRate.Value
         Return True
     End Function
+    Public Function FindExchangeRateIn(ByVal Currency As GCurrency, ByRef Rate As GBDouble) As Boolean
+        Dim r As Double
+        If Not FindExchangeRateIn(Currency, r) Then Return False
+        Rate.Value = r
+        Return True
+    End Function
 
     ''' <summary>Amount of this currency in Currency, at its precision.</summary>
     Public Function Convert(ByVal Amount As Double, ByVal Currency As GCurrency, ByRef Result As Double) As Boolean

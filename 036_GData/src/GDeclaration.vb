@@ -50,7 +50,7 @@ Public Module GDeclaration
         EGDCLubCard = 3
         EGDCActionCard = 4
         EGDCSkiTimeCard = 5
-        EGDCSTGMLoyaltyCard = 6
+        EGDCSTGMLoyaltyCard = 20
         EGDCLoyaltyMilesCard = 7
         EGDCHobbiesCard = 8
         EMulti = EGDCHobbiesCard
@@ -110,8 +110,8 @@ Public Module GDeclaration
         ECCUTContractCustomer = 15
         ECUTTravelAgency = 16
         ECUTRetailAgencyIndirect = 17
-        EContractCUCommission = 18
-        EContractCUDiscont = 19
+        EContractCUCommission = iContractComm
+        EContractCUDiscont = iContractBlock
         EGCFCUControlTickets = 20
         EGCFCUPriceGroup = 21
         Customer = 22

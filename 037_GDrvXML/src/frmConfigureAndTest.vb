@@ -71,7 +71,7 @@ Friend Class frmConfigureAndTest
         r.IsSpecimen = True
         r.Fields.Add(New GDevice.GRField With {.FieldType = GDevice.GDeclaration.EFieldType.Text, .Info = Message(ELabel.ELTestText), .XPos = 10, .YPos = 10, .YDim = 5})
         Dim file As String = GBasicGBGlobal_definst.GB.ConcatDirectoryFile(txtSaveDirectory.Text, r.GetFileName(".xml"))
-        If GBasicGBGlobal_definst.GB.DirIsAccessible(txtSaveDirectory.Text, True) AndAlso False Then
+        If GBasicGBGlobal_definst.GB.DirIsAccessible(txtSaveDirectory.Text, True) AndAlso r.Save(file) Then
             lblResult.Text = Message(ELabel.ELTestSaved) & " " & file
         Else
             lblResult.Text = Message(ELabel.ELTestFailed) & " " & txtSaveDirectory.Text

@@ -147,7 +147,7 @@ Friend Class GMRideContract
             ' Exactly one row is required. No match and duplicate matches both fail with a
             ' critical error, and Contract is left unchanged.
             If myRowCount <> 1 Then
-                GDCRI.Error_Renamed.Init(MMessage, 1, 0, GBasic.GDeclaration.EErrorLevel.Critical, "GMRideContract", "FindContract", CompanyCode.Value & " " & Code.Value)
+                GDCRI.Error_Renamed.Init(MMessage, 1, 0, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GMRideContract", "FindContract", CompanyCode.Value & " " & Code.Value)
                 myReturn = False
                 GoTo FindContract_End
             End If
@@ -174,7 +174,7 @@ FindContract_End:
         myReturn = MDB.ExecuteQueryWithResult(mySql, myResult, myRowCount)
         If myReturn Then
             If myRowCount <> 1 Then
-                GDCRI.Error_Renamed.Init(MMessage, 1, 0, GBasic.GDeclaration.EErrorLevel.Critical, "GMRideContract", "FindContract", CompanyCode.Value & " " & CustomerCode.Value)
+                GDCRI.Error_Renamed.Init(MMessage, 1, 0, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GMRideContract", "FindContract", CompanyCode.Value & " " & CustomerCode.Value)
                 myReturn = False
                 GoTo FindContract_End
             End If
@@ -338,12 +338,12 @@ FindContract_End:
         End If
         myReport.WindowTitle = myMsg
         myReport.ReportTitle = myMsg
-        myReport.FFormulas(0) = "FRHNow='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.eDeAt))) & " : " & Now() & " - " & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(UpgradeSupport.GBasicGBGlobal_definst.GB.ActiveSeasonLabel) & "'"
+        myReport.FFormulas(0) = "FRHNow='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGlobalNow))) & " : " & Now() & " - " & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(UpgradeSupport.GBasicGBGlobal_definst.GB.ActiveSeasonLabel) & "'"
         myReport.FFormulas(1) = "FPFCopyRight='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(UpgradeSupport.GGPLApplication_definst.GetCopyright()) & "'"
 
         myReport.FFormulas(2) = "FRHCompany='" & Company.Name.VBtoCR & " (" & Company.Code.Value & ")'"
-        myReport.FFormulas(3) = "FRHCode='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.eDeCode))) & "'"
-        myReport.FFormulas(4) = "FRHLabel='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.eDeLabel))) & "'"
+        myReport.FFormulas(3) = "FRHCode='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECode))) & "'"
+        myReport.FFormulas(4) = "FRHLabel='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ELabel))) & "'"
         ' These fixed ids follow EReportContractList: CustomerCode is 1, FactPG 2, ValPG 3, Sale
         ' 4, Invoicing 5 and SalePG 6. The title uses ETitle, which is 0. Reordering the enum
         ' breaks these headings.
@@ -366,7 +366,7 @@ FindContract_End:
     ''' Output always goes to a window. ContractCodes and ReportSort are not used by the report.
     ''' </summary>
     Public Sub PrintReport(ByVal Company As GCompany, ByVal ContractCodes As GCollectionGCodeAndCompany, ByVal ContractFilter As String, ByVal ReportSort As String)
-        Call PrintContractList(Company, ContractFilter, ReportSort, GUI.GReportViewer.DestinationEnum.Windows)
+        Call PrintContractList(Company, ContractFilter, ReportSort, GUI.GReportViewer.DestinationEnum.crptToWindow)
     End Sub
 
     Public Function AddNewContractPriceGroupLink(ByVal ContractPriceGroupLink As GContractPriceGroupLink, _

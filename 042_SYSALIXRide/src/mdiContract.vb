@@ -156,10 +156,10 @@ Friend Class mdiContract
         GUI.GTDBGrid.SetFlatStyle((Me.TDBGrid1))
         ' The form registers under the main form's current key and then advances that counter.
         ' Closing removes the form by the same key.
-        Me.MDIKey = CInt(Trim(Str(frmMain.MDIKey)))
+        Me.MDIKey = CInt(Trim(Str(CObj(frmMain).MDIKey)))
 
-        frmMain.MDIs.Add(Me, Me.MDIKey)
-        frmMain.MDIKey = Me.MDIKey + 1
+        CObj(frmMain).MDIs.Add(Me, Me.MDIKey)
+        CObj(frmMain).MDIKey = Me.MDIKey + 1
         Contract = pContract
         Cashier = pCashier
 
@@ -329,11 +329,9 @@ Friend Class mdiContract
                         ' separator.
                         Dim temp As String = X.Value(aCode, CIPGCODE)
                         Dim tab() As String
-                        If MyCompany.IsOtherConfigSuppliers Then
-                            tab = temp.Split("-")
-                        Else
-                            tab = temp.Split(" ")
-                        End If
+                        ' The column shows the group's label: the code is that of the company's group of that label.
+                        Dim IPG As GBasic.GItem = RPGList.FirstOrDefault(Function(i) i.Label = temp AndAlso i.Suffix = plink.IPriceGroup_CompanyCode.Value)
+                        tab = New String() {If(IPG Is Nothing, temp, IPG.Code)}
                         plink.IPriceGroup_Code.Value = tab(0)
 						' The mapping cell is stored as "code|company", so tab(0) is the code and
 						' tab(1) the company. OK stays disabled while a used row's mapping cell is
@@ -384,7 +382,7 @@ Friend Class mdiContract
                 Dim tab As String() = Me.X.Value(i, CRPGCODE).Split("|"c)
                 If tab.Length = 2 AndAlso names.ContainsKey(tab(1) & "-" & tab(0)) Then
                     Dim err As GBasic.GError = UpgradeSupport.GBasicGBGlobal_definst.GB.Error
-                    err.InitWithString(GetMessage(ELabel.EErrInvalidPGVal), GBasic.GDeclaration.EErrorLevel.ERR_ERROR, "", "", tab(1) & "-" & tab(0), "", 0, "")
+                    err.InitWithString(GetMessage(ELabel.EErrInvalidPGVal), GBasic.GDeclaration.EErrorLevel.EError, "", "", tab(1) & "-" & tab(0), "", 0, "")
                     GUI.GErrorMessage.Display(UpgradeSupport.GBasicGBGlobal_definst.GB.Error, True, "")
                     Return False
                 End If
@@ -411,16 +409,16 @@ Friend Class mdiContract
         Dim Translator As GUI.GTranslator
         Translator = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator
 
-        cmdHelp.Text = Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EMenuHelp)
-        Me.cmdOK.Text = Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EMenuOK)
-        Me.cmdCancel.Text = Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EMenuCancel)
+        cmdHelp.Text = Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EHelp)
+        Me.cmdOK.Text = Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EOK)
+        Me.cmdCancel.Text = Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECancel)
         lblLabel.Text = Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ELabel)
-        fraId.Text = Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EMenuIdentification)
+        fraId.Text = Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EIdentification)
         Me.lblCode.Text = Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECode)
         Me.lblCompanyCode.Text = Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECompanyCode)
         Me.lblLabel.Text = Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ELabel)
-        Me.ToolTip1.SetToolTip(Me.cmdAddPG, Translator.GetCleanMessage(Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EMenuAdd)))
-        Me.ToolTip1.SetToolTip(Me.cmdDeletePG, Translator.GetCleanMessage(Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EMenuDelete)))
+        Me.ToolTip1.SetToolTip(Me.cmdAddPG, Translator.GetCleanMessage(Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EAdd)))
+        Me.ToolTip1.SetToolTip(Me.cmdDeletePG, Translator.GetCleanMessage(Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EDelete)))
         Translator = Nothing
 
         Me.lblPG.Text = GetMessage(ELabel.ELblPG)
@@ -552,7 +550,7 @@ Friend Class mdiContract
         ' Any runtime error jumps to ErrLbl and leaves without calling UpdateContext.
         On Error GoTo ErrLbl
 
-        If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.EMsgQuestion) = MsgBoxResult.Yes Then
+        If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.EDeleteConfirm) = MsgBoxResult.Yes Then
             Modify = True
             bChecked = lstPGCustomer.GetItemChecked(lstPGCustomer.SelectedIndex)
             PG = CType(lstPGCustomer.SelectedItem, GBasic.GItem)
@@ -726,7 +724,7 @@ ErrLbl:
         ' The question is asked only when something changed and updates are allowed. Answering No
         ' keeps the form open.
         If Modify And AllowUpd Then
-            If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.EMSGYesNoDialog) = MsgBoxResult.No Then
+            If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.QuestionDiscardChanges) = MsgBoxResult.No Then
                 e.Cancel = True
                 Exit Sub
             End If
@@ -737,9 +735,9 @@ ErrLbl:
         Me.TDBGrid1.Dispose()
         Me.X = Nothing
         If frmMain IsNot Nothing Then
-            frmMain.MDIs.Remove(CStr(Me.MDIKey))
+            CObj(frmMain).MDIs.Remove(CStr(Me.MDIKey))
             ' When no other form of this type remains open, the list form is shown again modally.
-            If Not frmMain.IsOpen(Me.GetType) And frmList IsNot Nothing Then
+            If Not CObj(frmMain).IsOpen(Me.GetType) And frmList IsNot Nothing Then
                 Me.Hide()
                 frmList.ShowDialog()
             End If
@@ -772,12 +770,12 @@ ErrLbl:
 
         EAi = New GBasic.GItem
         ' The code is the invoicing enum value as a string; cmdOK converts it back with CInt.
-        EAi.Code = CStr(GSDControl.IRide.RideForInvoicingModeEnum.ERideForInvoicingModeByDay)
+        EAi.Code = CStr(GSDControl.IRide.RideForInvoicingModeEnum.RideForInvoicingModeDay)
         EAi.Label = MMessage.FindMessage(EGContractMMessage._EMGContractLabel, ELabel.ElblInvByDay)
         Me.cmbInvoiceMode.Items.Add(EAi)
 
         EAi = New GBasic.GItem
-        EAi.Code = CStr(GSDControl.IRide.RideForInvoicingModeEnum.ERideForInvoicingModeByTicket)
+        EAi.Code = CStr(GSDControl.IRide.RideForInvoicingModeEnum.RideForInvoicingModeTicket)
         EAi.Label = MMessage.FindMessage(EGContractMMessage._EMGContractLabel, ELabel.ElblInvByTicket)
         Me.cmbInvoiceMode.Items.Add(EAi)
     End Sub

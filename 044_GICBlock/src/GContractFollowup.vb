@@ -19,7 +19,7 @@ Public Class GContractFollowup
     ''' Its group, calendar and price groups filter every turnover query. They are loaded through
     ''' InitContractGroupAndCalendar.
     ''' </summary>
-    Public Contract As New GContract
+    Public Contract As New SYSALIXBlock.GContract
     ''' <summary>
     ''' Sum in the main currency of valid operations. It is reset to 0 at the start of each turnover
     ''' pass.
@@ -77,14 +77,14 @@ Public Class GContractFollowup
         RetBool = True
         ' Both invoice types are checked, so a plain invoice and a discount invoice are never both
         ' created for the same group.
-        If Not UpgradeSupport.GInvoicingGIGlobal_definst.GI.FindInvoiceWithContractCustomer(ContractCustomer.CompanyCode, ContractCustomer.Code, Group, EInvoiceType.EICInvoice, Invoice) _
-          And Not UpgradeSupport.GInvoicingGIGlobal_definst.GI.FindInvoiceWithContractCustomer(ContractCustomer.CompanyCode, ContractCustomer.Code, Group, EInvoiceType.EICADInvoice, Invoice) Then
+        If Not UpgradeSupport.GInvoicingGIGlobal_definst.GI.FindInvoiceWithContractCustomer(ContractCustomer.CompanyCode, ContractCustomer.Code, Group, EInvoiceType.EITStandard, Invoice) _
+          And Not UpgradeSupport.GInvoicingGIGlobal_definst.GI.FindInvoiceWithContractCustomer(ContractCustomer.CompanyCode, ContractCustomer.Code, Group, EInvoiceType.EITContractDiscount, Invoice) Then
             ICInvoice = New GInvoice
             ICInvoice.IDateMode = IDateMode
             ICInvoice.PriceGroup.Value = GICBI.PriceGroup.Value
             ' Only discount-type invoices receive discount lines in CalculateMoreInvoiceDetail.
             If WithDiscount Then
-                ICInvoice.IType = EInvoiceType.EICADInvoice
+                ICInvoice.IType = EInvoiceType.EITContractDiscount
             End If
             ICInvoice.InvoiceVouchers = InvoiceVouchers
             RetBool = UpgradeSupport.GInvoicingGIGlobal_definst.GI.AddNewInvoice(StartDate, EndDate, Inv, Group, Me, False, ICInvoice, NbInvoice)
@@ -294,9 +294,9 @@ Public Class GContractFollowup
         DateLimit.SetDateNull()
         ' DateLimit becomes the end date of the latest closed invoice that carried a contract
         ' discount. It stays null when there is none.
-        If Invoice.IType = EInvoiceType.EICADInvoice Then
+        If Invoice.IType = EInvoiceType.EITContractDiscount Then
             strQuery = "SELECT TOP 1 ContractDiscount, EndDate FROM INVOICE WHERE ContractCustomer_Code" & Invoice.ContractCustomer_Code.VBtoSQLEgal
-            strQuery = strQuery & " AND ContractDiscount > 0 AND Status = " & EInvoiceStatus.EICClosed & " ORDER BY EndDate DESC"
+            strQuery = strQuery & " AND ContractDiscount > 0 AND Status = " & EInvoiceStatus.EISValid & " ORDER BY EndDate DESC"
             bReturn = UpgradeSupport.GInvoicingGIGlobal_definst.GI.ExecuteQueryWithResult(strQuery, rs2, NbTaxRate)
             If bReturn Then
                 If NbTaxRate > 0 Then
@@ -464,7 +464,7 @@ Public Class GContractFollowup
                 If Contract.GiveDiscountRate(DDiscountAmount, SUnitPrice, DiscountDs) Then
                     For i = 1 To DiscountDs.Count
                         InvoiceDetail = New GInvoiceDetail
-                        InvoiceDetail.IDType = EInvoiceDetailType.EODiscount
+                        InvoiceDetail.IDType = EInvoiceDetailType.EIDTContract
                         InvoiceDetail.CompanyCode.Value = Invoice.CompanyCode.Value
                         InvoiceDetail.Invoice_Code.Value = Invoice.Code.Value
                         InvoiceDetail.Num = n
@@ -521,7 +521,7 @@ Public Class GContractFollowup
                     If Contract.giveDiscountForEachTaxAmount(TurnOverForDiscount, TurnOverOfLimitDate, SUnitPrice, DiscountDs) Then
                         For i = 1 To DiscountDs.Count
                             InvoiceDetail = New GInvoiceDetail
-                            InvoiceDetail.IDType = EInvoiceDetailType.EODiscount
+                            InvoiceDetail.IDType = EInvoiceDetailType.EIDTContract
                             InvoiceDetail.CompanyCode.Value = Invoice.CompanyCode.Value
                             InvoiceDetail.Invoice_Code.Value = Invoice.Code.Value
                             InvoiceDetail.Num = n
@@ -614,7 +614,7 @@ Public Class GContractFollowup
         RechQuery = RechQuery & " WHERE CompanyCode" & ContractCustomer.CompanyCode.VBtoSQLEgal()
         RechQuery = RechQuery & " and ContractCustomer_CompanyCode" & ContractCustomer.CompanyCode.VBtoSQLEgal()
         RechQuery = RechQuery & " and ContractCustomer_Code" & ContractCustomer.Code.VBtoSQLEgal()
-        RechQuery = RechQuery & " and (status=" & EInvoiceStatus.EICClosed & ")"
+        RechQuery = RechQuery & " and (status=" & EInvoiceStatus.EISValid & ")"
 
         RetBool = UpgradeSupport.GInvoicingGIGlobal_definst.GI.ExecuteQueryWithResult(RechQuery, rs, NRecords)
         DiscountInvoice.Value = 0

@@ -8,3 +8,8 @@ Public Class GDeclaration
         EfrmTicketList
     End Enum
 End Class
+
+''' <summary>The message domain of the module's settings dialog.</summary>
+Friend Enum EModule
+    ICB = GDeclaration.EGICBDDomain.EGICBfrmConfig
+End Enum

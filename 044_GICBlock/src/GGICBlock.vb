@@ -28,16 +28,16 @@ Public Class GGICBlock
             If _init Then
                 ' The settings file is read from GPath, while the message file below is resolved
                 ' against G7Path.
-                Config.Init(GBasicGBGlobal_definst.GB.GPath & "\ini\GICBlock.ini")
+                Config.Init(GBasicGBGlobal_definst.GB.GPath & "\INI\GICBlock.ini")
             End If
             If _init Then
                 ' A missing Database/Message key fails setup and reports the ini file as missing.
                 _init = Config.ReadString("Database", "Message", "", PathFile, False)
-                If Not (_init) Then GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EmiNotExists) + " GICBlock.ini", Me.GetType().Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, "")
+                If Not (_init) Then GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMFile) + " GICBlock.ini", Me.GetType().Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, "")
             End If
             If _init Then
                 _init = MMessage.Init(GBasicGBGlobal_definst.GB.G7Path & "\" & PathFile)
-                If Not (_init) Then GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EmiInit) + " GICBlock", Me.GetType().Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, "")
+                If Not (_init) Then GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMInitComponent) + " GICBlock", Me.GetType().Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, "")
             End If
 
 

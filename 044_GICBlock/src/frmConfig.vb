@@ -52,8 +52,8 @@ Friend Class frmConfig
         Me.chkPriceGroup.Text = GGlobal.MMessage.FindMessage(EModule.ICB, EfrmConfig.EchkPriceGroup)
         Me.ListBlock.Columns(TCODE).Caption = GGlobal.MMessage.FindMessage(EModule.ICB, EfrmConfig.ETCode)
         Me.ListBlock.Columns(TTICKET).Caption = GGlobal.MMessage.FindMessage(EModule.ICB, EfrmConfig.ETTicket)
-        Me.cmdOK.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGUMOK)
-        Me.cmdCancel.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGUMCancel)
+        Me.cmdOK.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EOK)
+        Me.cmdCancel.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECancel)
         Me.grpAdj.Text = GGlobal.MMessage.FindMessage(EModule.ICB, EfrmConfig.EFraAdjust)
     End Sub
 	
@@ -68,7 +68,7 @@ Friend Class frmConfig
 		OK = GGlobal.Config.WriteInteger("InvoiceConfig", "PriceGroup", CShort(chkPriceGroup.CheckState))
 		' Every airline adjustment account is deleted, and then rebuilt from V. If the delete
 		' fails, nothing is written and the error is shown.
-		OK = UpgradeSupport.GInvoicingGIGlobal_definst.GI.IConfig.DeleteAllAdjAccount(GInvoicing.GDeclaration.ECommissionType.EAirlineAdjustmentAccount, True)
+		OK = UpgradeSupport.GInvoicingGIGlobal_definst.GI.IConfig.DeleteAllAdjAccount(GInvoicing.GDeclaration.ECommissionType.ECTBlockDiscount, True)
 		If OK Then
 			' Rows whose ticket cell is null or empty are dropped. Their tax code ends up with no
 			' adjustment account.
@@ -78,7 +78,7 @@ Friend Class frmConfig
 						.Value = V.Value(TI, TTICKET)
 						If Not String.IsNullOrEmpty(.Value) Then
 							AdjAcc.CompanyCode.Value = Cashier.CompanyCode.Value
-							AdjAcc.CType_Renamed = GInvoicing.GDeclaration.ECommissionType.EAirlineAdjustmentAccount
+							AdjAcc.CType_Renamed = GInvoicing.GDeclaration.ECommissionType.ECTBlockDiscount
 							AdjAcc.TaxCode.Value = V.Value(TI, TCODE)
 							' Only the text before the first ".." is kept, so "AB..C" becomes
 							' "AB".
@@ -128,7 +128,7 @@ Friend Class frmConfig
 		' The prompt appears only when something changed and the cashier holds SFConfigUpd.
 		' Answering No keeps the dialog open.
 		If Modify And AllowUpd Then
-			If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.EMBYESNO) = MsgBoxResult.No Then
+			If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.QuestionDiscardChanges) = MsgBoxResult.No Then
 				e.Cancel = True
 			End If
 		End If
@@ -154,7 +154,7 @@ Friend Class frmConfig
 		
 		Buf = "SELECT CType, TaxCode, TicketCode, TicketMinUnit"
 		Buf = Buf & " FROM AdjAccount WHERE CompanyCode" & Cashier.CompanyCode.VBtoSQLEgal
-		Buf = Buf & " AND CType = " & GInvoicing.GDeclaration.ECommissionType.EAirlineAdjustmentAccount
+		Buf = Buf & " AND CType = " & GInvoicing.GDeclaration.ECommissionType.ECTBlockDiscount
 		UpgradeSupport.GInvoicingGIGlobal_definst.GI.ExecuteQueryWithResult(Buf, RS, Nb)
 		
 		

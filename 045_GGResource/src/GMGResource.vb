@@ -582,7 +582,7 @@ Public Class GMGResource
          ' The local set is always closed, so single lookups never disturb a FindFirst/FindNext
          ' walk.
          If ReturnValue <> 1 Then
-            Call GGRI.Error_Renamed.Init(MMessage, 4, Error_Renamed.EFindResource, GBasic.GDeclaration.EErrorLevel.SERIOUS, "GMGResource", "FindResource", CompanyCode.Value, "", 0, "")
+            Call GGRI.Error_Renamed.Init(MMessage, 4, Error_Renamed.EFindResource, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GMGResource", "FindResource", CompanyCode.Value, "", 0, "")
             Success = False
          Else
             Call InitResource(MyResult, Resource)
@@ -692,7 +692,7 @@ Public Class GMGResource
       Success = MDB.ExecuteQueryWithResult(SQLQuery, MyResult, ReturnValue)
       If Success Then
          If ReturnValue <> 1 Then
-            Call GGRI.Error_Renamed.Init(MMessage, 4, Error_Renamed.EFindCustomer, GBasic.GDeclaration.EErrorLevel.SERIOUS, "GMGResource", "FindCustomer", CompanyCode.Value, "", 0, "")
+            Call GGRI.Error_Renamed.Init(MMessage, 4, Error_Renamed.EFindCustomer, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GMGResource", "FindCustomer", CompanyCode.Value, "", 0, "")
             Success = False
          Else
             Call InitCustomer(MyResult, Customer)
@@ -752,7 +752,7 @@ Public Class GMGResource
       Success = MDB.ExecuteQueryWithResult(SQLQuery, MyResult, ReturnValue)
       If Success Then
          If ReturnValue <> 1 Then
-            Call GGRI.Error_Renamed.Init(MMessage, 4, Error_Renamed.EFindReservation, GBasic.GDeclaration.EErrorLevel.SERIOUS, "GMGResource", "FindReservation", CompanyCode.Value, "", 0, "")
+            Call GGRI.Error_Renamed.Init(MMessage, 4, Error_Renamed.EFindReservation, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GMGResource", "FindReservation", CompanyCode.Value, "", 0, "")
             Success = False
          Else
             Call InitReservation(MyResult, Reservation)
@@ -904,7 +904,7 @@ Public Class GMGResource
          ' A resource with no children takes this branch, so the recursive call for every leaf
          ' fills the EFindMotherResource record and returns False.
          If ReturnValue = 0 Then
-            Call GGRI.Error_Renamed.Init(MMessage, 4, Error_Renamed.EFindMotherResource, GBasic.GDeclaration.EErrorLevel.SERIOUS, "GMGResource", "FindMotherResource", CompanyCode.Value, "", 0, "")
+            Call GGRI.Error_Renamed.Init(MMessage, 4, Error_Renamed.EFindMotherResource, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GMGResource", "FindMotherResource", CompanyCode.Value, "", 0, "")
             Success = False
          Else
             For i = 0 To ReturnValue - 1
@@ -952,7 +952,7 @@ Public Class GMGResource
       Success = MDB.ExecuteQueryWithResult(SQLQuery, MyResult, ReturnValue)
       If Success Then
          If ReturnValue <> 1 Then
-            Call GGRI.Error_Renamed.Init(MMessage, 4, Error_Renamed.EFindTicket, GBasic.GDeclaration.EErrorLevel.SERIOUS, "GMGResource", "FindTicket", TicketCode.Value, "", 0, "")
+            Call GGRI.Error_Renamed.Init(MMessage, 4, Error_Renamed.EFindTicket, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GMGResource", "FindTicket", TicketCode.Value, "", 0, "")
             Success = False
          Else
             Ticket.CompanyCode.SQLToVB(MyResult.rdoColumns("CompanyCode").Value)
@@ -994,7 +994,7 @@ Public Class GMGResource
       Success = MDB.ExecuteQueryWithResult(SQLQuery, MyResult, ReturnValue)
       If Success Then
          If ReturnValue > 1 Then
-            Call GGRI.Error_Renamed.Init(MMessage, 4, Error_Renamed.EFindCustomerReferenced1, GBasic.GDeclaration.EErrorLevel.SERIOUS, "GMGResource", "FindCustomerReferenced", Code.Value, "", 0, "")
+            Call GGRI.Error_Renamed.Init(MMessage, 4, Error_Renamed.EFindCustomerReferenced1, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GMGResource", "FindCustomerReferenced", Code.Value, "", 0, "")
             Success = False
          End If
          ' No row with Code leaves RefCustomer untouched and returns True. More than one row fills
@@ -1005,7 +1005,7 @@ Public Class GMGResource
             MyRefCustomerCode.SQLToVB(MyResult.rdoColumns("RefCustomer_Code").Value)
             Success = GGRI.FindCustomer(MyCompanyCode, MyRefCustomerCode, RefCustomer)
             If Not Success Then
-               Call GGRI.Error_Renamed.Init(MMessage, 4, Error_Renamed.EFindCustomerReferenced2, GBasic.GDeclaration.EErrorLevel.SERIOUS, "GMGResource", "FindCustomerReferenced", Code.Value, "", 0, "")
+               Call GGRI.Error_Renamed.Init(MMessage, 4, Error_Renamed.EFindCustomerReferenced2, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GMGResource", "FindCustomerReferenced", Code.Value, "", 0, "")
             End If
          End If
       End If
@@ -1037,8 +1037,8 @@ Public Class GMGResource
       ' A reservation counts when StartDate <= RDate < EndDate, so one ending exactly at RDate
       ' leaves RDate free. Date literals in this and the other period checks are always formatted
       ' for SQL_SERVER, while inserts and updates use MDB.BaseType.
-      SQLQuery = SQLQuery & " AND R.StartDate<=" & RDate.DateTimeVBtoSQL(GBasic.GDeclaration.EDBDriverType.SQL_SERVER)
-      SQLQuery = SQLQuery & " AND R.EndDate>" & RDate.DateTimeVBtoSQL(GBasic.GDeclaration.EDBDriverType.SQL_SERVER)
+      SQLQuery = SQLQuery & " AND R.StartDate<=" & RDate.DateTimeVBtoSQL(GBasic.GDeclaration.EDBDriverType.ESQLServer)
+      SQLQuery = SQLQuery & " AND R.EndDate>" & RDate.DateTimeVBtoSQL(GBasic.GDeclaration.EDBDriverType.ESQLServer)
       Success = MDB.ExecuteQueryWithResult(SQLQuery, MyResult, rec)
       If Success Then
          ' SUM without GROUP BY always yields one row. With no matching reservation its value is
@@ -1051,7 +1051,7 @@ Public Class GMGResource
                Capacity = MyResult.rdoColumns("Capacity").Value
             End If
          Else
-            Call GGRI.Error_Renamed.Init(MMessage, 4, Error_Renamed.EResourceOccupedWithCapacity, GBasic.GDeclaration.EErrorLevel.SERIOUS, "GMGResource", "ResourceOccupedWithCapacity", RefCustomerCode.Value, "", 0, "")
+            Call GGRI.Error_Renamed.Init(MMessage, 4, Error_Renamed.EResourceOccupedWithCapacity, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GMGResource", "ResourceOccupedWithCapacity", RefCustomerCode.Value, "", 0, "")
             Success = False
          End If
       End If
@@ -1091,12 +1091,12 @@ Public Class GMGResource
       ' wholly inside BDate..EDate, and one that covers EDate. For a new 10:00-12:00 booking,
       ' 09:00-10:00 and 12:00-13:00 do not clash because touching ends are excluded, while
       ' 11:00-11:30 and 09:00-10:30 do clash.
-      SQLQuery = SQLQuery & " AND ((R.StartDate<=" & BDate.DateTimeVBtoSQL(GBasic.GDeclaration.EDBDriverType.SQL_SERVER) & " AND "
-      SQLQuery = SQLQuery & "R.EndDate>" & BDate.DateTimeVBtoSQL(GBasic.GDeclaration.EDBDriverType.SQL_SERVER) & ")"
-      SQLQuery = SQLQuery & " OR (R.StartDate>=" & BDate.DateTimeVBtoSQL(GBasic.GDeclaration.EDBDriverType.SQL_SERVER) & " AND "
-      SQLQuery = SQLQuery & "R.EndDate<=" & EDate.DateTimeVBtoSQL(GBasic.GDeclaration.EDBDriverType.SQL_SERVER) & ")"
-      SQLQuery = SQLQuery & " OR (R.StartDate<" & EDate.DateTimeVBtoSQL(GBasic.GDeclaration.EDBDriverType.SQL_SERVER) & " AND "
-      SQLQuery = SQLQuery & "R.EndDate>=" & EDate.DateTimeVBtoSQL(GBasic.GDeclaration.EDBDriverType.SQL_SERVER) & "))"
+      SQLQuery = SQLQuery & " AND ((R.StartDate<=" & BDate.DateTimeVBtoSQL(GBasic.GDeclaration.EDBDriverType.ESQLServer) & " AND "
+      SQLQuery = SQLQuery & "R.EndDate>" & BDate.DateTimeVBtoSQL(GBasic.GDeclaration.EDBDriverType.ESQLServer) & ")"
+      SQLQuery = SQLQuery & " OR (R.StartDate>=" & BDate.DateTimeVBtoSQL(GBasic.GDeclaration.EDBDriverType.ESQLServer) & " AND "
+      SQLQuery = SQLQuery & "R.EndDate<=" & EDate.DateTimeVBtoSQL(GBasic.GDeclaration.EDBDriverType.ESQLServer) & ")"
+      SQLQuery = SQLQuery & " OR (R.StartDate<" & EDate.DateTimeVBtoSQL(GBasic.GDeclaration.EDBDriverType.ESQLServer) & " AND "
+      SQLQuery = SQLQuery & "R.EndDate>=" & EDate.DateTimeVBtoSQL(GBasic.GDeclaration.EDBDriverType.ESQLServer) & "))"
       SQLQuery = SQLQuery & "ORDER BY R.Customer_Code"
       Success = MDB.ExecuteQueryWithResult(SQLQuery, MyResult, rec)
       If Success Then
@@ -1108,9 +1108,9 @@ Public Class GMGResource
                ' Codes are compared after Trim, so leading or trailing spaces on either side do
                ' not make equal codes differ.
                If rec = 1 And Trim(MyResult.rdoColumns("Cust").Value) = Trim(Reservation.Customer_Code.Value) Then
-                  Call GGRI.Error_Renamed.Init(MMessage, 4, Error_Renamed.EReservationDone, GBasic.GDeclaration.EErrorLevel.SERIOUS, "GMGResource", "ResourceOccuped", ResourceCode.Value, "", 0, "")
+                  Call GGRI.Error_Renamed.Init(MMessage, 4, Error_Renamed.EReservationDone, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GMGResource", "ResourceOccuped", ResourceCode.Value, "", 0, "")
                Else
-                  Call GGRI.Error_Renamed.Init(MMessage, 4, Error_Renamed.EResourceOccuped, GBasic.GDeclaration.EErrorLevel.SERIOUS, "GMGResource", "ResourceOccuped", ResourceCode.Value, "", 0, "")
+                  Call GGRI.Error_Renamed.Init(MMessage, 4, Error_Renamed.EResourceOccuped, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GMGResource", "ResourceOccuped", ResourceCode.Value, "", 0, "")
                End If
                Success = False
             End If
@@ -1120,7 +1120,7 @@ Public Class GMGResource
             If MyResult.RowCount Then
                For I = 0 To rec - 1
                   If Trim(MyResult.rdoColumns("Cust").Value) = Trim(Reservation.Customer_Code.Value) Then
-                     Call GGRI.Error_Renamed.Init(MMessage, 4, Error_Renamed.EReservationDone, GBasic.GDeclaration.EErrorLevel.SERIOUS, "GMGResource", "ResourceOccuped", ResourceCode.Value, "", 0, "")
+                     Call GGRI.Error_Renamed.Init(MMessage, 4, Error_Renamed.EReservationDone, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GMGResource", "ResourceOccuped", ResourceCode.Value, "", 0, "")
                      Success = False
                      Exit For
                   End If
@@ -1155,10 +1155,10 @@ Public Class GMGResource
       ' starts strictly between BDate and EDate. Together this covers any overlap with
       ' BDate..EDate where touching ends do not count. For 10:00-12:00, 08:00-10:00 is not counted
       ' and 11:00-14:00 is.
-      SQLQuery = SQLQuery & " AND ((" & BDate.DateTimeVBtoSQL(GBasic.GDeclaration.EDBDriverType.SQL_SERVER) & ">=R.StartDate AND "
-      SQLQuery = SQLQuery & BDate.DateTimeVBtoSQL(GBasic.GDeclaration.EDBDriverType.SQL_SERVER) & "<R.EndDate)"
-      SQLQuery = SQLQuery & " OR (" & BDate.DateTimeVBtoSQL(GBasic.GDeclaration.EDBDriverType.SQL_SERVER) & "<R.StartDate AND "
-      SQLQuery = SQLQuery & EDate.DateTimeVBtoSQL(GBasic.GDeclaration.EDBDriverType.SQL_SERVER) & ">R.StartDate))"
+      SQLQuery = SQLQuery & " AND ((" & BDate.DateTimeVBtoSQL(GBasic.GDeclaration.EDBDriverType.ESQLServer) & ">=R.StartDate AND "
+      SQLQuery = SQLQuery & BDate.DateTimeVBtoSQL(GBasic.GDeclaration.EDBDriverType.ESQLServer) & "<R.EndDate)"
+      SQLQuery = SQLQuery & " OR (" & BDate.DateTimeVBtoSQL(GBasic.GDeclaration.EDBDriverType.ESQLServer) & "<R.StartDate AND "
+      SQLQuery = SQLQuery & EDate.DateTimeVBtoSQL(GBasic.GDeclaration.EDBDriverType.ESQLServer) & ">R.StartDate))"
       Success = MDB.ExecuteQueryWithResult(SQLQuery, MyResult, rec)
       If Success Then
          If rec <> 0 Then
@@ -1168,7 +1168,7 @@ Public Class GMGResource
          End If
       Else
          ' The failure record uses the name CustomerOccuped.
-         Call GGRI.Error_Renamed.Init(MMessage, 4, Error_Renamed.ECustomerOccuped, GBasic.GDeclaration.EErrorLevel.SERIOUS, "GMGResource", "CustomerOccuped", RefCustomerCode.Value, "", 0, "")
+         Call GGRI.Error_Renamed.Init(MMessage, 4, Error_Renamed.ECustomerOccuped, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GMGResource", "CustomerOccuped", RefCustomerCode.Value, "", 0, "")
          Success = False
       End If
       CustomerReserved = Success
@@ -1214,13 +1214,13 @@ Public Class GMGResource
             ' fills the EUnderCustomer record exactly when a matching reservation was found and
             ' the result is True.
             If i < NbRows Then
-                Call GGRI.Error_Renamed.Init(MMessage, 4, Error_Renamed.EUnderCustomer, GBasic.GDeclaration.EErrorLevel.SERIOUS, "GMGResource", "BelongToRefPeriod", ResourceCode.Value, "", 0, "")
+                Call GGRI.Error_Renamed.Init(MMessage, 4, Error_Renamed.EUnderCustomer, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GMGResource", "BelongToRefPeriod", ResourceCode.Value, "", 0, "")
             End If
          Else
             Belong = False
          End If
       Else
-         Call GGRI.Error_Renamed.Init(MMessage, 4, Error_Renamed.EBelongToRefPeriod, GBasic.GDeclaration.EErrorLevel.SERIOUS, "GMGResource", "BelongToRefPeriod", RefCustomerCode.Value, "", 0, "")
+         Call GGRI.Error_Renamed.Init(MMessage, 4, Error_Renamed.EBelongToRefPeriod, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GMGResource", "BelongToRefPeriod", RefCustomerCode.Value, "", 0, "")
          Belong = False
       End If
       BelongToRefPeriod = Belong
@@ -1276,7 +1276,7 @@ Public Class GMGResource
          End If
       Else
          ' The failure record names BelongToRefPeriod, not this method.
-         Call GGRI.Error_Renamed.Init(MMessage, 4, Error_Renamed.EBelongToRefPeriod, GBasic.GDeclaration.EErrorLevel.SERIOUS, "GMGResource", "BelongToRefPeriod", RefCustomerCode.Value, "", 0, "")
+         Call GGRI.Error_Renamed.Init(MMessage, 4, Error_Renamed.EBelongToRefPeriod, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GMGResource", "BelongToRefPeriod", RefCustomerCode.Value, "", 0, "")
          Belong = False
       End If
       FindFirstReservationInRefPeriod = Belong
@@ -1323,17 +1323,17 @@ Public Class GMGResource
                MyResult.MoveNext()
             Next
             If Not Success Then
-               Call GGRI.Error_Renamed.Init(MMessage, 4, Error_Renamed.EFindRefReservation, GBasic.GDeclaration.EErrorLevel.SERIOUS, "GMGResource", "FindRefReservation", "", "", 0, "")
+               Call GGRI.Error_Renamed.Init(MMessage, 4, Error_Renamed.EFindRefReservation, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GMGResource", "FindRefReservation", "", "", 0, "")
             End If
             MyResult.Close()
          Else
             MyResult.Close()
-            Call GGRI.Error_Renamed.Init(MMessage, 4, Error_Renamed.EFindRefReservation, GBasic.GDeclaration.EErrorLevel.SERIOUS, "GMGResource", "FindRefReservation", "", "", 0, "")
+            Call GGRI.Error_Renamed.Init(MMessage, 4, Error_Renamed.EFindRefReservation, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GMGResource", "FindRefReservation", "", "", 0, "")
             Success = False
          End If
       Else
          ' The query-failure record names BelongToRefPeriod.
-         Call GGRI.Error_Renamed.Init(MMessage, 4, Error_Renamed.EBelongToRefPeriod, GBasic.GDeclaration.EErrorLevel.SERIOUS, "GMGResource", "BelongToRefPeriod", RefCustomerCode.Value, "", 0, "")
+         Call GGRI.Error_Renamed.Init(MMessage, 4, Error_Renamed.EBelongToRefPeriod, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GMGResource", "BelongToRefPeriod", RefCustomerCode.Value, "", 0, "")
          Success = False
       End If
       FindRefReservation = Success
@@ -1440,7 +1440,7 @@ Public Class GMGResource
             ' One full sample refuses the whole period and fills the EAutorisedReservation error
             ' record.
             Autorised = False
-            Call GGRI.Error_Renamed.Init(MMessage, 4, Error_Renamed.EAutorisedReservation, GBasic.GDeclaration.EErrorLevel.SERIOUS, "GMGResource", "AutorisedReservation", Resource.Code.Value, "", 0, "")
+            Call GGRI.Error_Renamed.Init(MMessage, 4, Error_Renamed.EAutorisedReservation, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GMGResource", "AutorisedReservation", Resource.Code.Value, "", 0, "")
          End If
       End If
       AutorisedReservation = Autorised

@@ -168,7 +168,7 @@ Public Class GReservation
 		If GOK = True Then
 			
 			If GNodeRows <> 0 Then
-				GGlobal.GGRI.Error_Renamed.Init(MMessage, 3, Error_Renamed.EIsResourceUsed, GBasic.GDeclaration.EErrorLevel.ELError, "GReservation", "IsResourceUsed", Resource.Code.Value, "", 0, "")
+				GGlobal.GGRI.Error_Renamed.Init(MMessage, 3, Error_Renamed.EIsResourceUsed, GBasic.GDeclaration.EErrorLevel.EError, "GReservation", "IsResourceUsed", Resource.Code.Value, "", 0, "")
 			Else
 				GOK = False
 			End If
@@ -227,12 +227,12 @@ Public Class GReservation
 		GOK = True
 		
 		If mvarCompanyCode.Value = "" Then
-			GGlobal.GGRI.Error_Renamed.Init(MMessage, 3, Error_Renamed.EMandatoryCompanyCode, GBasic.GDeclaration.EErrorLevel.ELError, "GReservation", "Mandatory", "", "", 0, "")
+			GGlobal.GGRI.Error_Renamed.Init(MMessage, 3, Error_Renamed.EMandatoryCompanyCode, GBasic.GDeclaration.EErrorLevel.EError, "GReservation", "Mandatory", "", "", 0, "")
 			GOK = False
 		End If
 		
 		If GOK And mvarInternalRef = 0 Then
-			GGlobal.GGRI.Error_Renamed.Init(MMessage, 3, Error_Renamed.EMandatoryInternalRef, GBasic.GDeclaration.EErrorLevel.ELError, "GReservation", "Mandatory", "", "", 0, "")
+			GGlobal.GGRI.Error_Renamed.Init(MMessage, 3, Error_Renamed.EMandatoryInternalRef, GBasic.GDeclaration.EErrorLevel.EError, "GReservation", "Mandatory", "", "", 0, "")
 			GOK = False
 		End If
 		
@@ -316,7 +316,7 @@ Public Class GReservation
 			If mvarStartDate.IsSupOrEgalTo(LIRef.StartDate) And mvarEndDate.IsInfOrEgalTo(LIRef.EndDate) Then
 				
 			Else
-				GGlobal.GGRI.Error_Renamed.Init(MMessage, 3, Error_Renamed.EValidateMotherdate, GBasic.GDeclaration.EErrorLevel.ELError, "GReservation", "ValidateMotherDate", "", "", 0, "")
+				GGlobal.GGRI.Error_Renamed.Init(MMessage, 3, Error_Renamed.EValidateMotherdate, GBasic.GDeclaration.EErrorLevel.EError, "GReservation", "ValidateMotherDate", "", "", 0, "")
 				GOK = False
 			End If
 		End If
@@ -343,7 +343,7 @@ Public Class GReservation
 			If mvarGroupNumber.Value <= LIRef.GroupNumber.Value Then
 				
 			Else
-				GGlobal.GGRI.Error_Renamed.Init(MMessage, 3, Error_Renamed.EValidateGroupNumber, GBasic.GDeclaration.EErrorLevel.ELError, "GReservation", "ValidateGroupNumber", "", "", 0, "")
+				GGlobal.GGRI.Error_Renamed.Init(MMessage, 3, Error_Renamed.EValidateGroupNumber, GBasic.GDeclaration.EErrorLevel.EError, "GReservation", "ValidateGroupNumber", "", "", 0, "")
 				GOK = False
 			End If
 		End If
@@ -376,15 +376,15 @@ Public Class GReservation
 			
 			If GResSet.rdoColumns("NBR").Value = 0 Then
 				GOK = False
-				GGlobal.GGRI.Error_Renamed.Init(MMessage, 3, Error_Renamed.EUseReservation, GBasic.GDeclaration.EErrorLevel.ELError, "GReservation", "UseReservation", Res_Code.Value, "", 0, "")
+				GGlobal.GGRI.Error_Renamed.Init(MMessage, 3, Error_Renamed.EUseReservation, GBasic.GDeclaration.EErrorLevel.EError, "GReservation", "UseReservation", Res_Code.Value, "", 0, "")
 			ElseIf GResSet.rdoColumns("NBR").Value <> 1 Then 
 				GOK = False
-				GGlobal.GGRI.Error_Renamed.Init(MMessage, 3, Error_Renamed.EUseReservation, GBasic.GDeclaration.EErrorLevel.ELError, "GReservation", "UseReservation", "", "", 0, "")
+				GGlobal.GGRI.Error_Renamed.Init(MMessage, 3, Error_Renamed.EUseReservation, GBasic.GDeclaration.EErrorLevel.EError, "GReservation", "UseReservation", "", "", 0, "")
 			End If
 			
 		Else
 			
-			GGlobal.GGRI.Error_Renamed.Init(MMessage, 3, Error_Renamed.EUseReservation, GBasic.GDeclaration.EErrorLevel.ELError, "GReservation", "UseReservation", "", "", 0, "")
+			GGlobal.GGRI.Error_Renamed.Init(MMessage, 3, Error_Renamed.EUseReservation, GBasic.GDeclaration.EErrorLevel.EError, "GReservation", "UseReservation", "", "", 0, "")
 			
 			GOK = False
 			
@@ -420,7 +420,7 @@ Public Class GReservation
 				Else
 					' This reuses the parent-date error code, so both directions of the date rule
 					' report the same error.
-					GGlobal.GGRI.Error_Renamed.Init(MMessage, 3, Error_Renamed.EValidateMotherdate, GBasic.GDeclaration.EErrorLevel.ELError, "GReservation", "Mandatory", "", "", 0, "")
+					GGlobal.GGRI.Error_Renamed.Init(MMessage, 3, Error_Renamed.EValidateMotherdate, GBasic.GDeclaration.EErrorLevel.EError, "GReservation", "Mandatory", "", "", 0, "")
 					GOK = False
 					Exit While
 				End If
@@ -647,12 +647,12 @@ Public Class GResource
 		GOK = True
 		
 		If mvarCompanyCode.Value = "" Then
-			GGlobal.GGRI.Error_Renamed.Init(MMessage, 0, Error_Renamed.EMandatoryCompanyCode, GBasic.GDeclaration.EErrorLevel.ELError, "GResource", "Mandatory", "", "", 0, "")
+			GGlobal.GGRI.Error_Renamed.Init(MMessage, 0, Error_Renamed.EMandatoryCompanyCode, GBasic.GDeclaration.EErrorLevel.EError, "GResource", "Mandatory", "", "", 0, "")
 			GOK = False
 		End If
 		
 		If GOK And mvarCode.Value = "" Then
-			GGlobal.GGRI.Error_Renamed.Init(MMessage, 0, Error_Renamed.EMandatoryCode, GBasic.GDeclaration.EErrorLevel.ELError, "GResource", "Mandatory", "", "", 0, "")
+			GGlobal.GGRI.Error_Renamed.Init(MMessage, 0, Error_Renamed.EMandatoryCode, GBasic.GDeclaration.EErrorLevel.EError, "GResource", "Mandatory", "", "", 0, "")
 			GOK = False
 		End If
 		
@@ -716,7 +716,7 @@ Public Class GResource
 			
 			' When nothing matches, the target Resource is left unchanged.
 			If GNodeRows = 0 Then
-				GGlobal.GGRI.Error_Renamed.Init(MMessage, 0, Error_Renamed.EFindMotherResource, GBasic.GDeclaration.EErrorLevel.ELError, "GResource", "FindMotherResource", "", "", 0, "")
+				GGlobal.GGRI.Error_Renamed.Init(MMessage, 0, Error_Renamed.EFindMotherResource, GBasic.GDeclaration.EErrorLevel.EError, "GResource", "FindMotherResource", "", "", 0, "")
 				GOK = False
 			Else
 				' Only the current row of the result set is copied.

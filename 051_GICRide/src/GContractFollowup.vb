@@ -19,7 +19,7 @@ Public Class GContractFollowup
     ''' Its valorisation price groups set the ride prices and are passed on when sale-detail
     ''' invoices are built.
     ''' </summary>
-    Public Contract As GContract
+    Public Contract As SYSALIXRide.GContract
     ''' <summary>
     ''' Refilled by every GetRides call. Invoice lines and invoice-ride rows are built from whatever
     ''' it holds at that moment.
@@ -36,7 +36,7 @@ Public Class GContractFollowup
 
     Public Sub New()
         MyBase.New()
-        Contract = New GContract
+        Contract = New SYSALIXRide.GContract
         RideDetails = New GICRide.GCollectionGRideDetail
         RTurnOver = New GBasic.GBDouble
         RTurnOverInvoice = New GBasic.GBDouble
@@ -52,7 +52,7 @@ Public Class GContractFollowup
         OldInvoice = New GInvoicing.GInvoice
         ' A ride invoice is built only when none already exists for this customer and group. If
         ' one exists, AddNewInvoice stays True and the sale-detail step still runs.
-        If Not UpgradeSupport.GInvoicingGIGlobal_definst.GI.FindInvoiceWithContractCustomer(ContractCustomer.CompanyCode, ContractCustomer.Code, Group, GInvoicing.GDeclaration.EInvoiceType.GInvoiceTypeRide, OldInvoice) Then
+        If Not UpgradeSupport.GInvoicingGIGlobal_definst.GI.FindInvoiceWithContractCustomer(ContractCustomer.CompanyCode, ContractCustomer.Code, Group, GInvoicing.GDeclaration.EInvoiceType.EITRide, OldInvoice) Then
             NewInvoice = New GInvoicing.GInvoice
             NewInvoice.IDateMode = IDateMode
             NewInvoice.PriceGroup.Value = GICRI.PriceGroup.Value
@@ -62,7 +62,7 @@ Public Class GContractFollowup
         ' The sale-detail invoice is attempted only when the ride step succeeded or was skipped.
         If AddNewInvoice Then
 
-            If Not UpgradeSupport.GInvoicingGIGlobal_definst.GI.FindInvoiceWithContractCustomer(ContractCustomer.CompanyCode, ContractCustomer.Code, Group, GInvoicing.GDeclaration.EInvoiceType.GInvoiceTypeSaleDetail, OldInvoice) Then
+            If Not UpgradeSupport.GInvoicingGIGlobal_definst.GI.FindInvoiceWithContractCustomer(ContractCustomer.CompanyCode, ContractCustomer.Code, Group, GInvoicing.GDeclaration.EInvoiceType.EITStandard, OldInvoice) Then
                 NewInvoice = New GInvoicing.GInvoice
                 NewInvoice.InvoiceVouchers = InvoiceVouchers
                 NewInvoice.IDateMode = IDateMode
@@ -82,7 +82,7 @@ Public Class GContractFollowup
         CalculateInvoice = True
         ' Ride invoices are priced here from the recorded rides. Every other type goes to the
         ' shared invoicing code.
-        If Invoice.IType = GInvoicing.GDeclaration.EInvoiceType.GInvoiceTypeRide Then
+        If Invoice.IType = GInvoicing.GDeclaration.EInvoiceType.EITRide Then
             CalculateInvoice = CalculateInvoiceRide(Invoice, WithPersist)
         Else
 
@@ -132,17 +132,17 @@ Public Class GContractFollowup
         OldInvoice = New GInvoicing.GInvoice
         ' While any sale-detail invoice still exists for the customer (any group), the follow-up
         ' record is left unchanged and the Validate result is returned.
-        If UpgradeSupport.GInvoicingGIGlobal_definst.GI.FindInvoiceWithContractCustomer(Invoice.ContractCustomer_CompanyCode, Invoice.ContractCustomer_Code, Nothing, GInvoicing.GDeclaration.EInvoiceType.GInvoiceTypeSaleDetail, OldInvoice) Then Exit Function
+        If UpgradeSupport.GInvoicingGIGlobal_definst.GI.FindInvoiceWithContractCustomer(Invoice.ContractCustomer_CompanyCode, Invoice.ContractCustomer_Code, Nothing, GInvoicing.GDeclaration.EInvoiceType.EITStandard, OldInvoice) Then Exit Function
 
         CCFollowUp = New GInvoicing.GCCFollowUp
-        ValidateInvoice = UpgradeSupport.GInvoicingGIGlobal_definst.GI.FindCCFollowup(Invoice.CompanyCode, Invoice.ContractCustomer_CompanyCode, Invoice.ContractCustomer_Code, GInvoicing.GDeclaration.EInvoiceType.GInvoiceTypeSaleDetail, CCFollowUp)
+        ValidateInvoice = UpgradeSupport.GInvoicingGIGlobal_definst.GI.FindCCFollowup(Invoice.CompanyCode, Invoice.ContractCustomer_CompanyCode, Invoice.ContractCustomer_Code, GInvoicing.GDeclaration.EInvoiceType.EITStandard, CCFollowUp)
         ' With no follow-up record yet, one is created for the sale-detail type before the date is
         ' set.
         If Not ValidateInvoice Then
             CCFollowUp.CompanyCode.Value = Invoice.CompanyCode.Value
             CCFollowUp.ContractCustomerCode.Value = Invoice.ContractCustomer_Code.Value
             CCFollowUp.ContractCustomerCompanyCode.Value = Invoice.ContractCustomer_CompanyCode.Value
-            CCFollowUp.IType = GInvoicing.GDeclaration.EInvoiceType.GInvoiceTypeSaleDetail
+            CCFollowUp.IType = GInvoicing.GDeclaration.EInvoiceType.EITStandard
             ValidateInvoice = CCFollowUp.AddNew(GCommit)
         End If
 
@@ -227,7 +227,7 @@ Public Class GContractFollowup
         SDate = New GBasic.GBDate
         CCFolUp = New GInvoicing.GCCFollowUp
         ' Without a follow-up record, invoicing starts at the configured start date.
-        If Not UpgradeSupport.GInvoicingGIGlobal_definst.GI.FindCCFollowup(GICRI.Company.Code, ContractCustomer.CompanyCode, ContractCustomer.Code, GInvoicing.GDeclaration.EInvoiceType.GInvoiceTypeRide, CCFolUp) Then
+        If Not UpgradeSupport.GInvoicingGIGlobal_definst.GI.FindCCFollowup(GICRI.Company.Code, ContractCustomer.CompanyCode, ContractCustomer.Code, GInvoicing.GDeclaration.EInvoiceType.EITRide, CCFolUp) Then
             SDate.Value = UpgradeSupport.GDataGDGlobal_definst.GD.GDConfig.StartDate.Value
         Else
             ' Customers invoiced by group keep a last invoiced date per group.
@@ -271,10 +271,10 @@ Public Class GContractFollowup
             ' EndDate 31 Jan gives start 1 Feb 00:00:00, which is after the end.
             If Invoice.StartDate.Value >= Invoice.EndDate.Value Then
                 EmptyInvoice = True
-                GInvoicing.Trace.WriteAbortedReason(FctName, GInvoicing.Trace.AbortedReasonEnum.ReasonInvoiceDateInvalid)
+                GInvoicing.Trace.WriteAbortedReason(FctName, GInvoicing.Trace.AbortedReasonEnum.InvalidPeriod)
             Else
 
-                Invoice.Status = GInvoicing.GDeclaration.EInvoiceStatus.GInvoiceStatusCalculated
+                Invoice.Status = GInvoicing.GDeclaration.EInvoiceStatus.EISControl
                 Invoice.CurrencyCode.Value = UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.Code.Value
 
                 If Not Group Is Nothing Then
@@ -286,7 +286,7 @@ Public Class GContractFollowup
                 Invoice.ContractCustomer_Code.Value = ContractCustomer.Code.Value
                 Invoice.InvoiceDate.Value = Inv.Value
                 Invoice.MoreInfo.Value = False
-                Invoice.IType = GInvoicing.GDeclaration.EInvoiceType.GInvoiceTypeRide
+                Invoice.IType = GInvoicing.GDeclaration.EInvoiceType.EITRide
 
                 ' Details are not persisted here (WithPersist False). They are written below only
                 ' if the invoice is kept.
@@ -300,19 +300,19 @@ Public Class GContractFollowup
 
                 If Invoice.InvoiceDetails.Count = 0 Then
                     EmptyInvoice = True
-                    GInvoicing.Trace.WriteAbortedReason(FctName, GInvoicing.Trace.AbortedReasonEnum.ReasonInvoiceHasNoLine)
+                    GInvoicing.Trace.WriteAbortedReason(FctName, GInvoicing.Trace.AbortedReasonEnum.NoData)
                 ElseIf Invoice.InvoiceAmount.Value = 0 Then
                     ' NullInvoice is a bit set. A zero invoice is dropped unless the flag for its
                     ' case is set. The first matching case decides the logged reason.
-                    If (Invoice.IsAllDetailCancelled) And ((UpgradeSupport.GInvoicingGIGlobal_definst.GI.IConfig.NullInvoice And GInvoicing.GDeclaration.ENullInvoice.NullInvoiceWithAllDetailCancelled) <> GInvoicing.GDeclaration.ENullInvoice.NullInvoiceWithAllDetailCancelled) Then
+                    If (Invoice.IsAllDetailCancelled) And ((UpgradeSupport.GInvoicingGIGlobal_definst.GI.IConfig.NullInvoice And GInvoicing.GDeclaration.ENullInvoice.ENICancel) <> GInvoicing.GDeclaration.ENullInvoice.ENICancel) Then
                         EmptyInvoice = True
-                        GInvoicing.Trace.WriteAbortedReason(FctName, GInvoicing.Trace.AbortedReasonEnum.ReasonInvoiceCancelled)
-                    ElseIf (Invoice.DetailAmount.Value = Invoice.SaleAmount.Value) And ((UpgradeSupport.GInvoicingGIGlobal_definst.GI.IConfig.NullInvoice And GInvoicing.GDeclaration.ENullInvoice.NullInvoiceWithAllSaleDetail) <> GInvoicing.GDeclaration.ENullInvoice.NullInvoiceWithAllSaleDetail) Then
+                        GInvoicing.Trace.WriteAbortedReason(FctName, GInvoicing.Trace.AbortedReasonEnum.CancellationNotAllowed)
+                    ElseIf (Invoice.DetailAmount.Value = Invoice.SaleAmount.Value) And ((UpgradeSupport.GInvoicingGIGlobal_definst.GI.IConfig.NullInvoice And GInvoicing.GDeclaration.ENullInvoice.ENISalePay) <> GInvoicing.GDeclaration.ENullInvoice.ENISalePay) Then
                         EmptyInvoice = True
-                        GInvoicing.Trace.WriteAbortedReason(FctName, GInvoicing.Trace.AbortedReasonEnum.ReasonInvoiceFreeOrNotBillable)
-                    ElseIf (Invoice.NumberOfDetailFree = Invoice.InvoiceDetails.Count) And ((UpgradeSupport.GInvoicingGIGlobal_definst.GI.IConfig.NullInvoice And GInvoicing.GDeclaration.ENullInvoice.NullInvoiceWithAllDetailFree) <> GInvoicing.GDeclaration.ENullInvoice.NullInvoiceWithAllDetailFree) Then
+                        GInvoicing.Trace.WriteAbortedReason(FctName, GInvoicing.Trace.AbortedReasonEnum.CashNotAllowed)
+                    ElseIf (Invoice.NumberOfDetailFree = Invoice.InvoiceDetails.Count) And ((UpgradeSupport.GInvoicingGIGlobal_definst.GI.IConfig.NullInvoice And GInvoicing.GDeclaration.ENullInvoice.ENIFree) <> GInvoicing.GDeclaration.ENullInvoice.ENIFree) Then
                         EmptyInvoice = True
-                        GInvoicing.Trace.WriteAbortedReason(FctName, GInvoicing.Trace.AbortedReasonEnum.ReasonInvoiceNull)
+                        GInvoicing.Trace.WriteAbortedReason(FctName, GInvoicing.Trace.AbortedReasonEnum.FreeNotAllowed)
                     End If
                 End If
 
@@ -386,7 +386,7 @@ Public Class GContractFollowup
 
         If CalculateInvoiceRide Then
             CalculateInvoiceRide = Invoice.CalculatePaymentDate
-            RecalculateDate = Invoice.CalculateInvoiceDate
+            Invoice.CalculateInvoiceDate()
         End If
 
         ' Details are persisted only on request. AddNewInvoiceRide passes False and writes them
@@ -435,7 +435,7 @@ Public Class GContractFollowup
         If CalculateInvoiceRideDetail Then
             For Each Ride In RideDetails
                 InvoiceDetail = New GInvoicing.GInvoiceDetail
-                InvoiceDetail.IDType = GInvoicing.GDeclaration.EInvoiceDetailType.GInvoiceDetailTypeSale
+                InvoiceDetail.IDType = GInvoicing.GDeclaration.EInvoiceDetailType.EIDTStandard
                 InvoiceDetail.OperationDate.Value = Ride.RideDate.Value
                 InvoiceDetail.AccountingDate.Value = Ride.RideDate.Value
                 InvoiceDetail.CompanyCode.Value = Invoice.CompanyCode.Value
@@ -506,8 +506,8 @@ Public Class GContractFollowup
         StrSql = StrSql & " AND I.ContractCustomer_CompanyCode" & ContractCustomer.CompanyCode.VBtoSQLEgal
         StrSql = StrSql & " AND I.ContractCustomer_Code" & ContractCustomer.Code.VBtoSQLEgal
         ' Only billed ride invoices count. Invoices that are only calculated are left out.
-        StrSql = StrSql & " AND I.Status = " & GInvoicing.GDeclaration.EInvoiceStatus.GInvoiceStatusBill
-        StrSql = StrSql & " AND I.IType = " & GInvoicing.GDeclaration.EInvoiceType.GInvoiceTypeRide
+        StrSql = StrSql & " AND I.Status = " & GInvoicing.GDeclaration.EInvoiceStatus.EISValid
+        StrSql = StrSql & " AND I.IType = " & GInvoicing.GDeclaration.EInvoiceType.EITRide
         GenerateRTurnOverInvoice = UpgradeSupport.GInvoicingGIGlobal_definst.GI.ExecuteQueryWithResultNoNbr(StrSql, RsSql)
         ' SUM gives NULL when no invoice matches, and the value then stays 0.
         If GenerateRTurnOverInvoice And Not IsDBNull(RsSql.rdoColumns("Amount").Value) Then RTurnOverInvoice.Value = RsSql.rdoColumns("Amount").Value
@@ -606,7 +606,7 @@ Public Class GContractFollowup
         Dim AddLine As Boolean
         Dim InvoiceRide As GInvoicing.GInvoiceRide = New GInvoicing.GInvoiceRide
         Dim MDCNum As String
-        Dim TicketMsg As String = GGlobal.MMessage.FindMessage(GSD.GMessage.ETicketLabel, 0)
+        Dim TicketMsg As String = GGlobal.MMessage.FindMessage(GDeclaration.EGICRDomain.EGICRDContractFollowup, 0)
         Dim filters As GSDControl.GCollectionGRideFilter
 
         GetRides = True

@@ -52,7 +52,7 @@ Public Class GGICRide
 
                 If ok = False Then
                     GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit( _
-                        GBasic.GGBasic.EInitMessages.GINIMessageConfigurationFileMissing) _
+                        GBasic.GGBasic.EInitMessages.EIMFile) _
                             & " GICRide.ini", Me.GetType.Name, _
                         Reflection.MethodBase.GetCurrentMethod.Name, "")
                 End If
@@ -63,7 +63,7 @@ Public Class GGICRide
 
                     If ok = False Then
                         GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit( _
-                            GBasic.GGBasic.EInitMessages.GINITMessageFileMissing) & " GICRide", _
+                            GBasic.GGBasic.EInitMessages.EIMMessage) & " GICRide", _
                             Me.GetType.Name, Reflection.MethodBase.GetCurrentMethod.Name, "")
                     End If
                 End If

@@ -17,3 +17,7 @@ Public Class GRideDetail
     Public Voucher As New GBasic.GBString
     Public InvoiceDetail_Num As Integer
 End Class
+
+Public Class GCollectionGRideDetail
+    Inherits GBasic.GGenericCollection(Of GRideDetail)
+End Class

@@ -472,8 +472,8 @@ Friend Class GMBedDayContract
 
 
         reportdoc.FFormulas(2) = "FRHCompany='" & Company.Name.VBtoCR & " (" & Company.Code.Value & ")'"
-        reportdoc.FFormulas(3) = "FRHCode='" & GBasicGBGlobal_definst.GB.VBtoCR(GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGlobalCode))) & "'"
-        reportdoc.FFormulas(4) = "FRHLabel='" & GBasicGBGlobal_definst.GB.VBtoCR(GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGlobalLabel))) & "'"
+        reportdoc.FFormulas(3) = "FRHCode='" & GBasicGBGlobal_definst.GB.VBtoCR(GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECode))) & "'"
+        reportdoc.FFormulas(4) = "FRHLabel='" & GBasicGBGlobal_definst.GB.VBtoCR(GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ELabel))) & "'"
 
         ' Parameter fields take the form name;value;TRUE. The value here is the boolean text from
         ' IsOtherConfigSuppliers.
@@ -536,8 +536,8 @@ Friend Class GMBedDayContract
 
         ' Formula slots start at 4 here and slot 3 is not set. Each index has to match the formula
         ' order the report design expects.
-        reportdoc.FFormulas(4) = "FRHCode='" & GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGlobalCode)) & "'"
-        reportdoc.FFormulas(5) = "FRHLabel='" & GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGlobalLabel)) & "'"
+        reportdoc.FFormulas(4) = "FRHCode='" & GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECode)) & "'"
+        reportdoc.FFormulas(5) = "FRHLabel='" & GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ELabel)) & "'"
 
         reportdoc.FFormulas(6) = "FRHCustomer='" & GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(6, EReportContract.ERBDCCustomer)) & "'"
 

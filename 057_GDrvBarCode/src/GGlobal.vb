@@ -61,7 +61,7 @@ Module GGlobal
             '-----------------
             'GDrvBarCode.ini'
             '-----------------
-            Dir.Root = GBasicGBGlobal_definst.GB.ConcatDirectoryFile(GBasicGBGlobal_definst.GB.GLocalPath, "LocalINI")
+            Dir.Root = GBasicGBGlobal_definst.GB.ConcatDirectoryFile(GBasicGBGlobal_definst.GB.GLocalPath, "LocalIni")
             ' With an active season the ini lives in a per-season subfolder of LocalINI, created
             ' if missing. Without one it sits directly in LocalINI.
             If GBasicGBGlobal_definst.GB.ActiveSeasonCode <> "" Then
@@ -106,14 +106,14 @@ Module GGlobal
             ' Any failure from the folder, copy or read steps lands here, so a folder or copy
             ' failure is reported again with the generic message.
             If Not Init Then
-                GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(EInitMessages.EGBasicCommonMessage) & _
+                GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(EInitMessages.EIMMessage) & _
                                     " GDrvBarCode.ini", "GGlobal", System.Reflection.MethodBase.GetCurrentMethod.Name)
             End If
             If Init Then
                 MessageFileName = GBasicGBGlobal_definst.GB.ConcatDirectoryFile(GBasicGBGlobal_definst.GB.G7Path, MessageFileName)
                 Init = MMessage.Init(MessageFileName)
                 If Not Init Then
-                    GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(EInitMessages.EGBasicErrorMessage) & _
+                    GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(EInitMessages.EIMMessage) & _
                                         " GDrvBarCode", "GGlobal", System.Reflection.MethodBase.GetCurrentMethod.Name)
                 End If
             End If

@@ -34,7 +34,7 @@ Public Class GPrinterBarCode
             barcodeToClaim = frm.Display()
             ' An empty scan fails the request without calling access control.
             If barcodeToClaim = "" Then
-                Request.Status = ERequestStatus.EError
+                Request.Status = ERequestStatus.DeviceError
                 Request.UpdateInProcess()
                 Return Request.Status
             End If
@@ -49,7 +49,7 @@ Public Class GPrinterBarCode
             'Barcode not matching any permission by company
             If result <> CreateBarcodePermissionsStatusEnum.BarcodeNotMatching Then
                 Request.NumberOfPrinted = Request.Quantity
-                Request.Status = ERequestStatus.ESuccess
+                Request.Status = ERequestStatus.Ok
             End If
         End If
         Request.UpdateInProcess()
@@ -57,7 +57,7 @@ Public Class GPrinterBarCode
     End Function
 
     Public Overrides Function GetStatus() As ERequestStatus
-        Return ERequestStatus.ESuccess
+        Return ERequestStatus.Ok
     End Function
 
     Public Overrides Function Cancel(Request As GDevice.GRequest) As ERequestStatus
@@ -67,11 +67,11 @@ Public Class GPrinterBarCode
             Request.SerialNumber.Value = Request.SerialNumberToCheck.Value
             If CancelAllPermissionsInRequest(Request) Then
                 Request.NumberOfPrinted = Request.Quantity
-                Request.Status = ERequestStatus.ESuccess
+                Request.Status = ERequestStatus.Ok
             End If
         Else
             Request.NumberOfPrinted = Request.Quantity
-            Request.Status = ERequestStatus.ESuccess
+            Request.Status = ERequestStatus.Ok
         End If
         Request.UpdateInProcess()
         Return Request.Status

@@ -63,7 +63,7 @@ namespace GDrvVirtualPrinter
 
         public override GDeclaration.ERequestStatus GetStatus()
         {
-            return GDeclaration.ERequestStatus.erqsSuccessfullyTerminated;
+            return GDeclaration.ERequestStatus.Ok;
         }
 
         public override GDeclaration.ERequestStatus Edit(GRequest request, ref string StringToPrint)
@@ -73,8 +73,7 @@ namespace GDrvVirtualPrinter
 
         private GDeclaration.ERequestStatus Edit(GRequest request, bool bCancellation)
         {
-            SelectPaperType(request);
-            request.Status = GDeclaration.ERequestStatus.erqsInProcess;
+            request.Status = GDeclaration.ERequestStatus.InProcess;
             request.UpdateInProcess();
 
             //do not print a card that has not been read
@@ -88,11 +87,10 @@ namespace GDrvVirtualPrinter
                     break;
                 }
 
+                // Each copy is drawn on a page of its own, whose graphics is disposed once drawn.
+                SelectPaperType(request);
                 EditFields(request);
                 
-                // The graphics is disposed after the first copy, but later loop passes still draw
-                // through it, so for Quantity above one only one copy can be rendered per Edit
-                // call as written.
                 _graphics.Dispose();
                 ShowPrint();
 
@@ -103,7 +101,7 @@ namespace GDrvVirtualPrinter
             // process; the next call carries on from NumberOfPrinted + 1.
             if (request.NumberOfPrinted == request.Quantity)
             {
-                request.Status = GDeclaration.ERequestStatus.erqsSuccessfullyTerminated;
+                request.Status = GDeclaration.ERequestStatus.Ok;
             }
             request.UpdateInProcess();
 
@@ -128,31 +126,31 @@ namespace GDrvVirtualPrinter
             {
                 switch (field.FieldType)
                 {
-                    case GDeclaration.EFieldType.eftText:
-                    case GDeclaration.EFieldType.eftVariableText:
+                    case GDeclaration.EFieldType.Text:
+                    case GDeclaration.EFieldType.VariableText:
                         EditTextField(field);
                         break;
-                    case GDeclaration.EFieldType.eftBarCode:
+                    case GDeclaration.EFieldType.BarCode:
                         EditBarCodeField(field);
                         break;
-                    case GDeclaration.EFieldType.eftTestType:
+                    case GDeclaration.EFieldType.Date:
                         field.Info = DateTime.Now.ToString("G");
                         EditTextField(field);
                         break;
-                    case GDeclaration.EFieldType.eftSerialNumberCard:
-                    case GDeclaration.EFieldType.eftSerialNumberPrefix:
-                    case GDeclaration.EFieldType.eftSerialNumberSuffix:
-                    case GDeclaration.EFieldType.eftSerialNumberInternal:
-                    case GDeclaration.EFieldType.eftSerialNumberExternal:
+                    case GDeclaration.EFieldType.SerialNumber:
+                    case GDeclaration.EFieldType.SerialNumberPrefix:
+                    case GDeclaration.EFieldType.SerialNumberWithoutKey:
+                    case GDeclaration.EFieldType.SerialNumberCode:
+                    case GDeclaration.EFieldType.SerialNumberLuhnKey:
                         EditSerialNumber(request, field);
                         break;
-                    case GDeclaration.EFieldType.eftStatistics:
+                    case GDeclaration.EFieldType.Picture:
                         EditPictureField(field);
                         break;
-                    case GDeclaration.EFieldType.eftUPID:
+                    case GDeclaration.EFieldType.PermissionSerialNumber:
                         EditUpidField(request, field);
                         break;
-                    case GDeclaration.EFieldType.eftPerforatedLine:
+                    case GDeclaration.EFieldType.StaticPicture:
                         // A perforated line is drawn only when the field names a picture; an empty
                         // name would otherwise look for a file called ".JPG".
                         if (field.Info != "")
@@ -170,22 +168,22 @@ namespace GDrvVirtualPrinter
         {
             switch ((GDeclaration.EFieldWritingDirection)dir)
             {
-                case GDeclaration.EFieldWritingDirection.efwd90Left:
+                case GDeclaration.EFieldWritingDirection.LeftRight:
                     x = x + 3;
                     break;
-                case GDeclaration.EFieldWritingDirection.efwd90Right:
+                case GDeclaration.EFieldWritingDirection.RightLeft:
                     x = x - 3;
                     break;
-                case GDeclaration.EFieldWritingDirection.efwd180:
+                case GDeclaration.EFieldWritingDirection.BottomUp:
                     y = y - 3;
                     break;
-                case GDeclaration.EFieldWritingDirection.efwd0:
+                case GDeclaration.EFieldWritingDirection.TopDown:
                     y = y + 3;
                     break;
             }
 
             GRField field = new GRField();
-            field.FieldType = GDeclaration.EFieldType.eftText;
+            field.FieldType = GDeclaration.EFieldType.Text;
             field.Info = text;
             field.XPos = (short)x;
             field.YPos = (short)y;
@@ -239,28 +237,28 @@ namespace GDrvVirtualPrinter
             {
                 // Prefix takes the first piece, Internal the second, External the third, and
                 // Suffix the first two joined again with '-'.
-                case GDeclaration.EFieldType.eftSerialNumberPrefix:
+                case GDeclaration.EFieldType.SerialNumberPrefix:
                     serialNumberPartsArray = field.Info.Split('-');
                     if (serialNumberPartsArray.Length == 3)
                     {
                         field.Info = serialNumberPartsArray[0];
                     }
                     break;
-                case GDeclaration.EFieldType.eftSerialNumberExternal:
+                case GDeclaration.EFieldType.SerialNumberLuhnKey:
                     serialNumberPartsArray = field.Info.Split('-');
                     if (serialNumberPartsArray.Length == 3)
                     {
                         field.Info = serialNumberPartsArray[2];
                     }
                     break;
-                case GDeclaration.EFieldType.eftSerialNumberInternal:
+                case GDeclaration.EFieldType.SerialNumberCode:
                     serialNumberPartsArray = field.Info.Split('-');
                     if (serialNumberPartsArray.Length == 3)
                     {
                         field.Info = serialNumberPartsArray[1];
                     }
                     break;
-                case GDeclaration.EFieldType.eftSerialNumberSuffix:
+                case GDeclaration.EFieldType.SerialNumberWithoutKey:
                     serialNumberPartsArray = field.Info.Split('-');
                     if (serialNumberPartsArray.Length == 3)
                     {
@@ -394,9 +392,8 @@ namespace GDrvVirtualPrinter
 
             _graphics = Graphics.FromImage(_bitmap);
 
-            // Each new request gets a fresh bitmap and graphics here; Edit disposes _graphics
-            // after each copy, so every request must pass through SelectPaperType before anything
-            // is drawn.
+            // Each copy gets a fresh bitmap and graphics here; Edit disposes _graphics after each
+            // copy, so every copy must pass through SelectPaperType before anything is drawn.
             _graphics.Clear(Color.White);
         }
         public void ShowPrint()
@@ -431,7 +428,7 @@ namespace GDrvVirtualPrinter
                 return;
 
             // Only the readable caption of a barcode is drawn here; the bars themselves are not.
-            if ((field.Style & (int)GDeclaration.EFieldStyle.efsReadable) != 0)
+            if ((field.Style & (int)GDeclaration.EFieldStyle.Readable) != 0)
             {
                 EditReadableBC(field.Info, field.XPos, field.YPos, field.WritingDirection);
             }
@@ -533,7 +530,7 @@ namespace GDrvVirtualPrinter
         public static GGDevice GDev = _GDevice_inst.GDev;
 
         private static GUI.GUIGlobal _GUI_inst = new GUI.GUIGlobal();
-        public static GGUI GU = _GUI_inst.GU;
+        public static GGUI GU = GUIGlobal.GU;
 
         private static GSDControl.GSDGlobal _GSDControl_inst = new GSDControl.GSDGlobal();
         public static GGSDControl GGSDC = _GSDControl_inst.GGSDC;

@@ -71,7 +71,7 @@ Partial Public Class GGDrvWinPrinter
         If Not GGlobal.MMessage.Init(GBasicGBGlobal_definst.GB.G7Path & "\" & MessageFile) Then
 
             'Erreur d'initialisation, le message est envoyé par ErrorInitMessage.
-            GBasicGBGlobal_definst.GB.ErrorInitMessage(MessageForInit(EInitMessages.ECantOpenMessage) & " GDrvWinPrinter", Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, "")
+            GBasicGBGlobal_definst.GB.ErrorInitMessage(MessageForInit(EInitMessages.EIMMessage) & " GDrvWinPrinter", Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, "")
             Exit Function
         End If
 
@@ -101,32 +101,32 @@ Partial Public Class GGDrvWinPrinter
 #End Region
 
 #Region "Requests"
-    Public Overrides Function Cancel(ByVal Request As GRequest) As GDeclaration.ERequestStatus
-        Cancel = GDeclaration.ERequestStatus.ERPDone
+    Public Overrides Function Cancel(ByVal Request As GRequest) As GDevice.GDeclaration.ERequestStatus
+        Cancel = GDevice.GDeclaration.ERequestStatus.Ok
 
         ' Every copy is marked as printed, so nothing more is attempted for this request.
         Request.NumberOfPrinted = Request.Quantity
-        Request.Status = GDeclaration.ERequestStatus.ERPDone
+        Request.Status = GDevice.GDeclaration.ERequestStatus.Ok
         Request.LogMessage = "GDrvPReader.Cancel (1) : " & CStr(Request.NumberOfPrinted) & "/" & CStr(Request.Quantity) & " (" & CStr(Request.Status) & " - " & Request.StatusText & ")"
         Request.UpdateInProcess()
     End Function
 
 
-    Public Overrides Function GetStatus() As GDeclaration.ERequestStatus
+    Public Overrides Function GetStatus() As GDevice.GDeclaration.ERequestStatus
         For Each PN As String In System.Drawing.Printing.PrinterSettings.InstalledPrinters()
             ' Names are matched case-insensitively. ERPDone here only means the printer is
             ' installed, not that it is ready.
             If String.Compare(_printerName, PN, True) = 0 Then
                 Trace(CS.TraceLevel.Warning, "GetStatus: OK")
-                Return GDeclaration.ERequestStatus.ERPDone
+                Return GDevice.GDeclaration.ERequestStatus.Ok
             End If
         Next
         Trace(CS.TraceLevel.Info, "GetStatus: Not Found")
-        Return GDeclaration.ERequestStatus.ERPError
+        Return GDevice.GDeclaration.ERequestStatus.ErrorPrinterNotFound
     End Function
 
 
-    Public Overrides Function Edit(ByVal Request As GRequest, ByRef StringToPrint As String) As GDeclaration.ERequestStatus
+    Public Overrides Function Edit(ByVal Request As GRequest, ByRef StringToPrint As String) As GDevice.GDeclaration.ERequestStatus
         Dim i As Integer
         Dim Field As GRField
 
@@ -134,7 +134,7 @@ Partial Public Class GGDrvWinPrinter
 
         CurrentEditRequest = Request
 
-        Request.Status = GDeclaration.ERequestStatus.ERPInProcess
+        Request.Status = GDevice.GDeclaration.ERequestStatus.InProcess
         Request.LogMessage = "GDrvPReader.Edit (1) : " & CStr(Request.NumberOfPrinted) & "/" & CStr(Request.Quantity) & " (" & CStr(Request.Status) & " - " & Request.StatusText & ")"
         Request.UpdateInProcess()
 
@@ -157,7 +157,7 @@ Partial Public Class GGDrvWinPrinter
             Try
                 StartPrint()
             Catch ex As System.Exception
-                Request.Status = GDeclaration.ERequestStatus.ERPCriticalError
+                Request.Status = GDevice.GDeclaration.ERequestStatus.DeviceError
                 Request.StatusText = ex.Message
                 GGlobal.Trace(CS.TraceLevel.Error, "GGDrvWinPrinter.Edit Error: " & ex.ToString())
                 ' The jump skips setting ERPDone, so the request keeps ERPCriticalError and
@@ -168,7 +168,7 @@ Partial Public Class GGDrvWinPrinter
             Request.NumberOfPrinted += 1
         Next
 
-        Request.Status = GDeclaration.ERequestStatus.ERPDone
+        Request.Status = GDevice.GDeclaration.ERequestStatus.Ok
 EndEdit:
         Request.LogMessage = "GDrvPReader.Edit (3) : " & CStr(Request.NumberOfPrinted) & "/" & CStr(Request.Quantity) & " (" & CStr(Request.Status) & " - " & Request.StatusText & ")"
         Request.UpdateInProcess()
@@ -182,7 +182,7 @@ EndEdit:
             Select Case rField.FieldType
                 ' The first Select only filters fields for the current pass; the second does the
                 ' drawing.
-                Case GDeclaration.EFieldType.EImage, GDeclaration.EFieldType.EBarCode2Of5Interleaved, GDeclaration.EFieldType.EStaticImage
+                Case GDevice.GDeclaration.EFieldType.Picture, GDevice.GDeclaration.EFieldType.BarCode, GDevice.GDeclaration.EFieldType.StaticPicture
                     If Not bUseGraphics Then
                         Continue For
                     End If
@@ -193,23 +193,23 @@ EndEdit:
             End Select
 
             Select Case rField.FieldType
-                Case GDeclaration.EFieldType.EText, GDeclaration.EFieldType.ETitle
+                Case GDevice.GDeclaration.EFieldType.Text, GDevice.GDeclaration.EFieldType.VariableText
                     EditTextField(rField)
-                Case GDeclaration.EFieldType.EBarCode2Of5Interleaved
+                Case GDevice.GDeclaration.EFieldType.BarCode
                     EditBarCodeField(rField)
-                Case GDeclaration.EFieldType.EDate
+                Case GDevice.GDeclaration.EFieldType.Date
                     ' On entry Info holds a VB6 format string, which is replaced by the formatted
                     ' current time, e.g. "dd/mm/yyyy" becomes today's date.
                     rField.Info = VB6.Format(Now, rField.Info)
                     EditTextField(rField)
-                Case GDeclaration.EFieldType.EImage
+                Case GDevice.GDeclaration.EFieldType.Picture
                     EditPictureField(rField)
-                Case GDeclaration.EFieldType.EStaticImage
+                Case GDevice.GDeclaration.EFieldType.StaticPicture
                     If rField.Info <> "" Then
                         EditPictureField(rField)
                     End If
 
-                Case GDeclaration.EFieldType.ESerialNumber, GDeclaration.EFieldType.ESNChecksum, GDeclaration.EFieldType.ESNCodeSite, GDeclaration.EFieldType.EStampIssuingEntity, GDeclaration.EFieldType.ESNCodeSiteAndYear
+                Case GDevice.GDeclaration.EFieldType.SerialNumber, GDevice.GDeclaration.EFieldType.SerialNumberPrefix, GDevice.GDeclaration.EFieldType.SerialNumberCode, GDevice.GDeclaration.EFieldType.SerialNumberLuhnKey, GDevice.GDeclaration.EFieldType.SerialNumberWithoutKey
                     'Cas de la première édition du ticket, la pré-alimentation du numéro de série
                     'est assurée par le GPrinterDeskPReader
                     If CurrentEditRequest.IsSpecimen Then
@@ -241,25 +241,25 @@ EndEdit:
                     rField.Info = FormatSerialNumberWithLuhnKey(CurrentEditRequest.SerialNumber.Value, True)
                     Dim str() As String = rField.Info.Split("-")
                     Select Case rField.FieldType
-                        Case GDeclaration.EFieldType.ESNChecksum
+                        Case GDevice.GDeclaration.EFieldType.SerialNumberPrefix
                             If str.Length = 3 Then
                                 rField.Info = str(0)
                             End If
-                        Case GDeclaration.EFieldType.EStampIssuingEntity
+                        Case GDevice.GDeclaration.EFieldType.SerialNumberLuhnKey
                             If str.Length = 3 Then
                                 rField.Info = str(2)
                             End If
-                        Case GDeclaration.EFieldType.ESNCodeSite
+                        Case GDevice.GDeclaration.EFieldType.SerialNumberCode
                             If str.Length = 3 Then
                                 rField.Info = str(1)
                             End If
-                        Case GDeclaration.EFieldType.ESNCodeSiteAndYear
+                        Case GDevice.GDeclaration.EFieldType.SerialNumberWithoutKey
                             If str.Length = 3 Then
                                 rField.Info = str(0) & "-" & str(1)
                             End If
                     End Select
                     EditTextField(rField)
-                Case GDeclaration.EFieldType.EZTwoName
+                Case GDevice.GDeclaration.EFieldType.PermissionSerialNumber
 
                     If CurrentEditRequest.IsSpecimen Then
                         If CurrentEditRequest.RTicketsCodes Is Nothing Then
@@ -393,18 +393,18 @@ EndEdit:
         End If
 
         ' Only the ECic_Q8 and ECustomer_Code formats are drawn; any other format prints nothing.
-        If [field].Format <> GDeclaration.EFieldFormat.ECic_Q8 And [field].Format <> GDeclaration.EFieldFormat.ECustomer_Code Then
+        If [field].Format <> GDevice.GDeclaration.EFieldFormat.CicQ8 And [field].Format <> GDevice.GDeclaration.EFieldFormat.CustomerCode Then
             Exit Sub
         End If
 
         Dim e_rotateFlipType As RotateFlipType = RotateFlipType.RotateNoneFlipNone
 
-        Select Case CType([field].WritingDirection, GDeclaration.EFieldWritingDirection)
-            Case GDeclaration.EFieldWritingDirection.ENormal270
+        Select Case CType([field].WritingDirection, GDevice.GDeclaration.EFieldWritingDirection)
+            Case GDevice.GDeclaration.EFieldWritingDirection.RightLeft
                 e_rotateFlipType = System.Drawing.RotateFlipType.Rotate270FlipNone
-            Case GDeclaration.EFieldWritingDirection.ENormal180
+            Case GDevice.GDeclaration.EFieldWritingDirection.BottomUp
                 e_rotateFlipType = System.Drawing.RotateFlipType.Rotate180FlipNone
-            Case GDeclaration.EFieldWritingDirection.ENormal90
+            Case GDevice.GDeclaration.EFieldWritingDirection.LeftRight
                 e_rotateFlipType = System.Drawing.RotateFlipType.Rotate90FlipNone
         End Select
 
@@ -427,7 +427,7 @@ EndEdit:
         Dim nlogPixelWidth As Single
 
         'Traiter le facteur de redimensionnement provenant de l'orientation
-        If ([field].WritingDirection = GDeclaration.EFieldWritingDirection.ENormal270) Or ([field].WritingDirection = GDeclaration.EFieldWritingDirection.ENormal90) Then
+        If ([field].WritingDirection = GDevice.GDeclaration.EFieldWritingDirection.RightLeft) Or ([field].WritingDirection = GDevice.GDeclaration.EFieldWritingDirection.LeftRight) Then
             'Inversion de nlog si le writing direction va à 90 et 270
             nlogPixelHeight = Me.nLogPixelY
             ' Each dimension takes the DPI of the axis it lands on after rotation. When DpiX
@@ -496,17 +496,17 @@ EndEdit:
             'C'est la position du X qui change selon le writing direction
             'Les "Height"/"YDim" et "Width"/"XDim" étant invariants !!
             'Notes : Le 90 et le 270 = Height <=> Width
-            Case GDeclaration.EFieldWritingDirection.ENormal270
+            Case GDevice.GDeclaration.EFieldWritingDirection.RightLeft
                 'L'origine du point est le bas (l'angle bottom left)
                 LogX -= nBarCodeHeightInMM
                 ' Offsets in mm are subtracted per direction, because DrawImage always places the
                 ' bitmap's top-left corner at LogX/LogY. At 90° no offset is applied.
                 LogY -= nBarCodeWidthInMM
 
-            Case GDeclaration.EFieldWritingDirection.ENormal180
+            Case GDevice.GDeclaration.EFieldWritingDirection.BottomUp
                 'L'origine du point est la droite : le bas (l'angle down right)
                 LogX -= nBarCodeWidthInMM
-            Case GDeclaration.EFieldWritingDirection.ENormal90
+            Case GDevice.GDeclaration.EFieldWritingDirection.LeftRight
                 'L'origine du point est la droite : le bas (l'angle top right)
             Case Else
                 LogY -= nBarCodeHeightInMM
@@ -523,7 +523,7 @@ EndEdit:
         'Ajout code barre humain
         If [field].Style = 1 Then
             ' Style 1 adds human-readable text at the field's unadjusted position and direction.
-            EditReadableBC([field].Info, [field].XPos, [field].YPos, CType([field].WritingDirection, GDeclaration.EFieldWritingDirection))
+            EditReadableBC([field].Info, [field].XPos, [field].YPos, CType([field].WritingDirection, GDevice.GDeclaration.EFieldWritingDirection))
         End If
     End Sub
 
@@ -551,7 +551,7 @@ EndEdit:
         If ret.HumanReadableInformation <> "" Then
             ' The human-readable line uses the barcode's own position and direction.
             With ret.BarcodePrintData
-                EditReadableBC(ret.HumanReadableInformation, .XPos, .YPos, CType(.WritingDirection, GDeclaration.EFieldWritingDirection))
+                EditReadableBC(ret.HumanReadableInformation, .XPos, .YPos, CType(.WritingDirection, GDevice.GDeclaration.EFieldWritingDirection))
             End With
         End If
 

@@ -180,7 +180,7 @@ Public Class GMArticle
             Article.SupplierCode.SQLToVB(resultArticle.rdoColumns("SupplierCode").Value)
             Article.Size.SQLToVB(resultArticle.rdoColumns("Size").Value)
             Article.SoleLength.SQLToVB(resultArticle.rdoColumns("SoleLength").Value)
-            Article.Price.Value = CDbl(resultArticle.rdoColumns("Price").Value)
+            Article.Price.SQLToVB(resultArticle.rdoColumns("Price").Value)
             Article.Comment.SQLToVB(resultArticle.rdoColumns("Comment").Value)
         End If
 

@@ -388,7 +388,7 @@ Public Class GReportArticleBook
                 rarticlebook.Article.Size.SQLToVB(Result.rdoColumns("Size").Value)
                 ' Price is converted with CDbl, not SQLToVB, so a NULL price throws instead of
                 ' loading an empty value.
-                rarticlebook.Article.Price.Value = CDbl(Result.rdoColumns("Price").Value)
+                rarticlebook.Article.Price.SQLToVB(Result.rdoColumns("Price").Value)
                 rarticlebook.Article.StorageDate.SQLToVB(Result.rdoColumns("StorageDate").Value)
 
                 ' Col1 receives the code the first grouping is made on. The matching label goes
@@ -660,7 +660,7 @@ Public Class GReportArticleBook
         Dim O As New GDsn
         ' An existing REPARTICLE DSN is reused as found, and the path passed in is then not
         ' applied to it.
-        If O.Find("REPARTICLE", GBasic.GDeclaration.EDBDriverType.EDTAccess) Then
+        If O.Find("REPARTICLE", GBasic.GDeclaration.EDBDriverType.EAccess) Then
             Return O
         End If
         ' A new Access DSN is created only when none exists. Nothing is returned if it cannot be

@@ -40,14 +40,14 @@ Public Class GContractFollowup
         Dim BResult As Boolean
         BResult = True
         ' And, not AndAlso, so both lookups always run, and each writes into myInvoice.
-        If Not GInvoicingGIGlobal_definst.GI.FindInvoiceWithContractCustomer(ContractCustomer.CompanyCode, ContractCustomer.Code, Group, GInvoicing.GDeclaration.EInvoiceType.EITMain, myInvoice) And _
-        Not GInvoicingGIGlobal_definst.GI.FindInvoiceWithContractCustomer(ContractCustomer.CompanyCode, ContractCustomer.Code, Group, GInvoicing.GDeclaration.EInvoiceType.EITMoreCommission, myInvoice) Then
+        If Not GInvoicingGIGlobal_definst.GI.FindInvoiceWithContractCustomer(ContractCustomer.CompanyCode, ContractCustomer.Code, Group, GInvoicing.GDeclaration.EInvoiceType.EITStandard, myInvoice) And _
+        Not GInvoicingGIGlobal_definst.GI.FindInvoiceWithContractCustomer(ContractCustomer.CompanyCode, ContractCustomer.Code, Group, GInvoicing.GDeclaration.EInvoiceType.EITContractDiscount, myInvoice) Then
             myInvoice1 = New GInvoicing.GInvoice
             myInvoice1.PriceGroup.Value = GGlobal.GICCI.PriceGroup.Value
             myInvoice1.IDateMode = IDateMode
             myInvoice1.InvoiceVouchers = InvoiceVouchers
             ' Without WithComm the type is left as the GInvoice constructor sets it.
-            If WithComm Then myInvoice1.IType = GInvoicing.GDeclaration.EInvoiceType.EITMoreCommission
+            If WithComm Then myInvoice1.IType = GInvoicing.GDeclaration.EInvoiceType.EITContractDiscount
             BResult = GInvoicingGIGlobal_definst.GI.AddNewInvoice(StartDate, EndDate, Inv, Group, Me, False, myInvoice1, NbInvoice, Nothing)
         End If
         AddNewInvoice = BResult
@@ -206,7 +206,7 @@ Public Class GContractFollowup
             ' Rows are picked by accounting date but checked and rated by StartValidityDate. The
             ' rate is the one for the calendar period that contains that date.
             Bvalidate = ValidateDateAndTicket(myDate, TicketCode, TicketMinUnit, TPriceGroupCode, GDeclaration.ETypeCom.ETCMonth)
-            BResult = GDataGDGlobal_definst.GD.FindCalendar(Contract.Calendar_CompanyCode, Contract.Calendar_Code, GData.GDeclaration.ECalendarType.ECTTypeContract, myCalendar)
+            BResult = GDataGDGlobal_definst.GD.FindCalendar(Contract.Calendar_CompanyCode, Contract.Calendar_Code, GData.GDeclaration.ECalendarType.ECalendarType_DateRange, myCalendar)
             If BResult Then
                 BResult = myCalendar.FindPeriodType(myDate, myPeriodType)
             End If
@@ -416,7 +416,7 @@ Public Class GContractFollowup
             ' Bdiscount was still False when the BInvoice filter was built above. From here on it
             ' holds each row's BDiscount, and rows already marked get no line.
             Bdiscount.Value = myRS.rdoColumns("BDiscount").Value
-            BResult = GDataGDGlobal_definst.GD.FindCalendar(Contract.Calendar_CompanyCode, Contract.Calendar_Code, GData.GDeclaration.ECalendarType.ECTTypeContract, myCalendar)
+            BResult = GDataGDGlobal_definst.GD.FindCalendar(Contract.Calendar_CompanyCode, Contract.Calendar_Code, GData.GDeclaration.ECalendarType.ECalendarType_DateRange, myCalendar)
             If BResult Then
                 BResult = myCalendar.FindPeriodType(DateDetail, myPeriodType)
             End If
@@ -632,7 +632,7 @@ Public Class GContractFollowup
                     Dim TicketMinUnit As String = Trim(Str(rsMoreCommission.rdoColumns("TicketMinUnit").Value))
                     Dim TPriceGroupCode As String = Trim(rsMoreCommission.rdoColumns("PriceGroupCode").Value)
                     Bvalidate = ValidateDateAndTicket(DateDetail, TicketCode, TicketMinUnit, TPriceGroupCode, GDeclaration.ETypeCom.ETCMore)
-                    mybMoreCommission = GDataGDGlobal_definst.GD.FindCalendar(Contract.Calendar_CompanyCode, Contract.Calendar_Code, GData.GDeclaration.ECalendarType.ECTTypeContract, myCalendar)
+                    mybMoreCommission = GDataGDGlobal_definst.GD.FindCalendar(Contract.Calendar_CompanyCode, Contract.Calendar_Code, GData.GDeclaration.ECalendarType.ECalendarType_DateRange, myCalendar)
                     If mybMoreCommission Then
                         mybMoreCommission = myCalendar.FindPeriodType(DateDetail, myPeriodType)
                     End If
@@ -853,7 +853,7 @@ Public Class GContractFollowup
             Dim TicketMinUnit As String = Trim(Str(myRS.rdoColumns("TicketMinUnit").Value))
             Dim TPriceGroupCode As String = Trim(myRS.rdoColumns("PriceGroupCode").Value)
             Bvalidate = ValidateDateAndTicket(myDate, TicketCode, TicketMinUnit, TPriceGroupCode, GDeclaration.ETypeCom.ETCMore)
-            BResult = GDataGDGlobal_definst.GD.FindCalendar(Contract.Calendar_CompanyCode, Contract.Calendar_Code, GData.GDeclaration.ECalendarType.ECTTypeContract, myCalendar)
+            BResult = GDataGDGlobal_definst.GD.FindCalendar(Contract.Calendar_CompanyCode, Contract.Calendar_Code, GData.GDeclaration.ECalendarType.ECalendarType_DateRange, myCalendar)
             If BResult Then
                 BResult = myCalendar.FindPeriodType(myDate, myPeriodType)
             End If

@@ -61,8 +61,8 @@ Friend Class frmConfig
     ListSurCom.Columns(0).Caption = MMessage.FindMessage(1, EfrmConfig.ETCode)
     ListSurCom.Columns(1).Caption = MMessage.FindMessage(1, EfrmConfig.ETTicket)
 
-    cmdOK.Text = GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.GUDglobalOK)
-    cmdCancel.Text = GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.GUDglobalCancel)
+    cmdOK.Text = GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EOK)
+    cmdCancel.Text = GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECancel)
   End Sub
 
   Private Sub cmdOK_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles cmdOK.Click
@@ -79,8 +79,8 @@ Friend Class frmConfig
 
     ' All stored rows of both types are deleted before the grids are written back, so the save
     ' replaces them rather than merging.
-    b = GI.IConfig.DeleteAllAdjAccount(GInvoicing.GDeclaration.ECommissionType.Commission, True)
-    b = GI.IConfig.DeleteAllAdjAccount(GInvoicing.GDeclaration.ECommissionType.SurCommission, True)
+    b = GI.IConfig.DeleteAllAdjAccount(GInvoicing.GDeclaration.ECommissionType.ECTMonthCom, True)
+    b = GI.IConfig.DeleteAllAdjAccount(GInvoicing.GDeclaration.ECommissionType.ECTMoreCom, True)
 
     If b Then
       For i = 0 To NbrTicket - 1
@@ -89,7 +89,7 @@ Friend Class frmConfig
           TicketCode.Value = Z.Value(i, 1)
           If String.IsNullOrEmpty(TicketCode.Value) Then Continue For
           Adj.CompanyCode.Value = Cashier.CompanyCode.Value
-          Adj.CType_Renamed = GInvoicing.GDeclaration.ECommissionType.Commission
+          Adj.CType_Renamed = GInvoicing.GDeclaration.ECommissionType.ECTMonthCom
           Adj.TaxCode.Value = Z.Value(i, TCODE)
           ' The grid value is in the form built by LoadListTicket, ticket code then a two-digit
           ' minimum unit; GTicketCodeUsage supplies the code and usage for the row.
@@ -107,7 +107,7 @@ Friend Class frmConfig
           TicketCode.Value = V.Value(i, 1)
           If String.IsNullOrEmpty(TicketCode.Value) Then Continue For
           Adj.CompanyCode.Value = Cashier.CompanyCode.Value
-          Adj.CType_Renamed = GInvoicing.GDeclaration.ECommissionType.SurCommission
+          Adj.CType_Renamed = GInvoicing.GDeclaration.ECommissionType.ECTMoreCom
           Adj.TaxCode.Value = V.Value(i, TCODE)
           TTicketCode = New GBasic.GTicketCodeUsage("", TicketCode.Value)
           Adj.TicketCode.Value = TTicketCode.Code
@@ -228,8 +228,8 @@ Friend Class frmConfig
 
     Req = "SELECT CType, TaxCode, TicketCode, TicketMinUnit"
     Req = Req & " FROM AdjAccount WHERE CompanyCode" & Cashier.CompanyCode.VBtoSQLEgal
-    Req = Req & " AND (CType = " & GInvoicing.GDeclaration.ECommissionType.SurCommission
-    Req = Req & " OR CType = " & GInvoicing.GDeclaration.ECommissionType.Commission & ")"
+    Req = Req & " AND (CType = " & GInvoicing.GDeclaration.ECommissionType.ECTMoreCom
+    Req = Req & " OR CType = " & GInvoicing.GDeclaration.ECommissionType.ECTMonthCom & ")"
     b = GI.ExecuteQueryWithResult(Req, RsComm, l)
     For i = 0 To l - 1
       Call TaxCodeValue.SQLToVB(RsComm.rdoColumns("TaxCode").Value)
@@ -241,10 +241,10 @@ Friend Class frmConfig
       For Zi = 0 To NbrTicket - 1
         If Not IsDBNull(RsComm.rdoColumns("CType").Value) Then TType = CInt(RsComm.rdoColumns("CType").Value)
         ' A later row for the same tax code and type overwrites an earlier one.
-        If V.Value(Zi, TCODE) = TaxCodeValue.Value And TType = GInvoicing.GDeclaration.ECommissionType.SurCommission Then
+        If V.Value(Zi, TCODE) = TaxCodeValue.Value And TType = GInvoicing.GDeclaration.ECommissionType.ECTMoreCom Then
           V.Value(Zi, TTICKET) = K
         End If
-        If Z.Value(Zi, TCODE) = TaxCodeValue.Value And TType = GInvoicing.GDeclaration.ECommissionType.Commission Then
+        If Z.Value(Zi, TCODE) = TaxCodeValue.Value And TType = GInvoicing.GDeclaration.ECommissionType.ECTMonthCom Then
           Z.Value(Zi, TTICKET) = K
         End If
       Next Zi
@@ -256,7 +256,7 @@ Friend Class frmConfig
   Private Sub frmConfig_Closing(ByVal sender As Object, ByVal e As CancelEventArgs) Handles MyBase.Closing
     If Modify And AllowUpd Then
       ' Only No keeps the form open; any other answer lets it close.
-      Select Case GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.MessageSaveUpdates)
+      Select Case GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.QuestionDiscardChanges)
         Case MsgBoxResult.No
           e.Cancel = True
       End Select

@@ -85,9 +85,9 @@ Friend Class frmTicketList
 
     Private Sub LoadMessage()
 
-        Text = GGlobal.MMessage.FindMessage(GUI.GDeclaration.EGLanguageMsg.gdmTicketTitle, 0)
-        cmdOK.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.gdgmdok)
-        cmdCancel.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.gdgmdcancel)
+        Text = GGlobal.MMessage.FindMessage(GDeclaration.EGICCDomain.EfrmTicketList, 0)
+        cmdOK.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EOK)
+        cmdCancel.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECancel)
 
     End Sub
 

@@ -62,7 +62,7 @@ Public Class GContractFollowup
         '****************************************************************************************************
         '* Gestion des factures
         '****************************************************************************************************
-        If Not UpgradeSupport.GInvoicingGIGlobal_definst.GI.FindInvoiceWithContractCustomer(ContractCustomer.CompanyCode, ContractCustomer.Code, Group, GInvoicing.GDeclaration.EInvoiceType.ENormal, Invoice) Then
+        If Not UpgradeSupport.GInvoicingGIGlobal_definst.GI.FindInvoiceWithContractCustomer(ContractCustomer.CompanyCode, ContractCustomer.Code, Group, GInvoicing.GDeclaration.EInvoiceType.EITStandard, Invoice) Then
             ' A failed down-payment step blocks the normal invoice for this run.
             If AddNewInvoice Then
                 LImpaye = New GInvoicing.GInvoice
@@ -194,7 +194,7 @@ Public Class GContractFollowup
                 '****************************************************************************************************
                 '* Remplissage du Compte global de la facture
                 '****************************************************************************************************
-                Invoice.Status = GInvoicing.GDeclaration.EInvoiceStatus.EStartinvoice
+                Invoice.Status = GInvoicing.GDeclaration.EInvoiceStatus.EISControl
                 Invoice.CurrencyCode.Value = UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.Code.Value
                 If Not Group Is Nothing Then
                     Invoice.Group_CompanyCode.Value = Group.CompanyCode.Value
@@ -223,17 +223,19 @@ Public Class GContractFollowup
                     ' The three cases are tested in this order: all details cancelled, sales equal
                     ' to the details, and every detail free. Each bit is tested with And, so the
                     ' flags combine. A zero invoice matching none of the three cases is kept.
-                    If Invoice.IsAllDetailCancelled() And Not ((UpgradeSupport.GInvoicingGIGlobal_definst.GI.IConfig.NullInvoice And GInvoicing.GDeclaration.ENullInvoice.EWithAllDetailCancelled) = GInvoicing.GDeclaration.ENullInvoice.EWithAllDetailCancelled) Then
+                    If Invoice.IsAllDetailCancelled() And Not ((UpgradeSupport.GInvoicingGIGlobal_definst.GI.IConfig.NullInvoice And GInvoicing.GDeclaration.ENullInvoice.ENICancel) = GInvoicing.GDeclaration.ENullInvoice.ENICancel) Then
                         LNoInvoice = True
-                    ElseIf Invoice.DetailAmount.Value = Invoice.SaleAmount.Value And Not ((UpgradeSupport.GInvoicingGIGlobal_definst.GI.IConfig.NullInvoice And GInvoicing.GDeclaration.ENullInvoice.EWithSales) = GInvoicing.GDeclaration.ENullInvoice.EWithSales) Then
+                    ElseIf Invoice.DetailAmount.Value = Invoice.SaleAmount.Value And Not ((UpgradeSupport.GInvoicingGIGlobal_definst.GI.IConfig.NullInvoice And GInvoicing.GDeclaration.ENullInvoice.ENISalePay) = GInvoicing.GDeclaration.ENullInvoice.ENISalePay) Then
                         LNoInvoice = True
-                    ElseIf Invoice.NumberOfDetailFree() = Invoice.InvoiceDetails.Count And Not ((UpgradeSupport.GInvoicingGIGlobal_definst.GI.IConfig.NullInvoice And GInvoicing.GDeclaration.ENullInvoice.EWithOnlyFreeValue) = GInvoicing.GDeclaration.ENullInvoice.EWithOnlyFreeValue) Then
+                    ElseIf Invoice.NumberOfDetailFree() = Invoice.InvoiceDetails.Count And Not ((UpgradeSupport.GInvoicingGIGlobal_definst.GI.IConfig.NullInvoice And GInvoicing.GDeclaration.ENullInvoice.ENIFree) = GInvoicing.GDeclaration.ENullInvoice.ENIFree) Then
                         LNoInvoice = True
                     End If
                 End If
                 ' Nothing is written before this point, because the calculation above ran with
                 ' WithPersist False. AddNew's result becomes the return value.
                 If Not LNoInvoice Then AddNewInvoiceReservation = Invoice.AddNew(True)
+                ' The lines were calculated before the invoice had its code; they are saved with it.
+                If Not LNoInvoice And AddNewInvoiceReservation Then AddNewInvoiceReservation = Invoice.AddNewAllInvoiceDetail(True)
             End If
         End If
         If LNoInvoice Then NbInvoice = NbInvoice - 1
@@ -314,7 +316,7 @@ Public Class GContractFollowup
     Private Function CalculateInvoiceDetail(ByRef Invoice As GInvoicing.GInvoice) As Boolean
         CalculateInvoiceDetail = True
         ''Add 2008/03/18
-        If (Contract.CTYPE_Renamed = RallaVel.GDeclaration.EContractType.EIndividual) Then
+        If (Contract.CTYPE_Renamed = RallaVel.GDeclaration.EContractType.ECTResourceNumber) Then
             CalculateInvoiceDetail = CalculateInvoiceResourceDetail(Invoice)
             Exit Function
         End If
@@ -389,7 +391,7 @@ Public Class GContractFollowup
                     LTicket_Code.Value = Trim(RDORs.rdoColumns("Ticket_Code").Value)
                     LTicket_MinUnit = RDORs.rdoColumns("Ticket_MinUnit").Value
                     LInvoiceDetail = New GInvoicing.GInvoiceDetail
-                    LInvoiceDetail.IDType = GInvoicing.GDeclaration.EInvoiceDetailType.ENormal
+                    LInvoiceDetail.IDType = GInvoicing.GDeclaration.EInvoiceDetailType.EIDTStandard
                     LInvoiceDetail.AccountingDate.Value = RDORs.rdoColumns("BDate").Value
                     LInvoiceDetail.CompanyCode.Value = Invoice.CompanyCode.Value
                     LInvoiceDetail.Invoice_Code.Value = Invoice.Code.Value
@@ -550,7 +552,7 @@ Public Class GContractFollowup
                 LInvoiceDetail = New GInvoicing.GInvoiceDetail
                 ResourceUnit = RDORs.rdoColumns("Unit").Value
 
-                LInvoiceDetail.IDType = GInvoicing.GDeclaration.EInvoiceDetailType.ENormal
+                LInvoiceDetail.IDType = GInvoicing.GDeclaration.EInvoiceDetailType.EIDTStandard
                 LInvoiceDetail.AccountingDate.Value = RDORs.rdoColumns("BDate").Value
                 LInvoiceDetail.CompanyCode.Value = Invoice.CompanyCode.Value
                 LInvoiceDetail.Invoice_Code.Value = Invoice.Code.Value
@@ -559,7 +561,7 @@ Public Class GContractFollowup
                 LInvoiceDetail.Quantity.Value = RDORs.rdoColumns("Qte").Value
                 ' The label is built before the quantity is scaled below. It therefore shows the
                 ' head count from GroupNumber, while Quantity ends up as the scaled value.
-                LInvoiceDetail.Label.SQLToVB(GGlobal.MMessage.FindMessage(EMTConstants.EI18NContractFollowup, ELabel.EGroupLabel) & " " & Trim(RDORs.rdoColumns("Design").Value) & Chr(13) & Chr(10) & CStr(LInvoiceDetail.Quantity.Value) & " " & GGlobal.MMessage.FindMessage(EMTConstants.EI18NContractFollowup, ELabel.EGroup))
+                LInvoiceDetail.Label.SQLToVB(GGlobal.MMessage.FindMessage(GDeclaration.EGICRDDomain.EGICRContractFollowup, ELabel.EGroupLabel) & " " & Trim(RDORs.rdoColumns("Design").Value) & Chr(13) & Chr(10) & CStr(LInvoiceDetail.Quantity.Value) & " " & GGlobal.MMessage.FindMessage(GDeclaration.EGICRDDomain.EGICRContractFollowup, ELabel.EGroup))
 
                 LInvoiceDetail.UnitPrice.Value = Contract.Price.Value
 
@@ -639,7 +641,7 @@ Public Class GContractFollowup
         ' This uses the same contract-type split as CalculateInvoiceDetail, so billed and turnover
         ' amounts are priced the same way.
         GenerateRTurnOver = True
-        If (Contract.CTYPE_Renamed = RallaVel.GDeclaration.EContractType.EIndividual) Then
+        If (Contract.CTYPE_Renamed = RallaVel.GDeclaration.EContractType.ECTResourceNumber) Then
             GenerateRTurnOver = GenerateResourceTurnOver()
             Exit Function
         End If
@@ -1005,8 +1007,8 @@ Public Class GContractFollowup
             SQL = SQL & " and ID.Invoice_Code=I.Code "
             SQL = SQL & " and I.ContractCustomer_CompanyCode" & ContractCustomer.CompanyCode.VBtoSQLEgal
             SQL = SQL & " and I.ContractCustomer_Code" & ContractCustomer.Code.VBtoSQLEgal
-            SQL = SQL & " and I.Status = " & GInvoicing.GDeclaration.EInvoiceStatus.EValidated
-            SQL = SQL & " and I.IType = " & GInvoicing.GDeclaration.EInvoiceStatus.EValidated
+            SQL = SQL & " and I.Status = " & GInvoicing.GDeclaration.EInvoiceStatus.EISValid
+            SQL = SQL & " and I.IType = " & GInvoicing.GDeclaration.EInvoiceStatus.EISValid
             SQL = SQL & " Group By OperationDate,AccountingDate,UnitPrice "
         Else
             SQL = " SELECT AccountingDate,OperationDate,Group_Code,UnitPrice,SUM(Quantity) AS QTE "
@@ -1016,8 +1018,8 @@ Public Class GContractFollowup
             SQL = SQL & " AND ID.Invoice_Code=I.Code "
             SQL = SQL & " AND I.ContractCustomer_CompanyCode" & ContractCustomer.CompanyCode.VBtoSQLEgal
             SQL = SQL & " AND I.ContractCustomer_Code" & ContractCustomer.Code.VBtoSQLEgal
-            SQL = SQL & " AND I.Status = " & GInvoicing.GDeclaration.EInvoiceStatus.EValidated
-            SQL = SQL & " AND I.IType = " & GInvoicing.GDeclaration.EInvoiceStatus.EValidated
+            SQL = SQL & " AND I.Status = " & GInvoicing.GDeclaration.EInvoiceStatus.EISValid
+            SQL = SQL & " AND I.IType = " & GInvoicing.GDeclaration.EInvoiceStatus.EISValid
             SQL = SQL & " GROUP BY OperationDate,AccountingDate,Group_Code,UnitPrice "
         End If
         GenerateAlreadyInvoicing = UpgradeSupport.GInvoicingGIGlobal_definst.GI.ExecuteQueryWithResultNoNbr(SQL, Rs)

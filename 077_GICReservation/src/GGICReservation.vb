@@ -34,17 +34,17 @@ Public Class GGICReservation
             If Success Then Success = GGResourceGGRGlobal_definst.GGR.Init
             If Success Then Success = GInvoicingGIGlobal_definst.GI.Init(companyCode)
 
-            If Success Then Config.Init(GBasicGBGlobal_definst.GB.GPath & "\ini\GICReservation.ini")
+            If Success Then Config.Init(GBasicGBGlobal_definst.GB.GPath & "\INI\GICReservation.ini")
 
             If Success Then
                 ' Reads the message file name from the Message key in the Database section. It is
                 ' resolved against G7Path, not GPath.
                 Success = Config.ReadString("Database", _
                                            "Message", "", PathFile, False)
-                If Not Success Then GBasicGBGlobal_definst.GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.MMissingConfiguration) & " GICReservation.ini", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
+                If Not Success Then GBasicGBGlobal_definst.GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.EIMFile) & " GICReservation.ini", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
                 If Success Then
                     Success = MMessage.Init(GBasicGBGlobal_definst.GB.G7Path & "\" & PathFile)
-                    If Not Success Then GBasicGBGlobal_definst.GB.ErrorInitMessage(GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.MMissingMessage) & " GICReservation", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
+                    If Not Success Then GBasicGBGlobal_definst.GB.ErrorInitMessage(GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMMessage) & " GICReservation", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
                 End If
             End If
 

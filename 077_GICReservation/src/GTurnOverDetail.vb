@@ -8,3 +8,7 @@ Public Class GTurnOverDetail
     Public Amount As New GBasic.GBDouble
     Public AmountInvoice As New GBasic.GBDouble
 End Class
+
+Public Class GCollectionGTurnOverDetail
+    Inherits GBasic.GGenericCollection(Of GTurnOverDetail)
+End Class

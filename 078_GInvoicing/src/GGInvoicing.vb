@@ -2,7 +2,7 @@ Imports GBasic
 Imports GBasic.GDeclaration
 Imports GAccount.GAAccount
 Imports GAccount.GADeclaration
-Imports GData.GDProxy
+Imports GData.GDataProxy
 
 ''' <summary>
 ''' Invoicing entry point for contract customers. It totals turnover and payments per customer,
@@ -34,7 +34,7 @@ Public Class GGInvoicing
     ''' <summary>
     ''' Returns 0 while no database object exists.
     ''' </summary>
-    Public ReadOnly Property BaseType() As EDBDriverType Implements GBasic.IDatabaseConfigurator.BaseType
+    Public ReadOnly Property BaseType() As EDBDriverType
         Get
             If MDB IsNot Nothing Then
                 BaseType = MDB.BaseType
@@ -44,7 +44,7 @@ Public Class GGInvoicing
         End Get
     End Property
 
-    Public ReadOnly Property DSN() As String Implements GBasic.IDatabaseConfigurator.DSN
+    Public ReadOnly Property DSN() As String
         Get
             Return _DSN
         End Get
@@ -53,7 +53,7 @@ Public Class GGInvoicing
     ''' <summary>
     ''' Without a database object the query is returned unchanged.
     ''' </summary>
-    Public Function MakeQueryUnicode(ByVal query As String) As String Implements GBasic.IDatabaseConfigurator.MakeQueryUnicode
+    Public Function MakeQueryUnicode(ByVal query As String) As String
         If MDB IsNot Nothing Then
             Return MDB.MakeQueryUnicode(query)
         Else
@@ -61,7 +61,7 @@ Public Class GGInvoicing
         End If
     End Function
 
-    Public Function IsDataBaseUnicode() As Boolean Implements GBasic.IDatabaseConfigurator.IsDataBaseUnicode
+    Public Function IsDataBaseUnicode() As Boolean
         If MDB IsNot Nothing Then
             Return MDB.IsSQLServerUnicode
         Else
@@ -69,18 +69,18 @@ Public Class GGInvoicing
         End If
     End Function
 
-    Public Function ConnectDB() As Boolean Implements GBasic.IDatabaseConfigurator.ConnectDB
+    Public Function ConnectDB() As Boolean
         MDB = New GBasic.GMDB
         Return MDB.Init(DSN)
     End Function
 
-    Public Sub DisconnectDB() Implements GBasic.IDatabaseConfigurator.DisconnectDB
+    Public Sub DisconnectDB()
         MDB.Dispose()
     End Sub
 
     Public ReadOnly Property JobType() As GBasic.GDeclaration.EDBJob Implements GBasic.IDatabaseConfigurator.JobType
         Get
-            JobType = GBasic.GDeclaration.EDBJob.EJBISManager
+            JobType = GBasic.GDeclaration.EDBJob.EDBJISManager
         End Get
     End Property
 
@@ -154,39 +154,39 @@ Public Class GGInvoicing
         End Set
     End Property
 
-    Public Function LockDatabase() As Boolean Implements GBasic.IDatabaseConfigurator.LockDatabase
+    Public Function LockDatabase() As Boolean
         Return MDB.LockDatabase()
     End Function
 
-    Public Function UnLockDatabase() As Boolean Implements GBasic.IDatabaseConfigurator.UnLockDatabase
+    Public Function UnLockDatabase() As Boolean
         Return MDB.UnLockDatabase()
     End Function
 
-    Public Function LockTable(ByRef table As String) As Boolean Implements GBasic.IDatabaseConfigurator.LockTable
+    Public Function LockTable(ByRef table As String) As Boolean
         Return MDB.LockTable(table)
     End Function
 
-    Public Function UnLockTable(ByRef table As String) As Boolean Implements GBasic.IDatabaseConfigurator.UnLockTable
+    Public Function UnLockTable(ByRef table As String) As Boolean
         Return MDB.UnLockTable(table)
     End Function
 
-    Public Function BeginTransaction() As Boolean Implements GBasic.IDatabaseConfigurator.BeginTransaction
+    Public Function BeginTransaction() As Boolean
         Return MDB.BeginTransaction()
     End Function
 
-    Public Function EndTransaction(ByRef result As Boolean) As Boolean Implements GBasic.IDatabaseConfigurator.EndTransaction
+    Public Function EndTransaction(ByRef result As Boolean) As Boolean
         Return MDB.EndTransaction(result)
     End Function
 
-    Public Function ExecuteQuery(ByRef query As String) As Boolean Implements GBasic.IDatabaseConfigurator.ExecuteQuery
+    Public Function ExecuteQuery(ByRef query As String) As Boolean
         Return MDB.ExecuteQuery(query)
     End Function
 
-    Public Function ExecuteQueryWithResult(ByRef query As String, ByRef result As GMDBResultSet, ByRef Nbr As Integer) As Boolean Implements GBasic.IDatabaseConfigurator.ExecuteQueryWithResult
+    Public Function ExecuteQueryWithResult(ByRef query As String, ByRef result As GMDBResultSet, ByRef Nbr As Integer) As Boolean
         Return MDB.ExecuteQueryWithResult(query, result, Nbr)
     End Function
 
-    Public Function ExecuteQueryWithResultNoNbr(ByRef query As String, ByRef result As GMDBResultSet) As Boolean Implements GBasic.IDatabaseConfigurator.ExecuteQueryWithResultNoNbr
+    Public Function ExecuteQueryWithResultNoNbr(ByRef query As String, ByRef result As GMDBResultSet) As Boolean
         Return MDB.ExecuteQueryWithResultNoNbr(query, result)
     End Function
 
@@ -337,18 +337,18 @@ Public Class GGInvoicing
             If start Then start = GA.Init(CompanyCode)
             ' Reading GInvoicing.ini
             If start Then
-                config.Init(GB.GPath & "\ini\GInvoicing.ini")
+                config.Init(GB.GPath & "\INI\GInvoicing.ini")
 
                 ' Initializing GMMessage object
                 start = config.ReadString("Database", "Message", "", MessagesPath, False)
                 If Not start Then
-                    GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.EIMFileNotFound) & " " & "GInvoicing.ini", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
+                    GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.EIMFile) & " " & "GInvoicing.ini", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
                 End If
 
                 If start Then
                     start = MMessage.Init(GB.G7Path & "\" & MessagesPath)
                     If Not start Then
-                        GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.EIMInitMsgObjectFailed) & " " & "GInvoicing", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
+                        GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.EIMMessage) & " " & "GInvoicing", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
                     End If
                 End If
             End If
@@ -390,18 +390,18 @@ Public Class GGInvoicing
             Error_Renamed = GB.Error
 
             If start Then
-                config.Init(GB.GPath & "\ini\GInvoicing.ini")
+                config.Init(GB.GPath & "\INI\GInvoicing.ini")
 
                 ' Initializing GMMessage object
                 start = config.ReadString("Database", "Message", "", MessagesPath, False)
                 If Not start Then
-                    GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.EIMFileNotFound) & " " & "GInvoicing.ini", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
+                    GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.EIMFile) & " " & "GInvoicing.ini", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
                 End If
 
                 If start Then
                     start = MMessage.Init(GB.G7Path & "\" & MessagesPath)
                     If Not start Then
-                        GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.EIMInitMsgObjectFailed) & " " & "GInvoicing", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
+                        GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.EIMMessage) & " " & "GInvoicing", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
                     End If
                 End If
             End If
@@ -416,7 +416,7 @@ Public Class GGInvoicing
                 If start Then start = config.ReadString("Database", "Server", "(local)", CurrentServer, False)
 
                 If Not start Then
-                    GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.EIMFileNotFound) & " " & "GInvoicing.ini", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
+                    GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.EIMFile) & " " & "GInvoicing.ini", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
                     Return False
                 End If
 
@@ -491,7 +491,7 @@ Public Class GGInvoicing
         If start Then start = config.ReadString("Database", "Server", "(local)", CurrentServer, False)
 
         If Not start Then
-            GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.EIMFileNotFound) & " " & "GInvoicing.ini", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
+            GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.EIMFile) & " " & "GInvoicing.ini", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
             Return False
         End If
 
@@ -560,7 +560,7 @@ Public Class GGInvoicing
 
         ' Every failure is reported with the file-not-found message and the DSN.
         If Not start Then
-            GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.EIMFileNotFound) & " [DSN=" & Me.DSN & "]", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
+            GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.EIMFile) & " [DSN=" & Me.DSN & "]", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
         End If
 
         InitDB = start
@@ -571,10 +571,10 @@ Public Class GGInvoicing
     ''' </summary>
     Public Function WriteDriverTypeInConfig(ByRef BaseType As GBasic.GDeclaration.EDBDriverType, ByRef Server As String) As Boolean
         Select Case BaseType
-            Case EDBDriverType.ADBAccess
+            Case EDBDriverType.EAccess
                 WriteDriverTypeInConfig = config.WriteString("Database", "DriverType", "ACCESS")
                 WriteDriverTypeInConfig = config.WriteString("Database", "Server", "")
-            Case EDBDriverType.ADBSQLServer
+            Case EDBDriverType.ESQLServer
                 WriteDriverTypeInConfig = config.WriteString("Database", "DriverType", "SQL")
                 WriteDriverTypeInConfig = config.WriteString("Database", "Server", Server)
         End Select
@@ -646,9 +646,9 @@ Public Class GGInvoicing
             query = " SELECT Ticket_Code,Ticket_MinUnit "
             query &= " FROM GroupTicket "
             query &= " WHERE CompanyCode " & GII.IConfig.CompanyCode.VBtoSQLEgal
-            query &= " AND Group_Type " & GD.GetGroupTypeCode(GData.GDeclaration.EGroupTypeCode.EGTCInvoicing).VBtoSQLEgal
+            query &= " AND Group_Type " & GD.GetGroupTypeCode(GData.GDeclaration.EGroupTypeCode.EGTCInvoice).VBtoSQLEgal
             query &= " AND Group_Code" & New GBString(Group).VBtoSQLEgal
-            GData.GDProxy.GD.ExecuteQueryWithResultNoNbr(query, result)
+            GData.GDataGlobal.GD.ExecuteQueryWithResultNoNbr(query, result)
             GroupCode = New GBString(Group)
             Do While Not result.EOF
                 GTCode = Trim$(CType(result.rdoColumns("Ticket_Code").Value, String)) & Trim$(CType(result.rdoColumns("Ticket_MinUnit").Value, String))
@@ -1414,7 +1414,7 @@ Public Class GGInvoicing
             idSQL = " SELECT Group_Code,Ticket_Code,Ticket_MinUnit "
             idSQL &= " FROM GroupTicket "
             idSQL &= " WHERE CompanyCode " & Invoice.CompanyCode.VBtoSQLEgal
-            idSQL &= " AND Group_Type " & GD.GetGroupTypeCode(GData.GDeclaration.EGroupTypeCode.EGTCInvoicing).VBtoSQLEgal
+            idSQL &= " AND Group_Type " & GD.GetGroupTypeCode(GData.GDeclaration.EGroupTypeCode.EGTCInvoice).VBtoSQLEgal
             idSQL &= " AND Group_Code " & Invoice.Group_Code.VBtoSQLEgal
             Result = GD.ExecuteQueryWithResultNoNbr(idSQL, resultSet)
             Do While Not resultSet.EOF
@@ -1501,9 +1501,9 @@ Public Class GGInvoicing
                     Select Case GA.BaseType
                         ' Access takes a multi-table UPDATE while SQL Server needs UPDATE ...
                         ' FROM. The WHERE clause appended below is shared by both forms.
-                        Case EDBDriverType.ADBAccess
+                        Case EDBDriverType.EAccess
                             idSQL = "UPDATE OrderOperation,OrderMoreInfo SET OrderOperation.BMoreInfo=" & PreviousPriceGroup.VBtoSQL(GA.BaseType)
-                        Case EDBDriverType.ADBSQLServer
+                        Case EDBDriverType.ESQLServer
                             idSQL = "UPDATE OrderOperation"
                             idSQL &= " SET OrderOperation.BMoreInfo=" & PreviousPriceGroup.VBtoSQL(GA.BaseType)
                             idSQL &= " FROM OrderMoreInfo"
@@ -1687,10 +1687,10 @@ Public Class GGInvoicing
 
                     ' end GSEV-4048
                     Select Case GA.BaseType
-                        Case EDBDriverType.ADBAccess
+                        Case EDBDriverType.EAccess
                             idSQL = "UPDATE SaleOperation,SaleMoreInfo SET SaleOperation.BMoreInfo=" & PreviousPriceGroup.VBtoSQL(GA.BaseType)
 
-                        Case EDBDriverType.ADBSQLServer
+                        Case EDBDriverType.ESQLServer
                             idSQL = "UPDATE SaleOperation"
                             idSQL &= " SET SaleOperation.BMoreInfo=" & PreviousPriceGroup.VBtoSQL(GA.BaseType)
                             idSQL &= " FROM SaleMoreInfo"
@@ -1893,7 +1893,7 @@ Public Class GGInvoicing
                 If lab Is Nothing Then
                     Dim ErrorMessage As String = MMessage.FindMessage(0, ErrorLablel.ETicketNotFound)
                     Dim ErrorDetail As String = InvoiceDetail.Reference.Value & " " & InvoiceDetail.AccountingDate.DateFormatString()
-                    GII.Error_Renamed.InitWithString(ErrorMessage, GBasic.GDeclaration.EErrorLevel.ELFatal, "GGinvoicing", "CalculateInvoiceDetail", ErrorDetail, "", 0, "")
+                    GII.Error_Renamed.InitWithString(ErrorMessage, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GGinvoicing", "CalculateInvoiceDetail", ErrorDetail, "", 0, "")
                     Return False
                 End If
                 InvoiceDetail.Label.Value = lab.Value
@@ -2216,7 +2216,7 @@ Public Class GGInvoicing
         SQL = " SELECT Code,MinUnit,Label "
         SQL &= " FROM Ticket "
         SQL &= " WHERE CompanyCode " & GII.IConfig.CompanyCode.VBtoSQLEgal
-        Result = GData.GDProxy.GD.ExecuteQueryWithResultNoNbr(SQL, rs)
+        Result = GData.GDataGlobal.GD.ExecuteQueryWithResultNoNbr(SQL, rs)
 
         Do While Not rs.EOF
             lab = New GBString
@@ -2420,7 +2420,7 @@ Public Class GGInvoicing
         SQL = "SELECT Code,Name "
         SQL = SQL & " FROM ContractCustomer"
         SQL = SQL & " WHERE CompanyCode " & CompanyCode.VBtoSQLEgal
-        Result = GData.GDProxy.GD.ExecuteQueryWithResultNoNbr(SQL, RS)
+        Result = GData.GDataGlobal.GD.ExecuteQueryWithResultNoNbr(SQL, RS)
         Do While Not RS.EOF
             Type = New GBString
             Type.SQLToVB(RS.rdoColumns("Name").Value)
@@ -2430,7 +2430,7 @@ Public Class GGInvoicing
 
         SQL = "SELECT Code,Label"
         SQL = SQL & " FROM PaymentType"
-        Result = GData.GDProxy.GD.ExecuteQueryWithResultNoNbr(SQL, RS)
+        Result = GData.GDataGlobal.GD.ExecuteQueryWithResultNoNbr(SQL, RS)
         Do While Not RS.EOF
             Type = New GBString
             Type.SQLToVB(RS.rdoColumns("Label").Value)
@@ -2800,7 +2800,7 @@ jumpfixt:
         If rs IsNot Nothing Then rs.Close()
         ' SQL Server changes the column in place, as nvarchar in a Unicode database and
         ' varchar otherwise.
-        If MDB.BaseType = EDBDriverType.ADBSQLServer Then
+        If MDB.BaseType = EDBDriverType.ESQLServer Then
             If MDB.IsSQLServerUnicode Then
                 r = MDB.ExecuteQuery("ALTER TABLE Config ALTER COLUMN IComment nvarchar(512) null")
             Else

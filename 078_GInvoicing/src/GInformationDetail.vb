@@ -160,12 +160,12 @@ Public Class GInformationDetail
         Ok = True
 
         If (mvarCompanyCode.Value = "") Then
-            GII.Error_Renamed.Init(MMessage, 10, Error_Renamed.EMandatoryCompanyCode, GBasic.GDeclaration.EErrorLevel.EEHigh, "GInformationDetail", "Mandatory")
+            GII.Error_Renamed.Init(MMessage, 10, Error_Renamed.EMandatoryCompanyCode, GBasic.GDeclaration.EErrorLevel.EError, "GInformationDetail", "Mandatory")
             Ok = False
         End If
 
         If Ok And mvarInvoice_Code.Value = "" Then
-            GII.Error_Renamed.Init(MMessage, 10, Error_Renamed.EMandatoryInvoiceCode, GBasic.GDeclaration.EErrorLevel.EEHigh, "GInformationDetail", "Mandatory")
+            GII.Error_Renamed.Init(MMessage, 10, Error_Renamed.EMandatoryInvoiceCode, GBasic.GDeclaration.EErrorLevel.EError, "GInformationDetail", "Mandatory")
             Ok = False
         End If
 

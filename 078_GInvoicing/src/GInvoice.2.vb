@@ -173,12 +173,12 @@ Public Class GInvoiceDetail
         ' The invoice code is checked only when the company code passed. At most one error is
         ' raised per call, and the company code error takes precedence.
         If mvarCompanyCode.Value = "" Then
-            GGlobal.GII.Error_Renamed.Init(GGlobal.MMessage, 5, Error_Renamed.EMandatoryCompanyCode, GBasic.GDeclaration.EErrorLevel.ELERROR, "GInvoiceDetail", "Mandatory", _
+            GGlobal.GII.Error_Renamed.Init(GGlobal.MMessage, 5, Error_Renamed.EMandatoryCompanyCode, GBasic.GDeclaration.EErrorLevel.EError, "GInvoiceDetail", "Mandatory", _
             "", "", 0, "")
             success = False
         End If
         If success And mvarInvoice_Code.Value = "" Then
-            GGlobal.GII.Error_Renamed.Init(GGlobal.MMessage, 5, Error_Renamed.EMandatoryInvoiceCode, GBasic.GDeclaration.EErrorLevel.ELERROR, "GInvoiceDetail", "Mandatory", _
+            GGlobal.GII.Error_Renamed.Init(GGlobal.MMessage, 5, Error_Renamed.EMandatoryInvoiceCode, GBasic.GDeclaration.EErrorLevel.EError, "GInvoiceDetail", "Mandatory", _
             "", "", 0, "")
             success = False
         End If

@@ -1085,11 +1085,11 @@ Public Class GInvoice
         Dim Result As Boolean
         Result = True
         If mvarCompanyCode.Value = "" Then
-            GGlobal.GII.Error_Renamed.Init(GGlobal.MMessage, 4, Error_Renamed.EMandatoryCompanyCode, GBasic.GDeclaration.EErrorLevel.ELSevere, "GInvoice", "Mandatory", "", "", 0, "")
+            GGlobal.GII.Error_Renamed.Init(GGlobal.MMessage, 4, Error_Renamed.EMandatoryCompanyCode, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GInvoice", "Mandatory", "", "", 0, "")
             Result = False
         End If
         If Result And mvarCode.Value = "" Then
-            GGlobal.GII.Error_Renamed.Init(GGlobal.MMessage, 4, Error_Renamed.EMandatoryCode, GBasic.GDeclaration.EErrorLevel.ELSevere, "GInvoice", "Mandatory", "", "", 0, "")
+            GGlobal.GII.Error_Renamed.Init(GGlobal.MMessage, 4, Error_Renamed.EMandatoryCode, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GInvoice", "Mandatory", "", "", 0, "")
             Result = False
         End If
         Mandatory = Result
@@ -1099,7 +1099,7 @@ Public Class GInvoice
         Result = True
         ' Only Valid status blocks deletion; Control invoices pass.
         If (mvarStatus = GDeclaration.EInvoiceStatus.EISValid) Then
-            GGlobal.GII.Error_Renamed.Init(GGlobal.MMessage, 4, Error_Renamed.EValid, GBasic.GDeclaration.EErrorLevel.ELSevere, "GInvoice", "ValidateDelete", "", "", 0, "")
+            GGlobal.GII.Error_Renamed.Init(GGlobal.MMessage, 4, Error_Renamed.EValid, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GInvoice", "ValidateDelete", "", "", 0, "")
             Result = False
         End If
         ValidateDelete = Result

@@ -68,7 +68,7 @@ Public Class GMInvoice
             ' group's.
             If Invoice.Group_Code.Value <> "" Then
                 group = New GData.GGroup
-                GDataGDGlobal_definst.GD.FindGroup(Invoice.CompanyCode, GDataGDGlobal_definst.GD.GetGroupTypeCode(GData.GDeclaration.EGroupTypeCode.EICustomer), Invoice.Group_Code, group)
+                GDataGDGlobal_definst.GD.FindGroup(Invoice.CompanyCode, GDataGDGlobal_definst.GD.GetGroupTypeCode(GData.GDeclaration.EGroupTypeCode.EGTCInvoice), Invoice.Group_Code, group)
             End If
 
             ' AddNewInvoice joins this transaction (GCommit False). Because withNumberManagement
@@ -401,7 +401,7 @@ Public Class GMInvoice
                 ' left as it was.
                 If Invoice.LimitVoucher.Value = True Then LoadAllInvoiceVouchers(Invoice)
             Else
-				Call GGlobal.GII.Error_Renamed.Init(GGlobal.MMessage, GData.GError.EGEDatabase, Error_Renamed.EFindInvoice, GBasic.GError.EELError, "GMInvoice", "FindInvoice", CompanyCode.Value & " " & Code.Value, "", 0, "")
+				Call GGlobal.GII.Error_Renamed.Init(GGlobal.MMessage, GData.GDeclaration.EGEDatabase, Error_Renamed.EFindInvoice, GBasic.EErrorLevel.EError, "GMInvoice", "FindInvoice", CompanyCode.Value & " " & Code.Value, "", 0, "")
 				bResult = False
 			End If
 		End If
@@ -534,7 +534,7 @@ Public Class GMInvoice
                 InitInvoice(MyResult, Invoice)
                 If Invoice.LimitVoucher.Value = True Then LoadAllInvoiceVouchers(Invoice)
             Else
-				Call GGlobal.GII.Error_Renamed.Init(GGlobal.MMessage, GData.GError.EGEDatabase, Error_Renamed.EFindControlInvoiceWithContractCustomer, GBasic.GError.EELError, "GMTicketInvoice", "FindInvoiceWithContractCustomer", CCCompanyCode.Value & " " & CCCode.Value, "", 0, "")
+				Call GGlobal.GII.Error_Renamed.Init(GGlobal.MMessage, GData.GDeclaration.EGEDatabase, Error_Renamed.EFindControlInvoiceWithContractCustomer, GBasic.EErrorLevel.EError, "GMTicketInvoice", "FindInvoiceWithContractCustomer", CCCompanyCode.Value & " " & CCCode.Value, "", 0, "")
 				bResult = False
 			End If
 		End If
@@ -677,7 +677,7 @@ Public Class GMInvoice
 			' Exactly one Config row per company is required; none or several both count as not
 			' found.
 			If NbLines <> 1 Then
-				Call GGlobal.GII.Error_Renamed.Init(GGlobal.MMessage, GData.GError.EGEDatabase, Error_Renamed.EFindConfig, GBasic.GError.EELError, "GMInvoice", "FindConfig", InvoiceConfig.CompanyCode.Value, "", 0, "")
+				Call GGlobal.GII.Error_Renamed.Init(GGlobal.MMessage, GData.GDeclaration.EGEDatabase, Error_Renamed.EFindConfig, GBasic.EErrorLevel.EError, "GMInvoice", "FindConfig", InvoiceConfig.CompanyCode.Value, "", 0, "")
 				bResult = False
 			Else
                 InvoiceConfig.CompanyCode.SQLToVB((MyResult.rdoColumns("CompanyCode").Value))
@@ -718,13 +718,11 @@ Public Class GMInvoice
 		End If
         ' When no logo is stored (no value, or zero bytes), the blank bitmap picture\blanc.bmp
         ' under G7Path is loaded, turned into bytes and saved with Update, so later reads find a
-        ' stored logo. Image.FromFile raises an exception if the file is missing and keeps the
-        ' file locked until Dispose.
+        ' stored logo. Reading raises an exception if the file is missing.
         If InvoiceConfig.Logo Is Nothing OrElse InvoiceConfig.Logo.Length = 0 Then
-            Dim ImgLogo As System.Drawing.Image = System.Drawing.Image.FromFile(GBasicGBGlobal_definst.GB.G7Path + "\picture\blanc.bmp")
+            Dim ImgLogo As System.Drawing.Image = System.Drawing.Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(GBasicGBGlobal_definst.GB.G7Path + "\picture\blanc.bmp")))
             InvoiceConfig.Logo = GBasicGBGlobal_definst.GB.ImageToBytes(ImgLogo)
-            ' Disposing the image releases the file that FromFile held open; only the byte copy is
-            ' kept.
+            ' Only the byte copy is kept.
             ImgLogo.Dispose()
 
             InvoiceConfig.Update(False)
@@ -745,7 +743,7 @@ Public Class GMInvoice
         SQLQy = SQLQy & "  IRollup, IMoreInfo,IInvoiceCode,IPaymentCode,ICreditCode,IComment,IAccount_CompanyCode,IAccount_Code,NullInvoice,TaxCashing,Duplicate,"
         SQLQy = SQLQy & "ShowNegativeAmount,[BottomMargin], MailFrom, MailBody,DunningPrinter, StoreInvoice, StoreFolder)"
         SQLQy = SQLQy & " VALUES (" & InvoiceConfig.CompanyCode.VBtoSQL
-        SQLQy = SQLQy & "," & InvoiceConfig.IInvoiceCode.VBtoSQL
+        SQLQy = SQLQy & "," & InvoiceConfig.IInvoiceModel.VBtoSQL
         SQLQy = SQLQy & "," & CStr(InvoiceConfig.ICompanyPresentation)
         SQLQy = SQLQy & "," & CStr(InvoiceConfig.IContractCustomerPresentation)
         SQLQy = SQLQy & "," & CStr(InvoiceConfig.IDetailPresentation)
@@ -1429,7 +1427,7 @@ Public Class GMInvoice
         If bResult Then
             ' Exactly one numbering row per group is required.
             If NbLines <> 1 Then
-                Call GGlobal.GII.Error_Renamed.Init(GGlobal.MMessage, GData.GError.EGEDatabase, Error_Renamed.EFindInvoiceCode, GBasic.GError.EELError, "GMInvoice", "FindInvoiceCode", (group.Code.Value), "", 0, "")
+                Call GGlobal.GII.Error_Renamed.Init(GGlobal.MMessage, GData.GDeclaration.EGEDatabase, Error_Renamed.EFindInvoiceCode, GBasic.EErrorLevel.EError, "GMInvoice", "FindInvoiceCode", (group.Code.Value), "", 0, "")
                 bResult = False
             Else
                 InvoiceCode.SQLToVB(MyResult.rdoColumns("InvoiceCode").Value)
@@ -1460,7 +1458,7 @@ Public Class GMInvoice
 		
 		If bResult Then
 			If NbLines <> 1 Then
-				Call GGlobal.GII.Error_Renamed.Init(GGlobal.MMessage, GData.GError.EGEDatabase, Error_Renamed.EFindAdjAccount, GBasic.GError.EELError, "GMInvoice", "FindAdjAccount", TaxCode.Value, "", 0, "")
+				Call GGlobal.GII.Error_Renamed.Init(GGlobal.MMessage, GData.GDeclaration.EGEDatabase, Error_Renamed.EFindAdjAccount, GBasic.EErrorLevel.EError, "GMInvoice", "FindAdjAccount", TaxCode.Value, "", 0, "")
 				bResult = False
 			Else
 				Call InitAdjAccount(MyResult, AdjAccount)
@@ -1627,7 +1625,7 @@ Public Class GMInvoice
 		If bResult Then
 			' Exactly one operation must match the company and InternalRef.
 			If NbLines <> 1 Then
-				Call GGlobal.GII.Error_Renamed.Init(GGlobal.MMessage, GData.GError.EGEDatabase, Error_Renamed.EFindAdjustmentOperation, GBasic.GError.EELError, "GMTicketAdjustmentOperation", "FindAdjustmentOperation", CompanyCode.Value & " " & CStr(InternalRef), "", 0, "")
+				Call GGlobal.GII.Error_Renamed.Init(GGlobal.MMessage, GData.GDeclaration.EGEDatabase, Error_Renamed.EFindAdjustmentOperation, GBasic.EErrorLevel.EError, "GMTicketAdjustmentOperation", "FindAdjustmentOperation", CompanyCode.Value & " " & CStr(InternalRef), "", 0, "")
 				bResult = False
 			Else
                 InitAdjustmentOperation(MyResult, AdjustmentOperation)

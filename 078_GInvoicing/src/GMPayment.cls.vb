@@ -259,7 +259,7 @@ Public Class GMPayment
 			' Access needs the multi-table UPDATE form; other drivers get the UPDATE ... FROM
 			' form.
 			Select Case GGlobal.MDB.BaseType
-				Case GBasic.GDeclaration.EDBDriverType.EDAccessODBC
+				Case GBasic.GDeclaration.EDBDriverType.EAccess
 					DeleteQuery = "UPDATE Invoice,PaymentInvoice set Invoice.PaymentAmountRest=Invoice.PaymentAmountRest+PaymentInvoice.Amount "
 				Case Else
 					DeleteQuery = "UPDATE Invoice set Invoice.PaymentAmountRest=Invoice.PaymentAmountRest+PaymentInvoice.Amount FROM PaymentInvoice "
@@ -327,7 +327,7 @@ Public Class GMPayment
 		IResult = GGlobal.MDB.ExecuteQueryWithResult(SelectQuery, MyResult, ICount)
 		If IResult Then
 			If ICount <> 1 Then
-				Call GGlobal.GII.Error_Renamed.Init(GGlobal.MMessage, GGlobal.EError.ENotFound, 0, GBasic.GDeclaration.EErrorLevel.ELError, "GMTicketPayment", "FindPayment", CompanyCode.Value & " " & Code.Value, "", 0, "")
+				Call GGlobal.GII.Error_Renamed.Init(GGlobal.MMessage, GGlobal.EError.ENotFound, 0, GBasic.GDeclaration.EErrorLevel.EError, "GMTicketPayment", "FindPayment", CompanyCode.Value & " " & Code.Value, "", 0, "")
 				IResult = False
 			Else
 				Call InitPayment(MyResult, Payment)
@@ -421,7 +421,7 @@ Public Class GMPayment
 		End If
 		If IResult Then
 			Select Case GGlobal.MDB.BaseType
-				Case GBasic.GDeclaration.EDBDriverType.EDAccessODBC
+				Case GBasic.GDeclaration.EDBDriverType.EAccess
 					DeleteQuery = "UPDATE Invoice,PaymentInvoice SET Invoice.PaymentAmountRest=Invoice.PaymentAmountRest+PaymentInvoice.Amount "
 				Case Else
 					DeleteQuery = "UPDATE Invoice SET Invoice.PaymentAmountRest=Invoice.PaymentAmountRest+PaymentInvoice.Amount FROM PaymentInvoice"
@@ -493,7 +493,7 @@ Public Class GMPayment
 		' count(*) always yields one row, so the test that decides is Nbr, not ICount.
 		If ICount <> 0 Then
 			If MyResult.rdoColumns("Nbr").Value <> 0 Then
-				Call GGlobal.GII.Error_Renamed.Init(GGlobal.MMessage, GGlobal.EError.EHaveChild, 1, GBasic.GDeclaration.EErrorLevel.ELError, "GMPayment", "UnInvoicingPayment", Invoice.CompanyCode.Value & " " & Invoice.Code.Value, "", 0, "")
+				Call GGlobal.GII.Error_Renamed.Init(GGlobal.MMessage, GGlobal.EError.EHaveChild, 1, GBasic.GDeclaration.EErrorLevel.EError, "GMPayment", "UnInvoicingPayment", Invoice.CompanyCode.Value & " " & Invoice.Code.Value, "", 0, "")
 				IResult = False
 			End If
 		End If
@@ -514,7 +514,7 @@ Public Class GMPayment
 			
 			If ICount <> 0 Then
 				If MyResult.rdoColumns("Nbr").Value <> 0 Then
-					Call GGlobal.GII.Error_Renamed.Init(GGlobal.MMessage, GGlobal.EError.EHaveChild, 1, GBasic.GDeclaration.EErrorLevel.ELError, "GMPayment", "UnInvoicingPayment", Invoice.CompanyCode.Value & " " & Invoice.Code.Value, "", 0, "")
+					Call GGlobal.GII.Error_Renamed.Init(GGlobal.MMessage, GGlobal.EError.EHaveChild, 1, GBasic.GDeclaration.EErrorLevel.EError, "GMPayment", "UnInvoicingPayment", Invoice.CompanyCode.Value & " " & Invoice.Code.Value, "", 0, "")
 					IResult = False
 				End If
 			End If
@@ -524,9 +524,9 @@ Public Class GMPayment
 			' This uses the same per-driver UPDATE syntax split as DeletePayment, but targets
 			' Payment.AmountRest.
 			Select Case GGlobal.MDB.BaseType
-				Case GBasic.GDeclaration.EDBDriverType.EDAccessODBC
+				Case GBasic.GDeclaration.EDBDriverType.EAccess
 					UpdateQuery = "UPDATE PaymentInvoice,Payment set Payment.AmountRest=Payment.AmountRest+PaymentInvoice.Amount "
-				Case GBasic.GDeclaration.EDBDriverType.EDSQLServer
+				Case GBasic.GDeclaration.EDBDriverType.ESQLServer
                     UpdateQuery = "UPDATE Payment SET Payment.AmountRest = Payment.AmountRest + PaymentInvoice.Amount"
                     UpdateQuery = UpdateQuery & " FROM PaymentInvoice"
             End Select

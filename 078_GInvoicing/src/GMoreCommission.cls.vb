@@ -153,7 +153,7 @@ Public Class GMoreCommission
 		
 		IResult = True
 		If mvarInternalRef = 0 Then
-			Call GGlobal.GII.Error_Renamed.Init(GGlobal.MMessage, GGlobal.EError.EMandatory, 0, GBasic.GDeclaration.EErrorLevel.ELError, "GMoreCommission", "Mandatory", "", "", 0, "")
+			Call GGlobal.GII.Error_Renamed.Init(GGlobal.MMessage, GGlobal.EError.EMandatory, 0, GBasic.GDeclaration.EErrorLevel.EError, "GMoreCommission", "Mandatory", "", "", 0, "")
 			IResult = False
 		End If
 		

@@ -169,7 +169,7 @@ Public Class GGSD360
                 If Request.PaperSource = EPaperSource.PSCardCollector Then
                     Request.Status = 20 'OK / Not Distributed
                 Else
-                    Request.Status = GDevice.GDeclaration.ERequestStatus.REOk
+                    Request.Status = GDevice.GDeclaration.ERequestStatus.Ok
                 End If
                 ' The whole quantity is marked done in one step; every failure jumps past this
                 ' line.
@@ -180,6 +180,7 @@ Exit_Cancel:
             Request.UpdateInProcess()
 
             _bll.Disconnect()
+            Cancel = Request.Status
         End If
 
     End Function
@@ -290,7 +291,7 @@ Exit_Cancel:
         InitHeating()
 
         If Co370.CO_ReadHeadTemperature(t, c) <> NOERROR Or t < Param.MinTemperature Then
-            request.Status = GDevice.GDeclaration.ERequestStatus.RESystemError
+            request.Status = GDevice.GDeclaration.ERequestStatus.SystemError
             Return False
         End If
 
@@ -485,7 +486,7 @@ Exit_Cancel:
 
                             Exit Select
                         Case Else
-                            Request.Status = GDevice.GDeclaration.ERequestStatus.REBadRequest
+                            Request.Status = GDevice.GDeclaration.ERequestStatus.BadRequest
                             GoTo Exit_Edit
                     End Select
                 Next
@@ -497,7 +498,7 @@ Exit_Cancel:
                 If Request.IsKeycardExternal Then
                     Request.Status = 22 ' okinstat
                 Else
-                    Request.Status = GDevice.GDeclaration.ERequestStatus.REOk
+                    Request.Status = GDevice.GDeclaration.ERequestStatus.Ok
                 End If
 
                 _bll.Disconnect()
@@ -541,15 +542,15 @@ Exit_Edit:
         End If
 
         Select Case CType(Field.WritingDirection, EFieldWritingDirection)
-            Case EFieldWritingDirection.R90
+            Case EFieldWritingDirection.Rotate90
                 BarCodeRotate = GKDLibCS.CO_ROTATE.CO_ROTATE_270
-            Case EFieldWritingDirection.R270
+            Case EFieldWritingDirection.Rotate270
                 BarCodeRotate = GKDLibCS.CO_ROTATE.CO_ROTATE_90
-            Case EFieldWritingDirection.LeftToRight
+            Case EFieldWritingDirection.LeftRight
                 BarCodeRotate = GKDLibCS.CO_ROTATE.CO_ROTATE_270
-            Case EFieldWritingDirection.RightToLeft
+            Case EFieldWritingDirection.RightLeft
                 BarCodeRotate = GKDLibCS.CO_ROTATE.CO_ROTATE_90
-            Case EFieldWritingDirection.AboveBelow
+            Case EFieldWritingDirection.TopDown
                 BarCodeRotate = GKDLibCS.CO_ROTATE.CO_ROTATE_90
         End Select
 
@@ -657,7 +658,7 @@ Exit_Edit:
 
         If Dir(fich) <> "" Then
             fich8 = GBasicGBGlobal_definst.GB.ConcatDirectoryFile(GBasicGBGlobal_definst.GB.FSystem.GetTempDir(), Field.Info + ".BMP")
-            If Not ConvertPicture(fich, fich8, GBasic.GDeclaration.EPictureFormat.FORMAT_BMP, w, h, Field.WritingDirection) Then
+            If Not ConvertPicture(fich, fich8, GBasic.GDeclaration.EPictureFormat.EPFBmp, w, h, Field.WritingDirection) Then
                 Trace(GBasicCS.TraceLevel.TL_ERR, "Error ConvertPicture <{0}> to {1} : {2}", fich, fich8, GBasicGBGlobal_definst.GB.Error.ToString)
             Else
                 Try
@@ -730,7 +731,7 @@ Exit_Edit:
 
         _bll.Disconnect()
 
-        Request.Status = GDevice.GDeclaration.ERequestStatus.REOk
+        Request.Status = GDevice.GDeclaration.ERequestStatus.Ok
         Request.UpdateInProcess()
 
         EjectCard = True
@@ -827,7 +828,7 @@ Exit_GetSN:
         Try
             _bll.Connect()
         Catch
-            Return GDevice.GDeclaration.ERequestStatus.RENoLink
+            Return GDevice.GDeclaration.ERequestStatus.NoAnswer
         End Try
 
         Dim ret As GKDLibCS.CO_ERROR = Co370.CO_GetErrorStatus()
@@ -1100,7 +1101,7 @@ Exit_GetSN:
         Config.ReadString("Database", "Message", "Message\GMGSD360.mdb", strMMessage)
 
         If Not MMessage.Init(GBasicGBGlobal_definst.GB.ConcatDirectoryFile(GBasicGBGlobal_definst.GB.G7Path, strMMessage)) Then
-            GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.INITM_MESSAGE_INIT) & " GSD360", Me.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name, "")
+            GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMMessage) & " GSD360", Me.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name, "")
             Return False
         End If
 
@@ -1181,13 +1182,13 @@ Exit_GetSN:
     Private Function IsTicketReady(ByVal request As GDevice.GRequest) As Boolean
         Select Case request.PaperSource
             Case GDevice.GDeclaration.EPaperSource.PSMiddleTransport
-                request.Status = GDevice.GDeclaration.ERequestStatus.REBadRequest
+                request.Status = GDevice.GDeclaration.ERequestStatus.BadRequest
                 Return False
             Case GDevice.GDeclaration.EPaperSource.PSCardCollector
                 Try
                     CType(_bll, GKDLibCS.BLLDevice).ReadDirectory(GKDLibCS.ReadingUnit.s6, GSDControl.GAccessControl.GetBllReadFlags)
                 Catch err As Exception
-                    request.Status = GDevice.GDeclaration.ERequestStatus.RCKeyInProcess
+                    request.Status = GDevice.GDeclaration.ERequestStatus.InProcess
                     Return False
                 End Try
             Case Else
@@ -1278,19 +1279,19 @@ Exit_GetSN:
 
         bStop = Request.FindFirstField(rField)
         Do While bStop
-            If rField.FieldType = GDevice.GDeclaration.EFieldType.FAFinalNumeric Then
+            If rField.FieldType = GDevice.GDeclaration.EFieldType.SerialNumber Then
                 Return True
             End If
-            If rField.FieldType = GDevice.GDeclaration.EFieldType.FASerialEB Then
+            If rField.FieldType = GDevice.GDeclaration.EFieldType.SerialNumberPrefix Then
                 Return True
             End If
-            If rField.FieldType = GDevice.GDeclaration.EFieldType.FASerialNMP Then
+            If rField.FieldType = GDevice.GDeclaration.EFieldType.SerialNumberLuhnKey Then
                 Return True
             End If
-            If rField.FieldType = GDevice.GDeclaration.EFieldType.FASerialUATP Then
+            If rField.FieldType = GDevice.GDeclaration.EFieldType.SerialNumberCode Then
                 Return True
             End If
-            If rField.FieldType = GDevice.GDeclaration.EFieldType.FAFinalPart2 Then
+            If rField.FieldType = GDevice.GDeclaration.EFieldType.SerialNumberWithoutKey Then
                 Return True
             End If
             bStop = Request.FindNextField(rField)
@@ -1306,10 +1307,10 @@ Exit_GetSN:
         bStop = Request.FindFirstField(rField)
         Do While bStop
             ' FATicketNumber is upid !
-            If rField.FieldType = GDevice.GDeclaration.EFieldType.FATicketNumber Then
+            If rField.FieldType = GDevice.GDeclaration.EFieldType.PermissionSerialNumber Then
                 Return True
             End If
-            If rField.FieldType = GDevice.GDeclaration.EFieldType.FAUpidNumeric Then
+            If rField.FieldType = GDevice.GDeclaration.EFieldType.UpidNumeric Then
                 Return True
             End If
             bStop = Request.FindNextField(rField)
@@ -1329,7 +1330,7 @@ Exit_GetSN:
         bStop = Request.FindFirstField(rField)
         Do While bStop
             ' FATicketNumber is the upid
-            If rField.FieldType = GDevice.GDeclaration.EFieldType.FATicketNumber Then
+            If rField.FieldType = GDevice.GDeclaration.EFieldType.PermissionSerialNumber Then
                 If Request.IsSpecimen() Then
                     If rField.Info = "" Then
                         Exit Do
@@ -1383,7 +1384,7 @@ Exit_GetSN:
                     Request.RTicketsCodes.Count > 0 Then
                     EditTextField(rField)
                 End If
-            ElseIf rField.FieldType = GDevice.GDeclaration.EFieldType.FAUpidNumeric Then
+            ElseIf rField.FieldType = GDevice.GDeclaration.EFieldType.UpidNumeric Then
                 EditTextField(rField)
             End If
 
@@ -1425,33 +1426,33 @@ Exit_GetSN:
             End If
 
             Select Case RField.FieldType
-                Case GDevice.GDeclaration.EFieldType.FAText
+                Case GDevice.GDeclaration.EFieldType.Text
                     EditTextField(RField)
-                Case GDevice.GDeclaration.EFieldType.FAPicture
+                Case GDevice.GDeclaration.EFieldType.Picture
                     EditPictureField(RField)
-                Case GDevice.GDeclaration.EFieldType.FABarcode
+                Case GDevice.GDeclaration.EFieldType.BarCode
                     EditBarCodeField(RField, RField.Info, False)
-                Case GDevice.GDeclaration.EFieldType.FAFinalBarcode
+                Case GDevice.GDeclaration.EFieldType.AccessControlBarCode
                     ' This uses the access-control barcode built at the start of PrepareFields. It
                     ' is empty when PrepareFields was called with BCFlag False, and
                     ' EditBarCodeField then draws nothing.
                     RField.Info = BarcodeData
                     EditBarCodeField(RField, HumanReadableBC, False)
 
-                Case GDevice.GDeclaration.EFieldType.FADate
+                Case GDevice.GDeclaration.EFieldType.Date
                     ' Info holds a format pattern and is replaced by the current time in that
                     ' pattern.
                     RField.Info = VB6.Format(Now, RField.Info)
                     EditTextField(RField)
-                Case GDevice.GDeclaration.EFieldType.FALogo
+                Case GDevice.GDeclaration.EFieldType.StaticPicture
                     If RField.Info <> "" Then
                         EditPictureField(RField)
                     End If
-                Case GDevice.GDeclaration.EFieldType.FAFinalNumeric, _
-                    GDevice.GDeclaration.EFieldType.FASerialEB, _
-                    GDevice.GDeclaration.EFieldType.FASerialUATP, _
-                    GDevice.GDeclaration.EFieldType.FASerialNMP, _
-                    GDevice.GDeclaration.EFieldType.FAFinalPart2
+                Case GDevice.GDeclaration.EFieldType.SerialNumber, _
+                    GDevice.GDeclaration.EFieldType.SerialNumberPrefix, _
+                    GDevice.GDeclaration.EFieldType.SerialNumberCode, _
+                    GDevice.GDeclaration.EFieldType.SerialNumberLuhnKey, _
+                    GDevice.GDeclaration.EFieldType.SerialNumberWithoutKey
                     ' For paper tickets, a specimen takes its serial number from the field.
                     ' Otherwise an empty serial number is polled from the request in process every
                     ' 250 ms for up to 10 s, and whatever it holds then is used.
@@ -1479,19 +1480,19 @@ Exit_GetSN:
                     Dim SerialNumberTab As String() = RField.Info.Split("-"c)
 
                     Select Case RField.FieldType
-                        Case GDevice.GDeclaration.EFieldType.FASerialEB
+                        Case GDevice.GDeclaration.EFieldType.SerialNumberPrefix
                             If SerialNumberTab.Length = 3 Then
                                 RField.Info = SerialNumberTab(0)
                             End If
-                        Case GDevice.GDeclaration.EFieldType.FASerialNMP
+                        Case GDevice.GDeclaration.EFieldType.SerialNumberLuhnKey
                             If SerialNumberTab.Length = 3 Then
                                 RField.Info = SerialNumberTab(2)
                             End If
-                        Case GDevice.GDeclaration.EFieldType.FASerialUATP
+                        Case GDevice.GDeclaration.EFieldType.SerialNumberCode
                             If SerialNumberTab.Length = 3 Then
                                 RField.Info = SerialNumberTab(1)
                             End If
-                        Case GDevice.GDeclaration.EFieldType.FAFinalPart2
+                        Case GDevice.GDeclaration.EFieldType.SerialNumberWithoutKey
                             If SerialNumberTab.Length = 3 Then
                                 RField.Info = SerialNumberTab(0) + "-" + SerialNumberTab(1)
                             End If
@@ -1520,9 +1521,9 @@ Exit_GetSN:
         Dim view As GSDControl.CreateBarcodePermissionsView = GSDControl.GAccessControl.CurrentAccessControl.CreateBarcodePermissions(Request)
 
         Select Case view.Status
-            Case GSDControl.CreateBarcodePermissionsStatusEnum.NoPermissions
+            Case GSDControl.CreateBarcodePermissionsStatusEnum.NoBarcodePermission
                 Return True
-            Case GSDControl.CreateBarcodePermissionsStatusEnum.NoDatabaseAccess
+            Case GSDControl.CreateBarcodePermissionsStatusEnum.Error
                 Request.Status = Request.Status
                 Return False
             Case Else
@@ -1534,10 +1535,10 @@ Exit_GetSN:
                 ' only the text placement changes. AboveBelow turns into R90, which rotates the
                 ' bars 270 instead of 90.
                 Select Case CType(view.BarcodePrintData.WritingDirection, EFieldWritingDirection)
-                    Case EFieldWritingDirection.RightToLeft
-                        view.BarcodePrintData.WritingDirection = EFieldWritingDirection.R270
-                    Case EFieldWritingDirection.AboveBelow
-                        view.BarcodePrintData.WritingDirection = EFieldWritingDirection.R90
+                    Case EFieldWritingDirection.RightLeft
+                        view.BarcodePrintData.WritingDirection = EFieldWritingDirection.Rotate270
+                    Case EFieldWritingDirection.TopDown
+                        view.BarcodePrintData.WritingDirection = EFieldWritingDirection.Rotate90
                 End Select
 
                 BarcodeData = view.BarcodePrintData.Info
@@ -1565,7 +1566,7 @@ Exit_GetSN:
         Dim ReadableBC As New GDevice.GRField
 
         With ReadableBC
-            .FieldType = EFieldType.FAText
+            .FieldType = EFieldType.Text
             .Info = text
 
             If dir = 2 Or dir = 3 Then
@@ -1606,7 +1607,7 @@ Exit_GetSN:
             _bll.Connect()
         Catch ex As Exception
             Trace(GBasicCS.TraceLevel.TL_ERR, "Error OpenPort: " & ex.Message)
-            Request.Status = GDevice.GDeclaration.ERequestStatus.RENoLink
+            Request.Status = GDevice.GDeclaration.ERequestStatus.NoAnswer
             Return False
         End Try
         Return True
@@ -1625,7 +1626,7 @@ Exit_GetSN:
             ReInitParameters()
         End If
 
-        Request.Status = GDevice.GDeclaration.ERequestStatus.REOk
+        Request.Status = GDevice.GDeclaration.ERequestStatus.Ok
 
         Select Case Request.PaperSource
             Case EPaperSource.PSChipOnFront, EPaperSource.PSImprintOnChipOn, EPaperSource.PSCardCollector, EPaperSource.PSNoImprintOnChipOn, EPaperSource.PSMSImprintOnChipOn, EPaperSource.PSMSNoImprintOnChipOn, EPaperSource.PSSPToMSChipOn, EPaperSource.PSSPToSPChipOn, EPaperSource.PSSPIBToSPChipOn, EPaperSource.PSSPIBToMSChipOn
@@ -1691,7 +1692,7 @@ Exit_ReadPermission:
     ''' </summary>
     Public Function Recycle(ByVal Request As GDevice.GRequest) As GDevice.GDeclaration.ERequestStatus Implements IPrinterRecycle.Recycle
         If Request.IsPaper() Then
-            Request.Status = GDevice.GDeclaration.ERequestStatus.REBadValue
+            Request.Status = GDevice.GDeclaration.ERequestStatus.BadValue
             Request.UpdateInProcess()
 
             Return Request.Status
@@ -1768,6 +1769,7 @@ Exit_ReadPermission:
         Request.UpdateInProcess()
 
         _bll.Disconnect()
+        Return Request.Status
     End Function
 
     ''' <summary>
@@ -1858,7 +1860,7 @@ Exit_ReadPermission:
                 If Request.PaperSource = EPaperSource.PSCardCollector Then
                     Request.Status = 22 'okinstat
                 Else
-                    Request.Status = GDevice.GDeclaration.ERequestStatus.REOk
+                    Request.Status = GDevice.GDeclaration.ERequestStatus.Ok
                 End If
 
                 Request.NumberOfPrinted = Request.Quantity
@@ -1919,7 +1921,7 @@ Exit_RentalWrite:
                 Request.Status = 4
                 GoTo Exit_TreatMonetic
             Case Else
-                Request.Status = GDevice.GDeclaration.ERequestStatus.REMethodNotImplemented
+                Request.Status = GDevice.GDeclaration.ERequestStatus.MethodNotImplemented
                 Request.StatusText = "Invalid monetic function: " & Request.MoneticFunction.ToString
 
                 GoTo Exit_TreatMonetic
@@ -1946,7 +1948,7 @@ Exit_RentalWrite:
             Case GDevice.GDeclaration.ERTRequestMoneticType.RTMDebug
         End Select
 
-        Request.Status = GDevice.GDeclaration.ERequestStatus.REOk
+        Request.Status = GDevice.GDeclaration.ERequestStatus.Ok
 
 Exit_TreatMonetic:
         If bNeedToExit Then

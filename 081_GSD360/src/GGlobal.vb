@@ -4,7 +4,10 @@ Module GGlobal
 
     Public _bll As GKDLibCS.BLLKDLib
     Public bInitAfterError As Boolean
-    Public Declare Function GetTickCount Lib "kernel32.dll" () As Integer
+    ''' <summary>Milliseconds since the machine started (kernel32's GetTickCount is not there under Mono).</summary>
+    Public Function GetTickCount() As Integer
+        Return Environment.TickCount
+    End Function
     Public NBTrays As Integer
 
     Public Const iTimeOutSNDuplicate As Integer = 10

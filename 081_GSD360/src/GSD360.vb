@@ -56,7 +56,7 @@ Friend Class GParam
         cfg.ReadBoolean("Param", "DeleteExpiredLevels", True, DeleteExpiredLevels)
         hr = GGlobal.GetCo370().CO_ReadHeadTemperature(dummy, temp)
         ' Any non-success code falls back to the fixed reading of 57.
-        If hr <> GKDLibCS.CO_ERROR.CO_SUCCESS Then
+        If hr <> GKDLibCS.CO_ERROR.NOERROR Then
             temp = 57
         End If
         ' The working minimum is three degrees below the current head reading. For example, a
@@ -82,7 +82,7 @@ Friend Class GParam
         DeleteExpiredLevels = True
 
         hr = GGlobal.GetCo370().CO_ReadHeadTemperature(dummy, temp)
-        If hr <> GKDLibCS.CO_ERROR.CO_SUCCESS Then
+        If hr <> GKDLibCS.CO_ERROR.NOERROR Then
             temp = 57
         End If
         MinTemperature = temp - 3

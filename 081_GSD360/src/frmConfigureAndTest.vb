@@ -579,9 +579,9 @@ Friend Class frmConfigureAndTest
         cmdDefault.Text = GGlobal.MMessage.FindMessage(MyDomain, EGSD360CFG.EGCDefault)
         cmdClear.Text = GGlobal.MMessage.FindMessage(MyDomain, EGSD360CFG.EGCClearList)
 
-        cmdOK.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGMOkButtonLabel)
-        cmdCancel.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGMCancelButtonLabel)
-        Me.cmdClear.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGMClearButtonLabel)
+        cmdOK.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EOK)
+        cmdCancel.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECancel)
+        Me.cmdClear.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ResetButtonCaption)
 
         chkMetamorphosis.Text = GGlobal.MMessage.FindMessage(MyDomain, EGSD360CFG.EGCMetamorphosis)
         lblPrintStrobe.Text = GGlobal.MMessage.FindMessage(MyDomain, EGSD360CFG.EGCStrobePrint)
@@ -868,7 +868,7 @@ Friend Class frmConfigureAndTest
         End If
 
         ' Applying values fires the CheckStateChanged handlers, which can enable cmdDefault.
-        Dim ParamCfg As GParam = ObjPr.Param()
+        Dim ParamCfg As GParam = ObjPr.Param
         ApplyValues(ParamCfg)
 
 
@@ -942,7 +942,7 @@ Friend Class frmConfigureAndTest
         txtDisplay.Text = ""
 
         ' Optimized print mode is turned off before the batch read.
-        ObjPr.CO370.CO_SetOptimizePrintMode(CO_OPTIMIZEPRINTMODE.CO_OPTIMIZE_OFF)
+        ObjPr.CO370.CO_SetOptimizePrintMode(CO_OPTIMIZEPRINTMODE.CO_OPTIMIZEPRINTMODE_NO)
 
         If GGlobal.NBTrays > 1 And cmbSource.SelectedIndex = 3 Then
             coErr = Me.ObjPr.CO370.CO_SelectTray(1, True)
@@ -1074,9 +1074,9 @@ Friend Class frmConfigureAndTest
         ' Simultaneous printing and erasing selects the other preheating level and also waits on
         ' the temperature check. A preheating error is returned at once.
         If pparams.UseMetamorphosis Then
-            coErr = Me.ObjPr.CO370.CO_SetPreheating(CO_PREHEATING.CO_PREHEATING_1)
+            coErr = Me.ObjPr.CO370.CO_SetPreheating(CO_PREHEATING.CO_PH_METAMORPHOSIS)
         Else
-            coErr = Me.ObjPr.CO370.CO_SetPreheating(CO_PREHEATING.CO_PREHEATING_0)
+            coErr = Me.ObjPr.CO370.CO_SetPreheating(CO_PREHEATING.CO_PH_NONE)
         End If
 
         If coErr <> 0 Then

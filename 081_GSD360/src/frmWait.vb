@@ -18,7 +18,7 @@ Friend Class frmWait
     Friend Shared Sub CheckTemperature()
         Dim current, max As Integer
         ' The dialog opens only when the read succeeds and the head is below its limit.
-        If GetCo370().CO_ReadHeadTemperature(current, max) = GKDLibCS.CO_ERROR.CO_E_OK And current < max Then
+        If GetCo370().CO_ReadHeadTemperature(current, max) = GKDLibCS.CO_ERROR.NOERROR And current < max Then
             Dim window As New frmWait
             window.ShowDialog()
         End If
@@ -39,7 +39,7 @@ Friend Class frmWait
 
     Private Sub UpdateTemperature()
         Dim current, max As Integer
-        If GetCo370().CO_ReadHeadTemperature(current, max) = GKDLibCS.CO_ERROR.CO_E_OK Then
+        If GetCo370().CO_ReadHeadTemperature(current, max) = GKDLibCS.CO_ERROR.NOERROR Then
             With pbWait
                 .Minimum = 0
                 .Maximum = max

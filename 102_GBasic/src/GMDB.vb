@@ -65,7 +65,12 @@ Public Class GMDB
     Public Function Init(ByVal DSN As String) As Boolean
         Dispose()
         mvarDSN = If(DSN, "")
-        Return Open("DSN=" & mvarDSN)
+        If Open("DSN=" & mvarDSN) Then Return True
+        ' unixODBC keeps the data sources it read at the first lookup: an Access one written since
+        ' (GDsn.AddNew) is opened by its file.
+        Dim d As GDsn = GDsn.GetDSN(mvarDSN)
+        If d Is Nothing OrElse d.BaseType <> EDBDriverType.EAccess Then Return False
+        Return Open("Driver=SQLite3;Database=" & d.FileName)
     End Function
     ''' <summary>
     ''' Opens the Access database file FileName itself, with no DSN: here its SQLite stand-in
@@ -141,7 +146,7 @@ Public Class GMDB
     Private Function NewCommand(ByVal Query As String) As OdbcCommand
         ' The Jet SQL sent to an Access database goes to its SQLite file in SQLite's words.
         If mvarSQLite Then Query = DAO.JetSql.Translate(Query)
-        If mvarPostgreSQL Then Query = UnionOrderBy(QuotedNames(Query))
+        If mvarPostgreSQL Then Query = UnionOrderBy(QuotedNames(DateDiffUnit(TopAsLimit(Query))))
         Dim cmd As New OdbcCommand(Query, mvarConnection)
         cmd.Transaction = mvarTransaction
         Return cmd
@@ -155,6 +160,19 @@ Public Class GMDB
         Dim at As Integer = If(Query Is Nothing, -1, Query.LastIndexOf(" ORDER BY ", StringComparison.OrdinalIgnoreCase))
         If at < 0 OrElse Query.IndexOf(" UNION ", StringComparison.OrdinalIgnoreCase) < 0 OrElse Query.IndexOf(")"c, at) >= 0 Then Return Query
         Return Query.Substring(0, at) & Text.RegularExpressions.Regex.Replace(Query.Substring(at), "\b[A-Za-z_]\w*\.([A-Za-z_]\w*)", "$1")
+    End Function
+
+    ''' <summary>SQL Server's DATEDIFF(minute, a, b) as the stand-in's datediff('minute', a, b) (stubs/sqlserver).</summary>
+    Private Shared Function DateDiffUnit(ByVal Query As String) As String
+        If Query Is Nothing OrElse Query.IndexOf("DATEDIFF(", StringComparison.OrdinalIgnoreCase) < 0 Then Return Query
+        Return Text.RegularExpressions.Regex.Replace(Query, "\bDATEDIFF\(\s*([A-Za-z]+)\s*,", "DATEDIFF('$1',", Text.RegularExpressions.RegexOptions.IgnoreCase)
+    End Function
+
+    ''' <summary>SQL Server's SELECT TOP n ... as PostgreSQL's SELECT ... LIMIT n.</summary>
+    Private Shared Function TopAsLimit(ByVal Query As String) As String
+        Dim m As Text.RegularExpressions.Match = If(Query Is Nothing, Nothing, Text.RegularExpressions.Regex.Match(Query, "^\s*SELECT\s+TOP\s+(\d+)\s+", Text.RegularExpressions.RegexOptions.IgnoreCase))
+        If m Is Nothing OrElse Not m.Success Then Return Query
+        Return "SELECT " & Query.Substring(m.Length) & " LIMIT " & m.Groups(1).Value
     End Function
 
     ''' <summary>SQL Server's bracketed names ([Order]) as PostgreSQL's quoted ones ("order", folded as PostgreSQL folds plain names).</summary>

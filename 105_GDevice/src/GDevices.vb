@@ -84,6 +84,12 @@ Public Class GPrinter
             Return Code
         End Get
     End Property
+    ''' <summary>Its code, as the print supports name it (GData's GPrintSupport.FindAllSupportsForPrinter).</summary>
+    Public ReadOnly Property PrinterCode As Integer
+        Get
+            Return Code
+        End Get
+    End Property
     Public ReadOnly Property PrinterName As String
         Get
             Return Name

@@ -145,8 +145,8 @@ Public Class GRequest
     Public Property IsSpecimen As Boolean
     ''' <summary>The last request of a batch: the printer cuts after it.</summary>
     Public Property EndBatch As Boolean = True
-    Public Property PrintingFormatXDim As Double
-    Public Property PrintingFormatYDim As Double
+    Public Property PrintingFormatXDim As Integer
+    Public Property PrintingFormatYDim As Integer
     Public Property BarcodeData As String = ""
     Public Property PermissionsRawData As String = ""
     Public Property MoneticFunction As ERTRequestMoneticType
@@ -154,13 +154,18 @@ Public Class GRequest
     Public Property MoneticData As String = ""
     Public Property MoneticSerialNumber As String = ""
     Public Property MoneticCompId As Integer
-    Public Property NumberOfRecycledKeycard As Integer
+    ''' <summary>The number of keycards the request recycled (RRecycledKeycards).</summary>
+    Public ReadOnly Property NumberOfRecycledKeycard As Integer
+        Get
+            Return RRecycledKeycards.Count
+        End Get
+    End Property
     Public Property PersoClient As GPersoClient
     Public Property RTicketsCodes As New GCollectionGRTicketCode
     Public Property RRentals As New GGenericCollection(Of GRRental)
     Public Property RRecycledKeycards As New GCollectionString
     ''' <summary>The card as the card library read it (its RFDataCarrier); not saved.</summary>
-    Public Property RFDataCarrier As Object
+    Public Property RFDataCarrier As GKDLibCS.RFDataCarrier
 
     Private ReadOnly mvarFields As New List(Of GRField)
     Private ReadOnly mvarBackgrounds As New List(Of GRBackground)
@@ -466,7 +471,7 @@ Public Class GRequest
                 CType(GetMember(m, Item), GBDate).Value = Date.Parse(text, CultureInfo.InvariantCulture)
                 Continue For
             ElseIf mt Is GetType(GCodeAndCompany) Then
-                v = New GCodeAndCompany(e.GetAttribute(m.Name & "CompanyCode"), text)
+                v = New GCodeAndCompany(text, e.GetAttribute(m.Name & "CompanyCode"))
             ElseIf mt Is GetType(Date) Then
                 v = Date.Parse(text, CultureInfo.InvariantCulture)
             ElseIf mt.IsEnum Then

@@ -52,8 +52,8 @@ Public Class GAccessControl
     End Function
 
     ''' <summary>What the card library reads beside the permissions' layers (all of a carrier here).</summary>
-    Public Shared Function GetBllReadFlags() As Object
-        Return Nothing
+    Public Shared Function GetBllReadFlags() As GKDLibCS.ReadFlags
+        Return GKDLibCS.ReadFlags.AllLayers
     End Function
 
 #Region "Permission ids"
@@ -300,6 +300,9 @@ Public Class GAccessControl
 #End Region
 
 #Region "Keycards"
+    ''' <summary>The card layers' application of the access control's permissions.</summary>
+    Public Const PERMISSION_COMPONENT As Integer = 1
+
     ' The data carrier's number comes from the request (the coder read it into Request.SerialNumber).
 
     ''' <summary>
@@ -316,6 +319,26 @@ Public Class GAccessControl
             Request.Status = ERequestStatus.SystemError
             Request.StatusText = SD.Error.message.Message
             Return New EncodeKeycardResponseView(False)
+        End If
+        ' Each permission goes on the card, a layer of the site's control id holding its id until its
+        ' end; with DeleteExpiredLevels the card's ended permission layers are deleted.
+        Dim dc As GKDLibCS.RFDataCarrier = TryCast(DataCarrier, GKDLibCS.RFDataCarrier)
+        Dim updater As GKDLibCS.IDataCarrierUpdater = TryCast(Bll, GKDLibCS.IDataCarrierUpdater)
+        If dc IsNot Nothing AndAlso updater IsNot Nothing Then
+            For Each l As GKDLibCS.RFLayer In dc.Layers
+                If DeleteExpiredLevels AndAlso l.ApplicationNumber = PERMISSION_COMPONENT AndAlso l.ExpiryDate < Today Then l.ChangeLayerAction(GKDLibCS.LayerActionEnum.laeDelete)
+            Next
+            For Each t As GRTicketCode In Request.RTicketsCodes
+                dc.NewLayer(PERMISSION_COMPONENT, SD.ControlId, If(t.EndValidity = Date.MinValue, Date.MaxValue.Date, t.EndValidity.Date), Text.Encoding.ASCII.GetBytes(t.PermissionUPID), True)
+            Next
+            Try
+                updater.UpdateDataCarrier(dc)
+            Catch ex As Exception
+                ' Not on the card: the permissions just recorded are cancelled.
+                SetStatus(PermissionView.StatusCodeEnum.StatusCode_Canceled, "", "EncodeKeycard", "RequestCode=? AND SerialNumber=?", Request.Code.Value, carrier.ToString())
+                DevStatusAndInfo.UpdateRequestWithException(Request, ex)
+                Return New EncodeKeycardResponseView(False)
+            End Try
         End If
         Request.PermissionsRawData = ReadPermissions(Request.CompanyCode.Value, carrier).Serialize()
         Return New EncodeKeycardResponseView(True, expired)

@@ -302,14 +302,22 @@ Public Class GGAccount
             values.AddRange({CompanyCode.Value, GData.GDeclaration.EGroupTypeCode.EGTCInvoice.ToString().ToUpperInvariant(), GroupCode.Value})
         End If
         If Not String.IsNullOrEmpty(LimitVoucherString) Then select_ &= " AND S.Voucher IN (" & LimitVoucherString & ")"
-        Return GRecord.InTransaction(db, GCommit, Function() db.ExecuteParameterQuery("INSERT INTO " & Table & "OperationInvoice (" & Table & "Operation_CompanyCode, " & Table & "Operation_CashStateRef, " &
+        Return GRecord.InTransaction(db, GCommit, Function() db.ExecuteParameterQuery("INSERT INTO " & Links(Table, Kind) & " (" & Table & "Operation_CompanyCode, " & Table & "Operation_CashStateRef, " &
                                                                                       Table & "Operation_InternalRef, Invoice_CompanyCode, Invoice_Code, InvoiceType) " & select_, values.ToArray()) AndAlso
                                                             Mark(db, Table, flag, 1, CompanyCode, InvoiceCode, Kind))
     End Function
 
+    ''' <summary>
+    ''' The links of the invoices to the operations they bill: the sales in ...OperationInvoice (what
+    ''' the invoicing's turnover counts as invoiced), their discounts and commissions apart.
+    ''' </summary>
+    Private Shared Function Links(ByVal Table As String, ByVal Kind As EInvoicing) As String
+        Return Table & If(Kind = EInvoicing.ESale, "OperationInvoice", "OperationDiscountInvoice")
+    End Function
+
     ''' <summary>Sets the flag of the operations the invoice bills (the kind Kind, or discount and commission).</summary>
     Private Function Mark(ByVal db As GMDB, ByVal Table As String, ByVal Flag As String, ByVal Value As Integer, ByVal CompanyCode As GBString, ByVal InvoiceCode As GBString, ByVal Kind As EInvoicing) As Boolean
-        Return db.ExecuteParameterQuery("UPDATE " & Table & "Operation SET " & Flag & "=? WHERE EXISTS (SELECT 1 FROM " & Table & "OperationInvoice I WHERE I." & Table & "Operation_CompanyCode=" & Table & "Operation.CompanyCode" &
+        Return db.ExecuteParameterQuery("UPDATE " & Table & "Operation SET " & Flag & "=? WHERE EXISTS (SELECT 1 FROM " & Links(Table, Kind) & " I WHERE I." & Table & "Operation_CompanyCode=" & Table & "Operation.CompanyCode" &
                                         " AND I." & Table & "Operation_CashStateRef=" & Table & "Operation.CashState_InternalRef AND I." & Table & "Operation_InternalRef=" & Table & "Operation.InternalRef" &
                                         " AND I.Invoice_CompanyCode=? AND I.Invoice_Code=? AND " & If(Kind = EInvoicing.ESale, "I.InvoiceType=0", "I.InvoiceType<>0") & ")", Value, CompanyCode.Value, InvoiceCode.Value)
     End Function
@@ -318,7 +326,7 @@ Public Class GGAccount
     Private Function UnInvoicing(ByVal Table As String, ByVal Kind As EInvoicing, ByVal CompanyCode As GBString, ByVal InvoiceCode As GBString, ByVal GCommit As Boolean) As Boolean
         Dim db As GMDB = Base("UnInvoicing" & Table & "Operation")
         Return GRecord.InTransaction(db, GCommit, Function() Mark(db, Table, If(Kind = EInvoicing.ESale, "BInvoice", "BDiscount"), 0, CompanyCode, InvoiceCode, Kind) AndAlso
-                                                            db.ExecuteParameterQuery("DELETE FROM " & Table & "OperationInvoice WHERE Invoice_CompanyCode=? AND Invoice_Code=? AND " &
+                                                            db.ExecuteParameterQuery("DELETE FROM " & Links(Table, Kind) & " WHERE Invoice_CompanyCode=? AND Invoice_Code=? AND " &
                                                                                      If(Kind = EInvoicing.ESale, "InvoiceType=0", "InvoiceType<>0"), CompanyCode.Value, InvoiceCode.Value))
     End Function
 

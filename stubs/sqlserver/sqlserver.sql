@@ -67,3 +67,16 @@ $$;
 -- CLNG(x): Access's conversion to a long integer (rounded), which 005 sends in an ORDER BY.
 CREATE FUNCTION clng(text) RETURNS int LANGUAGE sql IMMUTABLE AS $$ SELECT round(trim($1)::numeric)::int $$;
 CREATE FUNCTION clng(numeric) RETURNS int LANGUAGE sql IMMUTABLE AS $$ SELECT round($1)::int $$;
+-- DATEDIFF(unit, start, end) (GB.SQLConverter.GDateDiff; GMDB sends the unit quoted): the number of
+-- unit boundaries crossed from start to end, for year, quarter, month, week, day, hour, minute, second.
+CREATE FUNCTION datediff(text, timestamp, timestamp) RETURNS int LANGUAGE sql IMMUTABLE AS $$
+  SELECT CASE lower($1)
+    WHEN 'year' THEN extract(year FROM $3) - extract(year FROM $2)
+    WHEN 'quarter' THEN (extract(year FROM $3) - extract(year FROM $2)) * 4 + extract(quarter FROM $3) - extract(quarter FROM $2)
+    WHEN 'month' THEN (extract(year FROM $3) - extract(year FROM $2)) * 12 + extract(month FROM $3) - extract(month FROM $2)
+    WHEN 'week' THEN (date_trunc('day', $3)::date - extract(dow FROM $3)::int - (date_trunc('day', $2)::date - extract(dow FROM $2)::int)) / 7
+    WHEN 'day' THEN date_trunc('day', $3)::date - date_trunc('day', $2)::date
+    ELSE floor(extract(epoch FROM date_trunc(CASE lower($1) WHEN 'hour' THEN 'hour' WHEN 'minute' THEN 'minute' ELSE 'second' END, $3)
+      - date_trunc(CASE lower($1) WHEN 'hour' THEN 'hour' WHEN 'minute' THEN 'minute' ELSE 'second' END, $2))
+      / CASE lower($1) WHEN 'hour' THEN 3600 WHEN 'minute' THEN 60 ELSE 1 END) END::int
+$$;

@@ -37,3 +37,6 @@ INSERT INTO General (Nom, Valeur) VALUES ('derdate', '31/12/2025');
 INSERT INTO General (Nom, Valeur) VALUES ('mdp', 'interfac');
 INSERT INTO General (Nom, Valeur) VALUES ('codeass', 'AVOIR');
 INSERT INTO General (Nom, Valeur) VALUES ('soccompta', '999');
+-- facvt (003): the tax code (GData Tax) of the rate whose amounts fill the first VAT block of each
+-- invoice line of bilinf2.txt. derfact, the last validation date exported, is added by the first run.
+INSERT INTO General (Nom, Valeur) VALUES ('TVA', 'NOR');

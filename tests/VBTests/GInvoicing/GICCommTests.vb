@@ -1,0 +1,64 @@
+Imports GBasic
+Imports VBTests.InvoicingData
+
+''' <summary>
+''' A commission contract customer's invoicing, as GUIInvoicing drives GICComm: the commission
+''' earned on the list price of its sales at the rate of the contract's calendar period (10 %),
+''' taken off the invoice of the sales, and the sales marked commissioned once it is validated.
+''' </summary>
+<Collection("GData")>
+Public Class GICCommTests
+    Implements IDisposable
+
+    ''' <summary>One for the process, as the invoicing program holds it: each new one becomes the shared one, uninitialised.</summary>
+    Private Shared ReadOnly ICC As New GICComm.GGICComm()
+
+    Public Sub New()
+        SuiteFolders.Register()
+        Assert.True(ICC.Init(Company), GBasicGlobal.GB.Error.ToString())
+        SetSeason()
+        Clean()
+        AddTax()
+        AddTicket("TIC1", "Forfait")
+        Exec(GD, "INSERT INTO Calendar (CompanyCode, Code, Type, Label) VALUES ('1','TICC',7,'Commissions')",
+             "INSERT INTO PeriodType (CompanyCode, Calendar_Code, Calendar_Type, Code, Label) VALUES ('1','TICC',7,'TICP','Saison')",
+             "INSERT INTO Period (CompanyCode, Calendar_Code, Calendar_Type, StartDate, EndDate, PeriodType_Code) VALUES ('1','TICC',7,'2025-12-01','2026-04-30 23:59:59','TICP')")
+        Exec(GD.SYSALIXComm, "DELETE FROM ContractComm WHERE Contract_Code='TIC'", "DELETE FROM ContractPriceGroup WHERE Contract_Code='TIC'", "DELETE FROM Contract WHERE Code='TIC'",
+             "INSERT INTO Contract (CompanyCode, Code, Label, InsertDate, UpdateDate, StartCommDate, Calendar_CompanyCode, Calendar_Code) VALUES ('1','TIC','Commission',CURRENT_TIMESTAMP,CURRENT_TIMESTAMP,'2025-12-01','1','TICC')",
+             "INSERT INTO ContractPriceGroup (CompanyCode, InternalRef, Contract_Code, PriceGroup_CompanyCode, PriceGroup_Code, PGType) VALUES ('1',9901,'TIC','1','PG1',1)",
+             "INSERT INTO ContractComm (CompanyCode, InternalRef, Contract_Code, PeriodType_Code, DiscountRate) VALUES ('1',9901,'TIC','TICP',10)")
+        AddCustomer("TIC", GData.GDeclaration.EContractCUType.iContractComm, "TIC")
+        AddSales("TIC1", New Date(2026, 1, 10), "TIC", "TIC1", 8, 100.0)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Clean()
+        Exec(GD, "DELETE FROM Period WHERE Calendar_Code='TICC'", "DELETE FROM PeriodType WHERE Calendar_Code='TICC'", "DELETE FROM Calendar WHERE Code='TICC'")
+    End Sub
+
+    Private Function FollowUp() As GICComm.GContractFollowup
+        Dim CF As New GICComm.GContractFollowup()
+        Assert.True(ICC.FindContractFollowup(Company, New GBString("TIC"), CF), GBasicGlobal.GB.Error.ToString())
+        Assert.True(CF.Generate(), GBasicGlobal.GB.Error.ToString())
+        Return CF
+    End Function
+
+    <Fact>
+    Public Sub CommissionInvoice_TakesTheRateOfThePeriodOffTheSales_AndValidationMarksThem()
+        Dim CF As GICComm.GContractFollowup = FollowUp()
+        Assert.Equal({800.0, 80.0, 800.0}, {CF.TurnOver.Value, CF.MonthCommission.Value, CF.InvoiceRest.Value})
+
+        CF.WithComm = True
+        Dim nb As Short = 0
+        Assert.True(CF.AddNewInvoice(New GBDate(), New GBDate(New Date(2026, 1, 31)), New GBDate(New Date(2026, 1, 31)), Nothing, New GCollectionGBString(), GInvoicing.GDeclaration.EIDateMode.EIDMFixedDate, nb), GBasicGlobal.GB.Error.ToString())
+        Assert.Equal(1, nb)
+        Assert.Equal({"1|1|720|80|720"}, Table(GI, "SELECT IType, Status, DetailAmount, ContractDiscount, InvoiceAmount FROM Invoice WHERE ContractCustomer_Code='TIC'"))
+        Assert.Equal({"Forfait|8|100|800|0", "Surcommission 10%|1|1|-80|2"}, Table(GI, "SELECT Label, Quantity, UnitPrice, Amount, IDType FROM InvoiceDetail WHERE Invoice_Code IN (SELECT Code FROM Invoice WHERE ContractCustomer_Code='TIC') ORDER BY Num"))
+
+        Dim Invoice = GI.GetAllInvoices(CF.ContractCustomer).Single()
+        Assert.True(CF.ValidateInvoice(Invoice, True), GBasicGlobal.GB.Error.ToString())
+        Assert.Equal({"1|1"}, Table(GA, "SELECT BInvoice, BDiscount FROM SaleOperation WHERE CashState_InternalRef='TIC1'"))
+        CF = FollowUp()
+        Assert.Equal({800.0, 80.0}, {CF.TurnOverInvoice.Value, CF.MonthCommissionInvoice.Value})
+    End Sub
+End Class

@@ -1,0 +1,71 @@
+Imports GBasic
+Imports VBTests.InvoicingData
+
+''' <summary>
+''' The rules GInvoicing's follow-up and invoices rest on, whatever the contract kind (here a
+''' block contract customer invoiced without its discount): what was paid at the sale is taken off
+''' the rest to invoice and off the invoice, and an invoice of no amount is made only when the
+''' invoicing settings allow it.
+''' </summary>
+<Collection("GData")>
+Public Class GInvoicingTests
+    Implements IDisposable
+
+    Private Shared ReadOnly ICB As GICBlock.GGICBlock = Block
+    Private ReadOnly NullInvoice As GInvoicing.GDeclaration.ENullInvoice
+
+    Public Sub New()
+        SuiteFolders.Register()
+        Assert.True(ICB.init(Company), GBasicGlobal.GB.Error.ToString())
+        NullInvoice = GI.IConfig.NullInvoice
+        SetSeason()
+        Clean()
+        Exec(GD.GDCB, "DELETE FROM Contract WHERE Code='TIS'", "INSERT INTO Contract (CompanyCode, Code, Label, InsertDate, UpdateDate) VALUES ('1','TIS','Sans remise',CURRENT_TIMESTAMP,CURRENT_TIMESTAMP)")
+        AddTax()
+        AddTicket("TIS1", "Forfait")
+        AddCustomer("TIS", GData.GDeclaration.EContractCUType.iContractBlock, "TIS")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        GI.IConfig.NullInvoice = NullInvoice
+        Clean()
+    End Sub
+
+    Private Function FollowUp() As GICBlock.GContractFollowup
+        Dim CF As New GICBlock.GContractFollowup()
+        Assert.True(ICB.FindContractFollowup(Company, New GBString("TIS"), CF), GBasicGlobal.GB.Error.ToString())
+        Assert.True(CF.Generate(), GBasicGlobal.GB.Error.ToString())
+        Return CF
+    End Function
+
+    Private Function NewInvoice(ByVal CF As GICBlock.GContractFollowup) As Short
+        Dim nb As Short = 0
+        Assert.True(CF.AddNewInvoice(New GBDate(), New GBDate(New Date(2026, 1, 31)), New GBDate(New Date(2026, 1, 31)), Nothing, New GCollectionGBString(), GInvoicing.GDeclaration.EIDateMode.EIDMFixedDate, nb), GBasicGlobal.GB.Error.ToString())
+        Return nb
+    End Function
+
+    <Fact>
+    Public Sub WhatWasPaidAtTheSale_IsTakenOffTheRestAndTheInvoice()
+        AddSales("TIS1", New Date(2026, 1, 10), "TIS", "TIS1", 8, 100.0)
+        AddSalePayment("TIS1", "TIS", 300)
+        Dim CF As GICBlock.GContractFollowup = FollowUp()
+        Assert.Equal({800.0, 300.0, 500.0}, {CF.TurnOver.Value, CF.SalePayment.Value, CF.InvoiceRest.Value})
+
+        Assert.Equal(1, NewInvoice(CF))
+        Assert.Equal({"0|800|300|300|500"}, Table(GI, "SELECT IType, DetailAmount, SalePayDetailAmount, SaleAmount, InvoiceAmount FROM Invoice WHERE ContractCustomer_Code='TIS'"))
+        Assert.Equal({"TICB|Carte|300"}, Table(GI, "SELECT PaymentTypeCode, Label, Amount FROM SalePaymentDetail WHERE Invoice_Code IN (SELECT Code FROM Invoice WHERE ContractCustomer_Code='TIS')"))
+    End Sub
+
+    <Fact>
+    Public Sub AnInvoiceOfNoAmount_IsMadeOnlyWhenTheSettingsAllowIt()
+        AddSales("TIS1", New Date(2026, 1, 10), "TIS", "TIS1", 8, 100.0)
+        AddSalePayment("TIS1", "TIS", 800)
+        GI.IConfig.NullInvoice = GInvoicing.GDeclaration.ENullInvoice.ENICancel Or GInvoicing.GDeclaration.ENullInvoice.ENIFree
+        Assert.Equal(0, NewInvoice(FollowUp()))
+        Assert.Empty(Table(GI, "SELECT Code FROM Invoice WHERE ContractCustomer_Code='TIS'"))
+
+        GI.IConfig.NullInvoice = GInvoicing.GDeclaration.ENullInvoice.ENISalePay
+        Assert.Equal(1, NewInvoice(FollowUp()))
+        Assert.Equal({"800|800|0"}, Table(GI, "SELECT DetailAmount, SaleAmount, InvoiceAmount FROM Invoice WHERE ContractCustomer_Code='TIS'"))
+    End Sub
+End Class
