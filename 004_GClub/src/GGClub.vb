@@ -30,7 +30,7 @@ Public Class GGClub
 		Init = GB.Init(True)
 		' Each step runs only if all earlier ones succeeded. GB.Init comes first because its paths
 		' and error reporting are used by everything below.
-		If Init Then Init = GPLApplication.GPLApplicationGlobal.Init()
+		If Init Then Init = GGPLApplication_definst.Init()
 		If Init Then Init = GU.Init
 		If Init Then Init = GD.Init
 		If Init Then Init = GGC.Init(False, "GAction")
@@ -38,7 +38,7 @@ Public Class GGClub
 		' failed.
 		Init = Init And GGC.IsConnected
 		'
-		If Init Then GGlobal.Config.Init(GB.GPath & "\ini\GCLUB.ini")
+		If Init Then GGlobal.Config.Init(GB.GPath & "\INI\GCLUB.ini")
 		If Init Then
 			' PathFile first holds the message file name, then is overwritten by the database DSN
 			' read below.
@@ -56,7 +56,7 @@ Public Class GGClub
 			' DSN is assigned even if the read failed. ConnectDB uses it, so this must come before
 			' that call.
 			DSN = PathFile
-			BaseType = GBasic.GDeclaration.EDBDriverType.EDDTAccess
+			BaseType = GBasic.GDeclaration.EDBDriverType.EAccess
 			If Not Init Then GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMFile) & " GClub.ini", Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
 			If Init Then
 				Init = ConnectDB
@@ -132,6 +132,14 @@ Public Class GGClub
 		'
 	End Function
 	'
+	Public Overrides Function FindManagementModel(ByVal CompanyCode As String, ByVal CardType As GData.GDeclaration.ECardType, ByVal Code As String, ByRef ManagementModel As GBCard.GCardManagementModel) As Boolean
+		FindManagementModel = GGlobal.MManagementModel.FindManagementModel(CompanyCode, CardType, Code, ManagementModel)
+	End Function
+	'
+	Public Overrides Function GetAllManagementModel(ByVal companycode As String, ByVal CardType As GData.GDeclaration.ECardType, ByRef ManagementModels As Collection) As Boolean
+		GetAllManagementModel = GGlobal.MManagementModel.GetAllManagementModel(companycode, CardType, ManagementModels)
+	End Function
+	'
 	Public Overrides Sub PrintAllManagementModels(ByVal Param1 As String, ByVal Param2 As String)
 		GGlobal.MManagementModel.PrintAllManagementModels(Param1, Param2)
 	End Sub
@@ -141,14 +149,14 @@ Public Class GGClub
 	End Function
 	'
 	Public Overrides Function GetCardType() As GData.GDeclaration.ECardType
-		GetCardType = GData.GDeclaration.ECardType.ECTClubCard
+		GetCardType = GData.GDeclaration.ECardType.EGDCLubCard
 	End Function
 	'
 	Public Overrides Function IsCardTypeValid(ByVal CardType As GData.GDeclaration.ECardType) As Boolean
 		' Only ECTClubCard is accepted. Any other type records an error with the rejected value in
 		' its details.
 		IsCardTypeValid = (CardType = GetCardType)
-		If Not IsCardTypeValid Then GB.Error.Init(GGlobal.MMessage, GGlobal.EGCLUBDomain.EGCLUBCardType, GGlobal.ECardTypeMessages.ECTMInvalidCardType, GBasic.GDeclaration.EErrorLevel.EELError, "", "", "CardType=" & CardType, "", 0, "")
+		If Not IsCardTypeValid Then GB.Error.Init(GGlobal.MMessage, GGlobal.EGCLUBDomain.EGCLUBCardType, GGlobal.ECardTypeMessages.ECTMInvalidCardType, GBasic.GDeclaration.EErrorLevel.EError, "", "", "CardType=" & CardType, "", 0, "")
 	End Function
 	'
 	Public Overrides Function ShowCreate(ByVal CardSystem As GGCardSystem.GCardSystem, ByRef NumberList As GBasic.GCollectionString) As Boolean

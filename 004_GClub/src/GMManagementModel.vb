@@ -234,14 +234,14 @@ Friend Class GMManagementModel
         Dim END_DateVal As Date
         If Not ManagementModel.Valid.Value Then
             ReturnValue = False
-            Call GCardComponent.Error.Init(MMessage, 0, Error_Renamed.EIsEnabledValid, GBasic.GDeclaration.EErrorLevel.Stop_Renamed, "GMManagementModel", "IsEnabled", ManagementModel.Code.Value, "", 0, "")
+            Call GCardComponent.Error.Init(MMessage, 0, Error_Renamed.EIsEnabledValid, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GMManagementModel", "IsEnabled", ManagementModel.Code.Value, "", 0, "")
         End If
 
         If ReturnValue And ManagementModel.SwallingCard.Value Then
             ' The end of validity is compared with the current time, not with DateVal.
             If DateDiff(DateInterval.Day, Now, Card.EndValidity) < 0 Then
                 ReturnValue = False
-                Call GCardComponent.Error.Init(MMessage, 0, Error_Renamed.EIsEnabledEndValidity, GBasic.GDeclaration.EErrorLevel.Stop_Renamed, "GMManagementModel", "IsEnabled", Card.EndValidity, "", 0, "")
+                Call GCardComponent.Error.Init(MMessage, 0, Error_Renamed.EIsEnabledEndValidity, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GMManagementModel", "IsEnabled", Card.EndValidity, "", 0, "")
             End If
         End If
         ' This check runs even when an earlier check has failed, so its error can replace the
@@ -252,14 +252,14 @@ Friend Class GMManagementModel
             END_DateVal = DateAdd(DateInterval.Day, CDbl(Card.TotQuantity), Card.LastPassage)
             If DateDiff(DateInterval.Day, DateVal, END_DateVal) > 0 Then
                 ReturnValue = False
-                Call GCardComponent.Error.Init(MMessage, 0, Error_Renamed.EIsEnabledPrivilege, GBasic.GDeclaration.EErrorLevel.Stop_Renamed, "GMManagementModel", "IsEnabled", END_DateVal, "", 0, "")
+                Call GCardComponent.Error.Init(MMessage, 0, Error_Renamed.EIsEnabledPrivilege, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GMManagementModel", "IsEnabled", END_DateVal, "", 0, "")
             End If
         Else
             If ReturnValue Then
                 ' A MaxQuantity or MaxPerDay of 0 means unlimited.
                 If ManagementModel.MaxQuantity <> 0 And Card.TotQuantity >= ManagementModel.MaxQuantity Then
                     ReturnValue = False
-                    Call GCardComponent.Error.Init(MMessage, 0, Error_Renamed.EIsEnabledMaxQuantity, GBasic.GDeclaration.EErrorLevel.Stop_Renamed, "GMManagementModel", "IsEnabled", CStr(Card.TotQuantity), "", 0, "")
+                    Call GCardComponent.Error.Init(MMessage, 0, Error_Renamed.EIsEnabledMaxQuantity, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GMManagementModel", "IsEnabled", CStr(Card.TotQuantity), "", 0, "")
                 End If
             End If
             If ReturnValue Then
@@ -268,7 +268,7 @@ Friend Class GMManagementModel
                 If DateDiff(DateInterval.Day, Card.LastPassage, DateVal) <= 0 Then
                     If ManagementModel.MaxPerDay <> 0 And Card.DayQuantity >= ManagementModel.MaxPerDay Then
                         ReturnValue = False
-                        Call GCardComponent.Error.Init(MMessage, 0, Error_Renamed.EIsEnabledMaxPerDay, GBasic.GDeclaration.EErrorLevel.Stop_Renamed, "GMManagementModel", "IsEnabled", CStr(Card.DayQuantity), "", 0, "")
+                        Call GCardComponent.Error.Init(MMessage, 0, Error_Renamed.EIsEnabledMaxPerDay, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GMManagementModel", "IsEnabled", CStr(Card.DayQuantity), "", 0, "")
                     End If
                 Else
                     Card.DayQuantity = 0
@@ -432,7 +432,7 @@ Friend Class GMManagementModel
         ' Formula slots 0 to 12 are fixed positions in the report and must match the names given
         ' here.
         Report_Renamed.FFormulas(ONE_KEY) = "FRHNow='" & GB.VBtoCR(MMessage.FindMessage(4, EReport.EREdit)) & " " & Now() & "'"
-        Report_Renamed.FFormulas(TWO_KEY) = "FPFCopyRight='" & GB.VBtoCR(GGPLApplication.GetCopyright) & "'"
+        Report_Renamed.FFormulas(TWO_KEY) = "FPFCopyRight='" & GB.VBtoCR(GGPLApplication_definst.GetCopyright) & "'"
         Report_Renamed.FFormulas(2) = "Day='" & GB.VBtoCR(MMessage.FindMessage(4, EReport.ERDay)) & "'"
         Report_Renamed.FFormulas(3) = "FDIllimite='" & GB.VBtoCR(MMessage.FindMessage(4, EReport.ERFDIllimiteCMQ)) & "'"
         Report_Renamed.FFormulas(4) = "FDMaxQuantity='" & GB.VBtoCR(MMessage.FindMessage(4, EReport.ERFDMaxQuantity)) & "'"

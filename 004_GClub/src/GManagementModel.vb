@@ -166,7 +166,7 @@ Public Class GManagementModel
 		' still Nothing would fail.
 		CompanyCode.Value = ""
 		' The enum value is stored in a Byte field, so only its numeric value is kept.
-		CardType = GData.GDeclaration.ECardType.ECTClubCard
+		CardType = GData.GDeclaration.ECardType.EGDCLubCard
 		Code.Value = ""
 		Label.Value = ""
 		SwallingCard.Value = False
@@ -259,11 +259,11 @@ Public Class GManagementModel
 		With Form1
 			' Every mode other than ESMView opens the screen for editing. ESMCreateFrom sets both
 			' Create and CreateFrom.
-			.Create = Not (mode = GBCard.GCardManagementModel.EShowModel.ESMView)
-			.CreateFrom = (mode = GBCard.GCardManagementModel.EShowModel.ESMCreateFrom)
+			.Create = Not (mode = GBCard.GCardManagementModel.EShowModel.ShowExisting)
+			.CreateFrom = (mode = GBCard.GCardManagementModel.EShowModel.ShowCreateFrom)
 			' Only a fresh create takes the cashier's company. ESMCreateFrom keeps the company
 			' already on this model.
-			If mode = GBCard.GCardManagementModel.EShowModel.ESMCreate Then CompanyCode = Cashier.CompanyCode
+			If mode = GBCard.GCardManagementModel.EShowModel.ShowNew Then CompanyCode = Cashier.CompanyCode
 			.Cashier = Cashier
 			.ManagementModel = Me
 			.ShowDialog()

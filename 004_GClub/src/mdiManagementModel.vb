@@ -129,7 +129,7 @@ Friend Class mdiManagementModel
         On Error GoTo Trap
 
         Idx = TDBGrid1.Bookmark
-        If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.EMsgBoxYesNo) = MsgBoxResult.Yes Then
+        If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.EDeleteConfirm) = MsgBoxResult.Yes Then
             Idx = TDBGrid1.Bookmark
             nbrp = nbrp - 1
             ' Pending grid edits are committed only while rows remain after the delete.
@@ -221,12 +221,12 @@ Trap:
             If Create Then
                 If OK Then
                     ' AddNew is not given Y, so discount rows are passed only on the update path.
-                    OK = ManagementModel.AddNew()
+                    OK = ManagementModel.AddNew(True)
                 End If
             Else
 
                 If OK Then
-                    OK = ManagementModel.Update(Y, CShort(nbrp))
+                    OK = ManagementModel.Update(Y, CShort(nbrp), True)
                 End If
 
             End If
@@ -400,7 +400,7 @@ Trap:
         ' update. Closing the window any other way discards silently.
         If Modify = True And Cal = True And Create = False And AllowUpd Then
 
-            If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.EModifyBeforeQuit) = MsgBoxResult.No Then
+            If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.QuestionDiscardChanges) = MsgBoxResult.No Then
                 e.Cancel = True
                 ' Cleared so that a later close through OK does not prompt again.
                 Cal = False

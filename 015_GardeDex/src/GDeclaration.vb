@@ -17,4 +17,8 @@ Public Module GDeclaration
         EGWGCDfrmCreate = 4
         EGWGCDChooseDSupportView = 5
     End Enum
+    ''' <summary>The type of the calendars (Calendar.Type) a card group's cards follow.</summary>
+    Public Enum ETypeCalendar
+        ECardGroupCalendar = 4
+    End Enum
 End Module

@@ -21,7 +21,7 @@ Public Class GGardeDex
             ' Each library starts only if the previous one succeeded. GB goes first because its
             ' Error object is kept in [Error].
             If Init Then Init = GD.Init
-            If Init Then Init = GC.Init
+            If Init Then Init = GCardGCGlobal_definst.GC.Init
             If Init Then Init = GGCS.Init
             If Init Then Init = GWGC.Init
             If Init Then Init = GU.Init
@@ -33,11 +33,11 @@ Public Class GGardeDex
                 ' The INI value is a file name taken relative to GB.G7Path.
                 MDataBaseName = GB.G7Path & "\" & MDataBaseName
 
-                If Not Init Then GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.IniCorrupt) & " GardeDex.ini", Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod().Name, "")
+                If Not Init Then GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.EIMFile) & " GardeDex.ini", Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod().Name, "")
 
                 If Init Then
                     Init = MMessage.Init(MDataBaseName)
-                    If Not Init Then GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.IniCorruptOn) & " GardeDex", Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod().Name, "")
+                    If Not Init Then GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.EIMFile) & " GardeDex", Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod().Name, "")
                 End If
 
             End If
@@ -143,8 +143,8 @@ End Module
 ''' <summary>
 ''' Every caller receives the same shared GGardeDex instance held in GGlobal.
 ''' </summary>
-Public Class CardApplicationAccessor
-    ReadOnly Property CardApplication() As GGardeDex
+Public Class GWGCDGlobal
+    ReadOnly Property GWGCD() As GGardeDex
         Get
             Return CardApplicationInstance
         End Get

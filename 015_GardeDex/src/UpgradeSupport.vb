@@ -8,7 +8,7 @@ Imports System.Security
 ''' through these same objects and sees the same state.
 ''' </summary>
 Module UpgradeSupport
-    Friend GWGCDGlobal_definst As New CardApplicationAccessor()
+    Friend GWGCDGlobal_definst As New GWGCDGlobal()
     Friend GBasicGBGlobal_definst As New GBasic.GBGlobal()
     Friend GDataGDGlobal_definst As New GData.GDGlobal()
     Friend GDeviceGDevGlobal_definst As New GDevice.GDevGlobal()

@@ -22,7 +22,7 @@ Friend Class frmCreate
 	Private CardSystem As GGCardSystem.GCardSystem
 	Private CardComponent As GBCard.GCardComponent
 	Private Card As GBCard.GCardCard
-	Dim EndValidity As New GBasic.GBDate
+	Dim EndValidity As New GBasic.GBDate(Today)
 	Private GTSKPrintingOK As Boolean
 	''' <summary>
 	''' Re-entrancy guard for the three range fields. Each handler clears it before writing another
@@ -105,7 +105,7 @@ Friend Class frmCreate
 		status = True
 		
 		If Card.OwnerCompanyCode <> OwnerCompanyCode Then
-			UpgradeSupport.GCardGCGlobal_definst.GC.[Error].Init(GGlobal.MMessage, 4, 17, GBasic.GDeclaration.EErrorLevel.EErrorLevel_Error, "frmCreate", "ControlCard")
+			UpgradeSupport.GCardGCGlobal_definst.GC.[Error].Init(GGlobal.MMessage, 4, 17, GBasic.GDeclaration.EErrorLevel.EError, "frmCreate", "ControlCard")
 			status = False
 		End If
 		
@@ -278,7 +278,7 @@ Friend Class frmCreate
 	End Sub
 	
 	Private Sub LoadMessage()
-		cmdCancel.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(EGGUIDglobalMessages.EButton_Cancel)
+		cmdCancel.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(EGGUIDglobalMessages.ECancel)
 		cmdShow.Text = GGlobal.MMessage.FindMessage(4, EfrmCreate.EcmdShow)
 		lblCompany.Text = GGlobal.MMessage.FindMessage(4, EfrmCreate.ElblCompany)
 		lblFirstNumber.Text = GGlobal.MMessage.FindMessage(4, EfrmCreate.ElblFirstNumber)

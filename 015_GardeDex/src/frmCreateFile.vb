@@ -38,7 +38,7 @@ Friend Class frmCreateFile
 	Dim CardComponent As GBCard.GCardComponent
 	Dim Card As GBCard.GMoneticCard
 	
-	Private EndValidity As New GBasic.GBDate
+	Private EndValidity As New GBasic.GBDate(Today)
 	
 	Dim UpdateInterval As Boolean
 	
@@ -257,7 +257,7 @@ Friend Class frmCreateFile
 		UpdateInterval = True
 		
         CardSystem = New GGCardSystem.GCardSystem
-        CardSystem.Find(GGlobal.Cashier.CompanyCode, GGCardSystem.GDeclaration.ECardSystem.ESystemMoneticCard)
+        CardSystem.Find(GGlobal.Cashier.CompanyCode, GGCardSystem.GDeclaration.ECardSystem.ECSG7MagCard)
 
 		LoadCmbCardType()
 		

@@ -239,10 +239,10 @@ Partial Friend Class mdiCardGroup
 
 		' A help topic exists only for these card group and card type combinations. Any other
 		' combination shows nothing.
-		If (CardGroup.CardGroupType = GCard.GDeclaration.ECardGroupType.CardGroup) And (CardGroup.CardType = GData.GDeclaration.ECardType.ALExchangeVoucher) Then UpgradeSupport.GCardGCGlobal_definst.GC.MHelp.DisplayTopic(Me.Handle.ToInt32, "GUICard_ALExchangeVoucher.htm")
-		If (CardGroup.CardGroupType = GCard.GDeclaration.ECardGroupType.CardGroup) And (CardGroup.CardType = GData.GDeclaration.ECardType.ALclubcard) Then UpgradeSupport.GCardGCGlobal_definst.GC.MHelp.DisplayTopic(Me.Handle.ToInt32, "GUICard_ALClubCard.htm")
-		If (CardGroup.CardGroupType = GCard.GDeclaration.ECardGroupType.CardGroup) And (CardGroup.CardType = GData.GDeclaration.ECardType.ALTemposkiCard) Then UpgradeSupport.GCardGCGlobal_definst.GC.MHelp.DisplayTopic(Me.Handle.ToInt32, "GUICard_AL_TemposkiCard.htm")
-		If CardGroup.CardGroupType = GCard.GDeclaration.ECardGroupType.ForbiddenCards Then UpgradeSupport.GCardGCGlobal_definst.GC.MHelp.DisplayTopic(Me.Handle.ToInt32, "GUICard_ForbiddenLot.htm")
+		If (CardGroup.CardGroupType = GCard.GDeclaration.ECardGroupType.ECGTAllowed) And (CardGroup.CardType = GData.GDeclaration.ECardType.ALExchangeVoucher) Then UpgradeSupport.GCardGCGlobal_definst.GC.MHelp.DisplayTopic(Me.Handle.ToInt32, "GUICard_ALExchangeVoucher.htm")
+		If (CardGroup.CardGroupType = GCard.GDeclaration.ECardGroupType.ECGTAllowed) And (CardGroup.CardType = GData.GDeclaration.ECardType.EGDCLubCard) Then UpgradeSupport.GCardGCGlobal_definst.GC.MHelp.DisplayTopic(Me.Handle.ToInt32, "GUICard_ALClubCard.htm")
+		If (CardGroup.CardGroupType = GCard.GDeclaration.ECardGroupType.ECGTAllowed) And (CardGroup.CardType = GData.GDeclaration.ECardType.EGDCSkiTimeCard) Then UpgradeSupport.GCardGCGlobal_definst.GC.MHelp.DisplayTopic(Me.Handle.ToInt32, "GUICard_AL_TemposkiCard.htm")
+		If CardGroup.CardGroupType = GCard.GDeclaration.ECardGroupType.ECGTForbidden Then UpgradeSupport.GCardGCGlobal_definst.GC.MHelp.DisplayTopic(Me.Handle.ToInt32, "GUICard_ForbiddenLot.htm")
 	End Sub
 	
 	Private Sub cmdOk_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOK.Click
@@ -274,13 +274,13 @@ Partial Friend Class mdiCardGroup
 			
 			' The secret code flag is stored only for Debit and TempoSki card types. For any other
 			' type it is saved as False whatever the checkbox shows.
-			CardGroup.InputSecretCode.Value = ((CardGroup.CardType = GData.GDeclaration.ECardType.Debit) Or (CardGroup.CardType = GData.GDeclaration.ECardType.TempoSki)) And ChkInputSecretCode.CheckState = System.Windows.Forms.CheckState.Checked
+			CardGroup.InputSecretCode.Value = ((CardGroup.CardType = GData.GDeclaration.ECardType.Debit) Or (CardGroup.CardType = GData.GDeclaration.ECardType.EGDCSkiTimeCard)) And ChkInputSecretCode.CheckState = System.Windows.Forms.CheckState.Checked
 			
 			' Only option 1 means interval; any other state saves as enumeration, which then
 			' zeroes the range.
-			CardGroup.NumberingType = IIf(optNumberingType.Item(1).Checked = True, GGCardSystem.GDeclaration.ENumberingType.Intervall, GGCardSystem.GDeclaration.ENumberingType.Enumeration)
+			CardGroup.NumberingType = IIf(optNumberingType.Item(1).Checked = True, GGCardSystem.GDeclaration.ENumberingType.ENTInterval, GGCardSystem.GDeclaration.ENumberingType.ENTEnumeration)
 			
-			If CardGroup.NumberingType = GGCardSystem.GDeclaration.ENumberingType.Enumeration Then
+			If CardGroup.NumberingType = GGCardSystem.GDeclaration.ENumberingType.ENTEnumeration Then
 				CardGroup.FirstCardNumber = 0
 				CardGroup.LastCardNumber = 0
 			End If
@@ -313,7 +313,7 @@ Partial Friend Class mdiCardGroup
 			CardGroup.ManagementModel_Type = CardGroup.CardType
 			' Groups that are not of type CardGroup get a single space as management model code,
 			' not the combo text.
-			CardGroup.ManagementModel_Code.Value = IIf(CardGroup.CardGroupType = GCard.GDeclaration.ECardGroupType.CardGroup, GcmbManagementModel.Text, " ")
+			CardGroup.ManagementModel_Code.Value = IIf(CardGroup.CardGroupType = GCard.GDeclaration.ECardGroupType.ECGTAllowed, GcmbManagementModel.Text, " ")
 			
 			CardGroup.InitialCredit.Value = UpgradeSupport.GBasicGBGlobal_definst.GB.StringToDouble((GNuminitialCredit.Text))
 			
@@ -411,10 +411,10 @@ Partial Friend Class mdiCardGroup
 		IsNumberingValid = True
 		
 		Select Case CardGroup.NumberingType
-			Case GGCardSystem.GDeclaration.ENumberingType.Intervall
+			Case GGCardSystem.GDeclaration.ENumberingType.ENTInterval
 				IsNumberingValid = UpgradeSupport.GCardGCGlobal_definst.GC.IsIntervalValid(CardGroup)
 				
-			Case GGCardSystem.GDeclaration.ENumberingType.Enumeration
+			Case GGCardSystem.GDeclaration.ENumberingType.ENTEnumeration
 				IsNumberingValid = UpgradeSupport.GCardGCGlobal_definst.GC.IsEnumerationValid(CardGroup)
 				
 		End Select
@@ -447,8 +447,8 @@ Partial Friend Class mdiCardGroup
 		
 		' When the card system forbids intervals, enumeration is forced and both options are
 		' hidden, so the user cannot switch back.
-		If Not CardSystemComponent.IsCardGroupNumberingTypeAllowed(GGCardSystem.GDeclaration.ENumberingType.Intervall) Then
-			CardGroup.NumberingType = GGCardSystem.GDeclaration.ENumberingType.Enumeration
+		If Not CardSystemComponent.IsCardGroupNumberingTypeAllowed(GGCardSystem.GDeclaration.ENumberingType.ENTInterval) Then
+			CardGroup.NumberingType = GGCardSystem.GDeclaration.ENumberingType.ENTEnumeration
 			optNumberingType.Item(1).Visible = False
 			optNumberingType.Item(2).Visible = False
 		End If
@@ -479,10 +479,10 @@ Partial Friend Class mdiCardGroup
 		
 		' Set after the possible override above, so the radios match the numbering type actually
 		' in force.
-		optNumberingType.Item(1).Checked = CardGroup.NumberingType = GGCardSystem.GDeclaration.ENumberingType.Intervall
-		optNumberingType.Item(2).Checked = CardGroup.NumberingType = GGCardSystem.GDeclaration.ENumberingType.Enumeration
+		optNumberingType.Item(1).Checked = CardGroup.NumberingType = GGCardSystem.GDeclaration.ENumberingType.ENTInterval
+		optNumberingType.Item(2).Checked = CardGroup.NumberingType = GGCardSystem.GDeclaration.ENumberingType.ENTEnumeration
 		
-		fraOK.Visible = CardGroup.CardGroupType = GCard.GDeclaration.ECardGroupType.CardGroup
+		fraOK.Visible = CardGroup.CardGroupType = GCard.GDeclaration.ECardGroupType.ECGTAllowed
 		
 		LoadComboCurrency()
 		
@@ -578,7 +578,7 @@ Partial Friend Class mdiCardGroup
 			GComboCurrency.Visible = False
 		End If
 		
-		If CardGroup.CardGroupType = GCard.GDeclaration.ECardGroupType.ForbiddenCards Then
+		If CardGroup.CardGroupType = GCard.GDeclaration.ECardGroupType.ECGTForbidden Then
 			lblManagementModel.Visible = False
 			GcmbManagementModel.Visible = False
 			picBoy.Image = GetCardGroupPicture((CardGroup.CardGroupType))
@@ -610,7 +610,7 @@ Partial Friend Class mdiCardGroup
 		
 		' Groups not of type CardGroup lose these two tab pages. This happens after UpdateContext
 		' has run on the full layout.
-		If CardGroup.CardGroupType <> GCard.GDeclaration.ECardGroupType.CardGroup Then
+		If CardGroup.CardGroupType <> GCard.GDeclaration.ECardGroupType.ECGTAllowed Then
 			
 			SSTabGroup.TabPages.Remove(_SSTabGroup_TabPage0)
 			SSTabGroup.TabPages.Remove(_SSTabGroup_TabPage2)
@@ -632,7 +632,7 @@ Partial Friend Class mdiCardGroup
 	''' </summary>
 	Private Function GetCardGroupPicture(ByRef CardGroupType As GCard.GDeclaration.ECardGroupType) As System.Drawing.Image
 		
-        If (CardGroupType = GCard.GDeclaration.ECardGroupType.CardGroup) Then
+        If (CardGroupType = GCard.GDeclaration.ECardGroupType.ECGTAllowed) Then
             GetCardGroupPicture = ImageList1.Images.Item(1)
         Else
             GetCardGroupPicture = ImageList1.Images.Item(0)
@@ -646,7 +646,7 @@ Partial Friend Class mdiCardGroup
 		' an existing group is being edited, and the cashier has the "SGDAdvertUpd" right. Closing
 		' by other means never asks.
 		If (((modify And _cancelRequested) And Not Create) And GGlobal.Cashier.Allow("SGDAdvertUpd")) Then
-			If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.PutYesNo) = MsgBoxResult.No Then
+			If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.QuestionDiscardChanges) = MsgBoxResult.No Then
 				e.Cancel = True
 				' Answering No keeps the dialog open and clears the flag, so a later close does
 				' not prompt unless Cancel is pressed again.

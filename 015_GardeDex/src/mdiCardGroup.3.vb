@@ -7,61 +7,61 @@ Partial Friend Class mdiCardGroup
 	Private Sub LoadMessage()
 		
 		' The title depends on the group type and also shows the system label and card label.
-		Text = GGlobal.MMessage.FindMessage(0, IIf(CardGroup.CardGroupType = GCard.GDeclaration.ECardGroupType.eCMQGroupCardGroupType, ELabel.ETitleCmq, ELabel.ETitleInter)) & " - " & CardSystemComponent.Label.Value & " - " & CardLabel
-		cmdHelp.Text = GGlobal.MMessage.FindMessage(0, eMsgHeader.EHelp)
-		cmdCancel.Text = GGlobal.MMessage.FindMessage(0, eMsgHeader.ECancel)
-		cmdOK.Text = GGlobal.MMessage.FindMessage(0, eMsgHeader.EOK)
-		fraId.Text = GGlobal.MMessage.FindMessage(0, ELabel.EId)
-		lblOwnerCompany.Text = GGlobal.MMessage.FindMessage(0, ELabel.EOwnerCompany)
-		lblFirstNumber.Text = GGlobal.MMessage.FindMessage(0, ELabel.EFirstNumber)
-		lblLabel.Text = GGlobal.MMessage.FindMessage(0, ELabel.ELabel)
-		lblCD.Text = GGlobal.MMessage.FindMessage(0, ELabel.ECD)
-		lblCDIn.Text = GGlobal.MMessage.FindMessage(0, ELabel.ECDIn)
-		lblCDM.Text = GGlobal.MMessage.FindMessage(0, ELabel.ECDM)
-		lblCDMIn.Text = GGlobal.MMessage.FindMessage(0, ELabel.ECDMIn)
-		lblManagementModel.Text = GGlobal.MMessage.FindMessage(0, ELabel.EManagementModel)
-		lblCalendar.Text = GGlobal.MMessage.FindMessage(0, ELabel.ECalendar)
-		lblLastNumber.Text = GGlobal.MMessage.FindMessage(0, ELabel.ELastNumber)
-		cmdAddCD.Text = GGlobal.MMessage.FindMessage(0, eMsgHeader.EAdd) & " >"
-		cmdDeleteCD.Text = "< " & GGlobal.MMessage.FindMessage(0, eMsgHeader.EDelete)
-		cmdAddCDM.Text = GGlobal.MMessage.FindMessage(0, eMsgHeader.EAdd) & " >"
-		cmdDeleteCDM.Text = "< " & GGlobal.MMessage.FindMessage(0, eMsgHeader.EDelete)
-		FraCD.Text = GGlobal.MMessage.FindMessage(0, ELabel.EAccessibleCD)
-		FraCDM.Text = GGlobal.MMessage.FindMessage(0, ELabel.EAccessibleCDM)
-		ChkOneDebitOnly.Text = GGlobal.MMessage.FindMessage(0, ELabel.EOneDebitOnly)
-		lblMaxDebitForCard.Text = GGlobal.MMessage.FindMessage(0, ELabel.EMaxDebitForCard)
-		ChkMaxDebitForCard.Text = GGlobal.MMessage.FindMessage(0, ELabel.EMaxDebitForCardSet)
-		lblClient.Text = GGlobal.MMessage.FindMessage(0, ELabel.EClient)
-		ToolTip1.SetToolTip(cmdClient, GGlobal.MMessage.FindMessage(0, ELabel.EFindClient))
+		Text = GGlobal.MMessage.FindMessage(0, IIf(CardGroup.CardGroupType = GCard.GDeclaration.ECardGroupType.ECGTAllowed, ELabel.ETitleCmq, ELabel.ETitleInter)) & " - " & CardSystemComponent.Label.Value & " - " & CardLabel
+		cmdHelp.Text = GGlobal.MMessage.FindMessage(0, ELabel.ELHelp)
+		cmdCancel.Text = GGlobal.MMessage.FindMessage(0, ELabel.ELCancel)
+		cmdOK.Text = GGlobal.MMessage.FindMessage(0, ELabel.ELOK)
+		fraId.Text = GGlobal.MMessage.FindMessage(0, ELabel.ELFraId)
+		lblOwnerCompany.Text = GGlobal.MMessage.FindMessage(0, ELabel.ELlblCode)
+		lblFirstNumber.Text = GGlobal.MMessage.FindMessage(0, ELabel.ELlblFirst)
+		lblLabel.Text = GGlobal.MMessage.FindMessage(0, ELabel.ELlblLabel)
+		lblCD.Text = GGlobal.MMessage.FindMessage(0, ELabel.ELlblCD)
+		lblCDIn.Text = GGlobal.MMessage.FindMessage(0, ELabel.ELlblCDIN)
+		lblCDM.Text = GGlobal.MMessage.FindMessage(0, ELabel.ELlblCDM)
+		lblCDMIn.Text = GGlobal.MMessage.FindMessage(0, ELabel.ELlblCDMIN)
+		lblManagementModel.Text = GGlobal.MMessage.FindMessage(0, ELabel.ELlblManagementModel)
+		lblCalendar.Text = GGlobal.MMessage.FindMessage(0, ELabel.ELlblCalendar)
+		lblLastNumber.Text = GGlobal.MMessage.FindMessage(0, ELabel.ELlblLastNumber)
+		cmdAddCD.Text = GGlobal.MMessage.FindMessage(0, ELabel.ELCmdADD) & " >"
+		cmdDeleteCD.Text = "< " & GGlobal.MMessage.FindMessage(0, ELabel.ELCmdDEL)
+		cmdAddCDM.Text = GGlobal.MMessage.FindMessage(0, ELabel.ELCmdADD) & " >"
+		cmdDeleteCDM.Text = "< " & GGlobal.MMessage.FindMessage(0, ELabel.ELCmdDEL)
+		FraCD.Text = GGlobal.MMessage.FindMessage(0, ELabel.ELFRACD)
+		FraCDM.Text = GGlobal.MMessage.FindMessage(0, ELabel.ELFRACDM)
+		ChkOneDebitOnly.Text = GGlobal.MMessage.FindMessage(0, ELabel.EChkOneDebitOnly)
+		lblMaxDebitForCard.Text = GGlobal.MMessage.FindMessage(0, ELabel.ElblMaxDebitForCard)
+		ChkMaxDebitForCard.Text = GGlobal.MMessage.FindMessage(0, ELabel.EChkMaxDebitForCard)
+		lblClient.Text = GGlobal.MMessage.FindMessage(0, ELabel.ELlblClient)
+		ToolTip1.SetToolTip(cmdClient, GGlobal.MMessage.FindMessage(0, ELabel.EtttcmdClient))
 		' When secret-code input is on, the current secret code is shown after the caption.
 		If ChkInputSecretCode.CheckState = CheckState.Checked Then
-			ChkInputSecretCode.Text = GGlobal.MMessage.FindMessage(0, ELabel.EInputSecretCode) & "    " & CardGroup.SecretCode.Value
+			ChkInputSecretCode.Text = GGlobal.MMessage.FindMessage(0, ELabel.ESecretCode) & "    " & CardGroup.SecretCode.Value
 		Else
-			ChkInputSecretCode.Text = GGlobal.MMessage.FindMessage(0, ELabel.EInputSecretCode)
+			ChkInputSecretCode.Text = GGlobal.MMessage.FindMessage(0, ELabel.ESecretCode)
 		End If
 		' The tab pages are filled by index: 0 is description, 1 is accessibility, 2 is number.
-		SSTabGroup.TabPages.Item(0).Text = GGlobal.MMessage.FindMessage(0, ELabel.EDescription)
-		SSTabGroup.TabPages.Item(2).Text = GGlobal.MMessage.FindMessage(0, ELabel.ENumber)
-		SSTabGroup.TabPages.Item(1).Text = GGlobal.MMessage.FindMessage(0, ELabel.EAccessibility)
-		optNumberingType(1).Text = GGlobal.MMessage.FindMessage(0, ELabel.ENumberInterval)
-		optNumberingType(2).Text = GGlobal.MMessage.FindMessage(0, ELabel.ECardNumberList)
-		lblcurrency.Text = GGlobal.MMessage.FindMessage(0, ELabel.ECurrency)
-		chkFamilyCard.Text = GGlobal.MMessage.FindMessage(0, ELabel.EFamilyCard)
+		SSTabGroup.TabPages.Item(0).Text = GGlobal.MMessage.FindMessage(0, ELabel.ESSTabParam)
+		SSTabGroup.TabPages.Item(2).Text = GGlobal.MMessage.FindMessage(0, ELabel.ESSTabNumbering)
+		SSTabGroup.TabPages.Item(1).Text = GGlobal.MMessage.FindMessage(0, ELabel.ESSTabLimit)
+		optNumberingType(1).Text = GGlobal.MMessage.FindMessage(0, ELabel.EoptInterval)
+		optNumberingType(2).Text = GGlobal.MMessage.FindMessage(0, ELabel.EoptEnum)
+		lblcurrency.Text = GGlobal.MMessage.FindMessage(0, ELabel.Elblcurrency)
+		chkFamilyCard.Text = GGlobal.MMessage.FindMessage(0, ELabel.EchkFamilyCard)
 		lblNumberOfCard.Text = GGlobal.MMessage.FindMessage(0, ELabel.ENumberOfCard)
-		cmdAddNum.Text = GGlobal.MMessage.FindMessage(0, ELabel.AddNumber)
-		cmdDeleteNum.Text = GGlobal.MMessage.FindMessage(0, ELabel.DeleteNumber)
-		cmdReadNum.Text = GGlobal.MMessage.FindMessage(0, ELabel.ReadNumber)
-		cmdLoadFile.Text = GGlobal.MMessage.FindMessage(0, ELabel.LoadNumbers) & "..."
-		cmdSaveFile.Text = GGlobal.MMessage.FindMessage(0, ELabel.SaveNumbers) & "..."
+		cmdAddNum.Text = GGlobal.MMessage.FindMessage(0, ELabel.EcmdAddNum)
+		cmdDeleteNum.Text = GGlobal.MMessage.FindMessage(0, ELabel.EcmdDeleteNum)
+		cmdReadNum.Text = GGlobal.MMessage.FindMessage(0, ELabel.EcmdReadNum)
+		cmdLoadFile.Text = GGlobal.MMessage.FindMessage(0, ELabel.EcmdLoadFile) & "..."
+		cmdSaveFile.Text = GGlobal.MMessage.FindMessage(0, ELabel.EcmdSaveFile) & "..."
 		
 		
 	End Sub
 	
 	Private Sub UpdateContext()
 		Dim bModelOK As Boolean
-		' Only the normal group type may leave the management model empty. Every other group type
-		' needs one.
-		bModelOK = CardGroup.CardGroupType = GCard.GDeclaration.ECardGroupType.eNormalGroupCardGroupType Or GcmbManagementModel.BoundText <> ""
+		' Only forbidden groups, which show no management model, may leave it empty. Every other
+		' group type needs one.
+		bModelOK = CardGroup.CardGroupType = GCard.GDeclaration.ECardGroupType.ECGTForbidden Or GcmbManagementModel.BoundText <> ""
 		
 		Dim bValid As Boolean
 		bValid = True

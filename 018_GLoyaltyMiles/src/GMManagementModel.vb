@@ -213,7 +213,7 @@ Public Class GMManagementModel
       Dim REReport As GReportDoc = New GReportDoc
       REReport.Reset()
       REReport.WindowState = System.Windows.Forms.FormWindowState.Maximized
-      REReport.Destination = GReportViewer.DestinationEnum.Window
+      REReport.Destination = GReportViewer.DestinationEnum.crptToWindow
       REReport.WindowTitle = GGlobal.GLMiles.GetCardTypeName
       REReport.ReportTitle = GGlobal.GLMiles.GetCardTypeName
 
@@ -314,7 +314,7 @@ Public Class GMManagementModel
             End If
             ' A return negates the product's credit, e.g. 30 becomes -30. When no miles were
             ' found, the existing Credit value is kept and its sign is still flipped.
-            If SoldProduct.Type = ESoldProductType.Retour Then
+            If SoldProduct.Type = ESoldProductType.ESPTCancel Then
                SoldProduct.Credit = CShort(SoldProduct.Credit * -1)
             End If
          Next SoldProduct
@@ -362,9 +362,9 @@ Public Class GMManagementModel
 
             If bValid Then
                Dim Amount As Double = SoldProduct.Amount.Value * dPercent
-               If SoldProduct.Type = ESoldProductType.Vente Then
+               If SoldProduct.Type = ESoldProductType.ESPTSale Then
                   AmountToPay += Math.Abs(Amount)
-               ElseIf SoldProduct.Type = ESoldProductType.Retour Then
+               ElseIf SoldProduct.Type = ESoldProductType.ESPTCancel Then
                   AmountToPay -= Math.Abs(Amount)
                End If
             End If

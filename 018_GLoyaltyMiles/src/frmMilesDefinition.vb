@@ -300,7 +300,7 @@ Friend Class frmMilesDefinition
     ' A modal form closed with the close box also ends with Cancel, so that path prompts too.
     ' cmdOk sets OK first and never prompts. Answering No keeps the form open.
     If Modify AndAlso AllowUpd AndAlso Me.DialogResult = System.Windows.Forms.DialogResult.Cancel Then
-      If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.EYesNo) = MsgBoxResult.No Then e.Cancel = True
+      If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.QuestionDiscardChanges) = MsgBoxResult.No Then e.Cancel = True
     End If
 
   End Sub
@@ -329,16 +329,16 @@ Friend Class frmMilesDefinition
 
     Me.Text = GGlobal.MMessage.FindMessage(4, ELabel.ETitle) & " " & MyContractPriceGroup.Code.Value
     If Not IsOwner Or Not AllowUpd Then
-      Me.Text += " " & UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EMessLockProperty)
+      Me.Text += " " & UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EReadOnly)
     End If
 
     'Détail
-    Me.fraId.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ELblDetailTitle)
-    Me.lblCode.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ELblCodeTitle)
+    Me.fraId.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EIdentification)
+    Me.lblCode.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECode)
     Me.lblCalendar.Text = GGlobal.MMessage.FindMessage(4, ELabel.ELlblCalendar)
     Me.lblGroup.Text = GGlobal.MMessage.FindMessage(4, ELabel.ELlblGroup)
-    Me.lblCompany.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EMessCompanyTitle)
-    Me.lblLabel.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ELblLabelTitle)
+    Me.lblCompany.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECompanyCode)
+    Me.lblLabel.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ELabel)
     Me.lblcboReserved.Text = GGlobal.MMessage.FindMessage(4, ELabel.ElblcboReserved)
 
     Me.chkMoreMiles.Text = GGlobal.MMessage.FindMessage(4, ELabel.ELchkMorePrice)
@@ -352,8 +352,8 @@ Friend Class frmMilesDefinition
     UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ELblFilterTitle)
     GGlobal.MMessage.FindMessage(4, ELabel.EColUTicket)
 
-    Me.cmdOk.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ELblOkTitle)
-    Me.cmdCancel.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ELblCancelTitle)
+    Me.cmdOk.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EOK)
+    Me.cmdCancel.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECancel)
     Me.cmdClear.Text = GGlobal.MMessage.FindMessage(4, ELabel.ELblCmdClear)
 
     ToolTip1.SetToolTip(Me.cmdCalcul, GGlobal.MMessage.FindMessage(4, ELabel.EcmdCalcul))

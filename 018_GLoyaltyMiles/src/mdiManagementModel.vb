@@ -265,7 +265,7 @@ L1:
         ' The confirmation is asked only after Cancel or Esc with unsaved changes. Answering No
         ' keeps the form open.
         If Modify And Cal Then
-            Dim eBoxType As ETypeMessageBox = ETypeMessageBox.EConfirmCancel
+            Dim eBoxType As ETypeMessageBox = ETypeMessageBox.QuestionDiscardChanges
             If GUI.GMessageBox.Display(eBoxType) = MsgBoxResult.No Then
                 e.Cancel = True
             End If
@@ -284,11 +284,11 @@ L1:
 
         Me.Text = GGlobal.MMessage.FindMessage(eMileDefinitionModels.EgDefinitionModel_Standards, ELabel.ETitle) _
                   & " " & ManagementModel.Code.Value
-        Me.fraId.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(EGGUIDglobalMessages.EgmtrId)
-        Me.lblCode.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(EGGUIDglobalMessages.EgmtrCode)
-        Me.lblLabel.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(EGGUIDglobalMessages.EgmtrLabel)
-        Me.cmdOK.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(EGGUIDglobalMessages.EgmtrOK)
-        Me.cmdCancel.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(EGGUIDglobalMessages.EgmtrCancel)
+        Me.fraId.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(EGGUIDglobalMessages.EIdentification)
+        Me.lblCode.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(EGGUIDglobalMessages.ECode)
+        Me.lblLabel.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(EGGUIDglobalMessages.ELabel)
+        Me.cmdOK.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(EGGUIDglobalMessages.EOK)
+        Me.cmdCancel.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(EGGUIDglobalMessages.ECancel)
         Me.TabPageCredit.Text = GGlobal.MMessage.FindMessage(eMileDefinitionModels.EgDefinitionModel_Standards, ELabel.ETabCredit)
         Me.TabPageDebit.Text = GGlobal.MMessage.FindMessage(eMileDefinitionModels.EgDefinitionModel_Standards, ELabel.ETabDebit)
         Me.lblInitialCredit.Text = GGlobal.MMessage.FindMessage(eMileDefinitionModels.EgDefinitionModel_Standards, ELabel.ELCInitial)
@@ -296,9 +296,9 @@ L1:
 
         Me.lblPG.Text = GGlobal.MMessage.FindMessage(eMileDefinitionModels.EgDefinitionModel_Standards, ELabel.ELCPG)
         Me.lblInPG.Text = GGlobal.MMessage.FindMessage(eMileDefinitionModels.EgDefinitionModel_Standards, ELabel.ELCLimitedPG)
-        Me.ToolTip1.SetToolTip(Me.cmdAddPG, UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(EGGUIDglobalMessages.EgmtrAdd)))
-        Me.ToolTip1.SetToolTip(Me.cmdDeletePG, UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(EGGUIDglobalMessages.EgmtrDelete)))
-        Me.cmdOpen.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(EGGUIDglobalMessages.EgmtrOpen)
+        Me.ToolTip1.SetToolTip(Me.cmdAddPG, UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(EGGUIDglobalMessages.EAdd)))
+        Me.ToolTip1.SetToolTip(Me.cmdDeletePG, UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(EGGUIDglobalMessages.EDelete)))
+        Me.cmdOpen.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(EGGUIDglobalMessages.EOpen)
         Me.lblMinDebit.Text = GGlobal.MMessage.FindMessage(eMileDefinitionModels.EgDefinitionModel_Standards, ELabel.ELDMinUse)
         Me.chkMinDebit.Text = GGlobal.MMessage.FindMessage(eMileDefinitionModels.EgDefinitionModel_Standards, ELabel.EUnlimitedMin)
         Me.lblMinDebitMiles.Text = GGlobal.MMessage.FindMessage(eMileDefinitionModels.EgDefinitionModel_Standards, ELabel.EMiles)
@@ -501,7 +501,7 @@ L1:
         Dim Checked As Boolean
         ' Any error here, for example with no selected item, ends the handler silently.
         On Error GoTo L0
-        Dim eBoxType As ETypeMessageBox = ETypeMessageBox.EConfirmDelete
+        Dim eBoxType As ETypeMessageBox = ETypeMessageBox.EDeleteConfirm
 
         If GUI.GMessageBox.Display(eBoxType) = MsgBoxResult.Yes Then
             Modify = True

@@ -65,19 +65,19 @@ Imports GPicture.GPict.GPicture
 
         If Init Then Init = GDeviceGDevGlobal_definst.GDev.Init
 
-        If Init Then GGlobal.Config.Init(GBasicGBGlobal_definst.GB.GPath & "\ini\GGCardSystem.ini")
+        If Init Then GGlobal.Config.Init(GBasicGBGlobal_definst.GB.GPath & "\INI\GGCardSystem.ini")
 
         If Init Then
             Init = GGlobal.Config.ReadString("Database", "Message", "", ss, False)
             If Not Init Then
-                GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.FileNotFound) & " GGCardSystem.ini", Me.GetType.Name, Reflection.MethodBase.GetCurrentMethod.Name, "")
+                GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMFile) & " GGCardSystem.ini", Me.GetType.Name, Reflection.MethodBase.GetCurrentMethod.Name, "")
             End If
             If Init Then
                 ' The message file name is resolved under G7Path, while the ini file sits under
                 ' GPath.
                 Init = GGlobal.MMessage.Init(GBasicGBGlobal_definst.GB.G7Path & "\" & ss)
                 If Not Init Then
-                    GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.MessageNotFound) & " GGCardSystem", Me.GetType.Name, Reflection.MethodBase.GetCurrentMethod.Name, "")
+                    GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMMessage) & " GGCardSystem", Me.GetType.Name, Reflection.MethodBase.GetCurrentMethod.Name, "")
                 End If
             End If
         End If
@@ -85,7 +85,7 @@ Imports GPicture.GPict.GPicture
         If Init Then
             Init = GGlobal.Config.ReadString("Database", "GGCardSystem", "", ss, False)
             If Not Init Then
-                GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.FileNotFound) & " GGCardSystem.ini", Me.GetType.Name, Reflection.MethodBase.GetCurrentMethod.Name, "")
+                GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMFile) & " GGCardSystem.ini", Me.GetType.Name, Reflection.MethodBase.GetCurrentMethod.Name, "")
             End If
             DSN = ss
 
@@ -100,7 +100,7 @@ Imports GPicture.GPict.GPicture
             If Init Then
                 Init = ConnectDB()
                 If Not Init Then
-                    GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.FileNotFound) & " GGCardSystem.mdb", Me.GetType.Name, Reflection.MethodBase.GetCurrentMethod.Name, "")
+                    GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMFile) & " GGCardSystem.mdb", Me.GetType.Name, Reflection.MethodBase.GetCurrentMethod.Name, "")
                 End If
 
             End If
@@ -179,7 +179,7 @@ Imports GPicture.GPict.GPicture
     Public Function LoadCardSystemList(ByRef Cashier As GData.GCashier) As Boolean
         LoadCardSystemList = GGlobal.MCardSystem.LoadCardSystemList(Cashier)
     End Function
-    Public Function MakeCardSystemFilteredList(ByRef CompanyCode As GBasic.GBString, ByRef FilterCardType As GBasic.GBInteger, ByRef FilterJob As GBasic.GBInteger, ByRef FilterWithReader As GBasic.GBBoolean, ByRef list As GCollectionGCardSystem) As Boolean
+    Public Function MakeCardSystemFilteredList(ByRef CompanyCode As GBasic.GBString, ByRef FilterCardType As GBasic.GBInteger, Optional ByRef FilterJob As GBasic.GBInteger = Nothing, Optional ByRef FilterWithReader As GBasic.GBBoolean = Nothing, Optional ByRef list As GCollectionGCardSystem = Nothing) As Boolean
         MakeCardSystemFilteredList = GGlobal.MCardSystem.MakeCardSystemFilteredList(CompanyCode, FilterCardType, FilterJob, FilterWithReader, list)
     End Function
     Public Function GetCardSystemComponent(ByRef CardSystemCode As GDeclaration.ECardSystem, ByRef CardSystem As Object) As Boolean

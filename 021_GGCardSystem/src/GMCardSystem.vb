@@ -54,7 +54,7 @@ Friend Class GMCardSystem
         ' LoadCardSystemList must have run first; until then the list is Nothing.
         If Not AllowedCardSystemList.Contains(myKey) Then
             Call GGCSI.Error.InitWithString _
-            ("CardSystem not found", EErrorLevel.ELError, _
+            ("CardSystem not found", EErrorLevel.EError, _
                 "GMCardSystem", "GetCardSystemComponent", CardSystemCode, "", 0, "")
             CardSystem = Nothing
             GetCardSystemComponent = False
@@ -589,7 +589,7 @@ Friend Class GMCardSystem
         ' DeleteInProcess runs while the status is still Unvalued; the status becomes Waiting only
         ' afterwards.
         Request.DeleteInProcess(False)
-        Request.Status = ERequestStatus.GRequestWaiting
+        Request.Status = ERequestStatus.Waiting
 
         DBCurrent.PrepareToEdit(Request, False)
 

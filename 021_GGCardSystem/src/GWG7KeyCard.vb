@@ -89,7 +89,7 @@ Friend Class GWG7KeyCard
     End If
 
     Dim printSupport As GData.GPrintSupport
-    printSupport = GData.GPrintSupport.FindValidPrintSupport(CompanyCode.Value, SupportCode.Value, GDevice.GDeclaration.SupportTypeEnum.ESTKeyCardOnit)
+    printSupport = GData.GPrintSupport.FindValidPrintSupport(CompanyCode.Value, SupportCode.Value, GDevice.GDeclaration.SupportTypeEnum.KeycardReaderWriter)
     ' The print support must use the same printer that is attached to the reader, so the card is
     ' printed on the device that encodes it.
     If printSupport Is Nothing OrElse Not printSupport.Printer.Equals(_reader.Printer) Then
@@ -208,7 +208,7 @@ Friend Class GWG7KeyCard
     Exit Function
 
 ErrorHandler:
-    GGLobal.GGCSI.Error.InitWithString("Erreur de codage", GBasic.GDeclaration.EErrorLevel.ELError, CLASSNAME, "CodeHeader", "", Err.Description, Err.Number, "")
+    GGLobal.GGCSI.Error.InitWithString("Erreur de codage", GBasic.GDeclaration.EErrorLevel.EError, CLASSNAME, "CodeHeader", "", Err.Description, Err.Number, "")
 
     CodeHeader = False
   End Function
@@ -234,7 +234,7 @@ ErrorHandler:
     Exit Function
 
 ErrorHandler:
-    GGLobal.GGCSI.Error.InitWithString("Format non reconnu", GBasic.GDeclaration.EErrorLevel.ELError, CLASSNAME, "DecodeHeader", InfoCard, Err.Description, Err.Number, "")
+    GGLobal.GGCSI.Error.InitWithString("Format non reconnu", GBasic.GDeclaration.EErrorLevel.EError, CLASSNAME, "DecodeHeader", InfoCard, Err.Description, Err.Number, "")
 
     DecodeHeader = False
   End Function
@@ -251,7 +251,7 @@ ErrorHandler:
     If valid Then valid = (Len(InfoCard) = 26)
     If valid Then valid = IsNumeric(InfoCard)
 
-    If Not valid Then GGlobal.GGCSI.Error.InitWithString("Format de carte non reconnu", GBasic.GDeclaration.EErrorLevel.ELError, CLASSNAME, "IsInfoCardValid", InfoCard, "", 0, "")
+    If Not valid Then GGlobal.GGCSI.Error.InitWithString("Format de carte non reconnu", GBasic.GDeclaration.EErrorLevel.EError, CLASSNAME, "IsInfoCardValid", InfoCard, "", 0, "")
     IsInfoCardValid = valid
   End Function
 

@@ -162,7 +162,7 @@ Friend Class GWG7MagCard
     Return True
 
 ErrorHandler:
-    GGLobal.GGCSI.Error.InitWithString("Erreur de codage", GBasic.GDeclaration.EErrorLevel.ELError, CLASSNAME, "CodeHeader", "", Err.Description, Err.Number, "")
+    GGLobal.GGCSI.Error.InitWithString("Erreur de codage", GBasic.GDeclaration.EErrorLevel.EError, CLASSNAME, "CodeHeader", "", Err.Description, Err.Number, "")
     Return False
   End Function
 
@@ -220,7 +220,7 @@ ErrorHandler:
     Return result
 
 ErrorHandler:
-    GGLobal.GGCSI.Error.InitWithString("Format non reconnu", GBasic.GDeclaration.EErrorLevel.ELError, CLASSNAME, "DecodeHeader", InfoCard, Err.Description, Err.Number, "")
+    GGLobal.GGCSI.Error.InitWithString("Format non reconnu", GBasic.GDeclaration.EErrorLevel.EError, CLASSNAME, "DecodeHeader", InfoCard, Err.Description, Err.Number, "")
     Return False
   End Function
 
@@ -238,7 +238,7 @@ ErrorHandler:
     If valid Then valid = IsNumeric(Mid$(InfoCard, 3))
     If valid Then valid = (VB6.Format(UpgradeSupport.GBasicGBGlobal_definst.GB.CalcCWISO2(InfoCard), "0000") = Mid$(InfoCard, 34, 4))
 
-    If Not valid Then GGlobal.GGCSI.Error.InitWithString("Format de carte non reconnu", GBasic.GDeclaration.EErrorLevel.ELError, CLASSNAME, "IsInfoCardValid", InfoCard, "", 0, "")
+    If Not valid Then GGlobal.GGCSI.Error.InitWithString("Format de carte non reconnu", GBasic.GDeclaration.EErrorLevel.EError, CLASSNAME, "IsInfoCardValid", InfoCard, "", 0, "")
     IsInfoCardValid = valid
   End Function
 

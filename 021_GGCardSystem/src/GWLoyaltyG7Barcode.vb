@@ -56,7 +56,7 @@ Friend Class GWLoyaltyG7Barcode
     Dim printSupport As GData.GPrintSupport
     ' Uses the same support type as the key card, but needs no reader and does not check that the
     ' printer matches one.
-    printSupport = GData.GPrintSupport.FindValidPrintSupport(CompanyCode.Value, SupportCode.Value, GDevice.GDeclaration.SupportTypeEnum.ESTKeyCardOnit)
+    printSupport = GData.GPrintSupport.FindValidPrintSupport(CompanyCode.Value, SupportCode.Value, GDevice.GDeclaration.SupportTypeEnum.KeycardReaderWriter)
     If printSupport Is Nothing Then
       InitPrinter = False
       Exit Function

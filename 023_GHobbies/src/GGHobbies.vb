@@ -44,7 +44,7 @@ Public Class GGHobbies
 		[Error] = GB.Error
 
 		' Each step runs only if all previous steps succeeded.
-		If Init Then Init = GGP.Init()
+		If Init Then Init = GGPLApplication_definst.Init()
 		If Init Then Init = GU.Init()
 		If Init Then Init = GD.Init
 
@@ -61,11 +61,11 @@ Public Class GGHobbies
 			' The message database name comes from the Database section, key Message, relative to
 			' GB.G7path. MMessage must be loaded before any form or GetCardTypeName uses it.
 			Init = Config.ReadString("Database", "Message", "", MDBName, False)
-			If Not Init Then GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIniFileError) + " Ghobbies.ini", MyClass.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name, "")
+			If Not Init Then GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMFile) + " Ghobbies.ini", MyClass.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name, "")
 			If Init Then
 				MDataBaseName = GB.G7path + "\" + MDBName
 				Init = MMessage.Init(MDataBaseName)
-				If Not Init Then GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EMDBfileerror) + " Ghobbies", MyClass.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name, "")
+				If Not Init Then GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMDatabase) + " Ghobbies", MyClass.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name, "")
 			End If
 		End If
 
@@ -73,12 +73,12 @@ Public Class GGHobbies
             ' MDBName is reused here for the card database DSN, read from the Database section,
             ' key Ghobbies.
             Init = Config.ReadString("Database", "Ghobbies", "", MDBName, False)
-            If Not Init Then GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIniFileError) + " Ghobbies.ini", MyClass.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name, "")
+            If Not Init Then GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMFile) + " Ghobbies.ini", MyClass.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name, "")
             ' DSN must be set before ConnectDB, which reads it.
             DSN = MDBName
             If Init Then
                 Init = ConnectDB()
-                If Not Init Then GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIniFileError) + " Ghobbies.mdb", MyClass.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name, "")
+                If Not Init Then GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMFile) + " Ghobbies.mdb", MyClass.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name, "")
             End If
         End If
 
@@ -195,7 +195,7 @@ Public Class GGHobbies
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Overrides Function GetCardType() As GData.GDeclaration.ECardType
-        Return GData.GDeclaration.ECardType.ECardHobbies
+        Return GData.GDeclaration.ECardType.EGDCHobbiesCard
     End Function
 
     ''' <summary>
@@ -223,6 +223,14 @@ Public Class GGHobbies
         End If
 
         Return res
+    End Function
+
+    Public Overrides Function FindManagementModel(ByVal CompanyCode As String, ByVal CardType As GData.GDeclaration.ECardType, ByVal Code As String, ByRef ManagementModel As GBCard.GCardManagementModel) As Boolean
+        Return GGlobal.MManagementModel.FindManagementModel(CompanyCode, CardType, Code, ManagementModel)
+    End Function
+
+    Public Overrides Function GetAllManagementModel(ByVal companycode As String, ByVal CardType As GData.GDeclaration.ECardType, ByRef ManagementModels As Collection) As Boolean
+        Return GGlobal.MManagementModel.GetAllManagementModel(companycode, CardType, ManagementModels)
     End Function
 
     ''' <summary>

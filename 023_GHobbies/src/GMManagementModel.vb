@@ -168,7 +168,7 @@ Friend Class GMManagementModel
         If IsEnabled Then
             If DateDiff(DateInterval.Day, Now, Card.EndValidity) < 0 Then
                 IsEnabled = False
-                Call GBCard.GCardComponent.Error.Init(GGlobal.MMessage, 4, 1, GBasic.GDeclaration.EErrorLevel.EWarning, "GMManagementModel", "IsEnabled", Card.EndValidity)
+                Call GBCard.GCardComponent.Error.Init(GGlobal.MMessage, 4, 1, GBasic.GDeclaration.EErrorLevel.EErrorWarning, "GMManagementModel", "IsEnabled", Card.EndValidity)
             End If
         End If
     End Function
@@ -189,12 +189,13 @@ Friend Class GMManagementModel
                 .DebitTicketUsage = TicketCodeUsage.Usage
             End If
             ' Rounding goes down.
-            .RoundRule = GBasic.GDeclaration.ERoundDoubleMode.EFloor
+            .RoundRule = GBasic.GDeclaration.ERoundDoubleMode.ERDFloor
             .MaxQuantity = -1
             .MinQuantity = 1
             .Discountrate = 0
             .MaxDiscountAmount = 0
         End With
+        GetSaleParameter = True
     End Function
     Public Sub PrintAllManagementModels(ByVal paramCompany As String, ByVal ParamType As String)
         Dim NRapport As String = String.Empty, bLoaded As Boolean
@@ -204,7 +205,7 @@ Friend Class GMManagementModel
             .ParameterFields(0) = ParamType
             .ParameterFields(1) = paramCompany
             .WindowState = System.Windows.Forms.FormWindowState.Maximized
-            .Destination = GUI.GReportViewer.DestinationEnum.Window
+            .Destination = GUI.GReportViewer.DestinationEnum.crptToWindow
             .WindowTitle = GGlobal.MMessage.FindMessage(6, EReport.ERHobTitle)
             .ReportTitle = GGlobal.MMessage.FindMessage(6, EReport.ERHobTitle)
 

@@ -198,9 +198,9 @@ Public Class GManagementModel
         With New mdiManagementModel
             ' Create is True for CreateModel and CreateFrom; only CreateModel takes the cashier's
             ' company code, so CreateFrom keeps this model's current company code.
-            .Create = mode <> GBCard.GCardManagementModel.EShowModel.ShowModel
-            .CreateFrom = mode = GBCard.GCardManagementModel.EShowModel.CreateFrom
-            If (mode = GBCard.GCardManagementModel.EShowModel.CreateModel) Then Me.CompanyCode = Cashier.CompanyCode
+            .Create = mode <> GBCard.GCardManagementModel.EShowModel.ShowExisting
+            .CreateFrom = mode = GBCard.GCardManagementModel.EShowModel.ShowCreateFrom
+            If (mode = GBCard.GCardManagementModel.EShowModel.ShowNew) Then Me.CompanyCode = Cashier.CompanyCode
             .Cashier = Cashier
             .ManagementModel = Me
             .ShowDialog()

@@ -18,7 +18,7 @@ Public Class GType
     Public DateVal As Date
     Public PointRate As Double
     Private mvarOwnerCompanyCode As String
-    Private mvarCardType As GDeclaration.ECardType
+    Private mvarCardType As GData.GDeclaration.ECardType
     Private mvarCardNumber As String
 
     Public Overrides ReadOnly Property OwnerCompanyCode() As String

@@ -35,7 +35,7 @@ Friend Class frmCard
 
     Public CancelOnly As Boolean
 
-    Public ManagementModel As GCardSystem.GManagementModel
+    Public ManagementModel As GManagementModel
 
     Public frmMain As Form
 

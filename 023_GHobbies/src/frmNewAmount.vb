@@ -76,8 +76,8 @@ Friend Class frmNewAmount
         LblNewValue.Text = MMessage.FindMessage(3, 4)
 
         'Bouton
-        cmdOK.Text = GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EMenuOK)
-        cmdCancel.Text = GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EMenuCancel)
+        cmdOK.Text = GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EOK)
+        cmdCancel.Text = GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECancel)
     End Sub
 
     ''' <summary>

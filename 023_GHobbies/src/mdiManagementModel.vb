@@ -218,7 +218,7 @@ Friend Class mdiManagementModel
         ' with update rights. Answering No keeps the form open and clears bCancel, so a later
         ' close will not ask again unless Cancel is pressed again.
         If Modify And bCancel And Not Create And AllowUpd Then
-            If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.EYesNo) = MsgBoxResult.No Then
+            If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.QuestionDiscardChanges) = MsgBoxResult.No Then
                 e.Cancel = True
                 bCancel = False
             End If

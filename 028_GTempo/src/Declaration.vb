@@ -38,13 +38,13 @@ Public Class GGTEMPO
            If Init Then Init = UpgradeSupport.GUIGUIGlobal_definst.GU.Init()
            ' The result of Config.Init is not checked. A missing GTEMPO.ini shows up as a failed
            ' read on the next step.
-           If Init Then Config.Init(UpgradeSupport.GBasicGBGlobal_definst.GB.GPath & "\ini\GTEMPO.ini")
+           If Init Then Config.Init(UpgradeSupport.GBasicGBGlobal_definst.GB.GPath & "\INI\GTEMPO.ini")
            If Init Then
                ' DatabaseIni first holds the message file name, read relative to G7Path. It is
                ' reused below for the database DSN.
                Init = Config.ReadString("Database", "Message", "", DatabaseIni, False)
                If Not Init Then
-                   UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMConfigFile) & " GTempo.ini", MyBase.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name, "")
+                   UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMFile) & " GTempo.ini", MyBase.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name, "")
                End If
                If Init Then
                    Init = MMessage.Init(UpgradeSupport.GBasicGBGlobal_definst.GB.G7Path & "\" & DatabaseIni)
@@ -57,13 +57,13 @@ Public Class GGTEMPO
                ' Overwrites the message file name with the DSN from the same Database section.
                Init = Config.ReadString("Database", "GTEMPO", "", DatabaseIni, False)
                If Not Init Then
-                   UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMConfigFile) & " GTempo.ini", MyBase.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name, "")
+                   UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMFile) & " GTempo.ini", MyBase.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name, "")
                End If
                DSN = DatabaseIni
                If Init Then
                    Init = ConnectDB()
                    If Not Init Then
-                       UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMConfigFile) & " GTempo.mdb", MyBase.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name, "")
+                       UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMFile) & " GTempo.mdb", MyBase.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name, "")
                    End If
                End If
            End If
@@ -152,7 +152,7 @@ Public Class GGTEMPO
 	End Function
 	
 	Public Overrides Function GetCardType() As GData.GDeclaration.ECardType
-		GetCardType = GData.GDeclaration.ECardType.ECTTempo
+		GetCardType = GData.GDeclaration.ECardType.EGDCSkiTimeCard
 	End Function
 	
 	Public Overrides Function GetCardTypeName() As String
@@ -174,7 +174,7 @@ Public Class GGTEMPO
 		' and records the rejected value.
 		IsCardTypeValid = (CardType = GetCardType())
 		If Not IsCardTypeValid Then
-			UpgradeSupport.GBasicGBGlobal_definst.GB.Error.Init(MMessage, 11, 1, GBasic.GDeclaration.EErrorLevel.EELError, "", "", "CardType=" & CStr(CardType), "", 0, "")
+			UpgradeSupport.GBasicGBGlobal_definst.GB.Error.Init(MMessage, 11, 1, GBasic.GDeclaration.EErrorLevel.EError, "", "", "CardType=" & CStr(CardType), "", 0, "")
 		End If
 	End Function
 	
@@ -695,8 +695,8 @@ Public Class GManagementModel
                ' CBool is True for any nonzero mode value, so every mode other than the zero one
                ' opens the form in create state.
                .Create = CBool(mode)
-               .CreateFrom = (mode = GBCard.GCardManagementModel.EShowModel.ESMCreateFrom)
-               If mode = GBCard.GCardManagementModel.EShowModel.ESMCreate Then
+               .CreateFrom = (mode = GBCard.GCardManagementModel.EShowModel.ShowCreateFrom)
+               If mode = GBCard.GCardManagementModel.EShowModel.ShowNew Then
                    ' Only a plain create takes the cashier's company. CreateFrom keeps the
                    ' company already on the model. The model's reference is replaced by the
                    ' cashier's object.

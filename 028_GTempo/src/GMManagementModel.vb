@@ -187,12 +187,12 @@ Friend Class GMManagementModel
         ManagementModel.TicketMaxReturn = myResult.rdoColumns("TicketMaxReturn").Value
         ManagementModel.ReturnInvalidCard.Value = myResult.rdoColumns("ReturnInvalidcard").Value
         ManagementModel.InvalidcardOther.Value = myResult.rdoColumns("InvalidcardOther").Value
-        ManagementModel.ReturnToDate.Value = myResult.rdoColumns("ReturnToDate").Value
+        ManagementModel.ReturnToDate.SQLToVB(myResult.rdoColumns("ReturnToDate"))
         ManagementModel.Calendar_CompanyCode.SQLToVB(myResult.rdoColumns("Calendar_CompanyCode"))
         ManagementModel.Calendar_Type = myResult.rdoColumns("Calendar_Type").Value
         ManagementModel.Calendar_Code.SQLToVB(myResult.rdoColumns("Calendar_Code"))
         ManagementModel.YearReference = myResult.rdoColumns("YearReference").Value
-        ManagementModel.NewDateEnd.Value = myResult.rdoColumns("NewDateEnd").Value
+        ManagementModel.NewDateEnd.SQLToVB(myResult.rdoColumns("NewDateEnd"))
         ManagementModel.Ticket_CompanyCode.SQLToVB(myResult.rdoColumns("Ticket_CompanyCode").Value)
         ManagementModel.Ticket_Code.SQLToVB(myResult.rdoColumns("Ticket_Code").Value)
         ManagementModel.Ticket_usage = myResult.rdoColumns("Ticket_Usage").Value
@@ -245,7 +245,7 @@ Friend Class GMManagementModel
         ' An inactive model rejects every card with message EIsEnabledValid.
         If Not ManagementModel.Valid.Value Then
             vResult = False
-            Call GBCard.GCardComponent.Error.Init(GGlobal.MMessage, 0, Error_Renamed.EIsEnabledValid, GBasic.GDeclaration.EErrorLevel.ErrorMessage, "GMManagementModel", "IsEnabled", ManagementModel.Code.Value, "", 0, "")
+            Call GBCard.GCardComponent.Error.Init(GGlobal.MMessage, 0, Error_Renamed.EIsEnabledValid, GBasic.GDeclaration.EErrorLevel.EErrorWarning, "GMManagementModel", "IsEnabled", ManagementModel.Code.Value, "", 0, "")
         End If
 
         If vResult Then
@@ -266,7 +266,7 @@ Friend Class GMManagementModel
                         ' Without returns allowed, an expired card is rejected with message
                         ' EIsEnabledEndValidity.
                         vResult = False
-                        Call GBCard.GCardComponent.Error.Init(GGlobal.MMessage, 0, Error_Renamed.EIsEnabledEndValidity, GBasic.GDeclaration.EErrorLevel.ErrorMessage, "GMManagementModel", "IsEnabled", CType(Card, GBCard.GCardCard).EndValidity, "", 0, "")
+                        Call GBCard.GCardComponent.Error.Init(GGlobal.MMessage, 0, Error_Renamed.EIsEnabledEndValidity, GBasic.GDeclaration.EErrorLevel.EErrorWarning, "GMManagementModel", "IsEnabled", CType(Card, GBCard.GCardCard).EndValidity, "", 0, "")
                     End If
                 End If
             End If
@@ -955,7 +955,7 @@ Friend Class GMManagementModel
         If VB6.Format(GetHour.Value, "DD/MM/YYYY") = VB6.Format(myValidity, "DD/MM/YYYY") Then
             ' Used time ends WaitTime minutes before now. With now 14:20 and WaitTime 10, it ends
             ' at 14:10.
-            myValidity = DateAdd(Microsoft.VisualBasic.DateInterval.Minute, -WaitTime, VB6.Format(myValidity, "dd/mm/yyyy hh:nn:ss"))
+            myValidity = DateAdd(Microsoft.VisualBasic.DateInterval.Minute, -WaitTime, myValidity)
 
             ' check if the hour of the validity minute by minute 
             If VB6.Format(myValidity, "hh:nn:ss") > VB6.Format(vTicketTempo.EndHour.Value, "hh:nn:ss") Then
@@ -1143,7 +1143,7 @@ Friend Class GMManagementModel
         MaxDebit = 0
 
         ' Uses the default model, the one with the lowest Code for the company.
-        myOK = FindDefaultManagementModel(CompanyCode.Value, GData.GDeclaration.ECardType.CTempo, vManagementModel)
+        myOK = FindDefaultManagementModel(CompanyCode.Value, GData.GDeclaration.ECardType.EGDCSkiTimeCard, vManagementModel)
         If Not myOK Then
             CalculateDebit = False
             Exit Function
@@ -1172,7 +1172,7 @@ Friend Class GMManagementModel
                 If IsTempo(vTicket.Code.Value, vTicket.Usage) Then
                     MySQL = "select MinPayment from PeriodTempo "
                     MySQL = MySQL & " where CompanyCode " & CompanyCode.VBtoSQLEgal
-                    MySQL = MySQL & " and CardType= " & GData.GDeclaration.ECardType.CTempo
+                    MySQL = MySQL & " and CardType= " & GData.GDeclaration.ECardType.EGDCSkiTimeCard
                     MySQL = MySQL & " and ManagementModel_code " & vManagementModel.Code.VBtoSQLEgal
                     MySQL = MySQL & " and Ticket_Code " & vTicket.Code.VBtoSQLEgal
                     MySQL = MySQL & " and Ticket_Usage = " & vTicket.Usage
@@ -1194,7 +1194,7 @@ Friend Class GMManagementModel
                             myOK = UpgradeSupport.GDataGDGlobal_definst.GD.FindCalendar(vManagementModel.Calendar_CompanyCode, vManagementModel.Calendar_Code, vManagementModel.Calendar_Type, mycalendar)
                             MySQL = "select MinPayment from PeriodTempo "
                             MySQL = MySQL & " where CompanyCode " & CompanyCode.VBtoSQLEgal
-                            MySQL = MySQL & " and CardType= " & GData.GDeclaration.ECardType.CTempo
+                            MySQL = MySQL & " and CardType= " & GData.GDeclaration.ECardType.EGDCSkiTimeCard
                             MySQL = MySQL & " and ManagementModel_code " & vManagementModel.Code.VBtoSQLEgal
                             MySQL = MySQL & " and Ticket_Code " & vTicket.Code.VBtoSQLEgal
                             MySQL = MySQL & " and Ticket_Usage = " & vTicket.Usage
@@ -1343,7 +1343,7 @@ Friend Class GMManagementModel
             .ParameterFields(0) = ParamType
             .ParameterFields(1) = paramCompany
             .WindowState = System.Windows.Forms.FormWindowState.Maximized
-            .Destination = GUI.GReportViewer.DestinationEnum.PrintWindow
+            .Destination = GUI.GReportViewer.DestinationEnum.crptToWindow
             .WindowTitle = GGlobal.MMessage.FindMessage(7, 0)
             .ReportTitle = GGlobal.MMessage.FindMessage(7, 0)
             .FFormulas(0) = "FRHNow='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(7, 1)) & " " & Now & "'"

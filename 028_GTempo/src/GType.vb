@@ -173,7 +173,7 @@ Public Class GType
             .ManagementModel = Nothing 'si mode ESMAddNew
             .Card = Me
             .frmMain = frm
-            .Mode = EShowMode.ESMShow
+            .Mode = GDeclaration.EShowMode.ESMShow
             .bShowError = bShowError
             .CancelOnly = True
             .ShowDialog()
@@ -216,16 +216,16 @@ Public Class GType
 
         Company.Value = OwnerCompanyCode
         If Not GTEMPI.IsCompanyAllowedForCredit(GDataGDGlobal_definst.GD.CompanyCode, Company) Then
-            Call GBCard.GCardComponent.Error.Init(MMessage, 3, EError.EIsEnabledForCredit_Company, EErrorLevel.ELError, "GType", "IsEnabledForCredit", "", "", 0, "")
+            Call GBCard.GCardComponent.Error.Init(MMessage, 3, EError.EIsEnabledForCredit_Company, EErrorLevel.EError, "GType", "IsEnabledForCredit", "", "", 0, "")
             bEnabled = False
         ElseIf CurrencyCode.Value <> GDataGDGlobal_definst.GD.MainCurrency.Code.Value Then
-            Call GBCard.GCardComponent.Error.Init(MMessage, 3, EError.EIsEnabledForCredit_Currency, EErrorLevel.ELError, "GType", "IsEnabledForCredit", "", "", 0, "")
+            Call GBCard.GCardComponent.Error.Init(MMessage, 3, EError.EIsEnabledForCredit_Currency, EErrorLevel.EError, "GType", "IsEnabledForCredit", "", "", 0, "")
             bEnabled = False
         ElseIf Not FamilyCard Then
             ' A same-day credit is still allowed when the balance is zero, and family cards skip
             ' this check.
             If LastPassage = Today And Not DateEmpty And Not (Avoir = 0) Then
-                Call GBCard.GCardComponent.Error.Init(MMessage, 3, EError.EIsEnabledForCredit, EErrorLevel.ELError, "GType", "IsEnabledForCredit", "", "", 0, "")
+                Call GBCard.GCardComponent.Error.Init(MMessage, 3, EError.EIsEnabledForCredit, EErrorLevel.EError, "GType", "IsEnabledForCredit", "", "", 0, "")
                 bEnabled = False
             End If
         End If
@@ -239,7 +239,7 @@ Public Class GType
         ' A debit is refused only when OneDebitOnly is set, a debit is already recorded today and
         ' the balance is not zero.
         If LastDebit = Today And Not DebitEmpty And Not (Avoir = 0) And OneDebitOnly Then
-            Call GBCard.GCardComponent.Error.Init(MMessage, 3, EError.EIsEnabledForDebit, EErrorLevel.ELError, "GType", "IsEnabledForDebit", "", "", 0, "")
+            Call GBCard.GCardComponent.Error.Init(MMessage, 3, EError.EIsEnabledForDebit, EErrorLevel.EError, "GType", "IsEnabledForDebit", "", "", 0, "")
             bEnabled = False
         End If
 

@@ -77,6 +77,7 @@ Partial Friend Class frmCard
         MyBase.New()
         InitializeComponent()
         AddHandler Me.KeyPress, AddressOf frmCard_KeyPress
+        Me.KeyPreview = True
     End Sub
 	
 	Private Sub LoadMessage()

@@ -62,7 +62,7 @@ Friend Class frmNewTicketTempo
 
         If RC = True Then
 
-            RC = TicketTempo.AddNew() 'Add GDB
+            RC = TicketTempo.AddNew(False) 'Add GDB
 
             SQL = "select Ticket_BarCode as TBC from Barcode "
             SQL = SQL & " where Ticket_code " & TicketTempo.Ticket_Code.VBtoSQLEgal()

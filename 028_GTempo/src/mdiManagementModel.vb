@@ -198,7 +198,7 @@ Friend Class mdiManagementModel
 		' reselect the neighbouring row.
 		col = TDBGrid1.Bookmark
 
-		If GUI.GMessageBox.Display(GManagementModel.EMQDeleteTicketTempo) = MsgBoxResult.Yes Then 
+		If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.EDeleteConfirm) = MsgBoxResult.Yes Then 
             With New GBasic.GTicketCodeUsage("", TDBGrid1.Columns.Item(CCODE).Text)
                 MTicketTempo.Ticket_Code.Value = .Code
                 MTicketTempo.Ticket_usage = .Usage
@@ -460,7 +460,7 @@ MTTDeleteErr:
 		' The prompt appears only for an existing model with unsaved edits, closed through Cancel,
 		' by a user with the update right.
 		If Modify And Cal And (Not Create) And AllowUpd Then 
-			If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.GBOKCancelDefaultCancel) = MsgBoxResult.No Then
+			If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.QuestionDiscardChanges) = MsgBoxResult.No Then
                 e.Cancel = True
 				' Reset so a later close that does not go through Cancel does not ask again.
 				Cal = False 

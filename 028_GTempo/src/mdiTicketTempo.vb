@@ -254,7 +254,7 @@ Friend Class mdiTicketTempo
 		' Asks only when there are changes and the close comes from Cancel. Answering No keeps the
 		' form open and clears Cal, so a later OK close does not ask again.
 		If Modify And Cal Then
-			If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.Warning) = MsgBoxResult.No Then
+			If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.QuestionDiscardChanges) = MsgBoxResult.No Then
 				e.Cancel = True
 				Cal = False
 			End If
@@ -461,7 +461,7 @@ Friend Class mdiTicketTempo
 		' Bookmark > 1 keeps the two header rows from being deleted.
 		If nbrQuarter > 1 And TDBGrid.Bookmark > 1 Then
 			X.Redim(0, nbrQuarter - 1, 0, NbrPeriod)
-			If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.Question) = MsgBoxResult.Yes Then
+			If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.EDeleteConfirm) = MsgBoxResult.Yes Then
 				Self = TDBGrid.Bookmark
 				nbrQuarter = nbrQuarter - 1
 				If nbrQuarter <> 0 Then TDBGrid.Update()

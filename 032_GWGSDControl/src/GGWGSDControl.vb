@@ -32,18 +32,18 @@ Public Class GGWGSDControl
 
         ' The ini file is looked up under GPath, while the message database name it gives is
         ' resolved under G7Path.
-        If b Then Config.Init(GBasicGBGlobal_definst.GB.ConcatDirectoryFile(GBasicGBGlobal_definst.GB.GPath, "Ini\GWGSDControl.ini"))
+        If b Then Config.Init(GBasicGBGlobal_definst.GB.ConcatDirectoryFile(GBasicGBGlobal_definst.GB.GPath, "INI\GWGSDControl.ini"))
         If b Then
             b = Config.ReadString("Database", "Message", "", MDataBaseName, False)
             ' The path is built even when the read failed, but it is only used when b is True.
             MDataBaseName = GBasicGBGlobal_definst.GB.ConcatDirectoryFile(GBasicGBGlobal_definst.GB.G7Path, MDataBaseName)
             If Not b Then
-                GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMNoIniFile) & " GWGSDControl.ini", MyBase.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
+                GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMFile) & " GWGSDControl.ini", MyBase.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
             End If
             If b Then
                 b = GGlobal.MMessage.Init(MDataBaseName)
                 If Not b Then
-                    GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMNoDataBase) & " GWGSDControl", MyBase.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
+                    GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMDatabase) & " GWGSDControl", MyBase.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
                 End If
             End If
         End If

@@ -204,7 +204,7 @@ Friend Class frmDisplay
 					
 					' The photo file is named after the client code with ".jpg". The photo box is
 					' hidden when that file is not accessible.
-					Fs.Path = GB.ConcatDirectoryFile(GGCLIENT.GGC.GClientPhotoPath, KCClient.Code.Value & ".jpg")
+					Fs.Path = GBasicGBGlobal_definst.GB.ConcatDirectoryFile(GGCLIENT.GGC.GClientPhotoPath, KCClient.Code.Value & ".jpg")
 					If Fs.IsAccessible = True Then
 						Photo.Image = System.Drawing.Image.FromFile(Fs.Path)
 					Else
@@ -218,7 +218,7 @@ Friend Class frmDisplay
 				' left blank.
 				If CardType <> 0 Then
 					lblContractCodeValue.Text = ContractCode
-                    PermissionLabel = GC.GetManagementModelLabel(GD.CompanyCode, CardType, ContractCode)
+                    PermissionLabel = GCardGCGlobal_definst.GC.GetManagementModelLabel(GDataGDGlobal_definst.GD.CompanyCode, CardType, ContractCode)
 					
 					If PermissionLabel <> "" Then lblContractCodeValue.Text = lblContractCodeValue.Text & " (" & PermissionLabel & ")"
 					
@@ -226,7 +226,7 @@ Friend Class frmDisplay
 					' exists, for example "3 (label)".
 					lblCardTypeValue.Text = CInt(CardType).ToString
 					
-					PermissionLabel = GC.GetCardTypeLabel(CardType)
+					PermissionLabel = GCardGCGlobal_definst.GC.GetCardTypeLabel(CardType)
 					If PermissionLabel <> "" Then lblCardTypeValue.Text = lblCardTypeValue.Text & " (" & PermissionLabel & ")"
 				Else
 					lblContractCodeValue.Text = ""
@@ -654,7 +654,7 @@ Friend Class frmDisplay
         ' Otherwise the raw code is shown.
         If P.IssuerG7CompanyCode = CurrentCompanyCode And P.CashDeskCode <> "" Then
             Dim ACDesk As New GData.GCashDesk
-            If GD.FindCashDesk(New GBasic.GBString(P.IssuerG7CompanyCode), New GBasic.GBString(P.CashDeskCode), ACDesk) Then
+            If GDataGDGlobal_definst.GD.FindCashDesk(New GBasic.GBString(P.IssuerG7CompanyCode), New GBasic.GBString(P.CashDeskCode), ACDesk) Then
                 DCash = ACDesk.Label.Value & " (" & P.CashDeskCode & ")"
             End If
         End If
@@ -702,7 +702,7 @@ Friend Class frmDisplay
         If P.PriceGroupCode <> "" Then
             PP = P.PriceGroupCode
             Dim PG As New GData.GPriceGroup
-            If GD.FindPriceGroup(New GBasic.GBString(P.PriceGroupCompanyCode), New GBasic.GBString(P.PriceGroupCode), PG) Then
+            If GDataGDGlobal_definst.GD.FindPriceGroup(New GBasic.GBString(P.PriceGroupCompanyCode), New GBasic.GBString(P.PriceGroupCode), PG) Then
                 PP = PG.Label.Value & " (" & P.PriceGroupCode & ")"
             Else
                 PG = Nothing
@@ -714,7 +714,7 @@ Friend Class frmDisplay
 
         If P.IsKnownTicketPrice Then
             Item = LVData.Items.Add(FindMsg(ELabel.ELPrice))
-            Item.SubItems.Add(GD.MainCurrency.FormatCurr(P.TicketPrice))
+            Item.SubItems.Add(GDataGDGlobal_definst.GD.MainCurrency.FormatCurr(P.TicketPrice))
         End If
 
         If P.IsKnownB2BCustomer Then
@@ -723,7 +723,7 @@ Friend Class frmDisplay
             If P.B2BCustomerCode <> "" Then
                 SClientp = P.B2BCustomerCode
                 Dim Cust As New GData.GContractCustomer
-                If GD.FindContractCustomer(New GBasic.GBString(P.B2BCustomerCompanyCode), New GBasic.GBString(P.B2BCustomerCode), Cust) Then
+                If GDataGDGlobal_definst.GD.FindContractCustomer(New GBasic.GBString(P.B2BCustomerCompanyCode), New GBasic.GBString(P.B2BCustomerCode), Cust) Then
                     SClientp = Cust.Name.Value & " (" & P.B2BCustomerCode & ")"
                 End If
             Else
@@ -789,7 +789,7 @@ Friend Class frmDisplay
             For Each PIM As GSDControl.PermissionView.MoreInfoProperty In PIMr
 
                 Dim AMoreInfo As New GData.GMoreInfo
-                If GD.FindMoreInfo(New GBasic.GBString(PIM.CompanyCode), New GBasic.GBString(PIM.Code), AMoreInfo) Then
+                If GDataGDGlobal_definst.GD.FindMoreInfo(New GBasic.GBString(PIM.CompanyCode), New GBasic.GBString(PIM.Code), AMoreInfo) Then
                     Dim Value As String = PIM.Value
 
                     Dim AInfoListItem As New GData.GInfoListItem
@@ -798,12 +798,12 @@ Friend Class frmDisplay
                     ' kept, and an info with no definition is not listed.
                     If AMoreInfo.MIType = GData.GDeclaration.EMoreInfoType.EMCalendar Then 'periodtype 
                         Dim APeriodType As New GData.GPeriodType
-                        If GD.FindPeriodType(AMoreInfo.InfoList_CompanyCode, AMoreInfo.InfoListCode, GData.GDeclaration.ECalendarType.ECT_Period, New GBasic.GBString(PIM.Value), APeriodType) Then
+                        If GDataGDGlobal_definst.GD.FindPeriodType(AMoreInfo.InfoList_CompanyCode, AMoreInfo.InfoListCode, GData.GDeclaration.ECalendarType.ECT_Period, New GBasic.GBString(PIM.Value), APeriodType) Then
                             Value = APeriodType.Label.Value
                         End If
                     Else
                         If AMoreInfo.InfoListCode.Value <> "" Then
-                            If GD.FindInfoListItem(AMoreInfo.InfoList_CompanyCode, AMoreInfo.InfoListCode, New GBasic.GBString(PIM.Value), AInfoListItem) Then
+                            If GDataGDGlobal_definst.GD.FindInfoListItem(AMoreInfo.InfoList_CompanyCode, AMoreInfo.InfoListCode, New GBasic.GBString(PIM.Value), AInfoListItem) Then
                                 Value = AInfoListItem.Label.Value
                             End If
                         End If
@@ -888,7 +888,7 @@ Friend Class frmDisplay
             ' the ticket is found in the current price group with a refund ticket code.
             If AllowRefund AndAlso PermView.TicketCode <> "" AndAlso PermView.IsRefundable() Then
                 Ticket = New GData.GTicket
-                If GD.FindTicketWithoutKeyInPG(CurrentPriceGroup.CompanyCode, CurrentPriceGroup.Code, New GBasic.GBString(PermView.TicketCompanyCode), New GBasic.GBString(PermView.TicketCode), PermView.TicketUsage, Ticket) Then
+                If GDataGDGlobal_definst.GD.FindTicketWithoutKeyInPG(CurrentPriceGroup.CompanyCode, CurrentPriceGroup.Code, New GBasic.GBString(PermView.TicketCompanyCode), New GBasic.GBString(PermView.TicketCode), PermView.TicketUsage, Ticket) Then
                     bRefundable = (Ticket.RefundTicket_Code.Value <> "")
                 End If
             End If
@@ -897,7 +897,7 @@ Friend Class frmDisplay
             ' group. No cashier flag is involved.
             If PermView.TicketCode <> "" AndAlso PermView.IsReloadable Then
                 Ticket = New GData.GTicket
-                If GD.FindTicketWithoutKeyInPG(CurrentPriceGroup.CompanyCode, CurrentPriceGroup.Code, New GBasic.GBString(PermView.TicketCompanyCode), New GBasic.GBString(PermView.TicketCode), PermView.TicketUsage, Ticket) Then
+                If GDataGDGlobal_definst.GD.FindTicketWithoutKeyInPG(CurrentPriceGroup.CompanyCode, CurrentPriceGroup.Code, New GBasic.GBString(PermView.TicketCompanyCode), New GBasic.GBString(PermView.TicketCode), PermView.TicketUsage, Ticket) Then
                     bReloadable = (Ticket.ReloadGroupTicket_Code.Value <> "")
                 End If
             End If
@@ -930,7 +930,7 @@ Friend Class frmDisplay
 
     Private Sub cmdDeletePermission_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRecyclePermission.Click
         ' DefaultButton2 makes No the default, so pressing Enter does not recycle.
-        If MsgBox(FindMsg(ELabel.AskRecyclingPermissionMsg), MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2, GUIGlobal.GU.Translator.GetCleanMessage(cmdRecyclePermission.Text)) = MsgBoxResult.Yes Then
+        If MsgBox(FindMsg(ELabel.AskRecyclingPermissionMsg), MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2, GUI.GUIGlobal.GU.Translator.GetCleanMessage(cmdRecyclePermission.Text)) = MsgBoxResult.Yes Then
             MakeSelectedPermission()
             RetAction = GDeclaration.DisplayActionEnum.RecyclePermission
             Me.Close()

@@ -37,7 +37,7 @@ Friend Class frmShowReport
 		Me.Text = MMessage.FindMessage(MyDomain, ELabel.ETitle)
 		
         cmdBack.Text = MMessage.FindMessage(MyDomain, ELabel.EcmdBack)
-        cmdPrint.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGUID_LCMDPRINT)
+        cmdPrint.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EPrint)
         cmdExit.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGUID_LCMDEXIT)
         cmdRefresh.Text = MMessage.FindMessage(MyDomain, ELabel.EcmdRefresh)
 	End Sub

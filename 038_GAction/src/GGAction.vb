@@ -46,7 +46,7 @@ Public Class GGAction
         If (Init) Then
             ' The return value of Config.Init is ignored; a bad ini file shows up as a failed
             ' ReadString below.
-            Config.Init(GBasicGBGlobal_definst.GB.GPath & "\ini\GACTION.ini")
+            Config.Init(GBasicGBGlobal_definst.GB.GPath & "\INI\GACTION.ini")
         End If
 
         If (Init) Then
@@ -138,7 +138,7 @@ Public Class GGAction
         Return GGlobal.MManagementModel.GetAllManagementModel(companycode, CardType, ManagementModels)
     End Function
     Public Overrides Function GetCardType() As GData.GDeclaration.ECardType
-        Return GData.GDeclaration.ECardType.ECTAction
+        Return GData.GDeclaration.ECardType.EGDCActionCard
     End Function
     Public Overrides Function GetCardTypeName() As String
         Return GGlobal.MMessage.FindMessage(GDeclaration.EGACTDomain.EGACTCardType, GDeclaration.ECardTypeMessages.ECTMCardTypeName)
@@ -150,7 +150,7 @@ Public Class GGAction
         ' appended as "CardType=n".
         Result = (CardType = GetCardType())
         If Not Result Then
-            GBasicGBGlobal_definst.GB.Error.Init(GGlobal.MMessage, GDeclaration.EGACTDomain.EGACTCardType, GDeclaration.ECardTypeMessages.ECTMInvalidCardType, GBasic.GDeclaration.EErrorLevel.ERROR, , , "CardType=" & CardType)
+            GBasicGBGlobal_definst.GB.Error.Init(GGlobal.MMessage, GDeclaration.EGACTDomain.EGACTCardType, GDeclaration.ECardTypeMessages.ECTMInvalidCardType, GBasic.GDeclaration.EErrorLevel.EError, , , "CardType=" & CardType)
         End If
         Return Result
     End Function

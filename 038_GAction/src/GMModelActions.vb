@@ -273,7 +273,7 @@ Friend Class GMManagementModel
         bErr = True
         If ManagementModel.Valid.Value = False Then
             bErr = False
-            Call GCardComponent.Error.Init(MMessage, 0, Error_Renamed.EIsEnabledValid, EErrorLevel.ELError, "GMManagementModel", "IsEnabled", ManagementModel.Code.Value)
+            Call GCardComponent.Error.Init(MMessage, 0, Error_Renamed.EIsEnabledValid, EErrorLevel.EError, "GMManagementModel", "IsEnabled", ManagementModel.Code.Value)
         End If
         ' DateDiff by day counts calendar-day boundaries, so a card ending today gives 0 and still
         ' passes. It fails from the next day on.
@@ -282,7 +282,7 @@ Friend Class GMManagementModel
             If DateDiff(Microsoft.VisualBasic.DateInterval.Day, Now(), Card.EndValidity) < 0 Then
                 bErr = False
                 'UPGRADE_WARNING: Couldn't resolve default property of object Card.EndValidity. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-                Call GCardComponent.Error.Init(MMessage, 0, Error_Renamed.EIsEnabledEndValidity, EErrorLevel.ELError, "GMManagementModel", "IsEnabled", CStr(Card.EndValidity))
+                Call GCardComponent.Error.Init(MMessage, 0, Error_Renamed.EIsEnabledEndValidity, EErrorLevel.EError, "GMManagementModel", "IsEnabled", CStr(Card.EndValidity))
             End If
         End If
         ' A ceiling of zero means no limit. Reaching the ceiling exactly already blocks the card,
@@ -290,7 +290,7 @@ Friend Class GMManagementModel
         If bErr And (ManagementModel.MaxDiscountAmount.Value <> 0) Then
             If Card.TotDiscountAmount >= ManagementModel.MaxDiscountAmount.Value Then
                 bErr = False
-                Call GCardComponent.Error.Init(MMessage, 0, Error_Renamed.EIsEnabledMaxDiscountAmount, EErrorLevel.ELError, "GMManagementModel", "IsEnabled", CStr(Card.TotDiscountAmount))
+                Call GCardComponent.Error.Init(MMessage, 0, Error_Renamed.EIsEnabledMaxDiscountAmount, EErrorLevel.EError, "GMManagementModel", "IsEnabled", CStr(Card.TotDiscountAmount))
             End If
         End If
         IsEnabled = bErr
@@ -414,7 +414,7 @@ Friend Class GMManagementModel
         ReportManagementModel.ParameterFields(0) = paramType
         ReportManagementModel.ParameterFields(1) = paramCompany
         ReportManagementModel.WindowState = System.Windows.Forms.FormWindowState.Maximized
-        ReportManagementModel.Destination = GUI.GReportViewer.DestinationEnum.VIEWER
+        ReportManagementModel.Destination = GUI.GReportViewer.DestinationEnum.crptToWindow
         ' The ReadString result is not checked. If no report is configured, ReportFile stays ""
         ' and the path ends in "\".
         bErr = GGlobal.Config.ReadString("Report", "ManagementModel", "", ReportFile, False)
@@ -425,8 +425,8 @@ Friend Class GMManagementModel
         ' labels, and from 10 on there is one formula per message of group 3. These offsets fix
         ' the slot order, not the enum order. Each value is wrapped in single quotes, so message
         ' text must not contain one.
-        ReportManagementModel.FFormulas(EReportManagementModel.EFDIllimite) = "No='" & UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.MSGNo)) & "'"
-        ReportManagementModel.FFormulas(EReportManagementModel.EFDIllimite + 1) = "Yes='" & UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.MSGYes)) & "'"
+        ReportManagementModel.FFormulas(EReportManagementModel.EFDIllimite) = "No='" & UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGlobalNo)) & "'"
+        ReportManagementModel.FFormulas(EReportManagementModel.EFDIllimite + 1) = "Yes='" & UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGlobalYes)) & "'"
         ReportManagementModel.FFormulas(EReportManagementModel.EFDIllimite + 2) = "FDIllimite='" & MMessage.FindMessage(6, EReportManagementModel.EFDIllimite) & "'"
         ReportManagementModel.FFormulas(EReportManagementModel.EFDIllimite + 3) = "FDTGroup='" & MMessage.FindMessage(6, EReportManagementModel.EFDTGroup) & "'"
         ReportManagementModel.FFormulas(EReportManagementModel.EFDIllimite + 4) = "FDContractCustomer='" & MMessage.FindMessage(6, EReportManagementModel.EFDContractCustomer) & "'"
@@ -571,9 +571,8 @@ Public Class GType
         ' with no separator. "0000123450" reads as Val("00001234.50") = 1234.5. Val always takes
         ' "." as the decimal point, whatever the locale.
         TotDiscountAmount = Val(Mid(infocard, 18, 8) & "." & Mid(infocard, 26, 2))
-        ' Positions 28-29 are neither kept nor written back. EndInfo takes the 6 characters at
-        ' 30-35.
-        EndInfo = Mid(infocard, 30, 6)
+        ' EndInfo takes the 6 characters at 28-33, where Code writes it back.
+        EndInfo = Mid(infocard, 28, 6)
         Decode = True
     End Function
 

@@ -168,7 +168,7 @@ Public Class GManagementModel
     ''' </summary>
     Private Sub Class_Initialize_Renamed()
         mvarCompanyCode.Value = ""
-        mvarCardType = CType(GData.GDeclaration.ECardType.ECTAction, Byte)
+        mvarCardType = CType(GData.GDeclaration.ECardType.EGDCActionCard, Byte)
         mvarCode.Value = ""
         mvarLabel.Value = ""
         mvarSwallingCard.Value = False
@@ -261,11 +261,11 @@ Public Class GManagementModel
     Public Overrides Sub ShowModel(ByVal Cashier As GCashier, ByVal mode As GCardManagementModel.EShowModel)
         With New mdiManagementModel
             ' Every mode except ESMView opens the form for editing.
-            .Create = mode <> GCardManagementModel.EShowModel.ESMView
-            .CreateFrom = (mode = GCardManagementModel.EShowModel.ESMCreateFrom)
+            .Create = mode <> GCardManagementModel.EShowModel.ShowExisting
+            .CreateFrom = (mode = GCardManagementModel.EShowModel.ShowCreateFrom)
             ' Only ESMCreate takes the company from the cashier; ESMCreateFrom keeps this model's
             ' company.
-            If mode = GCardManagementModel.EShowModel.ESMCreate Then CompanyCode = Cashier.CompanyCode
+            If mode = GCardManagementModel.EShowModel.ShowNew Then CompanyCode = Cashier.CompanyCode
             .Cashier = Cashier
             .ManagementModel = Me
             .ShowDialog()

@@ -279,7 +279,7 @@ Friend Class mdiManagementModel
 		Dim gmb As New GUI.GMessageBox
 		'  <CONTROLE AVANT FERMETURE DE LA FORME>
 		If Modify And Cal And Not Create And AllowUpd Then
-			If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.Message_AskValid_VO_RA_Cancel) = MsgBoxResult.No Then
+			If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.QuestionDiscardChanges) = MsgBoxResult.No Then
 				e.Cancel = True
 				' Cal is cleared so a later close that does not come through Cancel does not ask
 				' again.

@@ -56,7 +56,7 @@ Public Class GGFreeTime
     If Init Then
       Init = Config.ReadString("Database", "Message", "", Sls, False)
       If Not Init Then
-        UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage((GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EDatabaseKo) & " GFreeTime.ini"), Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
+        UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage((GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMDatabase) & " GFreeTime.ini"), Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
       End If
 
       If Init Then
@@ -64,7 +64,7 @@ Public Class GGFreeTime
         ' above. For example, "Msg.txt" gives G7Path\Msg.txt.
         Init = MMessage.Init(UpgradeSupport.GBasicGBGlobal_definst.GB.G7Path & "\" & Sls)
         If Not Init Then
-          UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage((GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EMessageKo) & " GFreeTime"), Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
+          UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage((GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMMessage) & " GFreeTime"), Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
         End If
       End If
     End If
@@ -74,17 +74,17 @@ Public Class GGFreeTime
     If Init Then
       Init = Config.ReadString("Database", "GFreeTime", "", Sdsn, False)
       If Not Init Then
-        UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage((GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EDatabaseKo) & " GFreeTime.ini"), Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
+        UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage((GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMDatabase) & " GFreeTime.ini"), Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
       End If
       ' These are assigned even when the DSN read failed. ConnectDB is skipped in that case, and
       ' on success it replaces BaseType with the driver reported by MDB.
-      BaseType = GBasic.GDeclaration.EDBDriverType.EDBAccess
+      BaseType = GBasic.GDeclaration.EDBDriverType.EAccess
       DSN = Sdsn
 
       If Init Then
         Init = ConnectDB()
         If Not Init Then
-          UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage((GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EDatabaseKo) & " GFreeTime.mdb"), Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
+          UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage((GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMDatabase) & " GFreeTime.mdb"), Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
         End If
       End If
 
@@ -143,7 +143,7 @@ Public Class GGFreeTime
   End Function
 
   Public Overrides Function GetCardType() As GData.GDeclaration.ECardType
-    GetCardType = GData.GDeclaration.ECardType.EGFreeTimeCard
+    GetCardType = GData.GDeclaration.ECardType.EGDCFreeTimeCard
   End Function
 
   Public Overrides Function GetCardTypeName() As String
@@ -157,6 +157,14 @@ Public Class GGFreeTime
     If Not IsCardTypeValid Then
       UpgradeSupport.GBasicGBGlobal_definst.GB.Error.Init(GGlobal.MMessage, ELabel.EInvalidCardType, 1, GBasic.GDeclaration.EErrorLevel.EError, "", "", "CardType=" & CardType, "", 0, "")
     End If
+  End Function
+
+  Public Overrides Function FindManagementModel(ByVal CompanyCode As String, ByVal CardType As GData.GDeclaration.ECardType, ByVal Code As String, ByRef ManagementModel As GBCard.GCardManagementModel) As Boolean
+    FindManagementModel = MManagementModel.FindManagementModel(New GBasic.GBString(CompanyCode), CardType, New GBasic.GBString(Code), ManagementModel)
+  End Function
+
+  Public Overrides Function GetAllManagementModel(ByVal companycode As String, ByVal CardType As GData.GDeclaration.ECardType, ByRef ManagementModels As Collection) As Boolean
+    GetAllManagementModel = MManagementModel.GetAllManagementModel(New GBasic.GBString(companycode), CardType, ManagementModels)
   End Function
 
   Public Overrides Sub PrintAllManagementModels(ByVal paramCompany As String, ByVal ParamType As String)

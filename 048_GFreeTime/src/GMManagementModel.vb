@@ -35,8 +35,8 @@ Public Class GMManagementModel
 		' The print header shows the message text followed by the current date and time.
 		Report.FFormulas(EReport.EREdit) = "FRHNow='" & GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(1, 0)) & " " & Now & "'"
 		
-		Report.FFormulas(1) = "FYes='" & GBasicGBGlobal_definst.GB.VBtoCR(GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGDYes))) & "'"
-		Report.FFormulas(2) = "FNo='" & GBasicGBGlobal_definst.GB.VBtoCR(GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGDNo))) & "'"
+		Report.FFormulas(1) = "FYes='" & GBasicGBGlobal_definst.GB.VBtoCR(GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGlobalYes))) & "'"
+		Report.FFormulas(2) = "FNo='" & GBasicGBGlobal_definst.GB.VBtoCR(GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGlobalNo))) & "'"
 		Report.FFormulas(3) = "FGH1FirstTicket='" & GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(1, 1)) & "'"
 		Report.FFormulas(4) = "FGH1Insurance='" & GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(1, 2)) & "'"
 		Report.FFormulas(5) = "FGH1Privilege='" & GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(1, 3)) & "'"

@@ -36,7 +36,7 @@ Public Class GManagementModel 'Dans cette classe on ne doit contenir que ce qui 
 
   Private Sub Class_Initialize_Renamed()
     CompanyCode.Value = ""
-    CardType = GData.GDeclaration.ECardType.EGFreeTimeCard
+    CardType = GData.GDeclaration.ECardType.EGDCFreeTimeCard
 
     Code.Value = ""
     Label.Value = ""
@@ -133,10 +133,10 @@ Public Class GManagementModel 'Dans cette classe on ne doit contenir que ce qui 
     Dim mdiModel As New mdiManagementModel
     With mdiModel
       ' Every mode except read-only opens the dialog for editing.
-      .Create = (mode <> GBCard.GCardManagementModel.EShowModel.EReadonly)
-      .CreateFrom = (mode = GBCard.GCardManagementModel.EShowModel.EMOCreateFrom)
+      .Create = (mode <> GBCard.GCardManagementModel.EShowModel.ShowExisting)
+      .CreateFrom = (mode = GBCard.GCardManagementModel.EShowModel.ShowCreateFrom)
       ' A new model takes its company from the cashier before the dialog opens.
-      If mode = GBCard.GCardManagementModel.EShowModel.EMOAddNew Then
+      If mode = GBCard.GCardManagementModel.EShowModel.ShowNew Then
         CompanyCode = Cashier.CompanyCode
       End If
       .Cashier = Cashier

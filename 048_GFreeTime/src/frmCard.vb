@@ -190,7 +190,7 @@ Friend Class frmCard
         cmdAddOnNight.Text = MMessage.FindMessage(3, EfrmCard.EcmdAddOnNight)
         cmdRepayment.Text = MMessage.FindMessage(3, IIf(ParamShow.RepayGuaranteeMode, EfrmCard.EcmdRepayGuatantee, EfrmCard.EcmdRepayment))
 
-        cmdCancel.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.Elngcancel)
+        cmdCancel.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECancel)
         cmdTransfer.Text = MMessage.FindMessage(3, EfrmCard.EcmdTransfer)
         cmdNewRead.Text = MMessage.FindMessage(3, EfrmCard.EcmdNewRead)
         cmdConso.Text = MMessage.FindMessage(3, EfrmCard.EcmdConso)

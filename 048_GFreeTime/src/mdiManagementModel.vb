@@ -149,7 +149,7 @@ Friend Class mdiManagementModel
 		' The question is asked only when Cancel was pressed on a modified form, and answering No
 		' keeps the form open. A successful OK clears Modify before closing, so it never asks.
 		If (Modify And Cal) Then 'Uniquement si demandé par le client
-			retour = GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.EQuestionYesNo)
+			retour = GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.QuestionDiscardChanges)
 			If retour = MsgBoxResult.No Then
 				e.Cancel = True
 			Else
@@ -179,8 +179,8 @@ Friend Class mdiManagementModel
 			Text = GGlobal.MMessage.FindMessage(2, ELabel.ETitle) & " " & ManagementModel.Code.Value
 		End If
 		fraId.Text = GGlobal.MMessage.FindMessage(2, ELabel.EfraId)
-		lblCode.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGCode)
-		lblLabel.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGLabel)
+		lblCode.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECode)
+		lblLabel.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ELabel)
 		lblPG.Text = GGlobal.MMessage.FindMessage(2, ELabel.ElblPG)
 		lblPGContract.Text = GGlobal.MMessage.FindMessage(2, ELabel.ElblPGContract)
 		chkInsurance.Text = GGlobal.MMessage.FindMessage(2, ELabel.EchkInsurance)
@@ -199,10 +199,10 @@ Friend Class mdiManagementModel
 		SSTab1.TabPages.Item(TABPG).Text = GGlobal.MMessage.FindMessage(2, ELabel.ETab0)
 		SSTab1.TabPages.Item(TABCREATE).Text = GGlobal.MMessage.FindMessage(2, ELabel.ETab1)
 		SSTab1.TabPages.Item(TABSPECIALOP).Text = GGlobal.MMessage.FindMessage(2, ELabel.ETab2)
-		ToolTip1.SetToolTip(cmdAddPG, UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGAdd)))
-		ToolTip1.SetToolTip(cmdDeletePG, UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGDelete)))
-		cmdOK.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGOK)
-		cmdCancel.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGCancel)
+		ToolTip1.SetToolTip(cmdAddPG, UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EAdd)))
+		ToolTip1.SetToolTip(cmdDeletePG, UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EDelete)))
+		cmdOK.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EOK)
+		cmdCancel.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECancel)
 	End Sub
 	
 	Private Sub cmdOK_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOK.Click
@@ -276,9 +276,9 @@ Friend Class mdiManagementModel
 			MaModel = Nothing
 			If result Then
 				If Create Then
-					result = ManagementModel.AddNew
+					result = ManagementModel.AddNew(False)
 				Else
-					result = ManagementModel.Update
+					result = ManagementModel.Update(False)
 				End If
 			End If
 			
@@ -702,7 +702,7 @@ Friend Class mdiManagementModel
 		' Any runtime error jumps to feh and ends the handler without a message.
 		On Error GoTo feh
 		Dim checked As Boolean
-		retour = GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.EInfoYesNoCancel)
+		retour = GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.EDeleteConfirm)
 		If retour = MsgBoxResult.Yes Then
 			Modify = True
 			checked = lstPGContract.GetItemChecked(lstPGContract.SelectedIndex)

@@ -450,7 +450,7 @@ Imports VB = Microsoft.VisualBasic
 		End If
 		
 		If Not bSuccess Then
-			GBCard.GCardComponent.Error.Init(GGlobal.MMessage, 0, 0, GBasic.GDeclaration.EErrorLevel.CErrorCanContinue, "GMClient", "FindFirstAgeSectionModel", "", "", 0, "")
+			GBCard.GCardComponent.Error.Init(GGlobal.MMessage, 0, 0, GBasic.GDeclaration.EErrorLevel.EErrorWarning, "GMClient", "FindFirstAgeSectionModel", "", "", 0, "")
 		End If
 		
 		FindFirstAgeSectionModel = bSuccess
@@ -651,7 +651,7 @@ Imports VB = Microsoft.VisualBasic
 		If diffMonths > 0 Then
 			nbSS += 1
 		ElseIf diffMonths = 0 Then
-			Dim diffDays As Integer = Day(StartValidityDate.Value) - Day(BirthDate.Value)
+			Dim diffDays As Integer = VB.Day(StartValidityDate.Value) - VB.Day(BirthDate.Value)
 			If diffDays >= 0 Then
 				nbSS += 1
 			End If

@@ -225,10 +225,10 @@ Public Class GManagementModel
 
         frm = New mdiManagementModel()
         ' Both create modes set Create; only ESMShow opens the form with Create False.
-        frm.Create = (mode <> EShowModel.ESMShow)
-        frm.CreateFrom = (mode = EShowModel.ESMCreateFrom)
+        frm.Create = (mode <> EShowModel.ShowExisting)
+        frm.CreateFrom = (mode = EShowModel.ShowCreateFrom)
         ' A plain create takes the cashier's company. Create-from keeps this model's company code.
-        If mode = EShowModel.ESMCreate Then
+        If mode = EShowModel.ShowNew Then
             CompanyCode = Cashier.CompanyCode
         End If
         frm.Cashier = Cashier

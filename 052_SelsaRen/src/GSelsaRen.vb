@@ -59,14 +59,14 @@ Public Class GSelsaRen
             ' labels used later depend on it.
             Init = Config.ReadString("Database", "Message", "", db, False)
             If Init = False Then
-                GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.Init) & " SelsaRen.ini", [GetType].Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
+                GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMInitComponent) & " SelsaRen.ini", [GetType].Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
             End If
 
             'INITIALISATION VOCABULARY
             If Init = True Then
                 Init = MMessage.Init(GBasicGBGlobal_definst.GB.G7Path & "\" & db)
                 If Init = False Then
-                    GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.Vocabulary) & " SelsaRen", [GetType].Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
+                    GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMMessage) & " SelsaRen", [GetType].Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
                 End If
             End If
         End If
@@ -76,7 +76,7 @@ Public Class GSelsaRen
             ' Database/SELSAREN gives the data source name used by ConnectDB.
             Init = Config.ReadString("Database", "SELSAREN", "", DSN, False)
             If Init = False Then
-                GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.Init) & " SelsaRen.ini", [GetType].Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
+                GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMInitComponent) & " SelsaRen.ini", [GetType].Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
             End If
             ' Stored before the connect step because ConnectDB reads Me.DSN.
             Me.DSN = DSN
@@ -85,7 +85,7 @@ Public Class GSelsaRen
             If Init = True Then
                 Init = ConnectDB()
                 If Init = False Then
-                    GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.Init) & " SelsaRen.mdb", [GetType].Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
+                    GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMInitComponent) & " SelsaRen.mdb", [GetType].Name, System.Reflection.MethodBase.GetCurrentMethod.Name, "")
                 End If
             End If
         End If
@@ -153,7 +153,7 @@ Public Class GSelsaRen
         ' and returns False.
         IsCardTypeValid = CardType = GetCardType()
         If IsCardTypeValid = False Then
-            GBasicGBGlobal_definst.GB.Error.Init(MMessage, GDeclaration.ESelsaRenDomain.EGSTGMLCardType, GDeclaration.ECardTypeMessages.ECTMInvalidCardType, GBasic.GDeclaration.EErrorLevel.EEL_Error, "", "", "CardType=" & CardType, "", 0, "")
+            GBasicGBGlobal_definst.GB.Error.Init(MMessage, GDeclaration.ESelsaRenDomain.EGSTGMLCardType, GDeclaration.ECardTypeMessages.ECTMInvalidCardType, GBasic.GDeclaration.EErrorLevel.EError, "", "", "CardType=" & CardType, "", 0, "")
         End If
     End Function
 
@@ -189,6 +189,17 @@ Public Class GSelsaRen
         gfrm = Nothing
         ShowCreate = True
 
+    End Function
+
+    Public Overrides Function FindManagementModel(ByVal CompanyCode As String, ByVal CardType As GData.GDeclaration.ECardType, ByVal Code As String, ByRef ManagementModel As GBCard.GCardManagementModel) As Boolean
+        Dim Model As GManagementModel = Nothing
+        FindManagementModel = GGlobal.MManagementModel.FindManagementModel(New GBasic.GBString(CompanyCode), CardType, New GBasic.GBString(Code), Model)
+        If FindManagementModel Then ManagementModel = Model
+    End Function
+
+    Public Overrides Function GetAllManagementModel(ByVal companycode As String, ByVal CardType As GData.GDeclaration.ECardType, ByRef ManagementModels As Collection) As Boolean
+        If ManagementModels Is Nothing Then ManagementModels = New Collection
+        GetAllManagementModel = GGlobal.MManagementModel.GetAllManagementModel(New GBasic.GBString(companycode), CardType, ManagementModels)
     End Function
 
 #If mdlSelsaRen = 0 Then

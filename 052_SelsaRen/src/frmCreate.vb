@@ -168,7 +168,7 @@ Friend Class frmCreate
     Private Sub LoadMessage()
         '-----------------------------------------------------------------------------
         With Me
-            .cmdCancel.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGGUID_cmdCancel)
+            .cmdCancel.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECancel)
             .Text = GGlobal.MMessage.FindMessage(5, EfrmCreate.ETitle)
             .cmdStart.Text = GGlobal.MMessage.FindMessage(5, EfrmCreate.EcmdStart)
             .lblFirstNumber.Text = GGlobal.MMessage.FindMessage(5, EfrmCreate.ElblFirstNumber)

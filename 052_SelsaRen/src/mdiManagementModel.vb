@@ -116,10 +116,10 @@ Friend Class mdiManagementModel
 		' Create inserts the model. An existing model is updated and then has all its stored
 		' sections removed, so the loop below re-adds the full current list.
 		If Create Then
-			If Not ManagementModel.AddNew() Then GoTo PB_Error
+			If Not ManagementModel.AddNew(False) Then GoTo PB_Error
 		Else
-			If Not ManagementModel.Update() Then GoTo PB_Error
-			If Not ManagementModel.DeleteAllAgeSectionModel() Then GoTo PB_Error
+			If Not ManagementModel.Update(False) Then GoTo PB_Error
+			If Not ManagementModel.DeleteAllAgeSectionModel(False) Then GoTo PB_Error
 		End If
 		
 		' Each section takes its company, card type and code from the model right before AddNew.
@@ -131,7 +131,7 @@ Friend Class mdiManagementModel
 				.Code.Value = ManagementModel.Code.Value
 				.PriceGroup_CompanyCode.Value = ManagementModel.CompanyCode.Value
 				.CustomerType_CompanyCode.Value = ManagementModel.CompanyCode.Value
-				If .AddNew() = False Then GoTo PB_Error
+				If .AddNew(False) = False Then GoTo PB_Error
 			End With
 		Next A
 		
@@ -230,7 +230,7 @@ PB_Error:
 		' Cal is set only by Cancel, so the confirmation appears only when cancelling after a
 		' change. Answering No keeps the dialog open.
 		If Modify And Cal Then
-			Y = GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.TBMessageYesNo)
+			Y = GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.QuestionDiscardChanges)
 			If Y = MsgBoxResult.No Then
 				e.Cancel = True
 			End If

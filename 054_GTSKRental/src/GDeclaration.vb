@@ -36,3 +36,19 @@ Module GDeclaration
 
 
 End Module
+
+''' <summary>
+''' Messages of the server's own texts (message file [Database] Message of GTSKRental.ini): the
+''' object is the message domain, after the EUIRentalDomain ones, and the context its number.
+''' </summary>
+Module Messages
+    Public Enum mObjects
+        EKey = 2 ' a server's serial port
+        EUnknownStatus = 3 ' an article status missing from the status list
+    End Enum
+
+    Public Enum mContexts
+        ENoComment = 0
+        ECarriageField = 1 ' the port is open
+    End Enum
+End Module

@@ -3,7 +3,7 @@ Module UpgradeSupport
     ''' All instances are built together, in this order, on first module use; one failing
     ''' constructor makes every field here unusable.
     ''' </summary>
-    Friend GWGCSGlobal_definst As New CardSystemAccessor
+    Friend GWGCSGlobal_definst As New GWGCSGlobal
     Friend GBasicGBGlobal_definst As New GBasic.GBGlobal
     Friend GDataGDGlobal_definst As New GData.GDGlobal
     Friend GUIGUIGlobal_definst As New GUI.GUIGlobal

@@ -48,10 +48,10 @@ Public Class GValteDor
                 ' The path is built even when the ini read failed. It is used only when bRet is
                 ' still True.
                 MDataBaseName = GBasicGBGlobal_definst.GB.G7Path & "\" & MDataBaseName
-                If Not bRet Then GBasicGBGlobal_definst.GB.ErrorInitMessage(MessageForInit(EInitMessages.InitError) & " ValteDor.ini", Me.GetType.Name, MethodBase.GetCurrentMethod.Name, "")
+                If Not bRet Then GBasicGBGlobal_definst.GB.ErrorInitMessage(MessageForInit(EInitMessages.EIMInitComponent) & " ValteDor.ini", Me.GetType.Name, MethodBase.GetCurrentMethod.Name, "")
                 If bRet Then
                     bRet = MMessage.Init(MDataBaseName)
-                    If Not bRet Then GBasicGBGlobal_definst.GB.ErrorInitMessage(MessageForInit(EInitMessages.NoDatabase) & " ValteDor", Me.GetType.Name, MethodBase.GetCurrentMethod.Name, "")
+                    If Not bRet Then GBasicGBGlobal_definst.GB.ErrorInitMessage(MessageForInit(EInitMessages.EIMDatabase) & " ValteDor", Me.GetType.Name, MethodBase.GetCurrentMethod.Name, "")
                 End If
             End If
             InitOk = True
@@ -65,7 +65,7 @@ Public Class GValteDor
     ''' </summary>
     Sub ShowAllocateCard(ByRef frm As Object, ByRef CardSystem As GGCardSystem.GDeclaration.ECardSystem, ByRef NumBadges As Collection, ByRef Mode As GDeclaration.EWindowMode, ByRef NumCard As GBasic.GBString)
         Select Case CardSystem
-            Case GGCardSystem.GDeclaration.ECardSystem.gCSLG7BC
+            Case GGCardSystem.GDeclaration.ECardSystem.ECSLoyaltyG7Barcode
                 With New frmAllocateLG7BC()
                     .frmMain = CType(frm, Form)
                     .WindowMode = Mode
@@ -75,7 +75,7 @@ Public Class GValteDor
                     NumCard.Value = .NumCard.Value
                 End With
 
-            Case GGCardSystem.GDeclaration.ECardSystem.gCSLG7KD
+            Case GGCardSystem.GDeclaration.ECardSystem.ECSLoyaltyG7Keycard
                 With New frmAllocateLG7KD()
                     .frmMain = CType(frm, Form)
                     .NumBadges = NumBadges
@@ -117,7 +117,7 @@ Public Class GValteDor
     ''' CardSystem is Nothing and the result is False when the list cannot be built or nothing was
     ''' chosen.
     ''' </summary>
-    Function ChooseCardSystem(ByRef FilterCardType As GBInteger, ByRef FilterJob As GBInteger, ByRef FilterWithReader As GBBoolean, ByRef CardSystem As GGCardSystem.GCardSystem, Optional ByVal DefaultCardSystemCode As GGCardSystem.GDeclaration.ECardSystem = 0) As Boolean
+    Function ChooseCardSystem(ByRef FilterCardType As GBInteger, Optional ByRef FilterJob As GBInteger = Nothing, Optional ByRef FilterWithReader As GBBoolean = Nothing, Optional ByRef CardSystem As GGCardSystem.GCardSystem = Nothing, Optional ByVal DefaultCardSystemCode As GGCardSystem.GDeclaration.ECardSystem = 0) As Boolean
         Dim IRefSelected As New GBInteger()
         Dim CardSystemList As GGCardSystem.GCollectionGCardSystem = Nothing
 
@@ -148,10 +148,10 @@ Public Class GValteDor
 
 End Class
 
-Public Class CardSystemAccessor
-    Public ReadOnly Property CardSystem() As GValteDor
+Public Class GWGCSGlobal
+    Public ReadOnly Property GWGCS() As GValteDor
         Get
-            CardSystem = CardSystemService
+            GWGCS = CardSystemService
         End Get
     End Property
 End Class

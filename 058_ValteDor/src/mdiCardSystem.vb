@@ -78,8 +78,8 @@ Friend Class mdiCardSystem
 		lblDefaultEndValidity.Text = GGlobal.MMessage.FindMessage(3, EmdiCardGroup.ElblDefaultEndValidity)
 		chkWriteClientId.Text = GGlobal.MMessage.FindMessage(3, EmdiCardGroup.EchkWriteClientId)
 		
-		cmdOK.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.msGOK)
-		cmdClose.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.msGClose)
+		cmdOK.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EOK)
+		cmdClose.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EClose)
 	End Sub
 	
 	
@@ -138,7 +138,7 @@ Friend Class mdiCardSystem
 		cmdClose.Anchor = System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left
 		
 		' Size of frame
-		LoyaltyCard = (CardSystem.GetJob = ECardSystemJob.CSCreditCard)
+		LoyaltyCard = (CardSystem.GetJob = ECardSystemJob.ECSJLoyalty)
 		fraLoyalty.Visible = LoyaltyCard
 		'UPGRADE_WARNING: Couldn't resolve default property of object CardSystem.IsNumberingKeyCard(). Click for more: 'ms-help://MS.VSCC.3.0/commoner/redir/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 		chkWriteClientId.Visible = CardSystem.IsNumberingKeyCard
@@ -174,7 +174,7 @@ Friend Class mdiCardSystem
         If (modify And AllowUpd) Then
             'Save before leave ?
             'UPGRADE_WARNING: Couldn't resolve default property of object GMessageBox.Display(). Click for more: 'ms-help://MS.VSCC.3.0/commoner/redir/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-            Response = GMessageBox.Display(ETypeMessageBox.EMYesNoQuestion)
+            Response = GMessageBox.Display(ETypeMessageBox.QuestionDiscardChanges)
             If Response = MsgBoxResult.No Then
                 e.Cancel = True
             Else

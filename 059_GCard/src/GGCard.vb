@@ -38,7 +38,7 @@ Public Class GGCard
             If GGlobal.MDB IsNot Nothing Then
                 BaseType = GGlobal.MDB.BaseType
             Else
-                BaseType = GBasic.GDeclaration.EDBDriverType.EGDBDriverODBC
+                BaseType = GBasic.GDeclaration.EDBDriverType.EODBC
             End If
         End Get
     End Property
@@ -76,26 +76,26 @@ Public Class GGCard
 
             If Result Then
                 ' Must come before any ReadString below.
-                GGlobal.Config.Init(UpgradeSupport.GBasicGBGlobal_definst.GB.GPath & "\ini\GCard.ini")
+                GGlobal.Config.Init(UpgradeSupport.GBasicGBGlobal_definst.GB.GPath & "\INI\GCard.ini")
             End If
             If Result Then
                 ' PathFile is reused. It first holds the message file, relative to G7Path, and
                 ' then the database name.
                 Result = GGlobal.Config.ReadString("Database", "Message", "", PathFile, False)
                 If Not Result Then
-                    UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.EIMIniFine) & " GCard.ini", Me.GetType().Name, System.Reflection.MethodInfo.GetCurrentMethod().Name, "")
+                    UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.EIMFile) & " GCard.ini", Me.GetType().Name, System.Reflection.MethodInfo.GetCurrentMethod().Name, "")
                 End If
                 If Result Then
                     Result = GGlobal.MMessage.Init(UpgradeSupport.GBasicGBGlobal_definst.GB.G7Path & "\" & PathFile)
                     If Not Result Then
-                        UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.EIMMessageFine) & " GCard", Me.GetType().Name, System.Reflection.MethodInfo.GetCurrentMethod().Name, "")
+                        UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.EIMMessage) & " GCard", Me.GetType().Name, System.Reflection.MethodInfo.GetCurrentMethod().Name, "")
                     End If
                 End If
             End If
             If Result Then
                 Result = GGlobal.Config.ReadString("Database", "GCard", "", PathFile, False)
                 If Not Result Then
-                    UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.EIMIniFine) & " GCard.ini", Me.GetType().Name, System.Reflection.MethodInfo.GetCurrentMethod().Name, "")
+                    UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.EIMFile) & " GCard.ini", Me.GetType().Name, System.Reflection.MethodInfo.GetCurrentMethod().Name, "")
                 End If
                 ' Copied before Result is checked, so DSN holds whatever the read left in
                 ' PathFile.
@@ -103,7 +103,7 @@ Public Class GGCard
                 If Result Then
                     Result = ConnectDB()
                     If Not Result Then
-                        UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.EIMIniFine) & " GCard.mdb", Me.GetType().Name, System.Reflection.MethodInfo.GetCurrentMethod().Name, "")
+                        UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.EIMFile) & " GCard.mdb", Me.GetType().Name, System.Reflection.MethodInfo.GetCurrentMethod().Name, "")
                     End If
                 End If
             End If
@@ -170,7 +170,7 @@ Public Class GGCard
 
                 ' Components are initialised only after all allowed types have been added.
                 For Each CardComponent In CardComponents
-                    CardComponent.Init()
+                    If CardComponent IsNot Nothing Then CardComponent.Init()
                 Next
             End If
         End If
@@ -189,7 +189,7 @@ Public Class GGCard
         Exit Function
 
 Error_Renamed:
-        GGlobal.GCI.Error.InitWithString("Type de contrat non reconnu", GBasic.GDeclaration.EErrorLevel.EELError, GetType(GGCard).Name, System.Reflection.MethodInfo.GetCurrentMethod().Name, "CardType=" & CardType, "", 0, "")
+        GGlobal.GCI.Error.InitWithString("Type de contrat non reconnu", GBasic.GDeclaration.EErrorLevel.EError, GetType(GGCard).Name, System.Reflection.MethodInfo.GetCurrentMethod().Name, "CardType=" & CardType, "", 0, "")
         GetCardComponent = Nothing
 
     End Function
@@ -275,7 +275,7 @@ Error_Renamed:
         ' it stay connected.
         For Each CardComponent In CardComponents
             If Not CardComponent.ConnectDB() Then
-                GGlobal.GCI.Error.InitWithString("Connection echouée", GBasic.GDeclaration.EErrorLevel.EELFatal, GetType(GGCard).Name, System.Reflection.MethodInfo.GetCurrentMethod().Name, "", "", 0, "")
+                GGlobal.GCI.Error.InitWithString("Connection echouée", GBasic.GDeclaration.EErrorLevel.EErrorFatal, GetType(GGCard).Name, System.Reflection.MethodInfo.GetCurrentMethod().Name, "", "", 0, "")
                 ConnectAllCardComponents = False
                 Exit Function
             End If
@@ -354,7 +354,7 @@ Error_Renamed:
             Config = GGlobal.Config
         Else
             Config = New GBasic.GConfig
-            Config.Init(UpgradeSupport.GBasicGBGlobal_definst.GB.GPath & "\ini\GCard.ini")
+            Config.Init(UpgradeSupport.GBasicGBGlobal_definst.GB.GPath & "\INI\GCard.ini")
         End If
 
         Result = Config.ReadSection("MoreInfo", Count, SectionList, KeyList)
@@ -454,7 +454,7 @@ Error_Renamed:
         ' code.
         Dim PrintSupport As GPrintSupport = GPrintSupport.FindValidPrintSupport(Client.CompanyCode.Value, CardSystem.ViewSupportCode.Value, 0)
         If PrintSupport Is Nothing Then
-            GCI.Error.Init(GGlobal.MMessage, 2, 0, GBasic.GDeclaration.EErrorLevel.EELError, "GMLoyaltyCard", "GetGuarenteeTicket", "", "", 0, "")
+            GCI.Error.Init(GGlobal.MMessage, 2, 0, GBasic.GDeclaration.EErrorLevel.EError, "GMLoyaltyCard", "GetGuarenteeTicket", "", "", 0, "")
             Return Nothing
         End If
 

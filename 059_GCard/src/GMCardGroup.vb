@@ -375,7 +375,7 @@ Friend Class GMCardGroup
         '   ****  Carte Valide  ****
         If CardGroup.Valid.Value = False Then
             mStat = False
-            GCI.Error.Init(MMessage, 0, Error_.EFindCardGroupWithCard_Valid, GBasic.GDeclaration.EErrorLevel.EErrorLevelError, "GMCardGroup", "FindCardGroupWithCard")
+            GCI.Error.Init(MMessage, 0, Error_.EFindCardGroupWithCard_Valid, GBasic.GDeclaration.EErrorLevel.EError, "GMCardGroup", "FindCardGroupWithCard")
         End If
         ' ****  Periodicite  ****
         If mStat And CardGroup.Calendar_Code.Value <> "" Then
@@ -391,7 +391,7 @@ Friend Class GMCardGroup
                 mStat = True
             Else
                 mStat = False
-                GCI.Error.Init(MMessage, 0, Error_.EFindCardGroupWithCard_Date, GBasic.GDeclaration.EErrorLevel.EErrorLevelError, "GMCardGroup", "FindCardGroupWithCard", mDate.Value)
+                GCI.Error.Init(MMessage, 0, Error_.EFindCardGroupWithCard_Date, GBasic.GDeclaration.EErrorLevel.EError, "GMCardGroup", "FindCardGroupWithCard", mDate.Value)
             End If
             If Not (mRst Is Nothing) Then Call mRst.Close()
             mRst = Nothing
@@ -412,7 +412,7 @@ Friend Class GMCardGroup
                 mStat = True
             Else
                 mStat = False
-                GCI.Error.Init(MMessage, 0, Error_.EFindCardGroupWithCard_CashDeskModel, GBasic.GDeclaration.EErrorLevel.EErrorLevelError, "GMCardGroup", "FindCardGroupWithCard", CashDeskModel_Code.Value)
+                GCI.Error.Init(MMessage, 0, Error_.EFindCardGroupWithCard_CashDeskModel, GBasic.GDeclaration.EErrorLevel.EError, "GMCardGroup", "FindCardGroupWithCard", CashDeskModel_Code.Value)
             End If
             If Not (mRst Is Nothing) Then Call mRst.Close()
             mRst = Nothing
@@ -431,7 +431,7 @@ Friend Class GMCardGroup
                 mStat = True
             Else
                 mStat = False
-                GCI.Error.Init(MMessage, 0, Error_.EFindCardGroupWithCard_CashDesk, GBasic.GDeclaration.EErrorLevel.EErrorLevelError, "GMCardGroup", "FindCardGroupWithCard", CashDesk_Code.Value)
+                GCI.Error.Init(MMessage, 0, Error_.EFindCardGroupWithCard_CashDesk, GBasic.GDeclaration.EErrorLevel.EError, "GMCardGroup", "FindCardGroupWithCard", CashDesk_Code.Value)
             End If
             If Not (mRst Is Nothing) Then Call mRst.Close()
         End If
@@ -445,8 +445,8 @@ Friend Class GMCardGroup
             If Not mStat Then
                 ' Tempo*******************
                 If Card.CardType = 5 Then
-                    DirectCast(Card, GTempo.GType).Avoir = 0
-                    With DirectCast(ManagementModel, GTempo.GManagementModel)
+                    CObj(Card).Avoir = 0
+                    With CObj(ManagementModel)
                         ' When ReturnInvalidCard is set, the model's NewDateEnd is used; otherwise
                         ' the end date from the global configuration applies.
                         If .ReturnInvalidCard.Value = True Then
@@ -486,10 +486,10 @@ Friend Class GMCardGroup
         Dim CardNumber As New GBasic.GBString
         Dim SafeCardNumber As String
         mStat = False
-        AllowCardGroupType0 = CardSystem.IsCardGroupNumberingTypeAllowed(GGCardSystem.GDeclaration.ENumberingType.NUM_TYPE_ENUMERATION)
-        AllowCardGroupType1 = CardSystem.IsCardGroupNumberingTypeAllowed(GGCardSystem.GDeclaration.ENumberingType.NUM_TYPE_INTERVAL)
+        AllowCardGroupType0 = CardSystem.IsCardGroupNumberingTypeAllowed(GGCardSystem.GDeclaration.ENumberingType.ENTEnumeration)
+        AllowCardGroupType1 = CardSystem.IsCardGroupNumberingTypeAllowed(GGCardSystem.GDeclaration.ENumberingType.ENTInterval)
         OwnerCompanyCode.Value = Card.OwnerCompanyCode
-        If CardSystem.Code = GGCardSystem.GDeclaration.ECardSystem.CARDSYSTEM_MAG Then
+        If CardSystem.Code = GGCardSystem.GDeclaration.ECardSystem.ECSG7MagCard Then
             ' Only the list lookups use this padded form. For example, "123" becomes "000123",
             ' while numbers of six or more digits are unchanged. Range lookups use the number as
             ' the card holds it.
@@ -715,7 +715,7 @@ Friend Class GMCardGroup
         mStat = MDB.ExecuteQueryWithResult(mssql, mRst, mCount)
         If mStat Then
             mStat = (mCount = 0)
-            If Not mStat Then GCI.Error.Init(MMessage, 0, Error_.EInvalidEnumeration, GBasic.GDeclaration.EErrorLevel.EErrorLevelError, "GMCardGroup", "IsEnumerationValid", mRst.rdoColumns("CardNumber").Value)
+            If Not mStat Then GCI.Error.Init(MMessage, 0, Error_.EInvalidEnumeration, GBasic.GDeclaration.EErrorLevel.EError, "GMCardGroup", "IsEnumerationValid", mRst.rdoColumns("CardNumber").Value)
         End If
         CardSystem.Find(CardGroup.CompanyCode, CardGroup.CardSystem_Code)
         ' The range check runs only when the duplicate check passed and the card system is not
@@ -745,7 +745,7 @@ Friend Class GMCardGroup
                 mStat = (mCount = 0)
                 If Not mStat Then
                     mssql = Trim(mRst.rdoColumns("Label").Value) & " [" & mRst.rdoColumns("FirstCardNumber").Value & "," & mRst.rdoColumns("LastCardNumber").Value & "]"
-                    GCI.Error.Init(MMessage, 0, Error_.EChevauchement, GBasic.GDeclaration.EErrorLevel.EErrorLevelError, "", "", mssql)
+                    GCI.Error.Init(MMessage, 0, Error_.EChevauchement, GBasic.GDeclaration.EErrorLevel.EError, "", "", mssql)
                 End If
             End If
         End If
@@ -797,7 +797,7 @@ Friend Class GMCardGroup
             mStat = (mCount = 0)
             If Not mStat Then
                 mssql = Trim(mRst.rdoColumns("Label").Value) & " [" & mRst.rdoColumns("FirstCardNumber").Value & "," & mRst.rdoColumns("LastCardNumber").Value & "]"
-                GCI.Error.Init(MMessage, 0, Error_.EChevauchement, GBasic.GDeclaration.EErrorLevel.EErrorLevelError, "", "", mssql)
+                GCI.Error.Init(MMessage, 0, Error_.EChevauchement, GBasic.GDeclaration.EErrorLevel.EError, "", "", mssql)
             End If
         End If
         If mStat Then
@@ -825,7 +825,7 @@ Friend Class GMCardGroup
             mStat = (mCount = 0)
             If Not mStat Then
                 mssql = Trim(mRst.rdoColumns("Label").Value) & " [" & mRst.rdoColumns("CardNumber").Value & "]"
-                GCI.Error.Init(MMessage, 0, Error_.EChevauchement, GBasic.GDeclaration.EErrorLevel.EErrorLevelError, "", "", mssql)
+                GCI.Error.Init(MMessage, 0, Error_.EChevauchement, GBasic.GDeclaration.EErrorLevel.EError, "", "", mssql)
             End If
         End If
         If Not (mRst Is Nothing) Then mRst.Close()

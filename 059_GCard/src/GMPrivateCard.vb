@@ -114,8 +114,8 @@ Public Class GMPrivateCard
         End If
         ' Temposki cards are refused here and Handled stays False. This branch has no GoTo, so it
         ' falls through to the exit block.
-        If Card.CardType = ECardType.ETemposkiCard Then
-            GCI.Error.Init(MMessage, 1, Error_Renamed.ENotMonetique, EErrorLevel.EErrorLevel1, "GMCard", "ShowMonetiqueCard")
+        If Card.CardType = ECardType.EGDCSkiTimeCard Then
+            GCI.Error.Init(MMessage, 1, Error_Renamed.ENotMonetique, EErrorLevel.EErrorWarning, "GMCard", "ShowMonetiqueCard")
         Else
             ' On an existing transaction only card types 0, 3 and 4 are accepted. Any other type
             ' ends the call unhandled.
@@ -123,7 +123,7 @@ Public Class GMPrivateCard
                 Select Case Card.CardType
                     Case 0, 3, 4
                     Case Else
-                        GCI.Error.Init(MMessage, 1, Error_Renamed.ETypeNotAllowNow, EErrorLevel.EErrorLevel1, "GMCard", "ShowMonetiqueCard")
+                        GCI.Error.Init(MMessage, 1, Error_Renamed.ETypeNotAllowNow, EErrorLevel.EErrorWarning, "GMCard", "ShowMonetiqueCard")
                         GoTo JumpOutOfShowMonetiqueCard
                 End Select
             End If
@@ -131,7 +131,7 @@ Public Class GMPrivateCard
             ' and cash desk before its model is loaded.
             If MCardGroup.FindCardGroupWithCard(Cashier.CompanyCode, CardSystem, Card, CardGroup) Then
                 If CardGroup.CardGroupType <> GDeclaration.ECardGroupType.ECGTAllowed Then
-                    GCI.Error.Init(MMessage, 1, Error_Renamed.EReadCardForbidden, EErrorLevel.EErrorLevel1, "GMCard", "ShowMonetiqueCard")
+                    GCI.Error.Init(MMessage, 1, Error_Renamed.EReadCardForbidden, EErrorLevel.EErrorWarning, "GMCard", "ShowMonetiqueCard")
                     GoTo JumpOutOfShowMonetiqueCard
                 Else
                     If Not CardGroup.IsEnabled(Card, DateVal, CashDeskCode, CashDeskModelCode) Then
@@ -159,7 +159,7 @@ Public Class GMPrivateCard
                     CardGroup.FindManagementModel(ManagementModel)
                 End If
                 If ManagementModel Is Nothing Then
-                    GCI.Error.Init(MMessage, 1, Error_Renamed.EReadCardUnknown, EErrorLevel.EErrorLevel1, "GMCard", "ShowMonetiqueCard")
+                    GCI.Error.Init(MMessage, 1, Error_Renamed.EReadCardUnknown, EErrorLevel.EErrorWarning, "GMCard", "ShowMonetiqueCard")
                     GoTo JumpOutOfShowMonetiqueCard
                 End If
             End If
@@ -179,11 +179,11 @@ Public Class GMPrivateCard
             ' ContractCustomerCode matches only a card with no customer code.
             If Not bNewTransaction Then
                 If bChooseClient And Not bAllowChangeClient And ClientCode <> Client.Code.Value Then
-                    GCI.Error.Init(MMessage, 1, Error_Renamed.ENotSameClient, EErrorLevel.EErrorLevel1, "GMCard", "ShowMonetiqueCard")
+                    GCI.Error.Init(MMessage, 1, Error_Renamed.ENotSameClient, EErrorLevel.EErrorWarning, "GMCard", "ShowMonetiqueCard")
                     GoTo JumpOutOfShowMonetiqueCard
                 End If
                 If ContractCustomerCode <> CustomerCode Then
-                    GCI.Error.Init(MMessage, 1, Error_Renamed.ENotSameCustomer, EErrorLevel.EErrorLevel1, "GMCard", "ShowMonetiqueCard")
+                    GCI.Error.Init(MMessage, 1, Error_Renamed.ENotSameCustomer, EErrorLevel.EErrorWarning, "GMCard", "ShowMonetiqueCard")
                     GoTo JumpOutOfShowMonetiqueCard
                 End If
 
@@ -215,22 +215,22 @@ JumpOutOfShowMonetiqueCard:
     End Function
 
 
-    Public Function CreditInstantTemposkiCard(ByVal D As Date, ByVal CompanyCode As GBasic.GBString, ByVal CashDeskCode As GBasic.GBString, ByVal CasDeskModelCode As GBasic.GBString, ByVal frmMain As System.Windows.Forms.Form, ByRef Credit As Double, ByRef DetailCredits As GTempo.GCollectionGDetailCredit, ByRef PaymentAmount As Double, ByRef MaxDebit As Double, ByRef MaxNumberOfCard As Integer) As Boolean
+    Public Function CreditInstantTemposkiCard(ByVal D As Date, ByVal CompanyCode As GBasic.GBString, ByVal CashDeskCode As GBasic.GBString, ByVal CasDeskModelCode As GBasic.GBString, ByVal frmMain As System.Windows.Forms.Form, ByRef Credit As Double, ByRef DetailCredits As Object, ByRef PaymentAmount As Double, ByRef MaxDebit As Double, ByRef MaxNumberOfCard As Integer) As Boolean
         Dim TCC As GBCard.GCardComponent
-        Dim TemposkiComp As GTempo.GGTEMPO
+        Dim TemposkiComp As Object
 
         ' Builds a blank Temposki card in memory with card number "0". No reader is read.
-        TCC = GGlobal.GCI.GetCardComponent(ECardType.ETemposkiCard)
+        TCC = GGlobal.GCI.GetCardComponent(ECardType.EGDCSkiTimeCard)
         Card = CType(TCC.CreateCard, GBCard.GMoneticCard)
-        Card.SetHeaderInfos(ECardType.ETemposkiCard, CompanyCode.Value, "0")
+        Card.SetHeaderInfos(ECardType.EGDCSkiTimeCard, CompanyCode.Value, "0")
 
-        TemposkiComp = CType(TCC, GTempo.GGTEMPO)
+        TemposkiComp = TCC
         ' Without a default management model the function returns False. Earlier error text is
         ' cleared so the credit shows only its own messages.
-        If TemposkiComp.FindDefaultManagementModel(CompanyCode.Value, ECardType.ETemposkiCard, ManagementModel) Then
+        If TemposkiComp.FindDefaultManagementModel(CompanyCode.Value, ECardType.EGDCSkiTimeCard, ManagementModel) Then
             GCI.Error.message.Message = ""
             GCI.Error.Info = ""
-            CreditInstantTemposkiCard = CType(ManagementModel, GTempo.GManagementModel).CreditInstant(Card, _
+            CreditInstantTemposkiCard = CObj(ManagementModel).CreditInstant(Card, _
                                                         frmMain, _
                                                         Credit, _
                                                         DetailCredits, _
@@ -241,15 +241,15 @@ JumpOutOfShowMonetiqueCard:
     End Function
 
 
-    Public Function CreditTemposkiCard(ByVal d As Date, ByVal CashDeskCode As GBasic.GBString, ByVal CashDeskModelCode As GBasic.GBString, ByVal frmMain As System.Windows.Forms.Form, ByRef [Continue] As Boolean, ByRef Credit As Double, ByRef DetailCredits As GTempo.GCollectionGDetailCredit) As Boolean
+    Public Function CreditTemposkiCard(ByVal d As Date, ByVal CashDeskCode As GBasic.GBString, ByVal CashDeskModelCode As GBasic.GBString, ByVal frmMain As System.Windows.Forms.Form, ByRef [Continue] As Boolean, ByRef Credit As Double, ByRef DetailCredits As Object) As Boolean
         Dim Repon As String
         Dim Repon_CardNumber As String
         Dim Continue2 As Boolean
-        Dim TypeCard As GTempo.GType
+        Dim TypeCard As Object
 
         ' Always uses card system 1 and replaces the CardSystem field used later by WriteCard and
         ' EjectCard.
-        GGCardSystemGCSGlobal_definst.GGCS.GetCardSystemComponent(ECardSystemValues.ECardSystem1, CardSystem)
+        GGCardSystemGCSGlobal_definst.GGCS.GetCardSystemComponent(ECardSystem.ECSG7MagCard, CardSystem)
         Repon = ""
         Repon_CardNumber = ""
 
@@ -268,14 +268,14 @@ JumpOutOfShowMonetiqueCard:
             Continue2 = DecodeInfoCard(Repon, CardSystem, Card)
 
             If Not Card Is Nothing Then
-                If Card.CardType = ECardType.ETemposkiCard Then 'ok
+                If Card.CardType = ECardType.EGDCSkiTimeCard Then 'ok
                     Continue2 = True
                 Else
-                    GCI.Error.Init(MMessage, 1, Error_Renamed.ENotTemposki, EErrorLevel.EErrorLevel1, "GMCard", "CreditTemposkiCard")
+                    GCI.Error.Init(MMessage, 1, Error_Renamed.ENotTemposki, EErrorLevel.EErrorWarning, "GMCard", "CreditTemposkiCard")
                     Continue2 = False
                 End If
             Else
-                GCI.Error.Init(MMessage, 1, Error_Renamed.ECardUnknown, EErrorLevel.EErrorLevel1, "GMCard", "ShowMonetiqueCard")
+                GCI.Error.Init(MMessage, 1, Error_Renamed.ECardUnknown, EErrorLevel.EErrorWarning, "GMCard", "ShowMonetiqueCard")
                 Continue2 = False
             End If
         End If
@@ -285,11 +285,11 @@ JumpOutOfShowMonetiqueCard:
             Continue2 = MCardGroup.FindCardGroupWithCard(Cashier.CompanyCode, CardSystem, Card, CardGroup)
             If Continue2 Then
                 If CardGroup.CardGroupType <> GDeclaration.ECardGroupType.ECGTAllowed Then
-                    GCI.Error.Init(MMessage, 1, Error_Renamed.EReadCardForbidden, EErrorLevel.EErrorLevel1, "GMCard", "CreditTemposkiCard")
+                    GCI.Error.Init(MMessage, 1, Error_Renamed.EReadCardForbidden, EErrorLevel.EErrorWarning, "GMCard", "CreditTemposkiCard")
                     Continue2 = False
                 End If
             Else
-                GCI.Error.Init(MMessage, 1, Error_Renamed.EReadCardUnknown, EErrorLevel.EErrorLevel1, "GMCard", "CreditTemposkiCard")
+                GCI.Error.Init(MMessage, 1, Error_Renamed.EReadCardUnknown, EErrorLevel.EErrorWarning, "GMCard", "CreditTemposkiCard")
             End If
             If Continue2 Then
                 Continue2 = CardGroup.IsEnabled(Card, d, CashDeskCode, CashDeskModelCode)
@@ -301,9 +301,9 @@ JumpOutOfShowMonetiqueCard:
         [Continue] = Continue2
 
         If Not ManagementModel Is Nothing Then
-            TypeCard = CType(Card, GTempo.GType)
+            TypeCard = Card
             If TypeCard.IsEnabledForCredit Then
-                Continue2 = CType(ManagementModel, GTempo.GManagementModel).Credit(TypeCard, frmMain, [Continue], Credit, DetailCredits)
+                Continue2 = CObj(ManagementModel).Credit(TypeCard, frmMain, [Continue], Credit, DetailCredits)
             Else
                 Card.Show(frmMain, True)
                 Continue2 = False
@@ -322,11 +322,11 @@ JumpOutOfShowMonetiqueCard:
         Dim Repon As String
         Dim Repon_CardNumber As String
         ' These locals shadow the fields, so Me. marks the fields.
-        Dim ManagementModel As GTempo.GManagementModel
-        Dim Card As GTempo.GType
+        Dim ManagementModel As Object
+        Dim Card As Object
         Dim Continue2 As Boolean
 
-        GGCardSystemGCSGlobal_definst.GGCS.GetCardSystemComponent(ECardSystemValues.ECardSystem1, CardSystem)
+        GGCardSystemGCSGlobal_definst.GGCS.GetCardSystemComponent(ECardSystem.ECSG7MagCard, CardSystem)
         Repon = ""
 
         Repon_CardNumber = ""
@@ -343,14 +343,14 @@ JumpOutOfShowMonetiqueCard:
             GCI.Error.Info = ""
             Continue2 = DecodeInfoCard(Repon, CardSystem, Me.Card)
             If Not Me.Card Is Nothing Then
-                If Me.Card.CardType = ECardType.ETemposkiCard Then
+                If Me.Card.CardType = ECardType.EGDCSkiTimeCard Then
                     Continue2 = True
                 Else
-                    GCI.Error.Init(MMessage, 1, Error_Renamed.ENotTemposki, EErrorLevel.EErrorLevel1, "GMCard", "DebitTemposkiCard")
+                    GCI.Error.Init(MMessage, 1, Error_Renamed.ENotTemposki, EErrorLevel.EErrorWarning, "GMCard", "DebitTemposkiCard")
                     Continue2 = False
                 End If
             Else
-                GCI.Error.Init(MMessage, 1, Error_Renamed.ECardUnknown, EErrorLevel.EErrorLevel1, "GMCard", "ShowMonetiqueCard")
+                GCI.Error.Init(MMessage, 1, Error_Renamed.ECardUnknown, EErrorLevel.EErrorWarning, "GMCard", "ShowMonetiqueCard")
                 Continue2 = False
             End If
         End If
@@ -359,11 +359,11 @@ JumpOutOfShowMonetiqueCard:
             Continue2 = MCardGroup.FindCardGroupWithCard(Cashier.CompanyCode, CardSystem, Me.Card, CardGroup)
             If Continue2 Then
                 If CardGroup.CardGroupType <> GDeclaration.ECardGroupType.ECGTAllowed Then
-                    GCI.Error.Init(MMessage, 1, Error_Renamed.EReadCardForbidden, EErrorLevel.EErrorLevel1, "GMCard", "DebitTemposkiCard")
+                    GCI.Error.Init(MMessage, 1, Error_Renamed.EReadCardForbidden, EErrorLevel.EErrorWarning, "GMCard", "DebitTemposkiCard")
                     Continue2 = False
                 End If
             Else
-                GCI.Error.Init(MMessage, 1, Error_Renamed.EReadCardUnknown, EErrorLevel.EErrorLevel1, "GMCard", "DebitTemposkiCard")
+                GCI.Error.Init(MMessage, 1, Error_Renamed.EReadCardUnknown, EErrorLevel.EErrorWarning, "GMCard", "DebitTemposkiCard")
             End If
             If Continue2 Then
                 Continue2 = CardGroup.IsEnabled(Me.Card, D, CashDeskCode, CashDeskModelCode)
@@ -372,8 +372,8 @@ JumpOutOfShowMonetiqueCard:
         End If
 
 
-        ManagementModel = CType(Me.ManagementModel, GTempo.GManagementModel)
-        Card = CType(Me.Card, GTempo.GType)
+        ManagementModel = Me.ManagementModel
+        Card = Me.Card
 
         [Continue] = Continue2
         If Not Me.ManagementModel Is Nothing Then

@@ -9,7 +9,7 @@ Friend Module UpgradeSupport
     Friend GPictureGPGlobal_definst As New GPicture.GPGlobal
     Friend GBasicGBGlobal_definst As New GBasic.GBGlobal
     Friend GDeviceGDevGlobal_definst As New GDevice.GDevGlobal
-    Friend GGGUISaleGUISaleGlobal_definst As New GGGUISale.GUISaleGlobal
+    Friend GGGUISaleGUISaleGlobal_definst As Object = New GGGUISale.GUISaleGlobal
     Friend GDataGDGlobal_definst As New GData.GDGlobal
     Friend GGCLientGGCGlobal_definst As New GGCLient.GGCGlobal
     Friend GGCardSystemGCSGlobal_definst As New GGCardSystem.GCSGlobal

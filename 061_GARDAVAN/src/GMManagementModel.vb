@@ -126,9 +126,9 @@ Friend Class GMManagementModel
         SQL = SQL & ", ContractCustomer_CompanyCode, ContractCustomer_Code"
         SQL = SQL & ", PriceGroup_CompanyCode, PriceGroup_Code"
         SQL = SQL & " From ManagementModel "
-        SQL = SQL & " Where CompanyCode" & companycode.VBtoSQLEgal
+        SQL = SQL & " Where CompanyCode" & GBString.VBtoSQLEgal(companycode)
         SQL = SQL & " and CardType = " & CardType
-        SQL = SQL & " and Code" & Code.VBtoSQLEgal
+        SQL = SQL & " and Code" & GBString.VBtoSQLEgal(Code)
         FindManagementModel = Database.ExecuteQueryWithResult(SQL, myResult, nbResult)
         ' Succeeds only for exactly one row; with none or several the result is False and
         ' ManagementModel is left as passed.
@@ -188,9 +188,9 @@ Friend Class GMManagementModel
         ' the first rule that failed and later rules are not evaluated.
         If Not ManagementModel.Valid.Value Then
             IsEnabled = False
-            GBCard.GCardComponent.Error.Init(MMessage, MMessage.ENoMessage, _
+            GBCard.GCardComponent.Error.Init(MMessage, EGCMQDomain.EGCMQMManagementModel, _
                                         Error_Renamed.EIsEnabledValid, _
-                                        GBasic.GDeclaration.EErrorLevel.ELWarning, _
+                                        GBasic.GDeclaration.EErrorLevel.EErrorWarning, _
                                         "GMManagementModel", "IsEnabled", _
                                         ManagementModel.Code.Value, "", 0, "")
         End If
@@ -202,9 +202,9 @@ Friend Class GMManagementModel
             ' the next day.
             If DateDiff(DateInterval.Day, Now, CType(Card, GBCard.GCardCard).EndValidity) < 0 Then
                 IsEnabled = False
-                GBCard.GCardComponent.Error.Init(MMessage, MMessage.ENoMessage, _
+                GBCard.GCardComponent.Error.Init(MMessage, EGCMQDomain.EGCMQMManagementModel, _
                                             Error_Renamed.EIsEnabledEndValidity, _
-                                            GBasic.GDeclaration.EErrorLevel.ELWarning, _
+                                            GBasic.GDeclaration.EErrorLevel.EErrorWarning, _
                                             "GMManagementModel", "IsEnabled", _
                                             CType(Card, GBCard.GCardCard).EndValidity, "", 0, "")
 
@@ -217,9 +217,9 @@ Friend Class GMManagementModel
             EndDate = DateAdd(DateInterval.Day, ManagementModel.Validity, Card.FirstPassage)
             If DateDiff(DateInterval.Day, Now, EndDate) < 0 Then
                 IsEnabled = False
-                GBCard.GCardComponent.Error.Init(MMessage, MMessage.ENoMessage, _
+                GBCard.GCardComponent.Error.Init(MMessage, EGCMQDomain.EGCMQMManagementModel, _
                                             Error_Renamed.EIsEnabledValidity, _
-                                            GBasic.GDeclaration.EErrorLevel.ELWarning, _
+                                            GBasic.GDeclaration.EErrorLevel.EErrorWarning, _
                                             "GMManagementModel", "IsEnabled", _
                                             EndDate, "", 0, "")
             End If
@@ -229,9 +229,9 @@ Friend Class GMManagementModel
             ' the card.
             If (ManagementModel.MaxQuantity <> 0) And (Card.TotQuantity >= ManagementModel.MaxQuantity) Then
                 IsEnabled = False
-                GBCard.GCardComponent.Error.Init(MMessage, MMessage.ENoMessage, _
+                GBCard.GCardComponent.Error.Init(MMessage, EGCMQDomain.EGCMQMManagementModel, _
                                             Error_Renamed.EIsEnabledMaxQuantity, _
-                                            GBasic.GDeclaration.EErrorLevel.ELWarning, _
+                                            GBasic.GDeclaration.EErrorLevel.EErrorWarning, _
                                             "GMManagementModel", "IsEnabled", _
                                             Card.TotQuantity, "", 0, "")
 
@@ -248,9 +248,9 @@ Friend Class GMManagementModel
                 ' daily count stands at MaxPerDay.
                 If (ManagementModel.MaxPerDay <> 0) And (Card.DayQuantity = ManagementModel.MaxPerDay) Then
                     IsEnabled = False
-                    GBCard.GCardComponent.Error.Init(MMessage, MMessage.ENoMessage, _
+                    GBCard.GCardComponent.Error.Init(MMessage, EGCMQDomain.EGCMQMManagementModel, _
                                                Error_Renamed.EIsEnabledMaxPerDay, _
-                                               GBasic.GDeclaration.EErrorLevel.ELWarning, _
+                                               GBasic.GDeclaration.EErrorLevel.EErrorWarning, _
                                                "GMManagementModel", "IsEnabled", Card.DayQuantity, "", 0, "")
 
                 End If
@@ -359,7 +359,7 @@ Friend Class GMManagementModel
 
             ' These four are set to the same fixed values for every model, whatever the model
             ' holds.
-            .RoundRule = GBasic.GDeclaration.ERoundDoubleMode.ERDMRound
+            .RoundRule = GBasic.GDeclaration.ERoundDoubleMode.ERDRound
             .MaxDebitAmount = 0
             .DebitTicketCode.Value = ""
             .DebitTicketUsage = 0
@@ -379,7 +379,7 @@ Friend Class GMManagementModel
         Rp.ParameterFields(CInt(EReport.EREdit)) = paramCompany
 
         Rp.WindowState = FormWindowState.Maximized
-        Rp.Destination = GUI.GReportViewer.DestinationEnum.ToWindow
+        Rp.Destination = GUI.GReportViewer.DestinationEnum.crptToWindow
         Rp.WindowTitle = MMessage.FindMessage(CInt(EMessageclass.EMClasMessEnum), 0)
         Rp.ReportTitle = MMessage.FindMessage(CInt(EMessageclass.EMClasMessEnum), 0)
 
@@ -427,9 +427,9 @@ Friend Class GMManagementModel
         Dim SQL As String
 
         ManagementModels = New Collection
-        SQL = "SELECT CompanyCode,CardType,Code,Label,InsertDate,UpdateDate"
+        SQL = "SELECT CompanyCode,CardType,Code,Label,SwallingCard,Validity,Valid,MinPerOperation,MaxQuantity,MaxPerDay,Ticket_CompanyCode,Ticket_Code,Ticket_MinUnit,ContractCustomer_CompanyCode,ContractCustomer_Code,PriceGroup_CompanyCode,PriceGroup_Code,InsertDate,UpdateDate"
         SQL = SQL & " FROM ManagementModel"
-        SQL = SQL & " WHERE CompanyCode" & CStr(companycode).VBtoSQLEgal
+        SQL = SQL & " WHERE CompanyCode" & GBString.VBtoSQLEgal(companycode)
         SQL = SQL & " AND CardType=" & CStr(CardType)
 
 

@@ -22,7 +22,7 @@ Public Class GType
 #Region "Header info (common to all cards)"
 
     Private mvarOwnerCompanyCode As String
-    Private mvarCardType As GDeclaration.ECardType
+    Private mvarCardType As GData.GDeclaration.ECardType
     Private mvarCardNumber As String
 
     Public Overrides ReadOnly Property OwnerCompanyCode() As String
@@ -37,13 +37,13 @@ Public Class GType
         End Get
     End Property
 
-    Public Overrides ReadOnly Property CardType() As GDeclaration.ECardType
+    Public Overrides ReadOnly Property CardType() As GData.GDeclaration.ECardType
         Get
             CardType = mvarCardType
         End Get
     End Property
 
-    Public Overrides Sub SetHeaderInfos(ByVal CardType As GDeclaration.ECardType, ByVal OwnerCompanyCode As String, ByVal CardNumber As String)
+    Public Overrides Sub SetHeaderInfos(ByVal CardType As GData.GDeclaration.ECardType, ByVal OwnerCompanyCode As String, ByVal CardNumber As String)
         mvarOwnerCompanyCode = OwnerCompanyCode
         mvarCardNumber = CardNumber
         mvarCardType = CardType

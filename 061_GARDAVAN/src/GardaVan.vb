@@ -32,7 +32,7 @@ End Module
 ''' Returns the one CmqCardComponent held in GGlobal. Its constructor is Friend, so other assemblies
 ''' reach it only through this function.
 ''' </summary>
-Public Module CardComponentProvider
+Public Module GardaVanGlobal
   Public Function GetCardComponent() As GCardComponent
     GetCardComponent = GGlobal.CardComponent
   End Function
@@ -64,31 +64,31 @@ Public Class CmqCardComponent
     Init = Init And GGCLientGGCGlobal_definst.GGC.IsConnected
 
 
-    If Init Then Config.Init(GBasicGBGlobal_definst.GB.GPath & "\ini\GARDAVAN.ini")
+    If Init Then Config.Init(GBasicGBGlobal_definst.GB.GPath & "\INI\GARDAVAN.ini")
 
     If Init Then
       Init = Config.ReadString("Database", "Message", "", lst, False)
       If Not Init Then
-        GBasicGBGlobal_definst.GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.EIMReadError) & " GardaVan.ini", Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, "")
+        GBasicGBGlobal_definst.GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.EIMFile) & " GardaVan.ini", Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, "")
       End If
 
       If Init Then
         Init = MMessage.Init(GBasicGBGlobal_definst.GB.G7Path & "\" & lst)
-        If Not Init Then GBasicGBGlobal_definst.GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.EIMLoadError) & " GardaVan", Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, "")
+        If Not Init Then GBasicGBGlobal_definst.GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.EIMInitComponent) & " GardaVan", Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, "")
       End If
     End If
 
     If Init Then
       Init = Config.ReadString("Database", "GARDAVAN", "", lst, False)
       If Not Init Then
-        GBasicGBGlobal_definst.GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.EIMReadError) & " GardaVan.ini", Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, "")
+        GBasicGBGlobal_definst.GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.EIMFile) & " GardaVan.ini", Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, "")
       End If
       ' ConnectDB reads DSN, so DSN has to be assigned before the call below.
       DSN = lst
 
       If Init Then
         Init = ConnectDB()
-        If Not Init Then GBasicGBGlobal_definst.GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.EIMReadError) & " GardaVan.mdb", Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, "")
+        If Not Init Then GBasicGBGlobal_definst.GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.EIMFile) & " GardaVan.mdb", Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, "")
       End If
 
     End If
@@ -140,7 +140,7 @@ Public Class CmqCardComponent
     CreateManagementModel = New GManagementModel
   End Function
   Public Overrides Function GetCardType() As GData.GDeclaration.ECardType
-    GetCardType = GData.GDeclaration.ECardType.ECTGCMQ
+    GetCardType = GData.GDeclaration.ECardType.EGDCCmq
   End Function
   Public Overrides Function GetCardTypeName() As String
     GetCardTypeName = GGlobal.MMessage.FindMessage(EGCMQDomain.EGCMQCardType, GGlobal.ECardTypeMessages.ECTMCardTypeName)
@@ -151,10 +151,18 @@ Public Class CmqCardComponent
     ' CardType value.
     IsCardTypeValid = (CardType = GetCardType)
     If Not IsCardTypeValid Then
-      GBasicGBGlobal_definst.GB.Error.Init(GGlobal.MMessage, GGlobal.EGCMQDomain.EGCMQCardType, GGlobal.ECardTypeMessages.ECTMInvalidCardType, GBasic.GDeclaration.EErrorLevel.ELError, "", "", "CardType=" & CardType, "", 0, "")
+      GBasicGBGlobal_definst.GB.Error.Init(GGlobal.MMessage, GGlobal.EGCMQDomain.EGCMQCardType, GGlobal.ECardTypeMessages.ECTMInvalidCardType, GBasic.GDeclaration.EErrorLevel.EError, "", "", "CardType=" & CardType, "", 0, "")
 
     End If
 
+  End Function
+  Public Overrides Function FindManagementModel(ByVal CompanyCode As String, ByVal CardType As GData.GDeclaration.ECardType, ByVal Code As String, ByRef ManagementModel As GCardManagementModel) As Boolean
+    Dim Model As GManagementModel = Nothing
+    FindManagementModel = GGlobal.MManagementModel.FindManagementModel(CompanyCode, CardType, Code, Model)
+    If FindManagementModel Then ManagementModel = Model
+  End Function
+  Public Overrides Function GetAllManagementModel(ByVal companycode As String, ByVal CardType As GData.GDeclaration.ECardType, ByRef ManagementModels As Collection) As Boolean
+    GetAllManagementModel = GGlobal.MManagementModel.GetAllManagementModel(companycode, CByte(CardType), ManagementModels)
   End Function
   Public Overrides Sub PrintAllManagementModels(ByVal paramCompany As String, ByVal ParamType As String)
     GGlobal.MManagementModel.PrintAllManagementModels(paramCompany, ParamType)
@@ -470,10 +478,10 @@ Public Class GManagementModel
     With frm
       .Create = mode
       ' CreateFrom is True only in ESMCreateFrom mode. Create always receives the mode itself.
-      .CreateFrom = (mode = EShowModel.ESMCreateFrom)
+      .CreateFrom = (mode = EShowModel.ShowCreateFrom)
       ' Only a new model takes its company code from the cashier. The code is set on this model,
       ' which the form then receives.
-      If mode = EShowModel.ESMCreate Then
+      If mode = EShowModel.ShowNew Then
         companycode = Cashier.CompanyCode
 
       End If

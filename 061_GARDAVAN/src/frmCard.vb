@@ -10,7 +10,7 @@ Friend Class frmCard
     Public frmMain As System.Windows.Forms.Form
 
 	Public Card As GType
-	Public ManagementModel As GBCard.GManagementModel
+	Public ManagementModel As GManagementModel
 	Public Client As GGCLient.GClient
 	Public bShowError As Boolean
 

@@ -310,7 +310,7 @@ Friend Class mdiManagementModel
             ' The prompt appears only after Cancel was clicked on a modified existing rule by a
             ' user with update rights. Closing by other means asks nothing.
             If Modify And Cal And (Not Create) And AllowUpd Then
-                If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.eYesNo) = MsgBoxResult.No Then
+                If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.QuestionDiscardChanges) = MsgBoxResult.No Then
                     e.Cancel = True
                     ' Cal is cleared so that a later close not made through Cancel does not prompt
                     ' again.

@@ -18,5 +18,14 @@ namespace GBCard
 			ESPTSale = 0,
 			ESPTCancel = 2
 		}
+
+		/// <summary>
+		/// Message domains common to the card components: EMsgManagementModel is the domain of the
+		/// management model window in a component's message file.
+		/// </summary>
+		public enum EMsgCommon
+		{
+			EMsgManagementModel = 3
+		}
 	}
 }

@@ -72,7 +72,7 @@ namespace GGQuery
                 {
                     // Settings come from Localini\GGQuery.ini under the local path; every later
                     // ReadString depends on this file.
-                    Config.Init(gB.GLocalPath + @"\" + "Localini" + @"\" + "GGQuery.ini");
+                    Config.Init(gB.GLocalPath + @"\" + "LocalIni" + @"\" + "GGQuery.ini");
                 }
 
                 if (Ok)
@@ -83,7 +83,7 @@ namespace GGQuery
                     Ok = Config.ReadString("Database", "Message", "", ref PathFile, ref ReadFlag);
                     if (!Ok)
                     {
-                        gB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EInitIniFile) + " GGQuery.ini", GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name, "");
+                        gB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMFile) + " GGQuery.ini", GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name, "");
                     }
 
                     if (Ok)
@@ -91,7 +91,7 @@ namespace GGQuery
                         Ok = GGLobal.MMessage.Init(gB.G7Path + @"\" + PathFile);
                         if (!Ok)
                         {
-                            gB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EInitG7FileOpen) + " GGQuery", GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name, "");
+                            gB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMFile) + " GGQuery", GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name, "");
                         }
                     }
                 }
@@ -106,7 +106,7 @@ namespace GGQuery
                     }
                     if (!Ok)
                     {
-                        gB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EInitIniFile) + " GGQuery.ini", GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name, "");
+                        gB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMFile) + " GGQuery.ini", GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name, "");
                     }
 
                     if (Ok)
@@ -147,7 +147,7 @@ namespace GGQuery
                                     string E = "Microsoft Access Driver (*.mdb)";
                                     // The registration result is overwritten by the second Init,
                                     // so only the retried connection decides Ok.
-                                    Ok = GGLobal.SQLConfigDataSource(0, GGLobal.ODBC_ADD_SYS_DSN, ref E, ref Req) != 0;
+                                    Ok = GBasic.GDsn.MakeDsnAccess(DSN, LibPath + "\\" + FileDB).AddNew(true);
                                     Ok = GGLobal.MDB.Init(DSN);
                                 }
 
@@ -160,7 +160,7 @@ namespace GGQuery
                         // database connect failure.
                         if (!Ok)
                         {
-                            gB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EInitIniFile) + " GGQuery.mdb", GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name, "");
+                            gB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMFile) + " GGQuery.mdb", GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name, "");
                         }
                     }
                 }

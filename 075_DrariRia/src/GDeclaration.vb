@@ -64,4 +64,10 @@ Public Module GDeclaration
 		ETBGCArticleFamily = 7
 	End Enum
 	
+	''' <summary>The message domains frmReturn reads: its own, and the duration-type labels.</summary>
+	Public Enum EMessage
+		EMessageGeneral = EGGRentDomain.EGRentTypeDuration
+		EMessageReturn = EGGRentDomain.EGRentFrmReturn
+	End Enum
+	
 End Module

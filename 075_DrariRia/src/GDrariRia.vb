@@ -96,7 +96,7 @@ Public Class GDrariRia
 
             If Init Then Init = GART.Init()
             If Init Then Init = GWGC.Init()
-            If Init Then Config.Init(GB.GLocalPath & "\localini\DrariRia.ini")
+            If Init Then Config.Init(GB.GLocalPath & "\LocalIni\DrariRia.ini")
 
 
             ' LECTURE DU FICHIER DrariRia.ini
@@ -106,7 +106,7 @@ Public Class GDrariRia
             If Init Then
                 Init = Config.ReadString("Database", "Message", "", MDataBaseName)
                 If Not Init Then
-                    GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.InitNoDefaultDatabase) & " DrariRia.ini", Me.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name)
+                    GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMDatabase) & " DrariRia.ini", Me.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name)
                 End If
                 If Init Then
                     ' The message database name in the ini is relative to the G7 path.
@@ -114,7 +114,7 @@ Public Class GDrariRia
 
                     Init = MMessage.Init(MDataBaseName)
                     If Not Init Then
-                        GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.InitMessageTableFailure) & " DrariRia", Me.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name)
+                        GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMMessage) & " DrariRia", Me.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name)
                     End If
 
                 End If
@@ -142,7 +142,7 @@ Public Class GDrariRia
                     ' carries on in no-network mode, and the error message is skipped when Nomsg
                     ' is set.
                     If Not Init Then
-                        If Nomsg = False Then GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.InitNoDefaultDatabase) & " DrariRia.mdb", Me.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name)
+                        If Nomsg = False Then GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMDatabase) & " DrariRia.mdb", Me.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name)
                         Init = True
                         NoNet = True
                     Else
@@ -170,7 +170,7 @@ Public Class GDrariRia
                 ' then overwritten with the report database file taken from the DSN's DBQ value in
                 ' the registry.
                 Init = Config.ReadString("Database", "GReportRental", "", pathFile)
-                If Not Init Then GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.InitNoDefaultDatabase) & " GReportRental.ini", Me.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name)
+                If Not Init Then GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMDatabase) & " GReportRental.ini", Me.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name)
                 DSNReport = pathFile
             End If
 
@@ -182,7 +182,7 @@ Public Class GDrariRia
                 If Init Then
                     Init = GGlobal.MDBReport.Init(pathFile)
                 End If
-                If Not Init Then GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.InitNoDefaultDatabase) & " GReportRental.mdb", Me.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name)
+                If Not Init Then GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMDatabase) & " GReportRental.mdb", Me.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name)
 
             End If
 
@@ -194,7 +194,7 @@ Public Class GDrariRia
     Public Function InitDB() As Boolean '' CU
         Dim ODBC As New GBasic.GDsn
 
-        Config.Init(GB.GLocalPath & "\localini\DrariRia.ini")
+        Config.Init(GB.GLocalPath & "\LocalIni\DrariRia.ini")
         ' Database (chemin d'accces base sans Dns)
         If Config.ReadString("Database", "DrariRia", "", pathFile) Then
 
@@ -807,7 +807,7 @@ ErrorHandler:
 
     End Property
 
-    Public ReadOnly Property DSN() As String Implements GBasic.IDatabaseConfigurator.DSN
+    Public ReadOnly Property DSN() As String
         Get
             Return _DSN
         End Get
@@ -851,7 +851,7 @@ ErrorHandler:
         ' key is absent.
         If String.IsNullOrEmpty(dsnName) Then
             Dim Config As New GBasic.GConfig
-            Config.Init(GB.GLocalPath & "\LocalINI\DrariRia.ini")
+            Config.Init(GB.GLocalPath & "\LocalIni\DrariRia.ini")
             Config.ReadString("Database", "DrariRia", "DrariRia", dsnName)
         End If
         Return GBasic.GDsn.GetDSN(dsnName)

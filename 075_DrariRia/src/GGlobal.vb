@@ -31,4 +31,9 @@ Friend Module GGlobal
     Friend diffBackColor As System.Drawing.Color = System.Drawing.Color.FromArgb(&HFFFFFFC0)
     Friend articleBackColor As System.Drawing.Color = System.Drawing.Color.FromArgb(&HFFD1D1D1)
 
+    ''' <summary>Codes of the duration-type labels (domain EGRentTypeDuration): hour, then day.</summary>
+    Public Enum EGeneral
+        EGDDDay = GDeclaration.ETypeDuration.ETDHour
+    End Enum
+
 End Module

@@ -36,7 +36,7 @@ Imports GGQuery
         If found Then
             If RowCount <> 1 Then
 
-                GGlobal.GRentI.Error.Init(GGlobal.MMessage, 1, 0, GBasic.GDeclaration.EErrorLevel.ErrorWithExit, "GMGuarantee", "FindFiFoGuarantee", "", "", 0, "")
+                GGlobal.GRentI.Error.Init(GGlobal.MMessage, 1, 0, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GMGuarantee", "FindFiFoGuarantee", "", "", 0, "")
                 found = False
             Else
                 Guarantee.CompanyCode.SQLToVB(rs.rdoColumns("CompanyCode").Value)
@@ -47,7 +47,7 @@ Imports GGQuery
                 Guarantee.Comment.SQLToVB(rs.rdoColumns("Comment").Value)
             End If
         Else
-            GGlobal.GRentI.Error.Init(GGlobal.MMessage, 1, 0, GBasic.GDeclaration.EErrorLevel.ErrorWithExit, "GMGuarantee", "FindGuarantee", "", "", 0, "")
+            GGlobal.GRentI.Error.Init(GGlobal.MMessage, 1, 0, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GMGuarantee", "FindGuarantee", "", "", 0, "")
         End If
         If found Then
             rs.Close()
@@ -194,7 +194,7 @@ Imports GGQuery
         If Found Then
             If RowCount <> 1 Then
 
-                GGlobal.GRentI.Error.Init(GGlobal.MMessage, 1, 0, GBasic.GDeclaration.EErrorLevel.ErrorWithExit, "GMGuarantee", "FindFiFoGuarantee", "", "", 0, "")
+                GGlobal.GRentI.Error.Init(GGlobal.MMessage, 1, 0, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GMGuarantee", "FindFiFoGuarantee", "", "", 0, "")
                 Found = False
             Else
 
@@ -218,7 +218,7 @@ Imports GGQuery
             End If
 
         Else
-            GGlobal.GRentI.Error.Init(GGlobal.MMessage, 1, 0, GBasic.GDeclaration.EErrorLevel.ErrorWithExit, "GMGuarantee", "FindGuarantee", "", "", 0, "")
+            GGlobal.GRentI.Error.Init(GGlobal.MMessage, 1, 0, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GMGuarantee", "FindGuarantee", "", "", 0, "")
         End If
         If Found Then
             rs.Close()

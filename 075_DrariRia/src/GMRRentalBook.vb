@@ -35,7 +35,7 @@ Public Class GMRRentalBook
     End Function
     Public Function AddNewGRRentalBook(ByVal RRentalBook As GRRentalBook, ByVal GCommit As Boolean) As Boolean
         Dim SQLQuery As String
-        Dim Result As String
+        Dim Result As Boolean
         Result = True
 
         ' The values below must stay in the same order as these 27 columns. A new column needs its

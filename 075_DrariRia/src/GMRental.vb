@@ -47,7 +47,7 @@ Imports Microsoft.VisualBasic.Compatibility
             ' Exactly one row is required. No row, or several rows, fail with an EFindRental
             ' warning.
             If nbRecord <> 1 Then
-                GRentI.Error.Init(GGlobal.MMessage, CInt(Error_Renamed.EFindRental), 0, GBasic.GDeclaration.EErrorLevel.ELWarning, "GMRental", "FindRental", CompanyCode.Value & " " & InternalRef.Value, "", 0, "") 'init the error object
+                GRentI.Error.Init(GGlobal.MMessage, CInt(Error_Renamed.EFindRental), 0, GBasic.GDeclaration.EErrorLevel.EErrorWarning, "GMRental", "FindRental", CompanyCode.Value & " " & InternalRef.Value, "", 0, "") 'init the error object
                 If nbRecord > 1 Then
                     MyResult.Close()
                 End If
@@ -58,7 +58,7 @@ Imports Microsoft.VisualBasic.Compatibility
                 MyResult.Close()
             End If
         Else
-            GRentI.Error.Init(GGlobal.MMessage, CInt(Error_Renamed.EFindRental), 0, GBasic.GDeclaration.EErrorLevel.ELWarning, "GMRental", "FindRental", CompanyCode.Value & " " & InternalRef.Value, "", 0, "") 'init the error object
+            GRentI.Error.Init(GGlobal.MMessage, CInt(Error_Renamed.EFindRental), 0, GBasic.GDeclaration.EErrorLevel.EErrorWarning, "GMRental", "FindRental", CompanyCode.Value & " " & InternalRef.Value, "", 0, "") 'init the error object
         End If
 
         FindRental = metok
@@ -89,7 +89,7 @@ Imports Microsoft.VisualBasic.Compatibility
 
         If metok Then
             If nbRecord <> 1 Then
-                GRentI.Error.Init(GGlobal.MMessage, CInt(Error_Renamed.EFindRental), 0, GBasic.GDeclaration.EErrorLevel.ELWarning, "GMRental", "FindRental", CompanyCode.Value & " " & InternalRef.Value, "", 0, "") 'init the error object
+                GRentI.Error.Init(GGlobal.MMessage, CInt(Error_Renamed.EFindRental), 0, GBasic.GDeclaration.EErrorLevel.EErrorWarning, "GMRental", "FindRental", CompanyCode.Value & " " & InternalRef.Value, "", 0, "") 'init the error object
                 If nbRecord > 1 Then
                     MyResult.Close()
                 End If
@@ -99,7 +99,7 @@ Imports Microsoft.VisualBasic.Compatibility
                 MyResult.Close()
             End If
         Else
-            GRentI.Error.Init(GGlobal.MMessage, CInt(Error_Renamed.EFindRental), 0, GBasic.GDeclaration.EErrorLevel.ELWarning, "GMRental", "FindRentalhisto", CompanyCode.Value & " " & InternalRef.Value, "", 0, "") 'init the error object
+            GRentI.Error.Init(GGlobal.MMessage, CInt(Error_Renamed.EFindRental), 0, GBasic.GDeclaration.EErrorLevel.EErrorWarning, "GMRental", "FindRentalhisto", CompanyCode.Value & " " & InternalRef.Value, "", 0, "") 'init the error object
         End If
 
         FindRentalHisto = metok
@@ -343,7 +343,7 @@ Imports Microsoft.VisualBasic.Compatibility
             ' An empty result is a failure. The function returns before the loop and leaves
             ' Rentals unchanged.
             If nbRecord = 0 Then
-                GRentI.Error.Init(GGlobal.MMessage, CInt(Error_Renamed.EFindRental), 0, GBasic.GDeclaration.EErrorLevel.ELWarning, "GMRental", "FindRentalWithClientCode", CompanyCode.Value & " " & ClientCode.Value, "", 0, "") 'init the error object
+                GRentI.Error.Init(GGlobal.MMessage, CInt(Error_Renamed.EFindRental), 0, GBasic.GDeclaration.EErrorLevel.EErrorWarning, "GMRental", "FindRentalWithClientCode", CompanyCode.Value & " " & ClientCode.Value, "", 0, "") 'init the error object
                 metok = False
                 Exit Function
             End If
@@ -357,7 +357,7 @@ Imports Microsoft.VisualBasic.Compatibility
 
             MyResult.Close()
         Else
-            GRentI.Error.Init(GGlobal.MMessage, CInt(Error_Renamed.EFindRental), 0, GBasic.GDeclaration.EErrorLevel.ELWarning, "GMRental", "FindRentalWithClientCode", CompanyCode.Value & " " & ClientCode.Value, "", 0, "") 'init the error object
+            GRentI.Error.Init(GGlobal.MMessage, CInt(Error_Renamed.EFindRental), 0, GBasic.GDeclaration.EErrorLevel.EErrorWarning, "GMRental", "FindRentalWithClientCode", CompanyCode.Value & " " & ClientCode.Value, "", 0, "") 'init the error object
         End If
 
         FindRentalWithClientCode = metok
@@ -396,7 +396,7 @@ Imports Microsoft.VisualBasic.Compatibility
 
             MyResult.Close()
         Else
-            GRentI.Error.Init(GGlobal.MMessage, CInt(Error_Renamed.EFindRental), 0, GBasic.GDeclaration.EErrorLevel.ELWarning, "GMRental", "FindRentalWithBadgeNumber", CompanyCode.Value & " " & BadgeNumber.Value, "", 0, "") 'init the error object
+            GRentI.Error.Init(GGlobal.MMessage, CInt(Error_Renamed.EFindRental), 0, GBasic.GDeclaration.EErrorLevel.EErrorWarning, "GMRental", "FindRentalWithBadgeNumber", CompanyCode.Value & " " & BadgeNumber.Value, "", 0, "") 'init the error object
         End If
 
         FindRentalsWithBadgeNumber = metok
@@ -421,7 +421,7 @@ Imports Microsoft.VisualBasic.Compatibility
 
         If metok Then
             If nbRecord = 0 Then
-                GRentI.Error.Init(GGlobal.MMessage, CInt(Error_Renamed.EFindRental), 0, GBasic.GDeclaration.EErrorLevel.ELWarning, "GMRental", "FindRentalWithArticleCode", CompanyCode.Value & " " & articleCode.Value, "", 0, "") 'init the error object
+                GRentI.Error.Init(GGlobal.MMessage, CInt(Error_Renamed.EFindRental), 0, GBasic.GDeclaration.EErrorLevel.EErrorWarning, "GMRental", "FindRentalWithArticleCode", CompanyCode.Value & " " & articleCode.Value, "", 0, "") 'init the error object
                 metok = False
                 Exit Function
             End If
@@ -435,7 +435,7 @@ Imports Microsoft.VisualBasic.Compatibility
 
             MyResult.Close()
         Else
-            GRentI.Error.Init(GGlobal.MMessage, CInt(Error_Renamed.EFindRental), 0, GBasic.GDeclaration.EErrorLevel.ELWarning, "GMRental", "FindRentalWithArticleCode", CompanyCode.Value & " " & articleCode.Value, "", 0, "") 'init the error object
+            GRentI.Error.Init(GGlobal.MMessage, CInt(Error_Renamed.EFindRental), 0, GBasic.GDeclaration.EErrorLevel.EErrorWarning, "GMRental", "FindRentalWithArticleCode", CompanyCode.Value & " " & articleCode.Value, "", 0, "") 'init the error object
         End If
 
         FindRentalWithArticleCode = metok
@@ -604,7 +604,7 @@ ERR_Renamed:
 
         If metok Then
             If nbRecord <> 1 Then
-                GRentI.Error.Init(GGlobal.MMessage, CInt(Error_Renamed.EFindRental), 0, GBasic.GDeclaration.EErrorLevel.ELWarning, "GMRental", "FindArticleOnBadge", CompanyCode.Value & " " & ClientCode.Value & " " & BadgeNumber.Value & " " & DivisionBadgeNumber.Value, "", 0, "") 'init the error object
+                GRentI.Error.Init(GGlobal.MMessage, CInt(Error_Renamed.EFindRental), 0, GBasic.GDeclaration.EErrorLevel.EErrorWarning, "GMRental", "FindArticleOnBadge", CompanyCode.Value & " " & ClientCode.Value & " " & BadgeNumber.Value & " " & DivisionBadgeNumber.Value, "", 0, "") 'init the error object
                 metok = False
                 If nbRecord > 1 Then
                     MyResult.Close()
@@ -614,7 +614,7 @@ ERR_Renamed:
                 MyResult.Close()
             End If
         Else
-            GRentI.Error.Init(GGlobal.MMessage, CInt(Error_Renamed.EFindRental), 0, GBasic.GDeclaration.EErrorLevel.ELWarning, "GMRental", "FindArticleOnBadge", CompanyCode.Value & " " & ClientCode.Value & " " & BadgeNumber.Value & " " & DivisionBadgeNumber.Value, "", 0, "") 'init the error object
+            GRentI.Error.Init(GGlobal.MMessage, CInt(Error_Renamed.EFindRental), 0, GBasic.GDeclaration.EErrorLevel.EErrorWarning, "GMRental", "FindArticleOnBadge", CompanyCode.Value & " " & ClientCode.Value & " " & BadgeNumber.Value & " " & DivisionBadgeNumber.Value, "", 0, "") 'init the error object
         End If
 
         FindArticleOnBadge = metok
@@ -1489,7 +1489,7 @@ ERR_Renamed:
 
         If metok Then
             If nbRecord <> 1 Then
-                GRentI.Error.Init(GGlobal.MMessage, CInt(Error_Renamed.EFindRental), 0, GBasic.GDeclaration.EErrorLevel.ELWarning, "GMRental", "FindArticleOnBadge", CompanyCode.Value & " " & ClientCode.Value & " " & BadgeNumber.Value & " " & DivisionBadgeNumber.Value, "", 0, "") 'init the error object
+                GRentI.Error.Init(GGlobal.MMessage, CInt(Error_Renamed.EFindRental), 0, GBasic.GDeclaration.EErrorLevel.EErrorWarning, "GMRental", "FindArticleOnBadge", CompanyCode.Value & " " & ClientCode.Value & " " & BadgeNumber.Value & " " & DivisionBadgeNumber.Value, "", 0, "") 'init the error object
                 metok = False
                 If nbRecord > 1 Then
                     MyResult.Close()
@@ -1499,7 +1499,7 @@ ERR_Renamed:
                 MyResult.Close()
             End If
         Else
-            GRentI.Error.Init(GGlobal.MMessage, CInt(Error_Renamed.EFindRental), 0, GBasic.GDeclaration.EErrorLevel.ELWarning, "GMRental", "FindArticleOnBadge", CompanyCode.Value & " " & ClientCode.Value & " " & BadgeNumber.Value & " " & DivisionBadgeNumber.Value, "", 0, "") 'init the error object
+            GRentI.Error.Init(GGlobal.MMessage, CInt(Error_Renamed.EFindRental), 0, GBasic.GDeclaration.EErrorLevel.EErrorWarning, "GMRental", "FindArticleOnBadge", CompanyCode.Value & " " & ClientCode.Value & " " & BadgeNumber.Value & " " & DivisionBadgeNumber.Value, "", 0, "") 'init the error object
         End If
 
         FindArticleOnBadge2 = metok
@@ -2050,7 +2050,7 @@ ERR_Renamed:
 
         If metok Then
             If nbRecord <> 1 Then
-                GRentI.Error.Init(GGlobal.MMessage, CInt(Error_Renamed.EFindRental), 0, GBasic.GDeclaration.EErrorLevel.ELWarning, "GMRental", "FindTicketOnBadge", CompanyCode.Value & " " & ClientCode.Value & " " & BadgeNumber.Value & " " & DivisionBadgeNumber.Value, "", 0, "") 'init the error object
+                GRentI.Error.Init(GGlobal.MMessage, CInt(Error_Renamed.EFindRental), 0, GBasic.GDeclaration.EErrorLevel.EErrorWarning, "GMRental", "FindTicketOnBadge", CompanyCode.Value & " " & ClientCode.Value & " " & BadgeNumber.Value & " " & DivisionBadgeNumber.Value, "", 0, "") 'init the error object
                 metok = False
                 If nbRecord > 1 Then
                     MyResult.Close()
@@ -2060,7 +2060,7 @@ ERR_Renamed:
                 MyResult.Close()
             End If
         Else
-            GRentI.Error.Init(GGlobal.MMessage, CInt(Error_Renamed.EFindRental), 0, GBasic.GDeclaration.EErrorLevel.ELWarning, "GMRental", "FindTicketOnBadge", CompanyCode.Value & " " & ClientCode.Value & " " & BadgeNumber.Value & " " & DivisionBadgeNumber.Value, "", 0, "") 'init the error object
+            GRentI.Error.Init(GGlobal.MMessage, CInt(Error_Renamed.EFindRental), 0, GBasic.GDeclaration.EErrorLevel.EErrorWarning, "GMRental", "FindTicketOnBadge", CompanyCode.Value & " " & ClientCode.Value & " " & BadgeNumber.Value & " " & DivisionBadgeNumber.Value, "", 0, "") 'init the error object
         End If
 
         FindTicketOnBadge = metok

@@ -1007,7 +1007,7 @@ Public Class GReportRentalBook
 		End If
 		GRentI.CR.ReportFileName = GBasicGBGlobal_definst.GB.G7Path & "\" & fname
 		GRentI.CR.WindowState = FormWindowState.Maximized
-        GRentI.CR.Destination = GUI.GReportViewer.DestinationEnum.ERDWindow
+        GRentI.CR.Destination = GUI.GReportViewer.DestinationEnum.crptToWindow
 		
 		GRentI.InitCR()
 		
@@ -1094,7 +1094,7 @@ L0:
 		SQLQuery = "SELECT LTRIM(rtrim(ticket_Code)) AS TCode,ltrim(rtrim(label)) AS TLabel"
 		SQLQuery = SQLQuery & " FROM GroupTicket,Ticket"
 		SQLQuery = SQLQuery & " WHERE GroupTicket.CompanyCode" & GRentI.CompanyCode.VBtoSQLEgal()
-		SQLQuery = SQLQuery & " AND Group_Type" & GDataGDGlobal_definst.GD.GetGroupTypeCode(GData.GDeclaration.EGroupTypeCode.EGTTicket).VBtoSQLEgal()
+		SQLQuery = SQLQuery & " AND Group_Type" & GDataGDGlobal_definst.GD.GetGroupTypeCode(GData.GDeclaration.EGroupTypeCode.EGTCTicket).VBtoSQLEgal()
 		SQLQuery = SQLQuery & " AND GroupTicket.CompanyCode= Ticket.CompanyCode"
 		SQLQuery = SQLQuery & " AND ticket_Code = Ticket.code"
 		SQLQuery = SQLQuery & " AND Ticket_MinUnit = Ticket.MinUnit"
@@ -1133,7 +1133,7 @@ L0:
 		SQLQuery = "SELECT DISTINCT Gtype.code + ' ' + gtype.label AS tlabel ,gticket.ticket_Code AS Tcode  "
 		SQLQuery = SQLQuery & " FROM TGroup GType,groupticket GTicket "
 		SQLQuery = SQLQuery & " WHERE GTicket.CompanyCode" & company.VBtoSQLEgal()
-		SQLQuery = SQLQuery & " AND GTicket.Group_Type" & GDataGDGlobal_definst.GD.GetGroupTypeCode(GData.GDeclaration.EGroupTypeCode.EGTTicket).VBtoSQLEgal()
+		SQLQuery = SQLQuery & " AND GTicket.Group_Type" & GDataGDGlobal_definst.GD.GetGroupTypeCode(GData.GDeclaration.EGroupTypeCode.EGTCTicket).VBtoSQLEgal()
 		SQLQuery = SQLQuery & " and  GTicket.Group_Type = gtype.GroupType_Code "
 		SQLQuery = SQLQuery & " AND GTicket.Group_Code = Gtype.code "
 		

@@ -16,4 +16,40 @@ Friend GWGClientGWGCGlobal_definst As New GWGClient.GWGCGlobal()
 Friend GSafeGSGlobal_definst As New GSafe.GSGlobal()
 Friend GSaleGSLGlobal_definst As New GSale.GSLGlobal()
 Friend GGPLApplication_definst As New GPLApplication.GGPLApplication()
+' The global objects the files name unqualified, through the instances above.
+Friend ReadOnly Property GD() As GData.GGData
+    Get
+        Return GDataGDGlobal_definst.GD
+    End Get
+End Property
+Friend ReadOnly Property GDev() As GDevice.GGDevice
+    Get
+        Return GDeviceGDevGlobal_definst.GDev
+    End Get
+End Property
+Friend ReadOnly Property GART() As GGArticle.GGGArticle
+    Get
+        Return GGArticle.GArticleGlobal.GART
+    End Get
+End Property
+Friend ReadOnly Property GGC() As GGCLient.GGGCLient
+    Get
+        Return GGCLientGGCGlobal_definst.GGC
+    End Get
+End Property
+Friend ReadOnly Property GGQ() As GGQuery.GGGQuery
+    Get
+        Return GGQueryGGQGlobal_definst.GGQ
+    End Get
+End Property
+Friend ReadOnly Property GU() As GUI.GGUI
+    Get
+        Return GUI.GUIGlobal.GU
+    End Get
+End Property
+Friend ReadOnly Property GWGC() As GWGClient.GGWGClient
+    Get
+        Return GWGClientGWGCGlobal_definst.GWGC
+    End Get
+End Property
 End Module

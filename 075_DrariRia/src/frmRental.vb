@@ -273,7 +273,7 @@ Friend Class frmRental
 
         Dim varbkmrk As Integer
 
-        If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.EMBDeleteArticle) = MsgBoxResult.Yes Then
+        If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.EDeleteConfirm) = MsgBoxResult.Yes Then
 		
 			For	Each varbkmrk In GUI.GTDBGrid.GetSelBookmarks(TDBGrid)
                 ' Rows are matched to rentals by the key in the CKEY column, not by position, and
@@ -373,7 +373,7 @@ Friend Class frmRental
             ' The user is asked only when rentals were added. Answering No keeps the form open.
             ' Any other outcome replaces BadgeRentals with an empty collection, including rentals
             ' already on the badge.
-            If nbArticles > nbOnBadge Then answer = GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.EMBCancel)
+            If nbArticles > nbOnBadge Then answer = GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.QuestionDiscardChanges)
             If answer = MsgBoxResult.No Then
                 e.Cancel = True
             Else

@@ -272,7 +272,7 @@ Friend Class frmReturn
             ' Closing after some returns without OK needs confirmation. Answering No keeps the
             ' form open with its state intact.
             If nbReturned > 0 Then
-                If GMessageBox.Display(ETypeMessageBox.EMBCancelReturn) = MsgBoxResult.No Then
+                If GMessageBox.Display(ETypeMessageBox.QuestionDiscardChanges) = MsgBoxResult.No Then
                     e.Cancel = True
                     Exit Sub
                 End If

@@ -31,5 +31,21 @@ Module GDeclaration
         EACTIO = 4
         ETempo = 5
         EMULTI = 8
+        ELoyalty = GData.GDeclaration.ECardType.EGDCSTGMLoyaltyCard
+        ELoyaltyMiles = GData.GDeclaration.ECardType.EGDCLoyaltyMilesCard
+        EFreeTime = GData.GDeclaration.ECardType.EGDCFreeTimeCard
+    End Enum
+    ''' <summary>The message domains of the card reading window.</summary>
+    Public Enum MessageType
+        EScreens = EUIDataDomain.EUIDDReadCard
+        ECards = EUIDataDomain.EUIDDTypeCard
+    End Enum
+    ''' <summary>The kinds of card the reading window names (domain ECards).</summary>
+    Public Enum CardCodeCard
+        ETermCard
+        ECreditCard
+        ELoyalCard
+        EExpertCard
+        EAnonymousLoyalCard
     End Enum
 End Module

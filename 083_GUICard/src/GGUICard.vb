@@ -39,7 +39,7 @@ Class GGUICard
         If MyRetValue = True Then MyRetValue = GGCLientGGCGlobal_definst.GGC.Init(False, "GUIGCard")
         ' Init fails when the client is not connected, even if every Init call succeeded.
         MyRetValue = MyRetValue And GGCLientGGCGlobal_definst.GGC.IsConnected
-        If MyRetValue = True Then Config.Init(GBasicGBGlobal_definst.GB.GPath & "\ini\GUICard.ini")
+        If MyRetValue = True Then Config.Init(GBasicGBGlobal_definst.GB.GPath & "\INI\GUICard.ini")
         If MyRetValue = True Then
             ' The message database path is built from G7Path and this setting. MDataBaseName is
             ' set even when the read fails.

@@ -113,7 +113,7 @@ Partial Friend Class frmCard
 		Dim bCntrMarque As Boolean
 		Dim bVisible As Boolean
 		
-		Me.Icon = UpgradeSupport.GGPLApplication_definst.GetApplicationIcon(GPLApplication.ApplicationEnum.FICARD)
+		Me.Icon = UpgradeSupport.GGPLApplication_definst.GetApplicationIcon(GPLApplication.ApplicationEnum.GuiCard)
 		LoadMessage()
 		
 		
@@ -123,9 +123,9 @@ Partial Friend Class frmCard
 		' Negating a Boolean gives 1 for True and 0 for False, so this test equals IsAdmin. Admins
 		' are titled by code, other cashiers by surname and name.
 		If - GGlobal.UI.Cashier.IsAdmin Then 
-			MyForm.Title(GPLApplication.ApplicationEnum.FICARD, GGlobal.UI.Company.Name.Value, GGlobal.UI.Cashier.Code.Value, "")
+			MyForm.Title(GPLApplication.ApplicationEnum.GuiCard, GGlobal.UI.Company.Name.Value, GGlobal.UI.Cashier.Code.Value, "")
 		Else
-			MyForm.Title(GPLApplication.ApplicationEnum.FICARD, GGlobal.UI.Company.Name.Value, GGlobal.UI.Cashier.Surname.Value & " " & GGlobal.UI.Cashier.Name.Value, "")
+			MyForm.Title(GPLApplication.ApplicationEnum.GuiCard, GGlobal.UI.Company.Name.Value, GGlobal.UI.Cashier.Surname.Value & " " & GGlobal.UI.Cashier.Name.Value, "")
 		End If
 				
 		MyStatusBar = New GUI.GStatusBar(StatusBar1)
@@ -292,7 +292,7 @@ Partial Friend Class frmCard
 		' prompt is skipped.
 		Dim Cancel As Boolean = eventArgs.Cancel
 		If Not bUnloadBecauseDongle Then
-			If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.ETMBYesNo) <> MsgBoxResult.Yes Then
+			If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.Quitter) <> MsgBoxResult.Yes Then
 				Cancel = True
 				eventArgs.Cancel = Cancel
 				Exit Sub
@@ -303,13 +303,13 @@ Partial Friend Class frmCard
 	End Sub
 	
 	Public Sub mnuAbout_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuAbout.Click
-		UpgradeSupport.GUIGUIGlobal_definst.GU.ShowAbout(GPLApplication.ApplicationEnum.FICARD)
+		UpgradeSupport.GUIGUIGlobal_definst.GU.ShowAbout(GPLApplication.ApplicationEnum.GuiCard)
 	End Sub
 	Public Sub mnuAuthTemposki_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuAuthTemposki.Click
-		GGlobal.CardComponent = UpgradeSupport.GCardGCGlobal_definst.GC.GetCardComponent(GData.GDeclaration.ECardType.ETempo)
+		GGlobal.CardComponent = UpgradeSupport.GCardGCGlobal_definst.GC.GetCardComponent(GData.GDeclaration.ECardType.EGDCSkiTimeCard)
         ' The cast expects GetCardComponent to return a GGTEMPO for ETempo. Any other type throws
         ' InvalidCastException.
-        CType(GGlobal.CardComponent, GTempo.GGTEMPO).ShowAuthorization(GGlobal.UI.Company.Code)
+        CObj(GGlobal.CardComponent).ShowAuthorization(GGlobal.UI.Company.Code)
 	End Sub
 	
 	Public Sub mnuCardConfig_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuCardConfig.Click
@@ -326,59 +326,59 @@ Partial Friend Class frmCard
 	End Sub
 	
 	Public Sub mnuCLub_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuClub.Click
-		ShowCardGroupList(GDeclaration.ETypeCard.ECLUB, GCard.GDeclaration.ECardGroupType.ECTReal)
+		ShowCardGroupList(GDeclaration.ETypeCard.ECLUB, GCard.GDeclaration.ECardGroupType.ECGTAllowed)
 	End Sub
 	
 	Public Sub mnuClubInter_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuClubInter.Click
-		ShowCardGroupList(GDeclaration.ETypeCard.ECLUB, GCard.GDeclaration.ECardGroupType.ECTLogical)
+		ShowCardGroupList(GDeclaration.ETypeCard.ECLUB, GCard.GDeclaration.ECardGroupType.ECGTForbidden)
 	End Sub
 	
 	Public Sub mnuCMQ_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuCMQ.Click
-		ShowCardGroupList(GDeclaration.ETypeCard.ECMQ, GCard.GDeclaration.ECardGroupType.ECTReal)
+		ShowCardGroupList(GDeclaration.ETypeCard.ECMQ, GCard.GDeclaration.ECardGroupType.ECGTAllowed)
 	End Sub
 	
 	Public Sub mnuCmqInter_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuCmqInter.Click
-		ShowCardGroupList(GDeclaration.ETypeCard.ECMQ, GCard.GDeclaration.ECardGroupType.ECTLogical)
+		ShowCardGroupList(GDeclaration.ETypeCard.ECMQ, GCard.GDeclaration.ECardGroupType.ECGTForbidden)
 	End Sub
 	
 	Public Sub mnuAction_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuAction.Click
-		ShowCardGroupList(GDeclaration.ETypeCard.EACTIO, GCard.GDeclaration.ECardGroupType.ECTReal)
+		ShowCardGroupList(GDeclaration.ETypeCard.EACTIO, GCard.GDeclaration.ECardGroupType.ECGTAllowed)
 	End Sub
 	
 	Public Sub mnuActionInter_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuActionInter.Click
-		ShowCardGroupList(GDeclaration.ETypeCard.EACTIO, GCard.GDeclaration.ECardGroupType.ECTLogical)
+		ShowCardGroupList(GDeclaration.ETypeCard.EACTIO, GCard.GDeclaration.ECardGroupType.ECGTForbidden)
 	End Sub
 	
 	Public Sub mnuHobbies_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuHobbies.Click
-		ShowCardGroupList(GDeclaration.ETypeCard.EMULTI, GCard.GDeclaration.ECardGroupType.ECTReal)
+		ShowCardGroupList(GDeclaration.ETypeCard.EMULTI, GCard.GDeclaration.ECardGroupType.ECGTAllowed)
 	End Sub
 	
 	Public Sub mnuHobbiesInter_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuHobbiesInter.Click
-		ShowCardGroupList(GDeclaration.ETypeCard.EMULTI, GCard.GDeclaration.ECardGroupType.ECTLogical)
+		ShowCardGroupList(GDeclaration.ETypeCard.EMULTI, GCard.GDeclaration.ECardGroupType.ECGTForbidden)
 	End Sub
 	
 	Public Sub mnuDORTELINLoyalty_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuDORTELINLoyalty.Click
-		ShowCardGroupList(GDeclaration.ETypeCard.ELoyalty, GCard.GDeclaration.ECardGroupType.ECTReal)
+		ShowCardGroupList(GDeclaration.ETypeCard.ELoyalty, GCard.GDeclaration.ECardGroupType.ECGTAllowed)
 	End Sub
 	
 	Public Sub mnuTemposki_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuTemposki.Click
-		ShowCardGroupList(GDeclaration.ETypeCard.ETempo, GCard.GDeclaration.ECardGroupType.ECTReal)
+		ShowCardGroupList(GDeclaration.ETypeCard.ETempo, GCard.GDeclaration.ECardGroupType.ECGTAllowed)
 	End Sub
 	
 	Public Sub mnuTempoInter_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuTempoInter.Click
-		ShowCardGroupList(GDeclaration.ETypeCard.ETempo, GCard.GDeclaration.ECardGroupType.ECTLogical)
+		ShowCardGroupList(GDeclaration.ETypeCard.ETempo, GCard.GDeclaration.ECardGroupType.ECGTForbidden)
 	End Sub
 	
 	Public Sub mnuCreateAction_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuCreateAction.Click
-        CreatePrivateCard(GData.GDeclaration.ECardType.EAction)
+        CreatePrivateCard(GData.GDeclaration.ECardType.EGDCActionCard)
 	End Sub
 	
 	Public Sub mnuCreateClub_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuCreateClub.Click
-        CreatePrivateCard(GData.GDeclaration.ECardType.ECLUB)
+        CreatePrivateCard(GData.GDeclaration.ECardType.EGDCLubCard)
 	End Sub
 	
 	Public Sub mnuCreateCMQ_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuCreateCMQ.Click
-        CreatePrivateCard(GData.GDeclaration.ECardType.ECMQ)
+        CreatePrivateCard(GData.GDeclaration.ECardType.EGDCCmq)
 	End Sub
 	
 	Public Sub mnuCreateHobbies_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuCreateHobbies.Click
@@ -391,7 +391,7 @@ Partial Friend Class frmCard
 	End Sub
 	
 	Public Sub mnuCreateTempo_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuCreateTempo.Click
-        CreatePrivateCard(GData.GDeclaration.ECardType.ETempo)
+        CreatePrivateCard(GData.GDeclaration.ECardType.EGDCSkiTimeCard)
 	End Sub
 
 	Public Sub mnuModelAction_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuModelAction.Click
@@ -447,7 +447,7 @@ Partial Friend Class frmCard
 		Dim bGroupList As New GBasic.GBBoolean
 		
         CardSystemCode.Value = CardType       'Type de carte
-		CardSystemGroupCode.Value = GGCardSystem.GDeclaration.ECardSystem.ECSCreate
+		CardSystemGroupCode.Value = GGCardSystem.GDeclaration.ECardSystemJob.ECSJPrivateCard
 		bGroupList.Value = True
 		
 		UpgradeSupport.GCardGCGlobal_definst.GC.MPrivateCard.Init(True)
@@ -480,7 +480,7 @@ Partial Friend Class frmCard
         CardSystemGroupCode.Value = 2
 		bGroupList.Value = False
 		
-		bFound = UpgradeSupport.GGCardSystemGCSGlobal_definst.GGCS.GetCardSystemComponent(GGCardSystem.GDeclaration.ECardSystem.ECSLoyalty, CardSystem)
+		bFound = UpgradeSupport.GGCardSystemGCSGlobal_definst.GGCS.GetCardSystemComponent(GGCardSystem.GDeclaration.ECardSystem.ECSLoyaltyG7Barcode, CardSystem)
 		If bFound And (CardSystem IsNot Nothing) Then
 			GGlobal.CardComponent = UpgradeSupport.GCardGCGlobal_definst.GC.GetCardComponent(CardType)
             UpgradeSupport.GardeDexGWGCDGlobal_definst.GWGCD.ShowCreate(CardSystem, GGlobal.CardComponent, GGlobal.UI.Company.Code.Value, New GBasic.GCollectionString)
@@ -507,7 +507,7 @@ Partial Friend Class frmCard
 		Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
 
         CardSystemCode.Value = CardType
-        CardSystemGroupCode.Value = GGCardSystem.GDeclaration.ECardSystem.ECSCreate
+        CardSystemGroupCode.Value = GGCardSystem.GDeclaration.ECardSystemJob.ECSJPrivateCard
 		bGroupList.Value = True
 		
 		' Init(True) runs before the chooser, even when the user then picks nothing.
@@ -522,15 +522,15 @@ Partial Friend Class frmCard
 	End Sub
 	
 	Public Sub mnuReloadAction_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuReloadAction.Click
-        ReloadPrivateCard(GData.GDeclaration.ECardType.EAction)
+        ReloadPrivateCard(GData.GDeclaration.ECardType.EGDCActionCard)
 	End Sub
 	
 	Public Sub mnuReloadClub_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuReloadClub.Click
-        ReloadPrivateCard(GData.GDeclaration.ECardType.ECLUB)
+        ReloadPrivateCard(GData.GDeclaration.ECardType.EGDCLubCard)
 	End Sub
 	
 	Public Sub mnuReloadCMQ_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuReloadCMQ.Click
-        ReloadPrivateCard(GData.GDeclaration.ECardType.ECMQ)
+        ReloadPrivateCard(GData.GDeclaration.ECardType.EGDCCmq)
 	End Sub
 	
 	Public Sub mnuReloadHobbies_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuReloadHobbies.Click
@@ -538,7 +538,7 @@ Partial Friend Class frmCard
 	End Sub
 	
 	Public Sub mnuReloadTempo_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuReloadTempo.Click
-        ReloadPrivateCard(GData.GDeclaration.ECardType.ETempo)
+        ReloadPrivateCard(GData.GDeclaration.ECardType.EGDCSkiTimeCard)
 	End Sub
 	
 	Public Sub mnuCreateFile_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuCreateFile.Click
@@ -599,7 +599,7 @@ Partial Friend Class frmCard
 		Dim bVal As Boolean
 		Dim CardSystems As GGCardSystem.GCollectionGCardSystem = Nothing
         Dim i As System.Windows.Forms.MenuItem
-        l_Groups.Value = GDeclaration.EGroups.ECSGPrivate
+        l_Groups.Value = GGCardSystem.GDeclaration.ECardSystemJob.ECSJPrivateCard
 
         Dim CompanyCode As GBasic.GBString = GGlobal.UI.Company.Code
         bVal = UpgradeSupport.GGCardSystemGCSGlobal_definst.GGCS.MakeCardSystemFilteredList(CompanyCode, Nothing, l_Groups, Nothing, CardSystems)

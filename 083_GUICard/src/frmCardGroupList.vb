@@ -349,7 +349,7 @@ Friend Class frmCardGroupList
         ' -- Reset report --
         CR1.Reset()
         ' -- Report title --
-        Dim Str As String = GGlobal.MMessage.FindMessage(4, CInt(IIf((GGlobal.TypeLot = ECardGroupType.Lot), ELabel.ETitleLot, ELabel.ETitleLotInter)))
+        Dim Str As String = GGlobal.MMessage.FindMessage(4, CInt(IIf((GGlobal.TypeLot = ECardGroupType.ECGTAllowed), ELabel.ETitleLot, ELabel.ETitleLotInter)))
 
         ' -- Appending the lot's label --
         Str = Str & " - " & CardLabel & " - " & TL.Columns(CLABEL).Text
@@ -367,7 +367,7 @@ Friend Class frmCardGroupList
         CR1.Formulas(4) = "FHOwner='" & GGlobal.MMessage.FindMessage(10, 5) & "'"
 
         ' Formula Computed Label (Model management if exit + ":")
-        CR1.Formulas(5) = "FHLabel='" & UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EFHLabel) & " :") & "'"
+        CR1.Formulas(5) = "FHLabel='" & UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ELabel) & " :") & "'"
 
         CR1.Formulas(6) = "FHManagementModel='" & GGlobal.MMessage.FindMessage(10, 7) & "'"
 
@@ -537,7 +537,7 @@ Friend Class frmCardGroupList
         RefreshList()
 
         ' -- If it's a forbidden lot --
-        If (GGlobal.TypeLot = ECardGroupType.Forbidden) Then
+        If (GGlobal.TypeLot = ECardGroupType.ECGTForbidden) Then
             Me.Icon = GUI.GGUI.ConvertImageToIcon(picForbidden.Image)
         End If
 
@@ -653,7 +653,7 @@ Friend Class frmCardGroupList
 
         ' -- Form title --
 
-        Text = GGlobal.MMessage.FindMessage(4, CInt(IIf((GGlobal.TypeLot = ECardGroupType.Lot), ELabel.ETitleLot, ELabel.ETitleLotInter))) & " - " & CardLabel
+        Text = GGlobal.MMessage.FindMessage(4, CInt(IIf((GGlobal.TypeLot = ECardGroupType.ECGTAllowed), ELabel.ETitleLot, ELabel.ETitleLotInter))) & " - " & CardLabel
         Text = Text & GGlobal.MMessage.FindMessage(4, ELabel.ETitleList)
         ' -- Right menu options --
         cmdOpen.Text = GGlobal.MMessage.FindMessage(4, ELabel.ELOpen)
@@ -699,7 +699,7 @@ Friend Class frmCardGroupList
             s = s & " FROM CardGroup"
             s = s & " WHERE CompanyCode" & (GGlobal.UI.Company.Code.VBtoSQLEgal)
             s = s & " AND CardGroupType=" & CInt(GGlobal.TypeLot)
-            s = s & " AND NumberingType=" & CInt(ENumberingType.ERange)
+            s = s & " AND NumberingType=" & CInt(GGCardSystem.GDeclaration.ENumberingType.ENTInterval)
             s = s & " AND CardType=" & GGlobal.TypeCard
             ' Only lots whose card system is in the filtered list are shown. The codes are joined
             ' with commas, e.g. 3,7,12.
@@ -731,7 +731,7 @@ Friend Class frmCardGroupList
             s = s & " FROM CardGroup AS CG, CardGroupCardNumber AS CGCN"
             s = s & " WHERE CG.CompanyCode" & (GGlobal.UI.Company.Code.VBtoSQLEgal)
             s = s & " AND CardGroupType=" & CInt(GGlobal.TypeLot)
-            s = s & " AND NumberingType=" & CInt(ENumberingType.ESerial)
+            s = s & " AND NumberingType=" & CInt(GGCardSystem.GDeclaration.ENumberingType.ENTEnumeration)
             s = s & " AND CardType=" & GGlobal.TypeCard
             s = s & " AND CGCN.CompanyCode=CG.CompanyCode"
             s = s & " AND CGCN.CardGroup_InternalRef=CG.InternalRef"
@@ -760,7 +760,7 @@ Friend Class frmCardGroupList
                 s = s & " FROM CardGroup AS CG"
                 s = s & " WHERE CG.CompanyCode" & (GGlobal.UI.Company.Code.VBtoSQLEgal)
                 s = s & " AND CardGroupType=" & CInt(GGlobal.TypeLot)
-                s = s & " AND NumberingType=" & CInt(ENumberingType.ESerial)
+                s = s & " AND NumberingType=" & CInt(GGCardSystem.GDeclaration.ENumberingType.ENTEnumeration)
                 s = s & " AND CardType=" & GGlobal.TypeCard
                 s = s & " AND CG.CardSystem_Code IN (" & sCardSystems & ")"
                 s = s & MakeQueryLimit()

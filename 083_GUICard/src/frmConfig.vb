@@ -107,7 +107,7 @@ Friend Class frmConfig
     ''' </summary>
     Private Sub frmConfig_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         If Modify And Cal Then
-            If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.EWarning) = MsgBoxResult.No Then
+            If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.QuestionDiscardChanges) = MsgBoxResult.No Then
                 e.Cancel = True
                 Cal = False
             End If

@@ -95,7 +95,7 @@ Friend Class frmConnect
             lCompletion = GGlobal.UI.Cashier.Allow("SElectronicPay")
         End If
         If lCompletion Then
-            Call GC.Allow(GGlobal.UI.Company.Code)
+            Call GCardGCGlobal_definst.GC.Allow(GGlobal.UI.Company.Code)
         End If
         ' Any failed step shows GD.Error and leaves the dialog open for another try. The module
         ' setup below runs only after every check has passed.
@@ -105,11 +105,11 @@ Friend Class frmConnect
         End If
         ' These setup calls need the cashier filled in by GD.Connect, so they must stay after the
         ' checks.
-        GWGCS.InitAfterConnect(GGlobal.UI.Cashier)
-        GWGCD.InitAfterConnect(GGlobal.UI.Cashier)
-        GC.InitAfterConnect(GGlobal.UI.Cashier)
-        GGCS.InitAfterConnect(GGlobal.UI.Cashier)
-        GGCS.LoadCardSystemList(GGlobal.UI.Cashier)
+        ValteDorGWGCSGlobal_definst.GWGCS.InitAfterConnect(GGlobal.UI.Cashier)
+        GardeDexGWGCDGlobal_definst.GWGCD.InitAfterConnect(GGlobal.UI.Cashier)
+        GCardGCGlobal_definst.GC.InitAfterConnect(GGlobal.UI.Cashier)
+        GGCardSystemGCSGlobal_definst.GGCS.InitAfterConnect(GGlobal.UI.Cashier)
+        GGCardSystemGCSGlobal_definst.GGCS.LoadCardSystemList(GGlobal.UI.Cashier)
         GD.ExtractAllTicket(GGlobal.UI.Company.Code)
         ' The cash desk is stored only on success, so a failed attempt keeps the previous one.
         GGlobal.UI.CashDesk = lCashDesk
@@ -154,8 +154,8 @@ Friend Class frmConnect
         '------------------------------------------------------------------------
         'Initialisation format de la fenêtre
         '------------------------------------------------------------------------
-        Me.Text = GGPLApplication.GetApplicationTitle(GPLApplication.ApplicationEnum.GCardApplicationId)
-        Me.Icon = GGPLApplication.GetApplicationIcon(GPLApplication.ApplicationEnum.GCardApplicationId)
+        Me.Text = GGPLApplication_definst.GetApplicationTitle(GPLApplication.ApplicationEnum.GuiCard)
+        Me.Icon = GGPLApplication_definst.GetApplicationIcon(GPLApplication.ApplicationEnum.GuiCard)
         '------------------------------------------------------------------------
         'positionnement
         MyForm.Frm = Me

@@ -72,7 +72,7 @@ Partial Friend Class frmModelList
         Card = Nothing
 
         Ok = True
-        reponse = GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.ETdelete)
+        reponse = GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.EDeleteConfirm)
         If reponse = MsgBoxResult.Yes Then
             Me.Cursor = Cursors.WaitCursor
             ' The model is looked up by the text of the current row's code column, so the current
@@ -100,7 +100,7 @@ Partial Friend Class frmModelList
         Message = New GBasic.GBString
 
         Me.Cursor = Cursors.WaitCursor
-        GGlobal.CardComponent.CreateManagementModel().ShowModel(GGlobal.UI.Cashier, GBCard.GCardManagementModel.EShowModel.ESTnew)
+        GGlobal.CardComponent.CreateManagementModel().ShowModel(GGlobal.UI.Cashier, GBCard.GCardManagementModel.EShowModel.ShowNew)
         RefreshList()
         Me.Refresh()
         UpdateContext()
@@ -118,7 +118,7 @@ Partial Friend Class frmModelList
         Card = Nothing
         Me.Cursor = Cursors.WaitCursor
         If GGlobal.CardComponent.FindManagementModel(GGlobal.UI.Company.Code.Value, GGlobal.TypeCard, TL.Columns.Item(CCODE).Text, Card) Then
-            Card.ShowModel(GGlobal.UI.Cashier, GBCard.GCardManagementModel.EShowModel.ESTcopy)
+            Card.ShowModel(GGlobal.UI.Cashier, GBCard.GCardManagementModel.EShowModel.ShowCreateFrom)
         End If
         RefreshList()
         Me.Refresh()
@@ -137,7 +137,7 @@ Partial Friend Class frmModelList
         Card = Nothing
         Me.Cursor = Cursors.WaitCursor
         If GGlobal.CardComponent.FindManagementModel(GGlobal.UI.Company.Code.Value, GGlobal.TypeCard, TL.Columns.Item(CCODE).Text, Card) Then
-            Card.ShowModel(GGlobal.UI.Cashier, GBCard.GCardManagementModel.EShowModel.ESTopen)
+            Card.ShowModel(GGlobal.UI.Cashier, GBCard.GCardManagementModel.EShowModel.ShowExisting)
         End If
         RefreshList()
         Me.Refresh()
@@ -226,7 +226,7 @@ Partial Friend Class frmModelList
         cmdDelete.Text = GGlobal.MMessage.FindMessage(5, ELabel.ELDelete)
         cmdPrint.Text = GGlobal.MMessage.FindMessage(5, ELabel.ELPrint)
         cmdClose.Text = GGlobal.MMessage.FindMessage(5, ELabel.ELClose)
-        cmdCreateFrom.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EUcreateFrom)
+        cmdCreateFrom.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.GCreateFrom)
     End Sub
 
     Private Function MakeReq() As String

@@ -13,7 +13,7 @@ Imports Torvozo.Internationalization
 
 Module GGlobal
     Public UI As GGUIGRental
-    Public CurRows As Collection
+    Public CurRows As New Collection
     Private Const CDIRECT As String = "direct"
     Private Const CQUERY As String = "query"
 
@@ -110,7 +110,7 @@ Module GGlobal
         'Change user rows
         'nbr is the number of change 0
         'mean no change add only 1 change for each screen
-        CurRows.Remove(Trim(Str(Key)))
+        If CurRows.Contains(Trim(Str(Key))) Then CurRows.Remove(Trim(Str(Key)))
         CurRows.Add(v, Trim(Str(Key)), , )
 
     End Sub
@@ -176,7 +176,7 @@ Class GGUIGRental
         Initialized = True
         ' Each assignment overwrites the last, so only the result of GD.Init decides whether the
         ' following steps run.
-        Initialized = GGPLApplication.Init
+        Initialized = GGPLApplication_definst.Init
         Initialized = GU.Init
         GU.ShowSplash(15)
         Initialized = GD.Init
@@ -187,7 +187,7 @@ Class GGUIGRental
             Initialized = GART.Init()
         End If
         If Initialized = True Then
-            Call Config.Init(GB.GLocalPath & "\localini\GUIGRental.ini")
+            Call Config.Init(GB.GLocalPath & "\LocalIni\GUIGRental.ini")
         End If
         If Initialized = True Then
             ' A missing message database name fails Init. The name is taken as relative to G7Path.

@@ -223,7 +223,7 @@ Friend Class GMGUIRental
             ' Zero rows and more than one row both count as failure. Report is filled only when
             ' exactly one row matches.
             If nCount <> 1 Then
-                GDataGDGlobal_definst.GD.Error.Init(GGlobal.MMessage, 12, Error_Renamed.EFindReport, GBasic.GDeclaration.EErrorLevel.EFatalError, "GMTicketReport", "FindReport", CompanyCode.Value & " " & Code.Value, "", 0, "")
+                GDataGDGlobal_definst.GD.Error.Init(GGlobal.MMessage, 12, Error_Renamed.EFindReport, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GMTicketReport", "FindReport", CompanyCode.Value & " " & Code.Value, "", 0, "")
                 GResult = False
             Else
                 ' Report must already be an instance. Its held objects are filled in place through
@@ -268,7 +268,7 @@ Friend Class GMGUIRental
         GSQL = GSQL & " AND Report_Type=" & Report.RType
         GSQL = GSQL & " AND Report_Code" & Report.Code.VBtoSQLEgal
         GSQL = GSQL & " AND Criteria=" & CType_Renamed
-        GSQL = GSQL & " AND CriteriaType=" & EReportCriteriaType.ECriteria
+        GSQL = GSQL & " AND CriteriaType=" & ECriteriaType.ECTGeneral
 
         GResult = DrariRiaGRentGlobal_definst.GRent.ExecuteQueryWithResult(GSQL, GRdoCursor, nCount)
 
@@ -313,7 +313,7 @@ Friend Class GMGUIRental
         GSQL = GSQL & " WHERE Report_CompanyCode" & Report.CompanyCode.VBtoSQLEgal
         GSQL = GSQL & " AND Report_Type=" & Report.RType
         GSQL = GSQL & " AND Report_Code" & Report.Code.VBtoSQLEgal
-        GSQL = GSQL & " AND CriteriaType=" & EReportCriteriaType.statcode
+        GSQL = GSQL & " AND CriteriaType=" & ECriteriaType.ECTStatistic
 
         GResult = DrariRiaGRentGlobal_definst.GRent.ExecuteQueryWithResult(GSQL, GRdoCursor, nCount)
 

@@ -123,7 +123,7 @@ Friend Class mdiRentalBook
 		Dim item As Short
 		item = List.Bookmark
 		
-		If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.EConfirm) = MsgBoxResult.Yes Then
+		If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.EDeleteConfirm) = MsgBoxResult.Yes Then
 			nbList = nbList - 1
 			If nbList <> 0 Then
 				List.Update()
@@ -528,7 +528,7 @@ L0:
 		Dim dteDateEnd As New GBasic.GBDate
 		
 		Dim em As New GUI.GErrorMessage
-		Dim GrpCrit1, GrpCrit2, GrpCrit3 As GDeclaration.ERentalBookGrpCriteria
+		Dim GrpCrit1, GrpCrit2, GrpCrit3 As DrariRia.ERentalBookGrpCriteria
 		Dim DateCrit As Short
 		Dim bpvdetail As Boolean
 		Dim title As New GBasic.GBString
@@ -999,7 +999,7 @@ L0:
 		
 		DrariRiaGRentGlobal_definst.GRent.BeginTransaction()
 		If Not create Then
-			bool = Report.DeleteAllCriteria()
+			bool = Report.DeleteAllCriteria(False)
 		End If
 		If bool Then
 			' CShort requires each grouping list to hold a numeric bound value.
@@ -1013,9 +1013,9 @@ L0:
 			End If
 			
 			If create Then
-				bool = Report.AddNew()
+				bool = Report.AddNew(False)
 			Else
-				bool = Report.Update()
+				bool = Report.Update(False)
 			End If
 		End If
 		If bool Then
@@ -1024,14 +1024,14 @@ L0:
 				Crit = New DrariRia.GCriteria
 				Crit.Egality.Value = True
 				Crit.Value.Value = companys.Value
-				bool = Report.AddLinkCriteria(GDeclaration.EReportCriteria.ERCCompany, Crit, GDeclaration.ECriteriaType.ECTGeneral)
+				bool = Report.AddLinkCriteria(GDeclaration.EReportCriteria.ERCCompany, Crit, GDeclaration.ECriteriaType.ECTGeneral, False)
 			End If
 		End If
 		
 		If bool Then
 			If Not StartDates Is Nothing Then
 				For i = 1 To StartDates.Count
-					bool = Report.AddLinkCriteria(GDeclaration.EReportCriteria.ERCStartDate, StartDates.Item(i), GDeclaration.ECriteriaType.ECTGeneral)
+					bool = Report.AddLinkCriteria(GDeclaration.EReportCriteria.ERCStartDate, StartDates.Item(i), GDeclaration.ECriteriaType.ECTGeneral, False)
 					If Not bool Then
 						Exit For
 					End If
@@ -1042,7 +1042,7 @@ L0:
 		If bool Then
 			If Not EstEndDates Is Nothing Then
 				For i = 1 To EstEndDates.Count
-					bool = Report.AddLinkCriteria(GDeclaration.EReportCriteria.ERCEstEndDate, EstEndDates.Item(i), GDeclaration.ECriteriaType.ECTGeneral)
+					bool = Report.AddLinkCriteria(GDeclaration.EReportCriteria.ERCEstEndDate, EstEndDates.Item(i), GDeclaration.ECriteriaType.ECTGeneral, False)
 					If Not bool Then
 						Exit For
 					End If
@@ -1053,7 +1053,7 @@ L0:
 		If bool Then
 			If Not RealEndDates Is Nothing Then
 				For i = 1 To RealEndDates.Count
-					bool = Report.AddLinkCriteria(GDeclaration.EReportCriteria.ERCRealEndDate, RealEndDates.Item(i), GDeclaration.ECriteriaType.ECTGeneral)
+					bool = Report.AddLinkCriteria(GDeclaration.EReportCriteria.ERCRealEndDate, RealEndDates.Item(i), GDeclaration.ECriteriaType.ECTGeneral, False)
 					If Not bool Then
 						Exit For
 					End If
@@ -1064,7 +1064,7 @@ L0:
 		If bool Then
 			If Not Clients Is Nothing Then
 				For i = 1 To Clients.Count
-					bool = Report.AddLinkCriteria(GDeclaration.EReportCriteria.ERCClient, Clients.Item(i), GDeclaration.ECriteriaType.ECTGeneral)
+					bool = Report.AddLinkCriteria(GDeclaration.EReportCriteria.ERCClient, Clients.Item(i), GDeclaration.ECriteriaType.ECTGeneral, False)
 					If Not bool Then
 						Exit For
 					End If
@@ -1075,7 +1075,7 @@ L0:
 		If bool Then
 			If Not ArticleTypes Is Nothing Then
 				For i = 1 To ArticleTypes.Count
-					bool = Report.AddLinkCriteria(GDeclaration.EReportCriteria.ERCArticleType, ArticleTypes.Item(i), GDeclaration.ECriteriaType.ECTGeneral)
+					bool = Report.AddLinkCriteria(GDeclaration.EReportCriteria.ERCArticleType, ArticleTypes.Item(i), GDeclaration.ECriteriaType.ECTGeneral, False)
 					If Not bool Then
 						Exit For
 					End If
@@ -1086,7 +1086,7 @@ L0:
 		If bool Then
 			If Not Articles Is Nothing Then
 				For i = 1 To Articles.Count
-					bool = Report.AddLinkCriteria(GDeclaration.EReportCriteria.ERCArticle, Articles.Item(i), GDeclaration.ECriteriaType.ECTGeneral)
+					bool = Report.AddLinkCriteria(GDeclaration.EReportCriteria.ERCArticle, Articles.Item(i), GDeclaration.ECriteriaType.ECTGeneral, False)
 					If Not bool Then
 						Exit For
 					End If
@@ -1097,7 +1097,7 @@ L0:
 		If bool Then
 			If Not Statuss Is Nothing Then
 				For i = 1 To Statuss.Count
-					bool = Report.AddLinkCriteria(GDeclaration.EReportCriteria.ERCStatus, Statuss.Item(i), GDeclaration.ECriteriaType.ECTGeneral)
+					bool = Report.AddLinkCriteria(GDeclaration.EReportCriteria.ERCStatus, Statuss.Item(i), GDeclaration.ECriteriaType.ECTGeneral, False)
 					If Not bool Then
 						Exit For
 					End If
@@ -1108,7 +1108,7 @@ L0:
 		If bool Then
 			If Not PGs Is Nothing Then
 				For i = 1 To PGs.Count
-					bool = Report.AddLinkCriteria(GDeclaration.EReportCriteria.ERCPriceGroup, PGs.Item(i), GDeclaration.ECriteriaType.ECTGeneral)
+					bool = Report.AddLinkCriteria(GDeclaration.EReportCriteria.ERCPriceGroup, PGs.Item(i), GDeclaration.ECriteriaType.ECTGeneral, False)
 					If Not bool Then
 						Exit For
 					End If
@@ -1119,7 +1119,7 @@ L0:
 		If bool Then
 			If Not BNs Is Nothing Then
 				For i = 1 To BNs.Count
-					bool = Report.AddLinkCriteria(GDeclaration.EReportCriteria.ERCBadgeNumber, BNs.Item(i), GDeclaration.ECriteriaType.ECTGeneral)
+					bool = Report.AddLinkCriteria(GDeclaration.EReportCriteria.ERCBadgeNumber, BNs.Item(i), GDeclaration.ECriteriaType.ECTGeneral, False)
 					If Not bool Then
 						Exit For
 					End If

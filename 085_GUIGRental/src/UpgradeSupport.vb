@@ -17,4 +17,26 @@ Module UpgradeSupport
     Friend GSaleGSLGlobal_definst As New GSale.GSLGlobal
     Friend GGPLApplication_definst As New GPLApplication.GGPLApplication
 
+    ' The global objects the files name unqualified, through the instances above.
+    Friend ReadOnly Property GB() As GBasic.GGBasic
+        Get
+            Return GBasicGBGlobal_definst.GB
+        End Get
+    End Property
+    Friend ReadOnly Property GU() As GUI.GGUI
+        Get
+            Return GUI.GUIGlobal.GU
+        End Get
+    End Property
+    Friend ReadOnly Property GRent() As DrariRia.GDrariRia
+        Get
+            Return DrariRiaGRentGlobal_definst.GRent
+        End Get
+    End Property
+    Friend ReadOnly Property GART() As GGArticle.GGGArticle
+        Get
+            Return GGArticle.GArticleGlobal.GART
+        End Get
+    End Property
+
 End Module

@@ -87,8 +87,8 @@ Partial Friend Class frmConnect
 	Private Sub frmConnect_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         mContinue = False
 
-        Me.Text = GGPLApplication_definst.GetApplicationTitle(GPLApplication.ApplicationEnum.gcmSRentalID)
-        Me.Icon = GGPLApplication_definst.GetApplicationIcon(GPLApplication.ApplicationEnum.gcmSRentalID)
+        Me.Text = GGPLApplication_definst.GetApplicationTitle(GPLApplication.ApplicationEnum.GuiGRental)
+        Me.Icon = GGPLApplication_definst.GetApplicationIcon(GPLApplication.ApplicationEnum.GuiGRental)
 
         Call LoadMessage()
         Call LoadCombo()

@@ -62,7 +62,7 @@ Friend Class frmRental
     End Sub
 
     Public Sub mnuAbout_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuAbout.Click
-        GUIGUIGlobal_definst.GU.ShowAbout(GPLApplication.ApplicationEnum.ERental)
+        GUIGUIGlobal_definst.GU.ShowAbout(GPLApplication.ApplicationEnum.GuiGRental)
     End Sub
 
     ''' <summary>
@@ -160,6 +160,14 @@ Friend Class frmRental
     Public Sub mnuParam_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuParam.Click
         Dim fe As New frmConfig
         fe.ShowDialog()
+    End Sub
+
+    ''' <summary>Wired by the designer: the window's title and icon, its texts and its status bar.</summary>
+    Private Sub frmRental_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+        Text = GGPLApplication_definst.GetApplicationTitle(GPLApplication.ApplicationEnum.GuiGRental)
+        Icon = GGPLApplication_definst.GetApplicationIcon(GPLApplication.ApplicationEnum.GuiGRental)
+        LoadMessage()
+        MyStatusBar = New GUI.GStatusBar(StatusBar1)
     End Sub
 
     Private Sub LoadMessage()

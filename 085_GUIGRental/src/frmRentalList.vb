@@ -103,7 +103,7 @@ Friend Class frmRentalList
         ' FirstTime also carries the result of the last delete: once a delete fails it turns
         ' False, later rows are skipped and the error is shown.
         FirstTime = True
-        If GUI.GMessageBox.Display(ETypeMessageBox.EMBDeleteConfirm) = MsgBoxResult.Yes Then
+        If GUI.GMessageBox.Display(ETypeMessageBox.EDeleteConfirm) = MsgBoxResult.Yes Then
             Cursor = Cursors.WaitCursor
             For Each Row In MyList.SelBookmarks
                 Wch.Value = TL.Columns(CCliCODE).CellText(CInt(Row))
@@ -112,7 +112,7 @@ Friend Class frmRentalList
                     If FirstTime Then
                         R.CompanyCode.Value = GGlobal.UI.Company.Code.Value
                         R.InternalRef.Value = CDbl(TL.Columns(CIR).CellText(CInt(Row)))
-                        If GGlobal.MDIMainWindow.RentalType = DrariRia.ERentalType.ERTCurrent Then
+                        If GGlobal.MDIMainWindow.RentalType = GDeclaration.ERentalType.ERTCurrent Then
                             FirstTime = R.Delete(True)
                         Else
                             FirstTime = UpgradeSupport.DrariRiaGRentGlobal_definst.GRent.DeleteRentalHisto(R, True)
@@ -288,7 +288,7 @@ MoveNext:
         TL.Columns(CArticleCode).Caption = GGlobal.MMessage.FindMessage(15, Elabel.EColArticle)
         TL.Columns(CSTARTDATE).Caption = GGlobal.MMessage.FindMessage(15, Elabel.EColstartdate)
         TL.Columns(CBADGENUMBER).Caption = GGlobal.MMessage.FindMessage(15, Elabel.EColBadgeNumber)
-        If GGlobal.MDIMainWindow.RentalType = DrariRia.ERentalType.ERTCurrent Then
+        If GGlobal.MDIMainWindow.RentalType = GDeclaration.ERentalType.ERTCurrent Then
             Text = GGlobal.MMessage.FindMessage(15, Elabel.ETitleCurrent)
         Else
             Text = GGlobal.MMessage.FindMessage(15, Elabel.ETitleHisto)
@@ -312,7 +312,7 @@ MoveNext:
 
         ' creation de la requete
         req = " SELECT ClientCode, TicketCode, ArticleCode, BadgeNumber, StartDate, InternalRef "
-        If GGlobal.MDIMainWindow.RentalType = DrariRia.ERentalType.ERTCurrent Then
+        If GGlobal.MDIMainWindow.RentalType = GDeclaration.ERentalType.ERTCurrent Then
             req = req & " FROM Rental "
         Else
             req = req & " FROM RentalHisto "
@@ -331,7 +331,7 @@ MoveNext:
 
         ' Counts the whole company's rentals, with no search criteria applied.
         ReqCpt = " SELECT COUNT(*) AS Nbr "
-        If GGlobal.MDIMainWindow.RentalType = DrariRia.ERentalType.ERTCurrent Then
+        If GGlobal.MDIMainWindow.RentalType = GDeclaration.ERentalType.ERTCurrent Then
             ReqCpt = ReqCpt & " FROM Rental "
         Else
             ReqCpt = ReqCpt & " FROM RentalHisto "
@@ -410,7 +410,7 @@ MoveNext:
 
         EmptyCriteria = True
         ReqFind = " SELECT ClientCode, TicketCode, ArticleCode, StartDate , BadgeNumber, internalref "
-        If GGlobal.MDIMainWindow.RentalType = DrariRia.ERentalType.ERTCurrent Then
+        If GGlobal.MDIMainWindow.RentalType = GDeclaration.ERentalType.ERTCurrent Then
             ReqFind = ReqFind & " FROM Rental "
         Else
             ReqFind = ReqFind & " FROM RentalHisto "

@@ -237,7 +237,7 @@ Partial Friend Class mdiRental
         ' and something was edited. Closing after OK never prompts.
         If modify And cal Then
 
-            If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.YESNO) = MsgBoxResult.No Then
+            If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.QuestionDiscardChanges) = MsgBoxResult.No Then
                 e.Cancel = True
                 ' Clearing cal after a refused close means a later close from the title bar or by
                 ' code will not prompt again.

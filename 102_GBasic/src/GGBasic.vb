@@ -577,10 +577,10 @@ Partial Public Class GGBasic
         Return (10 - sum Mod 10) Mod 10
     End Function
 
-    ''' <summary>The check word of a magnetic card's ISO 2 track data (0 to 9999).</summary>
+    ''' <summary>The check word of a magnetic card's ISO 2 track data (0 to 9999): it covers the track's first 33 characters (header and data), so a whole track, check word last, gives the same word.</summary>
     Public Function CalcCWISO2(ByVal Data As String) As Integer
         Dim sum As Integer = 0
-        For i As Integer = 0 To Data.Length - 1
+        For i As Integer = 0 To Math.Min(Data.Length, 33) - 1
             sum = (sum + (i + 1) * AscW(Data(i))) Mod 10000
         Next
         Return sum

@@ -1,0 +1,186 @@
+Imports GBasic
+
+''' <summary>
+''' The card administration program (083 GUICard) from its start for the card plug-ins' tests:
+''' the company's and ADMIN's rights on the club, multi-activity, action and free-time cards,
+''' GUICard's start and its login as ADMIN in company 1 (which hands the company its card
+''' components), and its main window.
+''' </summary>
+Public NotInheritable Class PlugInSite
+    Implements IDisposable
+
+    Public Shared ReadOnly Rights As String() = {"SEPClubCard", "SEPHobbiesCard", "SEPActionCard", "SEPFreeTimeCard"}
+    Public Main As FormHost
+
+    Public Sub New()
+        SuiteFolders.Register()
+        Clean()
+        For Each r As String In Rights
+            CardSite.Run("GData", "INSERT INTO Service (Code, Label, Status) VALUES ('" & r & "', '" & r & "', 0)")
+            CardSite.Run("GData", "INSERT INTO Autorisation (Profile_CompanyCode, Profile_Code, Service_Code) VALUES ('1', 'SITE', '" & r & "'), ('1', 'ADMIN', '" & r & "')")
+        Next
+        Dim GB As GGBasic = New GBGlobal().GB
+        Assert.True(GB.Init(True), GB.Error.ToString())
+        ForgetComponents()
+        GUICard.GGlobal.UI = New GUICard.GGUICard()
+        Assert.True(GUICard.GGlobal.UI.Init(), GB.Error.ToString())
+        Using connect As New FormHost(Function() New GUICard.frmConnect())
+            Dim f As GUICard.frmConnect = CType(connect.Form, GUICard.frmConnect)
+            connect.Invoke(Sub()
+                               f.GComboExp.Text = "1"
+                               f.mskUserCode.Text = "ADMIN"
+                               f.mskPassword.Text = "ADMIN"
+                               f.cmdOK.PerformClick()
+                           End Sub)
+            Dim limit As Date = Now.AddSeconds(30)
+            Do Until connect.Closed OrElse f.IsDisposed OrElse Not f.Visible OrElse Now > limit
+                Threading.Thread.Sleep(100)
+            Loop
+            Assert.Equal(DialogResult.OK, f.DialogResult)
+        End Using
+        Main = New FormHost(Function()
+                                GUICard.GGlobal.MDIMainWindow = New GUICard.frmCard()
+                                Return GUICard.GGlobal.MDIMainWindow
+                            End Function)
+    End Sub
+
+    ''' <summary>
+    ''' GCard hands a company its components, and GGCardSystem loads its card systems, once a
+    ''' process: the next login hands and loads them again.
+    ''' </summary>
+    Private Shared Sub ForgetComponents()
+        Const Member As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Static
+        GetType(GCard.GGCard).GetField("CardComponents", Member).SetValue(GCard.GGlobal.GCI, Nothing)
+        Dim cardSystems As Object = GetType(GGCardSystem.GCardSystem).Assembly.GetType("GGCardSystem.GGlobal").GetField("MCardSystem", Member).GetValue(Nothing)
+        If cardSystems IsNot Nothing Then cardSystems.GetType().GetField("AllowedCardSystemList", Member).SetValue(cardSystems, Nothing)
+    End Sub
+
+    ''' <summary>Opens the model list of a card type from the main window, as its menu does.</summary>
+    Public Function OpenModelList(ByVal TypeCard As Integer) As Form
+        Dim f As GUICard.frmCard = CType(Main.Form, GUICard.frmCard)
+        Main.Form.BeginInvoke(New Action(Sub() f.ShowModelList(CType(TypeCard, GUICard.GDeclaration.ETypeCard))))
+        Return WaitForForm("frmModelList")
+    End Function
+
+    Public Function WaitForForm(ByVal name As String) As Form
+        Main.WaitFor(Function() Application.OpenForms.Cast(Of Form)().Any(Function(x) x.Name = name AndAlso x.Visible), 30000)
+        Return Main.Invoke(Function() Application.OpenForms.Cast(Of Form)().Last(Function(x) x.Name = name AndAlso x.Visible))
+    End Function
+    Public Sub WaitClosed(ByVal f As Form)
+        Main.WaitFor(Function() Not f.Visible OrElse f.IsDisposed, 30000)
+    End Sub
+    Public Shared Function Find(Of T As Control)(ByVal f As Form, ByVal name As String) As T
+        Return CType(f.Controls.Find(name, True).First(), T)
+    End Function
+    ''' <summary>Clicks a button later (the click may open a dialog).</summary>
+    Public Sub ClickLater(ByVal f As Form, ByVal button As String)
+        Dim b As Button = Find(Of Button)(f, button)
+        Main.Form.BeginInvoke(New Action(Sub() b.PerformClick()))
+    End Sub
+    ''' <summary>Answers Yes to the message box shown now.</summary>
+    Public Sub AnswerYes()
+        Main.WaitFor(Function() Application.OpenForms.Cast(Of Form)().Any(Function(x) x.GetType().Name = "MessageBoxForm"), 30000)
+        Main.Invoke(Sub()
+                        Dim box As Form = Application.OpenForms.Cast(Of Form)().Last(Function(x) x.GetType().Name = "MessageBoxForm")
+                        box.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Yes" OrElse b.Text.Replace("&", "") = "Oui").PerformClick()
+                    End Sub)
+    End Sub
+
+    ''' <summary>Answers Yes (or OK) to each message box until the form F has closed.</summary>
+    Public Sub AnswerUntilClosed(ByVal f As Form)
+        Dim limit As Date = Now.AddSeconds(30)
+        Do Until f.IsDisposed OrElse Not Main.Invoke(Function() f.Visible) OrElse Now > limit
+            Main.Invoke(Sub()
+                            Dim box As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.GetType().Name = "MessageBoxForm")
+                            If box IsNot Nothing Then box.Controls.OfType(Of Button)().First(Function(b) {"Yes", "Oui", "OK"}.Contains(b.Text.Replace("&", ""))).PerformClick()
+                        End Sub)
+            Threading.Thread.Sleep(200)
+        Loop
+    End Sub
+
+    ''' <summary>From the model list, a new model (New) with Code, Label and what Fill enters, saved by OK.</summary>
+    Public Sub CreateModel(ByVal list As Form, ByVal Code As String, ByVal Label As String, ByVal Fill As Action(Of Form))
+        ClickLater(list, "cmdNew")
+        Dim m As Form = WaitForForm("mdiManagementModel")
+        Main.Invoke(Sub()
+                        Find(Of Control)(m, "mskCode").Text = Code
+                        Find(Of Control)(m, "mskLabel").Text = Label
+                        Fill(m)
+                        Find(Of Button)(m, "cmdOK").PerformClick()
+                    End Sub)
+        WaitClosed(m)
+    End Sub
+
+    ''' <summary>
+    ''' From the model list: a new model (CreateModel); its Label changed to NewLabel (Open, OK);
+    ''' then, after Check, its deletion (Delete, Yes).
+    ''' </summary>
+    Public Sub CreateEditDelete(ByVal list As Form, ByVal Code As String, ByVal Label As String, ByVal Fill As Action(Of Form), ByVal NewLabel As String, ByVal Check As Action)
+        CreateModel(list, Code, Label, Fill)
+        ClickLater(list, "cmdOpen")
+        Dim m As Form = WaitForForm("mdiManagementModel")
+        Main.Invoke(Sub()
+                        Find(Of Control)(m, "mskLabel").Text = NewLabel
+                        Find(Of Button)(m, "cmdOK").PerformClick()
+                    End Sub)
+        WaitClosed(m)
+        Check()
+        ClickLater(list, "cmdDelete")
+        AnswerYes()
+    End Sub
+
+    ''' <summary>A magnetic card system, whose header codes the cards GardeDex creates.</summary>
+    Public Shared ReadOnly MagCards As New GGCardSystem.GCardSystem With {.Code = GGCardSystem.GDeclaration.ECardSystem.ECSG7MagCard}
+
+    ''' <summary>A new card of the type's component as GardeDex's card creation makes it: number, Reset, Reload.</summary>
+    Public Shared Function NewCard(ByVal CardType As GData.GDeclaration.ECardType, ByVal Number As String, ByVal EndValidity As Date) As GBCard.GMoneticCard
+        Dim card As GBCard.GMoneticCard = CType(GCard.GGlobal.GCI.GetCardComponent(CardType).CreateCard(), GBCard.GMoneticCard)
+        card.SetHeaderInfos(CardType, "1", Number)
+        card.Reset()
+        card.Reload(EndValidity)
+        Return card
+    End Function
+    ''' <summary>The card's data as GCard codes it for the card system (GardeDex writes it on the card).</summary>
+    Public Shared Function CodeCard(ByVal card As GBCard.GMoneticCard) As String
+        Dim info As String = ""
+        Assert.True(GCard.GGlobal.GCI.MPrivateCard.CodeInfoCard(MagCards, card, info))
+        Return info
+    End Function
+    ''' <summary>
+    ''' The card read back from that data as GCard's DecodeInfoCard does after the card system's
+    ''' header (the type's new card, its header, Decode of the data and check digits after 13 blanks),
+    ''' with its type's model Code.
+    ''' </summary>
+    Public Shared Function ReadCard(ByVal info As String, ByVal ModelCode As String) As GBCard.GMoneticCard
+        Dim CardType As GData.GDeclaration.ECardType = CType(CInt(Mid(info, 6, 2)), GData.GDeclaration.ECardType)
+        Dim component As GBCard.GCardComponent = GCard.GGlobal.GCI.GetCardComponent(CardType)
+        Dim card As GBCard.GMoneticCard = CType(component.CreateCard(), GBCard.GMoneticCard)
+        card.SetHeaderInfos(CardType, CStr(CInt(Mid(info, 3, 3))), CStr(CInt(Mid(info, 8, 6))))
+        Assert.True(card.Decode(Space(13) & Mid(info, 14)), info)
+        Dim model As GBCard.GCardManagementModel = Nothing
+        Assert.True(component.FindManagementModel("1", CardType, ModelCode, model))
+        card.CurrentManagementModel = model
+        Return card
+    End Function
+
+    Private Shared Sub Clean()
+        For Each r As String In Rights
+            CardSite.Run("GData", "DELETE FROM Autorisation WHERE Service_Code='" & r & "'")
+            CardSite.Run("GData", "DELETE FROM Service WHERE Code='" & r & "'")
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Main.Form.BeginInvoke(New Action(AddressOf Main.Form.Close))
+        Dim box As Form = Nothing
+        Dim limit As Date = Now.AddSeconds(20)
+        Do While box Is Nothing AndAlso Now < limit AndAlso Not Main.Closed
+            Threading.Thread.Sleep(100)
+            box = Main.Invoke(Function() Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm"))
+        Loop
+        If box IsNot Nothing Then Main.Invoke(Sub() box.Controls.OfType(Of Button)().First().PerformClick())
+        Main.Dispose()
+        Clean()
+        ForgetComponents()
+    End Sub
+End Class
