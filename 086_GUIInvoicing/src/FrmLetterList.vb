@@ -181,11 +181,11 @@ Friend Class FrmLetterList
 
     Private Sub LoadMessage()
         Text = GGlobal.MMessage.FindMessage(60, ELabel.ETitle)
-        Cancel_Button.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.CancelCaption)
-        OK_Button.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.OKCaption)
+        Cancel_Button.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECancel)
+        OK_Button.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EOK)
         cmdGenerate.Text = GGlobal.MMessage.FindMessage(60, ELabel.EcmdGenerate)
-        cmdPrint.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.PrintButtonCaption)
-        cmdDelete.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.DeleteButtonCaption)
+        cmdPrint.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EPrint)
+        cmdDelete.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EDelete)
         cmdList.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ListButtonCaption)
         cmdReset.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ResetButtonCaption)
         lblCust.Text = GGlobal.MMessage.FindMessage(60, ELabel.ElblB2B)
@@ -467,7 +467,7 @@ Friend Class FrmLetterList
         SQL = SQL & " FROM ContractCustomer "
         SQL = SQL & " WHERE CompanyCode " & GGlobal.UI.Company.Code.VBtoSQLEgal
         SQL = SQL & " ORDER BY"
-        If GGlobal.UI.Company.B2BOrderBy = GData.GDeclaration.EOrderContractCustomer.CODE Then
+        If GGlobal.UI.Company.B2BOrderBy = GData.GDeclaration.EOrderContractCustomer.EOCCCode Then
             SQL = SQL & " Code"
         Else
             SQL = SQL & " Name"

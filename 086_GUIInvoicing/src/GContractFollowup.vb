@@ -23,7 +23,7 @@ Inherits GInvoicing.GAbstractContractFollowup
 102:        FunctionReturnValue = True
 
         ' Test if a same invoice was already created
-106:        If (Not GInvoicingGIGlobal_definst.GI.FindInvoiceWithContractCustomer(ContractCustomer.CompanyCode, ContractCustomer.Code, Group, GInvoicing.GDeclaration.EInvoiceType.InvoiceTypeNormal, ContractInvoice)) Then
+106:        If (Not GInvoicingGIGlobal_definst.GI.FindInvoiceWithContractCustomer(ContractCustomer.CompanyCode, ContractCustomer.Code, Group, GInvoicing.GDeclaration.EInvoiceType.EITStandard, ContractInvoice)) Then
 108:            MoreInvoice = New GInvoicing.GInvoice
             ' Initiates the Price group of the invoice
 110:            MoreInvoice.PriceGroup.Value = GGlobal.UI.PriceGroup.Value

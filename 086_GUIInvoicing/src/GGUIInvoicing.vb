@@ -54,7 +54,7 @@ Partial Friend Class GGUIInvoicing
         Init = GGPLApplication_definst.Init()
         Init = GUIGUIGlobal_definst.GU.Init()
         If withSplash Then
-            GUIGUIGlobal_definst.GU.ShowSplash(GPLApplication.ApplicationEnum.eGUIInvoicing)
+            GUIGUIGlobal_definst.GU.ShowSplash(GPLApplication.ApplicationEnum.GuiInvoicing)
         End If
         Init = GDataGDGlobal_definst.GD.Init()
         Error_Renamed = GDataGDGlobal_definst.GD.Error
@@ -242,7 +242,7 @@ Partial Friend Class GGUIInvoicing
     ''' Builds the control data for the given customers and date, stores it, and then sets up the
     ''' report. A failure in any step skips the steps after it.
     ''' </summary>
-    Public Function PrintControl(ByVal CCodes As GBasic.GCollectionGBString, ByRef DControl As GBasic.GBDate, ByRef CType_Renamed As GData.GDeclaration.EContractCUType, ByRef CR1 As GUI.GReportDoc, Optional ByVal Destination As GUI.GReportViewer.DestinationEnum = GUI.GReportViewer.DestinationEnum.Preview) As Boolean
+    Public Function PrintControl(ByVal CCodes As GBasic.GCollectionGBString, ByRef DControl As GBasic.GBDate, ByRef CType_Renamed As GData.GDeclaration.EContractCUType, ByRef CR1 As GUI.GReportDoc, Optional ByVal Destination As GUI.GReportViewer.DestinationEnum = GUI.GReportViewer.DestinationEnum.crptToWindow) As Boolean
         Dim ColCi As New GInvoicing.GCollectionGControlDetail
         PrintControl = True
         PrintControl = GInvoicingGIGlobal_definst.GI.MakeControl(CCodes, CType_Renamed, DControl, ColCi)
@@ -253,18 +253,18 @@ Partial Friend Class GGUIInvoicing
     ''' <summary>
     ''' For eComm no report is set up here.
     ''' </summary>
-    Public Function PrintContractFollowUp(ByRef CCodes As GBasic.GCollectionGBString, ByRef CType_Renamed As GData.GDeclaration.EContractCUType, ByRef CR1 As GUI.GReportDoc, Optional ByVal Destination As GUI.GReportViewer.DestinationEnum = GUI.GReportViewer.DestinationEnum.Preview) As Boolean
+    Public Function PrintContractFollowUp(ByRef CCodes As GBasic.GCollectionGBString, ByRef CType_Renamed As GData.GDeclaration.EContractCUType, ByRef CR1 As GUI.GReportDoc, Optional ByVal Destination As GUI.GReportViewer.DestinationEnum = GUI.GReportViewer.DestinationEnum.crptToWindow) As Boolean
         PrintContractFollowUp = True
         PrintContractFollowUp = MakeReport(CCodes, CType_Renamed)
         If PrintContractFollowUp Then
             Select Case CType_Renamed
-                Case GData.GDeclaration.EContractCUType.eStandard
+                Case GData.GDeclaration.EContractCUType.GCTStandard
                     EditReportStandard(CR1, CType_Renamed, Destination)
                 Case GData.GDeclaration.EContractCUType.ePeriod
                     EditReportBedDay(CR1, Destination)
-                Case GData.GDeclaration.EContractCUType.eBlock
+                Case GData.GDeclaration.EContractCUType.iContractBlock
                     EditReportBlock(CR1, Destination)
-                Case GData.GDeclaration.EContractCUType.eComm
+                Case GData.GDeclaration.EContractCUType.iContractComm
             End Select
         End If
     End Function
@@ -494,14 +494,14 @@ Partial Friend Class GGUIInvoicing
                         If MakeReport Then ContractFollowUp.AddNew(True)
                     ' Block rows store TurnOverForDiscount in SalePayment and Discount in
                     ' TermPayment.
-                    Case GData.GDeclaration.EContractCUType.eBlock
+                    Case GData.GDeclaration.EContractCUType.iContractBlock
                         ContractFollowUp = New GContractFollowup
                         ContractFollowUp.ContractCustomer.Code.Value = AContractFollowup.ContractCustomer.Code.Value
                         ContractFollowUp.ContractCustomer.Name.Value = AContractFollowup.ContractCustomer.Name.Value
                         ContractFollowUp.TurnOver.Value = AContractFollowup.TurnOver.Value
                         ContractFollowUp.InvoiceRest.Value = AContractFollowup.InvoiceRest.Value
 
-                        If CType_Renamed = GData.GDeclaration.EContractCUType.eBlock Then
+                        If CType_Renamed = GData.GDeclaration.EContractCUType.iContractBlock Then
                             ContractFollowUp.SalePayment.Value = CType(AContractFollowup, GICBlock.GContractFollowup).TurnOverForDiscount.Value
                             ContractFollowUp.TermPayment.Value = CType(AContractFollowup, GICBlock.GContractFollowup).Discount.Value
                         Else
@@ -513,7 +513,7 @@ Partial Friend Class GGUIInvoicing
                         If MakeReport Then ContractFollowUp.AddNew(True)
                     ' Standard follow-ups are already GContractFollowup objects and are saved as
                     ' they are.
-                    Case GData.GDeclaration.EContractCUType.eStandard
+                    Case GData.GDeclaration.EContractCUType.GCTStandard
                         If MakeReport Then Call CType(AContractFollowup, GContractFollowup).AddNew(True)
                     ' Any other type, eComm included, only shows a message and writes no row.
                     Case Else
@@ -659,7 +659,7 @@ Partial Friend Class GGUIInvoicing
     ''' <summary>
     ''' Only bed-day contracts have a detail report; for other types only the table is cleared.
     ''' </summary>
-    Public Function PrintContractFollowUpDetail(ByRef CCodes As GBasic.GCollectionGBString, ByRef CType_Renamed As GData.GDeclaration.EContractCUType, ByRef CR1 As GUI.GReportDoc, Optional ByVal Destination As GUI.GReportViewer.DestinationEnum = GUI.GReportViewer.DestinationEnum.Preview) As Boolean
+    Public Function PrintContractFollowUpDetail(ByRef CCodes As GBasic.GCollectionGBString, ByRef CType_Renamed As GData.GDeclaration.EContractCUType, ByRef CR1 As GUI.GReportDoc, Optional ByVal Destination As GUI.GReportViewer.DestinationEnum = GUI.GReportViewer.DestinationEnum.crptToWindow) As Boolean
 
         PrintContractFollowUpDetail = True
 
@@ -792,9 +792,9 @@ Partial Friend Class GGUIInvoicing
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
         ' For any other status the window title stays as Reset left it.
         Select Case GGlobal.InvoiceStatus
-            Case GInvoicing.GDeclaration.EInvoiceStatus.eInvoice
+            Case GInvoicing.GDeclaration.EInvoiceStatus.EISControl
                 CR2.WindowTitle = MMessage.FindMessage(23, 15)
-            Case GInvoicing.GDeclaration.EInvoiceStatus.eValidation
+            Case GInvoicing.GDeclaration.EInvoiceStatus.EISValid
                 CR2.WindowTitle = MMessage.FindMessage(23, 18)
         End Select
         CR2.ReportTitle = CR2.WindowTitle

@@ -33,7 +33,7 @@ Public DateEnd As GBDate = New GBDate()
 Public ContractCustomerCode As GBString = New GBString()
 Public InvoiceCode As GBString = New GBString()
 Public GroupCode As GBString = New GBString()
-Public InvoiceStatus As EInvoiceStatus
+Public InvoiceStatus As GInvoicing.GDeclaration.EInvoiceStatus
 
 Public VInvoiceType As GItemList
 Public CInvoiceType As GItemList
@@ -251,15 +251,15 @@ Private Sub RunAutoInvoicing(Args As System.Collections.ObjectModel.ReadOnlyColl
                     ' dropped without a log line.
                     Select Case contractCode
                         Case "BED"
-                            vContracts.Add(EContractCUType.BED)
+                            vContracts.Add(EContractCUType.ECCBedDay)
                         Case "BLOCK"
-                            vContracts.Add(EContractCUType.BLOCK)
+                            vContracts.Add(EContractCUType.iContractBlock)
                         Case "COMM"
-                            vContracts.Add(EContractCUType.COMM)
+                            vContracts.Add(EContractCUType.iContractComm)
                         Case "RIDE"
                             vContracts.Add(EContractCUType.RIDE)
                         Case "STD"
-                            vContracts.Add(EContractCUType.STD)
+                            vContracts.Add(EContractCUType.GCTStandard)
                     End Select
                 Next
             End If
@@ -357,9 +357,9 @@ Private Function InvoiceAuto(CompanyCode As String, invoicingDate As GBDate, con
             ' Automatic runs invoice block contracts without discount and commission contracts
             ' without commission. The casts rely on FindFollowup having created the matching
             ' follow-up type.
-            If contract = EContractCUType.BLOCK Then
+            If contract = EContractCUType.iContractBlock Then
                 CType(CFBase, GICBlock.GContractFollowup).WithDiscount = False
-            ElseIf contract = EContractCUType.COMM Then
+            ElseIf contract = EContractCUType.iContractComm Then
                 CType(CFBase, GICComm.GContractFollowup).WithComm = False
             End If
 
@@ -542,21 +542,21 @@ Private Function InitConnection(contracts As List(Of EContractCUType)) As Boolea
 
     ' Each contract module is set up only when the company allows it and its data configuration
     ' exists. Otherwise it is skipped and the result stays True.
-    If InitConnection And contracts.Contains(EContractCUType.BED) Then
+    If InitConnection And contracts.Contains(EContractCUType.ECCBedDay) Then
         If UI.Company.Allow("SFBedDayContract") And GDataGDGlobal_definst.GD.BraleDor IsNot Nothing Then
             UI.GICBD = New GICBedDay.GGICBedDay()
             InitConnection = UI.GICBD.Init(UI.Company.Code)
         End If
     End If
 
-    If InitConnection And contracts.Contains(EContractCUType.BLOCK) Then
+    If InitConnection And contracts.Contains(EContractCUType.iContractBlock) Then
         If UI.Company.Allow("SFBlockContract") And GDataGDGlobal_definst.GD.GDCB IsNot Nothing Then
             UI.GICB = New GICBlock.GGICBlock()
             InitConnection = UI.GICB.init(UI.Company.Code)
         End If
     End If
 
-    If InitConnection And contracts.Contains(EContractCUType.COMM) Then
+    If InitConnection And contracts.Contains(EContractCUType.iContractComm) Then
         If UI.Company.Allow("SFCommContract") And GDataGDGlobal_definst.GD.SYSALIXComm IsNot Nothing Then
             UI.GICC = New GICComm.GGICComm()
             InitConnection = UI.GICC.Init(UI.Company.Code)
@@ -624,19 +624,19 @@ End Sub
 Public Function FindFollowup(ContractType As EContractCUType, CCCode As GBString, ByRef CF As GAbstractContractFollowup) As Boolean
 
     Select Case ContractType
-        Case EContractCUType.PCONTRAT, EContractCUType.STD
+        Case EContractCUType.PCONTRAT, EContractCUType.GCTStandard
             CF = New GContractFollowup()
             FindFollowup = UI.FindContractFollowup(UI.Company.Code, CCCode, CF, False)
-        Case EContractCUType.BED
+        Case EContractCUType.ECCBedDay
             CF = New GICBedDay.GContractFollowup()
             FindFollowup = UI.GICBD.FindContractFollowup(UI.Company.Code, CCCode, CF)
-        Case EContractCUType.BLOCK
+        Case EContractCUType.iContractBlock
             CF = New GICBlock.GContractFollowup()
             FindFollowup = UI.GICB.FindContractFollowup(UI.Company.Code, CCCode, CF)
-        Case EContractCUType.RES
+        Case EContractCUType.ECUTRContract
             CF = New GICReservation.GContractFollowup()
             FindFollowup = UI.GICR.FindContractFollowup(UI.Company.Code, CCCode, CF)
-        Case EContractCUType.COMM
+        Case EContractCUType.iContractComm
             CF = New GICComm.GContractFollowup()
             FindFollowup = UI.GICC.FindContractFollowup(UI.Company.Code, CCCode, CF)
         Case EContractCUType.RIDE

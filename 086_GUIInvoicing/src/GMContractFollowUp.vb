@@ -25,7 +25,7 @@ Friend Class GMContractFollowUp
             End If
     End Function
     
-    Function AddNewContractFollowUp(ByVal ContractFollowUp As GInvoicing.GContractFollowup, ByVal GCommit As Boolean) As Boolean
+    Function AddNewContractFollowUp(ByVal ContractFollowUp As GContractFollowup, ByVal GCommit As Boolean) As Boolean
         Dim Query As String
         AddNewContractFollowUp = True
         ' The column list and the VALUES list match by position, so a new column needs its value
@@ -72,7 +72,7 @@ Friend Class GMContractFollowUp
             End If
     End Function
     
-    Function AddNewContractFollowUpDetail(ByVal ContractFollowUpDetail As GInvoicing.GContractFollowUpDetail, ByVal GCommit As Boolean) As Boolean
+    Function AddNewContractFollowUpDetail(ByVal ContractFollowUpDetail As GContractFollowUpDetail, ByVal GCommit As Boolean) As Boolean
         Dim Query As String
         Dim OK As Boolean
         Dim cDateRev As New GBasic.GBString

@@ -432,7 +432,7 @@ Friend Class frmAccountingDate
 				ret = GDataGDGlobal_definst.GD.FindContractCustomer(GGlobal.UI.Company.Code, SBString, ContractCustomer)
 			End If
 			
-			If AdjInvoiceDetail.IDType = GInvoicing.GDeclaration.EInvoiceDetailType.EIDTHeaderComm Then
+			If AdjInvoiceDetail.IDType = GInvoicing.GDeclaration.EInvoiceDetailType.EIDTContract Then
 				' One operation per tax rate and customer, keyed by the rate as text. Two details
 				' of 100 and 50 at rate 20 give one operation of -150.
 				AdjustOperation = AdjustOperationList.FindItem(AdjInvoiceDetail.TaxRate.Value.ToString)
@@ -522,7 +522,7 @@ Friend Class frmAccountingDate
 			
 			' Besides header commission details, only those whose Reference starts with the four
 			' characters of LabelCom count as monthly commission.
-			If AdjInvoiceDetail.IDType = GInvoicing.GDeclaration.EInvoiceDetailType.EIDTHeaderComm And Strings.Left(AdjInvoiceDetail.Reference.Value, 4) = GGlobal.UI.GICC.LabelCom Then
+			If AdjInvoiceDetail.IDType = GInvoicing.GDeclaration.EInvoiceDetailType.EIDTContract And Strings.Left(AdjInvoiceDetail.Reference.Value, 4) = GGlobal.UI.GICC.LabelCom Then
 				AdjustOperation = AdjustOperationList.FindItem(AdjInvoiceDetail.TaxRate.Value.ToString)
 				If AdjustOperation Is Nothing Then
 					' Add a detail operation
@@ -643,7 +643,7 @@ Friend Class frmAccountingDate
 		If ContractCustomer.ContractType = GData.GDeclaration.EContractCUType.ECUTTravelAgency Then
 			SOperation.Amount.Value = GDataGDGlobal_definst.GD.MainCurrency.FormatCurrWithPointDouble(SOperation.Amount.Value)
 		Else
-			SOperation.Amount.Value = GDataGDGlobal_definst.GD.MainCurrency.CalculateBusinessAmount(SOperation.Amount.Value, GData.GDeclaration.ERoundMode.ERMNormal)
+			SOperation.Amount.Value = GDataGDGlobal_definst.GD.MainCurrency.CalculateBusinessAmount(SOperation.Amount.Value, GData.GDeclaration.ERoundMode.ERMDefault)
 		End If
         SOperation.TicketPrice.Value = SOperation.Amount.Value
         SOperation.CurrencyTicketPrice.Value = SOperation.Amount.Value
@@ -829,7 +829,7 @@ Friend Class frmAccountingDate
                             Amount = Amount + SOperation.Amount.Value
                         End If
                         ' Normal business rounding is applied after each record.
-                        SOperation.Amount.Value = GDataGDGlobal_definst.GD.MainCurrency.CalculateBusinessAmount(SOperation.Amount.Value, GData.GDeclaration.ERoundMode.ERMNormal)
+                        SOperation.Amount.Value = GDataGDGlobal_definst.GD.MainCurrency.CalculateBusinessAmount(SOperation.Amount.Value, GData.GDeclaration.ERoundMode.ERMDefault)
                         SOperation.TicketPrice.Value = SOperation.Amount.Value
                         SOperation.CurrencyTicketPrice.Value = SOperation.Amount.Value
                         SOperation.CurrencyAmount.Value = SOperation.Amount.Value
@@ -1035,11 +1035,11 @@ Friend Class frmAccountingDate
                         ' restarts at the record amount and adds to the customer total.
                         If BGTaxRate.Value = AdjBedContract.TaxRate.Value Then
                             AdjSOperation.Amount.Value = AdjSOperation.Amount.Value + AdjBedContract.Amount.Value
-                            AdjSOperation.Amount.Value = GDataGDGlobal_definst.GD.MainCurrency.CalculateBusinessAmount(AdjSOperation.Amount.Value, GData.GDeclaration.ERoundMode.ERMNormal)
+                            AdjSOperation.Amount.Value = GDataGDGlobal_definst.GD.MainCurrency.CalculateBusinessAmount(AdjSOperation.Amount.Value, GData.GDeclaration.ERoundMode.ERMDefault)
                             Amount = AdjSOperation.Amount.Value
                         Else
                             AdjSOperation.Amount.Value = AdjBedContract.Amount.Value
-                            AdjSOperation.Amount.Value = GDataGDGlobal_definst.GD.MainCurrency.CalculateBusinessAmount(AdjSOperation.Amount.Value, GData.GDeclaration.ERoundMode.ERMNormal)
+                            AdjSOperation.Amount.Value = GDataGDGlobal_definst.GD.MainCurrency.CalculateBusinessAmount(AdjSOperation.Amount.Value, GData.GDeclaration.ERoundMode.ERMDefault)
                             Amount = Amount + AdjSOperation.Amount.Value
                         End If
                         ' Ticket prices come from the record's unit price; CurrencyAmount takes

@@ -125,7 +125,7 @@ Friend Class frmBlockContractList
                 B.Value = List.Columns(CCODE).CellText(k)
                 NewInvoice.Custs.Add(B)
             Next k
-            NewInvoice.CType_Renamed = GData.GDeclaration.EContractCUType.EContracCUTBloc
+            NewInvoice.CType_Renamed = GData.GDeclaration.EContractCUType.iContractBlock
             Me.Cursor = Windows.Forms.Cursors.Default
             NewInvoice.ShowDialog()
 
@@ -175,7 +175,7 @@ Friend Class frmBlockContractList
                         aString.Value = List.Columns(CCODE).CellText(i)
                         abgs.Add(aString)
                     Next i
-                    CanPrint = GGlobal.UI.PrintContractFollowUp(abgs, GData.GDeclaration.EContractCUType.EContracCUTBloc, Rep, abc.Destination)
+                    CanPrint = GGlobal.UI.PrintContractFollowUp(abgs, GData.GDeclaration.EContractCUType.iContractBlock, Rep, abc.Destination)
             End Select
             Me.Cursor = Windows.Forms.Cursors.Default
         End If
@@ -384,7 +384,7 @@ Friend Class frmBlockContractList
         St = St & " AND  ContractType= " & CStr(GData.GDeclaration.EContractType.EContracTypeCustomer)
         St = St & " AND  Contract_Code is not NULL "
         St = St & " ORDER BY"
-        If Not GGlobal.UI.Company.B2BOrderBy = GData.GDeclaration.EOrderContractCustomer.EOrderCCCode Then
+        If Not GGlobal.UI.Company.B2BOrderBy = GData.GDeclaration.EOrderContractCustomer.EOCCCode Then
             St = St & " Name"
         Else
             St = St & " Code"

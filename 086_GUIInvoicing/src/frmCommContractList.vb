@@ -129,7 +129,7 @@ Friend Class frmCommContractList
             NewFactu.Custs.Add(Cust)
 
         Next Bkm
-        NewFactu.CType_Renamed = GData.GDeclaration.EContractCUType.ECommComCon
+        NewFactu.CType_Renamed = GData.GDeclaration.EContractCUType.iContractComm
         Cursor = System.Windows.Forms.Cursors.Default
         NewFactu.ShowDialog()
         ' The list closes after the dialog unless NewFactu.cal is True.
@@ -349,7 +349,7 @@ Friend Class frmCommContractList
         Req = Req & " WHERE CompanyCode " _
                 & GGlobal.UI.Company.Code.VBtoSQLEgal
 
-        Req = Req & " AND ContractType=" & GData.GDeclaration.EContractCUType.ECommComCon
+        Req = Req & " AND ContractType=" & GData.GDeclaration.EContractCUType.iContractComm
 
         Req = Req & " AND " & " Contract_Code is not NULL "
 
@@ -479,7 +479,7 @@ Friend Class frmCommContractList
 
         Req = Req & " WHERE CompanyCode " & GGlobal.UI.Company.Code.VBtoSQLEgal
 
-        Req = Req & " and " & " ContractType= " & CShort(GData.GDeclaration.EContractCUType.ECommComCon)
+        Req = Req & " and " & " ContractType= " & CShort(GData.GDeclaration.EContractCUType.iContractComm)
 
         Req = Req & " and " & " Contract_Code is not NULL "
 
@@ -587,7 +587,7 @@ Friend Class frmCommContractList
         Req = " SELECT Code,Name,Contract_Code FROM ContractCustomer "
         Req = Req & " WHERE CompanyCode " _
                     & GGlobal.UI.Company.Code.VBtoSQLEgal
-        Req = Req & " AND ContractType= " & CShort(GData.GDeclaration.EContractCUType.ECommComCon)
+        Req = Req & " AND ContractType= " & CShort(GData.GDeclaration.EContractCUType.iContractComm)
         Req = Req & " AND Contract_Code is not NULL "
 
         ' A blank filter field adds no condition.

@@ -75,7 +75,7 @@ Friend Class frmConfig
         ' Asks only when the option changed and the user may update. Only No cancels the close;
         ' Yes and Cancel both close without saving.
         If Modify And AllowUpd Then
-            Select Case GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.EYesNoCancel)
+            Select Case GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.QuestionDiscardChanges)
                 Case MsgBoxResult.No
                     e.Cancel = True
             End Select

@@ -136,8 +136,8 @@ Friend Class frmConnect
 		
         mContinue = False
 		
-        Text = UpgradeSupport.GGPLApplication_definst.GetApplicationTitle(GPLApplication.ApplicationEnum.Invoicing)
-        Icon = UpgradeSupport.GGPLApplication_definst.GetApplicationIcon(GPLApplication.ApplicationEnum.Invoicing)
+        Text = UpgradeSupport.GGPLApplication_definst.GetApplicationTitle(GPLApplication.ApplicationEnum.GuiInvoicing)
+        Icon = UpgradeSupport.GGPLApplication_definst.GetApplicationIcon(GPLApplication.ApplicationEnum.GuiInvoicing)
 		
 		
         LoadMessage()

@@ -263,8 +263,8 @@ Friend Class frmCustomerAccountList
 		cmdPrint.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ELabel.ELPrint)
 
 		lblCode.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ELabel.ELabelClient)
-		cmdList.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.GM_List)
-		cmdClear.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.GM_List_Clear)
+		cmdList.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ListButtonCaption)
+		cmdClear.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ResetButtonCaption)
 		FrameSelection.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ELabel.EFrameSelection)
 		lblCustomerType.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ELabel.ElblCustomerType)
 		lblCType.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ELabel.ElblCType)
@@ -473,23 +473,23 @@ Friend Class frmCustomerAccountList
 
 		If rc Then
             CR2.Reset()
-            CR2.WindowTitle = GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccount, ECARReportLabel.ECARTitle2)
+            CR2.WindowTitle = GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECARTitle2)
             CR2.ReportTitle = CR2.WindowTitle
 
 
-            CR2.Formulas(0) = "FRHNow='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccount, ECARReportLabel.EcarEdit)) + " " & VB.Now & "'"
-            CR2.Formulas(1) = "FPFCopyRight='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccount, ECARReportLabel.EcarCopyRight)) + "'"
+            CR2.Formulas(0) = "FRHNow='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.EcarEdit)) + " " & VB.Now & "'"
+            CR2.Formulas(1) = "FPFCopyRight='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.EcarCopyRight)) + "'"
             GBCompanyReport.Value = "" + GGlobal.UI.Company.Name.Value & " (" & GGlobal.UI.Company.Code.Value & ")"
             CR2.Formulas(2) = "FHRCompany='" + GBCompanyReport.VBtoCR + "'"
-            CR2.Formulas(3) = "FHCredit='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccount, ECARReportLabel.ECARCredit)) + "'"
-            CR2.Formulas(4) = "FHDate='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccount, ECARReportLabel.ECARDate)) + "'"
-            CR2.Formulas(5) = "FHDebit='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccount, ECARReportLabel.ECARDEbit)) + "'"
-            CR2.Formulas(6) = "FHLabel='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccount, ECARReportLabel.ECARLabel)) + "'"
-            CR2.Formulas(7) = "FDOpInvoice='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccount, ECARReportLabel.ECAROpInvoice)) + "'"
-            CR2.Formulas(8) = "FDOpPayment='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccount, ECARReportLabel.ECAROpPayment)) + "'"
-            CR2.Formulas(9) = "FPSolde='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccount, ECARReportLabel.ECARSolde)) + "'"
-            CR2.Formulas(10) = "FTDebitName='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccount, ECARReportLabel.ECARDebitName)) + "'"
-            CR2.Formulas(11) = "FTCreditName='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccount, ECARReportLabel.ECARCreditName)) + "'"
+            CR2.Formulas(3) = "FHCredit='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECARCredit)) + "'"
+            CR2.Formulas(4) = "FHDate='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECARDate)) + "'"
+            CR2.Formulas(5) = "FHDebit='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECARDEbit)) + "'"
+            CR2.Formulas(6) = "FHLabel='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECARLabel)) + "'"
+            CR2.Formulas(7) = "FDOpInvoice='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECAROpInvoice)) + "'"
+            CR2.Formulas(8) = "FDOpPayment='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECAROpPayment)) + "'"
+            CR2.Formulas(9) = "FPSolde='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECARSolde)) + "'"
+            CR2.Formulas(10) = "FTDebitName='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECARDebitName)) + "'"
+            CR2.Formulas(11) = "FTCreditName='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECARCreditName)) + "'"
 
             Dim CAlpha As String
 
@@ -501,11 +501,11 @@ Friend Class frmCustomerAccountList
             End If
 
             CR2.Formulas(12) = "FCodeAlpha='" & CAlpha & "'"
-            CR2.Formulas(13) = "FPGTotal='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccount, ECARReportLabel.ECARGTotal)) + "'"
+            CR2.Formulas(13) = "FPGTotal='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECARGTotal)) + "'"
 
-            CR2.Formulas(14) = "FHSaleAmount='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccount, ECARReportLabel.FHSaleAmount)) + "'"
-            CR2.Formulas(15) = "FDOpGuarantee='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccount, ECARReportLabel.FDOpGuarantee)) + "'"
-            CR2.Formulas(16) = "FHPaymentAmountRest='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccount, ECARReportLabel.EFHPaymentAmountRest)) + "'"
+            CR2.Formulas(14) = "FHSaleAmount='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.FHSaleAmount)) + "'"
+            CR2.Formulas(15) = "FDOpGuarantee='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.FDOpGuarantee)) + "'"
+            CR2.Formulas(16) = "FHPaymentAmountRest='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.EFHPaymentAmountRest)) + "'"
 
             CR2.Formulas(17) = "FSymbolPlace='" & IIf(UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.SymbolFirst.Value, "Before", "After") & "'"
             CR2.Formulas(18) = "FFormat='" & UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.CFormat.Value & "'"
@@ -555,20 +555,20 @@ Friend Class frmCustomerAccountList
 
         If rc Then
             CR1.Reset()
-            CR1.WindowTitle = GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccount, ECARReportLabel.ECARTitle) + " " + GGContractCustomer.Name.Value & " (" & GGContractCustomer.Code.Value & ")"
+            CR1.WindowTitle = GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECARTitle) + " " + GGContractCustomer.Name.Value & " (" & GGContractCustomer.Code.Value & ")"
             CR1.ReportTitle = CR1.WindowTitle
-            CR1.Formulas(0) = "FRHNow='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccount, ECARReportLabel.EcarEdit)) + " " & VB.Now & "'"
-            CR1.Formulas(1) = "FPFCopyRight='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccount, ECARReportLabel.EcarCopyRight)) + "'"
+            CR1.Formulas(0) = "FRHNow='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.EcarEdit)) + " " & VB.Now & "'"
+            CR1.Formulas(1) = "FPFCopyRight='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.EcarCopyRight)) + "'"
             GBCompanyReport.Value = "" + GGlobal.UI.Company.Name.Value & " (" & GGlobal.UI.Company.Code.Value & ")"
             CR1.Formulas(2) = "FHRCompany='" + GBCompanyReport.VBtoCR + "'"
-            CR1.Formulas(3) = "FHCredit='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccount, ECARReportLabel.ECARCredit)) + "'"
-            CR1.Formulas(4) = "FHDate='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccount, ECARReportLabel.ECARDate)) + "'"
-            CR1.Formulas(5) = "FHDebit='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccount, ECARReportLabel.ECARDEbit)) + "'"
-            CR1.Formulas(6) = "FHLabel='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccount, ECARReportLabel.ECARLabel)) + "'"
-            CR1.Formulas(7) = "FDOpInvoice='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccount, ECARReportLabel.ECAROpInvoice)) + "'"
-            CR1.Formulas(8) = "FDOpPayment='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccount, ECARReportLabel.ECAROpPayment)) + "'"
-            CR1.Formulas(10) = "FTDebitName='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccount, ECARReportLabel.ECARDebitName)) + "'"
-            CR1.Formulas(11) = "FTCreditName='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccount, ECARReportLabel.ECARCreditName)) + "'"
+            CR1.Formulas(3) = "FHCredit='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECARCredit)) + "'"
+            CR1.Formulas(4) = "FHDate='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECARDate)) + "'"
+            CR1.Formulas(5) = "FHDebit='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECARDEbit)) + "'"
+            CR1.Formulas(6) = "FHLabel='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECARLabel)) + "'"
+            CR1.Formulas(7) = "FDOpInvoice='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECAROpInvoice)) + "'"
+            CR1.Formulas(8) = "FDOpPayment='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECAROpPayment)) + "'"
+            CR1.Formulas(10) = "FTDebitName='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECARDebitName)) + "'"
+            CR1.Formulas(11) = "FTCreditName='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECARCreditName)) + "'"
 
             Dim CAlpha As String
 
@@ -579,9 +579,9 @@ Friend Class frmCustomerAccountList
 
             CR1.Formulas(12) = "FCodeAlpha='" & CAlpha & "'"
 
-            CR1.Formulas(13) = "FDOpGuarantee='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccount, ECARReportLabel.FDOpGuarantee)) + "'"
-            CR1.Formulas(14) = "FHSaleAmount='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccount, ECARReportLabel.FHSaleAmount)) + "'"
-            CR1.Formulas(15) = "FHPaymentAmountRest='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccount, ECARReportLabel.FHPaymentAmountRest)) + "'"
+            CR1.Formulas(13) = "FDOpGuarantee='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.FDOpGuarantee)) + "'"
+            CR1.Formulas(14) = "FHSaleAmount='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.FHSaleAmount)) + "'"
+            CR1.Formulas(15) = "FHPaymentAmountRest='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.FHPaymentAmountRest)) + "'"
             CR1.Formulas(16) = "FSymbolPlace='" & IIf(UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.SymbolFirst.Value, "Before", "After") & "'"
             CR1.Formulas(17) = "FFormat='" & UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.CFormat.Value & "'"
 
@@ -656,17 +656,17 @@ Friend Class frmCustomerAccountList
 
         If rc Then
             CR3.Reset()
-            CR3.WindowTitle = GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccount, ECARReportLabel.ECARTitle3)
+            CR3.WindowTitle = GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECARTitle3)
             CR3.ReportTitle = CR3.WindowTitle
 
-            CR3.Formulas(0) = "FRHNow='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccount, ECARReportLabel.EcarEdit)) + " " & VB.Now & "'"
-            CR3.Formulas(1) = "FPFCopyRight='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccount, ECARReportLabel.EcarCopyRight)) + "'"
+            CR3.Formulas(0) = "FRHNow='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.EcarEdit)) + " " & VB.Now & "'"
+            CR3.Formulas(1) = "FPFCopyRight='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.EcarCopyRight)) + "'"
             GBCompanyReport.Value = "" + GGlobal.UI.Company.Name.Value & " (" & GGlobal.UI.Company.Code.Value & ")"
             CR3.Formulas(2) = "FHRCompany='" + GBCompanyReport.VBtoCR + "'"
-            CR3.Formulas(3) = "FHRLabel='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccount, ECARReportLabel.ECARCustomer)) + "'"
-            CR3.Formulas(4) = "FHRPayAmount='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccount, ECARReportLabel.ECARPaymentAmount)) + "'"
-            CR3.Formulas(5) = "FHRBalance='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccount, ECARReportLabel.ECARBalance)) + "'"
-            CR3.Formulas(6) = "FHRInvoiceAmount='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccount, ECARReportLabel.ECARInvoiceAmount)) + "'"
+            CR3.Formulas(3) = "FHRLabel='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECARCustomer)) + "'"
+            CR3.Formulas(4) = "FHRPayAmount='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECARPaymentAmount)) + "'"
+            CR3.Formulas(5) = "FHRBalance='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECARBalance)) + "'"
+            CR3.Formulas(6) = "FHRInvoiceAmount='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECARInvoiceAmount)) + "'"
             CR3.Formulas(7) = "FFormat='" & UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.CFormat.Value & "'"
 
             Dim CAlpha As String
@@ -678,8 +678,8 @@ Friend Class frmCustomerAccountList
 
             CR3.Formulas(8) = "FCurrency='" & CAlpha & "'"
 
-            CR3.Formulas(9) = "FHSaleAmount='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccount, ECARReportLabel.FHSaleAmount)) + "'"
-            CR3.Formulas(10) = "FHGuarantee='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccount, ECARReportLabel.FDOpGuarantee)) + "'"
+            CR3.Formulas(9) = "FHSaleAmount='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.FHSaleAmount)) + "'"
+            CR3.Formulas(10) = "FHGuarantee='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.FDOpGuarantee)) + "'"
             CR3.Formulas(11) = "FSymbolPlace='" & IIf(UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.SymbolFirst.Value, "Before", "After") & "'"
 
             rc = GGlobal.Config.ReadString("CustomerAccount", "CustomerAccount", "", Report1, False)
@@ -723,7 +723,7 @@ Friend Class frmCustomerAccountList
 		SQL = SQL & " ORDER BY"
 
         ' The order depends on the company setting, and MakeQuery uses the same rule.
-        If GGlobal.UI.Company.B2BOrderBy = GData.GDeclaration.EOrderContractCustomer.GOCCCode Then
+        If GGlobal.UI.Company.B2BOrderBy = GData.GDeclaration.EOrderContractCustomer.EOCCCode Then
             SQL = SQL & " Code"
         Else
             SQL = SQL & " Name"
@@ -855,7 +855,7 @@ Friend Class frmCustomerAccountList
         Query = Query & " ORDER BY "
         ' This is the same ordering rule as the customer combo in LoadCombos, so the grid and the
         ' combo list customers in the same order.
-        If GGlobal.UI.Company.B2BOrderBy = GData.GDeclaration.EOrderContractCustomer.GOCCCode Then
+        If GGlobal.UI.Company.B2BOrderBy = GData.GDeclaration.EOrderContractCustomer.EOCCCode Then
             Query = Query & " Code"
         Else
             Query = Query & " Name"

@@ -314,7 +314,7 @@ Partial Friend Class frmGlobalConfig
                     If Trim(IC.Value(i, 2)) <> "" And Trim(IC.Value(i, 1)) <> "" Then
                         sCode.Value = CStr(IC.Value(i, 0))
                         ' Column 0 names a group of the invoice code group type.
-                        Result = GDataGDGlobal_definst.GD.FindGroup(GGlobal.UI.Company.Code, GDataGDGlobal_definst.GD.GetGroupTypeCode(GData.GDeclaration.EGroupTypeCode.GITyInvoiceCode), sCode, oGroup)
+                        Result = GDataGDGlobal_definst.GD.FindGroup(GGlobal.UI.Company.Code, GDataGDGlobal_definst.GD.GetGroupTypeCode(GData.GDeclaration.EGroupTypeCode.EGTCInvoice), sCode, oGroup)
                         ' The group invoice code keeps the number as text, so leading zeros
                         ' survive: "ab" and "007" give "AB007".
                         oInvoiceCode.Value = UCase(Trim(IC.Value(i, 1))) & Trim(IC.Value(i, 2))

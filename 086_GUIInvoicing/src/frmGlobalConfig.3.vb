@@ -421,7 +421,7 @@ Partial Friend Class frmGlobalConfig
 
         Dim listGConreactCust As New List(Of GData.GContractCustomer)
 
-        Dim isOK As Boolean = GData.GDGlobal.GD.FindAllContractCustomer(GGlobal.UI.Company.Code, listGConreactCust)
+        Dim isOK As Boolean = GData.GDataGlobal.GD.FindAllContractCustomer(GGlobal.UI.Company.Code, listGConreactCust)
 
         If isOK AndAlso listGConreactCust IsNot Nothing AndAlso listGConreactCust.Count > 0 Then
             For Each cont As GData.GContractCustomer In listGConreactCust
@@ -458,7 +458,7 @@ Partial Friend Class frmGlobalConfig
 
                     ' The nationality code is looked up in the "NAT" info list to get the label
                     ' shown in either list.
-                    GData.GDGlobal.GD.FindInfoListItem(GGlobal.UI.Company.Code, New GBasic.GBString("NAT"), New GBasic.GBString(lang), natinfoList)
+                    GData.GDataGlobal.GD.FindInfoListItem(GGlobal.UI.Company.Code, New GBasic.GBString("NAT"), New GBasic.GBString(lang), natinfoList)
 
                     If dicoLangletter IsNot Nothing AndAlso dicoLangletter.ContainsKey(lang) Then
                         lstIn.Items.Add(New GBasic.GItem(natinfoList.Code.Value, natinfoList.CompanyCode.Value, natinfoList.Label.Value))
@@ -550,9 +550,9 @@ Partial Friend Class frmGlobalConfig
 
 
         ' Sheet General Information
-        cmdCancel.Text = GUI.GUIGlobal.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.GMCancel)
-        cmdOK.Text = GUI.GUIGlobal.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.GMOk)
-        cmdHelp.Text = GUI.GUIGlobal.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.GMHelp)
+        cmdCancel.Text = GUI.GUIGlobal.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECancel)
+        cmdOK.Text = GUI.GUIGlobal.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EOK)
+        cmdHelp.Text = GUI.GUIGlobal.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EHelp)
         cmdSearch.Text = "..."
         lblLogo.Text = GGlobal.MMessage.FindMessage(3, 3)
         ' dt keeps message 5 with " ..." appended for later use, not a control label.
@@ -652,12 +652,12 @@ Partial Friend Class frmGlobalConfig
         LblMargin.Text = GGlobal.MMessage.FindMessage(3, 140)
         lblFacLogo.Text = GGlobal.MMessage.FindMessage(3, 146)
         cmdBrowse.Text = GGlobal.MMessage.FindMessage(3, 144)
-        cmdDelete.Text = GUI.GUIGlobal.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.GMDelete)
+        cmdDelete.Text = GUI.GUIGlobal.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EDelete)
         lblFormat.Text = GGlobal.MMessage.FindMessage(3, 145)
 
 
         ''- null invoice
-        fraNullInvoice.Text = GGlobal.MMessage.FindMessage(3, 97) & " " & GData.GDGlobal.GD.MainCurrency.CodeAlpha.Value 'ESC-3641J  31/01/2006
+        fraNullInvoice.Text = GGlobal.MMessage.FindMessage(3, 97) & " " & GData.GDataGlobal.GD.MainCurrency.CodeAlpha.Value 'ESC-3641J  31/01/2006
         chkNullInvoiceCancel.Text = GGlobal.MMessage.FindMessage(3, 132)
         chkNullInvoiceFree.Text = GGlobal.MMessage.FindMessage(3, 133)
         chkNullInvoiceSalePay.Text = GGlobal.MMessage.FindMessage(3, 134)
@@ -680,7 +680,7 @@ Partial Friend Class frmGlobalConfig
         'Selon le guide 7 les payement sont définis par une propriétés, pas par type de MOP
         '2013/08/29 - ESC-5413 -> no more PIL
 
-        res = GData.GDGlobal.GD.FindInfoList(GGlobal.UI.Company.Code, New GBasic.GBString(GData.GDGlobal.GD.GetSystemInfoList(GData.GDeclaration.EInfoListType.GPaymentType).Code), TInfoList)
+        res = GData.GDataGlobal.GD.FindInfoList(GGlobal.UI.Company.Code, New GBasic.GBString(GData.GDataGlobal.GD.GetSystemInfoList(GData.GDeclaration.EInfoListType.GPaymentType).Code), TInfoList)
         ' The column captions come from the labels of the system info lists for payment type and
         ' start date. TInfoList is reused for the second lookup.
         ListPay.Columns.Item(1).Caption = TInfoList.Label.Value ''Mode de payement
@@ -688,7 +688,7 @@ Partial Friend Class frmGlobalConfig
         'grille des démarrages
         '2013/08/29 - ESC-5413 -> no more PIL
 
-        res = GData.GDGlobal.GD.FindInfoList(GGlobal.UI.Company.Code, New GBasic.GBString(GData.GDGlobal.GD.GetSystemInfoList(GData.GDeclaration.EInfoListType.GStartDate).Code), TInfoList)
+        res = GData.GDataGlobal.GD.FindInfoList(GGlobal.UI.Company.Code, New GBasic.GBString(GData.GDataGlobal.GD.GetSystemInfoList(GData.GDeclaration.EInfoListType.GStartDate).Code), TInfoList)
 
         ListStart.Columns.Item(1).Caption = TInfoList.Label.Value ''Type de démarrages
         ListStart.Columns.Item(2).Caption = GGlobal.MMessage.FindMessage(3, 92)  ''Délais

@@ -539,7 +539,7 @@ NOK:
     Private Sub frmGlobalConfig_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         ' The prompt is shown only when something changed and cal is set.
         If Modify And cal Then
-            If GUI.GMessageBox.Display(ETypeMessageBox.UPDATE) = MsgBoxResult.No Then
+            If GUI.GMessageBox.Display(ETypeMessageBox.QuestionDiscardChanges) = MsgBoxResult.No Then
                 e.Cancel = True
                 ' Clearing cal means that after the user answers No, the next close attempt goes
                 ' through without asking again.

@@ -324,7 +324,7 @@ Friend Class frmInvoiceList
 
 			Me.Cursor = Cursors.Default
 			' Stores the current bookmark so that RefreshList can return to this position.
-			ChangeCurRows(EUIMessageDomain.EUIMDinvoice, CStr(TL.Bookmark))
+			ChangeCurRows(EUIInvoicingDomain.EUIIDInvoicelist, CStr(TL.Bookmark))
             RefreshList()
 		End If
     End Sub
@@ -515,8 +515,8 @@ Friend Class frmInvoiceList
 
         If MyList.SelBookmarks.Count <> 0 Then
 
-            MessageAValider = MMessage.FindMessage(EUIMessageDomain.EUIMDinvoice, ELabel.EMessageValid)
-            TitredeMessage = MMessage.FindMessage(EUIMessageDomain.EUIMDinvoice, ELabel.ETitleValid)
+            MessageAValider = MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.EMessageValid)
+            TitredeMessage = MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.ETitleValid)
             Style = MsgBoxStyle.OkOnly
             If GMessageBox.Question(MessageAValider, TitredeMessage, Style) = MsgBoxResult.Yes Then
 
@@ -564,7 +564,7 @@ Friend Class frmInvoiceList
                     Next bookMarkVar
                     Me.Cursor = System.Windows.Forms.Cursors.Default
 
-					ChangeCurRows(EUIMessageDomain.EUIMDinvoice, CStr(TL.Bookmark))
+					ChangeCurRows(EUIInvoicingDomain.EUIIDInvoicelist, CStr(TL.Bookmark))
 					RefreshList()
                     GAccountGAGlobal_definst.GA.UnLockDatabase()
                 End If
@@ -647,11 +647,11 @@ Friend Class frmInvoiceList
 		mdiMainForm.MyStatusBar.State(1, CStr(MyList.RowCount) & " " & StatusMessage)
 
 		If MyList.RowCount > 0 Then
-			If (GetCurRows(EUIMessageDomain.EUIMDinvoice) = "") Then
+			If (GetCurRows(EUIInvoicingDomain.EUIIDInvoicelist) = "") Then
 				TL.MoveFirst()
 			Else
 				On Error GoTo L0
-				TL.MoveRelative(0, CInt(GetCurRows(EUIMessageDomain.EUIMDinvoice)))
+				TL.MoveRelative(0, CInt(GetCurRows(EUIInvoicingDomain.EUIIDInvoicelist)))
 			End If
 		End If
 
@@ -682,7 +682,7 @@ L0:
     End Sub
 
 	Private Sub frmInvoiceList_Deactivate(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Deactivate
-		SaveCurRows(EUIMessageDomain.EUIMDinvoice, MyList.RowCount, CStr(TL.Bookmark))
+		SaveCurRows(EUIInvoicingDomain.EUIIDInvoicelist, MyList.RowCount, CStr(TL.Bookmark))
 		mdiMainForm.MyStatusBar.State(1, "")
 	End Sub
 	
@@ -812,42 +812,42 @@ L0:
     ''' </summary>
     Private Sub LoadMessage()
 		
-        TL.Columns(CCODE).Caption = MMessage.FindMessage(EUIMessageDomain.EUIMDinvoice, ELabel.EColCode)
+        TL.Columns(CCODE).Caption = MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.EColCode)
 		
-        TL.Columns(CCCode).Caption = MMessage.FindMessage(EUIMessageDomain.EUIMDinvoice, ELabel.EColCust)
+        TL.Columns(CCCode).Caption = MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.EColCust)
 		
-        Me.Text = MMessage.FindMessage(EUIMessageDomain.EUIMDinvoice, ELabel.Etitle)
+        Me.Text = MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.Etitle)
 		
-        StatusMessage = MMessage.FindMessage(EUIMessageDomain.EUIMDinvoice, ELabel.EStatus)
+        StatusMessage = MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.EStatus)
 		
-        SValid = MMessage.FindMessage(EUIMessageDomain.EUIMDinvoice, ELabel.ESValid)
-        SRefresh = MMessage.FindMessage(EUIMessageDomain.EUIMDinvoice, ELabel.ESRefresh)
-        cmdOpen.Text = MMessage.FindMessage(EUIMessageDomain.EUIMDinvoice, ELabel.ELOpen)
-        cmdrefresh.Text = MMessage.FindMessage(EUIMessageDomain.EUIMDinvoice, ELabel.ELrefresh)
-        cmdDelete.Text = MMessage.FindMessage(EUIMessageDomain.EUIMDinvoice, ELabel.ELDelete)
-        cmdPrint.Text = MMessage.FindMessage(EUIMessageDomain.EUIMDinvoice, ELabel.ELPrint)
-        cmdClose.Text = MMessage.FindMessage(EUIMessageDomain.EUIMDinvoice, ELabel.ELClose)
-        TL.Columns(CGRP).Caption = MMessage.FindMessage(EUIMessageDomain.EUIMDinvoice, ELabel.ELColGrp)
-        TL.Columns(CPER).Caption = MMessage.FindMessage(EUIMessageDomain.EUIMDinvoice, ELabel.ELColPer)
-        TL.Columns(CRef).Caption = MMessage.FindMessage(EUIMessageDomain.EUIMDinvoice, ELabel.ELColRef)
-        TL.Columns(CAMOUNT).Caption = MMessage.FindMessage(EUIMessageDomain.EUIMDinvoice, ELabel.ELColAmount)
-        ToolTip1.SetToolTip(cmdvalid, MMessage.FindMessage(EUIMessageDomain.EUIMDinvoice, ELabel.EcmdValidTTT))
-        lblCC.Text = MMessage.FindMessage(EUIMessageDomain.EUIMDinvoice, ELabel.Elblcc)
-        lblGroup.Text = MMessage.FindMessage(EUIMessageDomain.EUIMDinvoice, ELabel.ELabelTitre)
-        LabelPeriode1.Text = MMessage.FindMessage(EUIMessageDomain.EUIMDinvoice, ELabel.ELabelPeriode1)
-        LabelPeriode2.Text = MMessage.FindMessage(EUIMessageDomain.EUIMDinvoice, ELabel.Elabelperiode2)
-        lblInvoiceCode.Text = MMessage.FindMessage(EUIMessageDomain.EUIMDinvoice, ELabel.ElblInvoiceCode)
-        cmdList.Text = MMessage.FindMessage(EUIMessageDomain.EUIMDinvoice, ELabel.EcmdList)
-        FrameSelection.Text = MMessage.FindMessage(EUIMessageDomain.EUIMDinvoice, ELabel.EFrameSelection)
-        cmdReset.Text = MMessage.FindMessage(EUIMessageDomain.EUIMDinvoice, ELabel.ELabelReset)
-        cmdcontrol.Text = MMessage.FindMessage(EUIMessageDomain.EUIMDinvoice, ELabel.EcmdControl)
-        lblType.Text = MMessage.FindMessage(EUIMessageDomain.EUIMDinvoice, ELabel.ElblType)
-        lblIAmount.Text = MMessage.FindMessage(EUIMessageDomain.EUIMDinvoice, ELabel.ElblIAmount)
-        cmbInvoicePeriod.Items.Add(MMessage.FindMessage(EUIMessageDomain.EUIMDinvoice, ELabel.ELPeriodDate))
-        cmbInvoicePeriod.Items.Add(MMessage.FindMessage(EUIMessageDomain.EUIMDinvoice, ELabel.ELInvoicingDate))
-        cmbInvoicePeriod.Items.Add(MMessage.FindMessage(EUIMessageDomain.EUIMDinvoice, ELabel.ELPaymentDate))
+        SValid = MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.ESValid)
+        SRefresh = MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.ESRefresh)
+        cmdOpen.Text = MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.ELOpen)
+        cmdrefresh.Text = MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.ELrefresh)
+        cmdDelete.Text = MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.ELDelete)
+        cmdPrint.Text = MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.ELPrint)
+        cmdClose.Text = MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.ELClose)
+        TL.Columns(CGRP).Caption = MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.ELColGrp)
+        TL.Columns(CPER).Caption = MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.ELColPer)
+        TL.Columns(CRef).Caption = MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.ELColRef)
+        TL.Columns(CAMOUNT).Caption = MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.ELColAmount)
+        ToolTip1.SetToolTip(cmdvalid, MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.EcmdValidTTT))
+        lblCC.Text = MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.Elblcc)
+        lblGroup.Text = MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.ELabelTitre)
+        LabelPeriode1.Text = MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.ELabelPeriode1)
+        LabelPeriode2.Text = MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.Elabelperiode2)
+        lblInvoiceCode.Text = MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.ElblInvoiceCode)
+        cmdList.Text = MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.EcmdList)
+        FrameSelection.Text = MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.EFrameSelection)
+        cmdReset.Text = MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.ELabelReset)
+        cmdcontrol.Text = MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.EcmdControl)
+        lblType.Text = MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.ElblType)
+        lblIAmount.Text = MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.ElblIAmount)
+        cmbInvoicePeriod.Items.Add(MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.ELPeriodDate))
+        cmbInvoicePeriod.Items.Add(MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.ELInvoicingDate))
+        cmbInvoicePeriod.Items.Add(MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.ELPaymentDate))
         cmbInvoicePeriod.SelectedIndex = 0
-        lblMail.Text = MMessage.FindMessage(EUIMessageDomain.EUIMDinvoice, ELabel.ElblMail)
+        lblMail.Text = MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.ElblMail)
 
 
     End Sub
@@ -1197,7 +1197,7 @@ L0:
     End Function
 	
 	Private Sub frmInvoiceList_Closing(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-		SaveCurRows(EUIMessageDomain.EUIMDinvoice, MyList.RowCount, CStr(TL.Bookmark))
+		SaveCurRows(EUIInvoicingDomain.EUIIDInvoicelist, MyList.RowCount, CStr(TL.Bookmark))
 		
 	End Sub
 	
@@ -1387,13 +1387,13 @@ L0:
 
         item = New GItem
         item.Code = "1"
-        item.Label = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.GGMYes)
+        item.Label = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGlobalYes)
         item.Suffix = ""
 
         cmbMail.Items.Insert(1, item)
         item = New GItem
         item.Code = "2"
-        item.Label = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.GGMNo)
+        item.Label = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGlobalNo)
         item.Suffix = ""
 
         cmbMail.Items.Insert(2, item)
@@ -1411,35 +1411,35 @@ L0:
             CInvoiceType = New GItemList(False, False)
             item = New GItem
             item.Code = "False"
-            item.Label = MMessage.FindMessage(EUIMessageDomain.EUIMDinvoice, ELabel.EInvoiceTypeStd)
+            item.Label = MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.EInvoiceTypeStd)
             item.Suffix = EIDType.eidtSTD
             CInvoiceType.Add(item)
             chkInvoiceTypeList.Items.Add(item, False)
 
             item = New GItem
             item.Code = "False"
-            item.Label = MMessage.FindMessage(EUIMessageDomain.EUIMDinvoice, ELabel.EInvoiceTypeExc)
+            item.Label = MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.EInvoiceTypeExc)
             item.Suffix = EIDType.eidtStay
             CInvoiceType.Add(item)
             chkInvoiceTypeList.Items.Add(item, False)
 
             item = New GItem
             item.Code = "False"
-            item.Label = MMessage.FindMessage(EUIMessageDomain.EUIMDinvoice, ELabel.EInvoiceTypeDisc)
+            item.Label = MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.EInvoiceTypeDisc)
             item.Suffix = EIDType.eidtDiscount
             CInvoiceType.Add(item)
             chkInvoiceTypeList.Items.Add(item, False)
 
             item = New GItem
             item.Code = "False"
-            item.Label = MMessage.FindMessage(EUIMessageDomain.EUIMDinvoice, ELabel.EInvoiceTypeRes)
+            item.Label = MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.EInvoiceTypeRes)
             item.Suffix = EIDType.eidtRes
             CInvoiceType.Add(item)
             chkInvoiceTypeList.Items.Add(item, False)
 
             item = New GItem
             item.Code = "False"
-            item.Label = MMessage.FindMessage(EUIMessageDomain.EUIMDinvoice, ELabel.EInvoiceTypeRide)
+            item.Label = MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.EInvoiceTypeRide)
             item.Suffix = EIDType.eidtRide
             CInvoiceType.Add(item)
             chkInvoiceTypeList.Items.Add(item, False)
@@ -1534,7 +1534,7 @@ L0:
                     ExistingCode = True
                 End If
                 If Grp.Code.Value <> "" Then
-                    RepInfoUpdate = GDataGDGlobal_definst.GD.FindGroup(UI.Company.Code, GDataGDGlobal_definst.GD.GetGroupTypeCode(GData.GDeclaration.EGroupTypeCode.egrFacture), Grp.Code, Grp)
+                    RepInfoUpdate = GDataGDGlobal_definst.GD.FindGroup(UI.Company.Code, GDataGDGlobal_definst.GD.GetGroupTypeCode(GData.GDeclaration.EGroupTypeCode.EGTCInvoice), Grp.Code, Grp)
                     RepFind = GInvoicingGIGlobal_definst.GI.IConfig.FindInvoiceCode(Grp, ExistingGrp)
                     ' The group's code is only changed when its configured code starts with the
                     ' same prefix as this row.

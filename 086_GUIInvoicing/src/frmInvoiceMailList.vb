@@ -163,7 +163,7 @@ Public Class frmInvoiceMailList
         NewSQL = NewSQL & " ORDER BY"
 
         ' The combo is sorted by code or by name, following the company's B2BOrderBy setting.
-        If UI.Company.B2BOrderBy = GData.GDeclaration.EOrderContractCustomer.ECode Then
+        If UI.Company.B2BOrderBy = GData.GDeclaration.EOrderContractCustomer.EOCCCode Then
             NewSQL = NewSQL & " Code"
         Else
             NewSQL = NewSQL & " Name"
@@ -275,7 +275,7 @@ Public Class frmInvoiceMailList
             .WindowState = FormWindowState.Maximized
             .ReportTitle = MMessage.FindMessage(61, ELabel.ETitle)
             .WindowTitle = .ReportTitle
-            .Destination = GReportViewer.DestinationEnum.EScreen
+            .Destination = GReportViewer.DestinationEnum.crptToWindow
 
             .Formulas(0) = "FRHNow='" & GB.VBtoCR(MMessage.FindMessage(61, ELabel.ECREdit)) & " " & Now & "'"
             .Formulas(1) = "FHRCompany = '" & UI.Company.Name.Value & "(" & UI.Company.Code.Value & ")'"

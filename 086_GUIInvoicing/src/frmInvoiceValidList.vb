@@ -190,7 +190,7 @@ Friend Class frmInvoiceValidList
 		Dim MyForm As New frmPrintValid
 		Dim PRFacture As New GUI.GReportDoc
 
-		GGlobal.InvoiceStatus = GInvoicing.GDeclaration.EInvoiceStatus.ISValidated
+		GGlobal.InvoiceStatus = GInvoicing.GDeclaration.EInvoiceStatus.EISValid
 		MyForm.OkPrint = True
 		MyForm.ShowDialog()
 
@@ -597,7 +597,7 @@ ErrorHandler:
         MakeReq = MakeReq & " FROM Invoice, B2BLabel"
         MakeReq = MakeReq & " WHERE Invoice.CompanyCode " & GGlobal.UI.Company.Code.VBtoSQLEgal
         MakeReq = MakeReq & " AND Invoice.ContractCustomer_Code = B2BLabel.Code AND Invoice.ContractCustomer_CompanyCode = B2BLabel.CompanyCode"
-        MakeReq = MakeReq & " AND Invoice.STATUS=" & CInt(GInvoicing.GDeclaration.EInvoiceStatus.ISValidated)
+        MakeReq = MakeReq & " AND Invoice.STATUS=" & CInt(GInvoicing.GDeclaration.EInvoiceStatus.EISValid)
         MakeReq = MakeReq & MakeQueryLimit()
         MakeReq = MakeReq & MakeQueryOrderBy()
         Return MakeReq
@@ -671,7 +671,7 @@ ErrorHandler:
 		Req = "SELECT COUNT(*) AS Nbr "
 		Req = Req & " FROM Invoice "
 		Req = Req & " WHERE CompanyCode" & GGlobal.UI.Company.Code.VBtoSQLEgal
-		Req = Req & " AND Status=" & CInt(GInvoicing.GDeclaration.EInvoiceStatus.ISValidated)
+		Req = Req & " AND Status=" & CInt(GInvoicing.GDeclaration.EInvoiceStatus.EISValid)
         Req = Req & MakeQueryLimit()
         StartOk = UpgradeSupport.GInvoicingGIGlobal_definst.GI.ExecuteQueryWithResult(Req, RsCount, ResNumber)
 		If StartOk Then
@@ -1064,7 +1064,7 @@ ErrorHandler:
         RequestString = RequestString & " FROM ContractCustomer "
         RequestString = RequestString & " WHERE CompanyCode " & GGlobal.UI.Company.Code.VBtoSQLEgal
         RequestString = RequestString & " ORDER BY"
-        If GGlobal.UI.Company.B2BOrderBy = GData.GDeclaration.EOrderContractCustomer.OCCCode Then
+        If GGlobal.UI.Company.B2BOrderBy = GData.GDeclaration.EOrderContractCustomer.EOCCCode Then
             RequestString = RequestString & " Code"
         Else
             RequestString = RequestString & " Name"
@@ -1093,12 +1093,12 @@ ErrorHandler:
         cmbMail.Items.Insert(0, it)
         it = New GBasic.GItem
         it.Code = "1"
-        it.Label = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGUIDYesAnswer)
+        it.Label = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGlobalYes)
         it.Suffix = ""
         cmbMail.Items.Insert(1, it)
         it = New GBasic.GItem
         it.Code = "2"
-        it.Label = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGUIDNoAnswer)
+        it.Label = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGlobalNo)
         it.Suffix = ""
         cmbMail.Items.Insert(2, it)
         cmbMail.SelectedIndex = 0
@@ -1145,7 +1145,7 @@ ErrorHandler:
         MakeReqTotal = "SELECT Sum(InvoiceAmount) as TotalAmount, Sum(PaymentAmountRest) as TotalAmountRest"
         MakeReqTotal = MakeReqTotal & " FROM Invoice"
         MakeReqTotal = MakeReqTotal & " WHERE CompanyCode " & GGlobal.UI.Company.Code.VBtoSQLEgal
-        MakeReqTotal = MakeReqTotal & " AND STATUS=" & CInt(GInvoicing.GDeclaration.EInvoiceStatus.ISValidated)
+        MakeReqTotal = MakeReqTotal & " AND STATUS=" & CInt(GInvoicing.GDeclaration.EInvoiceStatus.EISValid)
         MakeReqTotal = MakeReqTotal & MakeQueryLimit()
 
         Return MakeReqTotal
@@ -1192,7 +1192,7 @@ ErrorHandler:
         DDR.FFormulas(13) = "FPHVentil='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(31, EReportInvoiceVentil.ERIVVentil)) & "'"
         DDR.FFormulas(14) = "FRFTotal='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(31, EReportInvoiceVentil.ERIVTotal)) & "'"
         ' The printed report uses the same company, status and screen filters as the grid.
-        DDR.SelectionFormula = "{Invoice.CompanyCode}" & GGlobal.UI.Company.Code.VBtoSQLEgal & " AND {Invoice.Status}=" & CInt(GInvoicing.GDeclaration.EInvoiceStatus.ISValidated) & MakeQueryLimitForCR()
+        DDR.SelectionFormula = "{Invoice.CompanyCode}" & GGlobal.UI.Company.Code.VBtoSQLEgal & " AND {Invoice.Status}=" & CInt(GInvoicing.GDeclaration.EInvoiceStatus.EISValid) & MakeQueryLimitForCR()
         Dim I As Short = 0
         Dim tmp As String
         ' Sort fields are filled from index 0, so the first key returned is the primary sort.

@@ -79,12 +79,12 @@ Partial Friend Class frmInvoicing
         MyForm.Frm = Me
         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
 
-        Me.Icon = GGPLApplication_definst.GetApplicationIcon(GPLApplication.ApplicationEnum.EAInvoicing)
+        Me.Icon = GGPLApplication_definst.GetApplicationIcon(GPLApplication.ApplicationEnum.GuiInvoicing)
 
         LoadMessage()
 
         ' MyForm.Frm is set just above because Title works on that form.
-        Call MyForm.Title(GPLApplication.ApplicationEnum.EAInvoicing, GGlobal.UI.Company.Name.Value, GGlobal.UI.Cashier.Surname.Value & " " & GGlobal.UI.Cashier.Name.Value)
+        Call MyForm.Title(GPLApplication.ApplicationEnum.GuiInvoicing, GGlobal.UI.Company.Name.Value, GGlobal.UI.Cashier.Surname.Value & " " & GGlobal.UI.Cashier.Name.Value)
         MDIKey = 0
         MyStatusBar = New GUI.GStatusBar(StatBar)
 
@@ -243,7 +243,7 @@ Partial Friend Class frmInvoicing
         ' from Load, asks the user first.
         If bUnloadBecauseDongle Then GoTo EventExitSub
 
-        If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.ETMBQuestion) <> MsgBoxResult.Yes Then
+        If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.Quitter) <> MsgBoxResult.Yes Then
             Cancel = True
             GoTo EventExitSub
         End If
@@ -262,54 +262,54 @@ EventExitSub:
         ' The designer texts are replaced here. mnuControl, mnuValid, mnuHelpSom and mnuAbout have
         ' empty designer texts and depend on this call. The separators and both sector entries
         ' keep their designer text.
-        mnuInvoicing.Text = GGlobal.MMessage.FindMessage(CDomain.DInvoice, ELabel.EmnuInvoicing)
-        mnuConfig.Text = GGlobal.MMessage.FindMessage(CDomain.DInvoice, ELabel.EmnuConfig)
-        mnuAdjustment.Text = GGlobal.MMessage.FindMessage(CDomain.DInvoice, ELabel.EmnuAdjustment)
-        mnuControl.Text = GGlobal.MMessage.FindMessage(CDomain.DInvoice, ELabel.EmnuControl)
-        mnuValid.Text = GGlobal.MMessage.FindMessage(CDomain.DInvoice, ELabel.Emnuvalid)
-        mnuExit.Text = GGlobal.MMessage.FindMessage(CDomain.DInvoice, ELabel.EmnuExit)
-        mnuProduction.Text = GGlobal.MMessage.FindMessage(CDomain.DInvoice, ELabel.EmnuProduction)
-        mnuContractCustomerFollowup.Text = GGlobal.MMessage.FindMessage(CDomain.DInvoice, ELabel.EmnuContractCustomerFolloup)
-        mnuStdContrat.Text = GGlobal.MMessage.FindMessage(CDomain.DInvoice, ELabel.EmnuContratStd)
-        mnuPiece.Text = GGlobal.MMessage.FindMessage(CDomain.DInvoice, ELabel.EmnuPiece)
-        mnuFollowup.Text = GGlobal.MMessage.FindMessage(CDomain.DInvoice, ELabel.EmnuFolloup)
-        mnuInvoice.Text = GGlobal.MMessage.FindMessage(CDomain.DInvoice, ELabel.EmnuInvoice)
-        mnuPayment.Text = GGlobal.MMessage.FindMessage(CDomain.DInvoice, ELabel.EmnuPayment)
-        mnuCredit.Text = GGlobal.MMessage.FindMessage(CDomain.DInvoice, ELabel.EmnuCredit)
-        mnuBedDay.Text = GGlobal.MMessage.FindMessage(CDomain.DInvoice, ELabel.EmnuBedDay)
-        mnuHelpSom.Text = GGlobal.MMessage.FindMessage(CDomain.DInvoice, ELabel.Emnuhelpsom)
-        mnuAbout.Text = GGlobal.MMessage.FindMessage(CDomain.DInvoice, ELabel.Emnuabout)
-        mnuBlockContract.Text = GGlobal.MMessage.FindMessage(CDomain.DInvoice, ELabel.EmnuBlockContract)
-        mnuCommContract.Text = GGlobal.MMessage.FindMessage(CDomain.DInvoice, ELabel.EmnuCommContract)
-        mnuAdjAccount.Text = GGlobal.MMessage.FindMessage(CDomain.DInvoice, ELabel.EmnuAdjAccount)
-        mnuAdjComContract.Text = GGlobal.MMessage.FindMessage(CDomain.DInvoice, ELabel.EmnuAdjComContract)
-        mnuAdjBedContract.Text = GGlobal.MMessage.FindMessage(CDomain.DInvoice, ELabel.EmnuAdjBedContract)
-        mnuRideContract.Text = GGlobal.MMessage.FindMessage(CDomain.DInvoice, ELabel.EmnuRideContract)
-        MnuAdjRide.Text = GGlobal.MMessage.FindMessage(CDomain.DInvoice, ELabel.EmnuAdjRide)
-        mnuAdjBlock.Text = GGlobal.MMessage.FindMessage(CDomain.DInvoice, ELabel.EmnuAdjBlock)
+        mnuInvoicing.Text = GGlobal.MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicing, ELabel.EmnuInvoicing)
+        mnuConfig.Text = GGlobal.MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicing, ELabel.EmnuConfig)
+        mnuAdjustment.Text = GGlobal.MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicing, ELabel.EmnuAdjustment)
+        mnuControl.Text = GGlobal.MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicing, ELabel.EmnuControl)
+        mnuValid.Text = GGlobal.MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicing, ELabel.Emnuvalid)
+        mnuExit.Text = GGlobal.MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicing, ELabel.EmnuExit)
+        mnuProduction.Text = GGlobal.MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicing, ELabel.EmnuProduction)
+        mnuContractCustomerFollowup.Text = GGlobal.MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicing, ELabel.EmnuContractCustomerFolloup)
+        mnuStdContrat.Text = GGlobal.MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicing, ELabel.EmnuContratStd)
+        mnuPiece.Text = GGlobal.MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicing, ELabel.EmnuPiece)
+        mnuFollowup.Text = GGlobal.MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicing, ELabel.EmnuFolloup)
+        mnuInvoice.Text = GGlobal.MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicing, ELabel.EmnuInvoice)
+        mnuPayment.Text = GGlobal.MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicing, ELabel.EmnuPayment)
+        mnuCredit.Text = GGlobal.MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicing, ELabel.EmnuCredit)
+        mnuBedDay.Text = GGlobal.MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicing, ELabel.EmnuBedDay)
+        mnuHelpSom.Text = GGlobal.MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicing, ELabel.Emnuhelpsom)
+        mnuAbout.Text = GGlobal.MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicing, ELabel.Emnuabout)
+        mnuBlockContract.Text = GGlobal.MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicing, ELabel.EmnuBlockContract)
+        mnuCommContract.Text = GGlobal.MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicing, ELabel.EmnuCommContract)
+        mnuAdjAccount.Text = GGlobal.MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicing, ELabel.EmnuAdjAccount)
+        mnuAdjComContract.Text = GGlobal.MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicing, ELabel.EmnuAdjComContract)
+        mnuAdjBedContract.Text = GGlobal.MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicing, ELabel.EmnuAdjBedContract)
+        mnuRideContract.Text = GGlobal.MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicing, ELabel.EmnuRideContract)
+        MnuAdjRide.Text = GGlobal.MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicing, ELabel.EmnuAdjRide)
+        mnuAdjBlock.Text = GGlobal.MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicing, ELabel.EmnuAdjBlock)
 
-        mnuConfigGen.Text = GGlobal.MMessage.FindMessage(CDomain.DInvoice, ELabel.EGeneral)
-        mnuConfigStdContract.Text = GGlobal.MMessage.FindMessage(CDomain.DInvoice, ELabel.EStdContract)
-        mnuConfigBlockContract.Text = GGlobal.MMessage.FindMessage(CDomain.DInvoice, ELabel.EBckContract)
-        mnuConfigCommContract.Text = GGlobal.MMessage.FindMessage(CDomain.DInvoice, ELabel.EComContract)
+        mnuConfigGen.Text = GGlobal.MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicing, ELabel.EGeneral)
+        mnuConfigStdContract.Text = GGlobal.MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicing, ELabel.EStdContract)
+        mnuConfigBlockContract.Text = GGlobal.MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicing, ELabel.EBckContract)
+        mnuConfigCommContract.Text = GGlobal.MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicing, ELabel.EComContract)
         ' The config entry reuses the production ride-contract message, so both show the same
         ' text.
-        mnuConfigRideContract.Text = GGlobal.MMessage.FindMessage(CDomain.DInvoice, ELabel.EmnuRideContract)
+        mnuConfigRideContract.Text = GGlobal.MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicing, ELabel.EmnuRideContract)
 
-        mnuLetter.Text = GGlobal.MMessage.FindMessage(CDomain.DInvoice, ELabel.EmnuLetter)
-        mnuMailList.Text = GGlobal.MMessage.FindMessage(CDomain.DInvoice, ELabel.EmnuMailList)
+        mnuLetter.Text = GGlobal.MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicing, ELabel.EmnuLetter)
+        mnuMailList.Text = GGlobal.MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicing, ELabel.EmnuMailList)
 
 
-        ToolStripButtonConfig.ToolTipText = GGlobal.MMessage.FindMessage(CDomain.DInvoice, ELabel.ETTConfig)
-        ToolStripButtonStandard.ToolTipText = GGlobal.MMessage.FindMessage(CDomain.DInvoice, ELabel.ETTStandard)
-        ToolStripButtonBedDay.ToolTipText = GGlobal.MMessage.FindMessage(CDomain.DInvoice, ELabel.ETTBedDay)
-        ToolStripButtonControl.ToolTipText = GGlobal.MMessage.FindMessage(CDomain.DInvoice, ELabel.ETTControl)
-        ToolStripButtonValidation.ToolTipText = GGlobal.MMessage.FindMessage(CDomain.DInvoice, ELabel.ETTValid)
-        ToolStripButtonPayment.ToolTipText = GGlobal.MMessage.FindMessage(CDomain.DInvoice, ELabel.ETTPayment)
-        ToolStripButtonB2BAccount.ToolTipText = GGlobal.MMessage.FindMessage(CDomain.DInvoice, ELabel.ETTCustomer)
+        ToolStripButtonConfig.ToolTipText = GGlobal.MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicing, ELabel.ETTConfig)
+        ToolStripButtonStandard.ToolTipText = GGlobal.MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicing, ELabel.ETTStandard)
+        ToolStripButtonBedDay.ToolTipText = GGlobal.MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicing, ELabel.ETTBedDay)
+        ToolStripButtonControl.ToolTipText = GGlobal.MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicing, ELabel.ETTControl)
+        ToolStripButtonValidation.ToolTipText = GGlobal.MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicing, ELabel.ETTValid)
+        ToolStripButtonPayment.ToolTipText = GGlobal.MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicing, ELabel.ETTPayment)
+        ToolStripButtonB2BAccount.ToolTipText = GGlobal.MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicing, ELabel.ETTCustomer)
     End Sub
     Public Sub mnuAbout_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuAbout.Click
-        GUIGUIGlobal_definst.GU.ShowAbout(GPLApplication.ApplicationEnum.EAInvoicing)
+        GUIGUIGlobal_definst.GU.ShowAbout(GPLApplication.ApplicationEnum.GuiInvoicing)
     End Sub
     Public Sub mnuAdjBedContract_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuAdjBedContract.Click
         ' AdjType must be set before ShowDialog so the date dialog knows which contract type to

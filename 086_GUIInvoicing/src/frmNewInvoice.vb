@@ -165,7 +165,7 @@ Friend Class frmNewInvoice
 		
 		' The chosen mode is saved only after a successful run and is read back as the default in
 		' Load.
-		IDateMode = IIf(Me.optLastDate.Checked, GInvoicing.GDeclaration.EIDateMode.iplPreviousInvoiceDate, GInvoicing.GDeclaration.EIDateMode.iplFixedDate)
+		IDateMode = IIf(Me.optLastDate.Checked, GInvoicing.GDeclaration.EIDateMode.iplPreviousInvoiceDate, GInvoicing.GDeclaration.EIDateMode.EIDMFixedDate)
 		
 		If Custs.Count > 1 Then
 			For lc = 1 To Custs.Count

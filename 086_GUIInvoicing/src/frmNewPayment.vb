@@ -159,7 +159,7 @@ Friend Class frmNewPayment
         Sql = Sql & " FROM ContractCustomer "
         Sql = Sql & " WHERE CompanyCode " & GGlobal.UI.Company.Code.VBtoSQLEgal
         Sql = Sql & " ORDER BY "
-        If GGlobal.UI.Company.B2BOrderBy = GData.GDeclaration.EOrderContractCustomer.ECodeOrder Then
+        If GGlobal.UI.Company.B2BOrderBy = GData.GDeclaration.EOrderContractCustomer.EOCCCode Then
             Sql = Sql & " Code"
         Else
             Sql = Sql & " Name"

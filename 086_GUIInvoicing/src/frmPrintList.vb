@@ -31,7 +31,7 @@ Friend Class frmPrintList
 	Private Sub cmdShow_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdShow.Click
 		
 		ReportItem = GEPrintList.BoundText
-		Destination = GUI.GReportViewer.DestinationEnum.CrystalPreview
+		Destination = GUI.GReportViewer.DestinationEnum.crptToWindow
 		DialogResult = System.Windows.Forms.DialogResult.OK
 		Me.Close()
 		
@@ -62,7 +62,7 @@ Friend Class frmPrintList
   Private Sub frmPrintList_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 
     ' Preset so that closing with Return, or through a list change, still leaves a destination.
-    Destination = GUI.GReportViewer.DestinationEnum.CrystalPreview
+    Destination = GUI.GReportViewer.DestinationEnum.crptToWindow
     ' The date row is hidden when no date object was supplied, so a caller cannot show a date
     ' field with nothing to write it back to.
     If d Is Nothing And ShowDate1 Then

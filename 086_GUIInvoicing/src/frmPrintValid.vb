@@ -26,7 +26,7 @@ Friend Class frmPrintValid
 		Select Case GGlobal.InvoiceStatus
             Case EInvoiceStatus.PeriodValid
                 Me.Text = GGlobal.MMessage.FindMessage(26, 0)
-            Case EInvoiceStatus.Valid
+            Case EInvoiceStatus.EISValid
                 Me.Text = GGlobal.MMessage.FindMessage(26, 6)
         End Select
 
@@ -51,7 +51,7 @@ Friend Class frmPrintValid
 		
 
         GGlobal.ReportCtrl = CStr(Me.ListBox1.SelectedIndex)
-        Destination = GUI.GReportViewer.DestinationEnum.Screen
+        Destination = GUI.GReportViewer.DestinationEnum.crptToWindow
 		Me.Close()
 	End Sub
 
@@ -71,7 +71,7 @@ Friend Class frmPrintValid
 
         LoadMessage()
         ' Screen is the default, so a cancelled dialog also leaves Screen here.
-        Destination = GUI.GReportViewer.DestinationEnum.Screen
+        Destination = GUI.GReportViewer.DestinationEnum.crptToWindow
         GGlobal.MMessage.GetList(52, Messages)
         Me.ListBox1.Items.AddRange(Messages.ToArray())
 

@@ -398,7 +398,7 @@ Friend Class frmReservationContractList
         MyString = MyString & " ORDER BY"
         ' The customer combo follows the company's B2BOrderBy setting. The grid uses colOrder
         ' instead.
-        If UI.Company.B2BOrderBy = GData.GDeclaration.EOrderContractCustomer.ECCOCode Then
+        If UI.Company.B2BOrderBy = GData.GDeclaration.EOrderContractCustomer.EOCCCode Then
             MyString = MyString & " Code"
         Else
             MyString = MyString & " Name"

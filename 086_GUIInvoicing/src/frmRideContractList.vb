@@ -237,7 +237,7 @@ Friend Class frmRideContractList
 			Report.ReportTitle = GGlobal.MMessage.FindMessage(57, 0) & " (" & Code.Value & ")"
 			Report.WindowTitle = Report.ReportTitle
 			
-			Report.Formulas(0) = "FRHNow='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGreeting))) & " : " & Now & " - " & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(UpgradeSupport.GBasicGBGlobal_definst.GB.ActiveSeasonLabel) & "'"
+			Report.Formulas(0) = "FRHNow='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGlobalNow))) & " : " & Now & " - " & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(UpgradeSupport.GBasicGBGlobal_definst.GB.ActiveSeasonLabel) & "'"
 			Report.Formulas(2) = "FRHCompany='" & GGlobal.UI.Company.Name.VBtoCR & " (" & GGlobal.UI.Company.Code.Value & ")'"
 			CrDisplayString = UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.CodeAlpha.VBtoCR
 			' The space goes on the amount's side. With code "EUR", symbol first gives "EUR " and
@@ -258,8 +258,8 @@ Friend Class frmRideContractList
 			Report.Formulas(9) = "FRHAmount='" & GGlobal.MMessage.FindMessage(57, 3) & "'"
 			Report.Formulas(10) = "FRHTicketCode='" & GGlobal.MMessage.FindMessage(57, 5) & "'"
 			Report.Formulas(11) = "FRHPermissionId='" & GGlobal.MMessage.FindMessage(57, 6) & "'"
-			Report.Formulas(13) = "FRHStartDate='" & UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EMoment)) & ": " & StartDate.DateFormatString & "'"
-			Report.Formulas(14) = "FRHEndDate='" & UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EMoment_End)) & ": " & EndDate.DateFormatString & "'"
+			Report.Formulas(13) = "FRHStartDate='" & UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EStartDate)) & ": " & StartDate.DateFormatString & "'"
+			Report.Formulas(14) = "FRHEndDate='" & UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EEndDate)) & ": " & EndDate.DateFormatString & "'"
 			Report.Formulas(15) = "FSymbolPlace='" & VB.IIf(UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.SymbolFirst.Value, "Before", "After") & "'"
 			Report.Action = 1
 		End If
@@ -530,7 +530,7 @@ Friend Class frmRideContractList
 		ReqSQL = ReqSQL & " OR ContractType= " & GData.GDeclaration.EContractCUType.EIRContract
 		ReqSQL = ReqSQL & " ) "
 		ReqSQL = ReqSQL & " ORDER BY "
-		If GGlobal.UI.Company.B2BOrderBy = GData.GDeclaration.EOrderContractCustomer.EOCCode Then
+		If GGlobal.UI.Company.B2BOrderBy = GData.GDeclaration.EOrderContractCustomer.EOCCCode Then
 			ReqSQL = ReqSQL & " Code"
 		Else
 			ReqSQL = ReqSQL & " Name"

@@ -539,7 +539,7 @@ L0:
         Req = Req & " FROM ContractCustomer where CompanyCode "
         Req = Req & UI.Company.Code.VBtoSQLEgal
         Req = Req & " ORDER BY"
-        If UI.Company.B2BOrderBy = GData.GDeclaration.EOrderContractCustomer.EOrderByCode Then
+        If UI.Company.B2BOrderBy = GData.GDeclaration.EOrderContractCustomer.EOCCCode Then
             Req = Req & " Code"
         Else
             Req = Req & " Name"

@@ -110,7 +110,7 @@ Friend Class mdiBedDayContract
         InvoiceEditor = New frmNewInvoice
         ' The editor gets a new GBString holding the contract customer's code.
         NCC.Value = ContractFollowUp.ContractCustomer.Code.Value
-        InvoiceEditor.CType_Renamed = GDeclaration.EContractCUType.eccContract
+        InvoiceEditor.CType_Renamed = GDeclaration.EContractCUType.ECCUTContract
         InvoiceEditor.Custs.Add(NCC, Nothing, Nothing, Nothing)
         InvoiceEditor.ShowDialog()
         ' If the invoice editor's Cal is False, this window closes too.

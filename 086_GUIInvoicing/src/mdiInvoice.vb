@@ -175,7 +175,7 @@ Friend Class mdiInvoice
 		Dim sauve As Boolean
 		sauve = Modify
 		Me.Cursor = System.Windows.Forms.Cursors.WaitCursor 
-		Invoice.Edition((GUI.GReportViewer.DestinationEnum.Screen), False)
+		Invoice.Edition((GUI.GReportViewer.DestinationEnum.crptToWindow), False)
 		Me.Cursor = System.Windows.Forms.Cursors.Default 
 		Modify = sauve
 		
@@ -316,7 +316,7 @@ Friend Class mdiInvoice
 			End If
 			' TotalsPresentation is a set of flags. Only the Presentation_totals bit drives the
 			' check box.
-			If (Invoice.TotalsPresentation And GInvoicing.GDeclaration.EITotalsPresentation.Presentation_totals) = GInvoicing.GDeclaration.EITotalsPresentation.Presentation_totals Then
+			If (Invoice.TotalsPresentation And GInvoicing.GDeclaration.EITotalsPresentation.eitptotals) = GInvoicing.GDeclaration.EITotalsPresentation.eitptotals Then
 				chkTotal.CheckState = System.Windows.Forms.CheckState.Checked
 			Else
 				chkTotal.CheckState = System.Windows.Forms.CheckState.Unchecked
@@ -821,7 +821,7 @@ Friend Class mdiInvoice
 		Invoice.PPComment.Value = VB.Trim(mskPartialPayCom.Text)
 		Invoice.ExternalRef.Value = VB.Trim(mskRef.Text)
 		If chkTotal.CheckState = System.Windows.Forms.CheckState.Checked Then
-			Invoice.TotalsPresentation = GInvoicing.GDeclaration.EITotalsPresentation.Presentation_totals
+			Invoice.TotalsPresentation = GInvoicing.GDeclaration.EITotalsPresentation.eitptotals
 		Else
 			Invoice.TotalsPresentation = GInvoicing.GDeclaration.EITotalsPresentation.Presentation
 		End If
@@ -974,7 +974,7 @@ Friend Class mdiInvoice
 		' No keeps the form open and clears cal, so a later close by other means does not ask
 		' again.
 		If Modify = True And cal = True Then
-			If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.BadData) = MsgBoxResult.No Then
+			If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.QuestionDiscardChanges) = MsgBoxResult.No Then
 				e.Cancel = True
 				cal = False
 				Exit Sub

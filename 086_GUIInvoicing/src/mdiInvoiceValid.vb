@@ -211,7 +211,7 @@ Partial Friend Class mdiInvoiceValid
         ' not called, so printing saves nothing. The result is not used, and the edition runs
         ' either way.
         Res = Update_Renamed()
-        Dest = GUI.GReportViewer.DestinationEnum.Screen : Edit = False
+        Dest = GUI.GReportViewer.DestinationEnum.crptToWindow : Edit = False
         Invoice.Edition(Dest, Edit)
         Me.Cursor = Cursors.Default
     End Sub
@@ -763,7 +763,7 @@ Partial Friend Class mdiInvoiceValid
         ' The quit prompt appears only when something was edited and Cancel was pressed. Closing
         ' after a successful OK, or by any path that leaves cal False, happens without asking.
         If Modify = True And cal = True Then
-            If (GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.EMBQuit) = MsgBoxResult.No) Then
+            If (GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.QuestionDiscardChanges) = MsgBoxResult.No) Then
                 e.Cancel = True
                 ' cal is cleared so that a later close that does not come from Cancel does not ask
                 ' again.

@@ -277,7 +277,7 @@ Friend Class mdiPayment
         If Create Then
             If Encash Then
                 Payment.PaymentDate.Value = Now
-                Payment.PType = GInvoicing.GDeclaration.EPaymentType.ePayment
+                Payment.PType = GInvoicing.GDeclaration.EPaymentType.EPTPayment
                 mskAmount.Text = Payment.Amount.Value
                 maxEncashAmount = Payment.Amount.Value
             End If
@@ -349,7 +349,7 @@ Friend Class mdiPayment
     Private Sub LoadMessage()
         Me.Text = GGlobal.MMessage.FindMessage(GInvoicing.EFile.EPayment, IIf(Create, ELabel.ETitleNew, ELabel.Etitle))
         Select Case PayType
-            Case GInvoicing.GDeclaration.EPaymentType.ePayment
+            Case GInvoicing.GDeclaration.EPaymentType.EPTPayment
                 Me.Text = Me.Text & " - " & GInvoicingGIGlobal_definst.GI.MMessage.FindMessage(GInvoicing.EFile.EFInvoicing, GInvoicing.EInvoicingMessage.ETitlreNew)
             Case GInvoicing.GDeclaration.EPaymentType.eInvoiceExtract
                 Me.Text = Me.Text & " - " & GInvoicingGIGlobal_definst.GI.MMessage.FindMessage(GInvoicing.EFile.EFInvoicing, GInvoicing.EInvoicingMessage.ETitreExtract)
@@ -363,7 +363,7 @@ Friend Class mdiPayment
         lblPay.Text = GGlobal.MMessage.FindMessage(GInvoicing.EFile.EPayment, ELabel.ElblPay)
         lblCur.Text = GGlobal.MMessage.FindMessage(GInvoicing.EFile.EPayment, ELabel.ElblCur)
         Select Case PayType
-            Case GInvoicing.GDeclaration.EPaymentType.ePayment
+            Case GInvoicing.GDeclaration.EPaymentType.EPTPayment
                 lblAmount.Text = GGlobal.MMessage.FindMessage(GInvoicing.EFile.EPayment, ELabel.ElblAmount)
             Case GInvoicing.GDeclaration.EPaymentType.eInvoiceExtract
                 lblAmount.Text = GGlobal.MMessage.FindMessage(GInvoicing.EFile.EPayment, ELabel.ElblRepay)
@@ -386,7 +386,7 @@ Friend Class mdiPayment
         cmdRepart.Text = GGlobal.MMessage.FindMessage(GInvoicing.EFile.EPayment, ELabel.EcmdRepart)
         cmdUnrepart.Text = GGlobal.MMessage.FindMessage(GInvoicing.EFile.EPayment, ELabel.EcmdUnrepart)
         lblInsertDate.Text = GGlobal.MMessage.FindMessage(GInvoicing.EFile.EPayment, ELabel.ElblInsertDate) & " :"
-        lblCode.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ETCode)
+        lblCode.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECode)
     End Sub
 
     Private Sub UpdateContext()
@@ -698,7 +698,7 @@ L0:
         sSQL = sSQL & ",I.PaymentAmountRest as AmountRest,(I.PaymentAmountRest+PI.Amount) as AmountRestInvoice, PI.Amount as AmountRepart"
         sSQL = sSQL & " FROM Invoice I,PaymentInvoice PI"
         sSQL = sSQL & " WHERE I.CompanyCode " & GGlobal.UI.Company.Code.VBtoSQLEgal
-        sSQL = sSQL & " AND I.Status=" & GInvoicing.GDeclaration.EInvoiceStatus.ePaid
+        sSQL = sSQL & " AND I.Status=" & GInvoicing.GDeclaration.EInvoiceStatus.EISValid
         sSQL = sSQL & " AND I.CompanyCode=PI.CompanyCode"
         sSQL = sSQL & " AND I.Code=PI.Invoice_Code"
         sSQL = sSQL & " AND PI.CompanyCode " & GGlobal.UI.Company.Code.VBtoSQLEgal
@@ -725,7 +725,7 @@ L0:
         sSQL = sSQL & ", I.PaymentAmountRest as AmountRest,I.PaymentAmountRest as AmountRestInvoice, 0 as AmountRepart"
         sSQL = sSQL & " FROM Invoice I"
         sSQL = sSQL & " WHERE I.CompanyCode " & GGlobal.UI.Company.Code.VBtoSQLEgal
-        sSQL = sSQL & " AND I.Status=" & GInvoicing.GDeclaration.EInvoiceStatus.ePaid
+        sSQL = sSQL & " AND I.Status=" & GInvoicing.GDeclaration.EInvoiceStatus.EISValid
         sSQL = sSQL & " AND I.PaymentAmountRest<>0"
         sSQL = sSQL & " AND I.InvoiceAmount<>0"
         sSQL = sSQL & " AND ContractCustomer_Code " & cc.Code.VBtoSQLEgal
@@ -843,7 +843,7 @@ L0:
         ' The discard question appears only when an existing payment was changed, the form is
         ' closed through Cancel and the user has that right. Answering No keeps the form open.
         If Modify And cal And Create = False And (GGlobal.UI.Cashier.Allow("SGDPaymentUpd")) Then
-            If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.eYesNo) = MsgBoxResult.No Then
+            If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.QuestionDiscardChanges) = MsgBoxResult.No Then
                 e.Cancel = True
                 cal = False
                 Return

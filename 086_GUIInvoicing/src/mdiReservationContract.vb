@@ -84,7 +84,7 @@ Friend Class mdiReservationContract
         Dim TmpCustCode As New GBasic.GBString
         Dim FNewInvoice As New frmNewInvoice
         TmpCustCode.Value = Me.ContractFollowUp.ContractCustomer.Code.Value
-        FNewInvoice.CType_Renamed = GData.GDeclaration.EContractCUType.Reservation
+        FNewInvoice.CType_Renamed = GData.GDeclaration.EContractCUType.ECUTRContract
         FNewInvoice.Custs.Add((TmpCustCode))
         FNewInvoice.ShowDialog()
         ' This window closes unless cal comes back True from the dialog.

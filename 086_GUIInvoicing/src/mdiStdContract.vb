@@ -215,39 +215,39 @@ Friend Class mdiStdContract
     Private Sub LoadMessage()
 
         If CCODE.Value <> "" Then
-            Text = MMessage.FindMessage(EMsgFile.Contract, ELabel.ETitle) + " " + CCODE.Value _
+            Text = MMessage.FindMessage(EUIInvoicingDomain.EUIIDStdContract, ELabel.ETitle) + " " + CCODE.Value _
                     + " - " + ContractFollowUp.ContractCustomer.Name.Value _
                     + " (" + ContractFollowUp.ContractCustomer.Code.Value + ")"
         Else
-            Text = MMessage.FindMessage(EMsgFile.Contract, ELabel.ETitle) + " " + ContractFollowUp.ContractCustomer.Name.Value _
+            Text = MMessage.FindMessage(EUIInvoicingDomain.EUIIDStdContract, ELabel.ETitle) + " " + ContractFollowUp.ContractCustomer.Name.Value _
                     + " (" + ContractFollowUp.ContractCustomer.Code.Value + ")"
         End If
 
-        SSTab1.TabPages(0).Text = MMessage.FindMessage(EMsgFile.Contract, ELabel.ETab1)
-        SSTab1.TabPages(1).Text = MMessage.FindMessage(EMsgFile.Contract, ELabel.ETab2)
-        SSTab1.TabPages(2).Text = MMessage.FindMessage(EMsgFile.Contract, ELabel.ETab3)
+        SSTab1.TabPages(0).Text = MMessage.FindMessage(EUIInvoicingDomain.EUIIDStdContract, ELabel.ETab1)
+        SSTab1.TabPages(1).Text = MMessage.FindMessage(EUIInvoicingDomain.EUIIDStdContract, ELabel.ETab2)
+        SSTab1.TabPages(2).Text = MMessage.FindMessage(EUIInvoicingDomain.EUIIDStdContract, ELabel.ETab3)
 
-        cmdClose.Text = MMessage.FindMessage(EMsgFile.Contract, ELabel.EcmdClose)
-        cmdPrint.Text = MMessage.FindMessage(EMsgFile.Contract, ELabel.EcmdPrint)
-        cmdFac.Text = MMessage.FindMessage(EMsgFile.Contract, ELabel.EcmdFac)
+        cmdClose.Text = MMessage.FindMessage(EUIInvoicingDomain.EUIIDStdContract, ELabel.EcmdClose)
+        cmdPrint.Text = MMessage.FindMessage(EUIInvoicingDomain.EUIIDStdContract, ELabel.EcmdPrint)
+        cmdFac.Text = MMessage.FindMessage(EUIInvoicingDomain.EUIIDStdContract, ELabel.EcmdFac)
 
-        ListTO.Columns(CTOACC).Caption = MMessage.FindMessage(EMsgFile.Contract, ELabel.ECTOACC)
-        ListTO.Columns(CTOGRP).Caption = MMessage.FindMessage(EMsgFile.Contract, ELabel.ECTOGRP)
-        ListTO.Columns(CTOAMO).Caption = MMessage.FindMessage(EMsgFile.Contract, ELabel.ECTOAMO)
-        ListTO.Columns(CTOFAC).Caption = MMessage.FindMessage(EMsgFile.Contract, ELabel.ECTOFAC)
+        ListTO.Columns(CTOACC).Caption = MMessage.FindMessage(EUIInvoicingDomain.EUIIDStdContract, ELabel.ECTOACC)
+        ListTO.Columns(CTOGRP).Caption = MMessage.FindMessage(EUIInvoicingDomain.EUIIDStdContract, ELabel.ECTOGRP)
+        ListTO.Columns(CTOAMO).Caption = MMessage.FindMessage(EUIInvoicingDomain.EUIIDStdContract, ELabel.ECTOAMO)
+        ListTO.Columns(CTOFAC).Caption = MMessage.FindMessage(EUIInvoicingDomain.EUIIDStdContract, ELabel.ECTOFAC)
 
         ' The payment and term grids reuse the date caption of the turnover grid and share the
         ' ECSPAMO amount caption.
-        ListSP.Columns(CSPACC).Caption = MMessage.FindMessage(EMsgFile.Contract, ELabel.ECTOACC)
-        ListSP.Columns(CSPAMO).Caption = MMessage.FindMessage(EMsgFile.Contract, ELabel.ECSPAMO)
+        ListSP.Columns(CSPACC).Caption = MMessage.FindMessage(EUIInvoicingDomain.EUIIDStdContract, ELabel.ECTOACC)
+        ListSP.Columns(CSPAMO).Caption = MMessage.FindMessage(EUIInvoicingDomain.EUIIDStdContract, ELabel.ECSPAMO)
 
-        ListTerm.Columns(CTERMACC).Caption = MMessage.FindMessage(EMsgFile.Contract, ELabel.ECTOACC)
-        ListTerm.Columns(CTERMAMO).Caption = MMessage.FindMessage(EMsgFile.Contract, ELabel.ECSPAMO)
+        ListTerm.Columns(CTERMACC).Caption = MMessage.FindMessage(EUIInvoicingDomain.EUIIDStdContract, ELabel.ECTOACC)
+        ListTerm.Columns(CTERMAMO).Caption = MMessage.FindMessage(EUIInvoicingDomain.EUIIDStdContract, ELabel.ECSPAMO)
 
-        Frato.Text = MMessage.FindMessage(EMsgFile.Contract, ELabel.ElblTO)
-        Frasp.Text = MMessage.FindMessage(EMsgFile.Contract, ELabel.Elblsp)
-        fraFac.Text = MMessage.FindMessage(EMsgFile.Contract, ELabel.EfraFac)
-        fraTerm.Text = MMessage.FindMessage(EMsgFile.Contract, ELabel.Efraterm)
+        Frato.Text = MMessage.FindMessage(EUIInvoicingDomain.EUIIDStdContract, ELabel.ElblTO)
+        Frasp.Text = MMessage.FindMessage(EUIInvoicingDomain.EUIIDStdContract, ELabel.Elblsp)
+        fraFac.Text = MMessage.FindMessage(EUIInvoicingDomain.EUIIDStdContract, ELabel.EfraFac)
+        fraTerm.Text = MMessage.FindMessage(EUIInvoicingDomain.EUIIDStdContract, ELabel.Efraterm)
 
     End Sub
 
