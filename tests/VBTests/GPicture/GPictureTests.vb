@@ -62,7 +62,12 @@ Public Class GPictureTests
         Do
             Try
                 Dim f As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
-                If f IsNot Nothing AndAlso f.IsHandleCreated AndAlso f.Visible Then Return f
+                If f IsNot Nothing AndAlso f.IsHandleCreated AndAlso f.Visible Then
+                    ' Mono shows the window before its Load has run: a call through its message loop comes after it.
+                    f.Invoke(New Action(Sub()
+                                        End Sub))
+                    Return f
+                End If
             Catch ex As InvalidOperationException
             End Try
             If Now > limit Then Throw New TimeoutException(GetType(T).Name & " did not open")
