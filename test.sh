@@ -12,7 +12,7 @@ for project in tests/VBTests/VBTests.vbproj tests/CSTests/CSTests.csproj; do
     if ! out=$(dotnet test "$project" --no-build --filter "FullyQualifiedName~$class." --blame-hang-timeout 5min 2>&1); then
       failed="$failed $class"
     fi
-    echo "$out" | grep -E "Passed!|Failed!|^\s+Failed |Error Message" -A2 | sed "s|^|$class: |" || true
+    echo "$out" | grep -E "Passed!|Failed!|^\s+Failed |Error Message" -A7 | sed "s|^|$class: |" || true
   done
 done
 [ -z "$failed" ] || { echo "failed:$failed"; exit 1; }

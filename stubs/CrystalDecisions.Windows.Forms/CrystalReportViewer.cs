@@ -69,13 +69,13 @@ namespace CrystalDecisions.Windows.Forms {
     public class ProgressButton : Button {
     }
 
-    /// <summary>One page of the report, as text.</summary>
-    public class PageControl : TextBox {
+    /// <summary>
+    /// One page of the report, as text. A label, not a scrolling text box: Mono's scrolling waits for
+    /// an X event that another UI thread of the process may take, and then hangs.
+    /// </summary>
+    public class PageControl : Label {
         public PageControl() {
-            Multiline = true;
-            ReadOnly = true;
-            WordWrap = false;
-            ScrollBars = ScrollBars.Both;
+            BackColor = SystemColors.Window;
             Font = new Font(FontFamily.GenericMonospace, 9f);
             ZoomingScale = 1f;
         }
@@ -105,7 +105,7 @@ namespace CrystalDecisions.Windows.Forms {
         }
 
         public int GetLastPageNumber() {
-            return _page.TextLength > 0 ? 1 : 0;
+            return _page.Text.Length > 0 ? 1 : 0;
         }
     }
 

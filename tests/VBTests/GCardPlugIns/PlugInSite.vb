@@ -63,11 +63,16 @@ Public NotInheritable Class PlugInSite
     End Function
 
     Public Function WaitForForm(ByVal name As String) As Form
-        Main.WaitFor(Function() Application.OpenForms.Cast(Of Form)().Any(Function(x) x.Name = name AndAlso x.Visible), 30000)
-        Return Main.Invoke(Function() Application.OpenForms.Cast(Of Form)().Last(Function(x) x.Name = name AndAlso x.Visible))
+        Main.WaitFor(Function() Application.OpenForms.Cast(Of Form)().Any(Function(x) x.Name = name AndAlso FormHost.Shown(x)), 30000)
+        Return Main.Invoke(Function() Application.OpenForms.Cast(Of Form)().Last(Function(x) x.Name = name AndAlso FormHost.Shown(x)))
     End Function
     Public Sub WaitClosed(ByVal f As Form)
-        Main.WaitFor(Function() Not f.Visible OrElse f.IsDisposed, 30000)
+        Main.WaitFor(Function() FormHost.Gone(f), 30000)
+    End Sub
+    ''' <summary>Clicks OK once it is enabled: some of the window's fields are loaded by events that come later under load.</summary>
+    Public Sub ClickOK(ByVal f As Form)
+        Main.WaitFor(Function() Find(Of Button)(f, "cmdOK").Enabled, 30000)
+        Main.Invoke(Sub() Find(Of Button)(f, "cmdOK").PerformClick())
     End Sub
     Public Shared Function Find(Of T As Control)(ByVal f As Form, ByVal name As String) As T
         Return CType(f.Controls.Find(name, True).First(), T)
@@ -106,8 +111,8 @@ Public NotInheritable Class PlugInSite
                         Find(Of Control)(m, "mskCode").Text = Code
                         Find(Of Control)(m, "mskLabel").Text = Label
                         Fill(m)
-                        Find(Of Button)(m, "cmdOK").PerformClick()
                     End Sub)
+        ClickOK(m)
         WaitClosed(m)
     End Sub
 
@@ -121,8 +126,8 @@ Public NotInheritable Class PlugInSite
         Dim m As Form = WaitForForm("mdiManagementModel")
         Main.Invoke(Sub()
                         Find(Of Control)(m, "mskLabel").Text = NewLabel
-                        Find(Of Button)(m, "cmdOK").PerformClick()
                     End Sub)
+        ClickOK(m)
         WaitClosed(m)
         Check()
         ClickLater(list, "cmdDelete")

@@ -68,7 +68,7 @@ Public Class GICBlockTests
     Private Shared Function WaitForm(Of T As Form)() As T
         Dim limit As Date = Now.AddSeconds(20)
         Do
-            Dim f As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible)
+            Dim f As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) FormHost.Shown(x))
             If f IsNot Nothing Then Return f
             If Now > limit Then Throw New TimeoutException("no " & GetType(T).Name)
             Threading.Thread.Sleep(50)

@@ -43,11 +43,11 @@ Public NotInheritable Class ContractLauncher
         Do
             Dim f As T = Nothing
             Try
-                f = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible AndAlso Not Stale.Contains(x))
+                f = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) FormHost.Shown(x) AndAlso Not Stale.Contains(x))
             Catch ex As InvalidOperationException
             End Try
             If f IsNot Nothing Then Return f
-            If Now > limit Then Throw New TimeoutException(GetType(T).Name & " did not show; open: " & String.Join(", ", Application.OpenForms.Cast(Of Form)().Select(Function(x) x.GetType().Name & "[" & x.Visible & "]" & x.Text & "/" & String.Join("|", x.Controls.Cast(Of Control)().Select(Function(c) c.Text)))))
+            If Now > limit Then Throw New TimeoutException(GetType(T).Name & " did not show; open: " & String.Join(", ", Application.OpenForms.Cast(Of Form)().Select(Function(x) x.GetType().Name & "[" & FormHost.Shown(x) & "]" & x.Text & "/" & String.Join("|", x.Controls.Cast(Of Control)().Select(Function(c) c.Text)))))
             Thread.Sleep(100)
         Loop
     End Function
@@ -103,7 +103,7 @@ Public NotInheritable Class ContractLauncher
                 If Now > limit0 Then Throw New TimeoutException("no print choice")
                 Thread.Sleep(100)
                 Try
-                    ask = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso Not Stale.Contains(f) AndAlso f.Controls.ContainsKey("lstChoice"))
+                    ask = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) FormHost.Shown(f) AndAlso Not Stale.Contains(f) AndAlso f.Controls.ContainsKey("lstChoice"))
                 Catch ex As InvalidOperationException
                 End Try
             Loop

@@ -62,8 +62,8 @@ Public Class GPictureTests
         Do
             Try
                 Dim f As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
-                If f IsNot Nothing AndAlso f.IsHandleCreated AndAlso f.Visible Then
-                    ' Mono shows the window before its Load has run: a call through its message loop comes after it.
+                If f IsNot Nothing AndAlso f.IsHandleCreated AndAlso FormHost.Shown(f) Then
+                    ' A call through its message loop comes after the rest of its Load.
                     f.Invoke(New Action(Sub()
                                         End Sub))
                     Return f
@@ -157,7 +157,7 @@ Public Class GPictureTests
                 End Try
                 host.WaitFor(Function() dlg.cmdOK.Enabled)
                 dlg.Invoke(New Action(Sub() dlg.cmdOK.PerformClick()))
-                host.WaitFor(Function() Not dlg.Visible)
+                host.WaitFor(Function() FormHost.Gone(dlg))
             End Using
             Assert.True(client.IsPhotoExist)
             Using s As Stream = File.OpenRead(client.PhotoPath), photo As Image = Image.FromStream(s)

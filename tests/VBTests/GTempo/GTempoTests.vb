@@ -52,8 +52,8 @@ Public Class GTempoTests
                                                   End Try
                                                   done = True
                                               End Sub))
-        site.Main.WaitFor(Function() Application.OpenForms.OfType(Of GTempo.frmCard)().Any(Function(x) x.Visible), 30000)
-        Dim f As Form = site.Main.Invoke(Function() Application.OpenForms.OfType(Of GTempo.frmCard)().Last(Function(x) x.Visible))
+        site.Main.WaitFor(Function() Application.OpenForms.OfType(Of GTempo.frmCard)().Any(Function(x) FormHost.Shown(x)), 30000)
+        Dim f As Form = site.Main.Invoke(Function() Application.OpenForms.OfType(Of GTempo.frmCard)().Last(Function(x) FormHost.Shown(x)))
         Dim okEnabled As Boolean = site.Main.Invoke(Function() PlugInSite.Find(Of Button)(f, "cmdOK").Enabled)
         site.Main.Invoke(Sub() PlugInSite.Find(Of Button)(f, "cmdOK").PerformClick())
         site.WaitClosed(f)

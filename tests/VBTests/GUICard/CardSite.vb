@@ -89,11 +89,11 @@ Public NotInheritable Class CardSite
         Return WaitForForm(Of T)()
     End Function
     Public Function WaitForForm(Of T As Form)() As T
-        Main.WaitFor(Function() Application.OpenForms.OfType(Of T)().Any(Function(f) f.Visible), 20000)
-        Return Main.Invoke(Function() Application.OpenForms.OfType(Of T)().Last(Function(f) f.Visible))
+        Main.WaitFor(Function() Application.OpenForms.OfType(Of T)().Any(Function(f) FormHost.Shown(f)), 20000)
+        Return Main.Invoke(Function() Application.OpenForms.OfType(Of T)().Last(Function(f) FormHost.Shown(f)))
     End Function
     Public Sub WaitClosed(ByVal f As Form)
-        Main.WaitFor(Function() Not f.Visible OrElse f.IsDisposed, 20000)
+        Main.WaitFor(Function() FormHost.Gone(f), 20000)
     End Sub
 
     Private Shared Sub Clean()

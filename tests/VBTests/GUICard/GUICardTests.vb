@@ -11,8 +11,8 @@ Public Class GUICardTests
     ''' <summary>Picks the magnetic card system (code 1) in the chooser the menu opens, then waits for the window of type T.</summary>
     Private Function ChooseMagneticCardSystem(Of T As Form)(ByVal menu As Action) As T
         site.Main.Form.BeginInvoke(menu)
-        site.Main.WaitFor(Function() Application.OpenForms.Cast(Of Form)().Any(Function(x) x.Visible AndAlso (TypeOf x Is T OrElse TypeOf x Is ValteDor.frmCardSystemList)), 20000)
-        Dim chooser As ValteDor.frmCardSystemList = site.Main.Invoke(Function() Application.OpenForms.OfType(Of ValteDor.frmCardSystemList)().FirstOrDefault(Function(x) x.Visible))
+        site.Main.WaitFor(Function() Application.OpenForms.Cast(Of Form)().Any(Function(x) FormHost.Shown(x) AndAlso (TypeOf x Is T OrElse TypeOf x Is ValteDor.frmCardSystemList)), 20000)
+        Dim chooser As ValteDor.frmCardSystemList = site.Main.Invoke(Function() Application.OpenForms.OfType(Of ValteDor.frmCardSystemList)().FirstOrDefault(Function(x) FormHost.Shown(x)))
         If chooser IsNot Nothing Then
             site.Main.Invoke(Sub()
                                  For r As Integer = 0 To 9

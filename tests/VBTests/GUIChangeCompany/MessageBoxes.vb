@@ -14,7 +14,7 @@ Public Module MessageBoxes
                 ' The list changed while it was read: read it again.
             End Try
             For Each box As Form In boxes
-                If box.IsHandleCreated Then
+                If box.IsHandleCreated AndAlso FormHost.Shown(box) Then
                     Dim message As String = CStr(box.Invoke(New Func(Of String)(Function() Press(box, button))))
                     If message IsNot Nothing Then
                         ' The answered box goes before the next one can be looked for.

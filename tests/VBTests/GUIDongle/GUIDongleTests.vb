@@ -13,7 +13,7 @@ Public Class GUIDongleTests
         Do
             Dim f As T = Nothing
             Try
-                f = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible)
+                f = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) FormHost.Shown(x))
             Catch ex As InvalidOperationException
             End Try
             If f IsNot Nothing Then Return f

@@ -146,7 +146,7 @@ Public Class GUIGImportTests
         Dim main As FormHost = Login()
         Try
             main.Form.BeginInvoke(New Action(Sub() CType(main.Form, frmMain).mnuConfig.PerformClick()))
-            main.WaitFor(Function() Application.OpenForms.OfType(Of frmConfig)().Any(Function(f) f.Visible))
+            main.WaitFor(Function() Application.OpenForms.OfType(Of frmConfig)().Any(Function(f) FormHost.Shown(f)))
             main.Invoke(Sub()
                             Dim config As frmConfig = Application.OpenForms.OfType(Of frmConfig)().Single()
                             Assert.Equal(GGImport.GGImportGlobal.Instance.ImportPath, config.txtImportPath.Text)

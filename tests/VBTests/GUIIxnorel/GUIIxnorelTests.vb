@@ -42,7 +42,7 @@ Public Class GUIIxnorelTests
         Try
             Using host As New FormHost(Function() New Form())
                 host.Form.BeginInvoke(show)
-                host.WaitFor(Function() Application.OpenForms.OfType(Of T)().Any(Function(f) f.Visible))
+                host.WaitFor(Function() Application.OpenForms.OfType(Of T)().Any(Function(f) FormHost.Shown(f)))
                 Try
                     test(host, host.Invoke(Function() Application.OpenForms.OfType(Of T)().First()))
                     host.WaitFor(Function() Not Application.OpenForms.OfType(Of T)().Any())

@@ -33,8 +33,8 @@ Public NotInheritable Class StockData
     End Function
 
     Public Shared Function WaitForForm(Of T As Form)(ByVal host As FormHost) As T
-        host.WaitFor(Function() Application.OpenForms.OfType(Of T)().Any(Function(f) f.Visible))
-        Return host.Invoke(Function() Application.OpenForms.OfType(Of T)().First(Function(f) f.Visible))
+        host.WaitFor(Function() Application.OpenForms.OfType(Of T)().Any(Function(f) FormHost.Shown(f)))
+        Return host.Invoke(Function() Application.OpenForms.OfType(Of T)().First(Function(f) FormHost.Shown(f)))
     End Function
 
     ''' <summary>Waits until no dialog of type T is open any more, and for the code that showed it to go on.</summary>

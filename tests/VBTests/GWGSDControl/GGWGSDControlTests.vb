@@ -43,7 +43,7 @@ Public Class GGWGSDControlTests
     Private Shared Function WaitForm(Of TForm As Form)(Optional ByVal typeName As String = Nothing) As TForm
         Dim limit As Date = Now.AddSeconds(20)
         Do
-            Dim f As TForm = Application.OpenForms.OfType(Of TForm)().FirstOrDefault(Function(x) x.Visible AndAlso (typeName Is Nothing OrElse x.GetType().Name = typeName))
+            Dim f As TForm = Application.OpenForms.OfType(Of TForm)().FirstOrDefault(Function(x) FormHost.Shown(x) AndAlso (typeName Is Nothing OrElse x.GetType().Name = typeName))
             If f IsNot Nothing Then Return f
             If Now > limit Then Throw New TimeoutException("no " & If(typeName, GetType(TForm).Name))
             Thread.Sleep(50)

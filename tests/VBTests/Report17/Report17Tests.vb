@@ -85,7 +85,7 @@ Public Class Report17Tests
     ''' <summary>Closes what the menu opened and is still open (a report window, a dialog, a message box on it), the last opened first.</summary>
     Private Shared Sub CloseDialogs(ByVal host As FormHost)
         For i As Integer = 1 To 20
-            Dim open As Form = host.Invoke(Function() Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x IsNot host.Form AndAlso x.Visible AndAlso Not x.InvokeRequired))
+            Dim open As Form = host.Invoke(Function() Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x IsNot host.Form AndAlso FormHost.Shown(x) AndAlso Not x.InvokeRequired))
             If open Is Nothing Then Return
             host.Form.BeginInvoke(Sub() open.Close())
             Threading.Thread.Sleep(200)
@@ -267,7 +267,7 @@ Public Class Report17Tests
                          host.Invoke(Sub() box.Close())
                          host.WaitFor(Function() MessageBox() Is Nothing)
                          host.Invoke(Sub() f.Close())
-                         host.WaitFor(Function() Not f.Visible)
+                         host.WaitFor(Function() FormHost.Gone(f))
                      End Sub)
         Finally
             Directory.Delete(GGlobal.RPath)

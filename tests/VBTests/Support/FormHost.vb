@@ -49,10 +49,24 @@ Public NotInheritable Class FormHost
     Public Sub WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal timeoutMs As Integer = 10000)
         Dim limit As Date = Now.AddMilliseconds(timeoutMs)
         Do Until Invoke(condition)
-            If Now > limit Then Throw New TimeoutException("condition not met on the form")
+            If Now > limit Then Throw New TimeoutException("condition not met on the form; open: " & Invoke(Function() String.Join(", ", Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible).Select(Function(f) f.Name & " """ & f.Text & """ " & CStr(If(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)?.GetValue(f), ""))))))
             Thread.Sleep(50)
         Loop
     End Sub
+
+    ''' <summary>
+    ''' True once the form shows and its Load has run: Mono makes a window visible before it raises
+    ''' Load, and under load a call through the message loop can come in between.
+    ''' </summary>
+    Public Shared Function Shown(ByVal f As Form) As Boolean
+        Dim loaded As Reflection.FieldInfo = GetType(Form).GetField("is_loaded", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+        Return f.Visible AndAlso (loaded Is Nothing OrElse CBool(loaded.GetValue(f)))
+    End Function
+
+    ''' <summary>True once the form has closed and, if it was modal, its ShowDialog has returned.</summary>
+    Public Shared Function Gone(ByVal f As Form) As Boolean
+        Return f.IsDisposed OrElse Not (f.Visible OrElse f.Modal)
+    End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
         If thread.IsAlive Then

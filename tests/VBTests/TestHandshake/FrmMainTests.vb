@@ -96,7 +96,7 @@ Public Class TestHandshakeTests
         Dim dialog As Form = Nothing
         Dim limit As Date = Now.AddSeconds(20)
         Do While dialog Is Nothing AndAlso Now < limit
-            dialog = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f IsNot host.Form AndAlso f.GetType().FullName = "System.Windows.Forms.CommonDialog+DialogForm")
+            dialog = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) FormHost.Shown(f) AndAlso f IsNot host.Form AndAlso f.GetType().FullName = "System.Windows.Forms.CommonDialog+DialogForm")
             Thread.Sleep(100)
         Loop
         Assert.NotNull(dialog)

@@ -43,7 +43,7 @@ Public Class Form1Tests
     Private Shared Sub AnswerOK(ByVal host As FormHost)
         Dim box As Form = Nothing
         host.WaitFor(Function()
-                         box = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f IsNot host.Form AndAlso f.Visible)
+                         box = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f IsNot host.Form AndAlso FormHost.Shown(f))
                          Return box IsNot Nothing
                      End Function, 30000)
         host.Invoke(Sub() box.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick())
