@@ -14,8 +14,7 @@ Imports System.Drawing
 ''' False turns letters to capitals. Change is raised whenever the text changes, typed or set.
 ''' </summary>
 Public Class GMask
-    Inherits UserControl
-    Implements ISupportInitialize
+    Inherits GControl
 
     Public Event Change(ByVal sender As Object, ByVal e As EventArgs)
 
@@ -28,7 +27,6 @@ Public Class GMask
     Private mvarUpperLower As Boolean = True
     Private mvarMaxLength As Short
     Private mvarBorderStyle As Short = 1
-    Private mvarGEnabled As Boolean = True
     Private mvarPasswordChar As String = ""
     ' True while the box rewrites a text that broke the mask (a paste, a cut).
     Private mvarRebuilding As Boolean
@@ -36,14 +34,8 @@ Public Class GMask
     Public Sub New()
         txt.Dock = DockStyle.Fill
         txt.BorderStyle = Windows.Forms.BorderStyle.Fixed3D
-        Controls.Add(txt)
+        AddParts(True, txt)
         Size = New Size(100, 23)
-    End Sub
-
-    Public Sub BeginInit() Implements ISupportInitialize.BeginInit
-    End Sub
-
-    Public Sub EndInit() Implements ISupportInitialize.EndInit
     End Sub
 
     ''' <summary>The input mask; Nothing or "" for a plain box. Setting it keeps what fits of the text.</summary>
@@ -125,53 +117,12 @@ Public Class GMask
         End Set
     End Property
 
-    ''' <summary>Whether the user may type in the box.</summary>
-    Public Property GEnabled() As Boolean
-        Get
-            Return mvarGEnabled
-        End Get
-        Set(ByVal Value As Boolean)
-            mvarGEnabled = Value
-            txt.Enabled = Value
-            TabStop = Value
-        End Set
-    End Property
-
-    Public Property FontSize() As Short
-        Get
-            Return CShort(Font.SizeInPoints)
-        End Get
-        Set(ByVal Value As Short)
-            Font = New Font(Font.FontFamily, Value, Font.Style)
-        End Set
-    End Property
-
     Public Property FontBold() As Boolean
         Get
             Return Font.Bold
         End Get
         Set(ByVal Value As Boolean)
             Font = New Font(Font, If(Value, Font.Style Or FontStyle.Bold, Font.Style And Not FontStyle.Bold))
-        End Set
-    End Property
-
-    Public Overrides Property BackColor() As Color
-        Get
-            Return If(txt Is Nothing, MyBase.BackColor, txt.BackColor)
-        End Get
-        Set(ByVal Value As Color)
-            MyBase.BackColor = Value
-            If txt IsNot Nothing Then txt.BackColor = Value
-        End Set
-    End Property
-
-    Public Overrides Property ForeColor() As Color
-        Get
-            Return If(txt Is Nothing, MyBase.ForeColor, txt.ForeColor)
-        End Get
-        Set(ByVal Value As Color)
-            MyBase.ForeColor = Value
-            If txt IsNot Nothing Then txt.ForeColor = Value
         End Set
     End Property
 
@@ -193,15 +144,6 @@ Public Class GMask
             txt.Text = If(mvarMask = "", If(Value, ""), LayOutText(If(Value, "")))
         End Set
     End Property
-
-    Public Shadows Function Focus() As Boolean
-        Return txt.Focus()
-    End Function
-
-    Protected Overrides Sub OnGotFocus(ByVal e As EventArgs)
-        MyBase.OnGotFocus(e)
-        txt.Focus()
-    End Sub
 
     Private Function IsSlot(ByVal Position As Integer) As Boolean
         Return SLOTS.IndexOf(mvarMask.Chars(Position)) >= 0

@@ -15,8 +15,7 @@ Imports System.Text.RegularExpressions
 ''' whenever it changes, typed or set.
 ''' </summary>
 Public Class GNumeric
-    Inherits UserControl
-    Implements ISupportInitialize
+    Inherits GXMask.GControl
 
     ''' <summary>What Change tells: the new text.</summary>
     Public Class ChangeEventArgs
@@ -39,21 +38,14 @@ Public Class GNumeric
     Private mvarViewFormat As String = ""
     Private mvarNegative As Boolean
     Private mvarGAllowEmpty As Boolean
-    Private mvarGEnabled As Boolean = True
     ' True while the box shows the value rewritten by the control, not typed.
     Private mvarShowing As Boolean
 
     Public Sub New()
         txt.Dock = DockStyle.Fill
         txt.TextAlign = HorizontalAlignment.Right
-        Controls.Add(txt)
+        AddParts(True, txt)
         Size = New Size(100, 23)
-    End Sub
-
-    Public Sub BeginInit() Implements ISupportInitialize.BeginInit
-    End Sub
-
-    Public Sub EndInit() Implements ISupportInitialize.EndInit
     End Sub
 
     ''' <summary>Whether the number may be below zero.</summary>
@@ -155,55 +147,5 @@ Public Class GNumeric
         If mvarValue = "" AndAlso Not mvarGAllowEmpty Then Text = "0"
         ShowValue(False)
         MyBase.OnLeave(e)
-    End Sub
-
-    ''' <summary>Whether the user may type in the box.</summary>
-    Public Property GEnabled() As Boolean
-        Get
-            Return mvarGEnabled
-        End Get
-        Set(ByVal Value As Boolean)
-            mvarGEnabled = Value
-            txt.Enabled = Value
-            TabStop = Value
-        End Set
-    End Property
-
-    Public Property FontSize() As Short
-        Get
-            Return CShort(Font.SizeInPoints)
-        End Get
-        Set(ByVal Value As Short)
-            Font = New Font(Font.FontFamily, Value, Font.Style)
-        End Set
-    End Property
-
-    Public Overrides Property BackColor() As Color
-        Get
-            Return If(txt Is Nothing, MyBase.BackColor, txt.BackColor)
-        End Get
-        Set(ByVal Value As Color)
-            MyBase.BackColor = Value
-            If txt IsNot Nothing Then txt.BackColor = Value
-        End Set
-    End Property
-
-    Public Overrides Property ForeColor() As Color
-        Get
-            Return If(txt Is Nothing, MyBase.ForeColor, txt.ForeColor)
-        End Get
-        Set(ByVal Value As Color)
-            MyBase.ForeColor = Value
-            If txt IsNot Nothing Then txt.ForeColor = Value
-        End Set
-    End Property
-
-    Public Shadows Function Focus() As Boolean
-        Return txt.Focus()
-    End Function
-
-    Protected Overrides Sub OnGotFocus(ByVal e As EventArgs)
-        MyBase.OnGotFocus(e)
-        txt.Focus()
     End Sub
 End Class

@@ -1,8 +1,6 @@
 Option Strict Off
 Option Explicit On
 
-Imports System.ComponentModel
-Imports System.Drawing
 Imports GBasic
 
 ''' <summary>
@@ -16,39 +14,10 @@ Imports GBasic
 ''' changes, Change whenever the box or the choice changes, typed or set.
 ''' </summary>
 Public Class GComboBox
-    Inherits UserControl
-    Implements ISupportInitialize
+    Inherits GXCombo.GCodeCombo
 
     Public Event Change(ByVal sender As Object, ByVal e As EventArgs)
     Public Event SelectedItemChanged(ByVal sender As Object, ByVal e As EventArgs)
-
-    Private WithEvents txtCode As New TextBox()
-    Private WithEvents cboList As New ComboBox()
-    Private mvarMask As String = ""
-    Private mvarMaxLength As Short
-    Private mvarUpperLower As Boolean = True
-    Private mvarTextProportion As Double = 0.2
-    Private mvarVisibleText As Boolean = True
-    Private mvarTabul As Boolean = True
-    Private mvarGEnabled As Boolean = True
-    ' True while one part is set from the other, so that one change raises its events once.
-    Private mvarSync As Boolean
-
-    Public Sub New()
-        cboList.DropDownStyle = ComboBoxStyle.DropDownList
-        txtCode.TabIndex = 0
-        cboList.TabIndex = 1
-        Controls.Add(txtCode)
-        Controls.Add(cboList)
-        Size = New Size(300, 24)
-        ArrangeParts()
-    End Sub
-
-    Public Sub BeginInit() Implements ISupportInitialize.BeginInit
-    End Sub
-
-    Public Sub EndInit() Implements ISupportInitialize.EndInit
-    End Sub
 
     ''' <summary>Puts ItemList's entries in the list, keeping the chosen entry when the new list holds it.</summary>
     Public Sub SetItemList(ByVal ItemList As GItemList)
@@ -115,8 +84,7 @@ Public Class GComboBox
         Return -1
     End Function
 
-    ''' <summary>Chooses entry Index (-1: none) and writes its code in the box.</summary>
-    Private Sub Choose(ByVal Index As Integer)
+    Protected Overrides Sub Choose(ByVal Index As Integer)
         Dim code As String = If(Index >= 0, ItemAt(Index).Code, "")
         If Index = cboList.SelectedIndex AndAlso txtCode.Text = code Then Return
         Dim moved As Boolean = Index <> cboList.SelectedIndex
@@ -128,16 +96,6 @@ Public Class GComboBox
         RaiseEvent Change(Me, EventArgs.Empty)
     End Sub
 
-    ''' <summary>The position of the chosen entry in the list, -1 when none.</summary>
-    Public Property SelectedIndex() As Integer
-        Get
-            Return cboList.SelectedIndex
-        End Get
-        Set(ByVal Value As Integer)
-            If Value < cboList.Items.Count Then Choose(Math.Max(Value, -1))
-        End Set
-    End Property
-
     ''' <summary>The chosen entry, Nothing when none; setting it chooses the entry of its code and suffix.</summary>
     Public Property SelectedItem() As GItem
         Get
@@ -145,17 +103,6 @@ Public Class GComboBox
         End Get
         Set(ByVal Value As GItem)
             Choose(If(Value Is Nothing, -1, IndexOf(Value.Code, Value.Suffix)))
-        End Set
-    End Property
-
-    ''' <summary>What the code box holds; setting it chooses an entry with that code, if any.</summary>
-    <Browsable(True), DesignerSerializationVisibility(DesignerSerializationVisibility.Visible)>
-    Public Overrides Property Text() As String
-        Get
-            Return If(txtCode Is Nothing, "", txtCode.Text)
-        End Get
-        Set(ByVal Value As String)
-            If txtCode IsNot Nothing Then txtCode.Text = If(Value, "")
         End Set
     End Property
 
@@ -179,139 +126,5 @@ Public Class GComboBox
         OnClick(EventArgs.Empty)
         RaiseEvent SelectedItemChanged(Me, EventArgs.Empty)
         RaiseEvent Change(Me, EventArgs.Empty)
-    End Sub
-
-    ''' <summary>Whether the user may type a code or choose a label.</summary>
-    Public Property GEnabled() As Boolean
-        Get
-            Return mvarGEnabled
-        End Get
-        Set(ByVal Value As Boolean)
-            mvarGEnabled = Value
-            txtCode.Enabled = Value
-            cboList.Enabled = Value
-            TabStop = Value
-        End Set
-    End Property
-
-    ''' <summary>The mask of the code box; the code box takes any text.</summary>
-    Public Property Mask() As String
-        Get
-            Return mvarMask
-        End Get
-        Set(ByVal Value As String)
-            mvarMask = If(Value, "")
-        End Set
-    End Property
-
-    ''' <summary>The longest code the box takes; 0 for no limit.</summary>
-    Public Property MaxLength() As Short
-        Get
-            Return mvarMaxLength
-        End Get
-        Set(ByVal Value As Short)
-            mvarMaxLength = Value
-            txtCode.MaxLength = If(Value > 0, CInt(Value), 32767)
-        End Set
-    End Property
-
-    ''' <summary>False turns the letters typed in the code box to capitals.</summary>
-    Public Property UpperLower() As Boolean
-        Get
-            Return mvarUpperLower
-        End Get
-        Set(ByVal Value As Boolean)
-            mvarUpperLower = Value
-            txtCode.CharacterCasing = If(Value, CharacterCasing.Normal, CharacterCasing.Upper)
-        End Set
-    End Property
-
-    ''' <summary>The share of the width the code box takes.</summary>
-    Public Property TextProportion() As Double
-        Get
-            Return mvarTextProportion
-        End Get
-        Set(ByVal Value As Double)
-            mvarTextProportion = Value
-            ArrangeParts()
-        End Set
-    End Property
-
-    ''' <summary>Whether the code box is shown; without it only the list is.</summary>
-    Public Property VisibleText() As Boolean
-        Get
-            Return mvarVisibleText
-        End Get
-        Set(ByVal Value As Boolean)
-            mvarVisibleText = Value
-            ArrangeParts()
-        End Set
-    End Property
-
-    ''' <summary>Whether Tab goes from the code box to the list (True) or on to the next field.</summary>
-    Public Property Tabul() As Boolean
-        Get
-            Return mvarTabul
-        End Get
-        Set(ByVal Value As Boolean)
-            mvarTabul = Value
-            ArrangeParts()
-        End Set
-    End Property
-
-    Public Property FontSize() As Short
-        Get
-            Return CShort(Font.SizeInPoints)
-        End Get
-        Set(ByVal Value As Short)
-            Font = New Font(Font.FontFamily, Value, Font.Style)
-        End Set
-    End Property
-
-    Public Overrides Property BackColor() As Color
-        Get
-            Return If(txtCode Is Nothing, MyBase.BackColor, txtCode.BackColor)
-        End Get
-        Set(ByVal Value As Color)
-            MyBase.BackColor = Value
-            If txtCode Is Nothing Then Return
-            txtCode.BackColor = Value
-            cboList.BackColor = Value
-        End Set
-    End Property
-
-    Public Overrides Property ForeColor() As Color
-        Get
-            Return If(txtCode Is Nothing, MyBase.ForeColor, txtCode.ForeColor)
-        End Get
-        Set(ByVal Value As Color)
-            MyBase.ForeColor = Value
-            If txtCode Is Nothing Then Return
-            txtCode.ForeColor = Value
-            cboList.ForeColor = Value
-        End Set
-    End Property
-
-    Public Shadows Function Focus() As Boolean
-        Return If(mvarVisibleText, txtCode.Focus(), cboList.Focus())
-    End Function
-
-    Protected Overrides Sub OnGotFocus(ByVal e As EventArgs)
-        MyBase.OnGotFocus(e)
-        Focus()
-    End Sub
-
-    Protected Overrides Sub OnResize(ByVal e As EventArgs)
-        MyBase.OnResize(e)
-        ArrangeParts()
-    End Sub
-
-    Private Sub ArrangeParts()
-        If txtCode Is Nothing OrElse cboList Is Nothing Then Return
-        Dim codeWidth As Integer = If(mvarVisibleText, CInt(Width * mvarTextProportion), 0)
-        txtCode.Visible = mvarVisibleText
-        txtCode.SetBounds(0, 0, codeWidth, Height)
-        cboList.SetBounds(codeWidth, 0, Math.Max(Width - codeWidth, 0), Height)
-        cboList.TabStop = mvarTabul OrElse Not mvarVisibleText
     End Sub
 End Class

@@ -10,7 +10,7 @@ Public Module GDeclaration
         eoExport = 2
     End Enum
 
-    ''' <summary>The message domains of GMGGExport.mdb.</summary>
+    ''' <summary>The message domains of GMGGExport.mdb (GMGGImport.mdb numbers them alike).</summary>
     Public Enum EGGExportDomain
         ''' <summary>The objects' names in the plural (EObjectName).</summary>
         EGEDPluralObjectName = 1

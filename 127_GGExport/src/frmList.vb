@@ -5,7 +5,7 @@ Imports GBasic
 
 ''' <summary>
 ''' A list window of definitions: their rows in a grid to add, change and delete, saved together;
-''' with a run action, the row's Code is run (a batch) and the outcome shown in the status bar. It
+''' with a run action, the row's Code is run (a batch or an import) and the outcome shown in the status bar. It
 ''' opens in the program's main window when that is an MDI container.
 ''' </summary>
 Friend Class frmList

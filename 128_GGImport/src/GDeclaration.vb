@@ -17,19 +17,10 @@ Public Module GDeclaration
     Public Enum EGGImportDomain
         ''' <summary>The objects' names in the plural (EObjectName).</summary>
         EGIDPluralObjectName = 1
-        ''' <summary>The list windows' captions (EListCaption).</summary>
+        ''' <summary>The list windows' captions (GGExport.EListCaption).</summary>
         EGIDList = 2
         ''' <summary>The errors and the log's lines (EImportMessage).</summary>
         EGIDMessage = 3
-    End Enum
-
-    Public Enum EListCaption
-        ELSave = 1
-        ELRun = 2
-        ELClose = 3
-        ELSaved = 4
-        ELRunOK = 5
-        ELRunFailed = 6
     End Enum
 
     Public Enum EImportMessage

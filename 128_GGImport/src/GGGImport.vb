@@ -11,43 +11,21 @@ Imports GData
 ''' a translation (table ImportTranslation) when asked; batches (table ImportBatch) run imports
 ''' together. Its settings are in GPath\INI\GGImport.ini: [Database] DSN (default GData) and Message
 ''' (default Message\GMGGImport.mdb), [Parameters] ImportPath (default GLocalPath\Import). Each run
-''' is logged in GLocalPath\Log\GGImport.log.
+''' is logged in GLocalPath\Log\GGImport.log. What it shares with the export engine is in
+''' GGExport.GGFileEngine.
 ''' </summary>
 Public Class GGGImport
-    Private mvarMDB As GMDB
-    Private mvarDSN As String = "GData"
-    Private mvarImportPath As String = ""
-    Private mvarAutomatic As Boolean
-    Private ReadOnly mvarMessage As New GMMessage
-    Private ReadOnly mvarLog As New GLogFile
+    Inherits GGExport.GGFileEngine
 
-    Public Property Cashier As New GCashier
     Public Property CashDesk As New GCashDesk
-    Public Property Company As New GCompany
 
-    ''' <summary>True when started unattended (Init(True)): nothing is shown.</summary>
-    Public ReadOnly Property Automatic() As Boolean
-        Get
-            Return mvarAutomatic
-        End Get
-    End Property
+    Public Sub New()
+        MyBase.New("GGImport", "Import")
+    End Sub
 
     Public ReadOnly Property ImportPath() As String
         Get
-            Return mvarImportPath
-        End Get
-    End Property
-
-    Public ReadOnly Property MMessage() As GMMessage
-        Get
-            Return mvarMessage
-        End Get
-    End Property
-
-    ''' <summary>The import database, opened by InitAfterConnect.</summary>
-    Public ReadOnly Property MDB() As GMDB
-        Get
-            Return mvarMDB
+            Return Folder
         End Get
     End Property
 
@@ -55,24 +33,8 @@ Public Class GGGImport
     ''' Starts GB and reads the settings and the messages; Automatic for an unattended run, which
     ''' also starts the data layer (an interactive program starts it itself).
     ''' </summary>
-    Public Function Init(ByVal Automatic As Boolean) As Boolean
-        Dim value As String = ""
-        Dim config As New GConfig()
-        If Not GB.Init(True) Then Return False
-        If Not config.Init(GB.GPath & "\INI\GGImport.ini") Then
-            GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.EIMFile) & " GGImport.ini", "GGGImport", "Init", config.Filename)
-            Return False
-        End If
-        config.ReadString("Database", "DSN", "GData", mvarDSN)
-        config.ReadString("Database", "Message", "Message\GMGGImport.mdb", value)
-        If Not mvarMessage.Init(GB.G7Path & "\" & value) Then
-            GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.EIMMessage) & " GGImport", "GGGImport", "Init", value)
-            Return False
-        End If
-        config.ReadString("Parameters", "ImportPath", "", mvarImportPath)
-        If mvarImportPath = "" Then mvarImportPath = GB.GLocalPath & "\Import"
-        mvarLog.Init(GB.GLocalPath & "\Log\GGImport.log")
-        mvarAutomatic = Automatic
+    Public Overrides Function Init(ByVal Automatic As Boolean) As Boolean
+        If Not MyBase.Init(Automatic) Then Return False
         If Automatic AndAlso Not GD.Init() Then
             GB.Error = GD.Error
             Return False
@@ -85,18 +47,7 @@ Public Class GGGImport
         Me.Cashier = Cashier
         Me.CashDesk = CashDesk
         Me.Company = Company
-        Dim db As New GMDB()
-        If Not db.Init(mvarDSN) Then Return False
-        mvarMDB = db
-        Return True
-    End Function
-
-    ''' <summary>Makes Path the import folder, in GGImport.ini too.</summary>
-    Public Function SaveImportPath(ByVal Path As String) As Boolean
-        Dim config As New GConfig(GB.GPath & "\INI\GGImport.ini")
-        If Not config.WriteString("Parameters", "ImportPath", Path) Then Return False
-        mvarImportPath = Path
-        Return True
+        Return OpenDatabase()
     End Function
 
     ''' <summary>The unattended run: the company's batch whose code is Mode.</summary>
@@ -107,7 +58,7 @@ Public Class GGGImport
     ''' <summary>Runs the company's batch Code: its imports in order, all of them even after one failed.</summary>
     Public Function RunBatch(ByVal Code As String) As Boolean
         Dim rs As GMDBResultSet = Nothing
-        If mvarMDB Is Nothing OrElse Not mvarMDB.ExecuteParameterQueryWithResult("SELECT Import_Code FROM ImportBatch WHERE CompanyCode=? AND Code=? ORDER BY Position", rs, Company.Code.Value, Code) Then Return False
+        If MDB Is Nothing OrElse Not MDB.ExecuteParameterQueryWithResult("SELECT Import_Code FROM ImportBatch WHERE CompanyCode=? AND Code=? ORDER BY Position", rs, Company.Code.Value, Code) Then Return False
         If rs.EOF Then
             Log(EImportMessage.EIMBatchNotFound, Code)
             Return False
@@ -135,7 +86,7 @@ Public Class GGGImport
     End Function
 
     Public Function GetPluralObjectName(ByVal ObjectName As EObjectName) As String
-        Return mvarMessage.FindMessage(EGGImportDomain.EGIDPluralObjectName, ObjectName)
+        Return MMessage.FindMessage(EGGImportDomain.EGIDPluralObjectName, ObjectName)
     End Function
 
     Public Sub ShowLineList()
@@ -158,12 +109,8 @@ Public Class GGGImport
         ShowList(EObjectName.eoBuilder, "ImportBuilder", {"Code", "ColumnName"}, Nothing, "Code", "ColumnName", "Source", "Translation_Code", "IsKey")
     End Sub
 
-    Private Sub ShowList(ByVal ObjectName As EObjectName, ByVal Table As String, ByVal Key As String(), ByVal Run As Func(Of String, Boolean), ByVal ParamArray Columns As String())
-        frmList.Open(GetPluralObjectName(ObjectName), New GDefinitionTable(mvarMDB, Table, Company.Code.Value, Key, Columns), Run, mvarMessage)
-    End Sub
-
-    Friend Sub Log(ByVal Message As EImportMessage, ByVal Text As String)
-        mvarLog.Log(mvarMessage.FindMessage(EGGImportDomain.EGIDMessage, Message) & " " & Text)
+    Friend Overloads Sub Log(ByVal Message As EImportMessage, ByVal Text As String)
+        Log(MMessage.FindMessage(EGGImportDomain.EGIDMessage, Message) & " " & Text)
     End Sub
 End Class
 

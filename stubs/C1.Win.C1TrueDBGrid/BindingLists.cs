@@ -1,4 +1,4 @@
-// Part of the stand-in for ComponentOne C1TrueDBGrid: finds the rows and the fields of a data source
+// Part of the stand-ins for ComponentOne C1TrueDBGrid and DevExpress's grid (DevExpress.csproj links it): finds the rows and the fields of a data source
 // (Mono's ListBindingHelper does not).
 using System;
 using System.Collections;

@@ -532,8 +532,8 @@ namespace DevExpress.XtraGrid.Views.Grid
 			object source = Grid == null ? null : Grid.DataSource;
 			if (source != null)
 			{
-				_list = BindingLists.GetList(source, "");
-				_fields = BindingLists.GetItemProperties(_list);
+				_list = C1.Win.C1TrueDBGrid.BindingLists.GetList(source, "");
+				_fields = C1.Win.C1TrueDBGrid.BindingLists.GetItemProperties(_list);
 				_bindingList = _list as IBindingList;
 				if (_bindingList != null) _bindingList.ListChanged += OnListChanged;
 			}
@@ -645,7 +645,7 @@ namespace DevExpress.XtraGrid.Views.Grid
 		{
 			if (_dataUpdate > 0) return;
 			if (_bindingList == null && Grid != null && Grid.DataSource != null)
-				_list = BindingLists.GetList(Grid.DataSource, "");
+				_list = C1.Win.C1TrueDBGrid.BindingLists.GetList(Grid.DataSource, "");
 			int focusedIndex = _focusedHandle >= 0 && _focusedHandle < _rows.Count ? _rows[_focusedHandle] : -1;
 			var selectedIndexes = new List<int>();
 			if (!reset) foreach (int h in _selected) if (h >= 0 && h < _rows.Count) selectedIndexes.Add(_rows[h]);

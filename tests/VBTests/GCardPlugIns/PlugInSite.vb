@@ -84,9 +84,9 @@ Public NotInheritable Class PlugInSite
     End Sub
     ''' <summary>Answers Yes to the message box shown now.</summary>
     Public Sub AnswerYes()
-        Main.WaitFor(Function() Application.OpenForms.Cast(Of Form)().Any(Function(x) x.GetType().Name = "MessageBoxForm"), 30000)
+        Main.WaitFor(Function() Application.OpenForms.Cast(Of Form)().Any(Function(x) x.GetType().Name = "MessageBoxForm" AndAlso FormHost.Shown(x)), 30000)
         Main.Invoke(Sub()
-                        Dim box As Form = Application.OpenForms.Cast(Of Form)().Last(Function(x) x.GetType().Name = "MessageBoxForm")
+                        Dim box As Form = Application.OpenForms.Cast(Of Form)().Last(Function(x) x.GetType().Name = "MessageBoxForm" AndAlso FormHost.Shown(x))
                         box.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Yes" OrElse b.Text.Replace("&", "") = "Oui").PerformClick()
                     End Sub)
     End Sub
@@ -96,7 +96,7 @@ Public NotInheritable Class PlugInSite
         Dim limit As Date = Now.AddSeconds(30)
         Do Until f.IsDisposed OrElse Not Main.Invoke(Function() f.Visible) OrElse Now > limit
             Main.Invoke(Sub()
-                            Dim box As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.GetType().Name = "MessageBoxForm")
+                            Dim box As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.GetType().Name = "MessageBoxForm" AndAlso FormHost.Shown(x))
                             If box IsNot Nothing Then box.Controls.OfType(Of Button)().First(Function(b) {"Yes", "Oui", "OK"}.Contains(b.Text.Replace("&", ""))).PerformClick()
                         End Sub)
             Threading.Thread.Sleep(200)
@@ -181,7 +181,7 @@ Public NotInheritable Class PlugInSite
         Dim limit As Date = Now.AddSeconds(20)
         Do While box Is Nothing AndAlso Now < limit AndAlso Not Main.Closed
             Threading.Thread.Sleep(100)
-            box = Main.Invoke(Function() Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm"))
+            box = Main.Invoke(Function() Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm" AndAlso FormHost.Shown(f)))
         Loop
         If box IsNot Nothing Then Main.Invoke(Sub() box.Controls.OfType(Of Button)().First().PerformClick())
         Main.Dispose()

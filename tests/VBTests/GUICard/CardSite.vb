@@ -116,7 +116,7 @@ Public NotInheritable Class CardSite
         Dim limit As Date = Now.AddSeconds(20)
         Do While box Is Nothing AndAlso Now < limit AndAlso Not Main.Closed
             Threading.Thread.Sleep(100)
-            box = Main.Invoke(Function() Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm"))
+            box = Main.Invoke(Function() Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm" AndAlso FormHost.Shown(f)))
         Loop
         If box IsNot Nothing Then Main.Invoke(Sub() box.Controls.OfType(Of Button)().First().PerformClick())
         Main.Dispose()

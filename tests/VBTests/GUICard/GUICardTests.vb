@@ -14,6 +14,7 @@ Public Class GUICardTests
         site.Main.WaitFor(Function() Application.OpenForms.Cast(Of Form)().Any(Function(x) FormHost.Shown(x) AndAlso (TypeOf x Is T OrElse TypeOf x Is ValteDor.frmCardSystemList)), 20000)
         Dim chooser As ValteDor.frmCardSystemList = site.Main.Invoke(Function() Application.OpenForms.OfType(Of ValteDor.frmCardSystemList)().FirstOrDefault(Function(x) FormHost.Shown(x)))
         If chooser IsNot Nothing Then
+            site.Main.WaitFor(Function() Enumerable.Range(0, 10).Any(Function(r) chooser.TDBGrid1.Columns(0).CellText(r) = "1"), 20000)
             site.Main.Invoke(Sub()
                                  For r As Integer = 0 To 9
                                      If chooser.TDBGrid1.Columns(0).CellText(r) = "1" Then chooser.TDBGrid1.Bookmark = r

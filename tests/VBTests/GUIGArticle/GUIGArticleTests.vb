@@ -185,8 +185,9 @@ Public Class GUIGArticleTests
                      host.Invoke(Sub()
                                      model.mskCode.Text = "TB1"
                                      model.mskLabel.Text = "Par état"
-                                     model.cmdOK.PerformClick()
                                  End Sub)
+                     host.WaitFor(Function() model.cmdOK.Enabled)
+                     host.Invoke(Sub() model.cmdOK.PerformClick())
                      StockData.WaitClosed(Of frmNewModel)(host)
                      host.Invoke(Sub() book.cmdClose.PerformClick())
                  End Sub)

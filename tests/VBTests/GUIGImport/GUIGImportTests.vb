@@ -107,7 +107,7 @@ Public Class GUIGImportTests
             Dim yes As Button = Nothing
             Try
                 ' The question's box: its Yes is the button that does not cancel.
-                yes = main.Invoke(Function() Application.OpenForms.Cast(Of Form)().Where(Function(f) f.GetType().Name = "MessageBoxForm").
+                yes = main.Invoke(Function() Application.OpenForms.Cast(Of Form)().Where(Function(f) f.GetType().Name = "MessageBoxForm" AndAlso FormHost.Shown(f)).
                                       SelectMany(Function(f) f.Controls.OfType(Of Button)()).FirstOrDefault(Function(b) b.DialogResult <> DialogResult.Cancel))
             Catch ex As InvalidOperationException
             End Try

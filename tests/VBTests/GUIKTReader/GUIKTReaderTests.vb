@@ -108,7 +108,7 @@ Public Class GUIKTReaderTests
         limit = Now.AddSeconds(10)
         Dim done As Form = Nothing
         Do While done Is Nothing AndAlso Now < limit
-            done = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm")
+            done = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm" AndAlso FormHost.Shown(f))
             Thread.Sleep(50)
         Loop
         Assert.NotNull(done)

@@ -384,8 +384,9 @@ Public Class GUIStockTests
                      host.Invoke(Sub()
                                      m.mskCode.Text = "TK1"
                                      m.txtLabel.Text = "Contingents"
-                                     m.cmdOK.PerformClick()
                                  End Sub)
+                     host.WaitFor(Function() m.cmdOK.Enabled)
+                     host.Invoke(Sub() m.cmdOK.PerformClick())
                  End Sub)
         WithForm(Function() New frmReportModelList(GStock.GDeclaration.EReportType.EContingentBook),
                  Sub(host, list)

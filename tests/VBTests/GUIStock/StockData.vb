@@ -39,7 +39,7 @@ Public NotInheritable Class StockData
 
     ''' <summary>Waits until no dialog of type T is open any more, and for the code that showed it to go on.</summary>
     Public Shared Sub WaitClosed(Of T As Form)(ByVal host As FormHost)
-        host.WaitFor(Function() Not Application.OpenForms.OfType(Of T)().Any())
+        host.WaitFor(Function() Application.OpenForms.OfType(Of T)().All(Function(f) FormHost.Gone(f)))
         ' ShowDialog returns to its caller (which then refreshes its list, ...) a moment after the dialog is gone.
         Threading.Thread.Sleep(500)
     End Sub
@@ -92,7 +92,7 @@ Public NotInheritable Class StockData
         Do While box Is Nothing
             If Now > limit Then Throw New TimeoutException("no message box")
             Threading.Thread.Sleep(100)
-            box = host.Invoke(Function() Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm"))
+            box = host.Invoke(Function() Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm" AndAlso FormHost.Shown(f)))
         Loop
         Dim text As String = host.Invoke(Function() CStr(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(box)))
         host.Invoke(Sub() box.Controls.OfType(Of Button)().First().PerformClick())

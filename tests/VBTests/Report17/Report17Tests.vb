@@ -108,7 +108,7 @@ Public Class Report17Tests
 
     ''' <summary>The message box shown, if any.</summary>
     Private Shared Function MessageBox() As Form
-        Return Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.GetType().Name = "MessageBoxForm")
+        Return Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.GetType().Name = "MessageBoxForm" AndAlso FormHost.Shown(x))
     End Function
 
     Private Shared Function MessageBoxText(ByVal box As Form) As String
