@@ -71,6 +71,7 @@ Public Class GContract
         Do While Found
             Detail = New GDiscountDetail
             Detail.Label.Value = Label.Value
+            Detail.CurrencyCode.Value = UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.Code.Value
             If MaximumPrice.DoubleIsNull Then Detail.EndBlock.SetNull() Else Detail.EndBlock.Value = MaximumPrice.Value
             Detail.DiscountRate.Value = Rate.Value
             Rows.Add(Detail)
@@ -146,6 +147,8 @@ Public Class GDiscountDetail
     Public DiscountRate As New GBDouble
     Public TurnOver As New GBDouble
     Public DiscountAmount As New GBDouble
+    ''' <summary>The currency of the block's amounts (the main currency's: CalculateBlock reads its blocks).</summary>
+    Public CurrencyCode As New GBString
 End Class
 
 Public Class GCollectionGDiscountDetail

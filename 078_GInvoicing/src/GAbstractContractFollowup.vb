@@ -11,6 +11,8 @@ Imports GBasic
 ''' </summary>
 Public MustInherit Class GAbstractContractFollowup
     Public ContractCustomer As New GData.GContractCustomer
+    ''' <summary>The customer's contract, for the follow-ups that leave it here (bed-day).</summary>
+    Public Contract As GData.GAbstractGContract
     ''' <summary>The codes of the groups the customer is not invoiced by.</summary>
     Public GroupOut As New GCollectionGBString
     Public TurnOver As New GBDouble

@@ -64,6 +64,7 @@ Public Module GDeclaration
     End Enum
 
     <Flags()> Public Enum EITotalsPresentation
+        EITPNoTotals = 0
         eitpHT = 1
         eitpTax = 2
         eitptotals = 4
@@ -116,4 +117,24 @@ Public Module GDeclaration
         ELDInvoiceToPay = 0
         ELDInvoiceMustBePaid = 1
     End Enum
+
+    ''' <summary>The date a list of invoices is limited by (the order of the lists' date choice).</summary>
+    Public Enum EInvoiceDateType
+        eidtPeriodDate = 0
+        eidtInvoicingDate = 1
+        eidtPaymentDate = 3
+    End Enum
 End Module
+
+''' <summary>The message domains the invoicing screens read: the payment screen's (EPayment) and the payment types' (EFInvoicing).</summary>
+Public Enum EFile
+    EFInvoicing = 12
+    EPayment = 29
+End Enum
+
+''' <summary>The payment types' titles in domain EFInvoicing: each code is the EPaymentType it names.</summary>
+Public Enum EInvoicingMessage
+    ETitlreNew = 1
+    ETitreExtract = 2
+    EtitleCredit = 3
+End Enum

@@ -391,6 +391,8 @@ Public Class GMPayment
 		If IResult Then
 			IResult = GGlobal.MDB.ExecuteQuery(InsertQuery)
 		End If
+		' What is allocated comes off the invoice's rest to pay (DeleteAllLinkInvoice gives it back).
+		If IResult Then IResult = GGlobal.MDB.ExecuteParameterQuery("UPDATE Invoice SET PaymentAmountRest = PaymentAmountRest - ? WHERE CompanyCode = ? AND Code = ?", Amount.Value, Invoice.CompanyCode.Value, Invoice.Code.Value)
 		
 		If GCommit Then
             GGlobal.MDB.EndTransaction(IResult)

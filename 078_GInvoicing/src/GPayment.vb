@@ -23,19 +23,19 @@ Public Class GPayment
     Public PaymentType_Code As New GBString
     Public InsertDate As New GBDate
 
-    Public Function AddNew(ByRef GCommit As Boolean) As Boolean
+    Public Function AddNew(Optional ByRef GCommit As Boolean = False) As Boolean
         AddNew = GGlobal.MPayment.AddNewPayment(Me, GCommit)
     End Function
-    Public Function Update(ByRef GCommit As Boolean) As Boolean
+    Public Function Update(Optional ByRef GCommit As Boolean = False) As Boolean
         Update = GGlobal.MPayment.UpdatePayment(Me, GCommit)
     End Function
     Public Function Delete(ByRef GCommit As Boolean) As Boolean
         Delete = GGlobal.MPayment.DeletePayment(Me, GCommit)
     End Function
-    Public Function LinkInvoice(ByRef Invoice As GInvoice, ByRef Amount As GBDouble, ByRef GCommit As Boolean) As Boolean
+    Public Function LinkInvoice(ByRef Invoice As GInvoice, ByRef Amount As GBDouble, Optional ByRef GCommit As Boolean = False) As Boolean
         LinkInvoice = GGlobal.MPayment.LinkInvoice(Me, Invoice, Amount, GCommit)
     End Function
-    Public Function DeleteAllLinkInvoice(ByRef GCommit As Boolean) As Boolean
+    Public Function DeleteAllLinkInvoice(Optional ByRef GCommit As Boolean = False) As Boolean
         DeleteAllLinkInvoice = GGlobal.MPayment.DeleteAllLinkInvoice(Me, GCommit)
     End Function
 

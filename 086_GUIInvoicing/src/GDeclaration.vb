@@ -123,4 +123,19 @@ Module GDeclaration
         ETCommAmount
 		ETLabelTva
 	End Enum
+
+    ''' <summary>The reports of the print dialog (frmPrintList): each is the code of its message in the list's domain.</summary>
+    Public Enum EPrintFactureList
+        EFLContractFollowUp = 0
+        EFLContractDetail = 1
+    End Enum
+
+    Public Enum enumReportItems
+        ePrinter = 0
+    End Enum
+
+    Public Enum EPrintItem
+        EPLPayList = 0
+        EPLVentil = 1
+    End Enum
 End Module

@@ -62,7 +62,7 @@ Partial Friend Class GGUIInvoicing
         ' calls before GD.Init are replaced by GD.Init's result.
         If Init Then Init = GSaleGSLGlobal_definst.GSL.Init()
         If Init Then Init = MyGSDControl.GGSDC.Init()
-        If Init Then Config.Init(GBasicGBGlobal_definst.GB.GPath & "\ini\GUIInvoicing.ini")
+        If Init Then Config.Init(GBasicGBGlobal_definst.GB.GPath & "\INI\GUIInvoicing.ini")
         If Init Then
             Init = Config.ReadString("Database", "Message", "", MDataBaseName, False)
             ' The message database path in the ini file is relative to G7Path.
@@ -260,7 +260,7 @@ Partial Friend Class GGUIInvoicing
             Select Case CType_Renamed
                 Case GData.GDeclaration.EContractCUType.GCTStandard
                     EditReportStandard(CR1, CType_Renamed, Destination)
-                Case GData.GDeclaration.EContractCUType.ePeriod
+                Case GData.GDeclaration.EContractCUType.ECCBedDay
                     EditReportBedDay(CR1, Destination)
                 Case GData.GDeclaration.EContractCUType.iContractBlock
                     EditReportBlock(CR1, Destination)
@@ -340,7 +340,7 @@ Partial Friend Class GGUIInvoicing
         CR1.Formulas(EReportBedDay.EHRBDInvoiceAmount) = "FHRInvoiceAmount='" & GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(16, EReportBedDay.EHRBDInvoiceAmount)) & "'"
         ' The date is built as day/month/year without leading zeros, whatever the regional
         ' settings are.
-        CR1.Formulas(EReportBedDay.EHRBDInvoiceAmountNow) = "FHRInvoiceAmountNow='" & GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(16, EReportBedDay.EHRBDInvoiceAmountNow)) & " " & Day(Now) & "/" & Month(Now) & "/" & Year(Now) & "'"
+        CR1.Formulas(EReportBedDay.EHRBDInvoiceAmountNow) = "FHRInvoiceAmountNow='" & GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(16, EReportBedDay.EHRBDInvoiceAmountNow)) & " " & DateAndTime.Day(Now) & "/" & Month(Now) & "/" & Year(Now) & "'"
 
         CR1.Formulas(8) = "FFormat='" & GDataGDGlobal_definst.GD.MainCurrency.CFormat.Value & "'"
 
@@ -482,7 +482,7 @@ Partial Friend Class GGUIInvoicing
                     ' Bed-day rows reuse the generic columns. SalePayment holds DTurnOver and
                     ' TermPayment holds InvoiceRestNow, matching the headings of the bed-day
                     ' report.
-                    Case GData.GDeclaration.EContractCUType.ePeriod
+                    Case GData.GDeclaration.EContractCUType.ECCBedDay
                         ContractFollowUp = New GContractFollowup
                         ContractFollowUp.ContractCustomer.Code.Value = AContractFollowup.ContractCustomer.Code.Value
                         ContractFollowUp.ContractCustomer.Name.Value = AContractFollowup.ContractCustomer.Name.Value
@@ -667,7 +667,7 @@ Partial Friend Class GGUIInvoicing
 
         If PrintContractFollowUpDetail Then
             Select Case CType_Renamed
-                Case GData.GDeclaration.EContractCUType.ePeriod
+                Case GData.GDeclaration.EContractCUType.ECCBedDay
                     EditReportBedDayDetail(CR1, Destination)
             End Select
         End If
@@ -690,7 +690,7 @@ Partial Friend Class GGUIInvoicing
         If MakeReportDetail Then
             For i = 1 To CCodes.Count
                 Select Case CType_Renamed
-                    Case GData.GDeclaration.EContractCUType.ePeriod
+                    Case GData.GDeclaration.EContractCUType.ECCBedDay
                         AContractFollowup = New GICBedDay.GContractFollowup
                         MakeReportDetail = UI.GICBD.FindContractFollowup(UI.Company.Code, CCodes(i), AContractFollowup)
                 End Select
@@ -702,7 +702,7 @@ Partial Friend Class GGUIInvoicing
                 End If
                 If MakeReportDetail Then
                     Select Case CType_Renamed
-                        Case GData.GDeclaration.EContractCUType.ePeriod
+                        Case GData.GDeclaration.EContractCUType.ECCBedDay
                             ContractFollowupBD = CType(AContractFollowup, GICBedDay.GContractFollowup)
                             ' One detail object is used for all lines of a contract; its fields
                             ' are overwritten before each AddNew.
@@ -1024,10 +1024,10 @@ Partial Friend Class GGUIInvoicing
             ' Today is midnight of the current day. An invoice due yesterday is late; one due
             ' today or later is current.
             If dateIV < Today Then
-                ltr.ItemType = GInvoicing.GDeclaration.eLetterDetailType.eLateLetterDetail
+                ltr.ItemType = GInvoicing.GDeclaration.eLetterDetailType.ELDInvoiceMustBePaid
                 LateLetterItems.Add(ltr)
             Else
-                ltr.ItemType = GInvoicing.GDeclaration.eLetterDetailType.eCurrentLetterDetail
+                ltr.ItemType = GInvoicing.GDeclaration.eLetterDetailType.ELDInvoiceToPay
                 CurrentLetterItems.Add(ltr)
             End If
         Next
@@ -1353,11 +1353,11 @@ Partial Friend Class GGUIInvoicing
 
 
             document.Close(wDoNotSave, _missing, _missing)
-            Marshal.ReleaseComObject(document)
+            If Marshal.IsComObject(document) Then Marshal.ReleaseComObject(document)
 
         Catch expat As Exception
             Error_Renamed.InitWithString(String.Format("Error PrintDocument {0} on {1} copies={2} : {3}", fileName, printerName, copiesQuantity, expat.ToString), _
-                                       GBasic.GDeclaration.EErrorLevel.GError, "GGUIInvoicing", "PrintDocument", "", "", 0, "")
+                                       GBasic.GDeclaration.EErrorLevel.EError, "GGUIInvoicing", "PrintDocument", "", "", 0, "")
 
             Return False
         End Try

@@ -384,7 +384,7 @@ Private Function InvoiceAuto(CompanyCode As String, invoicingDate As GBDate, con
                         grp = New GGroup()
                         bOK = GDataGDGlobal_definst.GD.FindGroup(UI.Company.Code, GDataGDGlobal_definst.GD.GetGroupTypeCode(EGroupTypeCode.CORPORATE), invoiceGroupCode, grp)
                         If bOK Then
-                            bOK = contractFollow.AddNewInvoice(startDate, invoicingDate, startDateToInvoice, grp, New GCollectionGBString(), Nothing, nbrInvoiceByGroup)
+                            bOK = contractFollow.AddNewInvoice(startDate, invoicingDate, invoicingDate, grp, New GCollectionGBString(), Nothing, nbrInvoiceByGroup)
                             If nbrInvoiceByGroup > 0 Then
                                 Dim invoices As List(Of GInvoicing.GInvoice) = GInvoicingGIGlobal_definst.GI.FindAllControlInvoicesWithContractCustomer(contractFollow.ContractCustomer.CompanyCode, contractFollow.ContractCustomer.Code, grp)
                                 _log.Log(New String("-"c, 80), True, True)
@@ -414,7 +414,7 @@ Private Function InvoiceAuto(CompanyCode As String, invoicingDate As GBDate, con
                 ' Elapsed time has three decimals, e.g. "2 facture, traité en 1.250s".
                 _log.Log(String.Format("{0} facture, traité en {1:F3}s", nbrInvoice, Now().Subtract(startTime).TotalSeconds), True, True)
             Else
-                bOK = contractFollow.AddNewInvoice(startDate, invoicingDate, startDateToInvoice, Nothing, New GCollectionGBString(), Nothing, nbrInvoice)
+                bOK = contractFollow.AddNewInvoice(startDate, invoicingDate, invoicingDate, Nothing, New GCollectionGBString(), Nothing, nbrInvoice)
                 If nbrInvoice > 0 Then
                     Dim invoices As List(Of GInvoicing.GInvoice) = GInvoicingGIGlobal_definst.GI.FindAllControlInvoicesWithContractCustomer(contractFollow.ContractCustomer.CompanyCode, contractFollow.ContractCustomer.Code, Nothing)
                     If invoices IsNot Nothing AndAlso invoices.Count > 0 Then
@@ -643,7 +643,7 @@ Public Function FindFollowup(ContractType As EContractCUType, CCCode As GBString
             CF = New GICRide.GContractFollowup()
             FindFollowup = UI.GICRide.FindContractFollowup(UI.Company.Code, CCCode, CF)
         Case Else
-            GBasicGBGlobal_definst.GB.Error.InitWithString("Type de contrat invalide", EErrorLevel.ERR_ERROR, "GGlobal", "FindFollowup", "", "", 0, "")
+            GBasicGBGlobal_definst.GB.Error.InitWithString("Type de contrat invalide", EErrorLevel.EError, "GGlobal", "FindFollowup", "", "", 0, "")
             FindFollowup = False
     End Select
 

@@ -93,7 +93,7 @@ Friend Class mdiBlockContract
 		' The customer code is copied into a new GBString, so the dialog's list holds its own
 		' object rather than the follow-up's field.
 		Acc.Value = Me.ContractFollowUp.ContractCustomer.Code.Value
-		F.CType_Renamed = GData.GDeclaration.EContractCUType.EcontractPackage
+		F.CType_Renamed = GData.GDeclaration.EContractCUType.iContractBlock
 		F.Custs.Add(Acc)
 		F.ShowDialog()
 		If F.cal = False Then

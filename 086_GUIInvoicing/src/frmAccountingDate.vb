@@ -238,11 +238,11 @@ Friend Class frmAccountingDate
 			End If
 			
 			If AdjType = GDeclaration.EAdjustType.EATBED Then
-				ConcatThread = AdjustBedContract(GInvoicing.GDeclaration.EInvoiceType.EITSale)
+				ConcatThread = AdjustBedContract(GInvoicing.GDeclaration.EInvoiceType.EITExceeding)
 			End If
 			
 			If AdjType = GDeclaration.EAdjustType.EATRide Then
-				ConcatThread = AdjustRideContract(GInvoicing.GDeclaration.EInvoiceType.EITSaleRide)
+				ConcatThread = AdjustRideContract(GInvoicing.GDeclaration.EInvoiceType.EITRide)
 			End If
 			
 		End If

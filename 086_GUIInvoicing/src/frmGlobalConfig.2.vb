@@ -212,9 +212,9 @@ Partial Friend Class frmGlobalConfig
             ' The sum is reset to 0 first so that cleared boxes drop their flag. Adding flags
             ' instead of assigning them lets any mix of the three be stored.
             GInvoicingGIGlobal_definst.GI.IConfig.ITotalsPresentation = 0
-            If chkPTotals.CheckState = System.Windows.Forms.CheckState.Checked Then GInvoicingGIGlobal_definst.GI.IConfig.ITotalsPresentation = GInvoicingGIGlobal_definst.GI.IConfig.ITotalsPresentation + GInvoicing.GDeclaration.EITotalsPresentation.GITPRTPreviousTotals
-            If chkHT.CheckState = System.Windows.Forms.CheckState.Checked Then GInvoicingGIGlobal_definst.GI.IConfig.ITotalsPresentation = GInvoicingGIGlobal_definst.GI.IConfig.ITotalsPresentation + GInvoicing.GDeclaration.EITotalsPresentation.GITPRTTotalsWithouttax
-            If chkTax.CheckState = System.Windows.Forms.CheckState.Checked Then GInvoicingGIGlobal_definst.GI.IConfig.ITotalsPresentation = GInvoicingGIGlobal_definst.GI.IConfig.ITotalsPresentation + GInvoicing.GDeclaration.EITotalsPresentation.GITPRTTotalsWithTax
+            If chkPTotals.CheckState = System.Windows.Forms.CheckState.Checked Then GInvoicingGIGlobal_definst.GI.IConfig.ITotalsPresentation = GInvoicingGIGlobal_definst.GI.IConfig.ITotalsPresentation + GInvoicing.GDeclaration.EITotalsPresentation.eitptotals
+            If chkHT.CheckState = System.Windows.Forms.CheckState.Checked Then GInvoicingGIGlobal_definst.GI.IConfig.ITotalsPresentation = GInvoicingGIGlobal_definst.GI.IConfig.ITotalsPresentation + GInvoicing.GDeclaration.EITotalsPresentation.eitpHT
+            If chkTax.CheckState = System.Windows.Forms.CheckState.Checked Then GInvoicingGIGlobal_definst.GI.IConfig.ITotalsPresentation = GInvoicingGIGlobal_definst.GI.IConfig.ITotalsPresentation + GInvoicing.GDeclaration.EITotalsPresentation.eitpTax
             '
             GInvoicingGIGlobal_definst.GI.IConfig.ICompanyPresentation = 0
             ' Each company field owns one bit. Name, ref and tax ID together give 1 + 2 + 128 =

@@ -39,7 +39,7 @@ Partial Friend Class frmGlobalConfig
         GUI.GTDBGrid.SetFlatStyle(ListIC)
         GUI.GTDBGrid.SetFlatStyle(ListPay)
         GUI.GTDBGrid.SetFlatStyle(ListStart)
-        GEComboCumul.Language = GBasic.GBGlobal.GB.Language
+        GEComboCumul.Language = GBasic.GBasicGlobal.GB.Language
         GEComboCumul.DatabaseName = GGlobal.UI.MDataBaseName
         GEComboCumul.Domain = CStr(GData.GDeclaration.EGDataDomainItem.GExecCode)
         mskLogo.Text = GGlobal.UI.PictureName
@@ -450,7 +450,7 @@ Partial Friend Class frmGlobalConfig
             Lang2Activated = True
             'load language not activated for letter use in combo  out
             'load language activated for letter use in combo in
-            Dim dicoLangletter As Dictionary(Of String, GInvoicing.GLanguage) = GInvoicing.GIGlobal.GI.GetAllLanguage(GGlobal.UI.Company.Code)
+            Dim dicoLangletter As Dictionary(Of String, GInvoicing.GLanguage) = GInvoicing.GInvoicingGlobal.GI.GetAllLanguage(GGlobal.UI.Company.Code)
 
             If dicoLangInGcreditCust IsNot Nothing AndAlso dicoLangInGcreditCust.Count > 0 Then
                 For Each lang As String In dicoLangInGcreditCust.Values
@@ -502,12 +502,12 @@ Partial Friend Class frmGlobalConfig
             Dim fileName As String = (New System.IO.FileInfo(filePath)).Name
             ' The first failed copy ends the whole routine. Files after it are left uncopied in
             ' both folders.
-            If Not GBasic.GBGlobal.GB.CopyFile(filePath, System.IO.Path.Combine(GetGPathTemplateFolder(), fileName), False) Then
+            If Not GBasic.GBasicGlobal.GB.CopyFile(filePath, System.IO.Path.Combine(GetGPathTemplateFolder(), fileName), False) Then
                 Exit Sub
             End If
 
             If Lang2Activated Then
-                If Not GBasic.GBGlobal.GB.CopyFile(filePath, System.IO.Path.Combine(lang2Folder, fileName), False) Then
+                If Not GBasic.GBasicGlobal.GB.CopyFile(filePath, System.IO.Path.Combine(lang2Folder, fileName), False) Then
                     Exit Sub
                 End If
             End If
@@ -519,11 +519,11 @@ Partial Friend Class frmGlobalConfig
     ''' level-1 template was not found.
     ''' </summary>
     Private Function GetGPathTemplateFolder() As String
-        If String.IsNullOrEmpty(txtRoot.Text) Then Return System.IO.Path.Combine(GBasic.GBGlobal.GB.GCurrentPath, ROOTDIR)
+        If String.IsNullOrEmpty(txtRoot.Text) Then Return System.IO.Path.Combine(GBasic.GBasicGlobal.GB.GCurrentPath, ROOTDIR)
         Return txtRoot.Text
     End Function
     Private Function GetModelTemplateFolder() As String
-        Return System.IO.Path.Combine(GBasic.GBGlobal.GB.G7Path, "Model\Letter")
+        Return System.IO.Path.Combine(GBasic.GBasicGlobal.GB.G7Path, "Model\Letter")
     End Function
     ''' <summary>
     ''' Gets path of *.dot from model folder

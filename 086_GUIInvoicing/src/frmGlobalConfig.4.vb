@@ -264,7 +264,7 @@ Partial Friend Class frmGlobalConfig
         Dim i As Short
         Dim coll As New Collection
         Dim StartCode As New GBString, StartLabel As New GBString
-        Dim Start As GBEnum, StartType As Short
+        Dim Start As GBInteger, StartType As Short
 
         Ok = True
 
@@ -292,7 +292,7 @@ Partial Friend Class frmGlobalConfig
 
         For i = 0 To Num - 1
 
-            Start = New GBEnum
+            Start = New GBInteger
             Start.Value = CShort(RsTmp.rdoColumns("StartType").Value)
             coll.Add(Start, Trim(RsTmp.rdoColumns("InfoListItem_code").Value))
 
@@ -528,7 +528,7 @@ NOK:
             On Error Resume Next
             SSTabFAC.SelectedIndex = 2
             On Error GoTo 0
-            GInvoicingGIGlobal_definst.GI.Error_Renamed.Init(MMessage, 3, 131, GBasic.GDeclaration.EErrorLevel.Error, "", "", "", "", 0, "")
+            GInvoicingGIGlobal_definst.GI.Error_Renamed.Init(MMessage, 3, 131, GBasic.GDeclaration.EErrorLevel.EError, "", "", "", "", 0, "")
             GUI.GErrorMessage.Display(GInvoicingGIGlobal_definst.GI.Error_Renamed, False, "")
         End If
 

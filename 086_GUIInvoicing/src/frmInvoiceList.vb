@@ -864,7 +864,7 @@ L0:
         MakeReq = MakeReq & " FROM Invoice, B2BLabel"
         MakeReq = MakeReq & " WHERE Invoice.CompanyCode " & UI.Company.Code.VBtoSQLEgal
         MakeReq = MakeReq & " AND Invoice.ContractCustomer_Code = B2BLabel.Code AND Invoice.ContractCustomer_CompanyCode = B2BLabel.CompanyCode"
-        MakeReq = MakeReq & " AND Invoice.STATUS=" & EInvoiceStatus.eisValid
+        MakeReq = MakeReq & " AND Invoice.STATUS=" & GInvoicing.GDeclaration.EInvoiceStatus.EISControl
         MakeReq = MakeReq & MakeQueryLimit()
         MakeReq = MakeReq & MakeQueryOrderBy()
 
@@ -1037,15 +1037,15 @@ L0:
 
         ' These exclusions follow the cashier's rights and are applied whatever types are checked.
         If Not UI.Cashier.Allow("SFStandardContract") Then
-            result = result & " AND Invoice.IType<>" & EIDType.eidtSTD
+            result = result & " AND Invoice.IType<>" & GInvoicing.GDeclaration.EInvoiceType.EITStandard
         End If
 
         If (Not UI.Cashier.Allow("SFRideContract")) Or Not bRideOK Then
-            result = result & " AND Invoice.IType<>" & EIDType.eidtRide
+            result = result & " AND Invoice.IType<>" & GInvoicing.GDeclaration.EInvoiceType.EITRide
         End If
 
         If Not UI.Cashier.Allow("SFBedDayContract") Then
-            result = result & " AND Invoice.IType<>" & EIDType.eidtStay
+            result = result & " AND Invoice.IType<>" & GInvoicing.GDeclaration.EInvoiceType.EITExceeding
         End If
 
         VmskIAmount = mskIAmount.Text
@@ -1151,15 +1151,15 @@ L0:
         End If
 
         If Not UI.Cashier.Allow("SFStandardContract") Then
-            result = result & " AND {Invoice.IType}<>" & EIDType.eidtSTD
+            result = result & " AND {Invoice.IType}<>" & GInvoicing.GDeclaration.EInvoiceType.EITStandard
         End If
 
         If (Not UI.Cashier.Allow("SFRideContract")) Or Not bRideOK Then
-            result = result & " AND {Invoice.IType}<>" & EIDType.eidtRide
+            result = result & " AND {Invoice.IType}<>" & GInvoicing.GDeclaration.EInvoiceType.EITRide
         End If
 
         If Not UI.Cashier.Allow("SFBedDayContract") Then
-            result = result & " AND {Invoice.IType}<>" & EIDType.eidtStay
+            result = result & " AND {Invoice.IType}<>" & GInvoicing.GDeclaration.EInvoiceType.EITExceeding
         End If
 
         Return result
@@ -1183,7 +1183,7 @@ L0:
         Req = " SELECT COUNT(*) AS Nbr "
         Req = Req & " FROM Invoice "
         Req = Req & " WHERE CompanyCode " & UI.Company.Code.VBtoSQLEgal
-        Req = Req & " AND Status=" & EInvoiceStatus.eisValid
+        Req = Req & " AND Status=" & GInvoicing.GDeclaration.EInvoiceStatus.EISControl
         Req = Req & MakeQueryLimit()
 
         bEnabled = GInvoicingGIGlobal_definst.GI.ExecuteQueryWithResult(Req, Rs, Nbr)
@@ -1412,35 +1412,35 @@ L0:
             item = New GItem
             item.Code = "False"
             item.Label = MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.EInvoiceTypeStd)
-            item.Suffix = EIDType.eidtSTD
+            item.Suffix = GInvoicing.GDeclaration.EInvoiceType.EITStandard
             CInvoiceType.Add(item)
             chkInvoiceTypeList.Items.Add(item, False)
 
             item = New GItem
             item.Code = "False"
             item.Label = MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.EInvoiceTypeExc)
-            item.Suffix = EIDType.eidtStay
+            item.Suffix = GInvoicing.GDeclaration.EInvoiceType.EITExceeding
             CInvoiceType.Add(item)
             chkInvoiceTypeList.Items.Add(item, False)
 
             item = New GItem
             item.Code = "False"
             item.Label = MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.EInvoiceTypeDisc)
-            item.Suffix = EIDType.eidtDiscount
+            item.Suffix = GInvoicing.GDeclaration.EInvoiceType.EITContractDiscount
             CInvoiceType.Add(item)
             chkInvoiceTypeList.Items.Add(item, False)
 
             item = New GItem
             item.Code = "False"
             item.Label = MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.EInvoiceTypeRes)
-            item.Suffix = EIDType.eidtRes
+            item.Suffix = GInvoicing.GDeclaration.EInvoiceType.EAcompt
             CInvoiceType.Add(item)
             chkInvoiceTypeList.Items.Add(item, False)
 
             item = New GItem
             item.Code = "False"
             item.Label = MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.EInvoiceTypeRide)
-            item.Suffix = EIDType.eidtRide
+            item.Suffix = GInvoicing.GDeclaration.EInvoiceType.EITRide
             CInvoiceType.Add(item)
             chkInvoiceTypeList.Items.Add(item, False)
             VChkNumber = 0
@@ -1471,7 +1471,7 @@ L0:
         MinCodes = New Collection
         SQLQuery = "SELECT LEFT(Code,2) as Letter, Min(" & GBasicGBGlobal_definst.GB.SQLConverter.GCLng(GInvoicingGIGlobal_definst.GI.BaseType, "right(rtrim(Code),len(rtrim(Code)) - 2)") & ") as MinCode FROM Invoice"
         SQLQuery = SQLQuery & " WHERE CompanyCode" & UI.Company.Code.VBtoSQLEgal
-        SQLQuery = SQLQuery & " AND Status=" & EInvoiceStatus.eisValid
+        SQLQuery = SQLQuery & " AND Status=" & GInvoicing.GDeclaration.EInvoiceStatus.EISControl
         SQLQuery = SQLQuery & " GROUP BY LEFT(Code,2)"
 
         bEnabled = GInvoicingGIGlobal_definst.GI.ExecuteQueryWithResultNoNbr(SQLQuery, Rs)
@@ -1588,7 +1588,7 @@ L0:
 		Where = "SELECT Code"
 		Where = Where & " FROM Invoice"
 		Where = Where & " WHERE CompanyCode" & UI.Company.Code.VBtoSQLEgal
-		Where = Where & " AND Status=" & EInvoiceStatus.eisSuppressed
+		Where = Where & " AND Status=" & GInvoicing.GDeclaration.EInvoiceStatus.EISValid
         Where = Where & " AND "
 		Where = Where & GBasicGBGlobal_definst.GB.SQLConverter.GUCase(GInvoicingGIGlobal_definst.GI.BaseType, "LEFT(Code,2)") & Letter.VBtoSQLEgal
 		Where = Where & " ORDER BY "
@@ -1704,7 +1704,7 @@ L0:
             SQLQuery = "SELECT Code"
             SQLQuery = SQLQuery & " FROM Invoice"
             SQLQuery = SQLQuery & " WHERE CompanyCode" & UI.Company.Code.VBtoSQLEgal
-            SQLQuery = SQLQuery & " AND Status=" & EInvoiceStatus.eisValid
+            SQLQuery = SQLQuery & " AND Status=" & GInvoicing.GDeclaration.EInvoiceStatus.EISControl
             SQLQuery = SQLQuery & " ORDER BY LEFT(Code,2) ASC, right(Code,len(Code) - 2) ASC"
             bEnabled = GInvoicingGIGlobal_definst.GI.ExecuteQueryWithResultNoNbr(SQLQuery, Rs)
         End If
@@ -1784,7 +1784,7 @@ L0:
     Private Function MakeReqTotal() As String
 
         MakeReqTotal = "SELECT Sum(InvoiceAmount) as TotalAmount FROM Invoice WHERE CompanyCode " & UI.Company.Code.VBtoSQLEgal
-        MakeReqTotal = MakeReqTotal & " AND STATUS=" & EInvoiceStatus.eisValid
+        MakeReqTotal = MakeReqTotal & " AND STATUS=" & GInvoicing.GDeclaration.EInvoiceStatus.EISControl
         MakeReqTotal = MakeReqTotal & MakeQueryLimit()
 
     End Function

@@ -378,12 +378,12 @@ Friend Class frmInvoiceValidList
                             ' blocks unvalidation. Credit and standard invoices also check the
                             ' opposite type of the two.
                             InvoiceFound = UpgradeSupport.GInvoicingGIGlobal_definst.GI.FindInvoiceWithContractCustomer(VarToBeDefined.ContractCustomer_CompanyCode, VarToBeDefined.ContractCustomer_Code, ExternalRef, VarToBeDefined.IType, MyInvoiceBis)
-                            If Not InvoiceFound And (VarToBeDefined.IType = GInvoicing.GDeclaration.EInvoiceType.IsCredit Or VarToBeDefined.IType = GInvoicing.GDeclaration.EInvoiceType.IsStandard) Then
-                                If VarToBeDefined.IType = GInvoicing.GDeclaration.EInvoiceType.IsCredit Then
-                                    InvoiceFound = UpgradeSupport.GInvoicingGIGlobal_definst.GI.FindInvoiceWithContractCustomer(VarToBeDefined.ContractCustomer_CompanyCode, VarToBeDefined.ContractCustomer_Code, ExternalRef, GInvoicing.GDeclaration.EInvoiceType.IsStandard, MyInvoiceBis)
+                            If Not InvoiceFound And (VarToBeDefined.IType = GInvoicing.GDeclaration.EInvoiceType.EITContractDiscount Or VarToBeDefined.IType = GInvoicing.GDeclaration.EInvoiceType.EITStandard) Then
+                                If VarToBeDefined.IType = GInvoicing.GDeclaration.EInvoiceType.EITContractDiscount Then
+                                    InvoiceFound = UpgradeSupport.GInvoicingGIGlobal_definst.GI.FindInvoiceWithContractCustomer(VarToBeDefined.ContractCustomer_CompanyCode, VarToBeDefined.ContractCustomer_Code, ExternalRef, GInvoicing.GDeclaration.EInvoiceType.EITStandard, MyInvoiceBis)
                                 End If
-                                If VarToBeDefined.IType = GInvoicing.GDeclaration.EInvoiceType.IsStandard Then
-                                    InvoiceFound = UpgradeSupport.GInvoicingGIGlobal_definst.GI.FindInvoiceWithContractCustomer(VarToBeDefined.ContractCustomer_CompanyCode, VarToBeDefined.ContractCustomer_Code, ExternalRef, GInvoicing.GDeclaration.EInvoiceType.IsCredit, MyInvoiceBis)
+                                If VarToBeDefined.IType = GInvoicing.GDeclaration.EInvoiceType.EITStandard Then
+                                    InvoiceFound = UpgradeSupport.GInvoicingGIGlobal_definst.GI.FindInvoiceWithContractCustomer(VarToBeDefined.ContractCustomer_CompanyCode, VarToBeDefined.ContractCustomer_Code, ExternalRef, GInvoicing.GDeclaration.EInvoiceType.EITContractDiscount, MyInvoiceBis)
                                 End If
                             End If
                         End If
@@ -1007,35 +1007,35 @@ ErrorHandler:
 			it = New GBasic.GItem
 			it.Code = "False"
             it.Label = GGlobal.MMessage.FindMessage(10, ELabel.EInvoiceTypeStd)
-			it.Suffix = CStr(GInvoicing.GDeclaration.EInvoiceType.IsStandard)
+			it.Suffix = CStr(GInvoicing.GDeclaration.EInvoiceType.EITStandard)
 			GGlobal.VInvoiceType.Add(it)
             chkInvoiceTypeList.Items.Add(it, False)
 
 			it = New GBasic.GItem
 			it.Code = "False"
 			it.Label = GGlobal.MMessage.FindMessage(10, ELabel.EInvoiceTypeExc)
-			it.Suffix = CStr(GInvoicing.GDeclaration.EInvoiceType.IsDebit)
+			it.Suffix = CStr(GInvoicing.GDeclaration.EInvoiceType.EITExceeding)
 			GGlobal.VInvoiceType.Add(it)
             chkInvoiceTypeList.Items.Add(it, False)
 
 			it = New GBasic.GItem
 			it.Code = "False"
 			it.Label = GGlobal.MMessage.FindMessage(10, ELabel.EInvoiceTypeDisc)
-			it.Suffix = CStr(GInvoicing.GDeclaration.EInvoiceType.IsCredit)
+			it.Suffix = CStr(GInvoicing.GDeclaration.EInvoiceType.EITContractDiscount)
 			GGlobal.VInvoiceType.Add(it)
             chkInvoiceTypeList.Items.Add(it, False)
 
 			it = New GBasic.GItem
 			it.Code = "False"
 			it.Label = GGlobal.MMessage.FindMessage(10, ELabel.EInvoiceTypeRes)
-			it.Suffix = CStr(GInvoicing.GDeclaration.EInvoiceType.IsReservation)
+			it.Suffix = CStr(GInvoicing.GDeclaration.EInvoiceType.EAcompt)
 			GGlobal.VInvoiceType.Add(it)
             chkInvoiceTypeList.Items.Add(it, False)
 
 			it = New GBasic.GItem
 			it.Code = "False"
 			it.Label = GGlobal.MMessage.FindMessage(10, ELabel.EInvoiceTypeRide)
-			it.Suffix = CStr(GInvoicing.GDeclaration.EInvoiceType.IsRide)
+			it.Suffix = CStr(GInvoicing.GDeclaration.EInvoiceType.EITRide)
 			GGlobal.VInvoiceType.Add(it)
             chkInvoiceTypeList.Items.Add(it, False)
 

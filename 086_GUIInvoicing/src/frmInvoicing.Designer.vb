@@ -36,6 +36,7 @@ Partial Class frmInvoicing
 	Public WithEvents mnuBedDay As System.Windows.Forms.MenuItem
 	Public WithEvents mnuCommContract As System.Windows.Forms.MenuItem
 	Public WithEvents mnuRideContract As System.Windows.Forms.MenuItem
+	Public WithEvents mnuReservation As System.Windows.Forms.MenuItem
 	Public WithEvents mnuProduction As System.Windows.Forms.MenuItem
 	Public WithEvents mnuControl As System.Windows.Forms.MenuItem
 	Public WithEvents mnuValid As System.Windows.Forms.MenuItem
@@ -101,6 +102,7 @@ Partial Class frmInvoicing
         Me.mnuBedDay = New System.Windows.Forms.MenuItem
         Me.mnuCommContract = New System.Windows.Forms.MenuItem
         Me.mnuRideContract = New System.Windows.Forms.MenuItem
+        Me.mnuReservation = New System.Windows.Forms.MenuItem
         Me.mnuPiece = New System.Windows.Forms.MenuItem
         Me.mnuInvoice = New System.Windows.Forms.MenuItem
         Me.mnuControl = New System.Windows.Forms.MenuItem
@@ -217,7 +219,7 @@ Partial Class frmInvoicing
         'mnuProduction
         '
         Me.mnuProduction.Index = 1
-        Me.mnuProduction.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuAdjustment, Me.mnuSectorSheets, Me.mnus2, Me.mnuStdContrat, Me.mnuBlockContract, Me.mnuBedDay, Me.mnuCommContract, Me.mnuRideContract})
+        Me.mnuProduction.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuAdjustment, Me.mnuSectorSheets, Me.mnus2, Me.mnuStdContrat, Me.mnuBlockContract, Me.mnuBedDay, Me.mnuCommContract, Me.mnuRideContract, Me.mnuReservation})
         Me.mnuProduction.MergeType = System.Windows.Forms.MenuMerge.Remove
         Me.mnuProduction.Text = "&Production"
         '

@@ -15,8 +15,8 @@ Partial Friend Class frmInvoicing
 
     ''' <summary>
     ''' These values are message numbers passed to FindMessage in the DInvoice domain. Renumbering
-    ''' an entry changes which stored text a menu shows. The gaps in the sequence and
-    ''' EmnuReservation are not read by this form.
+    ''' an entry changes which stored text a menu shows. The gaps in the sequence are not read by
+    ''' this form.
     ''' </summary>
     Private Enum ELabel
         EmnuInvoicing = 0
@@ -107,14 +107,14 @@ Partial Friend Class frmInvoicing
 
         StrSql = ""
 
-        ' Each list type gets an empty filter keyed by Str of its enum value, so a value of 3
-        ' gives the key " 3" with a leading space. Collection.Add throws on a duplicate key, so
+        ' Each list type gets an empty filter keyed by its trimmed enum value ("3" for 3), the key
+        ' GetCurRows and ChangeCurRows look up. Collection.Add throws on a duplicate key, so
         ' the four values must stay distinct.
         GGlobal.CurRows = New Collection
-        GGlobal.CurRows.Add(StrSql, VB.Left(Str(GDeclaration.EUIInvoicingDomain.EUIIDInvoicelist), 20))
-        GGlobal.CurRows.Add(StrSql, VB.Left(Str(GDeclaration.EUIInvoicingDomain.EUIIDInvoiceValidList), 20))
-        GGlobal.CurRows.Add(StrSql, VB.Left(Str(GDeclaration.EUIInvoicingDomain.EUIIDAdjustmentlist), 20))
-        GGlobal.CurRows.Add(StrSql, VB.Left(Str(GDeclaration.EUIInvoicingDomain.EUIIDPaymentList), 20))
+        GGlobal.CurRows.Add(StrSql, VB.Left(Trim(Str(GDeclaration.EUIInvoicingDomain.EUIIDInvoicelist)), 20))
+        GGlobal.CurRows.Add(StrSql, VB.Left(Trim(Str(GDeclaration.EUIInvoicingDomain.EUIIDInvoiceValidList)), 20))
+        GGlobal.CurRows.Add(StrSql, VB.Left(Trim(Str(GDeclaration.EUIInvoicingDomain.EUIIDAdjustmentlist)), 20))
+        GGlobal.CurRows.Add(StrSql, VB.Left(Trim(Str(GDeclaration.EUIInvoicingDomain.EUIIDPaymentList)), 20))
 
         If Not GGlobal.UI.Cashier.Allow("SFConfig") Then
             mnuConfig.Enabled = False
@@ -156,6 +156,8 @@ Partial Friend Class frmInvoicing
             ToolStripButtonBedDay.Enabled = False
 
         End If
+
+        If GGlobal.UI.GICR Is Nothing Then mnuReservation.Enabled = False
 
         If GGlobal.UI.GICC Is Nothing Then
             mnuCommContract.Enabled = False
@@ -281,6 +283,7 @@ EventExitSub:
         mnuAbout.Text = GGlobal.MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicing, ELabel.Emnuabout)
         mnuBlockContract.Text = GGlobal.MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicing, ELabel.EmnuBlockContract)
         mnuCommContract.Text = GGlobal.MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicing, ELabel.EmnuCommContract)
+        mnuReservation.Text = GGlobal.MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicing, ELabel.EmnuReservation)
         mnuAdjAccount.Text = GGlobal.MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicing, ELabel.EmnuAdjAccount)
         mnuAdjComContract.Text = GGlobal.MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicing, ELabel.EmnuAdjComContract)
         mnuAdjBedContract.Text = GGlobal.MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicing, ELabel.EmnuAdjBedContract)
@@ -343,7 +346,7 @@ EventExitSub:
         GGlobal.ShowFormList(New frmCommContractList)
 
     End Sub
-    Public Sub mnuReservation_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub mnuReservation_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuReservation.Click
         GGlobal.ShowFormList(New frmReservationContractList)
 
     End Sub

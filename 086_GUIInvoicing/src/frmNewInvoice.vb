@@ -165,7 +165,7 @@ Friend Class frmNewInvoice
 		
 		' The chosen mode is saved only after a successful run and is read back as the default in
 		' Load.
-		IDateMode = IIf(Me.optLastDate.Checked, GInvoicing.GDeclaration.EIDateMode.iplPreviousInvoiceDate, GInvoicing.GDeclaration.EIDateMode.EIDMFixedDate)
+		IDateMode = IIf(Me.optLastDate.Checked, GInvoicing.GDeclaration.EIDateMode.EIDMLastAccountingDate, GInvoicing.GDeclaration.EIDateMode.EIDMFixedDate)
 		
 		If Custs.Count > 1 Then
 			For lc = 1 To Custs.Count
@@ -318,7 +318,7 @@ Friend Class frmNewInvoice
 			' start stays NODATE. If no previous invoice is found, the configured start date is
 			' used.
 			If (Not Follow.ContractCustomer.InvoicingWithGroup.Value) And (CType_Renamed <> GData.GDeclaration.EContractCUType.iContractCondition) And (CType_Renamed <> GData.GDeclaration.EContractCUType.iContractParkingService) Then
-				r = GInvoicingGIGlobal_definst.GI.FindCCFollowup(GGlobal.UI.Company.Code, Follow.ContractCustomer.CompanyCode, Follow.ContractCustomer.Code, GInvoicing.GDeclaration.EInvoiceType.iInvoice, LastInvoiceDate)
+				r = GInvoicingGIGlobal_definst.GI.FindCCFollowup(GGlobal.UI.Company.Code, Follow.ContractCustomer.CompanyCode, Follow.ContractCustomer.Code, GInvoicing.GDeclaration.EInvoiceType.EITStandard, LastInvoiceDate)
 				FStart = r And Not LastInvoiceDate.LastInvoiceDate.DateIsNull
 				If FStart Then
 					' The suggested start is the day after the last invoice date, so the new
@@ -337,7 +337,7 @@ Friend Class frmNewInvoice
 		Me.mskInv.Text = tDate.DateFormatString
 		
 		r = GGlobal.Config.ReadLong("Parameters", "DefaultIDateMode", 0, IDateMode)
-		Me.optLastDate.Checked = IDateMode = GInvoicing.GDeclaration.EIDateMode.iplPreviousInvoiceDate
+		Me.optLastDate.Checked = IDateMode = GInvoicing.GDeclaration.EIDateMode.EIDMLastAccountingDate
 		
 		Call LoadGroup()
 		

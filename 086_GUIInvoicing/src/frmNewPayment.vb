@@ -196,7 +196,7 @@ Friend Class frmNewPayment
         Sql = Sql & " WHERE CompanyCode " & GGlobal.UI.Company.Code.VBtoSQLEgal
         ' Only printed invoices with an open remaining amount are offered; type 1 lists positive
         ' amounts, any other type negative ones.
-        Sql = Sql & " AND Status=" & GInvoicing.GDeclaration.EInvoiceStatus.EStatusPrinted
+        Sql = Sql & " AND Status=" & GInvoicing.GDeclaration.EInvoiceStatus.EISValid
         Sql = Sql & " AND PaymentAmountRest<>0 "
         If GEComboType.BoundText = CStr(1) Then
             Sql = Sql & " AND InvoiceAmount>0 "

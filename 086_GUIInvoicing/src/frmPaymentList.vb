@@ -267,7 +267,7 @@ Partial Friend Class frmPaymentList
             GInvoicingGIGlobal_definst.GI.BeginTransaction()
             UIObj.PaymentDate.Value = Now
             If Ok Then
-                UIObj.PType = GInvoicing.GDeclaration.EPaymentType.EPTNoInvoicePayment
+                UIObj.PType = GInvoicing.GDeclaration.EPaymentType.EPTPayment
                 Call Me.ShowEncash(UIObj)
             End If
             GInvoicingGIGlobal_definst.GI.EndTransaction(Ok)

@@ -24,7 +24,7 @@ Friend Class frmPrintValid
 
 		' Any other status keeps the designer title.
 		Select Case GGlobal.InvoiceStatus
-            Case EInvoiceStatus.PeriodValid
+            Case EInvoiceStatus.EISControl
                 Me.Text = GGlobal.MMessage.FindMessage(26, 0)
             Case EInvoiceStatus.EISValid
                 Me.Text = GGlobal.MMessage.FindMessage(26, 6)

@@ -138,7 +138,7 @@ Friend Class frmRideContractList
 			NewB2BInvoice.Custs.Add(Cust)
 		Next VarBm
 		
-		NewB2BInvoice.CType_Renamed = GData.GDeclaration.EContractCUType.EIRContract
+		NewB2BInvoice.CType_Renamed = GData.GDeclaration.EContractCUType.RIDE
 		
 		Me.Cursor = System.Windows.Forms.Cursors.Default
 		
@@ -401,7 +401,7 @@ Friend Class frmRideContractList
 		GGlobal.InitList(List, True)
 		ReqSQL = "SELECT Code,Name,Contract_Code FROM ContractCustomer "
 		ReqSQL = ReqSQL & " WHERE CompanyCode " & GGlobal.UI.Company.Code.VBtoSQLEgal
-		ReqSQL = ReqSQL & " AND ContractType= " & GData.GDeclaration.EContractCUType.EIRContract
+		ReqSQL = ReqSQL & " AND ContractType= " & GData.GDeclaration.EContractCUType.RIDE
 		ReqSQL = ReqSQL & " AND Contract_Code is not NULL "
 		ReqSQL = ReqSQL & " ORDER BY Code "
 		
@@ -498,7 +498,7 @@ Friend Class frmRideContractList
 		
 		ReqSQL = " SELECT Code,ContractCustomer_CompanyCode,ContractCustomer_Code"
 		ReqSQL = ReqSQL & " FROM Invoice"
-		ReqSQL = ReqSQL & " WHERE Status=" & CStr(GInvoicing.GIDeclaration.EFStatus.EFSOpen)
+		ReqSQL = ReqSQL & " WHERE Status=" & CStr(GInvoicing.GDeclaration.EInvoiceStatus.EISControl)
 		NoError = UpgradeSupport.GInvoicingGIGlobal_definst.GI.ExecuteQueryWithResult(ReqSQL, rdoTmpQy, NbR)
 		If NoError Then
 			For i = 0 To NbR - 1
@@ -527,7 +527,7 @@ Friend Class frmRideContractList
 		' The customer combo lists both contract types, although the grid shows only ride
 		' contracts.
 		ReqSQL = ReqSQL & " AND ( ContractType= " & GData.GDeclaration.EContractCUType.EHTContract
-		ReqSQL = ReqSQL & " OR ContractType= " & GData.GDeclaration.EContractCUType.EIRContract
+		ReqSQL = ReqSQL & " OR ContractType= " & GData.GDeclaration.EContractCUType.RIDE
 		ReqSQL = ReqSQL & " ) "
 		ReqSQL = ReqSQL & " ORDER BY "
 		If GGlobal.UI.Company.B2BOrderBy = GData.GDeclaration.EOrderContractCustomer.EOCCCode Then
@@ -564,7 +564,7 @@ Friend Class frmRideContractList
 		End While
 		
 		ReqSQL = "SELECT Code, ContractCustomer_code FROM Invoice"
-		ReqSQL = ReqSQL & " WHERE Status=" & CStr(GInvoicing.GIDeclaration.EFStatus.EFSOpen)
+		ReqSQL = ReqSQL & " WHERE Status=" & CStr(GInvoicing.GDeclaration.EInvoiceStatus.EISControl)
 		NoError = UpgradeSupport.GInvoicingGIGlobal_definst.GI.ExecuteQueryWithResult(ReqSQL, rdoTmpQy, NbRows)
 		If NoError Then
 			While Not rdoTmpQy.EOF
@@ -633,7 +633,7 @@ Friend Class frmRideContractList
 		' filters client, contract, Facture
 		Query = " SELECT Code,Name,Contract_Code FROM ContractCustomer "
 		Query = Query & " WHERE CompanyCode " & GGlobal.UI.Company.Code.VBtoSQLEgal
-		Query = Query & " AND ContractType= " & GData.GDeclaration.EContractCUType.EIRContract
+		Query = Query & " AND ContractType= " & GData.GDeclaration.EContractCUType.RIDE
 		Query = Query & " AND Contract_Code is not NULL "
 		
         If Trim(GComboClient.Text) <> "" Then
@@ -708,7 +708,7 @@ Friend Class frmRideContractList
 		End While
 		OneString.Value = Facture
 		ReqSQL = "SELECT ContractCustomer_code FROM invoice"
-		ReqSQL = ReqSQL & " WHERE Status=" & CStr(GInvoicing.GIDeclaration.EFStatus.EFSOpen)
+		ReqSQL = ReqSQL & " WHERE Status=" & CStr(GInvoicing.GDeclaration.EInvoiceStatus.EISControl)
 		ReqSQL = ReqSQL & " AND " & UpgradeSupport.GBasicGBGlobal_definst.GB.CreateSQLLimitation(True, "Code", OneString.TranslateLikeCriteria(False), False)
 		NoError = UpgradeSupport.GInvoicingGIGlobal_definst.GI.ExecuteQueryWithResult(ReqSQL, rdoTmpQy, NbRows)
 		If NoError Then

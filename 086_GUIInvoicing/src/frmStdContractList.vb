@@ -128,7 +128,7 @@ Friend Class frmStdContractList
                 f.Custs.Add(Cust)
 
             Next Item
-            f.CType_Renamed = GData.GDeclaration.EContractCUType.ECCUTContract
+            f.CType_Renamed = GData.GDeclaration.EContractCUType.GCTStandard
             Cursor = Cursors.Default
             f.ShowDialog()
             If Not f.cal Then
@@ -184,10 +184,10 @@ Friend Class frmStdContractList
             Next item
             Select Case p.ReportItem
                 Case 0
-                    Ret1 = GGlobal.UI.PrintContractFollowUp(CustList, GData.GDeclaration.EContractCUType.ECCUTContract, Report, p.Destination)
+                    Ret1 = GGlobal.UI.PrintContractFollowUp(CustList, GData.GDeclaration.EContractCUType.GCTStandard, Report, p.Destination)
                     Ret = Ret1
                 Case 1
-                    Ret1 = GGlobal.UI.PrintControl(CustList, d, GData.GDeclaration.EContractCUType.ECCUTContract, Report, p.Destination)
+                    Ret1 = GGlobal.UI.PrintControl(CustList, d, GData.GDeclaration.EContractCUType.GCTStandard, Report, p.Destination)
                     Ret = Ret1
             End Select
             ' The report is only run when building it succeeded.
@@ -365,8 +365,8 @@ Friend Class frmStdContractList
         LocalSQL = LocalSQL & " WHERE CompanyCode " & GGlobal.UI.Company.Code.VBtoSQLEgal()
         ' Only contract customers and contracts are listed, matching the type filter in MakeReq.
         ' The company setting chooses whether the list is ordered by code or by name.
-        LocalSQL = LocalSQL & " AND ( ContractType= " & GData.GDeclaration.EContractCUType.ECCUTContractCustomer
-        LocalSQL = LocalSQL & " OR ContractType= " & GData.GDeclaration.EContractCUType.ECCUTContract
+        LocalSQL = LocalSQL & " AND ( ContractType= " & GData.GDeclaration.EContractCUType.PCONTRAT
+        LocalSQL = LocalSQL & " OR ContractType= " & GData.GDeclaration.EContractCUType.GCTStandard
         LocalSQL = LocalSQL & " ) "
         LocalSQL = LocalSQL & " ORDER BY"
 
@@ -473,8 +473,8 @@ Friend Class frmStdContractList
         LocalSQL = "SELECT Code,Name,Contract_Code"
         LocalSQL = LocalSQL & " FROM ContractCustomer"
         LocalSQL = LocalSQL & " WHERE CompanyCode " & GGlobal.UI.Company.Code.VBtoSQLEgal()
-        LocalSQL = LocalSQL & " AND ( ContractType= " & GData.GDeclaration.EContractCUType.ECCUTContractCustomer
-        LocalSQL = LocalSQL & " OR ContractType= " & GData.GDeclaration.EContractCUType.ECCUTContract
+        LocalSQL = LocalSQL & " AND ( ContractType= " & GData.GDeclaration.EContractCUType.PCONTRAT
+        LocalSQL = LocalSQL & " OR ContractType= " & GData.GDeclaration.EContractCUType.GCTStandard
         LocalSQL = LocalSQL & " ) "
         LocalSQL = LocalSQL & MakeQueryLimit()
 

@@ -110,7 +110,7 @@ Friend Class mdiBedDayContract
         InvoiceEditor = New frmNewInvoice
         ' The editor gets a new GBString holding the contract customer's code.
         NCC.Value = ContractFollowUp.ContractCustomer.Code.Value
-        InvoiceEditor.CType_Renamed = GDeclaration.EContractCUType.ECCUTContract
+        InvoiceEditor.CType_Renamed = GData.GDeclaration.EContractCUType.ECCBedDay
         InvoiceEditor.Custs.Add(NCC, Nothing, Nothing, Nothing)
         InvoiceEditor.ShowDialog()
         ' If the invoice editor's Cal is False, this window closes too.
@@ -136,7 +136,7 @@ Friend Class mdiBedDayContract
         GGlobal.InitList(ListTerm, False)
 
         AuMoinsUn = False
-        ContractFollowUp = New GContractFollowup
+        ContractFollowUp = New GICBedDay.GContractFollowup
         ' Everything up to End If runs only when the follow-up for CCCode is found in the current
         ' company.
         If GGlobal.UI.GICBD.FindContractFollowup(GGlobal.UI.Company.Code, CCCode, ContractFollowUp) Then

@@ -74,7 +74,7 @@ Partial Friend Class mdiCommContract
 		theNewInvoice = New frmNewInvoice
 
 		CustCode.Value = ContractFollowUp.ContractCustomer.Code.Value
-		theNewInvoice.CType_Renamed = GData.GDeclaration.EContractCUType.EAgent
+		theNewInvoice.CType_Renamed = GData.GDeclaration.EContractCUType.iContractComm
 		theNewInvoice.Custs.Add(CustCode, Nothing, Nothing, Nothing)
 		theNewInvoice.ShowDialog()
 		If theNewInvoice.cal = False Then
@@ -272,7 +272,7 @@ Partial Friend Class mdiCommContract
 		If AuMoinsUn Then
 			QInvoice = "SELECT COUNT(*) AS NBR"
 			QInvoice = QInvoice & " FROM Invoice"
-			QInvoice = QInvoice & " WHERE Status=" & GInvoicing.EInvoiceStatus.EInvoicedPeriod
+			QInvoice = QInvoice & " WHERE Status=" & GInvoicing.GDeclaration.EInvoiceStatus.EISControl
 			QInvoice = QInvoice & " AND ContractCustomer_CompanyCode " & UI.Company.Code.VBtoSQLEgal
 			QInvoice = QInvoice & " AND ContractCustomer_Code " & CCCode.VBtoSQLEgal
 			RES = GInvoicingGIGlobal_definst.GI.ExecuteQueryWithResult(QInvoice, RESInvoice, NBRInvoice)

@@ -298,7 +298,7 @@ Friend Class mdiInvoice
 		If Found Then
 			' The invoice date can only be edited when the invoice uses the VDATEFacdate date
 			' mode.
-			mskFacDate.GEnabled = Invoice.IDateMode = GInvoicing.GDeclaration.EIDateMode.VDATEFacdate
+			mskFacDate.GEnabled = Invoice.IDateMode = GInvoicing.GDeclaration.EIDateMode.EIDMFixedDate
 			lblCodeValue.Text = Invoice.Code.Value
 			If Invoice.Group_Code.Value <> "" Then
 				lblGroupValue.Text = Invoice.Group_Code.Value
@@ -403,7 +403,7 @@ Friend Class mdiInvoice
 		' This runs even when the invoice was not found. For these invoice types the voucher
 		' option and the label frame are hidden.
 		Select Case Invoice.IType
-			Case GInvoicing.GDeclaration.EInvoiceType.INVOICEPDV, GInvoicing.GDeclaration.EInvoiceType.INVOICEOFFICE, GInvoicing.GDeclaration.EInvoiceType.INVOICESUBAGENT
+			Case GInvoicing.GDeclaration.EInvoiceType.EITContractDiscount, GInvoicing.GDeclaration.EInvoiceType.EITExtraDiscount, GInvoicing.GDeclaration.EInvoiceType.EITContractCreation
 				chkMoreInfo.Visible = False
 				chkPriceGroup.Visible = False
 				OptVoucher.Visible = False
@@ -556,7 +556,7 @@ Friend Class mdiInvoice
         TLID.Splits(0).DisplayColumns(CIDNUM).Visible = False
 		
 		Select Case Invoice.IType
-        Case GInvoicing.GDeclaration.EInvoiceType.INVOICEPDV, GInvoicing.GDeclaration.EInvoiceType.INVOICEOFFICE, GInvoicing.GDeclaration.EInvoiceType.INVOICESUBAGENT
+        Case GInvoicing.GDeclaration.EInvoiceType.EITContractDiscount, GInvoicing.GDeclaration.EInvoiceType.EITExtraDiscount, GInvoicing.GDeclaration.EInvoiceType.EITContractCreation
             TLID.Splits(0).DisplayColumns(CIDVOU).Visible = False
             TLID.Splits(0).DisplayColumns(CIDACC).Width = 100
             TLID.Splits(0).DisplayColumns(CIDOPE).Width = 80
@@ -584,10 +584,10 @@ Friend Class mdiInvoice
 		Else
             TLID.RowHeight = 0
 		End If
-        If Invoice.IType = GInvoicing.GDeclaration.EInvoiceType.INVOICEAUTRE Then
+        If Invoice.IType = GInvoicing.GDeclaration.EInvoiceType.EAcompt Then
             ' For INVOICEAUTRE, CF must be a GICReservation.GContractFollowup, or this cast
             ' throws. This row-height rule replaces the MoreInfo rule set just above.
-            If CType(CF, GICReservation.GContractFollowup).Contract.CTYPE_Renamed = RallaVel.GDeclaration.EContractType.Group Then
+            If CType(CF, GICReservation.GContractFollowup).Contract.CTYPE_Renamed = RallaVel.GDeclaration.EContractType.ECTGroupNumber Then
                 TLID.RowHeight = 40
             Else
                 TLID.RowHeight = 0
@@ -823,7 +823,7 @@ Friend Class mdiInvoice
 		If chkTotal.CheckState = System.Windows.Forms.CheckState.Checked Then
 			Invoice.TotalsPresentation = GInvoicing.GDeclaration.EITotalsPresentation.eitptotals
 		Else
-			Invoice.TotalsPresentation = GInvoicing.GDeclaration.EITotalsPresentation.Presentation
+			Invoice.TotalsPresentation = GInvoicing.GDeclaration.EITotalsPresentation.EITPNoTotals
 		End If
 		
 		' The row height follows the MoreInfo check box just written back to the invoice.

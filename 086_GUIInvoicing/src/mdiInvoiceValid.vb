@@ -356,7 +356,7 @@ Partial Friend Class mdiInvoiceValid
         ' These three invoice types show neither the voucher column nor the voucher presentation
         ' option. The same column is also hidden in InitListID.
         Select Case Invoice.IType
-            Case GInvoicing.GDeclaration.EInvoiceType.eITPFSAvoir, GInvoicing.GDeclaration.EInvoiceType.eITCoTitle, GInvoicing.GDeclaration.EInvoiceType.eITInvoice
+            Case GInvoicing.GDeclaration.EInvoiceType.EITContractDiscount, GInvoicing.GDeclaration.EInvoiceType.EITExtraDiscount, GInvoicing.GDeclaration.EInvoiceType.EITContractCreation
                 ListID.Splits(0).DisplayColumns(CIDVOU).Visible = False
                 OptVoucher.Visible = False
         End Select
@@ -523,7 +523,7 @@ Partial Friend Class mdiInvoiceValid
         ' Num stays in the query for ordering but is not shown.
         TLID.Splits(0).DisplayColumns(CIDNUM).Visible = False
         Select Case Invoice.IType
-            Case GInvoicing.GDeclaration.EInvoiceType.eITPFSAvoir, GInvoicing.GDeclaration.EInvoiceType.eITCoTitle, GInvoicing.GDeclaration.EInvoiceType.eITInvoice
+            Case GInvoicing.GDeclaration.EInvoiceType.EITContractDiscount, GInvoicing.GDeclaration.EInvoiceType.EITExtraDiscount, GInvoicing.GDeclaration.EInvoiceType.EITContractCreation
                 TLID.Splits(0).DisplayColumns(CIDVOU).Visible = False
                 TLID.Splits(0).DisplayColumns(CIDACC).Width = 100
                 TLID.Splits(0).DisplayColumns(CIDOPE).Width = 80

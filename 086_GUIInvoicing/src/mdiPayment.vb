@@ -99,7 +99,7 @@ Friend Class mdiPayment
         Dim lAmount As New GBasic.GBDouble
 
         ' The sign is flipped for an extract, as cmdOK does when saving.
-        If PayType = GInvoicing.GDeclaration.EPaymentType.eInvoiceExtract Then
+        If PayType = GInvoicing.GDeclaration.EPaymentType.EPTRefund Then
             lAmount.Value = -CDbl(mskAmount.Text)
         Else
             lAmount.Value = CDbl(mskAmount.Text)
@@ -157,7 +157,7 @@ Friend Class mdiPayment
             Payment.ContractCustomer_Code.Value = cc.Code.Value
             Payment.PayCurrencyCode.Value = GComboCur.BoundText
             ' Extract amounts are entered positive and stored negated.
-            If PayType = GInvoicing.GDeclaration.EPaymentType.eInvoiceExtract Then
+            If PayType = GInvoicing.GDeclaration.EPaymentType.EPTRefund Then
                 Payment.PayAmount.Value = -CDbl(mskAmount.Text)
             Else
                 Payment.PayAmount.Value = CDbl(mskAmount.Text)
@@ -181,14 +181,14 @@ Friend Class mdiPayment
             ' Encashing saves a second record as a withdrawal with every amount negated, inside
             ' the same transaction as the first.
             If Ok And Encash Then
-                Payment.PType = GInvoicing.GDeclaration.EPaymentType.eWithdrawal
+                Payment.PType = GInvoicing.GDeclaration.EPaymentType.EPTGuarantee
                 Payment.Amount.Value = -Payment.Amount.Value
                 Payment.PayAmount.Value = -Payment.PayAmount.Value
                 Payment.Difference.Value = -Payment.Difference.Value
                 Payment.AmountRest.Value = -Payment.AmountRest.Value
                 Ok = Payment.AddNew
             End If
-            If PayType <> GInvoicing.GDeclaration.EPaymentType.eWithdrawal And Ok Then
+            If PayType <> GInvoicing.GDeclaration.EPaymentType.EPTGuarantee And Ok Then
                 ' Existing links are removed first, so the saved links mirror the grid.
                 Ok = Payment.DeleteAllLinkInvoice
 
@@ -282,7 +282,7 @@ Friend Class mdiPayment
                 maxEncashAmount = Payment.Amount.Value
             End If
             ' A new payment gets the credit code for a withdrawal and the payment code otherwise.
-            Payment.Code.Value = IIf(PayType = GInvoicing.GDeclaration.EPaymentType.eWithdrawal, GInvoicingGIGlobal_definst.GI.IConfig.ICreditCode.Value, GInvoicingGIGlobal_definst.GI.IConfig.IPaymentCode.Value)
+            Payment.Code.Value = IIf(PayType = GInvoicing.GDeclaration.EPaymentType.EPTGuarantee, GInvoicingGIGlobal_definst.GI.IConfig.ICreditCode.Value, GInvoicingGIGlobal_definst.GI.IConfig.IPaymentCode.Value)
             GComboPT.BoundText = cc.DefaultPayment.Value
             Diff = 0
             ' Without a default payment type the currency falls back to the main currency.
@@ -292,14 +292,14 @@ Friend Class mdiPayment
             If withinvoice And (PaymentCur.Code.Value = GDataGDGlobal_definst.GD.MainCurrency.Code.Value) Then
                 mskAmount.ViewFormat = PaymentCur.GetFormatCurr
                 Amount.Value = Invoice.PaymentAmountRest.Value
-                If PayType = GInvoicing.GDeclaration.EPaymentType.eInvoiceExtract Then
+                If PayType = GInvoicing.GDeclaration.EPaymentType.EPTRefund Then
                     mskAmount.Text = -Amount.Value
                 Else
                     mskAmount.Text = Amount.Value
                 End If
             End If
             mskdate.Text = DServer.DateFormatString
-            If PayType = GInvoicing.GDeclaration.EPaymentType.eInvoiceExtract Then
+            If PayType = GInvoicing.GDeclaration.EPaymentType.EPTRefund Then
                 lblAmountMainCur.Text = GDataGDGlobal_definst.GD.MainCurrency.FormatCurrency(-Amount.Value)
             Else
                 lblAmountMainCur.Text = GDataGDGlobal_definst.GD.MainCurrency.FormatCurrency(Amount.Value)
@@ -313,7 +313,7 @@ Friend Class mdiPayment
             mskdate.Text = Payment.PaymentDate.DateFormatString
             mskRef.Text = Payment.ExternalRef.Value
             mskComment.Text = Payment.Comment.Value
-            If PayType = GInvoicing.GDeclaration.EPaymentType.eInvoiceExtract Then
+            If PayType = GInvoicing.GDeclaration.EPaymentType.EPTRefund Then
                 mskAmount.Text = -Payment.PayAmount.Value
                 Amount.Value = Payment.Amount.Value
                 lblAmountMainCur.Text = GDataGDGlobal_definst.GD.MainCurrency.FormatCurrency(-Amount.Value)
@@ -351,9 +351,9 @@ Friend Class mdiPayment
         Select Case PayType
             Case GInvoicing.GDeclaration.EPaymentType.EPTPayment
                 Me.Text = Me.Text & " - " & GInvoicingGIGlobal_definst.GI.MMessage.FindMessage(GInvoicing.EFile.EFInvoicing, GInvoicing.EInvoicingMessage.ETitlreNew)
-            Case GInvoicing.GDeclaration.EPaymentType.eInvoiceExtract
+            Case GInvoicing.GDeclaration.EPaymentType.EPTRefund
                 Me.Text = Me.Text & " - " & GInvoicingGIGlobal_definst.GI.MMessage.FindMessage(GInvoicing.EFile.EFInvoicing, GInvoicing.EInvoicingMessage.ETitreExtract)
-            Case GInvoicing.GDeclaration.EPaymentType.eWithdrawal
+            Case GInvoicing.GDeclaration.EPaymentType.EPTGuarantee
                 Me.Text = Me.Text & " - " & GInvoicingGIGlobal_definst.GI.MMessage.FindMessage(GInvoicing.EFile.EFInvoicing, GInvoicing.EInvoicingMessage.EtitleCredit)
         End Select
         If Create = False Then Me.Text = Me.Text & " " & Payment.Code.Value & " / " & cc.Name.Value
@@ -365,9 +365,9 @@ Friend Class mdiPayment
         Select Case PayType
             Case GInvoicing.GDeclaration.EPaymentType.EPTPayment
                 lblAmount.Text = GGlobal.MMessage.FindMessage(GInvoicing.EFile.EPayment, ELabel.ElblAmount)
-            Case GInvoicing.GDeclaration.EPaymentType.eInvoiceExtract
+            Case GInvoicing.GDeclaration.EPaymentType.EPTRefund
                 lblAmount.Text = GGlobal.MMessage.FindMessage(GInvoicing.EFile.EPayment, ELabel.ElblRepay)
-            Case GInvoicing.GDeclaration.EPaymentType.eWithdrawal
+            Case GInvoicing.GDeclaration.EPaymentType.EPTGuarantee
                 lblAmount.Text = GGlobal.MMessage.FindMessage(GInvoicing.EFile.EPayment, ELabel.ElblGuarantee)
         End Select
         lblAmountRest.Text = GGlobal.MMessage.FindMessage(GInvoicing.EFile.EPayment, ELabel.ElblAmountrest)
@@ -411,12 +411,12 @@ Friend Class mdiPayment
 
         ' A withdrawal has no invoice allocation, so the allocation button, the grid and the check
         ' and allocation columns are disabled or hidden.
-        cmdRepart.Enabled = PayType <> GInvoicing.GDeclaration.EPaymentType.eWithdrawal
-        List.Enabled = PayType <> GInvoicing.GDeclaration.EPaymentType.eWithdrawal
-        lblAmountRest.Visible = PayType <> GInvoicing.GDeclaration.EPaymentType.eWithdrawal
-        lblVAmountRest.Visible = PayType <> GInvoicing.GDeclaration.EPaymentType.eWithdrawal
-        List.Splits.Item(0).DisplayColumns(0).Visible = PayType <> GInvoicing.GDeclaration.EPaymentType.eWithdrawal
-        List.Splits.Item(0).DisplayColumns(7).Visible = PayType <> GInvoicing.GDeclaration.EPaymentType.eWithdrawal
+        cmdRepart.Enabled = PayType <> GInvoicing.GDeclaration.EPaymentType.EPTGuarantee
+        List.Enabled = PayType <> GInvoicing.GDeclaration.EPaymentType.EPTGuarantee
+        lblAmountRest.Visible = PayType <> GInvoicing.GDeclaration.EPaymentType.EPTGuarantee
+        lblVAmountRest.Visible = PayType <> GInvoicing.GDeclaration.EPaymentType.EPTGuarantee
+        List.Splits.Item(0).DisplayColumns(0).Visible = PayType <> GInvoicing.GDeclaration.EPaymentType.EPTGuarantee
+        List.Splits.Item(0).DisplayColumns(7).Visible = PayType <> GInvoicing.GDeclaration.EPaymentType.EPTGuarantee
 
 
         ' Conversion controls apply only to a currency other than the main one.
@@ -598,7 +598,7 @@ Friend Class mdiPayment
         Value = CDbl(mskAmount.Text)
 
         ' Extract amounts are typed positive and handled negated from here on.
-        If PayType = GInvoicing.GDeclaration.EPaymentType.eInvoiceExtract Then
+        If PayType = GInvoicing.GDeclaration.EPaymentType.EPTRefund Then
             Value = -Value
         End If
         If PaymentCur.Code.Value <> GDataGDGlobal_definst.GD.MainCurrency.Code.Value Then

@@ -89,7 +89,7 @@ Friend Class mdiRideContract
 		' la facture
 		NewInvoice = New frmNewInvoice
 		Cust.Value = ContractFollowUp.ContractCustomer.Code.Value
-		NewInvoice.CType_Renamed = GData.GDeclaration.EContractCUType.PersonCustomer
+		NewInvoice.CType_Renamed = GData.GDeclaration.EContractCUType.RIDE
 		NewInvoice.Custs.Add(Cust, Nothing, Nothing, Nothing)
 		NewInvoice.ShowDialog()
 		' The window closes after the invoice dialog unless NewInvoice.cal is set.
@@ -399,7 +399,7 @@ Friend Class mdiRideContract
 		If AuMoinsUn Then
 			Sql = "SELECT " & "count(*) as NBR"
 			Sql = Sql & " FROM " & "Invoice "
-			Sql = Sql & " WHERE (" & "Status" & "=" & EInvoiceStatus.AValidated & ")"
+			Sql = Sql & " WHERE (" & "Status" & "=" & GInvoicing.GDeclaration.EInvoiceStatus.EISControl & ")"
 			Sql = Sql & " AND " & "ContractCustomer_CompanyCode " & GGlobal.UI.Company.Code.VBtoSQLEgal
 			Sql = Sql & " AND " & "ContractCustomer_Code " & CCCode.VBtoSQLEgal
 			OK = UpgradeSupport.GInvoicingGIGlobal_definst.GI.ExecuteQueryWithResult(Sql, Rd2, NBR2)

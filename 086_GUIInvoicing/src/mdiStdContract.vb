@@ -88,7 +88,7 @@ Friend Class mdiStdContract
 
         cust.Value = ContractFollowUp.ContractCustomer.Code.Value
 
-        X.CType_Renamed = GData.GDeclaration.EContractCUType.Customer
+        X.CType_Renamed = GData.GDeclaration.EContractCUType.GCTStandard
         ' The new invoice form receives the contract customer of this follow-up as its only
         ' customer.
         X.Custs.Add(cust, Nothing, Nothing, Nothing)
@@ -343,7 +343,7 @@ Friend Class mdiStdContract
 
             SQL = "SELECT count(*) as NBR"
             SQL = SQL & " FROM Invoice"
-            SQL = SQL & " WHERE (Status=" & EInvoiceStatus.Active & ")"
+            SQL = SQL & " WHERE (Status=" & GInvoicing.GDeclaration.EInvoiceStatus.EISControl & ")"
             SQL = SQL & " AND ContractCustomer_CompanyCode" & UI.Company.Code.VBtoSQLEgal
             SQL = SQL & " AND ContractCustomer_Code" & CCCode.VBtoSQLEgal
 

@@ -297,6 +297,10 @@ Public Class GBDate
     Public Function IsToday() As Boolean
         Return mvarValue.Date = Today
     End Function
+    ''' <summary>The day alone, at midnight.</summary>
+    Public Function StartOfDay() As Date
+        Return mvarValue.Date
+    End Function
 
     ''' <summary>The last day of the value's month.</summary>
     Public Function EndOfMonth() As GBDate

@@ -106,6 +106,11 @@ Public Class GCollectionGBString
     Inherits GGenericCollection(Of GBString)
 End Class
 
+''' <summary>Typed numbers, keyed by a code.</summary>
+Public Class GCollectionGBDouble
+    Inherits GGenericCollection(Of GBDouble)
+End Class
+
 ''' <summary>An object's key: its code within its company.</summary>
 Public Class GCodeAndCompany
     Public Property CompanyCode() As String = ""

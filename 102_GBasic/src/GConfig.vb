@@ -142,6 +142,12 @@ Public Class GConfig
         ReadInteger = ReadLong(Section, Key, [Default], v)
         Value = CInt(v)
     End Function
+    ''' <summary>A setting kept as the number of an enumeration (or of another whole-number type).</summary>
+    Public Function ReadLong(Of T As Structure)(ByVal Section As String, ByVal Key As String, ByVal [Default] As Long, ByRef Value As T) As Boolean
+        Dim v As Long
+        ReadLong = ReadLong(Section, Key, [Default], v)
+        Value = CType(If(GetType(T).IsEnum, [Enum].ToObject(GetType(T), v), Convert.ChangeType(v, GetType(T))), T)
+    End Function
     Public Function ReadInteger(ByVal Section As String, ByVal Key As String, ByVal [Default] As Integer, ByRef Value As Short) As Boolean
         Dim v As Long
         ReadInteger = ReadLong(Section, Key, [Default], v)

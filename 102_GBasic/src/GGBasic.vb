@@ -319,6 +319,11 @@ Public Module GBasicGlobal
             Return GBGlobal.Instance
         End Get
     End Property
+    ''' <summary>The image stored as bytes by GB.ImageToBytes (Nothing for no bytes).</summary>
+    Public Function StreamToImage(ByVal Bytes As Byte()) As Drawing.Image
+        If Bytes Is Nothing OrElse Bytes.Length = 0 Then Return Nothing
+        Return Drawing.Image.FromStream(New IO.MemoryStream(Bytes))
+    End Function
 End Module
 
 ''' <summary>

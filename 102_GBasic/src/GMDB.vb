@@ -146,7 +146,7 @@ Public Class GMDB
     Private Function NewCommand(ByVal Query As String) As OdbcCommand
         ' The Jet SQL sent to an Access database goes to its SQLite file in SQLite's words.
         If mvarSQLite Then Query = DAO.JetSql.Translate(Query)
-        If mvarPostgreSQL Then Query = UnionOrderBy(QuotedNames(DateDiffUnit(TopAsLimit(Query))))
+        If mvarPostgreSQL Then Query = NationalTypes(UpdateSetNames(UnionOrderBy(QuotedNames(DateDiffUnit(TopAsLimit(Query))))))
         Dim cmd As New OdbcCommand(Query, mvarConnection)
         cmd.Transaction = mvarTransaction
         Return cmd
@@ -160,6 +160,24 @@ Public Class GMDB
         Dim at As Integer = If(Query Is Nothing, -1, Query.LastIndexOf(" ORDER BY ", StringComparison.OrdinalIgnoreCase))
         If at < 0 OrElse Query.IndexOf(" UNION ", StringComparison.OrdinalIgnoreCase) < 0 OrElse Query.IndexOf(")"c, at) >= 0 Then Return Query
         Return Query.Substring(0, at) & Text.RegularExpressions.Regex.Replace(Query.Substring(at), "\b[A-Za-z_]\w*\.([A-Za-z_]\w*)", "$1")
+    End Function
+
+    ''' <summary>SQL Server's Unicode column types of a CREATE or ALTER TABLE (nchar, nvarchar) as PostgreSQL's (char, varchar: its text is Unicode).</summary>
+    Private Shared Function NationalTypes(ByVal Query As String) As String
+        If Query Is Nothing OrElse Not Text.RegularExpressions.Regex.IsMatch(Query, "^\s*(CREATE|ALTER)\s+TABLE\s", Text.RegularExpressions.RegexOptions.IgnoreCase) Then Return Query
+        Return Text.RegularExpressions.Regex.Replace(Query, "\bn(char|varchar)\b", "$1", Text.RegularExpressions.RegexOptions.IgnoreCase)
+    End Function
+
+    ''' <summary>
+    ''' The columns an UPDATE sets named with their table (UPDATE Invoice SET Invoice.Rest=...), as SQL
+    ''' Server takes them, as PostgreSQL takes them: by their own name (SET Rest=...).
+    ''' </summary>
+    Private Shared Function UpdateSetNames(ByVal Query As String) As String
+        Dim m As Text.RegularExpressions.Match = If(Query Is Nothing, Nothing, Text.RegularExpressions.Regex.Match(Query, "^\s*UPDATE\s+(\w+)\s+SET\s", Text.RegularExpressions.RegexOptions.IgnoreCase))
+        If m Is Nothing OrElse Not m.Success Then Return Query
+        Dim tail As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(Query.Substring(m.Length), "\s(FROM|WHERE)\s", Text.RegularExpressions.RegexOptions.IgnoreCase)
+        Dim setEnd As Integer = If(tail.Success, m.Length + tail.Index, Query.Length)
+        Return Query.Substring(0, m.Length) & Text.RegularExpressions.Regex.Replace(Query.Substring(m.Length, setEnd - m.Length), "(^\s*|,\s*)" & m.Groups(1).Value & "\.(\w+\s*=)", "$1$2", Text.RegularExpressions.RegexOptions.IgnoreCase) & Query.Substring(setEnd)
     End Function
 
     ''' <summary>SQL Server's DATEDIFF(minute, a, b) as the stand-in's datediff('minute', a, b) (stubs/sqlserver).</summary>

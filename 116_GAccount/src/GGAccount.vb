@@ -96,6 +96,11 @@ Public Class GGAccount
         Dim nbr As Integer
         Return ExecuteQueryWithResult(Query, Result, nbr)
     End Function
+    ''' <summary>A query whose ? marks take Values, in order.</summary>
+    Public Function ExecuteParameterQueryWithResult(ByVal Query As String, ByRef Result As GMDBResultSet, ByVal ParamArray Values() As Object) As Boolean
+        Dim db As GMDB = Base("ExecuteParameterQueryWithResult")
+        Return db IsNot Nothing AndAlso db.ExecuteParameterQueryWithResult(Query, Result, Values)
+    End Function
     Public Function BeginTransaction() As Boolean
         Dim db As GMDB = Base("BeginTransaction")
         Return db IsNot Nothing AndAlso db.BeginTransaction()
