@@ -74,7 +74,7 @@ Public Class GDataTests
         Assert.True(Login("ADMIN", "ADMIN", company, cashier), GD.Error.ToString())
         Assert.Equal("Société", company.Name.Value)
         Assert.True(cashier.Allow("SRental"))
-        Assert.False(cashier.Allow("SFBlockContract"))
+        Assert.False(cashier.Allow("SGDAdvertUpd"))
         ' The company runs with the dongle; frmConnect lets its administrator through without it.
         Assert.True(company.WithDongle.Value)
         Assert.True(cashier.IsAdmin())

@@ -173,9 +173,10 @@ Public Class GUIInvoicingTests
     Private Shared Sub AnswerAndWait(ByVal Button As Button, ByVal Customer As String, ByVal Expected As String)
         Click(Button)
         StockData.AnswerBox(Main)
+        ' Read on the program's thread: the program's connection is not used by two threads at once.
         Dim limit As Date = Now.AddSeconds(30)
-        Do Until String.Join(",", Invoices(Customer)) = Expected
-            If Now > limit Then Assert.Equal(Expected, String.Join(",", Invoices(Customer)))
+        Do Until String.Join(",", Main.Invoke(Function() Invoices(Customer))) = Expected
+            If Now > limit Then Assert.Equal(Expected, String.Join(",", Main.Invoke(Function() Invoices(Customer))))
             Threading.Thread.Sleep(200)
         Loop
     End Sub
