@@ -19,8 +19,17 @@ Public Class GUIInvoicingTests
             If Main.Closed Then Return
             CloseDialogs()
             Main.Form.BeginInvoke(New Action(AddressOf Main.Form.Close))
-            StockData.AnswerBox(Main)
-            StockData.WaitHostClosed(Main)
+            ' Yes to the question asked before it closes, if it asks.
+            Dim limit As Date = Now.AddSeconds(20)
+            Do Until Main.Closed OrElse Now > limit
+                Try
+                    Dim box As Form = Main.Invoke(Function() Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm" AndAlso f.Visible))
+                    If box IsNot Nothing Then Main.Invoke(Sub() box.Controls.OfType(Of Button)().First().PerformClick())
+                Catch ex As InvalidOperationException
+                End Try
+                Threading.Thread.Sleep(100)
+            Loop
+            ' The test process ends with it if it is still open.
         End Sub
     End Class
 
@@ -80,7 +89,7 @@ Public Class GUIInvoicingTests
     ''' <summary>Closes the windows a test left open over the main window (answering what they ask).</summary>
     Private Shared Sub CloseDialogs()
         For i As Integer = 1 To 10
-            Dim open As Form = Main.Invoke(Function() Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f IsNot Main.Form))
+            Dim open As Form = Main.Invoke(Function() Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f IsNot Main.Form AndAlso f.Visible))
             If open Is Nothing Then Return
             If open.GetType().Name = "MessageBoxForm" Then
                 StockData.AnswerBox(Main)
