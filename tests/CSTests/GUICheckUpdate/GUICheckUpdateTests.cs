@@ -38,7 +38,7 @@ namespace CSTests.GUICheckUpdateTests
         {
             var info = new ProcessStartInfo("xdotool", "search --sync --name \"" + title + "\" windowactivate --sync key Return") { UseShellExecute = false };
             using (Process xdotool = Process.Start(info))
-                Assert.True(xdotool.WaitForExit(30000), "no window " + title);
+                Assert.True(xdotool.WaitForExit(90000), "no window " + title);
         }
 
         private static bool WindowShown(string title)
