@@ -33,17 +33,20 @@ namespace CSTests.GUICheckUpdateTests
             Process.Start("chmod", "+x " + file).WaitForExit();
         }
 
-        /// <summary>Presses Enter in the window whose title holds title (its default button).</summary>
+        /// <summary>
+        /// Presses Enter in the window whose title holds title (its default button). The key is sent to
+        /// the window: a key held down on a slow machine repeats into the window that opens next.
+        /// </summary>
         private static void PressEnter(string title)
         {
-            var info = new ProcessStartInfo("xdotool", "search --sync --name \"" + title + "\" windowactivate --sync key Return") { UseShellExecute = false };
+            var info = new ProcessStartInfo("xdotool", "search --sync --onlyvisible --name \"" + title + "\" key --window %1 Return") { UseShellExecute = false };
             using (Process xdotool = Process.Start(info))
-                Assert.True(xdotool.WaitForExit(90000), "no window " + title);
+                Assert.True(xdotool.WaitForExit(30000), "no window " + title);
         }
 
         private static bool WindowShown(string title)
         {
-            using (Process xdotool = Process.Start(new ProcessStartInfo("xdotool", "search --name \"" + title + "\"") { UseShellExecute = false, RedirectStandardOutput = true }))
+            using (Process xdotool = Process.Start(new ProcessStartInfo("xdotool", "search --onlyvisible --name \"" + title + "\"") { UseShellExecute = false, RedirectStandardOutput = true }))
             {
                 xdotool.StandardOutput.ReadToEnd();
                 xdotool.WaitForExit();
