@@ -1,12 +1,14 @@
 ''' <summary>
-''' The IER 411's test dialog for the printer ObjPr: prints one of the nine harlequin backgrounds
-''' stored in the printer (^?01 to ^?09) on a ticket, or sends a file as it is, through the
-''' driver's open port. Its texts are the driver's messages (domain EConfigTest, codes EGIER411CFG).
+''' The IER printers' test dialog (this file serves the IER 411 and, linked, the IER 512) for the
+''' printer ObjPr: prints one of the nine harlequin backgrounds stored in the printer (^?01 to ^?09)
+''' on a ticket, or sends a file as it is, through the driver's open port. Its texts are the
+''' driver's messages (domain EConfigTest); GIERDriver, EGIERDomain and EGIERCFG are the driver's
+''' own class and message enums, named by each project's imports.
 ''' </summary>
 Friend Class frmConfigureAndTest
     Inherits Form
 
-    Friend ObjPr As GGIER411
+    Friend ObjPr As GIERDriver
 
     Friend WithEvents frmTest As New GroupBox With {.Location = New Drawing.Point(8, 8), .Size = New Drawing.Size(300, 60)}
     Friend WithEvents cmbTest As New ComboBox With {.Location = New Drawing.Point(8, 24), .Width = 180, .DropDownStyle = ComboBoxStyle.DropDownList}
@@ -25,19 +27,19 @@ Friend Class frmConfigureAndTest
         CancelButton = cmdQuit
     End Sub
 
-    Private Function Message(ByVal Code As EGIER411CFG) As String
-        Return MMessage.FindMessage(EGIER411Domain.EConfigTest, Code)
+    Private Function Message(ByVal Code As EGIERCFG) As String
+        Return MMessage.FindMessage(EGIERDomain.EConfigTest, Code)
     End Function
 
     Private Sub frmConfigureAndTest_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
-        Text = Message(EGIER411CFG.EGfrmCaption)
-        frmTest.Text = Message(EGIER411CFG.EGfrmTest)
-        cmdTest.Text = Message(EGIER411CFG.EGcmdTest)
-        cmdSendBinary.Text = Message(EGIER411CFG.EGcmdSendBinary)
-        cmdQuit.Text = Message(EGIER411CFG.EGcmdQuit)
+        Text = Message(EGIERCFG.EGfrmCaption)
+        frmTest.Text = Message(EGIERCFG.EGfrmTest)
+        cmdTest.Text = Message(EGIERCFG.EGcmdTest)
+        cmdSendBinary.Text = Message(EGIERCFG.EGcmdSendBinary)
+        cmdQuit.Text = Message(EGIERCFG.EGcmdQuit)
         ' Item n prints the harlequin n + 1.
-        For i As Integer = EGIER411CFG.EGArlequin1 To EGIER411CFG.EGArlequin9
-            cmbTest.Items.Add(Message(CType(i, EGIER411CFG)))
+        For i As Integer = EGIERCFG.EGArlequin1 To EGIERCFG.EGArlequin9
+            cmbTest.Items.Add(Message(CType(i, EGIERCFG)))
         Next
         cmbTest.SelectedIndex = 0
     End Sub
@@ -45,7 +47,7 @@ Friend Class frmConfigureAndTest
     ''' <summary>A ticket with the background chosen, cut as the printer's tickets are (not when Cut is -1).</summary>
     Private Sub cmdTest_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdTest.Click
         Dim st As String = "^K" & If(ObjPr.Printer.cut = -1, "1", "0") & "^?" & (cmbTest.SelectedIndex + 1).ToString("00")
-        ObjPr.Send(ControlChars.Stx & st & "^," & ControlChars.Etx)
+        ObjPr.Send(Chr(2) & st & "^," & Chr(3))
     End Sub
 
     Private Sub cmdSendBinary_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdSendBinary.Click

@@ -38,10 +38,7 @@ Public Class BedDayContractTests
         ContractLauncher.WaitFor(Function() list.Visible)
         Assert.Equal({"1"}, ContractLauncher.Rows(component, "SELECT SixDays FROM Contract WHERE Code='TJ1'"))
 
-        ContractLauncher.ClickOn(list, "TJ1", list.cmdDelete)
-        MessageBoxes.Answer("Yes")
-        ContractLauncher.WaitFor(Function() Not ContractLauncher.Listed(list).Contains("TJ1"))
-        Assert.Empty(ContractLauncher.Rows(component, "SELECT Code FROM Contract WHERE Code='TJ1'"))
+        ContractLauncher.DeleteContract(list, component, "TJ1")
         ContractLauncher.Click(list, list.cmdClose)
     End Sub
 

@@ -22,26 +22,7 @@ Public NotInheritable Class PlugInSite
         Dim GB As GGBasic = New GBGlobal().GB
         Assert.True(GB.Init(True), GB.Error.ToString())
         ForgetComponents()
-        GUICard.GGlobal.UI = New GUICard.GGUICard()
-        Assert.True(GUICard.GGlobal.UI.Init(), GB.Error.ToString())
-        Using connect As New FormHost(Function() New GUICard.frmConnect())
-            Dim f As GUICard.frmConnect = CType(connect.Form, GUICard.frmConnect)
-            connect.Invoke(Sub()
-                               f.GComboExp.Text = "1"
-                               f.mskUserCode.Text = "ADMIN"
-                               f.mskPassword.Text = "ADMIN"
-                               f.cmdOK.PerformClick()
-                           End Sub)
-            Dim limit As Date = Now.AddSeconds(30)
-            Do Until connect.Closed OrElse f.IsDisposed OrElse Not f.Visible OrElse Now > limit
-                Threading.Thread.Sleep(100)
-            Loop
-            Assert.Equal(DialogResult.OK, f.DialogResult)
-        End Using
-        Main = New FormHost(Function()
-                                GUICard.GGlobal.MDIMainWindow = New GUICard.frmCard()
-                                Return GUICard.GGlobal.MDIMainWindow
-                            End Function)
+        Main = CardSite.StartGUICard()
     End Sub
 
     ''' <summary>
@@ -176,15 +157,7 @@ Public NotInheritable Class PlugInSite
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Main.Form.BeginInvoke(New Action(AddressOf Main.Form.Close))
-        Dim box As Form = Nothing
-        Dim limit As Date = Now.AddSeconds(20)
-        Do While box Is Nothing AndAlso Now < limit AndAlso Not Main.Closed
-            Threading.Thread.Sleep(100)
-            box = Main.Invoke(Function() Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm" AndAlso FormHost.Shown(f)))
-        Loop
-        If box IsNot Nothing Then Main.Invoke(Sub() box.Controls.OfType(Of Button)().First().PerformClick())
-        Main.Dispose()
+        CardSite.CloseGUICard(Main)
         Clean()
         ForgetComponents()
     End Sub

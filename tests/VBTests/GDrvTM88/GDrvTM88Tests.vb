@@ -48,10 +48,7 @@ Public Class GDrvTM88Tests
         Answers = Function(received) If(received.EndsWith(DLE_EOT & ChrW(4)), ChrW(&H72), Nothing)
         Dim r As GRequest = NewRequest(1, New GRField With {.FieldType = EFieldType.Text, .Info = "ALICE", .XPos = 10, .YPos = 5, .XDim = 1, .YDim = 1})
 
-        Assert.False(Print(r))
-
-        Assert.Equal(ERequestStatus.DeviceError, r.Status)
-        Assert.Equal(0, r.NumberOfPrinted)
+        AssertNotPrinted(r, ERequestStatus.DeviceError)
         Assert.Equal(ESC & "@" & DLE_EOT & ChrW(4), Pty.Text())
     End Sub
 

@@ -48,7 +48,7 @@ Public Class GIER411Tests
         Assert.True(Print(r), GDev.Error.ToString())
 
         Assert.NotEqual("", r.BarcodeData)
-        Dim readable As String = String.Join(" ", Enumerable.Range(0, (r.BarcodeData.Length + 3) \ 4).Select(Function(i) r.BarcodeData.Substring(i * 4, Math.Min(4, r.BarcodeData.Length - i * 4))))
+        Dim readable As String = InFours(r.BarcodeData)
         ' The interleaved 2 of 5 barcode left to right, its text 3 mm before it.
         Assert.Equal({ChrW(2) & "^K0" & "^T005^J03^E0202ALICE" & vbCrLf &
                       "^T009^J13^D05ND" & r.BarcodeData & "^G" & vbCrLf &
@@ -62,10 +62,7 @@ Public Class GIER411Tests
         Answers = Function(received) If(received.EndsWith(ChrW(5)), ChrW(&H42), Nothing)
         Dim r As GRequest = NewRequest(1, New GRField With {.FieldType = EFieldType.Text, .Info = "ALICE", .XPos = 10, .YPos = 5})
 
-        Assert.False(Print(r))
-
-        Assert.Equal(ERequestStatus.NoPaper, r.Status)
-        Assert.Equal(0, r.NumberOfPrinted)
+        AssertNotPrinted(r, ERequestStatus.NoPaper)
         Assert.Empty(Frames(ChrW(2), ChrW(3)))
     End Sub
 
@@ -73,12 +70,7 @@ Public Class GIER411Tests
     Public Sub ConfigureAndTest_PrintsTheHarlequinChosen()
         Configure(EPrinterType.IER411, "COM11,9600,n,8,1", "GIER411.ini")
 
-        ConfigureAndTest(Of GIER411.frmConfigureAndTest)(
-            Sub(form)
-                Assert.Equal("Arlequin 5", form.cmbTest.Items(4))
-                form.cmbTest.SelectedIndex = 4
-                form.cmdTest.PerformClick()
-            End Sub)
+        ConfigureAndTest(Of GIER411.frmConfigureAndTest)(Sub(form) TestHarlequin5(form.cmbTest, form.cmdTest))
 
         Pty.WaitFor(ChrW(2) & "^K0^?05^," & ChrW(3))
     End Sub

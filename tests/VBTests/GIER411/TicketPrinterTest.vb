@@ -87,6 +87,19 @@ Public MustInherit Class TicketPrinterTest
         Return Request.WaitingStatus("Ticket", "Tickets", 1)
     End Function
 
+    ''' <summary>Queues the request as Print does and checks that it failed with Status, no copy printed.</summary>
+    Protected Sub AssertNotPrinted(ByVal Request As GRequest, ByVal Status As ERequestStatus)
+        Assert.False(Print(Request))
+
+        Assert.Equal(Status, Request.Status)
+        Assert.Equal(0, Request.NumberOfPrinted)
+    End Sub
+
+    ''' <summary>The digits of a barcode in groups of four, as its readable text prints them.</summary>
+    Protected Shared Function InFours(ByVal Digits As String) As String
+        Return String.Join(" ", Enumerable.Range(0, (Digits.Length + 3) \ 4).Select(Function(i) Digits.Substring(i * 4, Math.Min(4, Digits.Length - i * 4))))
+    End Function
+
     ''' <summary>
     ''' Opens printer 1's configure-and-test window as the device settings do (its driver from
     ''' GDriverFactory, then ConfigureAndTest), runs Test on it once it shows, and closes it.
@@ -124,6 +137,13 @@ Public MustInherit Class TicketPrinterTest
         Finally
             printer.PrinterDriver.Dispose()
         End Try
+    End Sub
+
+    ''' <summary>In the IER printers' test window: the fifth harlequin ("Arlequin 5") is chosen and Test clicked.</summary>
+    Protected Shared Sub TestHarlequin5(ByVal List As ComboBox, ByVal Test As Button)
+        Assert.Equal("Arlequin 5", List.Items(4))
+        List.SelectedIndex = 4
+        Test.PerformClick()
     End Sub
 
     ''' <summary>

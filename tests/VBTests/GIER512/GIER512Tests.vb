@@ -45,7 +45,7 @@ Public Class GIER512Tests
         Assert.True(Print(r), GDev.Error.ToString())
 
         Assert.NotEqual("", r.BarcodeData)
-        Dim readable As String = String.Join(" ", Enumerable.Range(0, (r.BarcodeData.Length + 3) \ 4).Select(Function(i) r.BarcodeData.Substring(i * 4, Math.Min(4, r.BarcodeData.Length - i * 4))))
+        Dim readable As String = InFours(r.BarcodeData)
         ' The interleaved 2 of 5 barcode left to right, its text 3 mm before it.
         Assert.Equal({ChrW(2) & "^K0" & "^t0080^j040^e0404ALICE" & vbCrLf &
                       "^t0160^j240^D10NB" & r.BarcodeData & "^G" & vbCrLf &
@@ -59,10 +59,7 @@ Public Class GIER512Tests
         Answers = Function(received) If(received.EndsWith(ChrW(5)), ChrW(&H22), Nothing)
         Dim r As GRequest = NewRequest(1, New GRField With {.FieldType = EFieldType.Text, .Info = "ALICE", .XPos = 10, .YPos = 5})
 
-        Assert.False(Print(r))
-
-        Assert.Equal(ERequestStatus.DoorOpen, r.Status)
-        Assert.Equal(0, r.NumberOfPrinted)
+        AssertNotPrinted(r, ERequestStatus.DoorOpen)
         Assert.Empty(Frames(ChrW(2), ChrW(3)))
     End Sub
 
@@ -70,12 +67,7 @@ Public Class GIER512Tests
     Public Sub ConfigureAndTest_PrintsTheHarlequinChosen()
         Configure(EPrinterType.IER512, "COM12,9600,n,8,1", "GIER512.ini")
 
-        ConfigureAndTest(Of GIER512.frmConfigureAndTest)(
-            Sub(form)
-                Assert.Equal("Arlequin 5", form.cmbTest.Items(4))
-                form.cmbTest.SelectedIndex = 4
-                form.cmdTest.PerformClick()
-            End Sub)
+        ConfigureAndTest(Of GIER512.frmConfigureAndTest)(Sub(form) TestHarlequin5(form.cmbTest, form.cmdTest))
 
         Pty.WaitFor(ChrW(2) & "^K0^?05^," & ChrW(3))
     End Sub

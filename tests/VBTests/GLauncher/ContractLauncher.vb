@@ -80,6 +80,14 @@ Public NotInheritable Class ContractLauncher
         Main.Invoke(Sub() List.lstContract.SelectedIndex = Array.IndexOf(Listed(List), Code))
     End Sub
 
+    ''' <summary>Deletes the contract Code from the list as a user does (Delete, Yes) and checks its row is gone from the component's database.</summary>
+    Public Shared Sub DeleteContract(ByVal List As frmContractList, ByVal Component As GData.GAbstractSYSALIXComponent, ByVal Code As String)
+        ClickOn(List, Code, List.cmdDelete)
+        MessageBoxes.Answer("Yes")
+        WaitFor(Function() Not Listed(List).Contains(Code))
+        Assert.Empty(Rows(Component, "SELECT Code FROM Contract WHERE Code='" & Code & "'"))
+    End Sub
+
     ''' <summary>Selects the entry of the list box whose code is Code.</summary>
     Public Shared Sub SelectItem(ByVal Box As ListBox, ByVal Code As String)
         For i As Integer = 0 To Box.Items.Count - 1
@@ -120,6 +128,21 @@ Public NotInheritable Class ContractLauncher
         Loop
         viewer.BeginInvoke(New Action(AddressOf viewer.Close))
         Return IO.File.ReadAllText(IO.Directory.GetFiles(folder)(0))
+    End Function
+
+    ''' <summary>
+    ''' Starts the launcher on ModuleName, whose component's database gets the contract Code, Label
+    ''' for the time of the print, prints the list (Print) and closes it; returns what was printed.
+    ''' </summary>
+    Public Shared Function PrintedListWith(ByVal ModuleName As String, ByVal Component As Func(Of GData.GAbstractSYSALIXComponent), ByVal Code As String, ByVal Label As String) As String
+        Dim list As frmContractList = Start(ModuleName)
+        Dim db As GData.GAbstractSYSALIXComponent = Component()
+        db.ExecuteQuery("DELETE FROM Contract WHERE Code='" & Code & "'")
+        db.ExecuteQuery("INSERT INTO Contract (CompanyCode, Code, Label, InsertDate, UpdateDate) VALUES ('1','" & Code & "','" & Label & "',CURRENT_TIMESTAMP,CURRENT_TIMESTAMP)")
+        Dim printed As String = PrintedList(list)
+        db.ExecuteQuery("DELETE FROM Contract WHERE Code='" & Code & "'")
+        Click(list, list.cmdClose)
+        Return printed
     End Function
 
     ''' <summary>Runs SQL on the general database (the test's own reference rows).</summary>

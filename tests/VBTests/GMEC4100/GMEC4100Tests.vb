@@ -54,10 +54,7 @@ Public Class GMEC4100Tests
         Answers = Function(received) If(received.EndsWith(ENQ), ChrW(25), Nothing)
         Dim r As GRequest = NewRequest(1, New GRField With {.FieldType = EFieldType.Text, .Info = "ALICE", .XPos = 10, .YPos = 5})
 
-        Assert.False(Print(r))
-
-        Assert.Equal(ERequestStatus.CutError, r.Status)
-        Assert.Equal(0, r.NumberOfPrinted)
+        AssertNotPrinted(r, ERequestStatus.CutError)
         Assert.Equal(ENQ, Pty.Text())
     End Sub
 

@@ -96,10 +96,7 @@ Public Class GSD360Tests
         Dim r As GRequest = KeycardRequest()
         r.SerialNumberToCheck.Value = CHIP & "-12345"
 
-        Assert.False(Print(r))
-
-        Assert.Equal(ERequestStatus.DataCarrierMismatch, r.Status)
-        Assert.Equal(0, r.NumberOfPrinted)
+        AssertNotPrinted(r, ERequestStatus.DataCarrierMismatch)
         Dim sent As List(Of String) = Commands()
         Assert.DoesNotContain(sent, Function(s) s.StartsWith("WriteLayer") OrElse s.StartsWith("PrintTicket"))
         Assert.Equal("ExitTicket", sent.Last())

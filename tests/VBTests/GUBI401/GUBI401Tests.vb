@@ -49,7 +49,7 @@ Public Class GUBI401Tests
         Assert.True(Print(r), GDev.Error.ToString())
 
         Assert.NotEqual("", r.BarcodeData)
-        Dim readable As String = String.Join(" ", Enumerable.Range(0, (r.BarcodeData.Length + 3) \ 4).Select(Function(i) r.BarcodeData.Substring(i * 4, Math.Min(4, r.BarcodeData.Length - i * 4))))
+        Dim readable As String = InFours(r.BarcodeData)
         ' The interleaved 2 of 5 barcode left to right, its text 3 mm before it.
         Assert.Equal({"^[^%C=1^]", "^[^X10^Y20^T20101ALICE" &
                       "^X60^Y40^T10101^BINT2OF5,6,2,1,80,N," & r.BarcodeData &
@@ -62,10 +62,7 @@ Public Class GUBI401Tests
         Answers = Function(received) If(received.EndsWith(ENQ), ChrW(&HE), Nothing)
         Dim r As GRequest = NewRequest(1, New GRField With {.FieldType = EFieldType.Text, .Info = "ALICE", .XPos = 10, .YPos = 5})
 
-        Assert.False(Print(r))
-
-        Assert.Equal(ERequestStatus.PrinterError, r.Status)
-        Assert.Equal(0, r.NumberOfPrinted)
+        AssertNotPrinted(r, ERequestStatus.PrinterError)
         Assert.Empty(Frames("^[", "^]"))
     End Sub
 

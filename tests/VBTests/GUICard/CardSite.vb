@@ -39,8 +39,13 @@ Public NotInheritable Class CardSite
         Assert.True(GB.Init(True), GB.Error.ToString())
         Call New GDevice.GDevGlobal().GDev.LoadConfig()
 
+        Main = StartGUICard()
+    End Sub
+
+    ''' <summary>GUICard's start (GGUICard.Init), its login as ADMIN of company 1 and its main window.</summary>
+    Public Shared Function StartGUICard() As FormHost
         GUICard.GGlobal.UI = New GUICard.GGUICard()
-        Assert.True(GUICard.GGlobal.UI.Init(), GB.Error.ToString())
+        Assert.True(GUICard.GGlobal.UI.Init(), New GBGlobal().GB.Error.ToString())
         Using connect As New FormHost(Function() New GUICard.frmConnect())
             Dim f As GUICard.frmConnect = CType(connect.Form, GUICard.frmConnect)
             connect.Invoke(Sub()
@@ -50,15 +55,28 @@ Public NotInheritable Class CardSite
                                f.cmdOK.PerformClick()
                            End Sub)
             Dim limit As Date = Now.AddSeconds(60)
-            Do Until connect.Closed OrElse Now > limit
+            Do Until connect.Closed OrElse f.IsDisposed OrElse Not f.Visible OrElse Now > limit
                 Threading.Thread.Sleep(50)
             Loop
             Assert.Equal(DialogResult.OK, f.DialogResult)
         End Using
-        Main = New FormHost(Function()
+        Return New FormHost(Function()
                                 GUICard.GGlobal.MDIMainWindow = New GUICard.frmCard()
                                 Return GUICard.GGlobal.MDIMainWindow
                             End Function)
+    End Function
+
+    ''' <summary>Closes GUICard's main window, answering its question.</summary>
+    Public Shared Sub CloseGUICard(ByVal Main As FormHost)
+        Main.Form.BeginInvoke(New Action(AddressOf Main.Form.Close))
+        Dim box As Form = Nothing
+        Dim limit As Date = Now.AddSeconds(20)
+        Do While box Is Nothing AndAlso Now < limit AndAlso Not Main.Closed
+            Threading.Thread.Sleep(100)
+            box = Main.Invoke(Function() Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm" AndAlso FormHost.Shown(f)))
+        Loop
+        If box IsNot Nothing Then Main.Invoke(Sub() box.Controls.OfType(Of Button)().First().PerformClick())
+        Main.Dispose()
     End Sub
 
     Public Shared Sub Run(ByVal dsn As String, ByVal sql As String)
@@ -111,15 +129,7 @@ Public NotInheritable Class CardSite
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Main.Form.BeginInvoke(New Action(AddressOf Main.Form.Close))
-        Dim box As Form = Nothing
-        Dim limit As Date = Now.AddSeconds(20)
-        Do While box Is Nothing AndAlso Now < limit AndAlso Not Main.Closed
-            Threading.Thread.Sleep(100)
-            box = Main.Invoke(Function() Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm" AndAlso FormHost.Shown(f)))
-        Loop
-        If box IsNot Nothing Then Main.Invoke(Sub() box.Controls.OfType(Of Button)().First().PerformClick())
-        Main.Dispose()
+        CloseGUICard(Main)
         Clean()
         Microsoft.Win32.Registry.Users.DeleteSubKeyTree(".Default\Software\IXNOREL\Installation", False)
         Terminal.Dispose()

@@ -1,4 +1,3 @@
-Imports System.Globalization
 Imports GUIGArticle
 
 ''' <summary>
@@ -8,7 +7,6 @@ Imports GUIGArticle
 ''' </summary>
 <Collection("GData")>
 Public Class GUIGArticleTests
-    Private Shared ReadOnly French As CultureInfo = CultureInfo.GetCultureInfo("fr-FR")
     Private Shared ReadOnly Started As Boolean = Start()
 
     ''' <summary>What main does: GGUIGArticle.Init, then the login window, here for ADMIN of company 1.</summary>
@@ -44,27 +42,10 @@ Public Class GUIGArticleTests
     ''' question with Yes.
     ''' </summary>
     Private Shared Sub WithMenu(Of T As Form)(ByVal menu As Func(Of frmArticle, MenuItem), ByVal test As Action(Of FormHost, T))
-        Dim culture As CultureInfo = CultureInfo.DefaultThreadCurrentCulture
-        CultureInfo.DefaultThreadCurrentCulture = French
-        Try
-            Dim failures As New List(Of Exception)
-            Using host As New FormHost(Function()
-                                           AddHandler Application.ThreadException, Sub(sender, e) failures.Add(e.Exception)
-                                           frmArticle.DefInstance = New frmArticle()
-                                           Return frmArticle.DefInstance
-                                       End Function)
-                Dim item As MenuItem = menu(CType(host.Form, frmArticle))
-                host.Form.BeginInvoke(New Action(AddressOf item.PerformClick))
-                test(host, StockData.WaitForForm(Of T)(host))
-                StockData.WaitClosed(Of T)(host)
-                host.Form.BeginInvoke(New Action(AddressOf host.Form.Close))
-                StockData.AnswerBox(host)
-                StockData.WaitHostClosed(host)
-            End Using
-            If failures.Count > 0 Then Throw New AggregateException(failures)
-        Finally
-            CultureInfo.DefaultThreadCurrentCulture = culture
-        End Try
+        StockData.WithMenu(Function()
+                               frmArticle.DefInstance = New frmArticle()
+                               Return frmArticle.DefInstance
+                           End Function, menu, test)
     End Sub
 
     ''' <summary>The login copied the article types of the configured groups (GGArticle.ini [Articles] Groups) to the article database.</summary>
@@ -206,14 +187,6 @@ Public Class GUIGArticleTests
     ''' <summary>The program started as its users start it shows its login window.</summary>
     <Fact>
     Public Sub StartedAsAProgram_ShowsTheLoginWindow()
-        Dim existing() As String = StockData.Windows("TorvoZo.Logic 'Articles'$")
-        Using program As Process = StartProgram("GUIGArticle.exe", "")
-            Try
-                Assert.NotEqual("", StockData.NewWindow("TorvoZo.Logic 'Articles'$", existing))
-                Assert.False(program.HasExited)
-            Finally
-                If Not program.HasExited Then program.Kill()
-            End Try
-        End Using
+        ProgramRun.AssertShowsWindow("GUIGArticle.exe", "TorvoZo.Logic 'Articles'$")
     End Sub
 End Class

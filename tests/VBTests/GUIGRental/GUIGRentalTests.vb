@@ -117,14 +117,6 @@ Public Class GUIGRentalTests
     ''' <summary>The program started as its users start it shows its login window.</summary>
     <Fact>
     Public Sub StartedAsAProgram_ShowsTheLoginWindow()
-        Dim existing() As String = StockData.Windows("TorvoZo.Logic 'Location'$")
-        Using program As Process = ProgramRun.StartProgram("GUIGRental.exe", "")
-            Try
-                Assert.NotEqual("", StockData.NewWindow("TorvoZo.Logic 'Location'$", existing))
-                Assert.False(program.HasExited)
-            Finally
-                If Not program.HasExited Then program.Kill()
-            End Try
-        End Using
+        ProgramRun.AssertShowsWindow("GUIGRental.exe", "TorvoZo.Logic 'Location'$")
     End Sub
 End Class

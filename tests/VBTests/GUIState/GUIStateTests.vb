@@ -59,15 +59,7 @@ Public Class GUIStateTests
 
     <Fact>
     Public Sub StartedAsAProgram_OpensTheMainWindow()
-        Dim existing() As String = RembqTests.Windows("^Etats$")
-        Using program As Process = StartProgram("GUIState.exe", "")
-            Try
-                Assert.NotEqual("", RembqTests.NewWindow("^Etats$", existing))
-                Assert.False(program.HasExited)
-            Finally
-                If Not program.HasExited Then program.Kill()
-            End Try
-        End Using
+        ProgramRun.AssertShowsWindow("GUIState.exe", "^Etats$")
     End Sub
 
     ''' <summary>

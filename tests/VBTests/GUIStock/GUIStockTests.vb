@@ -1,4 +1,3 @@
-Imports System.Globalization
 Imports GUIStock
 
 ''' <summary>
@@ -8,7 +7,6 @@ Imports GUIStock
 ''' </summary>
 <Collection("GData")>
 Public Class GUIStockTests
-    Private Shared ReadOnly French As CultureInfo = CultureInfo.GetCultureInfo("fr-FR")
     Private Shared ReadOnly Started As Boolean = Start()
 
     ''' <summary>What main does: GGUIStock.Init, the login of frmConnect (ADMIN, on the central cash desk) and the company's stock configuration.</summary>
@@ -42,22 +40,7 @@ Public Class GUIStockTests
 
     ''' <summary>Runs the form as the menu opens it, in the suite's French culture.</summary>
     Private Shared Sub WithForm(Of T As Form)(ByVal create As Func(Of T), ByVal test As Action(Of FormHost, T))
-        Dim culture As CultureInfo = CultureInfo.DefaultThreadCurrentCulture
-        CultureInfo.DefaultThreadCurrentCulture = French
-        Try
-            Dim failures As New List(Of Exception)
-            Using host As New FormHost(Function()
-                                           AddHandler Application.ThreadException, Sub(sender, e)
-                                                                                                  failures.Add(e.Exception)
-                                                                                              End Sub
-                                           Return create()
-                                       End Function)
-                test(host, CType(host.Form, T))
-            End Using
-            If failures.Count > 0 Then Throw New AggregateException(failures)
-        Finally
-            CultureInfo.DefaultThreadCurrentCulture = culture
-        End Try
+        StockData.WithForm(create, test)
     End Sub
 
     ''' <summary>Menu Articles: a new article with one ticket is written with its ticket.</summary>
@@ -335,19 +318,10 @@ Public Class GUIStockTests
     ''' window its menu item opens; the main window is then closed, answering its question with Yes.
     ''' </summary>
     Private Shared Sub WithMenu(Of T As Form)(ByVal menu As Func(Of frmMain, MenuItem), ByVal test As Action(Of FormHost, T))
-        WithForm(Function()
-                     frmMain.DefInstance = Nothing
-                     Return frmMain.DefInstance
-                 End Function,
-                 Sub(host As FormHost, main As frmMain)
-                     Dim item As MenuItem = menu(main)
-                     host.Form.BeginInvoke(New Action(AddressOf item.PerformClick))
-                     test(host, StockData.WaitForForm(Of T)(host))
-                     StockData.WaitClosed(Of T)(host)
-                     host.Form.BeginInvoke(New Action(AddressOf host.Form.Close))
-                     StockData.AnswerBox(host)
-                     StockData.WaitHostClosed(host)
-                 End Sub)
+        StockData.WithMenu(Function()
+                               frmMain.DefInstance = Nothing
+                               Return frmMain.DefInstance
+                           End Function, menu, test)
     End Sub
 
     ''' <summary>
@@ -457,14 +431,6 @@ Public Class GUIStockTests
     ''' <summary>The program started as its users start it shows its login window.</summary>
     <Fact>
     Public Sub StartedAsAProgram_ShowsTheLoginWindow()
-        Dim existing() As String = StockData.Windows("TorvoZo.Logic 'Stock'$")
-        Using program As Process = StartProgram("GUIStock.exe", "")
-            Try
-                Assert.NotEqual("", StockData.NewWindow("TorvoZo.Logic 'Stock'$", existing))
-                Assert.False(program.HasExited)
-            Finally
-                If Not program.HasExited Then program.Kill()
-            End Try
-        End Using
+        ProgramRun.AssertShowsWindow("GUIStock.exe", "TorvoZo.Logic 'Stock'$")
     End Sub
 End Class

@@ -1,4 +1,5 @@
 Imports System.Data.Odbc
+Imports System.Globalization
 Imports System.IO
 
 ''' <summary>
@@ -6,6 +7,43 @@ Imports System.IO
 ''' DSN, the dialog a click opens (modal on the window's thread), and the Crystal stand-in's output.
 ''' </summary>
 Public NotInheritable Class StockData
+    Private Shared ReadOnly French As CultureInfo = CultureInfo.GetCultureInfo("fr-FR")
+
+    ''' <summary>Runs the form as the menu opens it, in the suite's French culture; what the window throws fails the test.</summary>
+    Public Shared Sub WithForm(Of T As Form)(ByVal create As Func(Of T), ByVal test As Action(Of FormHost, T))
+        Dim culture As CultureInfo = CultureInfo.DefaultThreadCurrentCulture
+        CultureInfo.DefaultThreadCurrentCulture = French
+        Try
+            Dim failures As New List(Of Exception)
+            Using host As New FormHost(Function()
+                                           AddHandler Application.ThreadException, Sub(sender, e) failures.Add(e.Exception)
+                                           Return create()
+                                       End Function)
+                test(host, CType(host.Form, T))
+            End Using
+            If failures.Count > 0 Then Throw New AggregateException(failures)
+        Finally
+            CultureInfo.DefaultThreadCurrentCulture = culture
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Runs the program's main window (Create, as main does) and gives test the window its menu item
+    ''' opens; the main window is then closed, answering its question with Yes.
+    ''' </summary>
+    Public Shared Sub WithMenu(Of TMain As Form, T As Form)(ByVal create As Func(Of TMain), ByVal menu As Func(Of TMain, MenuItem), ByVal test As Action(Of FormHost, T))
+        WithForm(create,
+                 Sub(host, main)
+                     Dim item As MenuItem = menu(main)
+                     host.Form.BeginInvoke(New Action(AddressOf item.PerformClick))
+                     test(host, WaitForForm(Of T)(host))
+                     WaitClosed(Of T)(host)
+                     host.Form.BeginInvoke(New Action(AddressOf host.Form.Close))
+                     AnswerBox(host)
+                     WaitHostClosed(host)
+                 End Sub)
+    End Sub
+
     Public Shared Sub Execute(ByVal dsn As String, ByVal ParamArray statements() As String)
         Using cn As New OdbcConnection("DSN=" & dsn)
             cn.Open()
@@ -97,26 +135,5 @@ Public NotInheritable Class StockData
         Dim text As String = host.Invoke(Function() CStr(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(box)))
         host.Invoke(Sub() box.Controls.OfType(Of Button)().First().PerformClick())
         Return text
-    End Function
-
-    ''' <summary>The visible windows whose title matches Name (xdotool: Mono gives its windows no process id).</summary>
-    Public Shared Function Windows(ByVal name As String) As String()
-        Dim info As New ProcessStartInfo("xdotool", "search --onlyvisible --name """ & name & """") With {.UseShellExecute = False, .RedirectStandardOutput = True}
-        Using p As Process = Process.Start(info)
-            Dim output As String = p.StandardOutput.ReadToEnd()
-            p.WaitForExit()
-            Return output.Split(New Char() {ChrW(10)}, StringSplitOptions.RemoveEmptyEntries)
-        End Using
-    End Function
-
-    ''' <summary>Waits for a window titled Name that was not there before (Existing); "" after 30 s.</summary>
-    Public Shared Function NewWindow(ByVal name As String, ByVal existing() As String) As String
-        Dim limit As Date = Now.AddSeconds(30)
-        Do While Now < limit
-            Dim found As String = Windows(name).FirstOrDefault(Function(w) Not existing.Contains(w))
-            If found IsNot Nothing Then Return found
-            Threading.Thread.Sleep(200)
-        Loop
-        Return ""
     End Function
 End Class

@@ -46,10 +46,7 @@ Public Class ReservationContractTests
         ContractLauncher.WaitFor(Function() list.Visible)
         Assert.Equal({"0|TPR1|"}, ContractLauncher.Rows(component, "SELECT CAST(CType AS varchar)+'|'+IPriceGroup_Code+'|'+COALESCE(CAST(Price AS varchar),'') FROM Contract WHERE Code='TR1'"))
 
-        ContractLauncher.ClickOn(list, "TR1", list.cmdDelete)
-        MessageBoxes.Answer("Yes")
-        ContractLauncher.WaitFor(Function() Not ContractLauncher.Listed(list).Contains("TR1"))
-        Assert.Empty(ContractLauncher.Rows(component, "SELECT Code FROM Contract WHERE Code='TR1'"))
+        ContractLauncher.DeleteContract(list, component, "TR1")
         ContractLauncher.Click(list, list.cmdClose)
     End Sub
 End Class

@@ -16,48 +16,9 @@ Public Class RembqTests
         Throw New InvalidOperationException("regvt.ini names no path_bil")
     End Function
 
-    Private Shared Function Run(ByVal command As String, ByVal arguments As String) As String
-        Dim info As New ProcessStartInfo(command, arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True}
-        Using p As Process = Process.Start(info)
-            Dim output As String = p.StandardOutput.ReadToEnd()
-            p.WaitForExit()
-            Return output.Trim()
-        End Using
-    End Function
-
-    ''' <summary>The visible windows whose title has Name (xdotool: Mono gives its windows no process id).</summary>
-    Friend Shared Function Windows(ByVal name As String) As String()
-        Return Run("xdotool", "search --onlyvisible --name """ & name & """").Split(New Char() {ChrW(10)}, StringSplitOptions.RemoveEmptyEntries)
-    End Function
-
-    ''' <summary>Waits for a window titled Name that was not there before (Existing); "" after 30 s.</summary>
-    Friend Shared Function NewWindow(ByVal name As String, ByVal existing() As String) As String
-        Dim limit As Date = Now.AddSeconds(30)
-        Do While Now < limit
-            Dim found As String = Windows(name).FirstOrDefault(Function(w) Not existing.Contains(w))
-            If found IsNot Nothing Then Return found
-            Threading.Thread.Sleep(200)
-        Loop
-        Return ""
-    End Function
-
     ''' <summary>Starts rembq, waits for its window and presses its focused OK button; returns once it has ended.</summary>
     Private Shared Sub StartAndValidate()
-        Dim info As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "rembq.exe") & """") With {.UseShellExecute = False}
-        info.EnvironmentVariables("MONO_IOMAP") = "all"
-        info.EnvironmentVariables("LANG") = "fr_FR.UTF-8"
-        Dim existing() As String = Windows("Date de remise")
-        Using program As Process = Process.Start(info)
-            Try
-                Dim window As String = NewWindow("Date de remise", existing)
-                Assert.NotEqual("", window)
-                Threading.Thread.Sleep(500)
-                Run("timeout", "30 xdotool windowactivate --sync " & window & " key space")
-                Assert.True(program.WaitForExit(20000), "rembq did not end after OK")
-            Finally
-                If Not program.HasExited Then program.Kill()
-            End Try
-        End Using
+        ProgramRun.RunThroughWindows("rembq.exe", {"Date de remise"})
     End Sub
 
     <Fact>

@@ -128,15 +128,7 @@ Public Class Report17Tests
     ''' <summary>Started as its users start it, Report17 gets through its setup and asks for the login.</summary>
     <Fact>
     Public Sub StartedAsAProgram_AsksForTheLogin()
-        Dim existing() As String = RembqTests.Windows("GALMELIN")
-        Using program As Process = StartProgram("Report17.exe", "")
-            Try
-                Assert.NotEqual("", RembqTests.NewWindow("GALMELIN", existing))
-                Assert.False(program.HasExited)
-            Finally
-                If Not program.HasExited Then program.Kill()
-            End Try
-        End Using
+        ProgramRun.AssertShowsWindow("Report17.exe", "GALMELIN")
     End Sub
 
     <Fact>

@@ -44,10 +44,7 @@ Public Class BlockContractTests
         ContractLauncher.WaitFor(Function() list.Visible)
         Assert.Equal({"Bloc modifié"}, ContractLauncher.Rows(component, "SELECT Label FROM Contract WHERE Code='TB1'"))
 
-        ContractLauncher.ClickOn(list, "TB1", list.cmdDelete)
-        MessageBoxes.Answer("Yes")
-        ContractLauncher.WaitFor(Function() Not ContractLauncher.Listed(list).Contains("TB1"))
-        Assert.Empty(ContractLauncher.Rows(component, "SELECT Code FROM Contract WHERE Code='TB1'"))
+        ContractLauncher.DeleteContract(list, component, "TB1")
         Assert.Empty(ContractLauncher.Rows(component, "SELECT PriceGroup_Code FROM ContractPriceGroup WHERE Contract_Code='TB1'"))
         ContractLauncher.Click(list, list.cmdClose)
     End Sub
@@ -91,14 +88,7 @@ Public Class BlockContractTests
 
     <Fact>
     Public Sub ContractList_IsPrinted_WithTheCompanysContracts()
-        Dim list As frmContractList = ContractLauncher.Start("SYSALIXBlock")
-        Dim component As GData.GAbstractSYSALIXComponent = GData.GDataGlobal.GD.GDCB
-        component.ExecuteQuery("DELETE FROM Contract WHERE Code='TB2'")
-        component.ExecuteQuery("INSERT INTO Contract (CompanyCode, Code, Label, InsertDate, UpdateDate) VALUES ('1','TB2','Bloc imprimé',CURRENT_TIMESTAMP,CURRENT_TIMESTAMP)")
-
-        Dim printed As String = ContractLauncher.PrintedList(list)
-        component.ExecuteQuery("DELETE FROM Contract WHERE Code='TB2'")
-        ContractLauncher.Click(list, list.cmdClose)
+        Dim printed As String = ContractLauncher.PrintedListWith("SYSALIXBlock", Function() GData.GDataGlobal.GD.GDCB, "TB2", "Bloc imprimé")
         Assert.Contains("Title=Liste des contrats de bloc", printed)
         Assert.Contains("Selection={Contract.CompanyCode} ='1'", printed)
         Assert.Contains("Parameter.PCompanyCode=1", printed)

@@ -49,24 +49,14 @@ Public Class CommContractTests
         Assert.Equal({"Commission modifiée"}, ContractLauncher.Rows(component, "SELECT Label FROM Contract WHERE Code='TC1'"))
         Assert.Equal({"HS"}, ContractLauncher.Rows(component, "SELECT PeriodType_Code FROM ContractComm WHERE Contract_Code='TC1'"))
 
-        ContractLauncher.ClickOn(list, "TC1", list.cmdDelete)
-        MessageBoxes.Answer("Yes")
-        ContractLauncher.WaitFor(Function() Not ContractLauncher.Listed(list).Contains("TC1"))
-        Assert.Empty(ContractLauncher.Rows(component, "SELECT Code FROM Contract WHERE Code='TC1'"))
+        ContractLauncher.DeleteContract(list, component, "TC1")
         Assert.Empty(ContractLauncher.Rows(component, "SELECT PeriodType_Code FROM ContractComm WHERE Contract_Code='TC1'"))
         ContractLauncher.Click(list, list.cmdClose)
     End Sub
 
     <Fact>
     Public Sub ContractList_IsPrinted_WithTheCompanysContracts()
-        Dim list As frmContractList = ContractLauncher.Start("SYSALIXComm")
-        Dim component As GData.GAbstractSYSALIXComponent = GData.GDataGlobal.GD.SYSALIXComm
-        component.ExecuteQuery("DELETE FROM Contract WHERE Code='TC2'")
-        component.ExecuteQuery("INSERT INTO Contract (CompanyCode, Code, Label, InsertDate, UpdateDate) VALUES ('1','TC2','Commission imprimée',CURRENT_TIMESTAMP,CURRENT_TIMESTAMP)")
-
-        Dim printed As String = ContractLauncher.PrintedList(list)
-        component.ExecuteQuery("DELETE FROM Contract WHERE Code='TC2'")
-        ContractLauncher.Click(list, list.cmdClose)
+        Dim printed As String = ContractLauncher.PrintedListWith("SYSALIXComm", Function() GData.GDataGlobal.GD.SYSALIXComm, "TC2", "Commission imprimée")
         Assert.Contains("Title=Liste des contrats de commission", printed)
         Assert.Contains("Selection={Contract.CompanyCode} ='1'", printed)
         Assert.Contains("Row=1;TC2;Commission imprimée;", printed)

@@ -45,24 +45,14 @@ Public Class RideContractTests
         Assert.Equal({"2"}, ContractLauncher.Rows(component, "SELECT InvoiceMode FROM Contract WHERE Code='TD1'"))
         Assert.Equal({"TPD1|TPD2"}, ContractLauncher.Rows(component, "SELECT IPriceGroup_Code+'|'+RPriceGroup_Code FROM ContractPriceGroupLink WHERE Contract_Code='TD1'"))
 
-        ContractLauncher.ClickOn(list, "TD1", list.cmdDelete)
-        MessageBoxes.Answer("Yes")
-        ContractLauncher.WaitFor(Function() Not ContractLauncher.Listed(list).Contains("TD1"))
-        Assert.Empty(ContractLauncher.Rows(component, "SELECT Code FROM Contract WHERE Code='TD1'"))
+        ContractLauncher.DeleteContract(list, component, "TD1")
         Assert.Empty(ContractLauncher.Rows(component, "SELECT IPriceGroup_Code FROM ContractPriceGroupLink WHERE Contract_Code='TD1'"))
         ContractLauncher.Click(list, list.cmdClose)
     End Sub
 
     <Fact>
     Public Sub ContractList_IsPrinted_WithTheCompanysContracts()
-        Dim list As frmContractList = ContractLauncher.Start("SYSALIXRide")
-        Dim component As GData.GAbstractSYSALIXComponent = GData.GDataGlobal.GD.SYSALIXRide
-        component.ExecuteQuery("DELETE FROM Contract WHERE Code='TD2'")
-        component.ExecuteQuery("INSERT INTO Contract (CompanyCode, Code, Label, InsertDate, UpdateDate) VALUES ('1','TD2','Passages imprimés',CURRENT_TIMESTAMP,CURRENT_TIMESTAMP)")
-
-        Dim printed As String = ContractLauncher.PrintedList(list)
-        component.ExecuteQuery("DELETE FROM Contract WHERE Code='TD2'")
-        ContractLauncher.Click(list, list.cmdClose)
+        Dim printed As String = ContractLauncher.PrintedListWith("SYSALIXRide", Function() GData.GDataGlobal.GD.SYSALIXRide, "TD2", "Passages imprimés")
         Assert.Contains("Title=Liste des contrats de passages", printed)
         Assert.Contains("Selection={Contract.CompanyCode} ='1'", printed)
         Assert.Contains("Row=1;TD2;Passages imprimés;", printed)

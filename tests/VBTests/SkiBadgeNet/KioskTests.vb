@@ -56,7 +56,7 @@ Public Class KioskTests
 
     ''' <summary>Waits for a window of the kiosk not in Existing (then added to it).</summary>
     Private Shared Function NewKioskWindow(ByVal Existing As List(Of String)) As String
-        Dim window As String = RembqTests.NewWindow("^SkiBadgeNet$", Existing.ToArray())
+        Dim window As String = ProgramRun.NewWindow("^SkiBadgeNet$", Existing.ToArray())
         Assert.NotEqual("", window)
         Existing.Add(window)
         Threading.Thread.Sleep(500)
@@ -88,7 +88,7 @@ Public Class KioskTests
     ''' </summary>
     <Fact>
     Public Sub ACycleSellsThePassWithItsCard_OnTheForcedCashDesk()
-        Dim existing As New List(Of String)(RembqTests.Windows("^SkiBadgeNet$"))
+        Dim existing As New List(Of String)(ProgramRun.Windows("^SkiBadgeNet$"))
         Using kiosk As Process = StartKiosk("CONFIG:""" & Config & """ CASHDESK:KT02 NOPRINT")
             Try
                 Dim choice As String = NewKioskWindow(existing)
@@ -107,7 +107,7 @@ Public Class KioskTests
     <Fact>
     Public Sub AFailedLoginShowsTheErrorAndOpensNoCashState()
         WriteConfig("WRONG")
-        Dim existing As New List(Of String)(RembqTests.Windows("^SkiBadgeNet$"))
+        Dim existing As New List(Of String)(ProgramRun.Windows("^SkiBadgeNet$"))
         Using kiosk As Process = StartKiosk("CONFIG:""" & Config & """")
             Try
                 Type(NewKioskWindow(existing), "Return")

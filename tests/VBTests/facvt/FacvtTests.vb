@@ -1,5 +1,4 @@
 Imports System.IO
-Imports DAO
 Imports GBasic
 
 ''' <summary>
@@ -13,19 +12,12 @@ Public Class FacvtTests
     Implements IDisposable
 
     Private ReadOnly Data As New GMDB(), Invoicing As New GMDB()
-    Private ReadOnly InterfaceFolder, ExportFile As String
+    Private ReadOnly Accounting As New AccountingInterface("facvt.ini", "bilinf2.txt")
     Private ReadOnly LastSent As Date = Today.AddDays(29)
     Private ReadOnly Validated As Date = Today.AddDays(30)
     Private ReadOnly Invoiced As Date = Today.AddDays(20)
 
     Public Sub New()
-        SuiteFolders.Register()
-        For Each line As String In File.ReadAllLines(Path.Combine(SuiteFolders.DataFolder, "specific", "interfac", "facvt.ini"))
-            If line.StartsWith("path_db=") Then InterfaceFolder = line.Substring(8).Trim()
-            If line.StartsWith("path_bil=") Then ExportFile = Path.Combine(line.Substring(9).Trim(), "bilinf2.txt")
-        Next
-        File.Copy(Interfac, Interfac & ".test", True)
-        File.Delete(ExportFile)
         Assert.True(GBasicGlobal.GB.Init(True))
         Assert.True(Data.Init("GData"), GBasicGlobal.GB.Error.ToString())
         Assert.True(Invoicing.Init("GInvoicing1"), GBasicGlobal.GB.Error.ToString())
@@ -34,7 +26,7 @@ Public Class FacvtTests
         Sql(Data, "INSERT INTO Tax (CompanyCode, Code, Label) VALUES ('1','FVN','Normale')")
         Sql(Data, "INSERT INTO TaxPeriod (CompanyCode, Tax_Code, StartDate, Rate) VALUES ('1','FVN',?,20)", New Date(2000, 1, 1))
         Sql(Data, "INSERT INTO GroupTicket VALUES ('1','1','COMPT','FVASS','1','FVA',0)")
-        SetInterface("UPDATE General SET Valeur='1' WHERE Nom='compagnie'", "UPDATE General SET Valeur='FVASS' WHERE Nom='codeass'",
+        Accounting.Execute("UPDATE General SET Valeur='1' WHERE Nom='compagnie'", "UPDATE General SET Valeur='FVASS' WHERE Nom='codeass'",
                      "UPDATE General SET Valeur='999' WHERE Nom='soccompta'", "UPDATE General SET Valeur='FVN' WHERE Nom='TVA'",
                      "DELETE FROM General WHERE Nom='derfact'",
                      "INSERT INTO General (Nom, Valeur) VALUES ('derfact','" & LastSent.ToString("dd/MM/yyyy") & "')")
@@ -42,15 +34,8 @@ Public Class FacvtTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Clean()
-        File.Copy(Interfac & ".test", Interfac, True)
-        File.Delete(Interfac & ".test")
+        Accounting.Dispose()
     End Sub
-
-    Private ReadOnly Property Interfac() As String
-        Get
-            Return Path.Combine(InterfaceFolder, "Interfac.mdb")
-        End Get
-    End Property
 
     Private Sub Clean()
         Sql(Invoicing, "DELETE FROM InvoiceDetail WHERE CompanyCode='1' AND Invoice_Code LIKE 'FV9%'")
@@ -64,26 +49,6 @@ Public Class FacvtTests
     Private Shared Sub Sql(ByVal db As GMDB, ByVal query As String, ByVal ParamArray values() As Object)
         Assert.True(db.ExecuteParameterQuery(query, values), GBasicGlobal.GB.Error.ToString())
     End Sub
-
-    Private Sub SetInterface(ByVal ParamArray queries() As String)
-        Dim base As Database = New DBEngine().OpenDatabase(Interfac)
-        Try
-            For Each q As String In queries
-                base.Execute(q)
-            Next
-        Finally
-            base.Close()
-        End Try
-    End Sub
-
-    Private Function LastExported() As String
-        Dim base As Database = New DBEngine().OpenDatabase(Interfac)
-        Try
-            Return CStr(base.OpenRecordset("SELECT Valeur FROM General WHERE Nom='derfact'").Fields(0).Value)
-        Finally
-            base.Close()
-        End Try
-    End Function
 
     ''' <summary>An invoice of customer FV03 with its status and validation date, and its detail lines (Reference, TaxRate, Amount).</summary>
     Private Sub AddInvoice(ByVal code As String, ByVal status As Integer, ByVal validation As Date, ByVal ParamArray lines()() As Object)
@@ -100,28 +65,9 @@ Public Class FacvtTests
 
     ''' <summary>Starts facvt, presses Exporter, the OK of the count's message box, then Retour.</summary>
     Private Shared Sub Run()
-        Dim info As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "facvt.exe") & """") With {.UseShellExecute = False}
-        info.EnvironmentVariables("MONO_IOMAP") = "all"
-        info.EnvironmentVariables("LANG") = "fr_FR.UTF-8"
-        Dim names() As String = {"^Export des factures$", "^facvt$", "^Extraction des factures$"}
-        Dim existing()() As String = names.Select(Function(n) RembqTests.Windows(n)).ToArray()
-        Using program As Process = Process.Start(info)
-            Try
-                For i As Integer = 0 To names.Length - 1
-                    Dim window As String = RembqTests.NewWindow(names(i), existing(i))
-                    Assert.True(window <> "", "no window " & names(i))
-                    Threading.Thread.Sleep(500)
-                    ' Retour is disabled while the window loads, so it has no focus: it is clicked.
-                    Dim keys As String = If(i = names.Length - 1, " mousemove --window " & window & " 235 114 click 1", " key space")
-                    Using p As Process = Process.Start(New ProcessStartInfo("timeout", "30 xdotool windowactivate --sync " & window & keys) With {.UseShellExecute = False})
-                        p.WaitForExit()
-                    End Using
-                Next
-                Assert.True(program.WaitForExit(20000), "facvt did not end")
-            Finally
-                If Not program.HasExited Then program.Kill()
-            End Try
-        End Using
+        ' Retour is disabled while the window loads, so it has no focus: it is clicked.
+        ProgramRun.RunThroughWindows("facvt.exe", {"^Export des factures$", "^facvt$", "^Extraction des factures$"},
+                                     Function(i, window) If(i = 2, " mousemove --window " & window & " 235 114 click 1", " key space"))
     End Sub
 
     <Fact>
@@ -140,15 +86,15 @@ Public Class FacvtTests
         ' then the lowest rate's net and tax; the insurer tickets' part, sale, partial payment, invoice.
         line &= " 000000000240,50 000000000000,00 000000000000,00 20,00 000000000100,00 000000000005,50 05,50" &
                 " 000000000020,00 000000000010,00 000000000000,00 000000000240,50"
-        Assert.Equal({line}, File.ReadAllLines(ExportFile))
-        Assert.Equal(Validated.ToString("dd/MM/yyyy"), LastExported())
+        Assert.Equal({line}, File.ReadAllLines(Accounting.ExportFile))
+        Assert.Equal(Validated.ToString("dd/MM/yyyy"), Accounting.General("derfact"))
     End Sub
 
     <Fact>
     Public Sub Exporter_WithNothingValidatedSince_WritesNothingAndKeepsTheDate()
         AddInvoice("FV9003", 2, LastSent.AddDays(-1), {"T1", 20.0, 60.0})
         Run()
-        Assert.False(File.Exists(ExportFile))
-        Assert.Equal(LastSent.ToString("dd/MM/yyyy"), LastExported())
+        Assert.False(File.Exists(Accounting.ExportFile))
+        Assert.Equal(LastSent.ToString("dd/MM/yyyy"), Accounting.General("derfact"))
     End Sub
 End Class

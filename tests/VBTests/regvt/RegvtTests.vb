@@ -1,5 +1,4 @@
 Imports System.IO
-Imports DAO
 Imports GBasic
 
 ''' <summary>
@@ -13,19 +12,12 @@ Public Class RegvtTests
     Implements IDisposable
 
     Private ReadOnly Db As New GMDB()
-    Private ReadOnly InterfaceFolder, BankFile As String
+    Private ReadOnly Accounting As New AccountingInterface("regvt.ini", "bilinf1.txt")
     Private ReadOnly Day1 As Date = Today.AddDays(-2)
     Private ReadOnly Day2 As Date = Today.AddDays(-1)
     Private ReadOnly LastSent As String = Today.AddDays(-3).ToString("dd/MM/yyyy")
 
     Public Sub New()
-        SuiteFolders.Register()
-        For Each line As String In File.ReadAllLines(Path.Combine(SuiteFolders.DataFolder, "specific", "interfac", "regvt.ini"))
-            If line.StartsWith("path_db=") Then InterfaceFolder = line.Substring(8).Trim()
-            If line.StartsWith("path_bil=") Then BankFile = Path.Combine(line.Substring(9).Trim(), "bilinf1.txt")
-        Next
-        File.Copy(Interfac, Interfac & ".test", True)
-        File.Delete(BankFile)
         Assert.True(GBasicGlobal.GB.Init(True))
         Assert.True(Db.Init("GData"), GBasicGlobal.GB.Error.ToString())
         Clean()
@@ -36,7 +28,7 @@ Public Class RegvtTests
             "('89','R1',1,'CB',100,0.02,'EUR',100),('89','R1',2,'ESP',50,0,'EUR',50),('89','R1',3,'ESP',30,0,'USD',33),('89','R2',1,'CB',20,0,'EUR',20)")
         Sql("INSERT INTO SaleOperation (CompanyCode, CashState_InternalRef, InternalRef, TicketCode, Amount) VALUES ('89','R1',1,'AV1',15),('89','R1',2,'FORF',155)")
         Sql("INSERT INTO GroupTicket VALUES ('89','89','COMPT','AV89','89','AV1',0)")
-        SetInterface("UPDATE General SET Valeur='89' WHERE Nom='compagnie'", "UPDATE General SET Valeur='" & LastSent & "' WHERE Nom='derdate'",
+        Accounting.Execute("UPDATE General SET Valeur='89' WHERE Nom='compagnie'", "UPDATE General SET Valeur='" & LastSent & "' WHERE Nom='derdate'",
                   "UPDATE General SET Valeur='AV89' WHERE Nom='codeass'", "UPDATE General SET Valeur='999' WHERE Nom='soccompta'",
                   "UPDATE General SET Valeur='secret' WHERE Nom='mdp'", "DELETE FROM DescPV", "DELETE FROM DescMode",
                   "INSERT INTO DescPV VALUES (5,'5','PV5')",
@@ -46,15 +38,8 @@ Public Class RegvtTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Clean()
-        File.Copy(Interfac & ".test", Interfac, True)
-        File.Delete(Interfac & ".test")
+        Accounting.Dispose()
     End Sub
-
-    Private ReadOnly Property Interfac() As String
-        Get
-            Return Path.Combine(InterfaceFolder, "Interfac.mdb")
-        End Get
-    End Property
 
     Private Sub Clean()
         Sql("DELETE FROM PaymentOperation WHERE CompanyCode='89'")
@@ -67,53 +52,9 @@ Public Class RegvtTests
         Assert.True(Db.ExecuteParameterQuery(query, values), GBasicGlobal.GB.Error.ToString())
     End Sub
 
-    Private Sub SetInterface(ByVal ParamArray queries() As String)
-        Dim base As Database = New DBEngine().OpenDatabase(Interfac)
-        Try
-            For Each q As String In queries
-                base.Execute(q)
-            Next
-        Finally
-            base.Close()
-        End Try
-    End Sub
-
-    Private Function LastSentDay() As String
-        Dim base As Database = New DBEngine().OpenDatabase(Interfac)
-        Try
-            Return CStr(base.OpenRecordset("SELECT Valeur FROM General WHERE Nom='derdate'").Fields(0).Value)
-        Finally
-            base.Close()
-        End Try
-    End Function
-
-    ''' <summary>Waits for a new window titled Name and presses its focused button.</summary>
-    Private Shared Sub Press(ByVal name As String, ByVal existing() As String)
-        Dim window As String = RembqTests.NewWindow(name, existing)
-        Assert.True(window <> "", "no window " & name)
-        Threading.Thread.Sleep(500)
-        Using p As Process = Process.Start(New ProcessStartInfo("timeout", "30 xdotool windowactivate --sync " & window & " key space") With {.UseShellExecute = False})
-            p.WaitForExit()
-        End Using
-    End Sub
-
     ''' <summary>Starts regvt and presses Extraire, then Valider on the proposed first day, then Last (the window that ends it).</summary>
     Private Shared Sub Run(ByVal last As String)
-        Dim info As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "regvt.exe") & """") With {.UseShellExecute = False}
-        info.EnvironmentVariables("MONO_IOMAP") = "all"
-        info.EnvironmentVariables("LANG") = "fr_FR.UTF-8"
-        Dim names() As String = {"Extraction des r", "Confirmation de la date", last}
-        Dim existing()() As String = names.Select(Function(n) RembqTests.Windows(n)).ToArray()
-        Using program As Process = Process.Start(info)
-            Try
-                For i As Integer = 0 To names.Length - 1
-                    Press(names(i), existing(i))
-                Next
-                Assert.True(program.WaitForExit(20000), "regvt did not end")
-            Finally
-                If Not program.HasExited Then program.Kill()
-            End Try
-        End Using
+        ProgramRun.RunThroughWindows("regvt.exe", {"Extraction des r", "Confirmation de la date", last})
     End Sub
 
     <Fact>
@@ -128,21 +69,21 @@ Public Class RegvtTests
             "999" & d1 & "           1       18002        1500           0   ",
             "05" & d2 & " 0502      1        2000           0           0 00",
             "05" & d2 & " 05        1        2000           0           0   ",
-            "999" & d2 & "           1        2000           0           0   "}, File.ReadAllLines(BankFile))
-        Assert.Equal(Day2.ToString("dd/MM/yyyy"), LastSentDay())
+            "999" & d2 & "           1        2000           0           0   "}, File.ReadAllLines(Accounting.ExportFile))
+        Assert.Equal(Day2.ToString("dd/MM/yyyy"), Accounting.General("derdate"))
     End Sub
 
     <Fact>
     Public Sub AnUnknownSalePoint_EndsTheRunBeforeAnythingIsWritten()
         Sql("INSERT INTO CashState (CompanyCode, InternalRef, CashDeskModelCode, CashDeskCode, PositionNumber, AccountingDate) VALUES ('89','R3','X9','7',1,?)", Day2.AddHours(11))
         Run("^regvt$")
-        Assert.False(File.Exists(BankFile))
-        Assert.Equal(LastSent, LastSentDay())
+        Assert.False(File.Exists(Accounting.ExportFile))
+        Assert.Equal(LastSent, Accounting.General("derdate"))
     End Sub
 
     <Fact>
     Public Sub TheFirstDay_ChangesOnlyAfterThePassword()
-        regvt.General.DBPath = InterfaceFolder
+        regvt.General.DBPath = Accounting.Folder
         regvt.Gesept.dinit.Value = Day1
         Using host As New FormHost(Function() regvt.FrmConfDate.DefInstance)
             Dim form As regvt.FrmConfDate = CType(host.Form, regvt.FrmConfDate)
