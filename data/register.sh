@@ -29,3 +29,8 @@ k.SetValue(\"DBQ\", \"$mdb\"); k.SetValue(\"Driver\", \"SQLite3\"); k.Close();"
 awk '/^\[/{skip=($0=="[GReportRental]")} !skip' "$ini" > "$ini.tmp" && mv "$ini.tmp" "$ini"
 printf '[GReportRental]\nDriver=SQLite3\nDatabase=%s\n' "$mdb" >> "$ini"
 sed -i "s|^path_db=.*|path_db=$here/specific/interfac|" "$here/specific/interfac/facvt.ini"
+# Word (the stand-in stubs/Microsoft.Office.Interop.Word) as an install registers it: App Paths\winword.exe
+# names its file, whose file version (11) is the Word version the invoicing program's letters ask for.
+word="$(dirname "$here")/stubs/Microsoft.Office.Interop.Word/bin/Debug/net48/Microsoft.Office.Interop.Word.dll"
+csharp -e "var k = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(@\"Software\Microsoft\Windows\CurrentVersion\App Paths\winword.exe\");
+k.SetValue(\"\", \"$word\"); k.Close();"

@@ -253,7 +253,8 @@ Public Module GDeclaration
         EACFRecorded = 0
     End Enum
     Public Enum EPaymentType
-        EPTNoInvoicePayment = 1
+        ''' <summary>Payment.PType of a guarantee, a payment on no invoice (GInvoicing's EPTGuarantee): what frmPaymentList encashes.</summary>
+        EPTNoInvoicePayment = 3
     End Enum
     Public Enum ERentState
         ERSRent = 1

@@ -118,6 +118,7 @@ Friend Class frmConfig
 		' afterwards.
 		Modify = False
 		Me.MinimumSize = Me.Size
+		UpdateContexte()
 	End Sub
 	
 	Private Sub UpdateContexte()

@@ -133,6 +133,7 @@ Friend Class frmConfig
     Modify = False
     ' The designer size becomes the minimum, so the form can only be enlarged.
     MinimumSize = Size
+    UpdateContexte()
   End Sub
   Private Sub UpdateContexte()
     Dim Allow As Boolean

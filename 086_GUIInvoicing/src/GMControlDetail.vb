@@ -20,7 +20,7 @@ Friend Class GMControlDetail
     
     Function AddNewControlDetail(ByVal ControlDetail As GInvoicing.GControlDetail, ByVal GCommit As Boolean) As Boolean
         Dim Query As String
-        Dim OK As String
+        Dim OK As Boolean
         OK = True
         
         Query = "Insert into ControlDetail (GroupCode,ContractCustomerCode,ContractCustomerName,"

@@ -22,7 +22,7 @@ Friend Class GMCustomerAccountDetail
     
     Function AddNewCustomerAccountDetail(ByVal CustomerAccountDetail As GInvoicing.GCustomerAccountDetail, ByVal GCommit As Boolean) As Boolean
         Dim Query As String
-        Dim OK As String
+        Dim OK As Boolean
         OK = True
         
         ' Twelve columns take twelve values in the same order.
@@ -74,7 +74,7 @@ Friend Class GMCustomerAccountDetail
     
     Function AddNewCustomerAccount(ByVal CustomerAccount As GInvoicing.GCustomerAccount, ByVal GCommit As Boolean) As Boolean
         Dim Query As String
-        Dim OK As String
+        Dim OK As Boolean
         OK = True
         
         ' Eight columns take eight values in the same order.

@@ -163,7 +163,7 @@ Friend Class frmBlockContractList
         If MyList.SelBookmarks.Count <> 0 Then
             abc.ShowButtons = True
             abc.ShowDate1 = False
-            abc.PrintList = GData.GDeclaration.EUIInvoicingDomain.EUIIDBlockContractList
+            abc.PrintList = GDeclaration.EUIInvoicingDomain.EUIIDBlockContractList
             abc.ShowDialog()
             Me.Cursor = Windows.Forms.Cursors.WaitCursor
             ' Only the printer choice produces output. Any other choice leaves CanPrint True and
@@ -381,7 +381,7 @@ Friend Class frmBlockContractList
         St = "SELECT ltrim(rtrim(Code)) As CCode,Code+' '+Name As CodeLabel"
         St = St & " FROM ContractCustomer "
         St = St & " WHERE CompanyCode " & GGlobal.UI.Company.Code.VBtoSQLEgal()
-        St = St & " AND  ContractType= " & CStr(GData.GDeclaration.EContractType.EContracTypeCustomer)
+        St = St & " AND  ContractType= " & CStr(GData.GDeclaration.EContractCUType.iContractBlock)
         St = St & " AND  Contract_Code is not NULL "
         St = St & " ORDER BY"
         If Not GGlobal.UI.Company.B2BOrderBy = GData.GDeclaration.EOrderContractCustomer.EOCCCode Then
@@ -483,7 +483,7 @@ Friend Class frmBlockContractList
 
         St = "SELECT Code,Name,Contract_Code FROM ContractCustomer "
         St = St & " WHERE CompanyCode " & GGlobal.UI.Company.Code.VBtoSQLEgal()
-        St = St & " AND ContractType= " & CStr(GData.GDeclaration.EContractType.EContracTypeCustomer)
+        St = St & " AND ContractType= " & CStr(GData.GDeclaration.EContractCUType.iContractBlock)
         St = St & " AND Contract_Code is not NULL "
         If Not Trim(GComboCClient.Text) = "" Then
             B.Value = Trim(GComboCClient.Text)

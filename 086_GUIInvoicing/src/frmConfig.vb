@@ -62,6 +62,7 @@ Friend Class frmConfig
 
         Modify = False
         Me.MinimumSize = Me.Size
+        UpdateContexte()
     End Sub
 
     Private Sub UpdateContexte()

@@ -283,7 +283,7 @@ Partial Friend Class frmGlobalConfig
                         sCode.Value = CStr(X.Value(i, 0))
                         ' Column 0 holds the code, which is looked up in the bill date info list.
                         ' Column 2 holds the rate.
-                        Result = GDataGDGlobal_definst.GD.FindInfoListItem(GGlobal.UI.Company.Code, New GBasic.GBString(GDataGDGlobal_definst.GD.GetSystemInfoList(GData.GDeclaration.EInfoListType.GITyContractCalculationBillDate).Code), sCode, item)
+                        Result = GDataGDGlobal_definst.GD.FindInfoListItem(GGlobal.UI.Company.Code, New GBasic.GBString(GDataGDGlobal_definst.GD.GetSystemInfoList(GData.GDeclaration.EInfoListType.PAYDATECALC).Code), sCode, item)
                         nRate = X.Value(i, 2)
                         If Result Then Result = GInvoicingGIGlobal_definst.GI.IConfig.AddNewPaymentDateCalculation(item, nRate, False)
                     End If
@@ -297,7 +297,7 @@ Partial Friend Class frmGlobalConfig
                 For i = 0 To CType(NbrY - 1, Short)
                     If IsNumeric(Y.Value(i, 2)) Then
                         sCode.Value = CStr(Y.Value(i, 0))
-                        Result = GDataGDGlobal_definst.GD.FindInfoListItem(GGlobal.UI.Company.Code, New GBasic.GBString(GDataGDGlobal_definst.GD.GetSystemInfoList(GData.GDeclaration.EInfoListType.GITyContractCalculationStartDate).Code), sCode, item)
+                        Result = GDataGDGlobal_definst.GD.FindInfoListItem(GGlobal.UI.Company.Code, New GBasic.GBString(GDataGDGlobal_definst.GD.GetSystemInfoList(GData.GDeclaration.EInfoListType.START_PAYDATECALC).Code), sCode, item)
                         ' Column 2 holds the start date calculation as a number, and it is stored
                         ' as the enum value.
                         eContractCalculation = CShort(Y.Value(i, 2))
@@ -347,14 +347,14 @@ Partial Friend Class frmGlobalConfig
             'Update Cashdesk Definition (.ini file)
             If GcboCashDeskModel.BoundText <> "" Then
                 sSetting = GcboCashDeskModel.BoundText
-                ' This assignment replaces Result with the outcome of the file write.
-                Result = GGlobal.Config.WriteString("Adjustment", "CashDeskModel", sSetting)
+                ' A failed database write above stays failed (rolled back, shown) whatever the file write gives.
+                Result = Result And GGlobal.Config.WriteString("Adjustment", "CashDeskModel", sSetting)
                 GGlobal.UI.CashDeskModel.Value = GcboCashDeskModel.BoundText
             End If
             '
             If mskUser.Text <> "" Then
                 sSetting = mskUser.Text
-                Result = GGlobal.Config.WriteString("Adjustment", "User", sSetting)
+                Result = Result And GGlobal.Config.WriteString("Adjustment", "User", sSetting)
                 GGlobal.UI.User.Value = mskUser.Text
             End If
 

@@ -360,7 +360,7 @@ Partial Friend Class frmGlobalConfig
         Request = "SELECT Code"
         Request = Request & " FROM TGroup"
         Request = Request & " WHERE CompanyCode" & UI.Company.Code.VBtoSQLEgal()
-        Request = Request & " AND GroupType_Code" & GDataGDGlobal_definst.GD.GetGroupTypeCode(GData.GDeclaration.EGroupTypeCode.IC).VBtoSQLEgal()
+        Request = Request & " AND GroupType_Code" & GDataGDGlobal_definst.GD.GetGroupTypeCode(GData.GDeclaration.EGroupTypeCode.EGTCInvoice).VBtoSQLEgal()
 
         Ok = GDataGDGlobal_definst.GD.ExecuteQueryWithResult(Request, RsTmp, NbrIC)
 

@@ -245,7 +245,7 @@ Friend Class frmInvoiceList
             ' Tells the Activated handler, which fires when the dialog closes, to skip one list
             ' refresh.
             bprint = True
-            InvoiceStatus = GInvoicing.GDeclaration.EInvoiceStatus.eisValid
+            InvoiceStatus = GInvoicing.GDeclaration.EInvoiceStatus.EISControl
             frm.OkPrint = True
             frm.ShowDialog()
 

@@ -1181,16 +1181,16 @@ ErrorHandler:
         DDR.ReportTitle = GGlobal.MMessage.FindMessage(31, EReportInvoiceVentil.ERIVTitle)         ' Title of the document
         DDR.WindowTitle = DDR.ReportTitle     ' Title of the window
         DDR.Destination = dest
-        DDR.FFormulas(0) = "FPHContractCustomerLbl = '" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(31, EReportInvoiceVentil.ERIVCustomer)) & "'"
-        DDR.FFormulas(1) = "FPHDateLbl = '" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(31, EReportInvoiceVentil.ERIVDate)) & "'"
-        DDR.FFormulas(6) = "FPHAmount = '" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(31, EReportInvoiceVentil.ERIVAmount)) & "'"
-        DDR.FFormulas(7) = "FPHCode = '" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(31, EReportInvoiceVentil.ERIVCode)) & "'"
-        DDR.FFormulas(9) = "FHRCompany = '" & GGlobal.UI.Company.Name.Value & "(" & GGlobal.UI.Company.Code.Value & ")'"
-        DDR.FFormulas(10) = "FPHPayTypeCode='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(31, EReportInvoiceVentil.ERIVPaymentType)) & "'"
-        DDR.FFormulas(11) = "FPHComment='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(31, EReportInvoiceVentil.ERIVComment)) & "'"
-        DDR.FFormulas(12) = "FPHRemain='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(31, EReportInvoiceVentil.ERIVRemain)) & "'"
-        DDR.FFormulas(13) = "FPHVentil='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(31, EReportInvoiceVentil.ERIVVentil)) & "'"
-        DDR.FFormulas(14) = "FRFTotal='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(31, EReportInvoiceVentil.ERIVTotal)) & "'"
+        DDR.Formulas(0) = "FPHContractCustomerLbl = '" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(31, EReportInvoiceVentil.ERIVCustomer)) & "'"
+        DDR.Formulas(1) = "FPHDateLbl = '" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(31, EReportInvoiceVentil.ERIVDate)) & "'"
+        DDR.Formulas(6) = "FPHAmount = '" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(31, EReportInvoiceVentil.ERIVAmount)) & "'"
+        DDR.Formulas(7) = "FPHCode = '" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(31, EReportInvoiceVentil.ERIVCode)) & "'"
+        DDR.Formulas(9) = "FHRCompany = '" & GGlobal.UI.Company.Name.Value & "(" & GGlobal.UI.Company.Code.Value & ")'"
+        DDR.Formulas(10) = "FPHPayTypeCode='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(31, EReportInvoiceVentil.ERIVPaymentType)) & "'"
+        DDR.Formulas(11) = "FPHComment='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(31, EReportInvoiceVentil.ERIVComment)) & "'"
+        DDR.Formulas(12) = "FPHRemain='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(31, EReportInvoiceVentil.ERIVRemain)) & "'"
+        DDR.Formulas(13) = "FPHVentil='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(31, EReportInvoiceVentil.ERIVVentil)) & "'"
+        DDR.Formulas(14) = "FRFTotal='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(31, EReportInvoiceVentil.ERIVTotal)) & "'"
         ' The printed report uses the same company, status and screen filters as the grid.
         DDR.SelectionFormula = "{Invoice.CompanyCode}" & GGlobal.UI.Company.Code.VBtoSQLEgal & " AND {Invoice.Status}=" & CInt(GInvoicing.GDeclaration.EInvoiceStatus.EISValid) & MakeQueryLimitForCR()
         Dim I As Short = 0

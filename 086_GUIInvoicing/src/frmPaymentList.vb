@@ -635,7 +635,7 @@ L0:
         End If
         If Trim(mskPaymentCode.Text) <> "" Then
             s.Value = Trim(mskPaymentCode.Text)
-            req = req & " AND " & GBasicGBGlobal_definst.GB.CreateSQLLimitation(False, "Payment.Code", s.TranslateLikeCriteria(False), True)
+            req = req & " AND " & GBasicGBGlobal_definst.GB.CreateSQLLimitation(True, "Payment.Code", s.TranslateLikeCriteria(False), False)
         End If
         ' The amount filter is used only when both an operator and an amount are present. If
         ' cmbAmount has no selection, no limit is added even when both are filled.
@@ -715,7 +715,7 @@ L0:
         End If
         If Trim(mskPaymentCode.Text) <> "" Then
             s.Value = Trim(mskPaymentCode.Text)
-            req = req & " AND " & GBasicGBGlobal_definst.GB.CreateCRLimitation(False, "{Payment.Code}", s.TranslateLikeCRCriteria(False), True)
+            req = req & " AND " & GBasicGBGlobal_definst.GB.CreateCRLimitation(True, "{Payment.Code}", s.TranslateLikeCRCriteria(False), False)
         End If
         If cmbAmountComparison.Text <> "" And mskAmount.Text <> "" Then
             Dim Amount As New GBasic.GBDouble(CDbl(mskAmount.Text))

@@ -289,7 +289,7 @@ Friend Class frmReservationContractList
                 RS.MoveNext()
             Next i
         End If
-        X.BindToGrid(List)
+        RefreshDisplay()
         ' The code column is hidden. In the initial load the label column already starts with the
         ' code.
         List.Splits(0).DisplayColumns(CCODE).Visible = False

@@ -267,9 +267,9 @@ Friend Class mdiBedDayContract
         XTOD.BindToGrid(ListTOD)
 
 
-        ' The invoice button follows the rest in the second currency. InitFac runs later in Load
+        ' The invoice button follows the rest to invoice. InitFac runs later in Load
         ' and can only disable it, so the cashier right wins over this test.
-        If ContractFollowUp.InvoiceRestEUR.Value > 0 Then
+        If ContractFollowUp.InvoiceRest.Value > 0 Then
             cmdFac.Enabled = True
         Else
             cmdFac.Enabled = False

@@ -241,7 +241,7 @@ Friend Class mdiPayment
 
     End Sub
     Private Sub mdiPayment_Load(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
-        Dim DServer As New GBasic.GBDate
+        Dim DServer As New GBasic.GBDate(Now)
         Dim Ok As Boolean
         PaymentCur = GDataGDGlobal_definst.GD.MainCurrency
         mskAmount.ViewFormat = PaymentCur.GetFormatCurr
@@ -842,7 +842,7 @@ L0:
 
         ' The discard question appears only when an existing payment was changed, the form is
         ' closed through Cancel and the user has that right. Answering No keeps the form open.
-        If Modify And cal And Create = False And (GGlobal.UI.Cashier.Allow("SGDPaymentUpd")) Then
+        If Modify And cal And Create = False And (GGlobal.UI.Cashier.Allow("SFPaymentUpd")) Then
             If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.QuestionDiscardChanges) = MsgBoxResult.No Then
                 e.Cancel = True
                 cal = False

@@ -56,10 +56,6 @@ Friend Class mdiReservationContract
     Private ContractFollowUp As GICReservation.GContractFollowup
     Private AuMoinsUn As Boolean
     Private CCODE As New GBasic.GBString
-    ''' <summary>
-    ''' Me.Show below raises Load before New returns, so Load reads CCCode as it stands when the
-    ''' form is constructed.
-    ''' </summary>
     Public Sub New()
 
         MyBase.New()
@@ -71,7 +67,6 @@ Friend Class mdiReservationContract
         'MDI
         Me.MdiParent = GGlobal.mdiMainForm
         GGlobal.mdiMainForm.Show()
-        Me.Show()
 
     End Sub
     Private Sub cmdClose_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdClose.Click

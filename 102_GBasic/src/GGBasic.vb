@@ -162,9 +162,10 @@ Partial Public Class GGBasic
     ''' <summary>
     ''' A LIKE condition on Field: Criteria is the pattern (TranslateLikeCriteria), quoted here
     ''' unless it already is; Egality False gives NOT LIKE. Numeric compares with = / &lt;&gt;.
+    ''' It starts with a space: callers append it right after " AND" or " WHERE".
     ''' </summary>
     Public Function CreateSQLLimitation(ByVal Egality As Boolean, ByVal Field As String, ByVal Criteria As String, ByVal Numeric As Boolean) As String
-        Field = Field.Trim()
+        Field = " " & Field.Trim()
         If Numeric Then Return Field & If(Egality, "=", "<>") & Criteria
         If Not (Criteria.Length >= 2 AndAlso Criteria.StartsWith("'") AndAlso Criteria.EndsWith("'")) Then Criteria = "'" & Criteria & "'"
         Return Field & If(Egality, " LIKE ", " NOT LIKE ") & Criteria
@@ -524,7 +525,8 @@ Partial Public Class GGBasic
     End Function
 
     ''' <summary>
-    ''' A list for an SQL IN (...): the quoted codes of an item list, or of a comma-separated text.
+    ''' A list for an SQL IN (...): the quoted codes of a comma-separated text; of an item list, the
+    ''' whole "(...)" (086's lists of customers with or without mail), "" when it is empty.
     ''' </summary>
     Public Function PrepareEnumCriteria(ByVal Values As Object) As String
         Dim codes As New List(Of String)
@@ -532,6 +534,8 @@ Partial Public Class GGBasic
             For Each i As GItem In CType(Values, GItemList)
                 codes.Add(i.Code)
             Next
+            If codes.Count = 0 Then Return ""
+            Return "(" & String.Join(",", codes.ConvertAll(Function(c) GBString.VBtoSQL(c)).ToArray()) & ")"
         Else
             For Each s As String In CStr(Values).Split(","c)
                 If s.Trim() <> "" Then codes.Add(s.Trim())

@@ -7,6 +7,7 @@
 set -euo pipefail
 here=$(cd "$(dirname "$0")" && pwd)
 db=$(cd "$here/../../db" && pwd)
+data=$(cd "$here/../../data" && pwd)   # the suite's data folder: :'data' in the rows' SQL
 ver=$(ls /usr/lib/postgresql | sort -n | tail -1)
 conf=/etc/postgresql/$ver/main
 [ -d "$conf" ] || pg_createcluster "$ver" main
@@ -27,7 +28,7 @@ for dir in "$db"/*/; do
   psql_ "-d postgres -c 'DROP DATABASE IF EXISTS $lower WITH (FORCE)' -c 'CREATE DATABASE $lower OWNER g7'"
   psql_ "-d $lower -f '$here/sqlserver.sql'"
   for sql in "$dir"*.sql; do
-    [ -e "$sql" ] && psql_ "-d $lower -f '$sql'"
+    [ -e "$sql" ] && psql_ "-d $lower -v data='$data' -f '$sql'"
   done
   cat >> /etc/odbc.ini <<INI
 [$name]
