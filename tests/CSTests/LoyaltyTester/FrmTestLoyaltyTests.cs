@@ -41,7 +41,7 @@ namespace CSTests.LoyaltyTesterTests
             for (DateTime limit = DateTime.Now.AddSeconds(30); dialog == null; Thread.Sleep(100))
             {
                 Assert.True(DateTime.Now < limit, typeof(T).Name + " did not open");
-                dialog = (T)form.Invoke(new Func<T>(() => Application.OpenForms.OfType<T>().FirstOrDefault(d => d.Visible)));
+                dialog = (T)form.Invoke(new Func<T>(() => Application.OpenForms.OfType<T>().FirstOrDefault(d => d.Visible && d.IsHandleCreated)));
             }
             dialog.Invoke(new Action(() =>
             {

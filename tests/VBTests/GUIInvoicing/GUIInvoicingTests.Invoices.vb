@@ -54,10 +54,15 @@ Partial Public Class GUIInvoicingTests
         ListInvoice(first, list.GMaskFrom, list.GMaskTo, list.GMaskInvoice, list.cmdList, list.TDBGrid1)
         Click(list.cmdDelete)
         Dim ask As frmDeleteInvoice = StockData.WaitForForm(Of frmDeleteInvoice)(Main)
-        Main.Invoke(Sub()
-                        ask.chkAutoPackInvoices.CheckState = CheckState.Checked
-                        ask.cmdOK.PerformClick()
-                    End Sub)
+        ' Under Mono a Close that comes as the dialog starts its modal loop can be lost: OK again, as a user would.
+        For i As Integer = 1 To 5
+            Main.Invoke(Sub()
+                            ask.chkAutoPackInvoices.CheckState = CheckState.Checked
+                            ask.cmdOK.PerformClick()
+                        End Sub)
+            Threading.Thread.Sleep(2000)
+            If Main.Invoke(Function() FormHost.Gone(ask)) Then Exit For
+        Next
         Main.WaitFor(Function() Application.OpenForms.OfType(Of frmDeleteInvoice)().Any(Function(f) f.Visible AndAlso f.list.Visible), 60000)
         Dim told As frmDeleteInvoice = Main.Invoke(Function() Application.OpenForms.OfType(Of frmDeleteInvoice)().First(Function(f) f.list.Visible))
         Dim changes As String() = Main.Invoke(Function() told.list.Items.Cast(Of Object)().Select(Function(i) i.ToString()).ToArray())
