@@ -50,8 +50,8 @@ Public Class GUIInvoicingTests
              "INSERT INTO Cashier (CompanyCode, Code, Name, Password, Profile_Code, Admin) VALUES ('1', 'TUSER', 'Vendeur', 'PW', 'ADMIN', 0)")
         Refused = {Login("TUSER", "PW"), Login("TUSER", "FAUX")}
         Exec(GD, "DELETE FROM Cashier WHERE CompanyCode='1' AND Code='TUSER'")
-        ' TUSER's login started the ride and reservation modules, which start once a process (the program logs in once): ADMIN's starts them again.
-        GICRide.GGlobal.InitOK = False : GICReservation.GGlobal.InitOK = False
+        ' TUSER's login started the ride, reservation and commission modules, which start once a process (the program logs in once): ADMIN's starts them again.
+        GICRide.GGlobal.InitOK = False : GICReservation.GGlobal.InitOK = False : GICComm.GGlobal.InitOK = False
         If Login("ADMIN", "ADMIN") <> DialogResult.OK Then Throw New InvalidOperationException("ADMIN did not log in: " & GBasicGlobal.GB.Error.ToString())
         Return New FormHost(Function()
                                 GGlobal.mdiMainForm = New frmInvoicing()
@@ -118,7 +118,7 @@ Public Class GUIInvoicingTests
         Exec(GI, "DELETE FROM InvoiceDetail WHERE Invoice_Code IN (SELECT Code FROM Invoice WHERE ContractCustomer_Code LIKE 'TU%')",
              "DELETE FROM SalePaymentDetail WHERE Invoice_Code IN (SELECT Code FROM Invoice WHERE ContractCustomer_Code LIKE 'TU%')",
              "DELETE FROM InvoiceVoucher WHERE Invoice_Code IN (SELECT Code FROM Invoice WHERE ContractCustomer_Code LIKE 'TU%')",
-             "DELETE FROM InvoiceMail WHERE ContractCustomerCode LIKE 'TU%'", "DELETE FROM Invoice WHERE ContractCustomer_Code LIKE 'TU%'", "DELETE FROM ContractCustomerFollowUp WHERE ContractCustomer_Code LIKE 'TU%'")
+             "DELETE FROM InvoiceMail WHERE ContractCustomerCode LIKE 'TU%'", "DELETE FROM MoreCommission WHERE ContractCustomerCode LIKE 'TU%'", "DELETE FROM Invoice WHERE ContractCustomer_Code LIKE 'TU%'", "DELETE FROM ContractCustomerFollowUp WHERE ContractCustomer_Code LIKE 'TU%'")
         Exec(GA, "DELETE FROM CashState WHERE InternalRef IN (SELECT CashState_InternalRef FROM SaleOperation WHERE ContractCustomerCode LIKE 'TU%')", "DELETE FROM SaleOperation WHERE ContractCustomerCode LIKE 'TU%'")
         Exec(GA, "DELETE FROM SaleOperationInvoice WHERE SaleOperation_CashStateRef LIKE 'TU%'", "DELETE FROM SaleOperation WHERE CashState_InternalRef LIKE 'TU%'", "DELETE FROM PaymentOperation WHERE CashState_InternalRef LIKE 'TU%'",
              "DELETE FROM CashState WHERE InternalRef LIKE 'TU%'")
