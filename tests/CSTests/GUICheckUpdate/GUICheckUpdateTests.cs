@@ -37,9 +37,9 @@ namespace CSTests.GUICheckUpdateTests
         /// Presses Enter in the window whose title holds title (its default button). The key is sent to
         /// the window: a key held down on a slow machine repeats into the window that opens next.
         /// </summary>
-        private static void PressEnter(string title)
+        private static void PressEnter(string title, bool wait = true)
         {
-            var info = new ProcessStartInfo("xdotool", "search --sync --onlyvisible --name \"" + title + "\" key --window %1 Return") { UseShellExecute = false };
+            var info = new ProcessStartInfo("xdotool", "search " + (wait ? "--sync " : "") + "--onlyvisible --name \"" + title + "\" key --window %1 Return") { UseShellExecute = false };
             using (Process xdotool = Process.Start(info))
                 Assert.True(xdotool.WaitForExit(30000), "no window " + title);
         }
@@ -86,7 +86,8 @@ namespace CSTests.GUICheckUpdateTests
             for (DateTime limit = DateTime.Now.AddSeconds(30); WindowShown("jour de Flexible"); Thread.Sleep(500))
             {
                 Assert.True(DateTime.Now < limit, "GuiUpdate did not end");
-                PressEnter("jour de Flexible");
+                // Not waiting for the window: the Enter before may close it meanwhile.
+                PressEnter("jour de Flexible", false);
             }
             Assert.Equal(new[] { "Flexible-ServicePack-V18.0.1.exe", "Flexible-Patch-V18.0.2.exe", "Flexible-HotFix-V18.0.2b.exe" }, File.ReadAllLines(applied));
             Assert.Contains("<string>" + Path.Combine(folder, "local", "G7Update", "Flexible-ServicePack-V18.0.1.exe") + "</string>",
