@@ -4,17 +4,6 @@ Imports VBTests.InvoicingData
 ''' <summary>The invoices under control and validated, and the payments: their windows' other buttons and reports.</summary>
 Partial Public Class GUIInvoicingTests
 
-    ''' <summary>Lists the invoice given (dates emptied) and selects it.</summary>
-    Private Shared Sub ListInvoice(ByVal Code As String, ByVal DateFrom As Control, ByVal DateTo As Control, ByVal Invoice As Control, ByVal List As Button, ByVal Grid As C1.Win.C1TrueDBGrid.C1TrueDBGrid)
-        Main.Invoke(Sub()
-                        DateFrom.Text = ""
-                        DateTo.Text = ""
-                        Invoice.Text = Code
-                        List.PerformClick()
-                    End Sub)
-        SelectRow(Grid, 0, Code)
-    End Sub
-
     ''' <summary>
     ''' Invoices under control: the invoice opened, given an extra discount of 50 and recalculated,
     ''' is stored at 750; OK closes its window.

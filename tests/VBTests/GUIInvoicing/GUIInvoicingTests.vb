@@ -150,6 +150,17 @@ Public Class GUIInvoicingTests
                     End Sub)
     End Sub
 
+    ''' <summary>Lists the invoice given (dates emptied) and selects it.</summary>
+    Private Shared Sub ListInvoice(ByVal Code As String, ByVal DateFrom As Control, ByVal DateTo As Control, ByVal Invoice As Control, ByVal List As Button, ByVal Grid As C1.Win.C1TrueDBGrid.C1TrueDBGrid)
+        Main.Invoke(Sub()
+                        DateFrom.Text = ""
+                        DateTo.Text = ""
+                        Invoice.Text = Code
+                        List.PerformClick()
+                    End Sub)
+        SelectRow(Grid, 0, Code)
+    End Sub
+
     Private Shared Sub Click(ByVal Button As Button)
         Main.Form.BeginInvoke(New Action(AddressOf Button.PerformClick))
     End Sub
@@ -203,13 +214,7 @@ Public Class GUIInvoicingTests
         AddStandardCustomer("TU1")
         Dim code As String = MakeInvoice("TU1", False)
         Dim list As frmInvoiceList = OpenList(Of frmInvoiceList)(GGlobal.mdiMainForm.mnuControl)
-        Main.Invoke(Sub()
-                        list.GMaskFrom.Text = ""
-                        list.GMaskTo.Text = ""
-                        list.GMaskInvoice.Text = code
-                        list.cmdList.PerformClick()
-                    End Sub)
-        SelectRow(list.TDBGrid1, 0, code)
+        ListInvoice(code, list.GMaskFrom, list.GMaskTo, list.GMaskInvoice, list.cmdList, list.TDBGrid1)
         AnswerAndWait(list.cmdvalid, "TU1", "0|2|800")
     End Sub
 
@@ -219,13 +224,7 @@ Public Class GUIInvoicingTests
         AddStandardCustomer("TU1")
         Dim code As String = MakeInvoice("TU1", True)
         Dim list As frmInvoiceValidList = OpenList(Of frmInvoiceValidList)(GGlobal.mdiMainForm.mnuValid)
-        Main.Invoke(Sub()
-                        list.GMaskFrom.Text = ""
-                        list.GMaskTo.Text = ""
-                        list.GMaskInvoice.Text = code
-                        list.cmdList.PerformClick()
-                    End Sub)
-        SelectRow(list.TDBGrid1, 0, code)
+        ListInvoice(code, list.GMaskFrom, list.GMaskTo, list.GMaskInvoice, list.cmdList, list.TDBGrid1)
         AnswerAndWait(list.cmdUnvalidate, "TU1", "0|1|800")
     End Sub
 
