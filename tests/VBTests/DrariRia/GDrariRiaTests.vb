@@ -27,7 +27,7 @@ Public Class GDrariRiaTests
         Dim limit As Date = Now.AddSeconds(30)
         Do
             Dim f As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
-            If f IsNot Nothing AndAlso f.Visible Then Return f
+            If f IsNot Nothing AndAlso FormHost.Shown(f) Then Return f
             If Now > limit Then Throw New TimeoutException("no " & GetType(T).Name & " " & String.Join(" | ", failures))
             Thread.Sleep(50)
         Loop

@@ -58,7 +58,7 @@ Public Class GUIKTReaderTests
         Dim limit As Date = Now.AddSeconds(20)
         Do
             Dim f As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
-            If f IsNot Nothing AndAlso f.Visible Then Return f
+            If f IsNot Nothing AndAlso FormHost.Shown(f) Then Return f
             If Now > limit Then Throw New TimeoutException("no " & GetType(T).Name)
             Thread.Sleep(50)
         Loop

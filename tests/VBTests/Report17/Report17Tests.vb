@@ -101,7 +101,7 @@ Public Class Report17Tests
 
     Private Shared Function OpenForm(Of T As Form)() As T
         For Each f As Form In Application.OpenForms
-            If TypeOf f Is T AndAlso f.Visible Then Return CType(f, T)
+            If TypeOf f Is T AndAlso FormHost.Shown(f) Then Return CType(f, T)
         Next
         Return Nothing
     End Function
