@@ -11,7 +11,9 @@ Public NotInheritable Class PtyPair
     Implements IDisposable
 
     Private ReadOnly socat As Process
-    Private ReadOnly device As FileStream
+    ''' <summary>The device end, read and written through two streams: a single stream's buffer, shared
+    ''' by a read on one thread and a write on another, loses bytes the program sent.</summary>
+    Private ReadOnly device, deviceOut As FileStream
     Private ReadOnly received As New MemoryStream()
     Public ReadOnly PortName As String
 
@@ -25,7 +27,8 @@ Public NotInheritable Class PtyPair
             If Now > limit Then Throw New TimeoutException("socat made no pty pair")
             Thread.Sleep(50)
         Loop
-        device = New FileStream(deviceName, FileMode.Open, FileAccess.ReadWrite)
+        device = New FileStream(deviceName, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
+        deviceOut = New FileStream(deviceName, FileMode.Open, FileAccess.Write, FileShare.ReadWrite)
         Dim reader As New Thread(AddressOf Read)
         reader.IsBackground = True
         reader.Start()
@@ -70,8 +73,8 @@ Public NotInheritable Class PtyPair
     ''' <summary>Answers as the device.</summary>
     Public Sub Answer(ByVal reply As String)
         Dim data() As Byte = Encoding.GetEncoding(28591).GetBytes(reply)
-        device.Write(data, 0, data.Length)
-        device.Flush()
+        deviceOut.Write(data, 0, data.Length)
+        deviceOut.Flush()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -80,5 +83,6 @@ Public NotInheritable Class PtyPair
         Catch ex As Exception
         End Try
         device.Dispose()
+        deviceOut.Dispose()
     End Sub
 End Class
