@@ -134,6 +134,11 @@ Public NotInheritable Class StockData
         Loop
         Dim text As String = host.Invoke(Function() CStr(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(box)))
         host.Invoke(Sub() box.Controls.OfType(Of Button)().First().PerformClick())
+        ' A window closed while the box's modal loop has not yet returned stays open under Mono.
+        limit = Now.AddSeconds(20)
+        Do Until FormHost.Gone(box) OrElse host.Closed OrElse Now > limit
+            Threading.Thread.Sleep(50)
+        Loop
         Return text
     End Function
 End Class
