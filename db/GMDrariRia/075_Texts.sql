@@ -1,0 +1,31 @@
+-- DrariRia (075): the rest of its message texts (DSN GMDrariRia), beside 075_DrariRia.sql. Domains
+-- (GDeclaration.EGGRentDomain): 0 rental errors (GMRental), 1 deposit errors (GMGuarantee), 3 rental
+-- window, 5 article rental, 6 article return, 7 return window (the deposit question), 8 badge reading,
+-- 9 deposit, 11 rental states (ERentState, rental-book report), 12 rental-book report, 14 badge choice.
+INSERT INTO Message (Domain, Code, Message) VALUES
+  (0, 0, 'Location introuvable'),
+  (1, 0, 'Caution introuvable'),
+  (3, 0, 'Location'), (3, 1, 'OK'), (3, 2, 'Annuler'), (3, 3, 'Modifier'), (3, 4, 'Ajouter'), (3, 5, 'Supprimer'),
+  (3, 6, 'Groupe tarif'), (3, 7, 'Code'), (3, 8, 'Nom'), (3, 9, 'Client'), (3, 10, 'Articles'), (3, 11, 'Type'),
+  (3, 12, 'Début'), (3, 13, 'Fin'), (3, 14, 'Prix'), (3, 15, 'Prénom'),
+  (3, 16, 'Changer de groupe tarif supprime les locations ajoutées. Continuer ?'), (3, 17, 'Groupe tarif'),
+  (3, 18, 'Total'), (3, 19, 'Location supplémentaire'), (3, 20, 'Code postal'), (3, 21, 'Ville'), (3, 22, 'Caution'),
+  (3, 23, 'Payer les locations ajoutées ?'), (3, 24, 'Location supplémentaire'), (3, 25, 'Tout ajouter'),
+  (5, 0, 'Location'), (5, 1, 'OK'), (5, 2, 'Annuler'), (5, 3, 'Article'), (5, 4, 'Durée'), (5, 5, 'Fin'), (5, 6, 'Début'),
+  (5, 7, 'Louer pour plus tard'), (5, 8, 'Fin de location'), (5, 9, 'Nouvelle location'), (5, 10, 'Prix'),
+  (5, 11, 'Louer tous les articles'), (5, 12, 'Tout louer'), (5, 13, 'Suivant'), (5, 14, 'Stock'),
+  (6, 0, 'Retour'), (6, 1, 'Début'), (6, 2, 'Prix'), (6, 3, 'Prix réel'), (6, 4, 'Prix prévu'), (6, 5, 'Prix saisi'),
+  (6, 6, 'Différence'), (6, 7, 'OK'), (6, 8, 'Annuler'), (6, 9, 'Retour de tous les articles'),
+  (7, 32, 'payée en'),
+  (8, 0, 'Posez le badge sur le lecteur'), (8, 1, 'Badge'), (8, 2, 'Aucun client pour ce badge'),
+  (8, 3, 'Ce badge appartient à un autre client'),
+  (9, 0, 'Caution'), (9, 1, 'OK'), (9, 2, 'Annuler'), (9, 3, 'Mode de paiement'), (9, 4, 'Montant'),
+  (9, 5, 'Rendre la caution'), (9, 6, 'Rendre'), (9, 7, 'Commentaire'),
+  (11, 0, 'Loué'), (11, 1, 'En stock'), (11, 2, 'Perdu'), (11, 3, 'Autre'), (11, 4, 'Réservé'),
+  (12, 0, 'Livre de location'), (12, 1, 'Client'), (12, 2, 'Type d''article'), (12, 3, 'Article'), (12, 4, 'Date'),
+  (12, 5, 'Statut'), (12, 6, 'Groupe tarif'), (12, 7, 'Badge'), (12, 10, 'Total général'), (12, 12, 'Période du'),
+  (12, 13, 'au'), (12, 14, 'Exploitant'), (12, 15, 'Total'), (12, 16, 'Code client'), (12, 17, 'Type d''article'),
+  (12, 18, 'Article'), (12, 19, 'Groupe tarif'), (12, 20, 'Prix prévu'), (12, 21, 'Remise'), (12, 22, 'Début'),
+  (12, 23, 'Fin'), (12, 24, 'Statut'), (12, 25, 'Ancien article'), (12, 26, 'Nouvel article'), (12, 27, 'Édité le'),
+  (12, 29, 'Début'), (12, 30, 'Fin prévue'), (12, 31, 'Fin réelle'), (12, 32, 'Taille'), (12, 33, 'Modèle'),
+  (14, 0, 'Choix du client');

@@ -1,0 +1,30 @@
+-- GUIGRental (085): the rest of its message texts (DSN GMGUIGRental), beside 085_GUIGRental.sql. Domains
+-- (GDeclaration.EUIDataDomain): 0 main window menus, 5 rental book, 9 value picker (and the rental
+-- states of the rental book), 10 value picker titles (by EReportCriteria), 12 report model errors,
+-- 13 report checks, 15 rental list, 16 rental states (mdiRental's combo), 17 rental window,
+-- 20 rental states and "all" (rental list's combo), 21 date picker (3 to 5: EReportCriteria - 4).
+INSERT INTO Message (Domain, Code, Message) VALUES
+  (0, 24, 'Tous les articles'),
+  (5, 0, 'Livre de location'), (5, 1, 'Fermer'), (5, 2, 'Critère'), (5, 3, 'Valeur'), (5, 4, 'Nouveau'),
+  (5, 5, 'Supprimer'), (5, 6, 'Pour le compte de'), (5, 10, 'Critères de regroupement'), (5, 11, 'Critères de sélection'),
+  (5, 12, 'Imprimer'), (5, 13, 'Dates d''application'), (5, 14, 'Début'), (5, 15, 'Fin'), (5, 18, 'Enregistrer'),
+  (5, 19, 'Détail'), (5, 20, 'Enregistrer sous'),
+  (9, 1, 'Annuler'), (9, 2, 'OK'), (9, 3, 'Valeurs'), (9, 4, 'Loué'), (9, 5, 'En stock'), (9, 6, 'Perdu'),
+  (9, 7, 'Autre'), (9, 8, 'Réservé'),
+  (10, 1, 'Choix du client'), (10, 2, 'Choix du type d''article'), (10, 3, 'Choix de l''article'),
+  (10, 4, 'Choix du statut'), (10, 5, 'Choix du groupe de prix'), (10, 6, 'Choix du badge'),
+  (12, 0, 'Modèle de livre de location introuvable'),
+  (13, 0, 'L''exploitant est obligatoire'), (13, 1, 'Le libellé est obligatoire'), (13, 2, 'Le code est obligatoire'),
+  (15, 0, 'Code client'), (15, 1, 'Type d''article'), (15, 2, 'Locations en cours'), (15, 4, 'Ouvrir'),
+  (15, 6, 'Supprimer'), (15, 8, 'Fermer'), (15, 10, 'Article'), (15, 11, 'Début'), (15, 12, 'Badge'),
+  (15, 13, 'Locations archivées'), (15, 14, 'Effacer'), (15, 15, 'Code client'), (15, 16, 'Numéro de badge'),
+  (15, 17, 'Type d''article'), (15, 18, 'Code article'), (15, 19, 'Statut'), (15, 20, 'Rechercher'),
+  (16, 0, 'Loué'), (16, 1, 'En stock'), (16, 2, 'Perdu'), (16, 3, 'Autre'),
+  (17, 0, 'Location en cours'), (17, 1, 'OK'), (17, 2, 'Annuler'), (17, 3, 'Code client'), (17, 4, 'Numéro de badge'),
+  (17, 5, 'Type d''article'), (17, 6, 'Code article'), (17, 7, 'Début'), (17, 8, 'Groupe de prix'), (17, 9, 'Prévu'),
+  (17, 10, 'Réel'), (17, 11, 'Date de fin'), (17, 12, 'Prix'), (17, 13, 'Taux de remise'), (17, 14, 'Payé'),
+  (17, 15, 'Échange'), (17, 16, 'Ancien article'), (17, 17, 'Nouvel article'), (17, 18, 'Calculé'), (17, 19, 'Statut'),
+  (17, 20, 'Identification'), (17, 21, 'Nom du client'), (17, 22, 'Location archivée'),
+  (20, 0, 'Loué'), (20, 1, 'En stock'), (20, 2, 'Perdu'), (20, 3, 'Autre'), (20, 4, 'Tous'),
+  (21, 0, 'Choix de la date'), (21, 1, 'Annuler'), (21, 2, 'OK'), (21, 3, 'de début'), (21, 4, 'de fin prévue'),
+  (21, 5, 'de fin réelle'), (21, 6, 'Date'), (21, 7, 'Heure');
