@@ -65,7 +65,7 @@ Friend Class frmNewAmount
     ''' formatted only here.
     ''' </summary>
     Private Sub LoadMessage()
-        Me.Text = MMessage.FindMessage(2, 0)
+        Me.Text = MMessage.FindMessage(3, 0)
 
         'Titre
         LblNewAmount.Text = MMessage.FindMessage(3, 1)

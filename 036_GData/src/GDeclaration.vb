@@ -28,7 +28,7 @@ Public Module GDeclaration
     End Enum
     Public Enum EDomain
         ''' <summary>Labels of the rental duration types, coded by ETypeDuration.</summary>
-        EDTypeDuration = 11
+        EDTypeDuration = 4
     End Enum
     Public Enum EGDataDomainItem
         GExecCode = 12
@@ -36,8 +36,9 @@ Public Module GDeclaration
     Public Enum EMDBFunction
         EMData = 0
     End Enum
+    ''' <summary>EUIInvoicing: the domain of GUIInvoicing's messages that its standard contract list reads.</summary>
     Public Enum ERessourcesFiles
-        EUIInvoicing = 1
+        EUIInvoicing = 4
     End Enum
     Public Enum EUIInvoicingDomain
         EUIIDBlockContractList = 1
@@ -257,10 +258,11 @@ Public Module GDeclaration
         EPTNoInvoicePayment = 3
     End Enum
     Public Enum ERentState
-        ERSRent = 1
+        ERSRent = 0
     End Enum
+    ''' <summary>EContingent: a contingent, as GUIStock's own EObjectType numbers it (frmContingent's title).</summary>
     Public Enum EObjectType
-        EContingent = 1
+        EContingent = 8
     End Enum
     ''' <summary>The databases a site profile describes (SiteProfileItem.Descriptor).</summary>
     Public Enum EDatabaseDescriptor

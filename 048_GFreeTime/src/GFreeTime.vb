@@ -155,7 +155,7 @@ Public Class GGFreeTime
     ' returned.
     IsCardTypeValid = (CardType = GetCardType())
     If Not IsCardTypeValid Then
-      UpgradeSupport.GBasicGBGlobal_definst.GB.Error.Init(GGlobal.MMessage, ELabel.EInvalidCardType, 1, GBasic.GDeclaration.EErrorLevel.EError, "", "", "CardType=" & CardType, "", 0, "")
+      UpgradeSupport.GBasicGBGlobal_definst.GB.Error.Init(GGlobal.MMessage, EGFreeTimeDomain.EDGGFreeTime, ELabel.EInvalidCardType, GBasic.GDeclaration.EErrorLevel.EError, "", "", "CardType=" & CardType, "", 0, "")
     End If
   End Function
 

@@ -473,23 +473,23 @@ Friend Class frmCustomerAccountList
 
 		If rc Then
             CR2.Reset()
-            CR2.WindowTitle = GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECARTitle2)
+            CR2.WindowTitle = GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountReport, ECARReportLabel.ECARTitle2)
             CR2.ReportTitle = CR2.WindowTitle
 
 
-            CR2.Formulas(0) = "FRHNow='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.EcarEdit)) + " " & VB.Now & "'"
-            CR2.Formulas(1) = "FPFCopyRight='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.EcarCopyRight)) + "'"
+            CR2.Formulas(0) = "FRHNow='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountReport, ECARReportLabel.EcarEdit)) + " " & VB.Now & "'"
+            CR2.Formulas(1) = "FPFCopyRight='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountReport, ECARReportLabel.EcarCopyRight)) + "'"
             GBCompanyReport.Value = "" + GGlobal.UI.Company.Name.Value & " (" & GGlobal.UI.Company.Code.Value & ")"
             CR2.Formulas(2) = "FHRCompany='" + GBCompanyReport.VBtoCR + "'"
-            CR2.Formulas(3) = "FHCredit='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECARCredit)) + "'"
-            CR2.Formulas(4) = "FHDate='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECARDate)) + "'"
-            CR2.Formulas(5) = "FHDebit='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECARDEbit)) + "'"
-            CR2.Formulas(6) = "FHLabel='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECARLabel)) + "'"
-            CR2.Formulas(7) = "FDOpInvoice='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECAROpInvoice)) + "'"
-            CR2.Formulas(8) = "FDOpPayment='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECAROpPayment)) + "'"
-            CR2.Formulas(9) = "FPSolde='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECARSolde)) + "'"
-            CR2.Formulas(10) = "FTDebitName='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECARDebitName)) + "'"
-            CR2.Formulas(11) = "FTCreditName='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECARCreditName)) + "'"
+            CR2.Formulas(3) = "FHCredit='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountReport, ECARReportLabel.ECARCredit)) + "'"
+            CR2.Formulas(4) = "FHDate='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountReport, ECARReportLabel.ECARDate)) + "'"
+            CR2.Formulas(5) = "FHDebit='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountReport, ECARReportLabel.ECARDEbit)) + "'"
+            CR2.Formulas(6) = "FHLabel='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountReport, ECARReportLabel.ECARLabel)) + "'"
+            CR2.Formulas(7) = "FDOpInvoice='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountReport, ECARReportLabel.ECAROpInvoice)) + "'"
+            CR2.Formulas(8) = "FDOpPayment='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountReport, ECARReportLabel.ECAROpPayment)) + "'"
+            CR2.Formulas(9) = "FPSolde='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountReport, ECARReportLabel.ECARSolde)) + "'"
+            CR2.Formulas(10) = "FTDebitName='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountReport, ECARReportLabel.ECARDebitName)) + "'"
+            CR2.Formulas(11) = "FTCreditName='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountReport, ECARReportLabel.ECARCreditName)) + "'"
 
             Dim CAlpha As String
 
@@ -501,11 +501,11 @@ Friend Class frmCustomerAccountList
             End If
 
             CR2.Formulas(12) = "FCodeAlpha='" & CAlpha & "'"
-            CR2.Formulas(13) = "FPGTotal='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECARGTotal)) + "'"
+            CR2.Formulas(13) = "FPGTotal='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountReport, ECARReportLabel.ECARGTotal)) + "'"
 
-            CR2.Formulas(14) = "FHSaleAmount='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.FHSaleAmount)) + "'"
-            CR2.Formulas(15) = "FDOpGuarantee='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.FDOpGuarantee)) + "'"
-            CR2.Formulas(16) = "FHPaymentAmountRest='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.EFHPaymentAmountRest)) + "'"
+            CR2.Formulas(14) = "FHSaleAmount='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountReport, ECARReportLabel.FHSaleAmount)) + "'"
+            CR2.Formulas(15) = "FDOpGuarantee='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountReport, ECARReportLabel.FDOpGuarantee)) + "'"
+            CR2.Formulas(16) = "FHPaymentAmountRest='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountReport, ECARReportLabel.EFHPaymentAmountRest)) + "'"
 
             CR2.Formulas(17) = "FSymbolPlace='" & IIf(UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.SymbolFirst.Value, "Before", "After") & "'"
             CR2.Formulas(18) = "FFormat='" & UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.CFormat.Value & "'"
@@ -555,20 +555,20 @@ Friend Class frmCustomerAccountList
 
         If rc Then
             CR1.Reset()
-            CR1.WindowTitle = GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECARTitle) + " " + GGContractCustomer.Name.Value & " (" & GGContractCustomer.Code.Value & ")"
+            CR1.WindowTitle = GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountReport, ECARReportLabel.ECARTitle) + " " + GGContractCustomer.Name.Value & " (" & GGContractCustomer.Code.Value & ")"
             CR1.ReportTitle = CR1.WindowTitle
-            CR1.Formulas(0) = "FRHNow='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.EcarEdit)) + " " & VB.Now & "'"
-            CR1.Formulas(1) = "FPFCopyRight='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.EcarCopyRight)) + "'"
+            CR1.Formulas(0) = "FRHNow='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountReport, ECARReportLabel.EcarEdit)) + " " & VB.Now & "'"
+            CR1.Formulas(1) = "FPFCopyRight='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountReport, ECARReportLabel.EcarCopyRight)) + "'"
             GBCompanyReport.Value = "" + GGlobal.UI.Company.Name.Value & " (" & GGlobal.UI.Company.Code.Value & ")"
             CR1.Formulas(2) = "FHRCompany='" + GBCompanyReport.VBtoCR + "'"
-            CR1.Formulas(3) = "FHCredit='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECARCredit)) + "'"
-            CR1.Formulas(4) = "FHDate='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECARDate)) + "'"
-            CR1.Formulas(5) = "FHDebit='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECARDEbit)) + "'"
-            CR1.Formulas(6) = "FHLabel='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECARLabel)) + "'"
-            CR1.Formulas(7) = "FDOpInvoice='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECAROpInvoice)) + "'"
-            CR1.Formulas(8) = "FDOpPayment='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECAROpPayment)) + "'"
-            CR1.Formulas(10) = "FTDebitName='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECARDebitName)) + "'"
-            CR1.Formulas(11) = "FTCreditName='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECARCreditName)) + "'"
+            CR1.Formulas(3) = "FHCredit='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountReport, ECARReportLabel.ECARCredit)) + "'"
+            CR1.Formulas(4) = "FHDate='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountReport, ECARReportLabel.ECARDate)) + "'"
+            CR1.Formulas(5) = "FHDebit='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountReport, ECARReportLabel.ECARDEbit)) + "'"
+            CR1.Formulas(6) = "FHLabel='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountReport, ECARReportLabel.ECARLabel)) + "'"
+            CR1.Formulas(7) = "FDOpInvoice='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountReport, ECARReportLabel.ECAROpInvoice)) + "'"
+            CR1.Formulas(8) = "FDOpPayment='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountReport, ECARReportLabel.ECAROpPayment)) + "'"
+            CR1.Formulas(10) = "FTDebitName='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountReport, ECARReportLabel.ECARDebitName)) + "'"
+            CR1.Formulas(11) = "FTCreditName='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountReport, ECARReportLabel.ECARCreditName)) + "'"
 
             Dim CAlpha As String
 
@@ -579,9 +579,9 @@ Friend Class frmCustomerAccountList
 
             CR1.Formulas(12) = "FCodeAlpha='" & CAlpha & "'"
 
-            CR1.Formulas(13) = "FDOpGuarantee='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.FDOpGuarantee)) + "'"
-            CR1.Formulas(14) = "FHSaleAmount='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.FHSaleAmount)) + "'"
-            CR1.Formulas(15) = "FHPaymentAmountRest='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.FHPaymentAmountRest)) + "'"
+            CR1.Formulas(13) = "FDOpGuarantee='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountReport, ECARReportLabel.FDOpGuarantee)) + "'"
+            CR1.Formulas(14) = "FHSaleAmount='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountReport, ECARReportLabel.FHSaleAmount)) + "'"
+            CR1.Formulas(15) = "FHPaymentAmountRest='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountReport, ECARReportLabel.FHPaymentAmountRest)) + "'"
             CR1.Formulas(16) = "FSymbolPlace='" & IIf(UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.SymbolFirst.Value, "Before", "After") & "'"
             CR1.Formulas(17) = "FFormat='" & UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.CFormat.Value & "'"
 
@@ -656,17 +656,17 @@ Friend Class frmCustomerAccountList
 
         If rc Then
             CR3.Reset()
-            CR3.WindowTitle = GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECARTitle3)
+            CR3.WindowTitle = GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountReport, ECARReportLabel.ECARTitle3)
             CR3.ReportTitle = CR3.WindowTitle
 
-            CR3.Formulas(0) = "FRHNow='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.EcarEdit)) + " " & VB.Now & "'"
-            CR3.Formulas(1) = "FPFCopyRight='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.EcarCopyRight)) + "'"
+            CR3.Formulas(0) = "FRHNow='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountReport, ECARReportLabel.EcarEdit)) + " " & VB.Now & "'"
+            CR3.Formulas(1) = "FPFCopyRight='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountReport, ECARReportLabel.EcarCopyRight)) + "'"
             GBCompanyReport.Value = "" + GGlobal.UI.Company.Name.Value & " (" & GGlobal.UI.Company.Code.Value & ")"
             CR3.Formulas(2) = "FHRCompany='" + GBCompanyReport.VBtoCR + "'"
-            CR3.Formulas(3) = "FHRLabel='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECARCustomer)) + "'"
-            CR3.Formulas(4) = "FHRPayAmount='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECARPaymentAmount)) + "'"
-            CR3.Formulas(5) = "FHRBalance='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECARBalance)) + "'"
-            CR3.Formulas(6) = "FHRInvoiceAmount='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.ECARInvoiceAmount)) + "'"
+            CR3.Formulas(3) = "FHRLabel='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountReport, ECARReportLabel.ECARCustomer)) + "'"
+            CR3.Formulas(4) = "FHRPayAmount='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountReport, ECARReportLabel.ECARPaymentAmount)) + "'"
+            CR3.Formulas(5) = "FHRBalance='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountReport, ECARReportLabel.ECARBalance)) + "'"
+            CR3.Formulas(6) = "FHRInvoiceAmount='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountReport, ECARReportLabel.ECARInvoiceAmount)) + "'"
             CR3.Formulas(7) = "FFormat='" & UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.CFormat.Value & "'"
 
             Dim CAlpha As String
@@ -678,8 +678,8 @@ Friend Class frmCustomerAccountList
 
             CR3.Formulas(8) = "FCurrency='" & CAlpha & "'"
 
-            CR3.Formulas(9) = "FHSaleAmount='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.FHSaleAmount)) + "'"
-            CR3.Formulas(10) = "FHGuarantee='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList, ECARReportLabel.FDOpGuarantee)) + "'"
+            CR3.Formulas(9) = "FHSaleAmount='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountReport, ECARReportLabel.FHSaleAmount)) + "'"
+            CR3.Formulas(10) = "FHGuarantee='" + UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountReport, ECARReportLabel.FDOpGuarantee)) + "'"
             CR3.Formulas(11) = "FSymbolPlace='" & IIf(UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.SymbolFirst.Value, "Before", "After") & "'"
 
             rc = GGlobal.Config.ReadString("CustomerAccount", "CustomerAccount", "", Report1, False)
@@ -1027,9 +1027,9 @@ Friend Class frmCustomerAccountList
 
         If Trim(GMaskPayFrom.Text) <> UpgradeSupport.GUIGUIGlobal_definst.GU.NODATE And IsDate(GMaskPayFrom.Text) Then
             DateTime1.Value = CDate(GMaskPayFrom.Text)
-            ' Index 1 bounds Payment.PaymentDate. Index 0 and any other value bound
+            ' Index 0 bounds Payment.PaymentDate. Index 1 and any other value bound
             ' Payment.InsertDate.
-            If cmbPaymentPeriod.SelectedIndex = 1 Then
+            If cmbPaymentPeriod.SelectedIndex = 0 Then
                 Libelle1 = Libelle1 & " AND Payment.PaymentDate >= " & DateTime1.DateTimeVBtoSQL(UpgradeSupport.GInvoicingGIGlobal_definst.GI.BaseType)
             Else
                 Libelle1 = Libelle1 & " AND Payment.InsertDate >= " & DateTime1.DateTimeVBtoSQL(UpgradeSupport.GInvoicingGIGlobal_definst.GI.BaseType)
@@ -1040,7 +1040,7 @@ Friend Class frmCustomerAccountList
             ' Same end-of-day extension as the invoice To date: D becomes D 23:59:59.
             DateTime1.Value = DateAdd(DateInterval.Day, 1, DateTime1.Value)
             DateTime1.Value = DateAdd(DateInterval.Second, -1, DateTime1.Value)
-            If cmbPaymentPeriod.SelectedIndex = 1 Then
+            If cmbPaymentPeriod.SelectedIndex = 0 Then
                 Libelle1 = Libelle1 & " AND Payment.PaymentDate <= " & DateTime1.DateTimeVBtoSQL(UpgradeSupport.GInvoicingGIGlobal_definst.GI.BaseType)
             Else
                 Libelle1 = Libelle1 & " AND Payment.InsertDate <= " & DateTime1.DateTimeVBtoSQL(UpgradeSupport.GInvoicingGIGlobal_definst.GI.BaseType)

@@ -86,6 +86,11 @@ Public Class GMessage
         Me.Code = Code
         Me.Message = Message
     End Sub
+
+    ''' <summary>The text, as a list that holds messages shows it.</summary>
+    Public Overrides Function ToString() As String
+        Return Message
+    End Function
 End Class
 
 ''' <summary>

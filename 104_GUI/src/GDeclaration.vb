@@ -22,12 +22,12 @@ Public Module GDeclaration
     ''' EGUIDomain.EGUIDGlobalMessages of GUI's message file (GU.Translator.GetGlobalMessage).
     ''' </summary>
     Public Enum EGGUIDglobalMessages
-        EOK = 0
-        ECancel = 1
-        EClose = 2
+        EAdd = 0
+        EOK = 1
+        ECancel = 2
         EOpen = 3
         ENew = 4
-        EAdd = 5
+        EClose = 5
         EDelete = 6
         ECmdSave = 7
         ECmdDisplay = 8

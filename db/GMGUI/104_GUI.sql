@@ -9,12 +9,12 @@ CREATE TABLE Message (
   PRIMARY KEY (Domain, Code)
 );
 INSERT INTO Message (Domain, Code, Message) VALUES
-  (0, 0, '&OK'),
-  (0, 1, '&Annuler'),
-  (0, 2, '&Fermer'),
+  (0, 0, '&Ajouter'),
+  (0, 1, '&OK'),
+  (0, 2, '&Annuler'),
   (0, 3, '&Ouvrir'),
   (0, 4, '&Nouveau'),
-  (0, 5, '&Ajouter'),
+  (0, 5, '&Fermer'),
   (0, 6, '&Supprimer'),
   (0, 7, '&Enregistrer'),
   (0, 8, 'A&fficher'),

@@ -3,7 +3,7 @@
 -- list, 7 groupings (ERentalBookGrpCriteria), 8 comparisons, 11 new model, 19 all rental articles); codes: each form's message enum.
 CREATE TABLE Message (Domain int NOT NULL, Code int NOT NULL, Message varchar(255) NULL, PRIMARY KEY (Domain, Code));
 INSERT INTO Message (Domain, Code, Message) VALUES
-  (0, 1, 'Location'), (0, 2, 'Paramètres'), (0, 3, 'Quitter'), (0, 4, 'Suivi'), (0, 5, 'Compacter la base'), (0, 6, 'Compactage'), (0, 7, 'Compacter la base de location ?'), (0, 10, 'Aide'), (0, 11, '?'), (0, 12, 'À propos'), (0, 13, 'Locations'), (0, 14, 'Locations en cours'), (0, 15, 'Historique'), (0, 16, 'Location'), (0, 20, 'Nouveau livre de location'), (0, 21, 'Modèles'), (0, 22, 'Stock des articles'), (0, 23, 'Tous les articles'),
+  (0, 1, 'Location'), (0, 2, 'Paramètres'), (0, 3, 'Quitter'), (0, 4, 'Suivi'), (0, 5, 'Compacter la base'), (0, 6, 'Compactage'), (0, 7, 'Compacter la base de location ?'), (0, 10, 'Aide'), (0, 11, '?'), (0, 12, 'À propos'), (0, 13, 'Locations'), (0, 14, 'Locations en cours'), (0, 15, 'Historique'), (0, 16, 'Location'), (0, 21, 'Nouveau livre de location'), (0, 22, 'Modèles'), (0, 23, 'Stock des articles'),
   (4, 0, 'Exploitant'), (4, 1, 'Client'), (4, 2, 'Type d''article'), (4, 3, 'Article'), (4, 4, 'Statut'), (4, 5, 'Groupe de prix'), (4, 6, 'Badge'), (4, 7, 'Début'), (4, 8, 'Fin prévue'), (4, 9, 'Fin réelle'),
   (7, 0, 'Client'), (7, 1, 'Type d''article'), (7, 2, 'Article'), (7, 3, 'Date'), (7, 4, 'Statut'), (7, 5, 'Groupe de prix'), (7, 6, 'Badge'), (7, 7, 'Famille'),
   (8, 0, '='), (8, 1, '<>'), (8, 2, '>'), (8, 3, '<'), (8, 4, '>='), (8, 5, '<='),

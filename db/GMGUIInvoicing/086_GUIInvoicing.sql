@@ -22,7 +22,7 @@ INSERT INTO Message (Domain, Code, Message) VALUES
   (1, 25, 'Contrats à remise'),
   (1, 26, 'Contrats de réservation'),
   (1, 27, 'Contrats à commission'),
-  (1, 28, 'Comptes clients'),
+  (1, 28, 'Ajustement/Comptabilité'),
   (1, 31, 'Générale'),
   (1, 32, 'Contrats standards'),
   (1, 33, 'Contrats à remise'),
