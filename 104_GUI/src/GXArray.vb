@@ -11,13 +11,17 @@ Public Class GXArray
     Private mvarLower1 As Integer
     Private mvarLower2 As Integer
 
-    ''' <summary>Empties the array and gives it rows Lower1 to Upper1 and columns Lower2 to Upper2.</summary>
+    ''' <summary>
+    ''' Gives the array rows Lower1 to Upper1 and columns Lower2 to Upper2, keeping the values of the
+    ''' rows and columns it still has: callers grow a list one row at a time.
+    ''' </summary>
     Public Sub [Redim](ByVal Lower1 As Integer, ByVal Upper1 As Integer, ByVal Lower2 As Integer, ByVal Upper2 As Integer)
-        mvarTable.Rows.Clear()
-        mvarTable.Columns.Clear()
         mvarLower1 = Lower1
         mvarLower2 = Lower2
-        AddColumn(GetType(Object), Upper2 - Lower2 + 1)
+        Do While mvarTable.Columns.Count > Math.Max(Upper2 - Lower2 + 1, 0)
+            mvarTable.Columns.RemoveAt(mvarTable.Columns.Count - 1)
+        Loop
+        AddColumn(GetType(Object), Upper2 - Lower2 + 1 - mvarTable.Columns.Count)
         NumberOfRows = Upper1 - Lower1 + 1
     End Sub
 

@@ -112,6 +112,12 @@ Public Class GUIStockTests
                      Next
                      Assert.Equal("TS1", host.Invoke(Function() list.TDBGrid1.Columns(0).CellText(0).Trim()))
                      Assert.Equal("3", host.Invoke(Function() list.TDBGrid1.Columns(7).CellText(0).Trim()))
+                     ' Reopened, the stock lists both its flows (the list grows a row at a time).
+                     Dim reopened As frmStock = StockData.ClickFor(Of frmStock)(host, list.cmdOpen)
+                     host.Invoke(Sub() reopened.TabControl1.SelectedTab = reopened.TabPage2)
+                     Assert.Equal({"-2", "5"}, host.Invoke(Function() Enumerable.Range(0, 2).Select(Function(r) reopened.TL.Columns(8).CellText(r).Trim()).OrderBy(Function(q) q).ToArray()))
+                     host.Invoke(Sub() reopened.cmdCancel.PerformClick())
+                     StockData.WaitClosed(Of frmStock)(host)
                  End Sub)
         Dim quantityInStock As Integer
         Dim stock As New GStock.GStock
@@ -153,7 +159,7 @@ Public Class GUIStockTests
                      host.Invoke(Sub() f.TabControl1.SelectedTab = f.TabPage2)
                      Assert.Equal(New String() {CStr(#3/10/2031#), "12", "38"}, host.Invoke(Function() Enumerable.Range(0, 3).Select(Function(c) f.TdbGrid1.Columns(c).CellText(0)).ToArray()))
                      StockData.ClickAndAnswerYes(host, f.CmdDelete)
-                     host.WaitFor(Function() Not f.TdbGrid1.Columns(1).CellText(0).Equals("12"))
+                     host.WaitFor(Function() StockData.Scalar("GStock", "SELECT COUNT(*) FROM Capacity WHERE ContingentCode='TC1'") = "0")
                      host.Invoke(Sub() f.cmdCancel.PerformClick())
                      StockData.WaitClosed(Of frmContingent)(host)
                  End Sub)
