@@ -237,11 +237,12 @@ Public Class GReportDoc
         Next
         Dim index As Integer = 0
         For Each sort As String In Part.SortFields.Values
-            Dim field As String = sort.Trim().TrimEnd("+"c, "-"c).Trim("{"c, "}"c)
+            ' The direction is written after the field ("{T.F}+") or before it ("-{T.F}").
+            Dim field As String = sort.Trim().Trim("+"c, "-"c).Trim("{"c, "}"c)
             Dim dot As Integer = field.IndexOf("."c)
             If dot > 0 Then
                 Doc.DataDefinition.SortFields(index).Field = Doc.Database.Tables(field.Substring(0, dot)).Fields(field.Substring(dot + 1))
-                Doc.DataDefinition.SortFields(index).SortDirection = If(sort.Trim().EndsWith("-"), SortDirection.DescendingOrder, SortDirection.AscendingOrder)
+                Doc.DataDefinition.SortFields(index).SortDirection = If(sort.Trim().EndsWith("-") OrElse sort.Trim().StartsWith("-"), SortDirection.DescendingOrder, SortDirection.AscendingOrder)
                 index += 1
             End If
         Next

@@ -50,6 +50,25 @@ Public Class GUICardTests
         site.WaitClosed(list)
     End Sub
 
+    ''' <summary>The counter-mark list's Print, first choice of its print list: the lots' list, sorted by the list's column.</summary>
+    <Fact>
+    Public Sub CardGroupList_Print_PrintsTheLotsSortedByTheListsColumn()
+        Dim f As GUICard.frmCard = CType(site.Main.Form, GUICard.frmCard)
+        Dim list As GUICard.frmCardGroupList = site.ClickFor(Of GUICard.frmCardGroupList)(Sub() f.mnuCMQ.PerformClick())
+        Dim output As String = StateData.NewReportFolder()
+        Try
+            site.Main.Form.BeginInvoke(New Action(Sub() list.cmdPrint.PerformClick()))
+            site.Main.WaitFor(Function() Application.OpenForms.Cast(Of Form)().Any(Function(d) d.Controls.ContainsKey("lstChoice") AndAlso FormHost.Shown(d)))
+            site.Main.Invoke(Sub() CType(Application.OpenForms.Cast(Of Form)().First(Function(d) d.Controls.ContainsKey("lstChoice")).Controls("cmdOK"), Button).PerformClick())
+            Assert.Contains("Sort=+{CardGroup.", StateData.WaitForReport(output, "CardGroupList.view.1.txt"))
+        Finally
+            StateData.CloseReportWindows(site.Main)
+            Environment.SetEnvironmentVariable("CRYSTAL_OUTPUT_DIR", Nothing)
+        End Try
+        site.Main.Invoke(Sub() list.cmdClose.PerformClick())
+        site.WaitClosed(list)
+    End Sub
+
     <Fact>
     Public Sub CardSystemList_OpenAndOK_SavesTheCardSystem()
         Dim f As GUICard.frmCard = CType(site.Main.Form, GUICard.frmCard)
