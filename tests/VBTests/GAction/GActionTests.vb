@@ -40,4 +40,17 @@ Public Class GActionTests
         Assert.Equal({"20280331", "14.75"}, {card.EndValidity.ToString("yyyyMMdd"), card.TotDiscountAmount.ToString(Globalization.CultureInfo.InvariantCulture)})
         CardSite.Run("GACTION", "DELETE FROM ManagementModel")
     End Sub
+
+    ''' <summary>Print in the model list: the report ActionModel.rpt shows the company's action models.</summary>
+    <Fact>
+    Public Sub ModelList_Print_ShowsTheModelsReport()
+        CardSite.Run("GACTION", "DELETE FROM ManagementModel")
+        CardSite.Run("GACTION", "INSERT INTO ManagementModel (CompanyCode, CardType, Code, Label) VALUES ('1', 4, 'AC3', 'Action trois')")
+        Dim list As Form = site.OpenModelList(GUICard.GDeclaration.ETypeCard.EACTIO)
+        Dim report As String = site.PrintModels(list, "ActionModel")
+        site.Main.Invoke(Sub() list.Close())
+        CardSite.Run("GACTION", "DELETE FROM ManagementModel")
+        Assert.Contains("Parameter.PCardType=4", report)
+        Assert.Contains(StateData.Rows(report, "ManagementModel"), Function(r) r.StartsWith("1;4;AC3;Action trois;"))
+    End Sub
 End Class

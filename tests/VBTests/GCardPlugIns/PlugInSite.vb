@@ -115,6 +115,26 @@ Public NotInheritable Class PlugInSite
         AnswerYes()
     End Sub
 
+    ''' <summary>Prints the model list (Print) and gives back what its report window shows of the report file Report (the stand-in's view file).</summary>
+    Public Function PrintModels(ByVal list As Form, ByVal Report As String) As String
+        Dim output As String = StateData.NewReportFolder(), text As String
+        Main.WaitFor(Function() Find(Of Button)(list, "cmdPrint").Enabled, 30000)
+        ClickLater(list, "cmdPrint")
+        Try
+            text = StateData.WaitForReport(output, Report & ".view.1.txt")
+        Finally
+            Environment.SetEnvironmentVariable("CRYSTAL_OUTPUT_DIR", Nothing)
+        End Try
+        Main.WaitFor(Function() Application.OpenForms.OfType(Of GUI.GReportViewer)().Any(Function(x) FormHost.Shown(x)), 30000)
+        Dim viewer As Form = Main.Invoke(Function() Application.OpenForms.OfType(Of GUI.GReportViewer)().First())
+        ' Mono at times leaves a window it has just shown open on Close: Dispose then closes it.
+        Main.Invoke(Sub()
+                        viewer.Close()
+                        viewer.Dispose()
+                    End Sub)
+        Return text
+    End Function
+
     ''' <summary>A magnetic card system, whose header codes the cards GardeDex creates.</summary>
     Public Shared ReadOnly MagCards As New GGCardSystem.GCardSystem With {.Code = GGCardSystem.GDeclaration.ECardSystem.ECSG7MagCard}
 

@@ -66,4 +66,17 @@ Public Class GHobbiesTests
         Assert.Equal({"PGHOB", "35", "HOBA", "2", "ERDFloor"}, {String.Join(",", param.PriceGroupCodes), CStr(param.MaxDebitAmount), param.DebitTicketCode.Value, CStr(param.DebitTicketUsage), param.RoundRule.ToString()})
         CardSite.Run("GHOBBIES", "DELETE FROM ManagementModel")
     End Sub
+
+    ''' <summary>Print in the model list: the report HobbiesModel.rpt shows the company's multi-activity models.</summary>
+    <Fact>
+    Public Sub ModelList_Print_ShowsTheModelsReport()
+        CardSite.Run("GHOBBIES", "DELETE FROM ManagementModel")
+        CardSite.Run("GHOBBIES", "INSERT INTO ManagementModel (CompanyCode, CardType, Code, Label) VALUES ('1', 8, 'HB4', 'Loisirs quatre')")
+        Dim list As Form = site.OpenModelList(GUICard.GDeclaration.ETypeCard.EMULTI)
+        Dim report As String = site.PrintModels(list, "HobbiesModel")
+        site.Main.Invoke(Sub() list.Close())
+        CardSite.Run("GHOBBIES", "DELETE FROM ManagementModel")
+        Assert.Contains("Parameter.PCardType=8", report)
+        Assert.Contains(StateData.Rows(report, "ManagementModel"), Function(r) r.StartsWith("1;8;HB4;Loisirs quatre;"))
+    End Sub
 End Class
