@@ -48,5 +48,7 @@ Public Class ReservationContractTests
 
         ContractLauncher.DeleteContract(list, component, "TR1")
         ContractLauncher.Click(list, list.cmdClose)
+        ' A tax left behind would stop the accounting-date run of the invoicing tests (a ticket per tax).
+        ContractLauncher.GeneralData("DELETE FROM Tax WHERE CompanyCode='1' AND Code='TTX'", "DELETE FROM PriceGroup WHERE CompanyCode='1' AND Code='TPR1'")
     End Sub
 End Class
