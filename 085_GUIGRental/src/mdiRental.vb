@@ -169,7 +169,7 @@ Partial Friend Class mdiRental
 
             mskPackagePriceGroup.Text = Rental.PackagePriceGroup.Value
 
-            mskEstimateEndDate.Text = VB6.Format(Rental.EstimateEndDate.Value, "dd/mm/yy hh:nn")
+            mskEstimateEndDate.Text = Rental.EstimateEndDate.FormatString("dd/mm/yy hh:nn")
 
 
             mskEstimatePrice.Text = CStr(Rental.EstimatePrice.Value)
@@ -177,7 +177,7 @@ Partial Friend Class mdiRental
             mskEstimateDiscountrate.Text = CStr(Rental.EstimateDiscountRate.Value)
 
 
-            mskRealEndDate.Text = VB6.Format(Rental.RealEndDate.Value, "dd/mm/yy hh:nn")
+            mskRealEndDate.Text = Rental.RealEndDate.FormatString("dd/mm/yy hh:nn")
 
 
             mskRealPrice.Text = CStr(Rental.realPrice.Value)
