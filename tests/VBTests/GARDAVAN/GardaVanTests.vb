@@ -61,12 +61,7 @@ Public Class GardaVanTests
     ''' <summary>Print in the model list: the report CMQModel.rpt shows the company's counter-mark models.</summary>
     <Fact>
     Public Sub ModelList_Print_ShowsTheModelsReport()
-        CardSite.Run("GARDAVAN", "DELETE FROM ManagementModel")
-        CardSite.Run("GARDAVAN", "INSERT INTO ManagementModel (CompanyCode, CardType, Code, Label) VALUES ('1', 0, 'CM3', 'Contremarque trois')")
-        Dim list As Form = site.OpenModelList(GUICard.GDeclaration.ETypeCard.ECMQ)
-        Dim report As String = site.PrintModels(list, "CMQModel")
-        site.Main.Invoke(Sub() list.Close())
-        CardSite.Run("GARDAVAN", "DELETE FROM ManagementModel")
+        Dim report As String = site.PrintModels("GARDAVAN", GUICard.GDeclaration.ETypeCard.ECMQ, 0, "CM3", "Contremarque trois", "CMQModel")
         Assert.Contains("Parameter.PCardType=0", report)
         Assert.Contains(StateData.Rows(report, "ManagementModel"), Function(r) r.StartsWith("1;0;CM3;Contremarque trois;"))
     End Sub

@@ -44,12 +44,7 @@ Public Class GActionTests
     ''' <summary>Print in the model list: the report ActionModel.rpt shows the company's action models.</summary>
     <Fact>
     Public Sub ModelList_Print_ShowsTheModelsReport()
-        CardSite.Run("GACTION", "DELETE FROM ManagementModel")
-        CardSite.Run("GACTION", "INSERT INTO ManagementModel (CompanyCode, CardType, Code, Label) VALUES ('1', 4, 'AC3', 'Action trois')")
-        Dim list As Form = site.OpenModelList(GUICard.GDeclaration.ETypeCard.EACTIO)
-        Dim report As String = site.PrintModels(list, "ActionModel")
-        site.Main.Invoke(Sub() list.Close())
-        CardSite.Run("GACTION", "DELETE FROM ManagementModel")
+        Dim report As String = site.PrintModels("GACTION", GUICard.GDeclaration.ETypeCard.EACTIO, 4, "AC3", "Action trois", "ActionModel")
         Assert.Contains("Parameter.PCardType=4", report)
         Assert.Contains(StateData.Rows(report, "ManagementModel"), Function(r) r.StartsWith("1;4;AC3;Action trois;"))
     End Sub

@@ -115,8 +115,15 @@ Public NotInheritable Class PlugInSite
         AnswerYes()
     End Sub
 
-    ''' <summary>Prints the model list (Print) and gives back what its report window shows of the report file Report (the stand-in's view file).</summary>
-    Public Function PrintModels(ByVal list As Form, ByVal Report As String) As String
+    ''' <summary>
+    ''' With one model (Code, Label) of CardType in the plug-in's database Dsn, prints the model list of
+    ''' TypeCard (Print) and gives back what its report window shows of the report file Report (the
+    ''' stand-in's view file).
+    ''' </summary>
+    Public Function PrintModels(ByVal Dsn As String, ByVal TypeCard As Integer, ByVal CardType As Integer, ByVal Code As String, ByVal Label As String, ByVal Report As String) As String
+        CardSite.Run(Dsn, "DELETE FROM ManagementModel")
+        CardSite.Run(Dsn, "INSERT INTO ManagementModel (CompanyCode, CardType, Code, Label) VALUES ('1', " & CardType & ", '" & Code & "', '" & Label & "')")
+        Dim list As Form = OpenModelList(TypeCard)
         Dim output As String = StateData.NewReportFolder(), text As String
         Main.WaitFor(Function() Find(Of Button)(list, "cmdPrint").Enabled, 30000)
         ClickLater(list, "cmdPrint")
@@ -132,6 +139,8 @@ Public NotInheritable Class PlugInSite
                         viewer.Close()
                         viewer.Dispose()
                     End Sub)
+        Main.Invoke(Sub() list.Close())
+        CardSite.Run(Dsn, "DELETE FROM ManagementModel")
         Return text
     End Function
 

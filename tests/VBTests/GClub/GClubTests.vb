@@ -38,12 +38,7 @@ Public Class GClubTests
     ''' <summary>Print in the model list: the report ClubModel.rpt shows the company's club models.</summary>
     <Fact>
     Public Sub ModelList_Print_ShowsTheModelsReport()
-        CardSite.Run("GCLUB", "DELETE FROM ManagementModel")
-        CardSite.Run("GCLUB", "INSERT INTO ManagementModel (CompanyCode, CardType, Code, Label) VALUES ('1', 3, 'CL3', 'Club trois')")
-        Dim list As Form = site.OpenModelList(GUICard.GDeclaration.ETypeCard.ECLUB)
-        Dim report As String = site.PrintModels(list, "ClubModel")
-        site.Main.Invoke(Sub() list.Close())
-        CardSite.Run("GCLUB", "DELETE FROM ManagementModel")
+        Dim report As String = site.PrintModels("GCLUB", GUICard.GDeclaration.ETypeCard.ECLUB, 3, "CL3", "Club trois", "ClubModel")
         Assert.Contains("Parameter.PCardType=3", report)
         Assert.Contains(StateData.Rows(report, "ManagementModel"), Function(r) r.StartsWith("1;3;CL3;Club trois;"))
     End Sub

@@ -61,12 +61,7 @@ Public Class GFreeTimeTests
     ''' <summary>Print in the model list: the report FreeTimeModel.rpt shows the company's free-time models.</summary>
     <Fact>
     Public Sub ModelList_Print_ShowsTheModelsReport()
-        CardSite.Run("GFREETIME", "DELETE FROM ManagementModel")
-        CardSite.Run("GFREETIME", "INSERT INTO ManagementModel (CompanyCode, CardType, Code, Label) VALUES ('1', 1, 'FT2', 'Libre deux')")
-        Dim list As Form = site.OpenModelList(GUICard.GDeclaration.ETypeCard.EFreeTime)
-        Dim report As String = site.PrintModels(list, "FreeTimeModel")
-        site.Main.Invoke(Sub() list.Close())
-        CardSite.Run("GFREETIME", "DELETE FROM ManagementModel")
+        Dim report As String = site.PrintModels("GFREETIME", GUICard.GDeclaration.ETypeCard.EFreeTime, 1, "FT2", "Libre deux", "FreeTimeModel")
         Assert.Contains("Parameter.PCardType=1", report)
         Assert.Contains(StateData.Rows(report, "ManagementModel"), Function(r) r.StartsWith("1;1;FT2;Libre deux;"))
     End Sub

@@ -70,12 +70,7 @@ Public Class GHobbiesTests
     ''' <summary>Print in the model list: the report HobbiesModel.rpt shows the company's multi-activity models.</summary>
     <Fact>
     Public Sub ModelList_Print_ShowsTheModelsReport()
-        CardSite.Run("GHOBBIES", "DELETE FROM ManagementModel")
-        CardSite.Run("GHOBBIES", "INSERT INTO ManagementModel (CompanyCode, CardType, Code, Label) VALUES ('1', 8, 'HB4', 'Loisirs quatre')")
-        Dim list As Form = site.OpenModelList(GUICard.GDeclaration.ETypeCard.EMULTI)
-        Dim report As String = site.PrintModels(list, "HobbiesModel")
-        site.Main.Invoke(Sub() list.Close())
-        CardSite.Run("GHOBBIES", "DELETE FROM ManagementModel")
+        Dim report As String = site.PrintModels("GHOBBIES", GUICard.GDeclaration.ETypeCard.EMULTI, 8, "HB4", "Loisirs quatre", "HobbiesModel")
         Assert.Contains("Parameter.PCardType=8", report)
         Assert.Contains(StateData.Rows(report, "ManagementModel"), Function(r) r.StartsWith("1;8;HB4;Loisirs quatre;"))
     End Sub

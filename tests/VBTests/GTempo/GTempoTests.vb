@@ -103,12 +103,7 @@ Public Class GTempoTests
     ''' <summary>Print in the model list: the report TempoModel.rpt shows the company's Temposki models.</summary>
     <Fact>
     Public Sub ModelList_Print_ShowsTheModelsReport()
-        CardSite.Run("GTEMPO", "DELETE FROM ManagementModel")
-        CardSite.Run("GTEMPO", "INSERT INTO ManagementModel (CompanyCode, CardType, Code, Label) VALUES ('1', 5, 'TP3', 'Temposki trois')")
-        Dim list As Form = site.OpenModelList(GUICard.GDeclaration.ETypeCard.ETempo)
-        Dim report As String = site.PrintModels(list, "TempoModel")
-        site.Main.Invoke(Sub() list.Close())
-        CardSite.Run("GTEMPO", "DELETE FROM ManagementModel")
+        Dim report As String = site.PrintModels("GTEMPO", GUICard.GDeclaration.ETypeCard.ETempo, 5, "TP3", "Temposki trois", "TempoModel")
         Assert.Contains("Parameter.PCardType=5", report)
         Assert.Contains(StateData.Rows(report, "ManagementModel"), Function(r) r.StartsWith("1;5;TP3;Temposki trois;"))
     End Sub
