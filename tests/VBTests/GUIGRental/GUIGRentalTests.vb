@@ -114,14 +114,17 @@ Public Class GUIGRentalTests
         End Using
     End Sub
 
-    ''' <summary>Opens the main window's current rentals' list (menu Rentals, Current rentals) and waits for its rows.</summary>
-    Private Shared Function OpenCurrentRentals(ByVal host As FormHost) As frmRentalList
-        Dim main As frmRental = CType(host.Form, frmRental)
-        host.Form.BeginInvoke(New Action(AddressOf main.mnuCurrentRental.PerformClick))
-        Dim list As frmRentalList = StockData.WaitForForm(Of frmRentalList)(host)
-        host.WaitFor(Function() host.Invoke(Function() list.TDBGrid1.VisibleRows > 0))
-        Return list
-    End Function
+    ''' <summary>Runs test on the main window's current rentals' list (menu Rentals, Current rentals) once it shows its rows; test closes the list.</summary>
+    Private Shared Sub WithCurrentRentals(ByVal test As Action(Of FormHost, frmRentalList))
+        StockData.WithMenu(Of frmRental, frmRentalList)(Function()
+                                                            GGlobal.MDIMainWindow = New frmRental()
+                                                            Return GGlobal.MDIMainWindow
+                                                        End Function, Function(main) main.mnuCurrentRental,
+                                                        Sub(host, list)
+                                                            host.WaitFor(Function() list.TDBGrid1.VisibleRows > 0)
+                                                            test(host, list)
+                                                        End Sub)
+    End Sub
 
     ''' <summary>Rents an article to client 1200EF901, then starts the program.</summary>
     Private Sub RentArticle(ByVal article As String)
@@ -136,54 +139,38 @@ Public Class GUIGRentalTests
     <Fact>
     Public Sub CurrentRentals_OpenEditSave_UpdatesTheRental()
         RentArticle("500001")
-        Using french As New FrenchCulture(), host As New FormHost(Function()
-                                                                      GGlobal.MDIMainWindow = New frmRental()
-                                                                      Return GGlobal.MDIMainWindow
-                                                                  End Function)
-            Dim list As frmRentalList = OpenCurrentRentals(host)
-            Assert.True(host.Invoke(Function() list.cmdOpen.Enabled))
-            host.Form.BeginInvoke(New Action(AddressOf list.cmdOpen.PerformClick))
-            Dim rental As mdiRental = StockData.WaitForForm(Of mdiRental)(host)
-            host.Invoke(Sub()
-                            rental.mskEstimatePrice.Text = "25"
-                            rental.chkEstimatePayed.CheckState = CheckState.Checked
-                            rental.GEComboState.BoundText = "2"
-                        End Sub)
-            host.Form.BeginInvoke(New Action(AddressOf rental.cmdOK.PerformClick))
-            ' ReturnList=1: the list comes back once the rental's window is closed.
-            StockData.WaitClosed(Of mdiRental)(host)
-            list = StockData.WaitForForm(Of frmRentalList)(host)
-            host.Form.BeginInvoke(New Action(AddressOf list.cmdClose.PerformClick))
-            StockData.WaitClosed(Of frmRentalList)(host)
-            ' The end dates left empty stay empty (NULL).
-            Dim row As Object() = RentalSite.Rows("GRental", "SELECT EstimatePrice, EstimatePayed, State, EstimateEndDate, RealEndDate FROM Rental WHERE ArticleCode = ?", "500001").Single()
-            Assert.Equal({25.0, 1, 2}, {CDbl(row(0)), CDbl(row(1)), CDbl(row(2))})
-            Assert.True(IsDBNull(row(3)) AndAlso IsDBNull(row(4)), "end dates " & row(3).ToString() & " " & row(4).ToString())
-            host.Form.BeginInvoke(New Action(AddressOf host.Form.Close))
-            StockData.AnswerBox(host)
-            StockData.WaitHostClosed(host)
-        End Using
+        WithCurrentRentals(Sub(host, list)
+                               Assert.True(host.Invoke(Function() list.cmdOpen.Enabled))
+                               host.Form.BeginInvoke(New Action(AddressOf list.cmdOpen.PerformClick))
+                               Dim rental As mdiRental = StockData.WaitForForm(Of mdiRental)(host)
+                               host.Invoke(Sub()
+                                               rental.mskEstimatePrice.Text = "25"
+                                               rental.chkEstimatePayed.CheckState = CheckState.Checked
+                                               rental.GEComboState.BoundText = "2"
+                                           End Sub)
+                               host.Form.BeginInvoke(New Action(AddressOf rental.cmdOK.PerformClick))
+                               ' ReturnList=1: the list comes back once the rental's window is closed.
+                               StockData.WaitClosed(Of mdiRental)(host)
+                               Dim back As frmRentalList = StockData.WaitForForm(Of frmRentalList)(host)
+                               host.Form.BeginInvoke(New Action(AddressOf back.cmdClose.PerformClick))
+                           End Sub)
+        ' The end dates left empty stay empty (NULL).
+        Dim row As Object() = RentalSite.Rows("GRental", "SELECT EstimatePrice, EstimatePayed, State, EstimateEndDate, RealEndDate FROM Rental WHERE ArticleCode = ?", "500001").Single()
+        Assert.Equal({25.0, 1, 2}, {CDbl(row(0)), CDbl(row(1)), CDbl(row(2))})
+        Assert.True(IsDBNull(row(3)) AndAlso IsDBNull(row(4)), "end dates " & row(3).ToString() & " " & row(4).ToString())
     End Sub
 
     ''' <summary>Current rentals, Delete (confirmed): the selected rental leaves the database and the list.</summary>
     <Fact>
     Public Sub CurrentRentals_Delete_RemovesTheRental()
         RentArticle("500002")
-        Using host As New FormHost(Function()
-                                       GGlobal.MDIMainWindow = New frmRental()
-                                       Return GGlobal.MDIMainWindow
-                                   End Function)
-            Dim list As frmRentalList = OpenCurrentRentals(host)
-            Assert.True(host.Invoke(Function() list.cmdDelete.Visible AndAlso list.cmdDelete.Enabled))
-            StockData.ClickAndAnswerYes(host, list.cmdDelete)
-            host.WaitFor(Function() host.Invoke(Function() list.TDBGrid1.VisibleRows = 0))
-            Assert.Empty(RentalSite.Rows("GRental", "SELECT InternalRef FROM Rental WHERE ArticleCode = ?", "500002"))
-            host.Form.BeginInvoke(New Action(AddressOf list.cmdClose.PerformClick))
-            StockData.WaitClosed(Of frmRentalList)(host)
-            host.Form.BeginInvoke(New Action(AddressOf host.Form.Close))
-            StockData.AnswerBox(host)
-            StockData.WaitHostClosed(host)
-        End Using
+        WithCurrentRentals(Sub(host, list)
+                               Assert.True(host.Invoke(Function() list.cmdDelete.Visible AndAlso list.cmdDelete.Enabled))
+                               StockData.ClickAndAnswerYes(host, list.cmdDelete)
+                               host.WaitFor(Function() list.TDBGrid1.VisibleRows = 0)
+                               Assert.Empty(RentalSite.Rows("GRental", "SELECT InternalRef FROM Rental WHERE ArticleCode = ?", "500002"))
+                               host.Form.BeginInvoke(New Action(AddressOf list.cmdClose.PerformClick))
+                           End Sub)
     End Sub
 
     ''' <summary>The program started as its users start it shows its login window.</summary>
