@@ -37,17 +37,20 @@ namespace CSTests.LoyaltyTesterTests
         private void ClickWithDialog<T>(string name, Action<T> fill) where T : Form
         {
             form.BeginInvoke(new Action(() => Find<Button>(form, name).PerformClick()));
-            T dialog = null;
-            for (DateTime limit = DateTime.Now.AddSeconds(30); dialog == null; Thread.Sleep(100))
+            // The dialog is found, filled and closed in one call on the window's thread, whose handle stays.
+            for (DateTime limit = DateTime.Now.AddSeconds(30); ; Thread.Sleep(100))
             {
                 Assert.True(DateTime.Now < limit, typeof(T).Name + " did not open");
-                dialog = (T)form.Invoke(new Func<T>(() => Application.OpenForms.OfType<T>().FirstOrDefault(d => d.Visible && d.IsHandleCreated)));
+                if ((bool)form.Invoke(new Func<bool>(() =>
+                {
+                    T dialog = Application.OpenForms.OfType<T>().FirstOrDefault(d => d.Visible && d.IsHandleCreated);
+                    if (dialog == null) return false;
+                    fill(dialog);
+                    ((Button)dialog.AcceptButton).PerformClick();
+                    return true;
+                })))
+                    return;
             }
-            dialog.Invoke(new Action(() =>
-            {
-                fill(dialog);
-                ((Button)dialog.AcceptButton).PerformClick();
-            }));
         }
 
         /// <summary>Clicks the button name and gives the line its call wrote in the result box.</summary>
