@@ -42,6 +42,10 @@ namespace CSTests.GUICheckUpdateTests
             var info = new ProcessStartInfo("xdotool", "search " + (wait ? "--sync " : "") + "--onlyvisible --name \"" + title + "\" key --window %1 Return") { UseShellExecute = false };
             using (Process xdotool = Process.Start(info))
                 Assert.True(xdotool.WaitForExit(30000), "no window " + title);
+            // When the press closes the window, xdotool ends on a BadWindow before its release: the key
+            // would stay down for every window after.
+            using (Process release = Process.Start("xdotool", "keyup Return"))
+                release.WaitForExit();
         }
 
         private static bool WindowShown(string title)

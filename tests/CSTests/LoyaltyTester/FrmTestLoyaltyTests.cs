@@ -27,6 +27,12 @@ namespace CSTests.LoyaltyTesterTests
             return (T)owner.Controls.Find(name, true).Single();
         }
 
+        /// <summary>Whether the form's Load has run: Mono shows a dialog before its Load, and an OK pressed then is lost.</summary>
+        private static bool Loaded(Form f)
+        {
+            return (bool)typeof(Form).GetField("is_loaded", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).GetValue(f);
+        }
+
         /// <summary>Runs f on the window's thread.</summary>
         private void On(Action f)
         {
@@ -43,7 +49,7 @@ namespace CSTests.LoyaltyTesterTests
                 Assert.True(DateTime.Now < limit, typeof(T).Name + " did not open");
                 if ((bool)form.Invoke(new Func<bool>(() =>
                 {
-                    T dialog = Application.OpenForms.OfType<T>().FirstOrDefault(d => d.Visible && d.IsHandleCreated);
+                    T dialog = Application.OpenForms.OfType<T>().FirstOrDefault(d => d.Visible && d.IsHandleCreated && Loaded(d));
                     if (dialog == null) return false;
                     fill(dialog);
                     ((Button)dialog.AcceptButton).PerformClick();
