@@ -143,10 +143,11 @@ Friend Class frmPrintList
   End Sub
 
   Private Sub GEPrintList_KeyDownEvent(ByVal eventSender As System.Object, ByVal eventArgs As GXEList.GEList.KeyDownEventArgs) Handles GEPrintList.KeyDown
-    ' Return closes without setting DialogResult or Destination, which keeps the preview set in
-    ' Load.
+    ' Return closes with OK without setting Destination, which keeps the preview set in Load (a
+    ' modal window closed without a result would answer Cancel).
     If eventArgs.KeyCode = System.Windows.Forms.Keys.Return And eventArgs.Shift = 0 Then
       ReportItem = GEPrintList.BoundText
+      DialogResult = System.Windows.Forms.DialogResult.OK
       Me.Close()
     Else
       If eventArgs.KeyCode = System.Windows.Forms.Keys.Escape And eventArgs.Shift = 0 Then

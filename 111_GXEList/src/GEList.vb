@@ -6,7 +6,8 @@ Imports System.Drawing
 ''' <summary>
 ''' The suite's list of an enumeration (GXECombo's GEnumControl: the messages of one Domain of a
 ''' message file), in code order or sorted by text (Sorted). KeyDown tells each key pressed in the
-''' list with its code and its Shift (1), Ctrl (2) and Alt (4) state.
+''' list with its code and its Shift (1), Ctrl (2) and Alt (4) state. Moving through the list with
+''' the keys raises no Change: the user picks with Return, which KeyDown tells.
 ''' </summary>
 Public Class GEList
     Inherits GXECombo.GEnumControl
@@ -35,6 +36,8 @@ Public Class GEList
     Public Shadows Event KeyDown(ByVal sender As Object, ByVal e As KeyDownEventArgs)
 
     Private WithEvents lst As New ListBox()
+    ' True while a key is down in the list.
+    Private mvarKeyDown As Boolean
 
     Public Sub New()
         lst.Dock = DockStyle.Fill
@@ -54,10 +57,15 @@ Public Class GEList
     End Property
 
     Private Sub lst_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles lst.SelectedIndexChanged
-        ChoiceChanged()
+        If Not mvarKeyDown Then ChoiceChanged()
+    End Sub
+
+    Private Sub lst_KeyUp(ByVal sender As Object, ByVal e As EventArgs) Handles lst.KeyUp, lst.Leave
+        mvarKeyDown = False
     End Sub
 
     Private Sub lst_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles lst.KeyDown
+        mvarKeyDown = True
         Dim shift As Short = CShort(If(e.Shift, 1, 0) Or If(e.Control, 2, 0) Or If(e.Alt, 4, 0))
         RaiseEvent KeyDown(Me, New KeyDownEventArgs(CShort(e.KeyCode), shift))
     End Sub

@@ -70,7 +70,12 @@ Partial Public Class GUIInvoicingTests
         ListInvoice(code, list.GMaskFrom, list.GMaskTo, list.GMaskInvoice, list.cmdList, list.TDBGrid1)
         Click(list.cmdPrint)
         Dim p As frmPrintList = StockData.WaitForForm(Of frmPrintList)(Main)
-        Main.Invoke(Sub() p.GEPrintList.BoundText = "0")
+        ' Moving in the list with the keys highlights a report and the window waits; Return takes it.
+        TypeInto(Main, "{HOME}", p)
+        Threading.Thread.Sleep(500)
+        Assert.Equal("0", Main.Invoke(Function() p.GEPrintList.BoundText))
+        Assert.False(FormHost.Gone(p))
+        TypeInto(Main, "{ENTER}", p)
         Dim report As String = StockData.WaitForReport(folder)
         Assert.Contains("Report=InvInvoice1.rpt", report)
         Assert.Contains("Selection={Invoice1.Invoice_Code}='" & code & "'", report)

@@ -27,9 +27,9 @@ Public Module Keyboard
         End Select
     End Function
 
-    ''' <summary>Types Keys (characters, and {DOWN} {UP} {ENTER} {TAB} as SendKeys writes them) into the focused control of the host's form, and waits until the form has handled them.</summary>
-    Public Sub TypeInto(ByVal host As FormHost, ByVal keys As String)
-        Dim target As Control = host.Invoke(Function() FocusedControl(host.Form))
+    ''' <summary>Types Keys (characters, and {DOWN} {UP} {ENTER} {TAB} as SendKeys writes them) into the focused control of the host's form (or of Dialog, which the host's thread shows), and waits until the form has handled them.</summary>
+    Public Sub TypeInto(ByVal host As FormHost, ByVal keys As String, Optional ByVal dialog As Form = Nothing)
+        Dim target As Control = host.Invoke(Function() FocusedControl(If(dialog, host.Form)))
         Dim i As Integer = 0
         Do While i < keys.Length
             If keys(i) = "{"c Then
