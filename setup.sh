@@ -5,7 +5,9 @@ set -euo pipefail
 cd "$(dirname "$0")"
 export DEBIAN_FRONTEND=noninteractive
 apt-get update -qq
-apt-get install -y -qq mono-complete xvfb openbox postgresql unixodbc odbc-postgresql socat gcc libsqlite3-0 sqlite3 libsqliteodbc python3 openssl mono-fastcgi-server4 nginx-light xdotool cups printer-driver-cups-pdf ghostscript >/dev/null
+apt-get install -y -qq mono-complete xvfb openbox postgresql unixodbc odbc-postgresql socat gcc libsqlite3-0 sqlite3 libsqliteodbc python3 openssl mono-fastcgi-server4 nginx-light xdotool cups printer-driver-cups-pdf ghostscript fontconfig fonts-wine >/dev/null
+# The windows' designers name Tahoma: Wine's metric-compatible one, else labels sized for it draw empty.
+mkdir -p /usr/local/share/fonts && ln -sfn /usr/share/wine/fonts /usr/local/share/fonts/wine && fc-cache -f
 gcc -shared -fPIC -O2 -o stubs/serial/libptymodem.so stubs/serial/ptymodem.c -ldl
 if ! pgrep -x Xvfb >/dev/null; then
   Xvfb :99 -screen 0 1280x1024x24 >/dev/null 2>&1 &
