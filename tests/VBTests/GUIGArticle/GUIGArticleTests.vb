@@ -114,7 +114,7 @@ Public Class GUIGArticleTests
                                      f.GmskHeelCode.Text = "H12"
                                      f.cmdCreate.PerformClick()
                                  End Sub)
-                     StockData.WaitClosed(Of mdiHeel)(host)
+                     StockData.WaitClosed(host, f)
                      host.Invoke(Sub() list.TDBGrid1.Bookmark = 0)
                      f = StockData.ClickFor(Of mdiHeel)(host, list.cmdOpen)
                      Assert.Equal("Fixation 1 (B1)", host.Invoke(Function() f.lblBindingsCode.Text))
@@ -122,7 +122,7 @@ Public Class GUIGArticleTests
                                      f.GmskHeelCode.Text = "H13"
                                      f.cmdUpdate.PerformClick()
                                  End Sub)
-                     StockData.WaitClosed(Of mdiHeel)(host)
+                     StockData.WaitClosed(host, f)
                      host.Invoke(Sub() list.cmdClose.PerformClick())
                  End Sub)
         Dim heels As GGArticle.GCollectionGHeel = Nothing
