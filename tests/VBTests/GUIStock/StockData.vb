@@ -82,22 +82,6 @@ Public NotInheritable Class StockData
         Threading.Thread.Sleep(500)
     End Sub
 
-    ''' <summary>
-    ''' Waits until Dialog, which its own button closed, is gone. Under Mono a Close that comes as a
-    ''' dialog starts its modal loop can be lost: the dialog is then closed again, as its user would.
-    ''' </summary>
-    Public Shared Sub WaitClosed(Of T As Form)(ByVal host As FormHost, ByVal dialog As T)
-        For i As Integer = 1 To 5
-            Try
-                host.WaitFor(Function() FormHost.Gone(dialog), 4000)
-                Exit For
-            Catch ex As TimeoutException
-                host.Invoke(Sub() dialog.Close())
-            End Try
-        Next
-        WaitClosed(Of T)(host)
-    End Sub
-
     ''' <summary>Waits until the host's own window has closed (its thread ends with it).</summary>
     Public Shared Sub WaitHostClosed(ByVal host As FormHost)
         Dim limit As Date = Now.AddSeconds(20)
