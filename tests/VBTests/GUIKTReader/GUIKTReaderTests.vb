@@ -33,7 +33,7 @@ Public Class GUIKTReaderTests
         program.IsBackground = True
         program.Start()
         Dim limit As Date = Now.AddSeconds(30)
-        Do Until [Global].MainWindow IsNot Nothing AndAlso [Global].MainWindow.Visible
+        Do Until [Global].MainWindow IsNot Nothing AndAlso FormHost.Shown([Global].MainWindow)
             If Now > limit Then Throw New TimeoutException("the main window did not show")
             Thread.Sleep(50)
         Loop
