@@ -11,6 +11,7 @@ for project in tests/VBTests/VBTests.vbproj tests/CSTests/CSTests.csproj; do
   for class in $(dotnet test "$project" --no-build --list-tests | sed -n 's/^    \([A-Za-z0-9_.]*\)\.[A-Za-z0-9_]*$/\1/p' | sort -u); do
     if ! out=$(dotnet test "$project" --no-build --filter "FullyQualifiedName~$class." --blame-hang-timeout 5min 2>&1); then
       failed="$failed $class"
+      echo "$out" | tail -80 | sed "s|^|$class (output): |"
     fi
     echo "$out" | grep -E "Passed!|Failed!|^\s+Failed |Error Message" -A7 | sed "s|^|$class: |" || true
   done
