@@ -52,7 +52,16 @@ Public NotInheritable Class ContractLauncher
         Loop
     End Function
 
+    ''' <summary>
+    ''' Clicks Button once a user could: PerformClick does nothing while its window is disabled, and
+    ''' Mono ignores a window's Close while another modal window (the list just hidden) is still the
+    ''' active one, until the window manager activates the next.
+    ''' </summary>
     Public Shared Sub Click(ByVal Window As Form, ByVal Button As Button)
+        Dim limit As Date = Now.AddSeconds(30)
+        Do Until Window.IsHandleCreated AndAlso CBool(Window.Invoke(New Func(Of Boolean)(Function() Button.CanSelect AndAlso (Form.ActiveForm Is Nothing OrElse Form.ActiveForm Is Window.TopLevelControl OrElse Not Form.ActiveForm.Modal)))) OrElse Now > limit
+            Thread.Sleep(100)
+        Loop
         Window.BeginInvoke(New Action(AddressOf Button.PerformClick))
     End Sub
 
@@ -60,7 +69,7 @@ Public NotInheritable Class ContractLauncher
     Public Shared Sub WaitFor(ByVal Condition As Func(Of Boolean))
         Dim limit As Date = Now.AddSeconds(30)
         Do Until CBool(Main.Invoke(Condition))
-            If Now > limit Then Throw New TimeoutException("condition not met")
+            If Now > limit Then Throw New TimeoutException("condition not met; open: " & CStr(Main.Invoke(Function() String.Join(", ", Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible).Select(Function(x) x.GetType().Name & If(x.Enabled, "", "(disabled)") & If(x.Modal, "(modal)", "") & " " & x.Text & "/" & String.Join("|", x.Controls.Cast(Of Control)().Select(Function(c) c.Text & If(c.Enabled, "", "(off)") & If(c.CanSelect, "", "(x)"))))))))
             Thread.Sleep(100)
         Loop
     End Sub
