@@ -47,19 +47,23 @@ Public NotInheritable Class ContractLauncher
             Catch ex As InvalidOperationException
             End Try
             If f IsNot Nothing Then Return f
-            If Now > limit Then Throw New TimeoutException(GetType(T).Name & " did not show; open: " & String.Join(", ", Application.OpenForms.Cast(Of Form)().Select(Function(x) x.GetType().Name & "[" & FormHost.Shown(x) & "]" & x.Text & "/" & String.Join("|", x.Controls.Cast(Of Control)().Select(Function(c) c.Text)))))
+            If Now > limit Then Throw New TimeoutException(GetType(T).Name & " did not show; open: " & OpenWindows())
             Thread.Sleep(100)
         Loop
     End Function
 
+    ''' <summary>The open windows, for a timeout's message: type, [shown], state, title and the texts of their controls ("(off)" disabled, "(x)" not clickable).</summary>
+    Private Shared Function OpenWindows() As String
+        Return String.Join(", ", Application.OpenForms.Cast(Of Form)().Select(Function(x) x.GetType().Name & "[" & FormHost.Shown(x) & "]" & If(x.Enabled, "", "(disabled)") & If(x.Modal, "(modal)", "") & x.Text & "/" & String.Join("|", x.Controls.Cast(Of Control)().Select(Function(c) c.Text & If(c.Enabled, "", "(off)") & If(c.CanSelect, "", "(x)")))))
+    End Function
+
     ''' <summary>
     ''' Clicks Button once a user could: PerformClick does nothing while its window is disabled, and
-    ''' Mono ignores a window's Close while another modal window (the list just hidden) is still the
-    ''' active one, until the window manager activates the next.
+    ''' a Close is lost while the list just hidden is still the active modal window (FormHost.Closable).
     ''' </summary>
     Public Shared Sub Click(ByVal Window As Form, ByVal Button As Button)
         Dim limit As Date = Now.AddSeconds(30)
-        Do Until Window.IsHandleCreated AndAlso CBool(Window.Invoke(New Func(Of Boolean)(Function() Button.CanSelect AndAlso (Form.ActiveForm Is Nothing OrElse Form.ActiveForm Is Window.TopLevelControl OrElse Not Form.ActiveForm.Modal)))) OrElse Now > limit
+        Do Until Window.IsHandleCreated AndAlso CBool(Window.Invoke(New Func(Of Boolean)(Function() Button.CanSelect AndAlso FormHost.Closable(Window)))) OrElse Now > limit
             Thread.Sleep(100)
         Loop
         Window.BeginInvoke(New Action(AddressOf Button.PerformClick))
@@ -69,7 +73,7 @@ Public NotInheritable Class ContractLauncher
     Public Shared Sub WaitFor(ByVal Condition As Func(Of Boolean))
         Dim limit As Date = Now.AddSeconds(30)
         Do Until CBool(Main.Invoke(Condition))
-            If Now > limit Then Throw New TimeoutException("condition not met; open: " & CStr(Main.Invoke(Function() String.Join(", ", Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible).Select(Function(x) x.GetType().Name & If(x.Enabled, "", "(disabled)") & If(x.Modal, "(modal)", "") & " " & x.Text & "/" & String.Join("|", x.Controls.Cast(Of Control)().Select(Function(c) c.Text & If(c.Enabled, "", "(off)") & If(c.CanSelect, "", "(x)"))))))))
+            If Now > limit Then Throw New TimeoutException("condition not met; open: " & OpenWindows())
             Thread.Sleep(100)
         Loop
     End Sub

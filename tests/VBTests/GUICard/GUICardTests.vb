@@ -20,8 +20,7 @@ Public Class GUICardTests
                                      If chooser.TDBGrid1.Columns(0).CellText(r) = "1" Then chooser.TDBGrid1.Bookmark = r
                                  Next
                              End Sub)
-            ' Mono ignores the Close of a dialog while another modal window is still the active one.
-            site.Main.WaitFor(Function() Form.ActiveForm Is chooser, 20000)
+            site.Main.WaitFor(Function() FormHost.Closable(chooser), 20000)
             site.Main.Form.BeginInvoke(New Action(Sub() chooser.cmdOK.PerformClick()))
         End If
         Return site.WaitForForm(Of T)()

@@ -108,8 +108,7 @@ Public Class GUIGArticleTests
         WithMenu(Of frmHeelList)(Function(m) m.mnuHeel,
                  Sub(host, list)
                      Dim f As mdiHeel = StockData.ClickFor(Of mdiHeel)(host, list.cmdNew)
-                     ' Mono ignores the Close of a dialog while another modal window is still the active one.
-                     host.WaitFor(Function() Form.ActiveForm Is f)
+                     host.WaitFor(Function() FormHost.Closable(f))
                      host.Invoke(Sub()
                                      f.GCmbBindings.BoundText = "B1"
                                      f.GSoleLength.Text = "305"
@@ -119,7 +118,7 @@ Public Class GUIGArticleTests
                      StockData.WaitClosed(Of mdiHeel)(host)
                      host.Invoke(Sub() list.TDBGrid1.Bookmark = 0)
                      f = StockData.ClickFor(Of mdiHeel)(host, list.cmdOpen)
-                     host.WaitFor(Function() Form.ActiveForm Is f)
+                     host.WaitFor(Function() FormHost.Closable(f))
                      Assert.Equal("Fixation 1 (B1)", host.Invoke(Function() f.lblBindingsCode.Text))
                      host.Invoke(Sub()
                                      f.GmskHeelCode.Text = "H13"

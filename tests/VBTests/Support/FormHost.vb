@@ -63,6 +63,15 @@ Public NotInheritable Class FormHost
         Return f.Visible AndAlso (loaded Is Nothing OrElse CBool(loaded.GetValue(f)))
     End Function
 
+    ''' <summary>
+    ''' False while another modal window is the active one and F is not inside it: Mono then ignores
+    ''' a Close of F (so an OK that closes F is lost), until the window manager activates the next.
+    ''' </summary>
+    Public Shared Function Closable(ByVal f As Form) As Boolean
+        Dim active As Form = Form.ActiveForm
+        Return active Is Nothing OrElse active Is f.TopLevelControl OrElse Not active.Modal
+    End Function
+
     ''' <summary>True once the form has closed and, if it was modal, its ShowDialog has returned.</summary>
     Public Shared Function Gone(ByVal f As Form) As Boolean
         Return f.IsDisposed OrElse Not (f.Visible OrElse f.Modal)
