@@ -106,8 +106,9 @@ Public NotInheritable Class CardSite
         Main.Form.BeginInvoke(click)
         Return WaitForForm(Of T)()
     End Function
+    ''' <summary>The window of type T once shown and closable: the test closes each one it takes (FormHost.Closable).</summary>
     Public Function WaitForForm(Of T As Form)() As T
-        Main.WaitFor(Function() Application.OpenForms.OfType(Of T)().Any(Function(f) FormHost.Shown(f)), 20000)
+        Main.WaitFor(Function() Application.OpenForms.OfType(Of T)().Any(Function(f) FormHost.Shown(f) AndAlso FormHost.Closable(f)), 20000)
         Return Main.Invoke(Function() Application.OpenForms.OfType(Of T)().Last(Function(f) FormHost.Shown(f)))
     End Function
     Public Sub WaitClosed(ByVal f As Form)
