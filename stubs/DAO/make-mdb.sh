@@ -3,7 +3,8 @@
 # DAO stand-in opens) from the plain SQL in db/mdb/: db/mdb/<Root>/<path>.mdb.sql becomes
 # <Root's folder>/<path>.mdb. Roots: G7Path and GPath, the suite's program and data folders (given as
 # arguments or by $G7PATH and $GPATH), or a module folder NNN_Name, whose program's folder
-# (NNN_Name/src/bin/Debug/net48) holds the file. A file made before is made afresh.
+# (NNN_Name/src/bin/Debug/net48) holds the file. A file made before is made afresh. A model of G7Path's
+# ModelDB also gets its model script and table order beside it (model-files.sh).
 # Usage: make-mdb.sh [G7PATH [GPATH]]      (needs the sqlite3 command)
 set -euo pipefail
 here=$(cd "$(dirname "$0")" && pwd)
@@ -25,4 +26,5 @@ find . -name '*.mdb.sql' | sort | while read -r sql; do
   rm -f "$out"
   sqlite3 -bail "$out" < "$sql"
   echo "$out"
+  case "$root/$path" in G7Path/ModelDB/*) "$here/model-files.sh" "$out" ;; esac
 done

@@ -60,4 +60,43 @@ Public Class ChangeCompanyFormTests
         End Using
         Assert.Equal({"666|Alpine"}, Rows(Path.Combine(data, "GData.mdb"), "SELECT Code, Name FROM Company"))
     End Sub
+
+    ''' <summary>The tool as the site starts it: its model scripts are the suite's (G7Path\ModelDB\C&lt;db&gt;.JPA, made by setup); the user types a folder of copies.</summary>
+    Private Shared Function StartOnCopies(ByVal folder As String, ByVal ParamArray databases() As String) As FormHost
+        Directory.CreateDirectory(folder)
+        For Each db As String In databases
+            File.Copy(db, Path.Combine(folder, Path.GetFileName(db)))
+        Next
+        Dim host As New FormHost(Function() New GUIChangeCompany.frmMain())
+        host.Invoke(Sub() Form(host).txtDataPath.Text = folder)
+        Return host
+    End Function
+
+    <Fact>
+    Public Sub ChangeCompany_OfACopyOfTheSitesDatabases_WithTheShippedScripts()
+        Dim copy As String = Path.Combine(root, "Site")
+        Using host As FormHost = StartOnCopies(copy, Directory.GetFiles(Path.Combine(SuiteFolders.DataFolder, "DB"), "*.mdb"))
+            host.Invoke(Sub() Form(host).txtOldCompanyCode.Text = "1")
+            host.Invoke(Sub() Form(host).txtNewCompanyCode.Text = "2")
+            host.Form.BeginInvoke(New Action(Sub() Form(host).cmdChangeAll.PerformClick()))
+            Answer("OK")
+            Assert.Equal("Process completed.", Answer("OK"))
+        End Using
+        Assert.Equal({"2"}, Rows(Path.Combine(copy, "gdata.mdb"), "SELECT Code FROM Company"))
+        Assert.Equal({"2|001"}, Rows(Path.Combine(copy, "gdata.mdb"), "SELECT CompanyCode, Code FROM CashDesk"))
+    End Sub
+
+    ''' <summary>Compare of copies of the shipped models with their scripts: only the column added to one copy differs.</summary>
+    <Fact>
+    Public Sub CompareAll_OfTheShippedModels_FindsOnlyAColumnAddedToACopy()
+        Dim models As String = Path.Combine(root, "Models")
+        Using host As FormHost = StartOnCopies(models, Directory.GetFiles(Path.Combine(SuiteFolders.DataFolder, "ModelDB"), "*.mdb"))
+            Dim db As DAO.Database = New DAO.DBEngine().OpenDatabase(Path.Combine(models, "gdata.mdb"))
+            db.Execute("ALTER TABLE Company ADD COLUMN Extra TEXT(5)")
+            db.Close()
+            host.Form.BeginInvoke(New Action(Sub() Form(host).cmdCompareAll.PerformClick()))
+            Assert.Equal("Process completed." & vbCrLf & "1 errors.", Answer("OK"))
+            Assert.Contains("ERROR: Field not found in script: gdata.Company.Extra", File.ReadAllText(host.Invoke(Function() Form(host).GetTraceFilename())))
+        End Using
+    End Sub
 End Class

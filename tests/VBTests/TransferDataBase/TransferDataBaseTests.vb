@@ -72,4 +72,18 @@ Public Class TransferDataBaseTests
                      Rows(transferred, "SELECT Code, Name, Rate, Active, Opened, Note, Email FROM Company ORDER BY Code"))
         Assert.Equal({"CHILD|TOP", "TOP|"}, Rows(transferred, "SELECT Code, BPriceGroup_Code FROM PriceGroup ORDER BY Code"))
     End Sub
+
+    ''' <summary>The check of a copy of the site's general database (data's DB\gdata.mdb) against the model the suite ships (G7Path\ModelDB\gdata.mdb and Cgdata.G7, made by setup).</summary>
+    <Fact>
+    Public Sub BatchCheck_OfTheSitesGeneralDatabase_WithTheShippedModel()
+        Dim install As New SuiteInstall()
+        Directory.CreateDirectory(Path.Combine(install.Folder, "INI"))
+        Directory.CreateDirectory(Path.Combine(install.Folder, "DB"))
+        File.Copy(Path.Combine(SuiteFolders.DataFolder, "INI", "GBasic.ini"), Path.Combine(install.Folder, "INI", "GBasic.ini"))
+        File.Copy(Path.Combine(SuiteFolders.DataFolder, "DB", "gdata.mdb"), Path.Combine(install.Folder, "DB", "gdata.mdb"))
+        install.WriteFolders(SuiteFolders.DataFolder, "G7Path")
+        install.WriteFolders(install.Folder, "GPath", "GCurrentPath", "GLocalPath")
+        Assert.Equal(0, install.Run("TransferDataBase.exe", "batch gdata"))
+        Assert.Matches(" I Database is OK : .*DB.gdata\.mdb", File.ReadAllText(Path.Combine(install.Folder, "Log", "TransferDataBase.log")))
+    End Sub
 End Class

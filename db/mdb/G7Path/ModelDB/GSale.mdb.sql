@@ -1,7 +1,7 @@
 -- GSale.mdb, the model of a cash state file: 115_GSale copies it to GPath\DB\<company>\ for each
 -- new cash state (one cashier's shift at a cash desk) and writes its operations into it.
 CREATE TABLE SCashState (
-  CompanyCode VARCHAR(10) NOT NULL,
+  CompanyCode VARCHAR(5) NOT NULL,
   InternalRef VARCHAR(20) NOT NULL,
   UserCode VARCHAR(10) NULL,
   CashDeskModelCode VARCHAR(10) NULL,
@@ -18,11 +18,11 @@ CREATE TABLE SOperation (
   TransactionCode INTEGER NULL,
   OperationType SMALLINT NULL,
   MainInternalRef DOUBLE NULL,
-  CompanyCode VARCHAR(10) NULL,
+  CompanyCode VARCHAR(5) NULL,
   OperationDate DATETIME NULL,
   Label VARCHAR(255) NULL,
   Amountlabel VARCHAR(50) NULL,
-  TicketCompanyCode VARCHAR(10) NULL,
+  TicketCompanyCode VARCHAR(5) NULL,
   TicketCode VARCHAR(10) NULL,
   TicketMinUnit SMALLINT NULL,
   Usage SMALLINT NULL,
@@ -38,7 +38,7 @@ CREATE TABLE SOperation (
   TaxRate DOUBLE NULL,
   PriceGroupCode VARCHAR(10) NULL,
   ContractCustomerCode VARCHAR(10) NULL,
-  ClientCompanyCode VARCHAR(10) NULL,
+  ClientCompanyCode VARCHAR(5) NULL,
   ClientCode VARCHAR(20) NULL,
   PaymentTypeCode VARCHAR(10) NULL,
   Voucher VARCHAR(50) NULL,
@@ -52,7 +52,7 @@ CREATE TABLE SOperation (
 );
 CREATE TABLE SSaleMoreInfo (
   Operation_InternalRef DOUBLE NOT NULL,
-  CompanyCode VARCHAR(10) NULL,
+  CompanyCode VARCHAR(5) NULL,
   Code VARCHAR(10) NOT NULL,
   NumOrder SMALLINT NOT NULL,
   Info VARCHAR(255) NULL,

@@ -6,3 +6,9 @@ CREATE TABLE Query (
   DSN VARCHAR(64) NULL,
   query TEXT NULL
 );
+-- The version stamp G7Version (067) writes into every local database (UpdateVersionMDB).
+CREATE TABLE IXNOREL (
+  VersionNumber VARCHAR(20) NULL,
+  VersionDate DATETIME NULL
+);
+INSERT INTO IXNOREL (VersionNumber, VersionDate) VALUES (NULL, NULL);
