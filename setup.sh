@@ -23,3 +23,10 @@ pgrep -x cupsd >/dev/null || cupsd
 lpstat -p PDF >/dev/null 2>&1 || lpadmin -p PDF -E -v cups-pdf:/ -m lsb/usr/cups-pdf/CUPS-PDF_opt.ppd
 data/register.sh
 stubs/DAO/make-mdb.sh "$PWD/data" "$PWD/data"
+# This machine's site, as the installer's first install (G7Version -installdef) makes it: the local
+# settings, the local databases and the administration folder copied from their models (a site's own
+# files are kept), the administration database's season running from today for a year.
+for m in MODELLOCALINI:LocalIni ModelLocalDB:LOCALDB ModelAdmin:Admin; do
+  mkdir -p "data/${m#*:}" && cp -rn "data/${m%%:*}/." "data/${m#*:}/"
+done
+sqlite3 data/Admin/GAdmin.mdb "UPDATE Season SET StartDate=date('now') || ' 00:00:00', EndDate=date('now', '+1 year') || ' 00:00:00' WHERE StartDate IS NULL"

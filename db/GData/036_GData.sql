@@ -253,8 +253,10 @@ INSERT INTO Company (Code, Name, UseTax, WithDongle) VALUES ('1', 'Société', 1
 INSERT INTO TCurrency (CompanyCode, Code, Label, CodeAlpha, CodeIso, Format, SymbolFirst, WithBlank, CurrencyPrecision,
   BusinessRound, BusinessRoundRule, CurrencyType, ExchangeRate, PrincipalCurrency, SecondCurrency)
   VALUES ('1', 'EUR', 'Euro', '€', 'EUR', '#,##0.00', 0, 1, 0.01, 0.01, 0, 1, 1, 1, 0);
-INSERT INTO Config (MainCurrency_CompanyCode, MainCurrency_Code, UseControlTicketNumber, NewFontsCodingUnit, SaleProfileWithInventory)
-  VALUES ('1', 'EUR', 0, 0, 0);
+-- The current season (data/INI/GSeason.ini): from the setup's day to the same day one year on,
+-- as the installer dates a new site's season.
+INSERT INTO Config (MainCurrency_CompanyCode, MainCurrency_Code, UseControlTicketNumber, NewFontsCodingUnit, SaleProfileWithInventory, StartDate, EndDate)
+  VALUES ('1', 'EUR', 0, 0, 0, current_date, current_date + interval '1 year');
 INSERT INTO Service (Code, Flag, Label, Status) VALUES
   ('SArticle', NULL, 'Articles', 0), ('SElectronicPay', NULL, 'Cartes', 0),
   ('SRental', NULL, 'Location', 0), ('SFacturation', NULL, 'Facturation', 0);

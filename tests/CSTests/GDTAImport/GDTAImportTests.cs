@@ -17,6 +17,7 @@ namespace CSTests.GDTAImportTests
     public class GDTAImportTests : IDisposable
     {
         private const string MachineKey = "DTAIMPORTTESTS";
+        private readonly object siteKey = Microsoft.Win32.Registry.GetValue(@"HKEY_USERS\.Default\Software\IXNOREL\Installation", "KM", null);
         private readonly string companyName;
 
         public GDTAImportTests()
@@ -40,7 +41,8 @@ namespace CSTests.GDTAImportTests
         {
             Clean();
             DtaBackOffice.Run("UPDATE Company SET Name=? WHERE Code='1'", companyName);
-            Microsoft.Win32.Registry.Users.DeleteSubKeyTree(@".Default\Software\IXNOREL\Installation", false);
+            using (var k = Microsoft.Win32.Registry.Users.CreateSubKey(@".Default\Software\IXNOREL\Installation"))
+                if (siteKey == null) k.DeleteValue("KM", false); else k.SetValue("KM", siteKey);
         }
 
         [Fact]

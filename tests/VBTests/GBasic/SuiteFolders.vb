@@ -20,4 +20,12 @@ Public Module SuiteFolders
             Next
         End Using
     End Sub
+
+    ''' <summary>Sets this machine's key (registry Installation\KM, data/register.sh's; Nothing: none) and gives back the one it had.</summary>
+    Public Function SetMachineKey(ByVal Key As Object) As Object
+        Using k As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.Users.CreateSubKey(".Default\Software\IXNOREL\Installation")
+            SetMachineKey = k.GetValue("KM")
+            If Key Is Nothing Then k.DeleteValue("KM", False) Else k.SetValue("KM", Key)
+        End Using
+    End Function
 End Module

@@ -2,23 +2,17 @@ Imports GBasic
 
 ''' <summary>
 ''' The card administration program (083 GUICard) from its start for the card plug-ins' tests:
-''' the company's and ADMIN's rights on the club, multi-activity, action and free-time cards,
-''' GUICard's start and its login as ADMIN in company 1 (which hands the company its card
+''' (the company's and ADMIN's rights on the club, multi-activity, action and free-time cards are
+''' the site's start rows) GUICard's start and its login as ADMIN in company 1 (which hands the company its card
 ''' components), and its main window.
 ''' </summary>
 Public NotInheritable Class PlugInSite
     Implements IDisposable
 
-    Public Shared ReadOnly Rights As String() = {"SEPClubCard", "SEPHobbiesCard", "SEPActionCard", "SEPFreeTimeCard"}
     Public Main As FormHost
 
     Public Sub New()
         SuiteFolders.Register()
-        Clean()
-        For Each r As String In Rights
-            CardSite.Run("GData", "INSERT INTO Service (Code, Label, Status) VALUES ('" & r & "', '" & r & "', 0)")
-            CardSite.Run("GData", "INSERT INTO Autorisation (Profile_CompanyCode, Profile_Code, Service_Code) VALUES ('1', 'SITE', '" & r & "'), ('1', 'ADMIN', '" & r & "')")
-        Next
         Dim GB As GGBasic = New GBGlobal().GB
         Assert.True(GB.Init(True), GB.Error.ToString())
         ForgetComponents()
@@ -178,16 +172,8 @@ Public NotInheritable Class PlugInSite
         Return card
     End Function
 
-    Private Shared Sub Clean()
-        For Each r As String In Rights
-            CardSite.Run("GData", "DELETE FROM Autorisation WHERE Service_Code='" & r & "'")
-            CardSite.Run("GData", "DELETE FROM Service WHERE Code='" & r & "'")
-        Next
-    End Sub
-
     Public Sub Dispose() Implements IDisposable.Dispose
         CardSite.CloseGUICard(Main)
-        Clean()
         ForgetComponents()
     End Sub
 End Class

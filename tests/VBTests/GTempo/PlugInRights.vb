@@ -1,20 +1,15 @@
 ''' <summary>
 ''' GUICard from its start (PlugInSite) for the plug-ins of 061 GARDAVAN, 028 GTempo, 052 SelsaRen and
-''' 018 GLoyaltyMiles: the company's and ADMIN's rights on their card types, given before the login
-''' that hands the company its components, and the price group and tickets their models choose.
+''' 018 GLoyaltyMiles: the price group and tickets their models choose (the company's and ADMIN's
+''' rights on their card types are the site's start rows).
 ''' </summary>
 Public NotInheritable Class PlugInRights
     Implements IDisposable
 
-    Public Shared ReadOnly Rights As String() = {"SEPContreMarque", "SSkiTime", "SEPSTGMLoyaltyCard", "SEPLoyaltyMilesCard", "SSTWaitTime"}
     Public ReadOnly Site As PlugInSite
 
     Public Sub New()
         Clean()
-        For Each r As String In Rights
-            CardSite.Run("GData", "INSERT INTO Service (Code, Label, Status) VALUES ('" & r & "', '" & r & "', 0)")
-            CardSite.Run("GData", "INSERT INTO Autorisation (Profile_CompanyCode, Profile_Code, Service_Code) VALUES ('1', 'SITE', '" & r & "'), ('1', 'ADMIN', '" & r & "')")
-        Next
         CardSite.Run("GData", "INSERT INTO PriceGroup (CompanyCode, Code, Label, Type, Calendar_CompanyCode, Calendar_Code, Calendar_Type) VALUES ('1', 'PGM3', 'Public', 1, '1', 'CALM3', 3), ('1', 'PGM3E', 'Enfant', 1, '1', 'CALM3', 3)")
         CardSite.Run("GData", "INSERT INTO Calendar (CompanyCode, Code, Type, Label, PeriodType_Code) VALUES ('1', 'CALM3', 3, 'Saison', 'HS')")
         CardSite.Run("GData", "INSERT INTO PeriodType (CompanyCode, Calendar_Code, Calendar_Type, Code, Label) VALUES ('1', 'CALM3', 3, 'HS', 'Haute saison')")
@@ -32,10 +27,6 @@ Public NotInheritable Class PlugInRights
         CardSite.Run("GData", "DELETE FROM Ticket WHERE CompanyCode='1' AND Code='TMPO'")
         CardSite.Run("GData", "DELETE FROM PeriodType WHERE CompanyCode='1' AND Calendar_Code='CALM3'")
         CardSite.Run("GData", "DELETE FROM Calendar WHERE CompanyCode='1' AND Code='CALM3'")
-        For Each r As String In Rights
-            CardSite.Run("GData", "DELETE FROM Autorisation WHERE Service_Code='" & r & "'")
-            CardSite.Run("GData", "DELETE FROM Service WHERE Code='" & r & "'")
-        Next
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -4,13 +4,14 @@ Imports GBasic
 ''' <summary>
 ''' The site the GUICard tests run on, made once for their class: a central cash desk on this
 ''' machine, a card support read by a TC42 terminal (reader 1 of GDevice.ini, on COM8 played by
-''' CardTerminal), the magnetic card system reading it, the counter-mark card right, a management
+''' CardTerminal), the magnetic card system reading it, a management
 ''' model of the counter-mark component (061 GARDAVAN); then the program's start (GGUICard.Init), its login as ADMIN and its main window.
 ''' </summary>
 Public NotInheritable Class CardSite
     Implements IDisposable
 
     Public Const MachineKey As String = "CARDTEST"
+    Private SiteKey As Object
     Public ReadOnly Terminal As New CardTerminal()
     Public ReadOnly LocalPath As String = Path.Combine(Path.GetTempPath(), "GUICardTests-" & Guid.NewGuid().ToString("N"))
     Public Main As FormHost
@@ -24,15 +25,11 @@ Public NotInheritable Class CardSite
         Using k As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.Users.CreateSubKey(GGBasic.REGISTRY_KEY)
             k.SetValue("GLocalPath", LocalPath)
         End Using
-        Using k As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.Users.CreateSubKey(".Default\Software\IXNOREL\Installation")
-            k.SetValue("KM", MachineKey)
-        End Using
+        SiteKey = SuiteFolders.SetMachineKey(MachineKey)
         Clean()
         Run("GData", "INSERT INTO CashDesk (CompanyCode, Code, Label, LockKey, IsCentral) VALUES ('1', 'CARDS', 'Cartes', '" & MachineKey & "', 1)")
         Run("GData", "INSERT INTO Support (CompanyCode, Code, Label) VALUES ('1', 'CARD', 'Carte')")
         Run("GData", "INSERT INTO ViewSupport (CompanyCode, Support_Code, ReaderCode, ReaderSource) VALUES ('1', 'CARD', '1', '4')")
-        Run("GData", "INSERT INTO Service (Code, Label, Status) VALUES ('SEPContreMarque', 'Contremarque', 0)")
-        Run("GData", "INSERT INTO Autorisation (Profile_CompanyCode, Profile_Code, Service_Code) VALUES ('1', 'SITE', 'SEPContreMarque'), ('1', 'ADMIN', 'SEPContreMarque')")
         Run("GGCardSystem", "INSERT INTO CardSystem (CompanyCode, Code, Label, ViewSupportCode, DefaultCardType, WriteClientId) VALUES ('1', 1, 'Cartes magnétiques', 'CARD', 4, 0)")
         Run("GARDAVAN", "INSERT INTO ManagementModel (CompanyCode, CardType, Code, Label, Valid) VALUES ('1', 0, 'M1', 'Modèle 1', 1)")
         Dim GB As GGBasic = New GBGlobal().GB
@@ -119,8 +116,6 @@ Public NotInheritable Class CardSite
         Run("GData", "DELETE FROM CashDesk WHERE CompanyCode='1' AND Code='CARDS'")
         Run("GData", "DELETE FROM ViewSupport WHERE CompanyCode='1' AND Support_Code='CARD'")
         Run("GData", "DELETE FROM Support WHERE CompanyCode='1' AND Code='CARD'")
-        Run("GData", "DELETE FROM Autorisation WHERE Service_Code='SEPContreMarque'")
-        Run("GData", "DELETE FROM Service WHERE Code='SEPContreMarque'")
         Run("GGCardSystem", "DELETE FROM CardSystemCardType WHERE CompanyCode='1'")
         Run("GGCardSystem", "DELETE FROM CardSystem WHERE CompanyCode='1'")
         Run("GARDAVAN", "DELETE FROM ManagementModel WHERE CompanyCode='1'")
@@ -132,7 +127,7 @@ Public NotInheritable Class CardSite
     Public Sub Dispose() Implements IDisposable.Dispose
         CloseGUICard(Main)
         Clean()
-        Microsoft.Win32.Registry.Users.DeleteSubKeyTree(".Default\Software\IXNOREL\Installation", False)
+        SuiteFolders.SetMachineKey(SiteKey)
         Terminal.Dispose()
         SuiteFolders.Register()
         Dim GB As GGBasic = New GBGlobal().GB

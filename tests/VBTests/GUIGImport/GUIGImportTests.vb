@@ -14,7 +14,7 @@ Imports GUIGImport
 Public Class GUIGImportTests
     Implements IDisposable
 
-    Private Const MachineKey As String = "GUIGIMPORTTESTS"
+    Private ReadOnly SiteKey As Object = SuiteFolders.SetMachineKey(Nothing)
     Private ReadOnly ImportFolder As String = Path.Combine(SuiteFolders.DataFolder, "Import")
 
     Public Sub New()
@@ -44,13 +44,12 @@ Public Class GUIGImportTests
 
     Private Sub Clean()
         Data("DELETE FROM ContractCustomer WHERE CompanyCode='1' AND Code LIKE 'IMP%'")
-        Data("DELETE FROM CashDesk WHERE CompanyCode='1' AND Code='IMP'")
-        Microsoft.Win32.Registry.Users.DeleteSubKeyTree(".Default\Software\IXNOREL\Installation", False)
         If Directory.Exists(ImportFolder) Then Directory.Delete(ImportFolder, True)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Clean()
+        SuiteFolders.SetMachineKey(SiteKey)
     End Sub
 
     Private Shared Sub Run(ByVal arguments As String)
@@ -63,10 +62,8 @@ Public Class GUIGImportTests
 
     <Fact>
     Public Sub Unattended_OnThisMachinesCashDesk_ImportsTheBatch_AddingAndUpdatingRows_RejectingUntranslated()
-        Using k As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.Users.CreateSubKey(".Default\Software\IXNOREL\Installation")
-            k.SetValue("KM", MachineKey)
-        End Using
-        Data("INSERT INTO CashDesk (CompanyCode, Code, Label, LockKey) VALUES ('1', 'IMP', 'Import', '" & MachineKey & "')")
+        ' The site's key, which finds its cash desk 001 (db/GData/900_Site.sql).
+        SuiteFolders.SetMachineKey(SiteKey)
 
         Run("1,NIGHT")
 

@@ -319,7 +319,8 @@ Public Class GUIInvoicingTests
     Public Sub Batch_InvoicesTheCustomersOfTheContractsAndTypesGiven()
         AddStandardCustomer("TU1")
         Exec(GD, "UPDATE ContractCustomer SET CustomerType='TUTYPE' WHERE Code='TU1'")
-        ' The season the run invoices from, as the data program configures it.
+        ' The season the run invoices from, as the data program configures it; the site's is put back.
+        Dim season As String() = Table(GD, "SELECT CAST(StartDate AS varchar), CAST(EndDate AS varchar) FROM Config").Single().Split("|"c)
         Exec(GD, "UPDATE Config SET StartDate='2025-12-01', EndDate='2026-04-30'")
         Try
             SuiteFolders.Register()
@@ -327,7 +328,7 @@ Public Class GUIInvoicingTests
                 Assert.True(program.WaitForExit(120000))
             End Using
         Finally
-            Exec(GD, "UPDATE Config SET StartDate=NULL, EndDate=NULL")
+            Exec(GD, "UPDATE Config SET StartDate='" & season(0) & "', EndDate='" & season(1) & "'")
         End Try
         Assert.Equal({"0|1|800|" & Today.ToString("yyyy-MM-dd")}, Table(GI, "SELECT IType, Status, InvoiceAmount, CAST(CAST(InvoiceDate AS date) AS varchar) FROM Invoice WHERE ContractCustomer_Code='TU1'"))
     End Sub

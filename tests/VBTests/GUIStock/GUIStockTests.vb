@@ -7,7 +7,14 @@ Imports GUIStock
 ''' </summary>
 <Collection("GData")>
 Public Class GUIStockTests
+    Implements IDisposable
     Private Shared ReadOnly Started As Boolean = Start()
+    ''' <summary>The program's settings, where its dialogs keep the dates last entered: put back after each test.</summary>
+    Private ReadOnly Settings As Byte() = IO.File.ReadAllBytes(IO.Path.Combine(SuiteFolders.DataFolder, "INI", "GUIStock.ini"))
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        IO.File.WriteAllBytes(IO.Path.Combine(SuiteFolders.DataFolder, "INI", "GUIStock.ini"), Settings)
+    End Sub
 
     ''' <summary>What main does: GGUIStock.Init, the login of frmConnect (ADMIN, on the central cash desk) and the company's stock configuration.</summary>
     Private Shared Function Start() As Boolean
