@@ -30,6 +30,7 @@ namespace TorvoZo.Design.ActionPadPanelDesigner
         public ActionPadPanelDesignerHost()
             : base(new ServiceContainer())
         {
+            AddService(typeof(IMenuCommandService), new DesignerMenuCommandService(this));
         }
 
         #endregion //Constructors...

@@ -13,7 +13,7 @@ namespace TorvoZo.Design.ActionPadPanelDesigner
 	/// <summary>
 	/// A design surface's host: it holds the components being designed (the first added is the
 	/// root), sites them, creates their designers, tells of changes and transactions, offers the
-	/// design services (selection, names, options, type descriptor filter, serialization) and has its
+	/// design services (selection, names, options, type descriptor filter, serialization, toolbox) and has its
 	/// designer loader load (Reload) and save (Flush) the document.
 	/// </summary>
 	public class DesignerHost : IDesignerLoaderHost, IContainer, IComponentChangeService, IExtenderProviderService
@@ -47,6 +47,7 @@ namespace TorvoZo.Design.ActionPadPanelDesigner
 			_serviceContainer.AddService(typeof(IDesignerOptionService), new DesignerOptionService());
 			_serviceContainer.AddService(typeof(ITypeDescriptorFilterService), new TypeDescriptorFilterService(this));
 			_serviceContainer.AddService(typeof(IDesignerSerializationService), new DesignerSerializationService());
+			_serviceContainer.AddService(typeof(System.Drawing.Design.IToolboxService), new ToolboxService());
 		}
 
 		#region Document
@@ -144,6 +145,9 @@ namespace TorvoZo.Design.ActionPadPanelDesigner
 			DesignSite site = new DesignSite(this, name);
 			component.Site = site;
 			site.SetComponent(component);
+			// Windows' Control.Name falls back to the site's name, Mono's does not: a new or pasted
+			// control takes it.
+			if (component is Control && string.IsNullOrEmpty(((Control)component).Name)) ((Control)component).Name = site.Name;
 			_components.Add(component);
 
 			bool isRoot = _rootComponent == null;
@@ -156,8 +160,9 @@ namespace TorvoZo.Design.ActionPadPanelDesigner
 				string text = control == null ? null : control.Text;
 				designer.Initialize(component);
 				// Mono's ControlDesigner gives every control its name as text, not only the new
-				// ones: a loaded control keeps its own.
-				if (control != null && _loading) control.Text = text;
+				// ones: a loaded or pasted control keeps its own.
+				if (control != null && (_loading || !string.IsNullOrEmpty(text))) control.Text = text;
+				if (control != null && designer is System.Windows.Forms.Design.ControlDesigner) control.WindowTarget = new ContextMenuWindowTarget(control);
 			}
 			if (component is IExtenderProvider) AddExtenderProvider((IExtenderProvider)component);
 			if (ComponentAdded != null) ComponentAdded(this, new ComponentEventArgs(component));
@@ -362,6 +367,40 @@ namespace TorvoZo.Design.ActionPadPanelDesigner
 		}
 
 		#endregion
+
+		/// <summary>
+		/// Windows makes a right button release into a WM_CONTEXTMENU for the designer, which then
+		/// asks the menu command service for the selection's menu; Mono does not: this window target,
+		/// put in front of the designer's, does.
+		/// </summary>
+		private class ContextMenuWindowTarget : IWindowTarget
+		{
+			private const int WM_RBUTTONUP = 0x205;
+			private const int WM_CONTEXTMENU = 0x7B;
+			private readonly Control _control;
+			private readonly IWindowTarget _designerTarget;
+
+			internal ContextMenuWindowTarget(Control control)
+			{
+				_control = control;
+				_designerTarget = control.WindowTarget;
+			}
+
+			public void OnHandleChange(IntPtr newHandle)
+			{
+				_designerTarget.OnHandleChange(newHandle);
+			}
+
+			public void OnMessage(ref Message m)
+			{
+				_designerTarget.OnMessage(ref m);
+				if (m.Msg != WM_RBUTTONUP) return;
+				int lParam = m.LParam.ToInt32();
+				System.Drawing.Point point = _control.PointToScreen(new System.Drawing.Point((short)(lParam & 0xFFFF), (short)(lParam >> 16)));
+				Message contextMenu = Message.Create(m.HWnd, WM_CONTEXTMENU, m.HWnd, (IntPtr)((point.Y << 16) | (point.X & 0xFFFF)));
+				_designerTarget.OnMessage(ref contextMenu);
+			}
+		}
 
 		#region IServiceContainer
 

@@ -23,6 +23,7 @@ namespace TorvoZo.Design.ActionPadPanelDesigner
             ss.AddSurrogate(typeof(ActionButton),
                 new StreamingContext(StreamingContextStates.Clone),
                 new ActionButtonSurrogate());
+            ss.AddSurrogate(typeof(System.Windows.Forms.Cursor), new StreamingContext(StreamingContextStates.Clone), new CursorSurrogate());
             _formatter = new BinaryFormatter(ss, new StreamingContext(StreamingContextStates.Clone));
         }
         #endregion //Constructors...

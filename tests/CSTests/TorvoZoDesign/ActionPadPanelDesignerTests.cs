@@ -61,5 +61,52 @@ namespace CSTests.TorvoZoDesign
                 File.Delete(fileName);
             }
         }
+
+        [Fact]
+        public void AddButtonPutsANewActionButtonOnThePanel()
+        {
+            string fileName = SamplePanel();
+            try
+            {
+                using (UiThread ui = new UiThread())
+                {
+                    DesignerForm form = ui.Invoke(() => { DesignerForm f = new DesignerForm(fileName); f.Show(); return f; });
+                    ui.Invoke(() => { form.Controls.OfType<ToolStrip>().Single().Items["buttonAdd"].PerformClick(); form.Save(); });
+                }
+                Assert.Contains("<torvozo:ActionButton def:Name=\"actionButton1\" Location=\"0,0\" Size=\"96,48\" Text=\"actionButton1\"", File.ReadAllText(fileName));
+            }
+            finally
+            {
+                File.Delete(fileName);
+            }
+        }
+
+        [Fact]
+        public void CopiedButtonIsPastedBesideItWithItsSettings()
+        {
+            string fileName = SamplePanel();
+            try
+            {
+                using (UiThread ui = new UiThread())
+                {
+                    DesignerForm form = ui.Invoke(() => { DesignerForm f = new DesignerForm(fileName); f.Show(); return f; });
+                    ui.Invoke(() =>
+                    {
+                        ActionButton pay = form.Host.GetComponents(typeof(ActionButton)).Cast<ActionButton>().Single(b => b.Name == "buttonPay");
+                        ((ISelectionService)form.Host.GetService(typeof(ISelectionService))).SetSelectedComponents(new[] { pay });
+                        // What the selection's context menu runs for Copy and Paste.
+                        IMenuCommandService commands = (IMenuCommandService)form.Host.GetService(typeof(IMenuCommandService));
+                        commands.GlobalInvoke(StandardCommands.Copy);
+                        commands.GlobalInvoke(StandardCommands.Paste);
+                        form.Save();
+                    });
+                }
+                Assert.Contains("<torvozo:ActionButton def:Name=\"actionButton1\" Location=\"20,80\" Size=\"96,48\" Text=\"Pay\" TabIndex=\"2\" ForeColor=\"Black\" ShortcutKey=\"F12\"", File.ReadAllText(fileName));
+            }
+            finally
+            {
+                File.Delete(fileName);
+            }
+        }
     }
 }
