@@ -69,7 +69,7 @@ Friend Class FrmTarifsOrg
         Dim Ass As GSTATE.GASSU = Current()
         Dim Exists As Boolean = MAssu.FindAssByDuree(Current())
         For i As Integer = 0 To 5
-            Rates(Ass)(i).Value = Val(TxtRates(i).Text)
+            Rates(Ass)(i).Value = If(IsNumeric(TxtRates(i).Text), CDbl(TxtRates(i).Text), 0)
         Next
         If Not If(Exists, MAssu.UpdateAss(Ass, True), MAssu.AddNewAss(Ass, True)) Then MsgBox("Erreur lors de l'enregistrement de la durée " & Ass.duree)
     End Sub

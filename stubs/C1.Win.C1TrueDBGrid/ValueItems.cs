@@ -62,12 +62,12 @@ namespace C1.Win.C1TrueDBGrid
 		/// <summary>Number of items the drop-down list shows at once.</summary>
 		public int MaxComboItems { get { return _maxComboItems; } set { _maxComboItems = value; _changed(); } }
 
-		/// <summary>The item whose Value matches a stored value (compared as text), or null.</summary>
+		/// <summary>The item whose Value matches a stored value (compared as text; an enum value as its number), or null.</summary>
 		internal ValueItem FindByValue(object value)
 		{
-			string text = ToText(value);
+			string text = ToText(value is Enum ? Convert.ToInt64(value) : value);
 			foreach (ValueItem item in Values)
-				if (ToText(item.Value) == text) return item;
+				if (ToText(item.Value is Enum ? Convert.ToInt64(item.Value) : item.Value) == text) return item;
 			return null;
 		}
 

@@ -7,8 +7,9 @@ CREATE FUNCTION format(timestamp, text) RETURNS text LANGUAGE sql IMMUTABLE AS $
   SELECT to_char($1, replace(replace(replace(replace(replace(replace(replace($2,
     'dddd', 'FMDay'), 'yyyy', 'YYYY'), 'MM', 'XX'), 'mm', 'MI'), 'XX', 'MM'), 'HH', 'HH24'), 'ss', 'SS'))
 $$;
--- LEN(text): length without trailing blanks (GB.SQLConverter.GLen).
+-- LEN(text): length without trailing blanks (GB.SQLConverter.GLen); LEN(number): that of its text.
 CREATE FUNCTION len(text) RETURNS int LANGUAGE sql IMMUTABLE AS 'SELECT length(rtrim($1))';
+CREATE FUNCTION len(numeric) RETURNS int LANGUAGE sql IMMUTABLE AS 'SELECT length($1::text)';
 -- ROUND(float, n) and ROUND(x, n, 1) (truncation) on floating columns (GB.SQLConverter.GFormatDouble, GCFix).
 CREATE FUNCTION round(double precision, int) RETURNS double precision LANGUAGE sql IMMUTABLE AS 'SELECT round($1::numeric, $2)::double precision';
 CREATE FUNCTION round(numeric, int, int) RETURNS numeric LANGUAGE sql IMMUTABLE AS 'SELECT CASE WHEN $3 = 0 THEN round($1, $2) ELSE trunc($1, $2) END';

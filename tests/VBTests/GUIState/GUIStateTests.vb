@@ -189,7 +189,7 @@ Public Class GUIStateTests
         End Try
     End Sub
 
-    ''' <summary>The tariffs of the split (menu MNU_TarOrg): a duration's rates saved, found again, changed, then deleted.</summary>
+    ''' <summary>The tariffs of the split (menu MNU_TarOrg): a duration's rates saved, found again, changed (a rate with the French decimal comma), then deleted.</summary>
     <Fact>
     Public Sub SplitTariffs_AreSavedFoundChangedAndDeleted()
         Assert.True(Started)
@@ -203,15 +203,15 @@ Public Class GUIStateTests
                                              f.TxtRates(i).Text = CStr(i + 1)
                                          Next
                                          f.CMDEnregistrer.PerformClick()
-                                         f.TxtRates(0).Text = "9"
+                                         f.TxtRates(0).Text = "0,5"
                                          f.CMDEnregistrer.PerformClick()
                                          For i As Integer = 0 To 5
                                              f.TxtRates(i).Text = ""
                                          Next
                                          f.CMDRechercher.PerformClick()
                                      End Sub)
-                         Assert.Equal(New String() {"9", "2", "3", "4", "5", "6"}, host.Invoke(Function() f.TxtRates.Select(Function(t) t.Text).ToArray()))
-                         Assert.Equal("3;9;2;3;4;5;6", GStateRows("SELECT duree, CLUBAdulte, STGMAdulte, STNFAdulte, CLUBEnfant, STGMEnfant, STNFEnfant FROM RepAssurance WHERE duree=3"))
+                         Assert.Equal(New String() {"0,5", "2", "3", "4", "5", "6"}, host.Invoke(Function() f.TxtRates.Select(Function(t) t.Text).ToArray()))
+                         Assert.Equal("3;0.5;2;3;4;5;6", GStateRows("SELECT duree, CLUBAdulte, STGMAdulte, STNFAdulte, CLUBEnfant, STGMEnfant, STNFEnfant FROM RepAssurance WHERE duree=3"))
                          host.Invoke(Sub() f.CMDSupprimer.PerformClick())
                          Assert.Equal("", GStateRows("SELECT duree FROM RepAssurance WHERE duree=3"))
                      End Sub)
