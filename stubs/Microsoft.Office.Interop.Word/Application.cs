@@ -1,15 +1,16 @@
 // Stand-in for Microsoft Word reached through its interop assembly (Microsoft.Office.Interop.Word):
 // the application, its documents, printing and the mail merge. Word itself is not run and
 // nothing is rendered; documents are plain text files:
-//   - Documents.Open/OpenOld/Add read the file (or template) as text; a binary file (a real .doc)
-//     gives an empty text.
+//   - Documents.Open/OpenOld/Add read the file (or template) as text in its encoding (UTF-8 when it
+//     is valid UTF-8, else Windows-1252); a binary file (a real .doc) gives an empty text.
 //   - MailMerge.Execute merges the data source (a delimited text file whose first line names the
 //     fields; ; tab or , as found in that line; "quoted" values) into a new document "Letters<n>"
 //     (wdSendToNewDocument) or prints it (wdSendToPrinter). Its text is "key=value" lines:
 //       Stand-in=Microsoft Word mail merge ...   Template=<main document>   DataSource=<file>
 //       Letters=<count>, then per record "[Letter <n>]" and one "<field>=<value>" line per field,
 //       and Text=<main document text with each «field» replaced> when the main document has text.
-//   - SaveAs writes the document's text (UTF-8) to the file named.
+//   - SaveAs writes the document's text to the file named, in the encoding of the file it was read
+//     from (merged letters: their main document's; a new document: UTF-8).
 //   - PrintOutOld writes what would be printed to OutputFileName when PrintToFile is true, else to a
 //     new file <document name>.print.<n>.txt (n = 1, 2, ... the first free number) in the folder named
 //     by the environment variable WORD_OUTPUT_DIR, else in the folder "output" beside the document.
@@ -160,7 +161,9 @@ namespace Microsoft.Office.Interop.Word {
             if (string.IsNullOrEmpty(path) || !File.Exists(Application.LocalPath(path))) {
                 throw new COMException("Word could not find the file " + path + ".");
             }
-            return Added(new Document(_application, path, Document.ReadText(path)));
+            Encoding encoding;
+            string text = Document.ReadText(path, out encoding);
+            return Added(new Document(_application, path, text) { TextEncoding = encoding });
         }
 
         public Document OpenOld(object FileName, object ConfirmConversions = null, object ReadOnly = null, object AddToRecentFiles = null,
@@ -175,8 +178,10 @@ namespace Microsoft.Office.Interop.Word {
             if (template.Length > 0 && !File.Exists(Application.LocalPath(template))) {
                 throw new COMException("Word could not find the template " + template + ".");
             }
-            Document document = New("Document", template.Length > 0 ? Document.ReadText(template) : string.Empty);
+            Encoding encoding = new UTF8Encoding(false);
+            Document document = New("Document", template.Length > 0 ? Document.ReadText(template, out encoding) : string.Empty);
             document.TemplateName = template;
+            document.TextEncoding = encoding;
             return document;
         }
 
