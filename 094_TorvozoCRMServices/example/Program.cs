@@ -17,12 +17,19 @@ namespace CRMExample
 	{
 		public static void Register()
 		{
+			B2CCustomerServiceManager.MyInstance.RegisteredServices.Clear();
 			B2CCustomerServiceManager.MyInstance.RegisteredServices.Add(new ClientCustomerService());
+			B2CCustomerLinkServiceManager.MyInstance.RegisteredServices.Clear();
 			B2CCustomerLinkServiceManager.MyInstance.RegisteredServices.Add(new FamilyLinkService());
+			CardServiceManager.MyInstance.RegisteredServices.Clear();
 			CardServiceManager.MyInstance.RegisteredServices.Add(new BadgeCardService());
+			FamilyServiceManager.MyInstance.RegisteredServices.Clear();
 			FamilyServiceManager.MyInstance.RegisteredServices.Add(new ClientFamilyService());
+			CurrencyServiceManager.MyInstance.RegisteredServices.Clear();
 			CurrencyServiceManager.MyInstance.RegisteredServices.Add(new GDataCurrencyService());
+			LetterServiceManager.MyInstance.RegisteredServices.Clear();
 			LetterServiceManager.MyInstance.RegisteredServices.Add(new ModelLetterService());
+			OrderServiceManager.MyInstance.RegisteredServices.Clear();
 			OrderServiceManager.MyInstance.RegisteredServices.Add(new ClientOrderService());
 		}
 

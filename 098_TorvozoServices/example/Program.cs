@@ -1,4 +1,5 @@
 using System;
+using System.Configuration;
 using System.Data;
 using System.Globalization;
 using System.IO;
@@ -20,14 +21,28 @@ namespace ServicesExample
 	/// </summary>
 	public static class Program
 	{
+		/// <summary>The providers of the host's settings (ServicesExample.exe.config).</summary>
 		public static void Register()
 		{
+			var settings = ConfigurationManager.AppSettings;
+			Register(new SmtpEMailService(settings["MailShipper"], settings["SMTPServer"], int.Parse(settings["SMTPPort"]), settings["MailPickupFolder"]),
+				new SettingTouchScreenService(settings["TouchScreen"] == "true"));
+		}
+
+		public static void Register(SmtpEMailService mail, SettingTouchScreenService touchScreen)
+		{
+			LoginServiceManager.MyInstance.RegisteredServices.Clear();
 			LoginServiceManager.MyInstance.RegisteredServices.Add(new GDataLoginService());
+			LogoutServiceManager.MyInstance.RegisteredServices.Clear();
 			LogoutServiceManager.MyInstance.RegisteredServices.Add(new ExampleLogoutService());
-			EMailServiceManager.MyInstance.RegisteredServices.Add(new SmtpEMailService());
+			EMailServiceManager.MyInstance.RegisteredServices.Clear();
+			EMailServiceManager.MyInstance.RegisteredServices.Add(mail);
+			CashierPadManager.MyInstance.RegisteredServices.Clear();
 			CashierPadManager.MyInstance.RegisteredServices.Add(new CashierPadService());
+			ReportServiceManager.MyInstance.RegisteredServices.Clear();
 			ReportServiceManager.MyInstance.RegisteredServices.Add(new ReportKeeper());
-			TouchScreenServiceManager.MyInstance.RegisteredServices.Add(new SettingTouchScreenService());
+			TouchScreenServiceManager.MyInstance.RegisteredServices.Clear();
+			TouchScreenServiceManager.MyInstance.RegisteredServices.Add(touchScreen);
 		}
 
 		/// <summary>The login sequence of the front end; null when refused.</summary>

@@ -1,5 +1,4 @@
 using System.Collections.Generic;
-using System.Configuration;
 using System.Data;
 using System.IO;
 using System.Net.Mail;
@@ -56,14 +55,19 @@ namespace ServicesExample
 		public override ValidationView ValidateLogout(LoginView login) { return new ValidationView(true, login.UserId + " logged out of company " + login.CompanyId); }
 	}
 
-	/// <summary>Mails sent by SMTP with the host's settings, or written as .eml files in its MailPickupFolder.</summary>
+	/// <summary>Mails sent by SMTP with the host's settings, or written as .eml files in its pickup folder when it has one.</summary>
 	public class SmtpEMailService : EMailService
 	{
-		public override EMailConfigurationView GetEMailConfiguration()
+		private readonly EMailConfigurationView _configuration;
+		private readonly string _pickupFolder;
+
+		public SmtpEMailService(string shipper, string server, int port, string pickupFolder)
 		{
-			var settings = ConfigurationManager.AppSettings;
-			return new EMailConfigurationView(SettingsLevelEnum.CashDesk) { ShipperAddress = settings["MailShipper"], SMTPServerAddress = settings["SMTPServer"], SMTPPortNumber = int.Parse(settings["SMTPPort"]) };
+			_configuration = new EMailConfigurationView(SettingsLevelEnum.CashDesk) { ShipperAddress = shipper, SMTPServerAddress = server, SMTPPortNumber = port };
+			_pickupFolder = pickupFolder;
 		}
+
+		public override EMailConfigurationView GetEMailConfiguration() { return _configuration; }
 
 		public override EMailConfigurationValidationView ValidateEMailConfiguration(EMailConfigurationView configuration)
 		{
@@ -75,11 +79,10 @@ namespace ServicesExample
 			using (var mail = new MailMessage(eMail.AddressFrom ?? configuration.ShipperAddress, eMail.AddressTo, eMail.Subject, eMail.Body))
 			using (var client = new SmtpClient(configuration.SMTPServerAddress, configuration.SMTPPortNumber))
 			{
-				string folder = ConfigurationManager.AppSettings["MailPickupFolder"];
-				if (!string.IsNullOrEmpty(folder))
+				if (!string.IsNullOrEmpty(_pickupFolder))
 				{
 					client.DeliveryMethod = SmtpDeliveryMethod.SpecifiedPickupDirectory;
-					client.PickupDirectoryLocation = Directory.CreateDirectory(Path.Combine(System.AppDomain.CurrentDomain.BaseDirectory, folder)).FullName;
+					client.PickupDirectoryLocation = Directory.CreateDirectory(Path.Combine(System.AppDomain.CurrentDomain.BaseDirectory, _pickupFolder)).FullName;
 				}
 				client.Send(mail);
 				return new ValidationView(true, client.PickupDirectoryLocation);
@@ -134,13 +137,13 @@ namespace ServicesExample
 		}
 	}
 
-	/// <summary>The touch screen is allowed where the host's setting TouchScreen says so.</summary>
+	/// <summary>The touch screen is allowed where the host's settings say this post has one.</summary>
 	public class SettingTouchScreenService : TouchScreenService
 	{
-		public override ValidationView GetTouchScreenRight()
-		{
-			bool allowed = ConfigurationManager.AppSettings["TouchScreen"] == "true";
-			return new ValidationView(allowed, allowed ? "" : "no touch screen on this post");
-		}
+		private readonly bool _allowed;
+
+		public SettingTouchScreenService(bool allowed) { _allowed = allowed; }
+
+		public override ValidationView GetTouchScreenRight() { return new ValidationView(_allowed, _allowed ? "" : "no touch screen on this post"); }
 	}
 }
