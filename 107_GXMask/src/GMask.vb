@@ -254,6 +254,12 @@ Public Class GMask
             ShowText(shown, pos)
             Return
         End If
+        ' A caret past what is entered (a click into the empty end of the box) types right after it.
+        Dim entered As Integer = shown.Length
+        Do While entered > 0 AndAlso (Not IsSlot(entered - 1) OrElse shown(entered - 1) = PROMPT)
+            entered -= 1
+        Loop
+        pos = Math.Min(pos, entered)
         If pos < shown.Length AndAlso Not IsSlot(pos) AndAlso c = mvarMask.Chars(pos) Then
             ' The literal typed where it stands: pass over it.
             ClearSelection(shown)

@@ -60,6 +60,22 @@ Public Class GMaskTests
         End Using
     End Sub
 
+    ''' <summary>A click into the empty end of the box puts the caret there: the keys fill the mask from the first free slot on.</summary>
+    <Fact>
+    Public Sub DateMask_ClickedPastItsText_TypesRightAfterIt()
+        Using host As New FormHost(AddressOf NewForm)
+            Dim mskDate As GMask = Box(host, "mskDate")
+            Dim clickAtEnd As Action = Sub() host.Invoke(Sub() mskDate.Controls.OfType(Of TextBox)().Single().Select(10, 0))
+            TypeKeys(host, mskDate, "")
+            clickAtEnd()
+            TypeInto(host, "0102")
+            AssertSoon(host, "01/02/    ", Function() mskDate.Text)
+            clickAtEnd()
+            TypeInto(host, "2024")
+            AssertSoon(host, "01/02/2024", Function() mskDate.Text)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub CodeBoxes_TakeCapitalsUpToTheirLength()
         Using host As New FormHost(AddressOf NewForm)
