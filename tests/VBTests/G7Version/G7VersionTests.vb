@@ -17,7 +17,7 @@ Public Class G7VersionTests
         Directory.CreateDirectory(Path.Combine(g7, "MODELLOCALINI"))
         File.Copy(Path.Combine(SuiteFolders.DataFolder, "INI", "GBasic.ini"), Path.Combine(g7, "INI", "GBasic.ini"))
         File.Copy(Path.Combine(SuiteFolders.DataFolder, "MODELLOCALINI", "GDevice.INI"), Path.Combine(g7, "MODELLOCALINI", "GDevice.INI"))
-        For Each model As String In {"ModelAdmin/GAdmin.mdb", "ModelLocalDB/GTransmission.mdb", "ModelLocalDB/GControlSale.mdb"}
+        For Each model As String In {"ModelAdmin/GAdmin.mdb", "ModelLocalDB/GTransmission.mdb", "ModelLocalDB/GControlSale.mdb", "ModelLocalDB/GGQuery.mdb"}
             Dim target As String = Path.Combine(g7, model)
             Directory.CreateDirectory(Path.GetDirectoryName(target))
             Dim info As New ProcessStartInfo("sqlite3", "-bail """ & target & """") With {.UseShellExecute = False, .RedirectStandardInput = True}
@@ -63,6 +63,7 @@ Public Class G7VersionTests
                      "CREATE TABLE IXNOREL (VersionNumber VARCHAR(20) NULL, VersionDate DATETIME NULL)", "INSERT INTO IXNOREL VALUES ('4.2.0', NULL)")
         Directory.CreateDirectory(Path.Combine(g7, "Admin"))
         File.Copy(Path.Combine(g7, "ModelAdmin", "GAdmin.mdb"), Path.Combine(g7, "Admin", "GAdmin.mdb"))
+        File.Copy(Path.Combine(g7, "ModelLocalDB", "GGQuery.mdb"), Path.Combine(g7, "LOCALDB", "GGQuery.mdb"))
 
         Assert.Equal(0, install.Run("G7Version.exe", "-admin"))
 
@@ -83,11 +84,45 @@ Public Class G7VersionTests
         Assert.Equal(128, New DAO.DBEngine().OpenDatabase(transmission).TableDefs("TransmissionConfig").Fields("NetworkPath").Size)
         Assert.Equal("18.0.0", Rows(transmission, "SELECT VersionNumber FROM IXNOREL").Single())
         Assert.Equal("18.0.0", Rows(Path.Combine(g7, "Admin", "GAdmin.mdb"), "SELECT VersionNumber FROM IXNOREL").Single())
+        Assert.Equal("18.0.0", Rows(Path.Combine(g7, "LOCALDB", "GGQuery.mdb"), "SELECT VersionNumber FROM IXNOREL").Single())
         Dim devices As New GBasic.GConfig(Path.Combine(g7, "LocalIni", "GDevice.INI"))
         devices.ReadString("Ixnorel", "Version", "", value)
         Assert.Equal("18.0.0", value)
         devices.ReadString("Display", "Message", "", value)
         Assert.Equal("Merci et à bientôt", value) ' 11.0, French in GBasic.ini
+    End Sub
+
+    ''' <summary>
+    ''' The conversion to 17 on a central aux cash desk: the site's general database (a copy of data's
+    ''' DB\gdata.mdb in GPath) names this computer's desk (its key, Installation\KM), here made a central
+    ''' aux: the administration database stays local (backed up), none is copied to GCurrentPath.
+    ''' </summary>
+    <Fact>
+    Public Sub Upgrade17_OnTheSitesCentralAuxDesk_KeepsGAdminLocal()
+        Dim install As New SuiteInstall()
+        Dim g7 As String = MakeG7Path(install)
+        Dim site As String = Path.Combine(install.Folder, "Site")
+        Dim gdata As String = Path.Combine(site, "DB", "gdata.mdb")
+        Directory.CreateDirectory(Path.GetDirectoryName(gdata))
+        Directory.CreateDirectory(Path.Combine(site, "INI"))
+        File.Copy(Path.Combine(g7, "INI", "GBasic.ini"), Path.Combine(site, "INI", "GBasic.ini"))
+        File.Copy(Path.Combine(SuiteFolders.DataFolder, "DB", "gdata.mdb"), gdata)
+        Dim db As DAO.Database = New DAO.DBEngine().OpenDatabase(gdata)
+        db.Execute("UPDATE CashDesk SET CashDeskType_Code='1-AUX' WHERE CompanyCode='1' AND Code='001'")
+        db.Close()
+        install.WriteFolders(g7, "G7Path", "GLocalPath")
+        install.WriteFolders(site, "GPath", "GCurrentPath")
+        install.WriteMachineKey(Rows(gdata, "SELECT LockKey FROM CashDesk WHERE CompanyCode='1' AND Code='001'").Single())
+        Directory.CreateDirectory(Path.Combine(g7, "LocalIni"))
+        File.WriteAllText(Path.Combine(g7, "LocalIni", "GDevice.INI"), "[Ixnorel]" & vbCrLf & "Version=16.0.0" & vbCrLf)
+        Directory.CreateDirectory(Path.Combine(g7, "Admin"))
+        File.Copy(Path.Combine(g7, "ModelAdmin", "GAdmin.mdb"), Path.Combine(g7, "Admin", "GAdmin.mdb"))
+
+        Assert.Equal(0, install.Run("G7Version.exe", "-admin"))
+
+        Assert.Contains("V17 Skip copy of GAdmin on Central Aux.", File.ReadAllText(Path.Combine(g7, "Log", "G7Version.log")))
+        Assert.False(File.Exists(Path.Combine(site, "Admin", "GAdmin.mdb")))
+        Assert.True(File.Exists(Path.Combine(g7, "Admin", "GAdmin.mdb.backup")))
     End Sub
 
     <Theory>

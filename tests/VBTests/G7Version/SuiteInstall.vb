@@ -27,6 +27,13 @@ Public Class SuiteInstall
         values.Save(general)
     End Sub
 
+    ''' <summary>Writes this computer's key (Installation\KM), as the installer does.</summary>
+    Public Sub WriteMachineKey(ByVal key As String)
+        Dim values As String = Path.Combine(registry, "Users", ".default", "software", "ixnorel", "installation", "values.xml")
+        Directory.CreateDirectory(Path.GetDirectoryName(values))
+        Call New XElement("values", New XElement("value", New XAttribute("name", "KM"), New XAttribute("type", "string"), key)).Save(values)
+    End Sub
+
     ''' <summary>Runs exeName of the test's folder with its command line on this computer and waits for its end.</summary>
     Public Function Run(ByVal exeName As String, ByVal arguments As String, Optional ByVal timeoutMs As Integer = 120000) As Integer
         Dim exe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, exeName)
