@@ -40,6 +40,8 @@ Public Module Program
             ' The control of sales, as the administration runs it.
             Case "GADMIN"
                 ControlSale(Args)
+            Case "CARD"
+                CardEntries.ShowCard(Args)
             Case Else
                 MsgBox(Args(0), MsgBoxStyle.Exclamation, "GLauncher")
         End Select

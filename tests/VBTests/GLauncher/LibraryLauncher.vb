@@ -1,0 +1,40 @@
+Imports System.Threading
+Imports GLauncher
+
+''' <summary>
+''' Starts the launcher on a library's entry as a user does (GLauncher.exe Entry arguments, login
+''' ADMIN) and gives its main window, over which the library's windows open; the windows are then
+''' worked through ContractLauncher's waits and clicks.
+''' </summary>
+Public NotInheritable Class LibraryLauncher
+
+    Public Shared Function Start(ByVal ParamArray Args() As String) As frmMain
+        SuiteFolders.Register()
+        Dim program As New Thread(Sub() GLauncher.Program.Main(Args)) With {.IsBackground = True}
+        program.SetApartmentState(ApartmentState.STA)
+        program.Start()
+        Dim connect As frmConnect = ContractLauncher.WaitForm(Of frmConnect)()
+        connect.Invoke(Sub()
+                           connect.txtUser.Text = "ADMIN"
+                           connect.txtPassword.Text = "ADMIN"
+                       End Sub)
+        ContractLauncher.Click(connect, connect.cmdOK)
+        ContractLauncher.Main = ContractLauncher.WaitForm(Of frmMain)()
+        Return ContractLauncher.Main
+    End Function
+
+    ''' <summary>The shown window named Name (a library's form), once it can be clicked.</summary>
+    Public Shared Function WaitForWindow(ByVal Name As String) As Form
+        Dim found As Form = Nothing
+        ContractLauncher.WaitFor(Function()
+                                     found = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Name = Name AndAlso FormHost.Shown(f) AndAlso FormHost.Closable(f))
+                                     Return found IsNot Nothing
+                                 End Function)
+        Return found
+    End Function
+
+    ''' <summary>Clicks the button named Button of the window.</summary>
+    Public Shared Sub ClickOn(ByVal Window As Form, ByVal Button As String)
+        ContractLauncher.Click(Window, CType(Window.Controls.Find(Button, True).First(), Button))
+    End Sub
+End Class
