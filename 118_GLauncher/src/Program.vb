@@ -40,6 +40,15 @@ Public Module Program
             ' The control of sales, as the administration runs it.
             Case "GADMIN"
                 ControlSale(Args)
+            ' The cash desk's devices, payment terminal and rental window; the query queue's replay.
+            Case "GDEVICE"
+                CashDeskEntries.Device(Args)
+            Case "GTINGENICO"
+                CashDeskEntries.Payment(Args)
+            Case "DRARIRIA"
+                CashDeskEntries.Rental()
+            Case "GGQUERY"
+                CashDeskEntries.ReplayQueries()
             Case "CARD"
                 CardEntries.ShowCard(Args)
             Case Else
@@ -57,12 +66,14 @@ Public Module Program
         Dim Ok As Boolean = New GAdmin.GADMGlobal().GADMI.Init(Company.Code) AndAlso Control.ConnectGControlSale()
         If Ok AndAlso Args.Length > 2 AndAlso Args(1).ToLowerInvariant() = "send" Then
             Ok = Control.InitControlSale(Company.Code, New GBString(Args(2)), False) AndAlso Control.SendControlSale(Company.Code, New GBString(Args(2)))
+        ElseIf Ok AndAlso Args.Length > 2 AndAlso {"reset", "delete"}.Contains(Args(1).ToLowerInvariant()) Then
+            Ok = CashDeskEntries.ClearControlSale(Control, Args)
         ElseIf Ok Then
             Ok = Control.ReceiveControlSale(Company.Code)
         End If
         Control.DisconnectGControlSale()
         If Ok Then
-            MsgBox(GUI.GUIGlobal.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EOK), MsgBoxStyle.Information, "GAdmin")
+            MsgBox(GUI.GUIGlobal.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EOK).Replace("&", ""), MsgBoxStyle.Information, "GAdmin")
         Else
             GUI.GErrorMessage.Display(GBasicGlobal.GB.Error)
         End If
