@@ -1,5 +1,6 @@
 -- GStock.mdb, the model of the local stock database: GStock (030) copies it to GPath\DB\ when the
--- cash desk's site profile keeps the stock off the server (same tables as db/GStock/030_GStock.sql).
+-- cash desk's site profile keeps the stock off the server (same tables as db/GStock/030_GStock.sql, company
+-- codes in 5 characters as the model scripts hold them).
 CREATE TABLE Article (
   CompanyCode varchar(5) NOT NULL, Code varchar(10) NOT NULL, Label varchar(50) NULL,
   PRIMARY KEY (CompanyCode, Code)
