@@ -82,7 +82,7 @@ namespace ServicesExample
 				if (!string.IsNullOrEmpty(_pickupFolder))
 				{
 					client.DeliveryMethod = SmtpDeliveryMethod.SpecifiedPickupDirectory;
-					client.PickupDirectoryLocation = Directory.CreateDirectory(Path.Combine(System.AppDomain.CurrentDomain.BaseDirectory, _pickupFolder)).FullName;
+					client.PickupDirectoryLocation = Directory.CreateDirectory(Path.Combine(Path.GetDirectoryName(typeof(CashierPadService).Assembly.Location), _pickupFolder)).FullName;
 				}
 				client.Send(mail);
 				return new ValidationView(true, client.PickupDirectoryLocation);
@@ -108,7 +108,7 @@ namespace ServicesExample
 		public override ReportDocument GetGridReport(LoginView login)
 		{
 			var report = new ReportDocument();
-			report.Load(Path.Combine(System.AppDomain.CurrentDomain.BaseDirectory, "CashierList.rpt"));
+			report.Load(Path.Combine(Path.GetDirectoryName(typeof(CashierPadService).Assembly.Location), "CashierList.rpt"));
 			report.SetDataSource(GetDataTable(login, 0));
 			return report;
 		}

@@ -151,6 +151,21 @@ Public Class GTransactionServiceTests
         Assert.Equal(3, CType(item.Attributes.Single(Function(a) a.Key = "LEVEL").Value, SalesService.IntAttributeValue).Value)
     End Sub
 
+    ''' <summary>The cash desk example's part: its sale recorded, the plug-in loaded by name, the sale closed in the cash state's transaction.</summary>
+    <Fact>
+    Public Sub CashDeskExample_ClosesItsSaleThroughThePlugIn_AndTheBackOfficeReceivesTheOrder()
+        Dim code As Long = CashDeskExample.Program.RecordSale("72", "DTAP1", "DTAPG", 2, 30, {"1-1000", "1-1001"})
+        Dim service As TransactionService = CashDeskExample.Program.LoadTransactionService("GDTAServices.GTransactionService, GDTAServices")
+
+        Dim result As ValidationView = CashDeskExample.Program.CloseSale(service, New LoginView("72", "U1", "fr"), code)
+
+        Assert.True(result.Value, result.Message)
+        Dim order As SalesService.Order = CashDeskExample.Program.ReceivedOrder(code)
+        Assert.Equal(60D, order.TotalPrice.Amount)
+        Dim item As SalesService.TicketOrderItem = Assert.IsType(Of SalesService.TicketOrderItem)(Assert.Single(order.OrderItems))
+        Assert.Equal({"P1", "1-1000", "1-1001"}, {item.ProductId}.Concat(item.TicketItems.Select(Function(t) CType(t.Identifications(0), SalesService.DataCarrierDescriptor)).Select(Function(c) c.ChipId & "-" & c.SerialNumber)))
+    End Sub
+
     <Fact>
     Public Sub CloseTransaction_OfAProductTheBackOfficeRefuses_FailsAndKeepsNoOrderNumber()
         Data("UPDATE Ticket SET ExternalRef='CAT1|NOPRODUCT' WHERE CompanyCode='72'")
