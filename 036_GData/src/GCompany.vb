@@ -109,9 +109,10 @@ Public Class GCashier
 
     Friend Profile As GProfile
 
-    ''' <summary>True when the cashier's profile allows the service (False before Connect).</summary>
+    ''' <summary>True when the cashier's profile allows the service (False before Connect); GSafe's refusal goes on GD.Error.</summary>
     Public Function Allow(ByVal ServiceCode As String) As Boolean
-        Return Profile IsNot Nothing AndAlso Profile.Allow(ServiceCode)
+        If Profile Is Nothing Then Return False
+        Return Profile.Allow(ServiceCode) OrElse GGData.CopyError(New GSGlobal().GSA.Error, GDI.Error)
     End Function
 
     Public Function IsAdmin() As Boolean

@@ -244,28 +244,34 @@ Public Class GGData
     ''' <summary>
     ''' Logs the cashier UserCode of CompanyCode in: with CheckPassword his password must be
     ''' Password. His rights (his GSafe profile) are loaded into Cashier, and CashDesk receives this
-    ''' computer's cash desk when it has one. False, with the reason on Error, when the cashier is
-    ''' unknown or the password wrong.
+    ''' computer's cash desk when it has one. False, with the reason on Error and on GB.Error (which
+    ''' the login windows show), when the cashier is unknown or the password wrong.
     ''' </summary>
     Public Function Connect(ByVal CompanyCode As GBString, ByVal UserCode As GBString, ByVal Password As GBString, ByVal CheckPassword As Boolean, ByRef Cashier As GCashier, ByRef CashDesk As GCashDesk) As Boolean
         Dim found As New GCashier()
         If Not GMData.FindOne("SELECT * FROM Cashier" & GMData.Where("CompanyCode", CompanyCode, "Code", UserCode), found, "Connect", CompanyCode.Value & " " & UserCode.Value) Then
             If mvarError.Level = EErrorLevel.EErrorWarning Then GMData.Warning(EGDataDomain.EGDDConnect, 0, "GGData", "Connect", UserCode.Value)
-            Return False
+            Return CopyError(mvarError, GB.Error)
         End If
         If CheckPassword AndAlso found.Password.Value <> Password.Value Then
             GMData.Warning(EGDataDomain.EGDDConnect, 1, "GGData", "Connect", UserCode.Value)
-            Return False
+            Return CopyError(mvarError, GB.Error)
         End If
         If found.Profile_Code.Value <> "" AndAlso Not New GSGlobal().GSA.FindProfile(found.CompanyCode, found.Profile_Code, found.Profile) Then
             mvarError = New GSGlobal().GSA.Error
-            Return False
+            Return CopyError(mvarError, GB.Error)
         End If
         Cashier = found
         Dim desk As New GCashDesk()
         Dim key As New GBString(GB.GetLockKey())
         If key.Value <> "" AndAlso FindCashDeskWithLockKey(CompanyCode, key, desk) Then CashDesk = desk
         Return True
+    End Function
+
+    ''' <summary>Puts the reason Source holds on Target, the error object a caller reads; False.</summary>
+    Friend Shared Function CopyError(ByVal Source As GError, ByVal Target As GError) As Boolean
+        If Source IsNot Target Then Target.InitWithString(Source.message.Message, Source.Level, Source.Class, Source.Method, Source.Info, Source.System, Source.ErrNumber)
+        Return False
     End Function
 
     ''' <summary>The cashiers of the company who asked for the invoicing mails of that type.</summary>
@@ -466,6 +472,8 @@ Public Class GGData
     Public Function GetGroupTypeCode(ByVal GroupType As EGroupTypeCode) As GBString
         ' The contingents' groups are stored under the code the stock library (030) selects them by.
         If GroupType = EGroupTypeCode.EContingent Then Return New GBString("CNTGT")
+        ' The discount groups' code fits the loyalty models' Debit_TGroupType (varchar(10)).
+        If GroupType = EGroupTypeCode.ETGroupDiscountING Then Return New GBString("DISCOUNT")
         Return New GBString(GroupType.ToString().ToUpperInvariant())
     End Function
 

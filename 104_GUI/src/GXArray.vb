@@ -62,7 +62,7 @@ Public Class GXArray
         Return mvarLower2 + mvarTable.Columns.Count - 1
     End Function
 
-    ''' <summary>The values: Value(Row, Column), Nothing for an empty cell.</summary>
+    ''' <summary>The values: Value(Row, Column), DBNull for a cell never set (or set to Nothing), as the callers test it.</summary>
     Public ReadOnly Property Value() As GXArrayValues
         Get
             Return New GXArrayValues(Me)
@@ -85,13 +85,11 @@ Public Class GXArray
     End Property
 
     Friend Function GetValue(ByVal Row As Integer, ByVal Column As Integer) As Object
-        Dim v As Object = mvarTable.Rows(Row - mvarLower1)(Column - mvarLower2)
-        If v Is DBNull.Value Then Return Nothing
-        Return v
+        Return mvarTable.Rows(Row - mvarLower1)(Column - mvarLower2)
     End Function
 
     Public Function IsEmpty(ByVal Row As Integer, ByVal Column As Integer) As Boolean
-        Return GetValue(Row, Column) Is Nothing
+        Return GetValue(Row, Column) Is DBNull.Value
     End Function
 
     ''' <summary>Inserts an empty row before Index (Dimension 1, the rows).</summary>
