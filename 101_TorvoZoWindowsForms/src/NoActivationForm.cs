@@ -29,6 +29,18 @@ namespace TorvoZo.Windows.Forms
 			get { return true; }
 		}
 
+		/// <summary>
+		/// Mono's Form gives the focus to a form it shows, whatever ShowWithoutActivation says:
+		/// disabled while it is shown, this one cannot take it.
+		/// </summary>
+		protected override void SetVisibleCore(bool value)
+		{
+			bool enabled = Enabled;
+			if (value) Enabled = false;
+			base.SetVisibleCore(value);
+			Enabled = enabled;
+		}
+
 		protected override CreateParams CreateParams
 		{
 			get

@@ -1038,6 +1038,7 @@ namespace TorvoZo.Windows.Forms
 						{
 							controlChild.MouseEnter -= new EventHandler(TouchScreenExtension.AssociatedControlMouseEnter);
 							controlChild.MouseLeave -= new EventHandler(TouchScreenExtension.AssociatedControlMouseLeave);
+							controlChild.GotFocus   -= new EventHandler(TouchScreenExtension.AssociatedControlGotFocus);
 						}
 					}
 				}
@@ -1060,6 +1061,8 @@ namespace TorvoZo.Windows.Forms
 					{
 						controlChild.MouseEnter += new EventHandler(TouchScreenExtension.AssociatedControlMouseEnter);
 						controlChild.MouseLeave += new EventHandler(TouchScreenExtension.AssociatedControlMouseLeave);
+						// Under Mono the focus goes to the text box inside, not to the NumericUpDown.
+						controlChild.GotFocus   += new EventHandler(TouchScreenExtension.AssociatedControlGotFocus);
 						controlChild.Disposed        += new EventHandler(AssociatedControlDisposed);
 					}
 				}
@@ -1281,6 +1284,11 @@ namespace TorvoZo.Windows.Forms
 				if (TouchScreenExtension.ShowOnFocus)
 				{
 					Control controlFocused = sender as Control;
+					// The text box inside a NumericUpDown stands for it.
+					if (controlFocused != null && controlFocused.Parent is NumericUpDown)
+					{
+						controlFocused = controlFocused.Parent;
+					}
 					ITouchScreenItemWrapper itemWrapper = TouchScreenItemWrapperFactory.GetItem(controlFocused);
 					// Focus opens the second pad when one exists, for example the item picker of
 					// an editable combo box, and otherwise the first.
@@ -1352,6 +1360,14 @@ namespace TorvoZo.Windows.Forms
 		private static void AssociatedControlMouseEnter(object sender, EventArgs e)
 		{
 			Trace("AssociatedControlMouseEnter - begin", ++_indentation);
+			// X11 tells the item of the pointer crossing between it and the overlay laid over it:
+			// while an overlay lies under the pointer, no other is laid (each would put the
+			// pointer above the item again, without end).
+			if (_panelOverlay != null && !_panelOverlay.IsDisposed && _panelOverlay.Parent != null && _panelOverlay.Bounds.Contains(_panelOverlay.Parent.PointToClient(Cursor.Position)))
+			{
+				Trace("AssociatedControlMouseEnter - end", _indentation--);
+				return;
+			}
 			if (sender is Control)
 			{
 				Control control = (Control)sender;
@@ -1510,8 +1526,8 @@ namespace TorvoZo.Windows.Forms
 				}
 				control.Focus();
 				// If the control refuses focus, for example because it is disabled or hidden, no
-				// window is shown.
-				if (!control.Focused)
+				// window is shown. (Under Mono a NumericUpDown gives the focus to its text box.)
+				if (!control.ContainsFocus)
 				{
 					return;
 				}
@@ -1920,6 +1936,15 @@ namespace TorvoZo.Windows.Forms
 		private static void OverlayPanelMouseLeave(object sender, EventArgs e)
 		{
 			Trace("OverlayPanelMouseLeave - begin", ++_indentation);
+			// X11 tells the overlay of the pointer it is laid under, and of its leaving when the
+			// pointer is put above the item: that leave, while the pointer is away or back over
+			// the overlay, does not remove it.
+			OverlayPanel overlayPanel = (OverlayPanel)sender;
+			if (!_locationMouse.IsEmpty || overlayPanel.ClientRectangle.Contains(overlayPanel.PointToClient(Cursor.Position)))
+			{
+				Trace("OverlayPanelMouseLeave - kept", _indentation--);
+				return;
+			}
 			RemoveOverlayPanel();
 			Trace("OverlayPanelMouseLeave - end", _indentation--);
 		}

@@ -16,24 +16,39 @@ namespace CSTests.TorvoZoWindowsForms
             control.GetType().GetMethod("OnClick", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(control, new object[] { EventArgs.Empty });
         }
 
+        /// <summary>The pad the extension shows, in its window beside the field (waits for it).</summary>
+        private static T ShownPad<T>(UiThread ui) where T : Control
+        {
+            T pad = null;
+            ui.WaitFor(() => (pad = Application.OpenForms.OfType<NoActivationForm>().Where(f => f.Visible && f.Name == "TouchScreenExtensionNoActivationForm").Select(f => UiThread.Find<T>(f)).LastOrDefault(p => p != null)) != null);
+            return pad;
+        }
+
         [Fact]
-        public void KeyboardTypesIntoTheTextBoxAndItemPickerPicksTheComboItem()
+        public void TappedFieldShowsItsPadWhichFeedsIt()
         {
             using (UiThread ui = new UiThread())
             {
-                Form form = ui.Invoke(() => ObjectPadExample.Program.CreateTouchForm());
+                Form form = ui.Invoke(() => { Form f = ObjectPadExample.Program.CreateTouchForm(); f.Show(); return f; });
                 TextBox text = ui.Invoke(() => UiThread.Find<TextBox>(form, "textName"));
-                KeyboardPad keyboard = ui.Invoke(() => new KeyboardPad { ControlToBeFed = text });
+                NumericUpDown number = ui.Invoke(() => UiThread.Find<NumericUpDown>(form, "numericQuantity"));
+                ComboBox list = ui.Invoke(() => UiThread.Find<ComboBox>(form, "comboCategory"));
+
+                // What a tap on the field's overlay does.
+                ui.Invoke(() => TouchScreenExtension.ShowTouchScreenExtension(text));
+                KeyboardPad keyboard = ShownPad<KeyboardPad>(ui);
                 ui.Invoke(() => { Tap(UiThread.Find<ActionButton>(keyboard, "keyA")); Tap(UiThread.Find<ActionButton>(keyboard, "keyB")); Tap(UiThread.Find<ActionButton>(keyboard, "keyBack")); Tap(UiThread.Find<ActionButton>(keyboard, "key7")); });
                 Assert.Equal("a7", ui.Invoke(() => text.Text));
 
                 // A number field gets the numeric block only.
-                NumericUpDown number = ui.Invoke(() => UiThread.Find<NumericUpDown>(form, "numericQuantity"));
-                ui.Invoke(() => keyboard.ControlToBeFed = number);
+                ui.Invoke(() => TouchScreenExtension.ShowTouchScreenExtension(number));
+                keyboard = ShownPad<KeyboardPad>(ui);
                 Assert.Null(ui.Invoke(() => UiThread.Find<ActionButton>(keyboard, "keyA")));
+                ui.Invoke(() => { Tap(UiThread.Find<ActionButton>(keyboard, "keyBack")); Tap(UiThread.Find<ActionButton>(keyboard, "key4")); Tap(UiThread.Find<ActionButton>(keyboard, "key2")); });
+                Assert.Equal("42", ui.Invoke(() => number.Text));
 
-                ComboBox list = ui.Invoke(() => UiThread.Find<ComboBox>(form, "comboCategory"));
-                ItemPickerPad picker = ui.Invoke(() => new ItemPickerPad { ControlToBeFed = list });
+                ui.Invoke(() => TouchScreenExtension.ShowTouchScreenExtension(list));
+                ItemPickerPad picker = ShownPad<ItemPickerPad>(ui);
                 ListBox items = ui.Invoke(() => UiThread.Find<ListBox>(picker, "listBoxItems"));
                 Assert.Equal(3, ui.Invoke(() => items.Items.Count));
                 ui.Invoke(() => { items.SelectedIndex = 1; Tap(items); });
