@@ -30,7 +30,8 @@ namespace CSTests.GDTAImportTests
         {
             DtaBackOffice.Run("DELETE FROM Period WHERE CompanyCode='1' AND Calendar_Code IN (SELECT Code FROM Calendar WHERE ExternalRef LIKE 'CAT_|%')");
             DtaBackOffice.Run("DELETE FROM Calendar WHERE ExternalRef LIKE 'CAT_|%'");
-            DtaBackOffice.Run("DELETE FROM TGroup WHERE ExternalRef LIKE 'CAT_|%' OR ExternalRef LIKE '1|DTA%'");
+            // The cash desk's controlled tickets' group DTAV (db/GData/072_GDTAServices.sql) stays.
+            DtaBackOffice.Run("DELETE FROM TGroup WHERE ExternalRef LIKE 'CAT_|%' OR (ExternalRef LIKE '1|DTA%' AND Code<>'DTAV')");
             DtaBackOffice.Run("DELETE FROM CashDeskModelCompany WHERE CashDeskModel_Code IN (SELECT Code FROM CashDeskModel WHERE ExternalRef='1|DEFSALPROF')");
             DtaBackOffice.Run("DELETE FROM CashDeskModel WHERE ExternalRef='1|DEFSALPROF'");
             DtaBackOffice.Run("DELETE FROM CashDesk WHERE CompanyCode='1' AND Code='DTA'");
