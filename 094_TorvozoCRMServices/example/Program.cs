@@ -49,7 +49,7 @@ namespace CRMExample
 			if (args.Length < 4) { Console.Error.WriteLine("CRMExample <company> <cashier> <password> customer <last name> <first name> [town]|customers|links <customer>|cards <customer>|families|currency <amount> [<currency>]|letters|orders"); return 2; }
 			TraceExample.TraceHost.Subscribe();
 			if (!GGCLientGlobal.GGC.Init(false, "CRMExample")) { Console.Error.WriteLine(GBasic.GBasicGlobal.GB.Error.ToString()); return 1; }
-			ServicesExample.Program.Register();
+			ServicesExample.Program.RegisterLogin();
 			Register();
 			LoginView login = ServicesExample.Program.Login(args[0], args[1], args[2]);
 			if (login == null) return 1;

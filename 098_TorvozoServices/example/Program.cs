@@ -29,12 +29,18 @@ namespace ServicesExample
 				new SettingTouchScreenService(settings["TouchScreen"] == "true"));
 		}
 
-		public static void Register(SmtpEMailService mail, SettingTouchScreenService touchScreen)
+		/// <summary>The login and logout providers (also those of 094's example).</summary>
+		public static void RegisterLogin()
 		{
 			LoginServiceManager.MyInstance.RegisteredServices.Clear();
 			LoginServiceManager.MyInstance.RegisteredServices.Add(new GDataLoginService());
 			LogoutServiceManager.MyInstance.RegisteredServices.Clear();
 			LogoutServiceManager.MyInstance.RegisteredServices.Add(new ExampleLogoutService());
+		}
+
+		public static void Register(SmtpEMailService mail, SettingTouchScreenService touchScreen)
+		{
+			RegisterLogin();
 			EMailServiceManager.MyInstance.RegisteredServices.Clear();
 			EMailServiceManager.MyInstance.RegisteredServices.Add(mail);
 			CashierPadManager.MyInstance.RegisteredServices.Clear();
