@@ -4,7 +4,8 @@ Option Explicit On
 Imports GBasic
 
 ''' <summary>
-''' A list window of definitions: their rows in a grid to add, change and delete, saved together;
+''' A list window of definitions: their rows in a grid to add (Add: Mono's DataGridView fails on a
+''' bound grid's new row), change and delete, saved together;
 ''' with a run action, the row's Code is run (a batch or an import) and the outcome shown in the status bar. It
 ''' opens in the program's main window when that is an MDI container.
 ''' </summary>
@@ -18,6 +19,7 @@ Friend Class frmList
 
     Friend WithEvents grdList As New DataGridView
     Friend WithEvents tlbList As New ToolStrip
+    Friend WithEvents btnAdd As New ToolStripButton
     Friend WithEvents btnSave As New ToolStripButton
     Friend WithEvents btnRun As New ToolStripButton
     Friend WithEvents btnClose As New ToolStripButton
@@ -42,14 +44,15 @@ Friend Class frmList
         mvarMessage = Message
         Text = Title
         ClientSize = New Size(640, 360)
+        btnAdd.Text = GUI.GUIGlobal.GU.Translator.GetGlobalMessage(GUI.EGGUIDglobalMessages.EAdd)
         btnSave.Text = Message.FindMessage(EGGExportDomain.EGEDList, EListCaption.ELSave)
         btnRun.Text = Message.FindMessage(EGGExportDomain.EGEDList, EListCaption.ELRun)
         btnRun.Visible = Run IsNot Nothing
         btnClose.Text = Message.FindMessage(EGGExportDomain.EGEDList, EListCaption.ELClose)
-        tlbList.Items.AddRange(New ToolStripItem() {btnSave, btnRun, btnClose})
+        tlbList.Items.AddRange(New ToolStripItem() {btnAdd, btnSave, btnRun, btnClose})
         stbList.Items.Add(lblStatus)
         grdList.Dock = DockStyle.Fill
-        grdList.AllowUserToAddRows = True
+        grdList.AllowUserToAddRows = False
         grdList.AllowUserToDeleteRows = True
         Controls.Add(grdList)
         Controls.Add(tlbList)
@@ -65,9 +68,18 @@ Friend Class frmList
         grdList.DataSource = mvarTable
     End Sub
 
+    ''' <summary>A new row at the end of the list, its first cell current.</summary>
+    Private Sub btnAdd_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnAdd.Click
+        If mvarTable Is Nothing OrElse Not grdList.EndEdit() Then Return
+        mvarTable.Rows.Add(mvarTable.NewRow())
+        grdList.CurrentCell = grdList.Rows(grdList.Rows.Count - 1).Cells(0)
+    End Sub
+
     Private Sub btnSave_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnSave.Click
         grdList.EndEdit()
         If mvarTable Is Nothing Then Return
+        ' The row being edited too, not its cell only.
+        BindingContext(mvarTable).EndCurrentEdit()
         lblStatus.Text = If(mvarDefinition.Save(mvarTable), mvarMessage.FindMessage(EGGExportDomain.EGEDList, EListCaption.ELSaved), GB.Error.message.Message)
     End Sub
 
