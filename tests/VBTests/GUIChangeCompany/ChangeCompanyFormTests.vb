@@ -75,7 +75,9 @@ Public Class ChangeCompanyFormTests
     <Fact>
     Public Sub ChangeCompany_OfACopyOfTheSitesDatabases_WithTheShippedScripts()
         Dim copy As String = Path.Combine(root, "Site")
-        Using host As FormHost = StartOnCopies(copy, Directory.GetFiles(Path.Combine(SuiteFolders.DataFolder, "DB"), "*.mdb"))
+        ' The site's databases that have a model (another test's work file would have no script).
+        Dim site() As String = Directory.GetFiles(Path.Combine(SuiteFolders.DataFolder, "DB"), "*.mdb").Where(Function(db) File.Exists(Path.Combine(SuiteFolders.DataFolder, "ModelDB", Path.GetFileName(db)))).ToArray()
+        Using host As FormHost = StartOnCopies(copy, site)
             host.Invoke(Sub() Form(host).txtOldCompanyCode.Text = "1")
             host.Invoke(Sub() Form(host).txtNewCompanyCode.Text = "2")
             host.Form.BeginInvoke(New Action(Sub() Form(host).cmdChangeAll.PerformClick()))
