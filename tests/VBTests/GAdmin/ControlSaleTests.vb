@@ -3,13 +3,18 @@ Imports GAdmin
 Imports GBasic
 
 ''' <summary>
-''' The control of sales (GAdmin's GControlSale) as the administration drives it, on the data
-''' folder (season without code): a cash desk builds its control table from the sale screen's
+''' The control of sales (GAdmin's GControlSale) as the administration drives it, on a local folder
+''' of the test's (GLocalPath, put back after each test) in the data folder's season: a cash desk builds its control table from the sale screen's
 ''' control rows and the transmission, and sends it on the exchange drive; the central site
 ''' receives it into its own table and checks it against the accounts (GData's CashState).
 ''' </summary>
 Public Class ControlSaleTests
-    Private Shared started As Boolean
+    Implements IDisposable
+    Private Shared ReadOnly LocalPath As String = Path.Combine(Path.GetTempPath(), "GAdminLocal-" & Guid.NewGuid().ToString("N"))
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        SuiteFolders.Register()
+    End Sub
 
     Private Shared Sub Run(ByVal db As GMDBDAO, ByVal ParamArray queries() As String)
         For Each q As String In queries
@@ -33,16 +38,11 @@ Public Class ControlSaleTests
     ''' <summary>This computer as the installation leaves it (the administration's settings, no control data yet), GAdmin started, and an empty exchange drive; gives the drive.</summary>
     Private Shared Function Start(ByVal company As GBString) As String
         SuiteFolders.Register()
-        Dim data As String = SuiteFolders.DataFolder
-        Directory.CreateDirectory(Path.Combine(data, "Admin"))
-        File.Copy(Path.Combine(data, "ModelAdmin", "GAdmin.ini"), Path.Combine(data, "Admin", "GAdmin.ini"), True)
-        ' Once: the libraries keep the databases they opened.
-        If Not started Then
-            For Each f As String In {"GControlSale.mdb", "guiSale.mdb", "GTransmission.mdb"}
-                File.Delete(Path.Combine(data, "LOCALDB", f))
-            Next
-            started = True
-        End If
+        Directory.CreateDirectory(Path.Combine(LocalPath, "Admin"))
+        File.Copy(Path.Combine(SuiteFolders.DataFolder, "ModelAdmin", "GAdmin.ini"), Path.Combine(LocalPath, "Admin", "GAdmin.ini"), True)
+        Using k As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.Users.CreateSubKey(GGBasic.REGISTRY_KEY)
+            k.SetValue("GLocalPath", LocalPath)
+        End Using
         Assert.True(New GADMGlobal().GADMI.Init(company), GBasicGlobal.GB.Error.message.Message)
         Dim drive As String = Path.Combine(Path.GetTempPath(), "GAdmin-" & Guid.NewGuid().ToString("N")) & "/"
         Directory.CreateDirectory(drive)
@@ -54,12 +54,12 @@ Public Class ControlSaleTests
     Public Sub CashDesk_SendsItsControlOfSales_AndTheCentralReceivesAndChecksIt()
         Dim company As New GBString("1"), cashDesk As New GBString("07")
         Dim drive As String = Start(company)
-        Dim data As String = SuiteFolders.DataFolder
+        Dim data As String = Path.Combine(LocalPath, "LOCALDB", GBasicGlobal.GB.ActiveSeasonCode)
 
         ' The cash desk's shifts: A still open, B stopped and sent to the central site, C stopped.
         Dim sale As New GMDBDAO(), transmission As New GMDBDAO(), accounts As New GAccount.GAGlobal()
-        Assert.True(sale.Init(Path.Combine(data, "LOCALDB", "guiSale.mdb")))
-        Assert.True(transmission.Init(Path.Combine(data, "LOCALDB", "GTransmission.mdb")))
+        Assert.True(sale.Init(Path.Combine(data, "guiSale.mdb")))
+        Assert.True(transmission.Init(Path.Combine(data, "GTransmission.mdb")))
         For Each shift As String() In {New String() {"GADM-A", "1"}, New String() {"GADM-B", "2"}, New String() {"GADM-C", "2"}}
             Run(sale, "INSERT INTO SCashStateControl (CompanyCode, InternalRef, UserCode, CashDeskCode, CashDeskModelCode, CreationDate, PositionNumber, AccountingDate, NumFirstTicket, NumLastTicket, Status, TurnOver) " &
                 "VALUES ('1', '" & shift(0) & "', 'ADMIN', '07', 'M1', #03/05/2024#, 0, #03/05/2024#, 1, 9, " & shift(1) & ", 120.5)")
