@@ -54,8 +54,10 @@ Friend Module CashDeskEntries
         Dim Desk As New frmMain With {.Text = "GTIngenico"}
         AddHandler Desk.Shown, Sub()
                                    Using Terminal As New GTIngenico.GGTIngenico()
+                                       GBasicGlobal.GB.Error.Clear()
                                        If Not Terminal.Init(CShort(Val(Args(1)))) Then
-                                           GUI.GErrorMessage.Display(GBasicGlobal.GB.Error)
+                                           ' A port that does not open, the driver has told itself.
+                                           If GBasicGlobal.GB.Error.message.Message <> "" Then GUI.GErrorMessage.Display(GBasicGlobal.GB.Error)
                                        ElseIf Terminal.Debit(Args(2), True) Then
                                            ShowResult(Desk.Text)
                                        Else
