@@ -60,10 +60,19 @@ namespace ConfiguratorExample
 			set { _objectPad = value; OnPropertyChanged("ObjectPad"); }
 		}
 
+		/// <summary>The start of the path of a task that edits an article (no topic has such a path).</summary>
+		private const string EditTask = "Edit/";
+
 		private TaskPadControl CreateTaskPad()
 		{
 			TaskPadControl taskPad = new TaskPadControl();
 			taskPad.AddTask("Manage the articles", "Articles");
+			taskPad.AddTask("Edit the day pass", EditTask + 1);
+			taskPad.DoubleClick += delegate(object sender, EventArgs e)
+			{
+				LayoutEventArgs task = e as LayoutEventArgs;
+				if (task != null && task.AffectedProperty.StartsWith(EditTask)) EditArticle(int.Parse(task.AffectedProperty.Substring(EditTask.Length)));
+			};
 			return taskPad;
 		}
 

@@ -134,8 +134,7 @@ namespace Torvozo.ConfiguratorPresentationLayer
 
         private void Manager_PropertySheetRequired(object sender, PropertySheetEventArgs e)
         {
-            // Both pads are hidden while the dialog is open, and nothing here shows them again
-            // afterwards.
+            // Both pads are hidden while the dialog is open, and shown again afterwards.
             Cursor tempCursor = Cursor;
             Cursor = Cursors.WaitCursor;
             if (null != _currentTaskpad) _currentTaskpad.Visible = false;
@@ -159,6 +158,8 @@ namespace Torvozo.ConfiguratorPresentationLayer
 
                 propertySheetForm.Dispose();
             }
+            if (null != _currentTaskpad) _currentTaskpad.Visible = true;
+            if (null != _currentObjectPad) _currentObjectPad.Visible = true;
 
             Cursor = tempCursor;
         }

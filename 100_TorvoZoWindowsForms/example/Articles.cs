@@ -3,8 +3,10 @@ using System.Collections.Generic;
 using System.ComponentModel;
 using System.Data;
 using System.Drawing;
+using System.IO;
 using System.Linq;
 using System.Windows.Forms;
+using CrystalDecisions.CrystalReports.Engine;
 using TorvoZo.Windows.Forms;
 
 namespace ObjectPadExample
@@ -214,6 +216,46 @@ namespace ObjectPadExample
 			Article article = new Article(_store, _store.NextId(), "NEW", "New article", 0m);
 			article.Save();
 			return article;
+		}
+
+		public override bool AllowGridReport { get { return true; } }
+		public override bool AllowReportSheet { get { return true; } }
+
+		/// <summary>The reports of the articles besides the grid's and the sheet's: the price list (its report file).</summary>
+		public override List<OneToOneRelationStruct> AdditionalReports
+		{
+			get { return new List<OneToOneRelationStruct> { new OneToOneRelationStruct("ArticlePrices.rpt", "Price list") }; }
+		}
+
+		/// <summary>The articles the pad lists, as it lists them.</summary>
+		public override ReportDocument GetGridReport()
+		{
+			return Report("ArticleList.rpt", _objectTable.Copy());
+		}
+
+		/// <summary>The sheet of one article (none when no article is focused).</summary>
+		public override ReportDocument GetReportSheet(object objectId)
+		{
+			DataRow row = objectId == null ? null : _store.Table.Rows.Find(objectId);
+			if (row == null) return null;
+			DataTable table = _store.Table.Clone();
+			table.ImportRow(row);
+			return Report("ArticleSheet.rpt", table);
+		}
+
+		/// <summary>An additional report: all the saved articles.</summary>
+		public override ReportDocument GetAdditionalReport(OneToOneRelationStruct additionalReport)
+		{
+			return Report((string)additionalReport.Value, _store.Table.Copy());
+		}
+
+		/// <summary>The report file beside the program, over the data.</summary>
+		private static ReportDocument Report(string fileName, DataTable data)
+		{
+			ReportDocument report = new ReportDocument();
+			report.Load(Path.Combine(Path.GetDirectoryName(typeof(ArticlePadManager).Assembly.Location), fileName));
+			report.SetDataSource(data);
+			return report;
 		}
 	}
 

@@ -5,8 +5,8 @@ using TorvoZo.Windows.Forms;
 namespace ObjectPadExample
 {
 	/// <summary>
-	/// ObjectPadExample.exe: the articles' object pad (open, add, duplicate, delete, filter, sort;
-	/// an article opens in its property sheet). ObjectPadExample.exe touch: a form whose fields get
+	/// ObjectPadExample.exe: the articles' object pad (open, add, duplicate, delete, filter, sort,
+	/// preview and print its reports; an article opens in its property sheet). ObjectPadExample.exe touch: a form whose fields get
 	/// the touch screen pads (a tap or the focus shows the pad), and the on-screen keyboard.
 	/// </summary>
 	public static class Program

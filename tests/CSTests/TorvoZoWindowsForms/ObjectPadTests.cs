@@ -1,3 +1,4 @@
+using System.Collections.Generic;
 using System.Linq;
 using System.Windows.Forms;
 using DevExpress.XtraGrid.Views.Grid;
@@ -13,6 +14,23 @@ namespace CSTests.TorvoZoWindowsForms
         private static ToolStripItem ToolButton(ObjectPadForm form, string name)
         {
             return UiThread.Find<ToolStrip>(form, "toolStrip").Items[name];
+        }
+
+        /// <summary>Clicks an item of a tool button's drop-down.</summary>
+        private static void DropDownClick(ObjectPadForm form, string button, string item)
+        {
+            ((ToolStripDropDownItem)ToolButton(form, button)).DropDownItems[item].PerformClick();
+        }
+
+        /// <summary>The text the report viewers under the control show (the Crystal Reports stand-in's pages).</summary>
+        private static string ReportText(Control parent)
+        {
+            return string.Concat(Descendants(parent).OfType<CrystalDecisions.Windows.Forms.PageControl>().Select(page => page.Text));
+        }
+
+        private static IEnumerable<Control> Descendants(Control parent)
+        {
+            return parent.Controls.Cast<Control>().SelectMany(child => new[] { child }.Concat(Descendants(child)));
         }
 
         [Fact]
@@ -63,6 +81,39 @@ namespace CSTests.TorvoZoWindowsForms
                 ui.WaitFor(() => !Application.OpenForms.OfType<PropertySheetForm>().Any());
                 Assert.Equal("Boot and stick rental", store.Get(3).Name);
                 Assert.Equal("Boot and stick rental", ui.Invoke(() => view.GetRowCellValue(2, "Name")));
+            }
+        }
+
+        [Fact]
+        public void PreviewGridShowsTheListedArticlesInAReportWindow()
+        {
+            ArticlePadManager manager = new ArticlePadManager(ArticleStore.CreateSample());
+            using (UiThread ui = new UiThread())
+            {
+                ObjectPadForm form = ui.Invoke(() => { ObjectPadForm f = new ObjectPadForm(manager); f.Show(); return f; });
+                ui.Invoke(() => DropDownClick(form, "buttonPreview", "menuItemPreviewGrid"));
+                ReportPreviewForm preview = ui.WaitForForm<ReportPreviewForm>();
+                Assert.Equal("Articles - Grid", ui.Invoke(() => preview.Text));
+                string report = ui.Invoke(() => ReportText(preview));
+                Assert.Contains("Report=ArticleList.rpt", report);
+                Assert.Contains("Row=2;SKI7;Week pass;240", report);
+            }
+        }
+
+        [Fact]
+        public void ReportSheetPaneShowsTheFocusedArticle()
+        {
+            ArticlePadManager manager = new ArticlePadManager(ArticleStore.CreateSample());
+            using (UiThread ui = new UiThread())
+            {
+                ObjectPadForm form = ui.Invoke(() => { ObjectPadForm f = new ObjectPadForm(manager); f.Show(); return f; });
+                ui.Invoke(() => DropDownClick(form, "buttonView", "menuItemViewGridReportSheet"));
+                GridView view = ui.Invoke(() => (GridView)UiThread.Find<Grid>(form).MainView);
+                ui.Invoke(() => { view.FocusedRowHandle = 2; });
+                string report = ui.Invoke(() => ReportText(UiThread.Find<ReportViewerControl>(form)));
+                Assert.Contains("Report=ArticleSheet.rpt", report);
+                Assert.Contains("Row=3;BOOT;Boot rental;15", report);
+                Assert.DoesNotContain("SKI1", report);
             }
         }
     }

@@ -40,5 +40,25 @@ namespace CSTests.TorvozoConfigurator
                 Assert.Same(manager.ObjectPad, ui.Invoke(() => UiThread.Find<ObjectPadControl>(form)));
             }
         }
+
+        [Fact]
+        public void TaskEditsTheDayPassInAModalPropertySheet()
+        {
+            ExampleWindowManager manager = new ExampleWindowManager();
+            using (UiThread ui = new UiThread())
+            {
+                FormConfigurator form = ui.Invoke(() => { FormConfigurator f = new FormConfigurator(manager); f.Show(); return f; });
+                TaskPadControl taskPad = ui.Invoke(() => UiThread.Find<TaskPadControl>(form));
+                ui.Post(() => taskPad.OpenTask(UiThread.Find<ListView>(taskPad).Items[1]));
+                PropertySheetForm sheet = ui.WaitForForm<PropertySheetForm>();
+                Assert.Equal("Day pass", ui.Invoke(() => sheet.Text));
+                ui.Invoke(() => UiThread.Find<TextBox>(sheet, "textName").Text = "Adult day pass");
+                ui.Invoke(() => UiThread.Find<Button>(sheet, "buttonOK").PerformClick());
+                ui.WaitFor(() => !Application.OpenForms.OfType<PropertySheetForm>().Any());
+                Assert.Equal("Adult day pass", manager.Store.Get(1).Name);
+                // The task pad, hidden under the modal sheet, is back.
+                ui.WaitFor(() => taskPad.Visible);
+            }
+        }
     }
 }
