@@ -46,7 +46,10 @@ Module GCycle
                     Sell(CurrentETicket)
                 Case DialogResult.Retry
                     CurrentContext = GAutomat.GDeclaration.EContext.eContextReservation
-                    frmReservation.ShowReservation()
+                    ' Produce leaves the order's tickets to its caller.
+                    If frmReservation.ShowReservation() = frmReservation.ReservationAction.OK AndAlso Not Aut.ProduceReservation() Then
+                        MsgBox("ProduceReservation failed: " & Aut.GetLastError())
+                    End If
                 Case Else
                     Exit Do
             End Select

@@ -56,6 +56,9 @@ Public Class GAut
     Private mvarPriceGroup As GPriceGroup
     Private mvarTransactionCode As Long
     Private mvarCRM As GMDB
+    ''' <summary>The order GetReservations found ready to produce: its OrderID and confirmation number.</summary>
+    Private mvarOrderID As String = ""
+    Private mvarConfirmationNumber As String = ""
 
     Private Shared ReadOnly Property GB() As GGBasic
         Get
@@ -116,6 +119,8 @@ Public Class GAut
         Dim desk As GCashDesk = Nothing
         mvarCashier = New GCashier()
         If Not GD.Connect(mvarCompany.Code, New GBString(Cfg.UserCode), New GBString(Cfg.Password), True, mvarCashier, desk) Then Return Fail(GD.Error)
+        ' The licence check of the suite's logins: a company with a dongle, for a cashier who is not an administrator.
+        If mvarCompany.WithDongle.Value AndAlso Not mvarCashier.IsAdmin() AndAlso Not GB.Dongle.CheckDongleMsgBox(CShort(mvarCompany.Code.Value), True, 0) Then Return FailSale()
         Dim deskCode As String = If(mvarForcedCashDeskCode <> "", mvarForcedCashDeskCode, Cfg.CashDeskCode)
         If deskCode = "" AndAlso desk IsNot Nothing Then deskCode = desk.Code.Value
         mvarCashDesk = New GCashDesk()
@@ -257,13 +262,41 @@ Public Class GAut
         If mvarCRM Is Nothing AndAlso Not ReconnectCRM() Then Return GetReservationsStatus.eRESERVATION_ERROR
         Dim column As String = If(NumberType = EReservationNumberType.eRESERVATION_NUMBER_DTA, "ConfirmationNumber", "OrderID")
         Dim rs As GMDBResultSet = Nothing
-        If Not mvarCRM.ExecuteParameterQueryWithResult("SELECT AccountingDate FROM [Order] WHERE " & column & "=?", rs, Number) Then
+        mvarOrderID = ""
+        If Not mvarCRM.ExecuteParameterQueryWithResult("SELECT OrderID, ConfirmationNumber, AccountingDate FROM [Order] WHERE " & column & "=?", rs, Number) Then
             mvarError = GB.Error
             Return GetReservationsStatus.eRESERVATION_ERROR
         End If
         If rs.EOF Then Return GetReservationsStatus.eRESERVATION_NOT_FOUND
         If Not IsDBNull(rs.rdoColumns("AccountingDate").Value) Then Return GetReservationsStatus.eRESERVATION_ALREADY_PRODUCED
+        mvarOrderID = CStr(rs.rdoColumns("OrderID").Value)
+        mvarConfirmationNumber = If(IsDBNull(rs.rdoColumns("ConfirmationNumber").Value), "", CStr(rs.rdoColumns("ConfirmationNumber").Value))
         Return GetReservationsStatus.eRESERVATION_OK
+    End Function
+
+    ''' <summary>
+    ''' Produces the order GetReservations found ready: its tickets (the lines SOCurrentOrder of the
+    ''' client database's order whose ExternalRef is its confirmation number) are recorded as one
+    ''' sale in the cash state in hand, then the order's AccountingDate is set.
+    ''' </summary>
+    Public Function ProduceReservation() As Boolean
+        If mvarOrderID = "" Then Return Fail("ProduceReservation", GGBasic.MessageForInit(GGBasic.EInitMessages.EIMDatabase) & " GDta")
+        If Not GGCLient.GGCLientGlobal.GGC.Init(True, "SkiBadgeNet") Then Return FailSale()
+        Dim rs As GMDBResultSet = Nothing
+        If Not GGCLient.GGCLientGlobal.GGC.BASE.ExecuteParameterQueryWithResult("SELECT SO.TicketCompanyCode, SO.TicketCode, SO.TicketMinUnit, SO.TicketPrice, SO.Quantity, SO.Amount FROM CurrentOrder CO, SOCurrentOrder SO" &
+                " WHERE SO.CompanyCode=CO.CompanyCode AND SO.Order_Code=CO.Code AND CO.CompanyCode=? AND CO.ExternalRef=? ORDER BY SO.InternalRef", rs, mvarCompany.Code.Value, mvarConfirmationNumber) Then Return FailSale()
+        Dim ops As New List(Of GSOperation)
+        Do While Not rs.EOF
+            Dim ticket As GData.GTicket = Nothing
+            If Not GD.FindTicket(New GBString(CStr(rs.rdoColumns("TicketCompanyCode").Value)), New GBString(CStr(rs.rdoColumns("TicketCode").Value)), CShort(rs.rdoColumns("TicketMinUnit").Value), ticket) Then Return Fail(GD.Error)
+            ops.Add(New GSaleInfo(New GTicketInfo(ticket, mvarPriceGroup), Today).TicketOperation(ticket, CShort(rs.rdoColumns("Quantity").Value), CDbl(rs.rdoColumns("TicketPrice").Value), CDbl(rs.rdoColumns("Amount").Value)))
+            rs.MoveNext()
+        Loop
+        If ops.Count = 0 Then Return Fail("ProduceReservation", GGBasic.MessageForInit(GGBasic.EInitMessages.EIMDatabase) & " GGClient", mvarConfirmationNumber)
+        If Not RecordSale(ops, "") Then Return False
+        If Not mvarCRM.ExecuteParameterQuery("UPDATE [Order] SET AccountingDate=? WHERE OrderID=?", Now, mvarOrderID) Then Return FailSale()
+        mvarOrderID = ""
+        Return True
     End Function
 
     ''' <summary>(Re)opens the connection to the back office's order database (GDta.ini).</summary>

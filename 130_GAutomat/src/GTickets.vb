@@ -113,7 +113,7 @@ Public Class GSaleInfo
         Return aut.RecordSale(ops, PhotoFileName)
     End Function
 
-    Private Function TicketOperation(ByVal Ticket As GData.GTicket, ByVal Quantity As Short, ByVal UnitPrice As Double, ByVal Amount As Double) As GSOperation
+    Friend Function TicketOperation(ByVal Ticket As GData.GTicket, ByVal Quantity As Short, ByVal UnitPrice As Double, ByVal Amount As Double) As GSOperation
         Dim op As New GSOperation()
         op.OperationType = GSale.GDeclaration.EOperation.EOPTicket
         op.TicketCompanyCode.Value = Ticket.CompanyCode.Value
