@@ -27,13 +27,18 @@ Friend Module CashDeskEntries
             Exit Sub
         End If
         Dim Ok As Boolean
+        Dim Err As GError = GDeviceGlobal.GDev.Error
+        Err.Clear()
+        GBasicGlobal.GB.Error.Clear()
         Select Case Args(1).ToUpperInvariant()
             Case "PRINTER"
                 Dim Printer As GPrinter = GPrinter.GetPrinter(CInt(Val(Args(2))))
+                If Printer Is Nothing Then Err.InitWithString(GRequest.GetStatus(ERequestStatus.UnknownDevice), EErrorLevel.EError, "GLauncher", "Device", Args(2))
                 Ok = Printer IsNot Nothing AndAlso GPrinterFactory.InitPrinterDriver(Printer)
                 If Ok Then Printer.PrinterDriver.ConfigureAndTest(True) : Printer.PrinterDriver.Dispose()
             Case "READER"
                 Dim Reader As GReader = GReader.GetReader(CInt(Val(Args(2))))
+                If Reader Is Nothing Then Err.InitWithString(GRequest.GetStatus(ERequestStatus.UnknownDevice), EErrorLevel.EError, "GLauncher", "Device", Args(2))
                 Ok = GReaderFactory.InitReaderDriver(Reader)
                 If Ok Then Reader.ReaderDriver.ConfigureAndTest(True) : Reader.ReaderDriver.Dispose()
             Case "DISPLAY"
@@ -42,7 +47,8 @@ Friend Module CashDeskEntries
                 If Ok Then ShowResult(Display.Name)
                 If Display.DisplayDriver IsNot Nothing Then Display.DisplayDriver.Dispose()
         End Select
-        If Not Ok Then GUI.GErrorMessage.Display(GDeviceGlobal.GDev.Error, True, String.Join(" ", Args))
+        ' A driver that did not open tells why on GDev.Error, or on GB.Error for its own settings.
+        If Not Ok Then GUI.GErrorMessage.Display(If(Err.message.Message = "", GBasicGlobal.GB.Error, Err), True, String.Join(" ", Args))
     End Sub
 
     ''' <summary>
