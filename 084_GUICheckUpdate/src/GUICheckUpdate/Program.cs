@@ -112,12 +112,48 @@ namespace GUICheckUpdate
         {
             if (!String.IsNullOrEmpty(CurrentVersion.ProductTag))
                 return;
+            DownloadFromServer();
             ServicePacks=FlexUpdate.FindUpdates(GG7.GetServicePackFolder(), CurrentVersion);
             Trace.Print(GBasicCS.TraceLevel.Always, "Latest version   : "+(LatestServicePack!=null?LatestServicePack.Version.ToString():"not found"));
             if (NewServicePackAvailable)
             {
                 Trace.Print(GBasicCS.TraceLevel.Info, "Update available: "+LatestServicePack.Path);
             }
+        }
+
+        /// <summary>
+        /// The update server's address: [Update] Server of GLocalPath\LocalIni\GUICheckUpdate.ini (the
+        /// URL of its folder of packages, without a final slash); empty when there is none.
+        /// </summary>
+        static string UpdateServer()
+        {
+            string server="";
+            bool usedDefault=false;
+            new GConfig(Path.Combine(Path.Combine(GG7.GetGLocalPath(), "LocalIni"), "GUICheckUpdate.ini")).ReadString("Update", "Server", "", ref server, ref usedDefault);
+            return server;
+        }
+
+        /// <summary>Downloads into the service pack folder the updates the update server has and the folder lacks.</summary>
+        static void DownloadFromServer()
+        {
+            string server=UpdateServer();
+            if (server.Length==0)
+                return;
+            FlexUpdate[] updates;
+            try
+            {
+                updates=FlexUpdate.FindUpdatesFromHttp(server, CurrentVersion);
+            }
+            catch (Exception e)
+            {
+                Trace.Print(GBasicCS.TraceLevel.Warning, "Update server "+server+": "+e.Message);
+                return;
+            }
+            if (updates==null)
+                return;
+            updates=updates.Where(u => !File.Exists(Path.Combine(GG7.GetServicePackFolder(), Helper.GetFilenameFromPathOrUri(u.Path)))).ToArray();
+            if (updates.Length!=0 && InitUI())
+                DownloadUpdates(server, updates, BatchMode);
         }
 
         static bool InitUI()

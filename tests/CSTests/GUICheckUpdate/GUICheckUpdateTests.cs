@@ -99,6 +99,58 @@ namespace CSTests.GUICheckUpdateTests
             Directory.Delete(folder, true);
         }
 
+        /// <summary>
+        /// The update server (LocalIni\GUICheckUpdate.ini [Update] Server: a folder served over HTTP here)
+        /// has the service pack 18.0.1 and its patch 18.0.2, the service pack folder only the first: the
+        /// patch is downloaded into the folder, and the window offers the newest version.
+        /// </summary>
+        [Fact]
+        public void TheUpdatesOnTheServer_AreDownloadedIntoTheServicePackFolder()
+        {
+            string data = DataFolder();
+            string general = Path.Combine(folder, "registry", "Users", ".default", "software", "ixnorel", "general");
+            foreach (string d in new[] { general, Path.Combine(folder, "sp"), Path.Combine(folder, "server", "sp"), Path.Combine(folder, "local", "LocalIni") })
+                Directory.CreateDirectory(d);
+            File.WriteAllText(Path.Combine(general, "values.xml"), "<values>" +
+                string.Concat(new[] { "G7Path", "GPath", "GCurrentPath" }.Select(n => "<value name=\"" + n + "\" type=\"string\">" + data + "</value>")) +
+                "<value name=\"GLocalPath\" type=\"string\">" + Path.Combine(folder, "local") + "</value>" +
+                "<value name=\"ServicePackPath\" type=\"string\">" + Path.Combine(folder, "sp") + "</value></values>");
+            Package("Flexible-ServicePack-V18.0.1.exe");
+            File.WriteAllText(Path.Combine(folder, "server", "sp", "Flexible-ServicePack-V18.0.1.exe"), "sp");
+            File.WriteAllText(Path.Combine(folder, "server", "sp", "Flexible-Patch-V18.0.2.exe"), "patch 18.0.2");
+            var listener = new System.Net.Sockets.TcpListener(System.Net.IPAddress.Loopback, 0);
+            listener.Start();
+            int port = ((System.Net.IPEndPoint)listener.LocalEndpoint).Port;
+            listener.Stop();
+            File.WriteAllText(Path.Combine(folder, "local", "LocalIni", "GUICheckUpdate.ini"), "[Update]\nServer=http://127.0.0.1:" + port + "/sp\n");
+
+            using (Process server = Process.Start(new ProcessStartInfo("python3", "-m http.server " + port + " --bind 127.0.0.1 --directory \"" + Path.Combine(folder, "server") + "\"") { UseShellExecute = false, RedirectStandardError = true }))
+            {
+                try
+                {
+                    var info = new ProcessStartInfo("mono", "\"" + Path.Combine(Bin, "GUICheckUpdate.exe") + "\" batch") { UseShellExecute = false };
+                    info.EnvironmentVariables["MONO_IOMAP"] = "all";
+                    info.EnvironmentVariables["MONO_REGISTRY_PATH"] = Path.Combine(folder, "registry");
+                    using (Process program = Process.Start(info))
+                    {
+                        // The window shows once the download is done; its Close (Escape) ends the program.
+                        using (Process xdotool = Process.Start(new ProcessStartInfo("xdotool", "search --sync --onlyvisible --name \"Recherche des mises\" key --window %1 Escape") { UseShellExecute = false }))
+                            Assert.True(xdotool.WaitForExit(60000), "no main window");
+                        using (Process release = Process.Start("xdotool", "keyup Escape"))
+                            release.WaitForExit();
+                        Assert.True(program.WaitForExit(30000), "GUICheckUpdate did not end");
+                    }
+                }
+                finally
+                {
+                    server.Kill();
+                }
+            }
+            Assert.Equal("patch 18.0.2", File.ReadAllText(Path.Combine(folder, "sp", "Flexible-Patch-V18.0.2.exe")));
+            Assert.Contains("#!/bin/sh", File.ReadAllText(Path.Combine(folder, "sp", "Flexible-ServicePack-V18.0.1.exe")));
+            Directory.Delete(folder, true);
+        }
+
         [Fact]
         public void ASkippedServicePack_StopsThePatchChain()
         {
