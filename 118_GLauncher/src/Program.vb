@@ -51,6 +51,8 @@ Public Module Program
                 CashDeskEntries.ReplayQueries()
             Case "CARD"
                 CardEntries.ShowCard(Args)
+            Case "GWGSDCONTROL"
+                AccessControlEntries.AccessControl(Args)
             Case Else
                 MsgBox(Args(0), MsgBoxStyle.Exclamation, "GLauncher")
         End Select

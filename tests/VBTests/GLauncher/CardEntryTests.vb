@@ -30,6 +30,7 @@ Public Class CardEntryTests
             LibraryLauncher.Start("Card", data, "1")
             LibraryLauncher.ClickOn(LibraryLauncher.WaitForWindow("frmCard"), "cmdOK")
             Dim shown As String = MessageBoxes.Answer("OK")
+            LibraryLauncher.WaitEnded()
             Assert.Contains("CM9 Deux par jour", shown)
             Assert.Contains("IsEnabled=True", shown)
             Assert.Contains("PriceGroups=PGM3", shown)

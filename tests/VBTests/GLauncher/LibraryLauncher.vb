@@ -8,11 +8,14 @@ Imports GLauncher
 ''' </summary>
 Public NotInheritable Class LibraryLauncher
 
+    Private Shared Launcher As Thread
+
     Public Shared Function Start(ByVal ParamArray Args() As String) As frmMain
         SuiteFolders.Register()
         Dim program As New Thread(Sub() GLauncher.Program.Main(Args)) With {.IsBackground = True}
         program.SetApartmentState(ApartmentState.STA)
         program.Start()
+        Launcher = program
         Dim connect As frmConnect = ContractLauncher.WaitForm(Of frmConnect)()
         connect.Invoke(Sub()
                            connect.txtUser.Text = "ADMIN"
@@ -22,6 +25,11 @@ Public NotInheritable Class LibraryLauncher
         ContractLauncher.Main = ContractLauncher.WaitForm(Of frmMain)()
         Return ContractLauncher.Main
     End Function
+
+    ''' <summary>Waits until the launcher has ended (its entry's windows closed).</summary>
+    Public Shared Sub WaitEnded()
+        Assert.True(Launcher.Join(30000), "the launcher did not end")
+    End Sub
 
     ''' <summary>The shown window named Name (a library's form), once it can be clicked.</summary>
     Public Shared Function WaitForWindow(ByVal Name As String) As Form
