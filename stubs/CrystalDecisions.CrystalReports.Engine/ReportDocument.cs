@@ -4,7 +4,7 @@
 // such text files). Tables, fields, formulas, parameters and subreports also come into being when the
 // caller names them. A table given no data source but a logon (SetDatabaseLogon: the server is an
 // ODBC DSN) is read whole from that database (SELECT * FROM <Location>) when the report is written out;
-// the selection formula is written, not applied.
+// the record selection formula is written, and applied to the rows written (Selection.cs).
 // What the report would show is written out as a plain UTF-8 text file instead:
 //   - ExportToDisk / Export: at the export path given, whatever its extension.
 //   - PrintToPrinter (and the viewer stand-in, CrystalDecisions.Windows.Forms): a new file
@@ -22,7 +22,7 @@
 //   Sort=<+|->{Table.Field}            one line per sort field, in order
 //   Parameter.<name>=<value>           one line per parameter, values of a multi-value one joined by |
 //   Formula.<name>=<formula text>      one line per formula, in the order first named
-//   [Table T]: Location=, Logon=, then Columns=<c1;c2;...> and one Row=<v1;v2;...> per data row
+//   [Table T]: Location=, Logon=, then Columns=<c1;c2;...> and one Row=<v1;v2;...> per data row the selection keeps
 //   of the data source given by SetDataSource or read from the database (no Columns/Row lines when
 //   there is neither; DataError=<message> when the database could not be read).
 // Values: dates as yyyy-MM-dd HH:mm:ss, numbers in the invariant culture, null as nothing;
@@ -292,6 +292,9 @@ namespace CrystalDecisions.CrystalReports.Engine {
                 Line(text, "Formula." + formula.Name, formula.Text);
             }
             foreach (Table table in _database.Tables) {
+                if (Table.IsFormulaPart(table.Name)) {
+                    continue;
+                }
                 text.Append('[').Append(sectionPrefix).Append("Table ").Append(table.Name).AppendLine("]");
                 Line(text, "Location", table.Location);
                 Line(text, "Logon", table.LogOnInfo.ConnectionInfo.ServerName.Length > 0 ? Logon(table.LogOnInfo.ConnectionInfo) : string.Empty);
@@ -309,13 +312,14 @@ namespace CrystalDecisions.CrystalReports.Engine {
                         continue;
                     }
                 }
+                Predicate<DataRow> selected = Selection.For(_dataDefinition.RecordSelectionFormula, table.Name, data);
                 StringBuilder columns = new StringBuilder();
                 foreach (DataColumn column in data.Columns) {
                     columns.Append(columns.Length > 0 ? ";" : string.Empty).Append(Escape(column.ColumnName).Replace(";", "\\;"));
                 }
                 Line(text, "Columns", columns.ToString());
                 foreach (DataRow row in data.Rows) {
-                    if (row.RowState == DataRowState.Deleted) {
+                    if (row.RowState == DataRowState.Deleted || (selected != null && !selected(row))) {
                         continue;
                     }
                     StringBuilder values = new StringBuilder();

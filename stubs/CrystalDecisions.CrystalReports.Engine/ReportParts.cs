@@ -64,6 +64,13 @@ namespace CrystalDecisions.CrystalReports.Engine {
 
         public string Name { get; private set; }
         public string Location { get; set; }
+
+        /// <summary>
+        /// A name holding { or ( is no table but the head of a formula that its caller split at its
+        /// first dot as it splits {Table.Field} (the sort field left(ltrim({Invoice.Code}),2) gives
+        /// the "table" left(ltrim({Invoice and the "field" Code}),2)): such a table is not read or written.
+        /// </summary>
+        internal static bool IsFormulaPart(string name) { return name.IndexOfAny(new[] { '{', '(' }) >= 0; }
         public DatabaseFieldDefinitions Fields { get { return _fields; } }
         public TableLogOnInfo LogOnInfo { get { return _logOnInfo; } }
 
@@ -118,7 +125,7 @@ namespace CrystalDecisions.CrystalReports.Engine {
 
     public abstract class FieldDefinition {
         public string Name { get; internal set; }
-        /// <summary>The field as a formula names it: {Table.Field} or {@Formula}.</summary>
+        /// <summary>The field as a formula names it: {Table.Field} or {@Formula}; the formula itself for a formula's parts (Table.IsFormulaPart).</summary>
         public string FormulaName { get; internal set; }
     }
 
@@ -133,7 +140,7 @@ namespace CrystalDecisions.CrystalReports.Engine {
         protected override string NameOf(DatabaseFieldDefinition item) { return item.Name; }
 
         protected override DatabaseFieldDefinition Create(string name) {
-            return new DatabaseFieldDefinition { Name = name, FormulaName = "{" + _tableName + "." + name + "}" };
+            return new DatabaseFieldDefinition { Name = name, FormulaName = Table.IsFormulaPart(_tableName) ? _tableName + "." + name : "{" + _tableName + "." + name + "}" };
         }
     }
 

@@ -97,14 +97,18 @@ Public Class GUIStateTests
                          Assert.Contains("Formula.Liste1='Caisses'", report)
                          Assert.Contains("Formula.Liste2='Bornes'", report)
                          Assert.Contains("Columns=Section;Code;Label;Amount1;Amount2;TotalAmount", report)
+                         ' The first page shows the cash payments (its selection), the other two the rest of the sections.
+                         Assert.Equal(New String() {"COMPT;GSCB;Carte;50;0;50", "COMPT;GSESP;Espèces;100;30;130"}, StateData.Rows(report, "JournalTmp").ToArray())
+                         Dim ca2 As String = StateData.WaitForReport(output, "JournalCA2.view.1.txt")
+                         Assert.Contains("Selection={JournalTmp.Section} = 'COMPT' OR {JournalTmp.Section} = 'CREDI'", ca2)
+                         Assert.Equal(New String() {"COMPT;GSCB;Carte;50;0;50", "COMPT;GSESP;Espèces;100;30;130", "CREDI;GSHOT;Hotel du Lac;80;0;80"}, StateData.Rows(ca2, "JournalTmp").ToArray())
+                         Dim ca3 As String = StateData.WaitForReport(output, "JournalCA3.view.1.txt")
+                         Assert.Contains("Sort=+{JournalTmp.Section}", ca3)
                          Assert.Equal(New String() {
-                             "COMPT;GSCB;Carte;50;0;50", "COMPT;GSESP;Espèces;100;30;130", "CREDI;GSHOT;Hotel du Lac;80;0;80",
-                             "CATOT;CATOT;Total CA;230;30;260", "ASSUR;ASTOT;Total CA Assurance;50;0;50", "CANET;CAASS;Total CA Sans Assurance;180;30;210",
+                             "ASSUR;ASTOT;Total CA Assurance;50;0;50", "CANET;CAASS;Total CA Sans Assurance;180;30;210",
                              "ASSUR;ASCRE;Total Ass crédit;0;0;0", "ASSUR;ASCPT;Total Ass comptant;50;0;50", "DIVER;DITOT;Total CA Divers;0;0;0",
                              "DIVER;DICRE;Total Divers crédit;0;0;0", "DIVER;DICPT;Total Divers comptant;0;0;0", "FANET;CADIV;Total sans ass et sans div;180;30;210"},
-                             StateData.Rows(report, "JournalTmp").ToArray())
-                         Assert.Contains("Sort=+{JournalTmp.Section}", StateData.WaitForReport(output, "JournalCA3.view.1.txt"))
-                         Assert.Contains("Selection={JournalTmp.Section} = 'COMPT' OR {JournalTmp.Section} = 'CREDI'", StateData.WaitForReport(output, "JournalCA2.view.1.txt"))
+                             StateData.Rows(ca3, "JournalTmp").ToArray())
                      End Sub)
         Finally
             GD.GDConfig.TermPayment_Code.Value = term
