@@ -53,6 +53,8 @@ Public Module Program
                 CardEntries.ShowCard(Args)
             Case "GWGSDCONTROL"
                 AccessControlEntries.AccessControl(Args)
+            Case "GREPORTCLIENT"
+                CustomerReportEntries.CustomerReport(Args)
             Case Else
                 MsgBox(Args(0), MsgBoxStyle.Exclamation, "GLauncher")
         End Select
