@@ -55,6 +55,8 @@ Public Module Program
                 AccessControlEntries.AccessControl(Args)
             Case "GREPORTCLIENT"
                 CustomerReportEntries.CustomerReport(Args)
+            Case "GUIIXNOREL"
+                ReportDialogEntries.ReportDialog(Args)
             Case Else
                 MsgBox(Args(0), MsgBoxStyle.Exclamation, "GLauncher")
         End Select
