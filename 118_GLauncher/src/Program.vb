@@ -57,6 +57,8 @@ Public Module Program
                 CustomerReportEntries.CustomerReport(Args)
             Case "GUIIXNOREL"
                 ReportDialogEntries.ReportDialog(Args)
+            Case "GPICTURE"
+                PhotoEntries.Photo(Args)
             Case Else
                 MsgBox(Args(0), MsgBoxStyle.Exclamation, "GLauncher")
         End Select
