@@ -28,9 +28,9 @@ Friend Module CardEntries
             GGCS.InitAfterConnect(Program.Cashier)
             Ok = GGCS.LoadCardSystemList(Program.Cashier)
             GC.Allow(Program.Company.Code)
-            Ok = Ok AndAlso GC.MPrivateCard.Init(False)
         End If
-        If Not Ok OrElse Args.Length < 2 Then
+        ' The sale screen starts the card systems' readers for a Temposki card read in the reader.
+        If Not Ok OrElse Args.Length < 2 OrElse Not GC.MPrivateCard.Init(Args(1) = "credit" OrElse Args(1) = "debit") Then
             GUI.GErrorMessage.Display(GC.Error)
             Exit Sub
         End If
