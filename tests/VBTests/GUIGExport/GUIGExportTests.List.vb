@@ -16,14 +16,16 @@ Partial Public Class GUIGExportTests
                                 row.Cells(cell(0)).Value = cell(1)
                             Next
                             Click(exports, "Enregistrer")
-                            ' Typed in the cell, as a user does.
-                            Dim g As DataGridView = Grid(exports)
-                            g.CurrentCell = g.CurrentRow.Cells("Label")
-                            g.BeginEdit(True)
-                            g.EditingControl.Text = "Monnaies"
-                            Click(exports, "Enregistrer")
                         End Sub)
+            main.Invoke(Sub()
+                            Dim g As DataGridView = Grid(exports)
+                            g.Focus()
+                            g.CurrentCell = g.Rows.Cast(Of DataGridViewRow)().First(Function(r) Convert.ToString(r.Cells("Code").Value).Trim() = "TEST").Cells("Label")
+                        End Sub)
+            ' Typed in the cell, as a user does, then saved with the caret still in it.
+            Keyboard.TypeInto(main, "monnaies", exports)
+            main.Invoke(Sub() Click(exports, "Enregistrer"))
         End Using
-        Assert.Equal("Monnaies|currencies.txt", StockData.Scalar("GData", "SELECT Label || '|' || FileName FROM Export WHERE CompanyCode='1' AND Code='TEST'"))
+        Assert.Equal("monnaies|currencies.txt", StockData.Scalar("GData", "SELECT Label || '|' || FileName FROM Export WHERE CompanyCode='1' AND Code='TEST'"))
     End Sub
 End Class
