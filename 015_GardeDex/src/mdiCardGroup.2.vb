@@ -614,6 +614,8 @@ Partial Friend Class mdiCardGroup
 			
 			SSTabGroup.TabPages.Remove(_SSTabGroup_TabPage0)
 			SSTabGroup.TabPages.Remove(_SSTabGroup_TabPage2)
+			' Mono leaves the page left hidden when the selected page is removed: show it.
+			SSTabGroup.SelectedTab.Show()
 			
 		End If
 		
