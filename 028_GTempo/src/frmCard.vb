@@ -338,6 +338,8 @@ Partial Friend Class frmCard
         ' The cancel button is set last, so whenever it is visible it keeps the Escape key.
         VB6.SetCancel(cmdOK, cmdOK.Visible)
         VB6.SetCancel(cmdCancel, cmdCancel.Visible)
+        ' Being the cancel button once gave OK the Cancel result, which closed the window before its click ran.
+        cmdOK.DialogResult = DialogResult.None
 
     End Sub
 	

@@ -9,9 +9,16 @@ Imports GLauncher
 Public NotInheritable Class LibraryLauncher
 
     Private Shared Launcher As Thread
+    ''' <summary>This machine's own folder (GLocalPath: LocalIni's devices) for the next launcher; Nothing: the suite's.</summary>
+    Public Shared LocalPath As String
 
     Public Shared Function Start(ByVal ParamArray Args() As String) As frmMain
         SuiteFolders.Register()
+        If LocalPath IsNot Nothing Then
+            Using k As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.Users.CreateSubKey(GBasic.GGBasic.REGISTRY_KEY)
+                k.SetValue("GLocalPath", LocalPath)
+            End Using
+        End If
         Dim program As New Thread(Sub() GLauncher.Program.Main(Args)) With {.IsBackground = True}
         program.SetApartmentState(ApartmentState.STA)
         program.Start()
