@@ -106,7 +106,8 @@ Public Class GCardSystem
         End Using
         Do While Not result.EOF
             If own Is Nothing OrElse own.ReaderCode.Value = "" OrElse CStr(result.rdoColumns("ReaderCode").Value) = own.ReaderCode.Value Then
-                list.Add(GData.GViewSupport.GetViewSupport(New GBasic.GCodeAndCompany(CStr(result.rdoColumns("Support_Code").Value), CompanyCode.Value)))
+                Dim vs As GData.GViewSupport = GData.GViewSupport.GetViewSupport(New GBasic.GCodeAndCompany(CStr(result.rdoColumns("Support_Code").Value), CompanyCode.Value))
+                If vs IsNot Nothing Then list.Add(vs)
             End If
             result.MoveNext()
         Loop

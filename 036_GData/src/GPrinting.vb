@@ -11,11 +11,45 @@ Public Class GPrintingFormat
     Public Property CompanyCode As New GBString
     Public Property Code As New GBString
     Public Property Label As New GBString
+    ''' <summary>The support's width and height in millimetres.</summary>
+    Public Property XDim As Integer
+    Public Property YDim As Integer
 
-    ''' <summary>Makes the device request print with this format.</summary>
-    Public Function PrepareToEdit(ByVal Request As Object, Optional ByVal Preview As Boolean = False) As Boolean
+    ''' <summary>
+    ''' Fills the device request with this format (its size, its backgrounds, its fields of table
+    ''' PrintingFormatField, in their order) and adds it to the queue (Preview: only fills it). A
+    ''' VariableText field's Info names the value it prints: a property of GD (CardNumberToEdit,
+    ''' NumControlTicketToEdit, ...) or the key of one of GD's client values (ClientNameToEdit, ...).
+    ''' False when the format's rows can't be read or the request can't be added.
+    ''' </summary>
+    Public Function PrepareToEdit(ByVal Request As GDevice.GRequest, Optional ByVal Preview As Boolean = False) As Boolean
         Request.PrintingFormatCode.Value = Code.Value
-        Return True
+        Request.PrintingFormatXDim = XDim
+        Request.PrintingFormatYDim = YDim
+        Dim where As String = GMData.Where("CompanyCode", CompanyCode, "PrintingFormat_Code", Code)
+        Dim fields As List(Of GDevice.GRField) = GMData.FindAll(Of GDevice.GRField)("SELECT * FROM PrintingFormatField" & where & " ORDER BY Number", "PrepareToEdit")
+        Dim backgrounds As List(Of GDevice.GRBackground) = GMData.FindAll(Of GDevice.GRBackground)("SELECT * FROM PrintingFormatBackground" & where & " ORDER BY BackgroundCode", "PrepareToEdit")
+        If fields Is Nothing OrElse backgrounds Is Nothing Then Return False
+        Request.Backgrounds.AddRange(backgrounds)
+        For Each f As GDevice.GRField In fields
+            If f.FieldType = GDevice.EFieldType.VariableText Then f.Info = ValueToEdit(f.Info)
+            Request.Fields.Add(f)
+        Next
+        If Preview Then Return True
+        Return Request.AddNew()
+    End Function
+
+    ''' <summary>The value GD holds to edit under Name ("" when none); a date as dd/MM/yyyy.</summary>
+    Private Shared Function ValueToEdit(ByVal Name As String) As String
+        Dim p As Reflection.PropertyInfo = GetType(GGData).GetProperty(Name)
+        If p Is Nothing Then
+            If GDI.ClientValuesToEdit IsNot Nothing AndAlso GDI.ClientValuesToEdit.ExistItem(Name) Then Return GDI.ClientValuesToEdit(Name)
+            Return ""
+        End If
+        Dim v As Object = p.GetValue(GDI, Nothing)
+        If TypeOf v Is GBDate Then Return If(CType(v, GBDate).DateIsNull(), "", CType(v, GBDate).Value.ToString("dd/MM/yyyy"))
+        If TypeOf v Is GBString Then Return CType(v, GBString).Value
+        Return If(v Is Nothing, "", CStr(v))
     End Function
 End Class
 
@@ -69,13 +103,21 @@ Public Class GViewSupport
     Public Property Support As New GSupport
     Public Property Reader As Object
 
-    ''' <summary>The view support of the support Key (its code and company); Nothing when none.</summary>
+    ''' <summary>The view support of the support Key (its code and company); Nothing when none, or when its reader is not one of this machine's (GDevice.ini).</summary>
     Public Shared Function GetViewSupport(ByVal Key As GCodeAndCompany) As GViewSupport
         Dim list As List(Of GViewSupport) = GMData.FindAll(Of GViewSupport)("SELECT * FROM ViewSupport" & GMData.Where("CompanyCode", Key.CompanyCode, "Support_Code", Key.Code), "GetViewSupport")
         If list Is Nothing OrElse list.Count = 0 Then Return Nothing
         GDI.FindSupport(list(0).CompanyCode, list(0).Support_Code, list(0).Support)
         list(0).Reader = GDevice.GReader.GetReader(CInt(Val(list(0).ReaderCode.Value)))
+        If list(0).Reader Is Nothing Then Return Nothing
         Return list(0)
+    End Function
+
+    ''' <summary>What a list of view supports shows: the support's label and its reader's name.</summary>
+    Public Overrides Function ToString() As String
+        Dim text As String = If(Support.Label.Value <> "", Support.Label.Value, Support_Code.Value)
+        If Reader IsNot Nothing Then text &= " (" & CStr(CallByName(Reader, "Name", CallType.Get)) & ")"
+        Return text
     End Function
 End Class
 

@@ -188,9 +188,9 @@ Public Class GBasicFile
         If Not ok AndAlso Message Then MsgBox(Path, MsgBoxStyle.Exclamation)
         Return ok
     End Function
-    ''' <summary>Copies the file Source here (over it when Overwrite).</summary>
-    Public Function Copy(ByVal Source As String, ByVal Overwrite As Boolean) As Boolean
-        Return GBGlobal.Instance.CopyFile(Source, Path, Not Overwrite)
+    ''' <summary>Copies the file to Destination (over it when Overwrite).</summary>
+    Public Function Copy(ByVal Destination As String, ByVal Overwrite As Boolean) As Boolean
+        Return GBGlobal.Instance.CopyFile(Path, Destination, Not Overwrite)
     End Function
     Public Function GetName() As String
         Return IO.Path.GetFileName(Path.Replace("\", "/"))

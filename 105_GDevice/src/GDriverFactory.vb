@@ -50,7 +50,7 @@ Namespace Global.GDriverFactory
                 Try
                     asm = Assembly.Load(parts(0))
                 Catch ex As IO.FileNotFoundException
-                    asm = Assembly.LoadFrom(GBasicGlobal.GB.ConcatDirectoryFile(GBasicGlobal.GB.ConcatDirectoryFile(GBasicGlobal.GB.G7Path, "Driver"), parts(0) & ".dll"))
+                    asm = Assembly.LoadFrom(IO.Path.Combine(GBasicGlobal.GB.G7Path, "Driver", parts(0) & ".dll"))
                 End Try
                 Dim t As Type = asm.GetType(parts(1), True)
                 Return t

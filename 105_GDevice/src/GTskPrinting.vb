@@ -89,6 +89,8 @@ Public Class GTskPrinting
             Request.UpdateInProcess()
             Try
                 Request.Status = Execute(printer.PrinterDriver, Request)
+                ' A driver that returns without a final status leaves nothing for its cash desk to wait for.
+                If GGDevice.IsRunning(Request.Status) Then Request.Status = ERequestStatus.UnknownStatus
             Catch ex As Exception
                 Request.Status = ERequestStatus.SystemError
                 Request.StatusText = ex.Message

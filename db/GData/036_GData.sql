@@ -231,7 +231,8 @@ CREATE TABLE Support (
   PRIMARY KEY (CompanyCode, Code)
 );
 CREATE TABLE PrintingFormat (
-  CompanyCode varchar(10) NOT NULL, Code varchar(10) NOT NULL, Label varchar(50) NULL, PRIMARY KEY (CompanyCode, Code)
+  CompanyCode varchar(10) NOT NULL, Code varchar(10) NOT NULL, Label varchar(50) NULL, XDim int NULL, YDim int NULL,
+  PRIMARY KEY (CompanyCode, Code)
 );
 CREATE TABLE PrintSupport (
   CompanyCode varchar(10) NOT NULL, Support_Code varchar(10) NOT NULL, SupportType int NOT NULL,

@@ -17,3 +17,10 @@ INSERT INTO Autorisation (Profile_CompanyCode, Profile_Code, Service_Code)
             ('SEPLoyaltyCardG7Barcode'), ('SEPLoyaltyCardG7Keycard'), ('SEPCreateCard'),
             ('SEPReloadCard'), ('SEPCardSystem')) AS s(Code);
 UPDATE Company SET Profile_Code = 'SITE' WHERE Code = '1';
+-- The supports company 1's card systems (db/GGCardSystem/059_GCard.sql) use on this machine's
+-- devices (data/LocalIni/GDevice.ini): magnetic cards read by reader 1, the TC42 terminal (source
+-- 4, the reader); loyalty cards read by reader 2, the barcode reader, and printed on printer 1,
+-- the ticket printer (support type 2, as the loyalty card systems look their printer up).
+INSERT INTO Support (CompanyCode, Code, Label) VALUES ('1', 'CARD', 'Carte magnétique'), ('1', 'FID', 'Carte de fidélité');
+INSERT INTO ViewSupport (CompanyCode, Support_Code, ReaderCode, ReaderSource) VALUES ('1', 'CARD', '1', '4'), ('1', 'FID', '2', '4');
+INSERT INTO PrintSupport (CompanyCode, Support_Code, SupportType, PrinterCode, PrinterSource) VALUES ('1', 'FID', 2, '1', '0');

@@ -57,6 +57,24 @@ Public Class GDrvBarCodeTests
         Assert.Equal({"JOUR", "SAISON"}, GAccessControl.ReadPermissionsBarCode("1", barcode, carrier).Permissions.Select(Function(p) p.TicketCode).ToArray())
     End Sub
 
+    ''' <summary>The driver leaves a barcode that matches no permission running: the request ends in an error.</summary>
+    <Fact>
+    Public Sub UnmatchedBarcode_EndsTheRequestWithAnError()
+        Configure(EPrinterType.BarCode, "", "GDrvBarCode.ini")
+        PrintAccessControlBarcodes(10, 10)
+        Dim r As GRequest = NewRequest(1)
+        Dim printed As Boolean = True
+        Dim printing As New Thread(Sub() printed = Print(r))
+        printing.Start()
+
+        Scan("999999999999")
+
+        Assert.True(printing.Join(30000))
+        Assert.False(printed)
+        Assert.Equal(ERequestStatus.UnknownStatus, r.Status)
+        Assert.Equal(0, r.NumberOfPrinted)
+    End Sub
+
     <Fact>
     Public Sub Reader_ShowsThePermissionsOfTheTicketScanned()
         Configure(EPrinterType.BarCode, "", "GDrvBarCode.ini")

@@ -20,8 +20,7 @@ Public NotInheritable Class PlugInRights
 
     Private Shared Sub Clean()
         ' Card systems another run left behind would be started (their readers) at the login.
-        CardSite.Run("GGCardSystem", "DELETE FROM CardSystemCardType WHERE CompanyCode='1'")
-        CardSite.Run("GGCardSystem", "DELETE FROM CardSystem WHERE CompanyCode='1'")
+        CardSite.RestoreCardSystems()
         CardSite.Run("GData", "DELETE FROM PriceGroup WHERE CompanyCode='1' AND Code IN ('PGM3', 'PGM3E')")
         CardSite.Run("GData", "DELETE FROM TmpAllTicket WHERE Ticket_CompanyCode='1' AND Ticket_Code='TMPO'")
         CardSite.Run("GData", "DELETE FROM Ticket WHERE CompanyCode='1' AND Code='TMPO'")

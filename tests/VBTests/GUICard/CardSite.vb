@@ -3,8 +3,8 @@ Imports GBasic
 
 ''' <summary>
 ''' The site the GUICard tests run on, made once for their class: a central cash desk on this
-''' machine, a card support read by a TC42 terminal (reader 1 of GDevice.ini, on COM8 played by
-''' CardTerminal), the magnetic card system reading it, a management
+''' machine, its reader 1 (GDevice.ini) a TC42 terminal on COM8 played by CardTerminal, which reads
+''' the site's card support CARD for its magnetic card system (start rows), a management
 ''' model of the counter-mark component (061 GARDAVAN); then the program's start (GGUICard.Init), its login as ADMIN and its main window.
 ''' </summary>
 Public NotInheritable Class CardSite
@@ -28,9 +28,6 @@ Public NotInheritable Class CardSite
         SiteKey = SuiteFolders.SetMachineKey(MachineKey)
         Clean()
         Run("GData", "INSERT INTO CashDesk (CompanyCode, Code, Label, LockKey, IsCentral) VALUES ('1', 'CARDS', 'Cartes', '" & MachineKey & "', 1)")
-        Run("GData", "INSERT INTO Support (CompanyCode, Code, Label) VALUES ('1', 'CARD', 'Carte')")
-        Run("GData", "INSERT INTO ViewSupport (CompanyCode, Support_Code, ReaderCode, ReaderSource) VALUES ('1', 'CARD', '1', '4')")
-        Run("GGCardSystem", "INSERT INTO CardSystem (CompanyCode, Code, Label, ViewSupportCode, DefaultCardType, WriteClientId) VALUES ('1', 1, 'Cartes magnétiques', 'CARD', 4, 0)")
         Run("GARDAVAN", "INSERT INTO ManagementModel (CompanyCode, CardType, Code, Label, Valid) VALUES ('1', 0, 'M1', 'Modèle 1', 1)")
         Dim GB As GGBasic = New GBGlobal().GB
         Assert.True(GB.Init(True), GB.Error.ToString())
@@ -76,6 +73,16 @@ Public NotInheritable Class CardSite
         Main.Dispose()
     End Sub
 
+    ''' <summary>
+    ''' Company 1's card systems as the site's start rows have them (db/GGCardSystem/059_GCard.sql):
+    ''' a login adds the others, the card-system window changes them.
+    ''' </summary>
+    Public Shared Sub RestoreCardSystems()
+        Run("GGCardSystem", "DELETE FROM CardSystemCardType WHERE CompanyCode='1'")
+        Run("GGCardSystem", "DELETE FROM CardSystem WHERE CompanyCode='1'")
+        Run("GGCardSystem", File.ReadAllText(Path.Combine(SuiteFolders.DataFolder, "..", "db", "GGCardSystem", "059_GCard.sql")))
+    End Sub
+
     Public Shared Sub Run(ByVal dsn As String, ByVal sql As String)
         Using db As New GMDB()
             Assert.True(db.Init(dsn) AndAlso db.ExecuteQuery(sql), New GBGlobal().GB.Error.ToString())
@@ -114,10 +121,7 @@ Public NotInheritable Class CardSite
 
     Private Shared Sub Clean()
         Run("GData", "DELETE FROM CashDesk WHERE CompanyCode='1' AND Code='CARDS'")
-        Run("GData", "DELETE FROM ViewSupport WHERE CompanyCode='1' AND Support_Code='CARD'")
-        Run("GData", "DELETE FROM Support WHERE CompanyCode='1' AND Code='CARD'")
-        Run("GGCardSystem", "DELETE FROM CardSystemCardType WHERE CompanyCode='1'")
-        Run("GGCardSystem", "DELETE FROM CardSystem WHERE CompanyCode='1'")
+        RestoreCardSystems()
         Run("GARDAVAN", "DELETE FROM ManagementModel WHERE CompanyCode='1'")
         For Each t As String In {"CardGroupCardNumber", "CardCashDeskModel", "CardCashDesk", "CardGroup"}
             Run("GCard", "DELETE FROM " & t & " WHERE CompanyCode='1'")
