@@ -38,6 +38,28 @@ Public NotInheritable Class LibraryLauncher
         Assert.True(Launcher.Join(30000), "the launcher did not end")
     End Sub
 
+    ''' <summary>
+    ''' Runs Test with company 1's magnetic card system (code 1) reading the card support Support: the
+    ''' site's own (its support set for the time of Test), else one of the test's; put back after.
+    ''' </summary>
+    Public Shared Sub WithMagneticCardSystem(ByVal Support As String, ByVal Test As Action)
+        Dim site As List(Of String) = CardSite.Rows("GGCardSystem", "SELECT ViewSupportCode FROM CardSystem WHERE CompanyCode='1' AND Code=1")
+        If site.Count = 0 Then
+            CardSite.Run("GGCardSystem", "INSERT INTO CardSystem (CompanyCode, Code, Label, ViewSupportCode, DefaultCardType, WriteClientId) VALUES ('1', 1, 'Cartes magnétiques', '" & Support & "', 4, 0)")
+        Else
+            CardSite.Run("GGCardSystem", "UPDATE CardSystem SET ViewSupportCode='" & Support & "' WHERE CompanyCode='1' AND Code=1")
+        End If
+        Try
+            Test()
+        Finally
+            If site.Count = 0 Then
+                CardSite.Run("GGCardSystem", "DELETE FROM CardSystem WHERE CompanyCode='1' AND Code=1")
+            Else
+                CardSite.Run("GGCardSystem", "UPDATE CardSystem SET ViewSupportCode=" & If(site(0) = "", "NULL", "'" & site(0) & "'") & " WHERE CompanyCode='1' AND Code=1")
+            End If
+        End Try
+    End Sub
+
     ''' <summary>The shown window named Name (a library's form), once it can be clicked.</summary>
     Public Shared Function WaitForWindow(ByVal Name As String) As Form
         Dim found As Form = Nothing

@@ -3,7 +3,7 @@ Imports GBasic
 
 ''' <summary>
 ''' GLauncher Card debit &lt;amount&gt;: a Temposki card in the reader (a TC42 terminal played by
-''' CardTerminal, reader 1 of this machine's GDevice.ini) found in its lot, debited in its window
+''' CardTerminal, reader 1 of this machine's GDevice.ini) found in its lot (the site grants the Temposki cards), debited in its window
 ''' up to the lot's limit, and written back on the card.
 ''' </summary>
 <Collection("GDevice")>
@@ -12,9 +12,6 @@ Public Class TempoEntryTests
     Private Shared Sub Clean()
         CardSite.Run("GData", "DELETE FROM ViewSupport WHERE CompanyCode='1' AND Support_Code='CARDL'")
         CardSite.Run("GData", "DELETE FROM Support WHERE CompanyCode='1' AND Code='CARDL'")
-        CardSite.Run("GData", "DELETE FROM Autorisation WHERE Service_Code='SSkiTime'")
-        CardSite.Run("GData", "DELETE FROM Service WHERE Code='SSkiTime'")
-        CardSite.Run("GGCardSystem", "DELETE FROM CardSystem WHERE CompanyCode='1'")
         CardSite.Run("GTEMPO", "DELETE FROM ManagementModel WHERE CompanyCode='1' AND Code='TPL'")
         CardSite.Run("GCard", "DELETE FROM CardGroup WHERE CompanyCode='1' AND InternalRef=9901")
     End Sub
@@ -28,9 +25,6 @@ Public Class TempoEntryTests
         Clean()
         CardSite.Run("GData", "INSERT INTO Support (CompanyCode, Code, Label) VALUES ('1', 'CARDL', 'Carte')")
         CardSite.Run("GData", "INSERT INTO ViewSupport (CompanyCode, Support_Code, ReaderCode, ReaderSource) VALUES ('1', 'CARDL', '1', '4')")
-        CardSite.Run("GData", "INSERT INTO Service (Code, Label, Status) VALUES ('SSkiTime', 'Temposki', 0)")
-        CardSite.Run("GData", "INSERT INTO Autorisation (Profile_CompanyCode, Profile_Code, Service_Code) VALUES ('1', 'SITE', 'SSkiTime'), ('1', 'ADMIN', 'SSkiTime')")
-        CardSite.Run("GGCardSystem", "INSERT INTO CardSystem (CompanyCode, Code, Label, ViewSupportCode, DefaultCardType, WriteClientId) VALUES ('1', 1, 'Cartes magnétiques', 'CARDL', 5, 0)")
         CardSite.Run("GTEMPO", "INSERT INTO ManagementModel (CompanyCode, CardType, Code, Label, Valid, ControlNbCard, UpdateCDTime, DefaultCDTime, MaxCDTime, TicketMaxReturn, ReturnInvalidCard, InvalidCardOther, ReturnToDate, YearReference, NewDateEnd, Calendar_CompanyCode, Calendar_Type, Calendar_Code, Ticket_CompanyCode, Ticket_Code, Ticket_Usage, ControlUniqueTicket) " &
                      "VALUES ('1', 5, 'TPL', 'Temposki', 1, 0, 0, 0, 0, 0, 0, 0, '2030-01-01', 2030, '2030-12-31', '1', 3, 'CALM3', '1', 'TMPO', 1, 0)")
         ' The lot of cards 1 to 99: a new card gets 20 on it, and 5 at most is debited.
@@ -42,11 +36,14 @@ Public Class TempoEntryTests
             terminal.Track &= CInt(New GBGlobal().GB.CalcCWISO2(terminal.Track)).ToString("0000")
             Try
                 LibraryLauncher.LocalPath = local
-                LibraryLauncher.Start("Card", "debit", "30")
-                Dim window As GTempo.frmCard = ContractLauncher.WaitForm(Of GTempo.frmCard)()
-                ContractLauncher.Click(window, window.cmdOK)
-                Assert.Equal("debit=5", MessageBoxes.Answer("OK"))
-                LibraryLauncher.WaitEnded()
+                LibraryLauncher.WithMagneticCardSystem("CARDL",
+                    Sub()
+                        LibraryLauncher.Start("Card", "debit", "30")
+                        Dim window As GTempo.frmCard = ContractLauncher.WaitForm(Of GTempo.frmCard)()
+                        ContractLauncher.Click(window, window.cmdOK)
+                        Assert.Equal("debit=5", MessageBoxes.Answer("OK"))
+                        LibraryLauncher.WaitEnded()
+                    End Sub)
                 ' Written back: debited today, 15.00 left.
                 Assert.Equal(GGBasic.ConvertDateToAJJJ(Today) & "10" & "001500", terminal.Track.Substring(21, 12))
             Finally
