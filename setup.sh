@@ -9,6 +9,8 @@ apt-get install -y -qq mono-complete xvfb openbox postgresql unixodbc odbc-postg
 # The windows' designers name Tahoma: Wine's metric-compatible one, else labels sized for it draw empty.
 mkdir -p /usr/local/share/fonts && ln -sfn /usr/share/wine/fonts /usr/local/share/fonts/wine && fc-cache -f
 gcc -shared -fPIC -O2 -o stubs/serial/libptymodem.so stubs/serial/ptymodem.c -ldl
+# Windows' notepad, which the programs start to show a log: its stand-in (stubs/notepad), where Shell finds it.
+ln -sfn "$PWD/stubs/notepad/notepad" /usr/local/bin/notepad
 if ! pgrep -x Xvfb >/dev/null; then
   Xvfb :99 -screen 0 1280x1024x24 >/dev/null 2>&1 &
   sleep 2
