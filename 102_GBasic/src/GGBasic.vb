@@ -720,19 +720,27 @@ Partial Public Class GGBasic
 
     ''' <summary>
     ''' Converts the picture Source into Destination in Format (monochrome PCX, or BMP), turned by
-    ''' Direction quarter turns; Width and Height receive its size.
+    ''' Direction degrees (0, 90, 180, 270) and sized Width x Height pixels (its own size, given
+    ''' back, when either is 0). The files are opened as streams: GDI+ would take their names as they
+    ''' are, where the file functions resolve them as this system does (MONO_IOMAP).
     ''' </summary>
     Public Shared Function ConvertPicture(ByVal Source As String, ByVal Destination As String, ByVal Format As EPictureFormat, ByRef Width As Integer, ByRef Height As Integer, ByVal Direction As Integer) As Boolean
         Try
-            Using img As New Drawing.Bitmap(Source)
-                img.RotateFlip(CType((Direction Mod 4), Drawing.RotateFlipType))
-                Width = img.Width
-                Height = img.Height
-                If Format = EPictureFormat.EPFBmp Then
-                    img.Save(Destination, Drawing.Imaging.ImageFormat.Bmp)
-                Else
-                    File.WriteAllBytes(Destination, MonochromePcx(img))
+            Using input As Stream = File.OpenRead(Source), picture As New Drawing.Bitmap(input)
+                picture.RotateFlip(CType(((Direction \ 90) Mod 4 + 4) Mod 4, Drawing.RotateFlipType))
+                If Width <= 0 OrElse Height <= 0 Then
+                    Width = picture.Width
+                    Height = picture.Height
                 End If
+                Using img As New Drawing.Bitmap(picture, Width, Height)
+                    If Format = EPictureFormat.EPFBmp Then
+                        Using output As Stream = File.Create(Destination)
+                            img.Save(output, Drawing.Imaging.ImageFormat.Bmp)
+                        End Using
+                    Else
+                        File.WriteAllBytes(Destination, MonochromePcx(img))
+                    End If
+                End Using
             End Using
             Return True
         Catch ex As Exception

@@ -39,6 +39,47 @@ Public Class GUBI401Tests
         Assert.Equal({"^[^%C=1^]", ticket, ticket}, Frames("^[", "^]"))
     End Sub
 
+    ''' <summary>
+    ''' A customer's photo (GLocalPath\PRINT\PHOTO, its left half dark) in a picture field of 20 x 10
+    ''' mm at 0°, which the UBI turns 90°: the printer gets it as a monochrome PCX of 40 x 20 dots,
+    ''' its dark half on top.
+    ''' </summary>
+    <Fact>
+    Public Sub PictureField_SendsThePhotoTurnedAndSizedAsTheField()
+        Configure(EPrinterType.UBI401, "COM14,9600,n,8,1", "GUBI401.ini")
+        Dim photos As String = IO.Path.Combine(LocalPath, "PRINT", "PHOTO")
+        IO.Directory.CreateDirectory(photos)
+        Using photo As New Drawing.Bitmap(30, 20), g As Drawing.Graphics = Drawing.Graphics.FromImage(photo), file As IO.Stream = IO.File.Create(IO.Path.Combine(photos, "PHOTO1.JPG"))
+            g.Clear(Drawing.Color.White)
+            g.FillRectangle(Drawing.Brushes.Black, 0, 0, 15, 20)
+            photo.Save(file, Drawing.Imaging.ImageFormat.Jpeg)
+        End Using
+        Dim r As GRequest = NewRequest(1, New GRField With {.FieldType = EFieldType.Picture, .Info = "PHOTO1", .XPos = 10, .YPos = 5, .XDim = 20, .YDim = 10, .WritingDirection = 0})
+
+        Assert.True(Print(r), GDev.Error.ToString())
+
+        Dim text As String = Pty.Text()
+        Dim header As Integer = text.IndexOf("^[^PPICT", StringComparison.Ordinal)
+        Assert.True(header >= 0, text)
+        Dim start As Integer = text.IndexOf("^]", header, StringComparison.Ordinal) + 2
+        Dim pcx() As Byte = Latin1.GetBytes(text.Substring(start, CInt(text.Substring(header, start - 2 - header).Split(","c)(1))))
+        Assert.Equal({39, 19}, {BitConverter.ToInt16(pcx, 8), BitConverter.ToInt16(pcx, 10)})
+        ' Its lines of 6 bytes (dark dots 0), run-length encoded.
+        Dim dots As New List(Of Byte)
+        Dim i As Integer = 128
+        Do While i < pcx.Length
+            If (pcx(i) And &HC0) = &HC0 Then
+                dots.AddRange(Enumerable.Repeat(pcx(i + 1), pcx(i) And &H3F))
+                i += 2
+            Else
+                dots.Add(pcx(i))
+                i += 1
+            End If
+        Loop
+        Assert.Equal(New Byte() {0, 0, 0, 0, 0, &HFF}, dots.Take(6).ToArray())
+        Assert.Equal(Enumerable.Repeat(CByte(&HFF), 6).ToArray(), dots.Skip(19 * 6).Take(6).ToArray())
+    End Sub
+
     <Fact>
     Public Sub TicketSellingPermissions_CarriesTheAccessControlBarcode()
         Configure(EPrinterType.UBI401, "COM14,9600,n,8,1", "GUBI401.ini")
