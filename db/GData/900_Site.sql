@@ -19,3 +19,11 @@ INSERT INTO Autorisation (Profile_CompanyCode, Profile_Code, Service_Code)
     (VALUES ('SEPClubCard'), ('SEPHobbiesCard'), ('SEPActionCard'), ('SEPFreeTimeCard'), ('SEPContreMarque'),
             ('SSkiTime'), ('SSTWaitTime'), ('SEPSTGMLoyaltyCard'), ('SEPLoyaltyMilesCard')) AS s(Code)
   ON CONFLICT DO NOTHING;
+-- The access-control window's actions (032 frmDisplay), the administrator's.
+INSERT INTO Service (Code, Flag, Label, Status) VALUES
+  ('SSBlockUnblock', NULL, 'Blocage des supports', 0), ('SSEraseRecycle', NULL, 'Recyclage des supports', 0),
+  ('SSRecyclePermission', NULL, 'Recyclage des droits', 0)
+  ON CONFLICT DO NOTHING;
+INSERT INTO Autorisation (Profile_CompanyCode, Profile_Code, Service_Code) VALUES
+  ('1', 'ADMIN', 'SSBlockUnblock'), ('1', 'ADMIN', 'SSEraseRecycle'), ('1', 'ADMIN', 'SSRecyclePermission')
+  ON CONFLICT DO NOTHING;
