@@ -513,7 +513,8 @@ EndEdit:
         End Select
 
         Try
-            MyGraphics.DrawImage(bitmap, LogX, LogY)
+            ' At its size in mm at the printer's resolution: Mono draws a bitmap given no size by its pixels.
+            MyGraphics.DrawImage(bitmap, LogX, LogY, CSng(bitmap.Width / Me.nLogPixelX * 25.4), CSng(bitmap.Height / Me.nLogPixelY * 25.4))
         Catch ex As Exception
             Trace(CS.TraceLevel.Error, "Erreur DrawBarcode x={0} y={1} : {2}", LogX, LogY, ex)
         End Try

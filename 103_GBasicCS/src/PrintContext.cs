@@ -81,7 +81,20 @@ namespace GBasicCS
                 {
                     SizeF natural = g.MeasureString(text, font, PointF.Empty, StringFormat.GenericTypographic);
                     if (natural.Width > 0)
-                        g.ScaleTransform((float)(param.FontWidth * PixelsPerMm * text.Length / natural.Width), 1);
+                    {
+                        // Each character at its own place: libgdiplus scales the glyphs but not
+                        // their advances, so a whole widened string's glyphs overlap. The font's
+                        // pixels (its measures, the places it draws at) are the page's by fontScale.
+                        StringFormat measure = (StringFormat)StringFormat.GenericTypographic.Clone();
+                        measure.FormatFlags |= StringFormatFlags.MeasureTrailingSpaces;
+                        float[] xs = new float[text.Length];
+                        for (int i = 1; i < text.Length; i++)
+                            xs[i] = g.MeasureString(text.Substring(0, i), font, PointF.Empty, measure).Width;
+                        g.ScaleTransform((float)(param.FontWidth * PixelsPerMm * text.Length * fontScale / natural.Width), 1);
+                        for (int i = 0; i < text.Length; i++)
+                            g.DrawString(text[i].ToString(), font, Brushes.Black, xs[i], 0, StringFormat.GenericTypographic);
+                        return;
+                    }
                 }
                 g.DrawString(text, font, Brushes.Black, 0, 0, StringFormat.GenericTypographic);
             }
