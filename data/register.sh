@@ -8,10 +8,10 @@ here=$(cd "$(dirname "$0")" && pwd)
 csharp -e "var k = Microsoft.Win32.Registry.Users.CreateSubKey(@\".Default\Software\IXNOREL\GENERAL\");
 foreach (var n in new[] { \"G7Path\", \"GPath\", \"GCurrentPath\", \"GLocalPath\" }) k.SetValue(n, \"$here\");
 k.SetValue(\"GHelpPath\", \"$here/Help\"); k.Close();"
-# This machine's key (Installation\KM), as the installer writes it (a key already there is kept): it
-# finds the machine's cash desk (db/GData/900_Site.sql, LockKey).
+# This machine's key (Installation\KM), the installer's value: it finds the machine's cash desk, which
+# the database stand-in makes afresh with that key (db/GData/900_Site.sql, LockKey).
 csharp -e "var k = Microsoft.Win32.Registry.Users.CreateSubKey(@\".Default\Software\IXNOREL\Installation\");
-if (k.GetValue(\"KM\") == null) k.SetValue(\"KM\", \"6K6I6G6R6M6K6J6X6K6S\"); k.Close();"
+k.SetValue(\"KM\", \"6K6I6G6R6M6K6J6X6K6S\"); k.Close();"
 echo "suite folders: $here"
 # The Access data source GReportClient (080's work database DB/GReportClient.mdb, a SQLite file for
 # the Jet stand-in), as an install registers it: its DBQ under HKLM\Software\ODBC\ODBC.INI (which
