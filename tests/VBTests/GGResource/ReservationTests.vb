@@ -9,17 +9,13 @@ Imports GGResource
 ''' resource up to its size.
 ''' </summary>
 Public Class ReservationTests
+    Implements IDisposable
 
     Private Shared Function Start() As GGGResource
         SuiteFolders.Register()
         Dim GGR As GGGResource = New GGRGlobal().GGR
         Assert.True(GGR.Init(), "GGResource")
-        For Each q As String In {"DELETE FROM ResourceReservation WHERE CompanyCode='1' AND Resource_Code='TRS1'",
-                                 "DELETE FROM Reservation WHERE CompanyCode='1' AND Customer_Code LIKE 'TCU%'",
-                                 "DELETE FROM Customer WHERE CompanyCode='1' AND Code LIKE 'TCU%'",
-                                 "DELETE FROM Resource WHERE CompanyCode='1' AND Code='TRS1'"}
-            Assert.True(GGR.ExecuteQuery(q), q)
-        Next
+        Clean(GGR)
         Dim Resource As New GResource
         Resource.CompanyCode.Value = "1"
         Resource.Code.Value = "TRS1"
@@ -28,6 +24,19 @@ Public Class ReservationTests
         Assert.True(Resource.AddNew(True))
         Return GGR
     End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Clean(New GGRGlobal().GGR)
+    End Sub
+
+    Private Shared Sub Clean(ByVal GGR As GGGResource)
+        For Each q As String In {"DELETE FROM ResourceReservation WHERE CompanyCode='1' AND Resource_Code='TRS1'",
+                                 "DELETE FROM Reservation WHERE CompanyCode='1' AND Customer_Code LIKE 'TCU%'",
+                                 "DELETE FROM Customer WHERE CompanyCode='1' AND Code LIKE 'TCU%'",
+                                 "DELETE FROM Resource WHERE CompanyCode='1' AND Code='TRS1'"}
+            Assert.True(GGR.ExecuteQuery(q), q)
+        Next
+    End Sub
 
     Private Shared Function Customer(ByVal Code As String, Optional ByVal Referent As String = "") As GCustomer
         Customer = New GCustomer

@@ -14,6 +14,7 @@ Public Class GICBlockTests
 
     Public Sub New()
         SuiteFolders.Register()
+        KeepConfig()
         Assert.True(ICB.init(Company), GBasicGlobal.GB.Error.ToString())
         SetSeason()
         Clean()
@@ -26,7 +27,9 @@ Public Class GICBlockTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        RestoreConfig()
         Clean()
+        Exec(GD.GDCB, "DELETE FROM ContractDiscount WHERE Contract_Code='TIB'", "DELETE FROM Contract WHERE Code='TIB'")
     End Sub
 
     Private Function FollowUp() As GICBlock.GContractFollowup

@@ -15,6 +15,7 @@ Public Class GICCommTests
 
     Public Sub New()
         SuiteFolders.Register()
+        KeepConfig()
         Assert.True(ICC.Init(Company), GBasicGlobal.GB.Error.ToString())
         SetSeason()
         Clean()
@@ -32,8 +33,10 @@ Public Class GICCommTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        RestoreConfig()
         Clean()
         Exec(GD, "DELETE FROM Period WHERE Calendar_Code='TICC'", "DELETE FROM PeriodType WHERE Calendar_Code='TICC'", "DELETE FROM Calendar WHERE Code='TICC'")
+        Exec(GD.SYSALIXComm, "DELETE FROM ContractComm WHERE Contract_Code='TIC'", "DELETE FROM ContractPriceGroup WHERE Contract_Code='TIC'", "DELETE FROM Contract WHERE Code='TIC'")
     End Sub
 
     Private Function FollowUp() As GICComm.GContractFollowup

@@ -20,6 +20,7 @@ Public Class GICReservationTests
 
     Public Sub New()
         SuiteFolders.Register()
+        KeepConfig()
         Assert.True(ICV.Init(Company), GBasicGlobal.GB.Error.ToString())
         SetSeason()
         Clean()
@@ -32,8 +33,10 @@ Public Class GICReservationTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        RestoreConfig()
         Clean()
         Exec(GGR, "DELETE FROM Reservation WHERE Customer_Code='TIV'")
+        Exec(GD.RallaVel, "DELETE FROM Contract WHERE Code='TIV'")
     End Sub
 
     Private Function FollowUp() As GICReservation.GContractFollowup

@@ -15,6 +15,7 @@ Public Class GICRideTests
 
     Public Sub New()
         SuiteFolders.Register()
+        KeepConfig()
         Assert.True(ICR.Init(Company), GBasicGlobal.GB.Error.ToString())
         SetSeason()
         Clean()
@@ -40,11 +41,13 @@ Public Class GICRideTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        RestoreConfig()
         Clean()
         Exec(GD, "DELETE FROM AccessRide WHERE PermissionId LIKE 'TIP%'", "DELETE FROM Price WHERE PriceGroup_Code LIKE 'TIR%'", "DELETE FROM PriceGroup WHERE Code LIKE 'TIR%'",
              "DELETE FROM Period WHERE Calendar_Code='TIRC'", "DELETE FROM PeriodType WHERE Calendar_Code='TIRC'", "DELETE FROM Calendar WHERE Code='TIRC'",
              "DELETE FROM GroupTicket WHERE Group_Code='TIRG'", "DELETE FROM TGroup WHERE Code='TIRG'")
         Exec(GA, "DELETE FROM InvoicingFilter WHERE ContractCustomerCode='TIR'")
+        Exec(GD.SYSALIXRide, "DELETE FROM ContractPriceGroupLink WHERE Contract_Code='TIR'", "DELETE FROM ContractPriceGroup WHERE Contract_Code='TIR'", "DELETE FROM Contract WHERE Code='TIR'")
     End Sub
 
     Private Function FollowUp() As GICRide.GContractFollowup

@@ -16,6 +16,7 @@ Public Class GInvoicingTests
 
     Public Sub New()
         SuiteFolders.Register()
+        KeepConfig()
         Assert.True(ICB.init(Company), GBasicGlobal.GB.Error.ToString())
         NullInvoice = GI.IConfig.NullInvoice
         SetSeason()
@@ -27,8 +28,10 @@ Public Class GInvoicingTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        RestoreConfig()
         GI.IConfig.NullInvoice = NullInvoice
         Clean()
+        Exec(GD.GDCB, "DELETE FROM Contract WHERE Code='TIS'")
     End Sub
 
     Private Function FollowUp() As GICBlock.GContractFollowup

@@ -69,6 +69,15 @@ Friend NotInheritable Class InvoicingData
              "DELETE FROM TaxPeriod WHERE Tax_Code LIKE 'TI%'", "DELETE FROM Tax WHERE Code LIKE 'TI%'", "DELETE FROM PaymentType WHERE Code LIKE 'TI%'")
     End Sub
 
+    ''' <summary>Keeps the invoicing settings for RestoreConfig: the program rewrites them (its logo when it starts, the next codes with each invoice).</summary>
+    Public Shared Sub KeepConfig()
+        StockData.Execute("GInvoicing1", "DROP TABLE IF EXISTS TIConfig", "CREATE TABLE TIConfig AS SELECT * FROM Config")
+    End Sub
+
+    Public Shared Sub RestoreConfig()
+        StockData.Execute("GInvoicing1", "DELETE FROM Config", "INSERT INTO Config SELECT * FROM TIConfig", "DROP TABLE TIConfig")
+    End Sub
+
     ''' <summary>The tax of the tickets sold: 20 %.</summary>
     Public Shared Sub AddTax()
         Exec(GD, "INSERT INTO Tax (CompanyCode, Code, Label) VALUES ('1','TI20','TVA 20')", "INSERT INTO TaxPeriod (CompanyCode, Tax_Code, StartDate, Rate) VALUES ('1','TI20','2000-01-01',20)")
