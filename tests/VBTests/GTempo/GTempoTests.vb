@@ -96,6 +96,7 @@ Public Class GTempoTests
             Assert.True(tempo.IsCompanyAllowedForCredit(New GBString("1"), New GBString("M3C")))
             Assert.False(tempo.IsCompanyAllowedForCredit(New GBString("1"), New GBString("M3D")))
         Finally
+            CardSite.Run("GTEMPO", "DELETE FROM CreditCompany")
             CardSite.Run("GData", "DELETE FROM Company WHERE Code='M3C'")
         End Try
     End Sub

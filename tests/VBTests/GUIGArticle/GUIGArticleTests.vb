@@ -7,6 +7,16 @@ Imports GUIGArticle
 ''' </summary>
 <Collection("GData")>
 Public Class GUIGArticleTests
+    Implements IClassFixture(Of GUIGArticleTests.Cleanup)
+
+    ''' <summary>Removes at the end of the class what its tests and the login added.</summary>
+    Public NotInheritable Class Cleanup
+        Implements IDisposable
+        Public Sub Dispose() Implements IDisposable.Dispose
+            RemoveData()
+            StockData.Execute("GArticle", "DELETE FROM tmpGroupTicket")
+        End Sub
+    End Class
     Private Shared ReadOnly Started As Boolean = Start()
 
     ''' <summary>What main does: GGUIGArticle.Init, then the login window, here for ADMIN of company 1.</summary>

@@ -7,13 +7,24 @@ Imports GUIStock
 ''' </summary>
 <Collection("GData")>
 Public Class GUIStockTests
-    Implements IDisposable
+    Implements IDisposable, IClassFixture(Of GUIStockTests.Cleanup)
+
+    ''' <summary>Removes at the end of the class what its tests, the login's configuration and the books added.</summary>
+    Public NotInheritable Class Cleanup
+        Implements IDisposable
+        Public Sub Dispose() Implements IDisposable.Dispose
+            RemoveData()
+            StockData.Execute("GStock", "DELETE FROM Config WHERE CompanyCode='1'")
+            StockData.Execute("GReportStock", "DELETE FROM FlowBook", "DELETE FROM ContingentBook")
+        End Sub
+    End Class
     Private Shared ReadOnly Started As Boolean = Start()
     ''' <summary>The program's settings, where its dialogs keep the dates last entered: put back after each test.</summary>
     Private ReadOnly Settings As Byte() = IO.File.ReadAllBytes(IO.Path.Combine(SuiteFolders.DataFolder, "INI", "GUIStock.ini"))
 
     Public Sub Dispose() Implements IDisposable.Dispose
         IO.File.WriteAllBytes(IO.Path.Combine(SuiteFolders.DataFolder, "INI", "GUIStock.ini"), Settings)
+        StockData.Execute("GData", "DELETE FROM TGroup WHERE CompanyCode='1' AND Code='TG1'")
     End Sub
 
     ''' <summary>What main does: GGUIStock.Init, the login of frmConnect (ADMIN, on the central cash desk) and the company's stock configuration.</summary>

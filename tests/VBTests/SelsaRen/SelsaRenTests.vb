@@ -2,12 +2,17 @@ Imports GBasic
 
 ''' <summary>The age-bracket loyalty card plug-in (052 SelsaRen) from GUICard.</summary>
 Public Class SelsaRenTests
-    Implements IClassFixture(Of PlugInRights)
+    Implements IClassFixture(Of PlugInRights), IDisposable
 
     Private ReadOnly site As PlugInSite
 
     Public Sub New(ByVal rights As PlugInRights)
         site = rights.Site
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        CardSite.Run("SELSAREN", "DELETE FROM AgeSectionModel")
+        CardSite.Run("SELSAREN", "DELETE FROM ManagementModel")
     End Sub
 
     <Fact>
