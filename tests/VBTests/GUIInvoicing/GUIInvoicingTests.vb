@@ -16,6 +16,9 @@ Public Class GUIInvoicingTests
     Public NotInheritable Class Program
         Implements IDisposable
         Public Sub Dispose() Implements IDisposable.Dispose
+            ' The settings as they were before the program started, and no table of the customers' labels.
+            RestoreConfig()
+            Exec(GI, "DROP TABLE IF EXISTS B2BLabel")
             If Main.Closed Then Return
             CloseDialogs()
             Main.Form.BeginInvoke(New Action(AddressOf Main.Form.Close))
@@ -43,6 +46,7 @@ Public Class GUIInvoicingTests
     ''' </summary>
     Private Shared Function Start() As FormHost
         SuiteFolders.Register()
+        KeepConfig()
         CultureInfo.DefaultThreadCurrentCulture = French
         GGlobal.UI = New GGUIInvoicing()
         If Not GGlobal.UI.Init(False) Then Throw New InvalidOperationException("GUIInvoicing did not start: " & GBasicGlobal.GB.Error.ToString())
@@ -119,10 +123,12 @@ Public Class GUIInvoicingTests
              "DELETE FROM SalePaymentDetail WHERE Invoice_Code IN (SELECT Code FROM Invoice WHERE ContractCustomer_Code LIKE 'TU%')",
              "DELETE FROM InvoiceVoucher WHERE Invoice_Code IN (SELECT Code FROM Invoice WHERE ContractCustomer_Code LIKE 'TU%')",
              "DELETE FROM InvoiceMail WHERE ContractCustomerCode LIKE 'TU%'", "DELETE FROM MoreCommission WHERE ContractCustomerCode LIKE 'TU%'", "DELETE FROM Invoice WHERE ContractCustomer_Code LIKE 'TU%'", "DELETE FROM ContractCustomerFollowUp WHERE ContractCustomer_Code LIKE 'TU%'")
-        Exec(GA, "DELETE FROM CashState WHERE InternalRef IN (SELECT CashState_InternalRef FROM SaleOperation WHERE ContractCustomerCode LIKE 'TU%')", "DELETE FROM SaleOperation WHERE ContractCustomerCode LIKE 'TU%'")
+        Exec(GA, "DELETE FROM CashState WHERE InternalRef IN (SELECT CashState_InternalRef FROM SaleOperation WHERE ContractCustomerCode LIKE 'TU%')", "DELETE FROM SaleOperation WHERE ContractCustomerCode LIKE 'TU%'",
+             "DELETE FROM PaymentOperation WHERE ContractCustomerCode LIKE 'TU%'")
         Exec(GA, "DELETE FROM SaleOperationInvoice WHERE SaleOperation_CashStateRef LIKE 'TU%'", "DELETE FROM SaleOperation WHERE CashState_InternalRef LIKE 'TU%'", "DELETE FROM PaymentOperation WHERE CashState_InternalRef LIKE 'TU%'",
              "DELETE FROM CashState WHERE InternalRef LIKE 'TU%'")
         Exec(GD, "DELETE FROM ContractCustomer WHERE Code LIKE 'TU%'")
+        StockData.Execute("GUIInvoicing", "DELETE FROM ContractFollowUp", "DELETE FROM CustomerAccount", "DELETE FROM CustomerAccountDetail")
         RemoveContracts()
         Clean()
     End Sub
