@@ -40,6 +40,7 @@ Public Class KioskTests
     Public Sub Dispose() Implements IDisposable.Dispose
         If Directory.Exists(Folder) Then Directory.Delete(Folder, True)
         File.Delete(Config)
+        StockData.Execute("GDta", "DELETE FROM ""order"" WHERE OrderID IN ('K90A','K90B')")
     End Sub
 
     Private Sub WriteConfig(ByVal Password As String)
