@@ -6,6 +6,12 @@ Imports BraleDor
 ''' number of days of a day ticket, listed, edited (six days a week) and deleted.
 ''' </summary>
 Public Class BedDayContractTests
+    Implements IDisposable
+
+    ''' <summary>Removes the general data the tests add (GData).</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        ContractLauncher.GeneralData("DELETE FROM PriceGroup WHERE CompanyCode='1' AND Code='TPJ1'", "DELETE FROM Ticket WHERE CompanyCode='1' AND Code='TJ'")
+    End Sub
 
     <Fact>
     Public Sub BedDayContract_IsCreatedListedEditedAndDeleted()

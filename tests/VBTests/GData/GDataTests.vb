@@ -104,8 +104,12 @@ Public Class GDataTests
 
         group.Label.Value = "Tarifs"
         Assert.True(group.AddNew(True), GD.Error.ToString())
-        Dim found As New GGroup()
-        Assert.True(GD.FindGroup(group.CompanyCode, group.GroupType_Code, group.Code, found))
-        Assert.Equal("Tarifs", found.Label.Value)
+        Try
+            Dim found As New GGroup()
+            Assert.True(GD.FindGroup(group.CompanyCode, group.GroupType_Code, group.Code, found))
+            Assert.Equal("Tarifs", found.Label.Value)
+        Finally
+            CardSite.Run("GData", "DELETE FROM TGroup WHERE CompanyCode='1' AND Code='" & group.Code.Value & "'")
+        End Try
     End Sub
 End Class

@@ -1,11 +1,16 @@
 ''' <summary>The multi-activity (points) card plug-in (023 GHobbies) from GUICard.</summary>
 Public Class GHobbiesTests
-    Implements IClassFixture(Of PlugInSite)
+    Implements IClassFixture(Of PlugInSite), IDisposable
 
     Private ReadOnly site As PlugInSite
 
     Public Sub New(ByVal site As PlugInSite)
         Me.site = site
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        CardSite.Run("GData", "DELETE FROM PriceGroup WHERE Code='PGHOB'")
+        CardSite.Run("GData", "DELETE FROM TmpAllTicket WHERE Ticket_Code='HOBA'")
     End Sub
 
     Private Shared Sub Tables()

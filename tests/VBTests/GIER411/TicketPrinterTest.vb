@@ -178,6 +178,8 @@ Public MustInherit Class TicketPrinterTest
     Public Overridable Sub Dispose() Implements IDisposable.Dispose
         GTskPrinting.StopTskPrinting(True)
         If siteAccessControl IsNot Nothing Then GSDControl.GGSDControl.Instance.Config = siteAccessControl
+        ' The permissions the access control made for this machine's requests.
+        CardSite.Run("GData", "DELETE FROM AccessPermission WHERE CashDeskCode='T1'")
         stopping = True
         listener.Join()
         Pty.Dispose()

@@ -3,6 +3,7 @@ Imports GSafe
 
 ''' <summary>GSafe's services and profiles against the GData and GMGSafe databases of the stand-in.</summary>
 Public Class GSafeTests
+    Implements IDisposable
 
     Private Shared ReadOnly GSA As GGSafe = StartGSafe()
 
@@ -12,6 +13,13 @@ Public Class GSafeTests
         If Not gsa.Init() Then Throw New InvalidOperationException("GSafe did not start: " & gsa.Error.ToString())
         Return gsa
     End Function
+
+    ''' <summary>Removes the profiles, services and rights the tests made (codes of NewCode).</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        CardSite.Run("GData", "DELETE FROM Autorisation WHERE Profile_Code LIKE 'T____________' OR Service_Code LIKE 'T____________'")
+        CardSite.Run("GData", "DELETE FROM Profile WHERE Code LIKE 'T____________'")
+        CardSite.Run("GData", "DELETE FROM Service WHERE Code LIKE 'T____________'")
+    End Sub
 
     Private Shared Function NewCode() As String
         Return "T" & Guid.NewGuid().ToString("N").Substring(0, 12)

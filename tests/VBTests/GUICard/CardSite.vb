@@ -71,6 +71,8 @@ Public NotInheritable Class CardSite
         Loop
         If box IsNot Nothing Then Main.Invoke(Sub() box.Controls.OfType(Of Button)().First().PerformClick())
         Main.Dispose()
+        ' The tickets the login extracted for the card windows (frmConnect).
+        Run("GData", "DELETE FROM TmpAllTicket")
     End Sub
 
     ''' <summary>

@@ -95,7 +95,12 @@ Public Class GGWGSDControlTests
         Using db As New OdbcConnection("DSN=GData"), cmd As New OdbcCommand("SELECT Message FROM AccessBlock WHERE SerialNumber=?", db)
             db.Open()
             cmd.Parameters.AddWithValue("s", "1-" & serial)
-            Assert.Equal("Carte perdue", cmd.ExecuteScalar())
+            Try
+                Assert.Equal("Carte perdue", cmd.ExecuteScalar())
+            Finally
+                cmd.CommandText = "DELETE FROM AccessBlock WHERE SerialNumber=?"
+                cmd.ExecuteNonQuery()
+            End Try
         End Using
     End Sub
 

@@ -7,6 +7,12 @@ Imports SYSALIXBlock
 ''' listed, edited, and deleted with all their rows.
 ''' </summary>
 Public Class BlockContractTests
+    Implements IDisposable
+
+    ''' <summary>Removes the general data the tests add (GData).</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        ContractLauncher.GeneralData("DELETE FROM PriceGroup WHERE CompanyCode='1' AND Code IN ('TPB1','TPB2')")
+    End Sub
 
     <Fact>
     Public Sub BlockContract_IsCreatedListedEditedAndDeleted()

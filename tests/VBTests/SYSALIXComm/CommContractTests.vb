@@ -6,6 +6,12 @@ Imports SYSALIXComm
 ''' a sale price group and a rate for a period type of its calendar, listed, edited and deleted.
 ''' </summary>
 Public Class CommContractTests
+    Implements IDisposable
+
+    ''' <summary>Removes the general data the tests add (GData).</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        ContractLauncher.GeneralData("DELETE FROM PriceGroup WHERE CompanyCode='1' AND Code='TPC1'", "DELETE FROM PeriodType WHERE CompanyCode='1' AND Calendar_Code='TCC'", "DELETE FROM Calendar WHERE CompanyCode='1' AND Code='TCC'")
+    End Sub
 
     <Fact>
     Public Sub CommContract_IsCreatedListedEditedAndDeleted()

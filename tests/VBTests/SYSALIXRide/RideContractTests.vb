@@ -7,6 +7,12 @@ Imports SYSALIXRide
 ''' deleted with their links.
 ''' </summary>
 Public Class RideContractTests
+    Implements IDisposable
+
+    ''' <summary>Removes the general data the tests add (GData).</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        ContractLauncher.GeneralData("DELETE FROM PriceGroup WHERE CompanyCode='1' AND Code IN ('TPD1','TPD2')")
+    End Sub
 
     <Fact>
     Public Sub RideContract_IsCreatedListedEditedAndDeleted()

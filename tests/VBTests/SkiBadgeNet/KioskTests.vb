@@ -16,12 +16,16 @@ Public Class KioskTests
     ''' <summary>The kiosk's configuration file, named by CONFIG: on the command line.</summary>
     Private ReadOnly Config As String = Path.Combine(Path.GetTempPath(), "kiosk-90.ini")
 
-    Public Sub New()
-        ContractLauncher.GeneralData(
+    ''' <summary>Removes company 90's catalogue, at the start and at the end.</summary>
+    Private Shared ReadOnly Clean As String() = {
             "DELETE FROM Company WHERE Code='90'", "DELETE FROM Cashier WHERE CompanyCode='90'", "DELETE FROM CashDesk WHERE CompanyCode='90'",
             "DELETE FROM Calendar WHERE CompanyCode='90'", "DELETE FROM PeriodType WHERE CompanyCode='90'", "DELETE FROM TGroup WHERE CompanyCode='90'",
             "DELETE FROM PriceGroup WHERE CompanyCode='90'", "DELETE FROM Ticket WHERE CompanyCode='90'", "DELETE FROM GroupTicket WHERE Group_CompanyCode='90'",
-            "DELETE FROM Price WHERE PriceGroup_CompanyCode='90'", "DELETE FROM LinkTicket WHERE PriceGroup_CompanyCode='90'",
+            "DELETE FROM Price WHERE PriceGroup_CompanyCode='90'", "DELETE FROM LinkTicket WHERE PriceGroup_CompanyCode='90'"}
+
+    Public Sub New()
+        ContractLauncher.GeneralData(Clean)
+        ContractLauncher.GeneralData(
             "INSERT INTO Company (Code, Name) VALUES ('90', 'Kiosque')",
             "INSERT INTO Cashier (CompanyCode, Code, Name, Password) VALUES ('90', 'K1', 'Borne', 'K1')",
             "INSERT INTO CashDesk (CompanyCode, Code, Label, CashDeskModel_Code) VALUES ('90', 'KT01', 'Borne 1', 'KM'), ('90', 'KT02', 'Borne 2', 'KM')",
@@ -41,6 +45,7 @@ Public Class KioskTests
         If Directory.Exists(Folder) Then Directory.Delete(Folder, True)
         File.Delete(Config)
         StockData.Execute("GDta", "DELETE FROM ""order"" WHERE OrderID IN ('K90A','K90B')")
+        ContractLauncher.GeneralData(Clean)
     End Sub
 
     Private Sub WriteConfig(ByVal Password As String)
