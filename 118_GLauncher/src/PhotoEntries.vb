@@ -13,6 +13,10 @@ Friend Module PhotoEntries
     ''' &lt;customer&gt;: the customer's photo taken and saved as its photo.
     ''' </summary>
     Friend Sub Photo(ByVal Args() As String)
+        ' As the card and customer screens' programs do first: an error a photo window raises is shown
+        ' and leaves the window open (Mono's own answer, Application.Exit within the window's loop,
+        ' closed every window but left the launcher running).
+        GBasicCS.HandleException.ActivateExceptionHandler()
         Dim GP As GGPicture = New GPGlobal().GP, GGC As GGCLient.GGGCLient = New GGCLient.GGCGlobal().GGC
         If Args.Length < 3 OrElse Not GP.Init() OrElse Not GGC.Init(False, "GLauncher") Then
             GUI.GErrorMessage.Display(GBasicGlobal.GB.Error)
@@ -25,8 +29,12 @@ Friend Module PhotoEntries
                                    If Args(1).ToLowerInvariant() = "card" AndAlso Args.Length > 3 Then
                                        Dim FileName As String = GBasicGlobal.GB.ConcatDirectoryFile(GBasicGlobal.GB.GLocalPath, "PHOTO\" & Args(3) & ".jpg")
                                        Dim Printer As GDevice.GPrinter = GDevice.GPrinter.GetPrinter(CShort(Args(2)))
-                                       If Printer IsNot Nothing AndAlso GP.Show(Main, "Photo", CShort(Args(2)), False, FileName) = EGPShowResult.EGPOK AndAlso GP.PrepareToEdit(Printer, FileName, Args(3)) Then
-                                           Saved = Printer.Connection & "\PRINT\PHOTO\" & Args(3) & ".jpg"
+                                       If Printer IsNot Nothing AndAlso GP.Show(Main, "Photo", CShort(Args(2)), False, FileName) = EGPShowResult.EGPOK Then
+                                           If GP.PrepareToEdit(Printer, FileName, Args(3)) Then
+                                               Saved = Printer.Connection & "\PRINT\PHOTO\" & Args(3) & ".jpg"
+                                           Else
+                                               GUI.GErrorMessage.Display(GBasicGlobal.GB.Error)
+                                           End If
                                        End If
                                    Else
                                        Dim Client As New GGCLient.GClient

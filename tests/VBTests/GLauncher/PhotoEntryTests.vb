@@ -1,30 +1,47 @@
 Imports System.IO
 
-''' <summary>GLauncher GPicture client &lt;customer&gt;: the customer's photo taken with the webcam (the DirectShow stand-in's) and saved as its photo.</summary>
+''' <summary>
+''' GLauncher GPicture card &lt;printer&gt; &lt;name&gt; and GLauncher GPicture client &lt;customer&gt;: the photos
+''' taken with the webcam (the DirectShow stand-in's) land in the data folder's own PHOTO, PRINT\PHOTO
+''' (printer 1's share, GLocalPath) and Photo folders.
+''' </summary>
 <Collection("GDevice")>
 Public Class PhotoEntryTests
 
     <Fact>
+    Public Sub CardPhoto_IsTakenAndStagedOnThePrintersShare()
+        Dim photo As String = Path.Combine(SuiteFolders.DataFolder, "PHOTO", "GLP1.jpg")
+        Dim staged As String = Path.Combine(SuiteFolders.DataFolder, "PRINT", "PHOTO", "GLP1.jpg")
+        Try
+            LibraryLauncher.Start("GPicture", "card", "1", "GLP1")
+            Dim dlg As GPicture.frmPhoto = ContractLauncher.WaitForm(Of GPicture.frmPhoto)()
+            ContractLauncher.Click(dlg, dlg.cmdCapture)
+            ContractLauncher.WaitFor(Function() dlg.picControl.Image IsNot Nothing)
+            ContractLauncher.Click(dlg, dlg.cmdOk)
+            Assert.Equal(staged, MessageBoxes.Answer("OK").Replace("\", "/"))
+            LibraryLauncher.WaitEnded()
+            Assert.True(File.Exists(staged))
+        Finally
+            File.Delete(photo)
+            File.Delete(staged)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ClientPhoto_IsTakenAndSavedAsTheCustomersPhoto()
-        SuiteFolders.Register()
-        Dim GGC As GGCLient.GGGCLient = New GGCLient.GGCGlobal().GGC
-        Assert.True(GGC.Init(False, "GLauncher"))
         StateData.Execute("GGClient", "DELETE FROM Client WHERE CompanyCode='1' AND Code='GLP1'", "INSERT INTO Client (CompanyCode, Code, Name) VALUES ('1', 'GLP1', 'MARTIN')")
-        Dim createdFolder As Boolean = Not Directory.Exists(GGC.GClientPhotoPath)
-        Directory.CreateDirectory(GGC.GClientPhotoPath)
-        Dim photo As String = Path.Combine(GGC.GClientPhotoPath, "GLP1.jpg")
+        Dim photo As String = Path.Combine(SuiteFolders.DataFolder, "Photo", "GLP1.jpg")
         Try
             LibraryLauncher.Start("GPicture", "client", "GLP1")
             Dim dlg As GPicture.frmPhotoClient = ContractLauncher.WaitForm(Of GPicture.frmPhotoClient)()
             ContractLauncher.Click(dlg, dlg.cmdCapture)
             ContractLauncher.WaitFor(Function() dlg.cmdOK.Enabled)
             ContractLauncher.Click(dlg, dlg.cmdOK)
-            Assert.Equal(photo.Replace("\", "/"), MessageBoxes.Answer("OK").Replace("\", "/"))
+            Assert.Equal(photo, MessageBoxes.Answer("OK").Replace("\", "/"))
             LibraryLauncher.WaitEnded()
             Assert.True(File.Exists(photo))
         Finally
             File.Delete(photo)
-            If createdFolder Then Directory.Delete(GGC.GClientPhotoPath)
             StateData.Execute("GGClient", "DELETE FROM Client WHERE CompanyCode='1' AND Code='GLP1'")
         End Try
     End Sub
