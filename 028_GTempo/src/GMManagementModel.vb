@@ -1032,14 +1032,15 @@ Friend Class GMManagementModel
 
                     ' With several rows, each row's hour closes a band that began at the previous
                     ' row's hour, and the first band begins at StartHour. This relies on the
-                    ' ascending order by hour in the query.
+                    ' ascending order by hour in the query. A row's hour is read back as its "hh:nn:ss"
+                    ' text, so that it falls on the day CDate gives the times it is counted from.
                     myLastHour = vTicketTempo.StartHour.Value
 
                     For myQuarterHour = 1 To myNbQH
 
                         ' The full-day value adds each band's price times its whole quarters:
                         ' 09:00 to 12:00 at 1.50 is 12 quarters, 18.00.
-                        myQuarterHourCost = myQuarterHourCost + (MyHourResult.rdoColumns("AmountQuarterHour").Value * (DateDiff(DateInterval.Minute, CDate(myLastHour), MyHourResult.rdoColumns("hour").Value) \ 15))
+                        myQuarterHourCost = myQuarterHourCost + (MyHourResult.rdoColumns("AmountQuarterHour").Value * (DateDiff(DateInterval.Minute, CDate(myLastHour), CDate(CStr(MyHourResult.rdoColumns("hour").Value))) \ 15))
 
                         ' The band holding the presentation time is charged from presentation to
                         ' the earlier of end of use and band end.
@@ -1047,7 +1048,7 @@ Friend Class GMManagementModel
                             If VB6.Format(myValidity, "hh:nn:ss") < CStr(MyHourResult.rdoColumns("hour").Value) Then
                                 myMinute = DateDiff(DateInterval.Minute, GetHour.Value, myValidity)
                             Else
-                                myMinute = DateDiff(DateInterval.Minute, CDate(VB6.Format(GetHour.Value, "hh:nn:ss")), MyHourResult.rdoColumns("hour").Value)
+                                myMinute = DateDiff(DateInterval.Minute, CDate(VB6.Format(GetHour.Value, "hh:nn:ss")), CDate(CStr(MyHourResult.rdoColumns("hour").Value)))
 
                             End If
                         Else
@@ -1057,7 +1058,7 @@ Friend Class GMManagementModel
                                 If Not (VB6.Format(myValidity, "hh:nn:ss") > CStr(MyHourResult.rdoColumns("hour").Value)) Then
                                     myMinute = DateDiff(DateInterval.Minute, CDate(myLastHour), CDate(VB6.Format(myValidity, "hh:nn:ss")))
                                 Else
-                                    myMinute = DateDiff(DateInterval.Minute, CDate(myLastHour), CDate(MyHourResult.rdoColumns("hour").Value))
+                                    myMinute = DateDiff(DateInterval.Minute, CDate(myLastHour), CDate(CStr(MyHourResult.rdoColumns("hour").Value)))
                                 End If
 
                             End If

@@ -29,7 +29,7 @@ CREATE TABLE QuarterTempo (
   CompanyCode varchar(10) NOT NULL, CardType int NOT NULL, ManagementModel_Code varchar(10) NOT NULL,
   Ticket_Code varchar(10) NOT NULL, Ticket_Usage int NOT NULL,
   PeriodType_CalType int NULL, PeriodType_CalCode varchar(10) NULL, PeriodType_Code varchar(10) NULL,
-  Hour int NULL, AmountQuarterHour float8 NULL
+  Hour timestamp NULL, AmountQuarterHour float8 NULL
 );
 CREATE TABLE Barcode (
   Ticket_Code varchar(10) NOT NULL, Ticket_Usage int NOT NULL, Ticket_BarCode int NOT NULL,
