@@ -82,12 +82,12 @@ namespace CashDeskExample
 			if (args.Length < 7) { Console.Error.WriteLine("CashDeskExample <company> <cashier> <cash desk> <ticket> <price group> <quantity> <unit price> [<data carrier>...]"); return 2; }
 			GBString company = new GBString(args[0]);
 			GCashDesk desk = new GCashDesk();
-			bool ok = GDataGlobal.GD.Init() && GSaleGlobal.GSL.Init() && GGCLient.GGCLientGlobal.GGC.Init(false, "CashDeskExample")
-				&& GDataGlobal.GD.FindCashDesk(company, new GBString(args[2]), ref desk)
+			bool found = GDataGlobal.GD.Init() && GDataGlobal.GD.FindCashDesk(company, new GBString(args[2]), ref desk);
+			bool ok = found && GSaleGlobal.GSL.Init() && GGCLient.GGCLientGlobal.GGC.Init(false, "CashDeskExample")
 				&& (GSaleGlobal.GSL.GetCurrentSCashState(company, new GBString(args[1]), desk.CashDeskModel_Code, desk.Code)
 					|| GSaleGlobal.GSL.CreateCurrentSCashState(company, new GBString(args[1]), desk.CashDeskModel_Code, desk.Code));
 			long code = ok ? RecordSale(args[0], args[3], args[4], int.Parse(args[5]), double.Parse(args[6], System.Globalization.CultureInfo.InvariantCulture), args.Skip(7).ToArray()) : 0;
-			if (code == 0) { Console.Error.WriteLine(GBasicGlobal.GB.Error.ToString()); return 1; }
+			if (code == 0) { Console.Error.WriteLine((found ? GBasicGlobal.GB.Error : GDataGlobal.GD.Error).ToString()); return 1; }
 
 			TransactionService service = LoadTransactionService(ConfigurationManager.AppSettings["TransactionService"]);
 			ValidationView closed = CloseSale(service, new LoginView(args[0], args[1], System.Globalization.CultureInfo.CurrentCulture.Name), code);

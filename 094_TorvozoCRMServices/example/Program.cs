@@ -74,6 +74,7 @@ namespace CRMExample
 				case "currency":
 					CurrencyServiceManager currencies = CurrencyServiceManager.MyInstance;
 					CurrencyView main = currencies.GetMainCurrency(), other = args.Length > 5 ? currencies.GetCurrency(args[5]) : main;
+					if (other == null) { Console.Error.WriteLine("Unknown currency " + args[5]); break; }
 					decimal amount = decimal.Parse(args[4], CultureInfo.InvariantCulture);
 					Console.WriteLine(currencies.Format(amount, main) + " = " + currencies.Format(currencies.Convert(amount, main, other), other));
 					break;

@@ -29,8 +29,8 @@ Friend Module CustomerReportEntries
         Dim Company As GData.GCompany = Program.Company, Code As GBString = Program.Company.Code
         Dim Window As GUI.GReportViewer.DestinationEnum = GUI.GReportViewer.DestinationEnum.crptToWindow
         Dim Title As New GBString(""), StatusBar As New GUI.GStatusBar(New StatusBar())
-        Dim DateDeb As New GBDate(If(Args.Length > 3, Date.Parse(Args(2), Globalization.CultureInfo.InvariantCulture), Today))
-        Dim DateEnd As New GBDate(If(Args.Length > 3, Date.Parse(Args(3), Globalization.CultureInfo.InvariantCulture), Today))
+        Dim DateDeb As New GBDate(If(Args.Length > 3, CDate(Args(2)), Today))
+        Dim DateEnd As New GBDate(If(Args.Length > 3, CDate(Args(3)), Today))
         Dim Grp As EJounalGrpCriteria = EJounalGrpCriteria.EJGCTicket, PayGrp As EPaymentHistoGrpCriteria = EPaymentHistoGrpCriteria.EPHGCPaymentType
         Select Case Args(1).ToLowerInvariant()
             Case "salehisto"

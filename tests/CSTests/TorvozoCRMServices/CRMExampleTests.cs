@@ -1,5 +1,7 @@
 using System;
 using System.Data;
+using System.Diagnostics;
+using System.IO;
 using System.Linq;
 using CRMExample;
 using CSTests.GDTAImportTests;
@@ -113,6 +115,18 @@ namespace CSTests.TorvozoCRMServices
             Assert.Equal("Euro", currencies.GetCurrency("EUR").StringRepresentation);
             Assert.Contains("€", currencies.Format(12.5m, euro));
             Assert.Equal(12.5m, currencies.Convert(12.5m, euro, euro));
+        }
+
+        [Fact]
+        public void Currency_TheExampleIsAskedAnUnknownOne_SaysSo()
+        {
+            string example = Path.Combine(DtaBackOffice.Root, "094_TorvozoCRMServices", "example", "bin", "Debug", "net48", "CRMExample.exe");
+            using (var p = Process.Start(new ProcessStartInfo("mono", "\"" + example + "\" 1 ADMIN ADMIN currency 12.5 XYZ") { UseShellExecute = false, RedirectStandardOutput = true, RedirectStandardError = true }))
+            {
+                p.StandardOutput.ReadToEnd();
+                Assert.Contains("Unknown currency XYZ", p.StandardError.ReadToEnd());
+                p.WaitForExit();
+            }
         }
 
         [Fact]

@@ -166,6 +166,17 @@ Public Class GTransactionServiceTests
         Assert.Equal({"P1", "1-1000", "1-1001"}, {item.ProductId}.Concat(item.TicketItems.Select(Function(t) CType(t.Identifications(0), SalesService.DataCarrierDescriptor)).Select(Function(c) c.ChipId & "-" & c.SerialNumber)))
     End Sub
 
+    ''' <summary>The cash desk example, started as a user starts it, for a cash desk the company lacks: it stops with GData's error.</summary>
+    <Fact>
+    Public Sub CashDeskExample_OfAnUnknownCashDesk_PrintsWhyItStops()
+        Dim example As String = Path.Combine(Path.GetDirectoryName(SuiteFolders.DataFolder), "072_GDTAServices", "example", "bin", "Debug", "net48", "CashDeskExample.exe")
+        Using p As Process = Process.Start(New ProcessStartInfo("mono", """" & example & """ 72 U1 NODESK DTAP1 DTAPG 1 30") With {.UseShellExecute = False, .RedirectStandardError = True})
+            Assert.Contains("NODESK", p.StandardError.ReadToEnd())
+            p.WaitForExit()
+            Assert.Equal(1, p.ExitCode)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub CloseTransaction_OfAProductTheBackOfficeRefuses_FailsAndKeepsNoOrderNumber()
         Data("UPDATE Ticket SET ExternalRef='CAT1|NOPRODUCT' WHERE CompanyCode='72'")

@@ -1,4 +1,4 @@
-''' <summary>GLauncher GReportClient SaleHisto &lt;from&gt; &lt;to&gt;: the customers' sales of the period, made, headed and shown in the report window.</summary>
+''' <summary>GLauncher GReportClient SaleHisto &lt;from&gt; &lt;to&gt; (dates in the user's culture): the customers' sales of the period, made, headed and shown in the report window.</summary>
 <Collection("GData")>
 Public Class CustomerReportEntryTests
 
@@ -16,13 +16,15 @@ Public Class CustomerReportEntryTests
         StateData.Execute("GData", "INSERT INTO Ticket (CompanyCode, Code, MinUnit, MaxUnit, Label) VALUES ('1', 'GLJ', 1, 6, 'Forfait')", "INSERT INTO PriceGroup (CompanyCode, Code, Label) VALUES ('1', 'GLPUB', 'Public')")
         Dim output As String = StateData.NewReportFolder()
         Try
-            LibraryLauncher.Start("GReportClient", "SaleHisto", "2032-03-01", "2032-03-31")
-            Dim report As String = StateData.WaitForReport(output, "SaleHisto.view.1.txt")
-            Dim viewer As GUI.GReportViewer = ContractLauncher.WaitForm(Of GUI.GReportViewer)()
-            viewer.BeginInvoke(New Action(AddressOf viewer.Close))
-            ContractLauncher.Main.BeginInvoke(New Action(AddressOf ContractLauncher.Main.Close))
-            LibraryLauncher.WaitEnded()
-            Assert.Contains(StateData.Rows(report, "SaleHisto"), Function(r) r.StartsWith("1;GLJ02;GLPUB;Forfait 2 jours;2;40;0;80;"))
+            Using New FrenchCulture()
+                LibraryLauncher.Start("GReportClient", "SaleHisto", "01/03/2032", "31/03/2032")
+                Dim report As String = StateData.WaitForReport(output, "SaleHisto.view.1.txt")
+                Dim viewer As GUI.GReportViewer = ContractLauncher.WaitForm(Of GUI.GReportViewer)()
+                viewer.BeginInvoke(New Action(AddressOf viewer.Close))
+                ContractLauncher.Main.BeginInvoke(New Action(AddressOf ContractLauncher.Main.Close))
+                LibraryLauncher.WaitEnded()
+                Assert.Contains(StateData.Rows(report, "SaleHisto"), Function(r) r.StartsWith("1;GLJ02;GLPUB;Forfait 2 jours;2;40;0;80;"))
+            End Using
         Finally
             Environment.SetEnvironmentVariable("CRYSTAL_OUTPUT_DIR", Nothing)
             RemoveData()
