@@ -263,7 +263,7 @@ Public Class GDrariRia
         ' An unknown code falls back to the code and min unit joined together.
         str = GB.FindColItem(Types, TicketCode & TicketMinunit)
 
-        If str.Value = "" Then
+        If str Is Nothing OrElse str.Value = "" Then
             FindTicketLabel = TicketCode & TicketMinunit
         Else
             FindTicketLabel = str.Value

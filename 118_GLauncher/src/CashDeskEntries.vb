@@ -77,7 +77,8 @@ Friend Module CashDeskEntries
 
     ''' <summary>
     ''' DrariRia: the sale screen's rental window (new and additional rental, return, return without
-    ''' badge, deposits); the sale screen then settles the rentals returned to stock (ReturnArticle).
+    ''' badge, deposits); the sale screen then writes the new rentals and settles the rentals
+    ''' returned to stock (ReturnArticle).
     ''' </summary>
     Friend Sub Rental()
         Dim Rent As DrariRia.GDrariRia = New DrariRia.GRentGlobal().GRent
@@ -91,14 +92,38 @@ Friend Module CashDeskEntries
         Rent.ExchangeRentals = New DrariRia.GCollectionGRental
         Dim Sale As New frmMain With {.Text = "DrariRia"}
         AddHandler Sale.Shown, Sub()
-                                   Rent.ShowMainRental(Sale, Nothing, Nothing, Nothing)
+                                   Rent.ShowMainRental(Sale, AddressOf StandardReqPriceGroup, AddressOf PriceGroupOfContractCustomer, AddressOf FindTicketShortcutKey)
                                    For Each Returned As DrariRia.GRental In Rent.BadgeRentals
+                                       ' A new rental of the window, once sold, goes on the customer's badge: with no badge coder here, the badge takes the customer's code.
+                                       If Not Returned.IsOnBadge AndAlso Returned.InternalRef.Value = 0 Then
+                                           Returned.BadgeNumber.Value = Returned.ClientCode.Value
+                                           If Not Returned.AddNew(True) Then GUI.GErrorMessage.Display(Rent.Error)
+                                       End If
                                        If Returned.State = DrariRia.GDeclaration.ERentState.ERSStock AndAlso Not Returned.ReturnArticle(Rent.returnWithPayment, True) Then GUI.GErrorMessage.Display(Rent.Error)
                                    Next
                                    Sale.Close()
                                End Sub
         Application.Run(Sale)
     End Sub
+
+    ''' <summary>
+    ''' The sale screen's list of price groups for the rental window's combo (tCode, CodeLabel):
+    ''' the company's, but the reserved one, as GData lists them (FindAllPriceGroup).
+    ''' </summary>
+    Private Function StandardReqPriceGroup(ByVal CompanyCode As GBString) As String
+        Return "SELECT ltrim(rtrim(Code)) AS tCode, Code+' '+Label AS CodeLabel FROM PriceGroup WHERE CompanyCode" & CompanyCode.VBtoSQLEgal() &
+            " AND (Code" & GData.GDataGlobal.GD.ReservedPriceGroup.VBtoSQLDiff() & " OR Code IS NULL) ORDER BY Code"
+    End Function
+
+    ''' <summary>The price groups of the contract customer's contract, GData's list with its code named tCode.</summary>
+    Private Function PriceGroupOfContractCustomer(ByVal ContractCustomer As GData.GContractCustomer) As String
+        Return GData.GDataGlobal.GD.MakeReqPriceGroupOfContractCustomer(ContractCustomer.CompanyCode, ContractCustomer.Code).Replace(" AS CCode,", " AS tCode,")
+    End Function
+
+    ''' <summary>The ticket of a shortcut key: the suite's data holds no ticket shortcut keys, so no key gives one.</summary>
+    Private Function FindTicketShortcutKey(ByVal KeyCode As Short, ByVal Shift As Short, ByRef TicketCode As String) As Boolean
+        Return False
+    End Function
 
     ''' <summary>
     ''' GGQuery: runs the statements queued in query mode, oldest first, each on its DSN, and takes

@@ -3,8 +3,9 @@ Imports DrariRia
 
 ''' <summary>
 ''' The sale screen's rental window through the launcher (GLauncher.exe DrariRia) in a rental
-''' shop: a badge's rental is returned without the badge, and the launcher, as the sale screen,
-''' then archives it paid.
+''' shop: a customer rents skis at the price group LOC, the launcher, as the sale screen, writes the
+''' rental on the customer's badge; once the counter gave him article 100001, the rental is returned
+''' without the badge, and the launcher then archives it paid.
 ''' </summary>
 Public Class RentalLauncherTests
     Implements IDisposable
@@ -21,14 +22,43 @@ Public Class RentalLauncherTests
     End Sub
 
     <Fact>
-    Public Sub ReturnWithoutBadge_ArchivesTheBadgesRentalPaid()
+    Public Sub NewRental_ThenReturnWithoutBadge_ArchivesItPaid()
+        RentalSite.Run("GGClient", "UPDATE Client SET UpdateDate = ? WHERE CompanyCode = ? AND Code = ?", Now, RentalSite.Company, "1200CD678")
+        Using New FrenchCulture()
+            ' The launcher is a new sale screen: no customer chosen yet.
+            GGCLient.GGCLientGlobal.GGC.Client = Nothing
+            Dim launcher As New EntryLauncher("DrariRia")
+            Dim main As frmMainRental = launcher.WaitForm(Of frmMainRental)()
+            ContractLauncher.Click(main, main.cmdRental)
+            ' The customers' list (GWGC.ShowClient).
+            Dim choice As Form = Nothing
+            WaitFor(Function()
+                        choice = Application.OpenForms.Cast(Of Form)().ToList().FirstOrDefault(Function(f) f.Controls.ContainsKey("lstItems") AndAlso FormHost.Shown(f))
+                        Return choice IsNot Nothing
+                    End Function)
+            Dim customers As ListBox = CType(choice.Controls("lstItems"), ListBox)
+            choice.Invoke(Sub() customers.SelectedIndex = customers.FindString("1200CD678"))
+            ContractLauncher.Click(choice, CType(choice.Controls("cmdOK"), Button))
+            Dim rent As frmRental = launcher.WaitForm(Of frmRental)()
+            rent.Invoke(Sub() rent.GcmbPriceGroup.BoundText = "LOC")
+            ContractLauncher.Click(rent, rent.cmdAdd)
+            Dim article As frmRentArticle = launcher.WaitForm(Of frmRentArticle)()
+            article.Invoke(Sub() article.GcmbArticle.BoundText = "SKI1")
+            ContractLauncher.Click(article, article.cmdOK)
+            ' The rental is listed, its price in the total.
+            WaitFor(Function() CStr(rent.Invoke(Function() rent.lblTotalPriceValue.Text)).StartsWith("20,00"))
+            ContractLauncher.Click(rent, rent.cmdOK)
+            launcher.WaitForEnd()
+        End Using
+        Dim rented As List(Of Object()) = RentalSite.Rows("GRental", "SELECT ClientCode, BadgeNumber, TicketCode, PackagePriceGroup, EstimatePrice FROM Rental")
+        Assert.Equal({"1200CD678|1200CD678|SKI|LOC|20"}, rented.Select(Function(r) String.Join("|", r.Select(Function(v) CStr(v).Trim()))).ToArray())
+
+        ' The counter gives the customer article 100001 for his rental (the rental terminal's part).
+        Dim shop As GDrariRia = New GRentGlobal().GRent
+        Assert.True(shop.SetArticleCode(New GBString(RentalSite.Company), New GBString("1200CD678"), New GBString("1200CD678"), New GBInteger(-1), New GBString("SKI"), New GBInteger(1), New GBString("100001"), True), shop.Error.ToString())
         Using New FrenchCulture()
             Dim launcher As New EntryLauncher("DrariRia")
             Dim main As frmMainRental = launcher.WaitForm(Of frmMainRental)()
-            ' The rental the sale screen made earlier on badge BADGE-9.
-            Dim rent As GDrariRia = New GRentGlobal().GRent
-            Assert.True(rent.AddArticle(New GBString(RentalSite.Company), New GBString("1200CD678"), New GBString("BADGE-9"), New GBInteger(1), New GBString("100001"), True), rent.Error.ToString())
-
             ContractLauncher.Click(main, main.cmdReturnWithoutBadge)
             Dim search As frmReturnWithoutBadge = launcher.WaitForm(Of frmReturnWithoutBadge)()
             search.Invoke(Sub() search.GmskCode.Text = "100001")
@@ -41,6 +71,14 @@ Public Class RentalLauncherTests
 
         Assert.Empty(RentalSite.Rows("GRental", "SELECT ArticleCode FROM Rental"))
         Dim histo As List(Of Object()) = RentalSite.Rows("GRental", "SELECT ArticleCode, BadgeNumber, State, RealPayed FROM RentalHisto")
-        Assert.Equal({"100001|BADGE-9|1|1"}, histo.Select(Function(r) String.Join("|", r.Select(Function(v) CStr(v).Trim()))).ToArray())
+        Assert.Equal({"100001|1200CD678|1|1"}, histo.Select(Function(r) String.Join("|", r.Select(Function(v) CStr(v).Trim()))).ToArray())
+    End Sub
+
+    Private Shared Sub WaitFor(ByVal Condition As Func(Of Boolean))
+        Dim limit As Date = Now.AddSeconds(30)
+        Do Until Condition()
+            If Now > limit Then Throw New TimeoutException()
+            Threading.Thread.Sleep(100)
+        Loop
     End Sub
 End Class
