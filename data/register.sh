@@ -38,3 +38,7 @@ sed -i "s|^path_db=.*|path_db=$here/specific/interfac|" "$here/specific/interfac
 word="$(dirname "$here")/stubs/Microsoft.Office.Interop.Word/bin/Debug/net48/Microsoft.Office.Interop.Word.dll"
 csharp -e "var k = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(@\"Software\Microsoft\Windows\CurrentVersion\App Paths\winword.exe\");
 k.SetValue(\"\", \"$word\"); k.Close();"
+# The control of sales' exchange drive (GBasic.ini [ControlSale] Drive, where GAdmin sends and receives
+# the cash desks' ZIP files): this machine's stand-in for it, this folder's Exchange/.
+mkdir -p "$here/Exchange"
+sed -i "s|^Drive=.*|Drive=$here/Exchange/|" "$here/INI/GBasic.ini"

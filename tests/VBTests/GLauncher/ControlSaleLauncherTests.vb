@@ -4,7 +4,7 @@ Imports GBasic
 
 ''' <summary>
 ''' The administration's clearing of the control of sales through the launcher (GLauncher.exe
-''' GAdmin reset|delete ...) on the data folder, with rows of cash desks 07 and 08 in the control
+''' GAdmin send|receive|reset|delete ...) on the data folder and its exchange drive, with rows of cash desks 07 and 08 in the control
 ''' table and the sale screen's control.
 ''' </summary>
 Public Class ControlSaleLauncherTests
@@ -60,6 +60,27 @@ Public Class ControlSaleLauncherTests
         launcher.WaitForEnd()
 
         Assert.Equal({"GADM-1", "GADM-2"}, Refs(Control.MDBCS, "CCashState"))
+    End Sub
+
+    <Fact>
+    Public Sub SendThenReceive_GoThroughTheShippedExchangeDrive()
+        Dim zip As String = Path.Combine(SuiteFolders.DataFolder, "Exchange", "1-07.ZIP")
+        ' Cash desk 07's shift, still open, as its sale screen keeps it.
+        Clear()
+        Assert.True(Sale.ExecuteQuery("INSERT INTO SCashStateControl (CompanyCode, InternalRef, UserCode, CashDeskCode, CashDeskModelCode, CreationDate, PositionNumber, AccountingDate, NumFirstTicket, NumLastTicket, Status, TurnOver) VALUES ('1', 'GADM-4', 'ADMIN', '07', 'M1', #03/05/2024#, 0, #03/05/2024#, 1, 9, 1, 120.5)"))
+        Try
+            Dim launcher As New EntryLauncher("GAdmin", "send", "07")
+            Assert.Equal("OK", MessageBoxes.Answer("OK"))
+            launcher.WaitForEnd()
+            Assert.True(File.Exists(zip))
+            Clear()
+            launcher = New EntryLauncher("GAdmin", "receive")
+            Assert.Equal("OK", MessageBoxes.Answer("OK"))
+            launcher.WaitForEnd()
+            Assert.Equal({"GADM-4"}, Refs(Control.MDBCS, "CCashState"))
+        Finally
+            File.Delete(zip)
+        End Try
     End Sub
 
     <Fact>
