@@ -42,3 +42,5 @@ k.SetValue(\"\", \"$word\"); k.Close();"
 # the cash desks' ZIP files): this machine's stand-in for it, this folder's Exchange/.
 mkdir -p "$here/Exchange"
 sed -i "s|^Drive=.*|Drive=$here/Exchange/|" "$here/INI/GBasic.ini"
+# The lines register.sh writes with this folder's path are this machine's: git keeps them out of its status.
+git -C "$here" update-index --skip-worktree INI/GBasic.ini specific/interfac/facvt.ini specific/interfac/regvt.ini 2>/dev/null || true
