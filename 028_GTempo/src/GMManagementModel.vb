@@ -455,8 +455,8 @@ Friend Class GMManagementModel
         myOK = True
 
         mySQL = "Update TicketTempo set "
-        mySQL = mySQL & " StartHour = " & TicketTempo.StartHour.DateTimeVBtoSQL(GGlobal.MDB.BaseType)
-        mySQL = mySQL & " ,EndHour = " & TicketTempo.EndHour.DateTimeVBtoSQL(GGlobal.MDB.BaseType)
+        mySQL = mySQL & " StartHour = " & TicketTempo.StartHour.TimeVBtoSQL(GGlobal.MDB.BaseType)
+        mySQL = mySQL & " ,EndHour = " & TicketTempo.EndHour.TimeVBtoSQL(GGlobal.MDB.BaseType)
         mySQL = mySQL & " ,Calculate = " & TicketTempo.Calculate
         mySQL = mySQL & " ,MaxMinutePerDay = " & TicketTempo.MaxMinutePerDay
         mySQL = mySQL & " ,MinMinutePerDay = " & TicketTempo.MinMinutePerDay
@@ -587,10 +587,10 @@ Friend Class GMManagementModel
         mySQL = mySQL & "," & Calendar_Type
         mySQL = mySQL & "," & Calendar_Code.VBtoSQL
         mySQL = mySQL & "," & period.VBtoSQL
-        ' Amounts go in as quoted text from the Double-to-String conversion, so the database has
-        ' to convert them back.
-        mySQL = mySQL & ",'" & Amount & "'"
-        mySQL = mySQL & ",'" & MinPayment & "'"
+        ' Amounts go in as quoted text written with a point whatever the user's culture, so the
+        ' database has to convert them back.
+        mySQL = mySQL & ",'" & New GBasic.GBDouble(Amount).VBtoSQL & "'"
+        mySQL = mySQL & ",'" & New GBasic.GBDouble(MinPayment).VBtoSQL & "'"
         mySQL = mySQL & ")"
 
 
@@ -631,8 +631,8 @@ Friend Class GMManagementModel
         mySQL = mySQL & "," & Calendar_Type
         mySQL = mySQL & "," & Calendar_Code.VBtoSQL
         mySQL = mySQL & "," & period.VBtoSQL
-        mySQL = mySQL & "," & hour_Renamed.DateTimeVBtoSQL(GGlobal.MDB.BaseType)
-        mySQL = mySQL & ",'" & Amount
+        mySQL = mySQL & "," & hour_Renamed.TimeVBtoSQL(GGlobal.MDB.BaseType)
+        mySQL = mySQL & ",'" & New GBasic.GBDouble(Amount).VBtoSQL
         mySQL = mySQL & "' )"
 
         AddNewQuarter = False
