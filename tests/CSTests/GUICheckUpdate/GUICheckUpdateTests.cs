@@ -128,6 +128,9 @@ namespace CSTests.GUICheckUpdateTests
             {
                 try
                 {
+                    // The program asks the server at once: wait until it answers (python takes a moment to start).
+                    for (DateTime limit = DateTime.Now.AddSeconds(20); DateTime.Now < limit; System.Threading.Thread.Sleep(100))
+                        try { using (new System.Net.Sockets.TcpClient("127.0.0.1", port)) break; } catch (System.Net.Sockets.SocketException) { }
                     var info = new ProcessStartInfo("mono", "\"" + Path.Combine(Bin, "GUICheckUpdate.exe") + "\" batch") { UseShellExecute = false };
                     info.EnvironmentVariables["MONO_IOMAP"] = "all";
                     info.EnvironmentVariables["MONO_REGISTRY_PATH"] = Path.Combine(folder, "registry");
@@ -143,7 +146,7 @@ namespace CSTests.GUICheckUpdateTests
                 }
                 finally
                 {
-                    server.Kill();
+                    if (!server.HasExited) server.Kill();
                 }
             }
             Assert.Equal("patch 18.0.2", File.ReadAllText(Path.Combine(folder, "sp", "Flexible-Patch-V18.0.2.exe")));
