@@ -94,19 +94,18 @@ Public Class TempoEntryTests
         Environment.SetEnvironmentVariable("COM8", terminal.Port.PortName)
         terminal.Track = "==00105000009" & Today.AddMonths(6).ToString("MMyy") & "0000" & "0000" & "1" & "0" & "000000"
         terminal.Track &= CInt(New GBGlobal().GB.CalcCWISO2(terminal.Track)).ToString("0000")
-        Dim culture As Globalization.CultureInfo = Globalization.CultureInfo.DefaultThreadCurrentCulture
         Try
-            Globalization.CultureInfo.DefaultThreadCurrentCulture = Globalization.CultureInfo.GetCultureInfo("fr-FR")
             LibraryLauncher.LocalPath = local
-            LibraryLauncher.WithMagneticCardSystem("CARDL",
-                Sub()
-                    LibraryLauncher.Start(Args)
-                    Work(ContractLauncher.WaitForm(Of GTempo.frmCard)())
-                    LibraryLauncher.WaitEnded()
-                End Sub)
+            Using New FrenchCulture()
+                LibraryLauncher.WithMagneticCardSystem("CARDL",
+                    Sub()
+                        LibraryLauncher.Start(Args)
+                        Work(ContractLauncher.WaitForm(Of GTempo.frmCard)())
+                        LibraryLauncher.WaitEnded()
+                    End Sub)
+            End Using
             Return terminal.Track
         Finally
-            Globalization.CultureInfo.DefaultThreadCurrentCulture = culture
             LibraryLauncher.LocalPath = Nothing
             Clean()
             SuiteFolders.Register()
