@@ -111,7 +111,7 @@ Friend Module CardEntries
         End If
         If Ok AndAlso GC.MPrivateCard.WriteCard(Serial) Then
             MsgBox(Args(1) & "=" & Value, MsgBoxStyle.Information, Main.Text)
-        Else
+        ElseIf GC.Error.message.Message <> "" Then
             GUI.GErrorMessage.Display(GC.Error)
         End If
     End Sub

@@ -78,6 +78,17 @@ Public Class TempoEntryTests
         Assert.Equal("005910", track.Substring(27, 6))
     End Sub
 
+    ''' <summary>Annuler in the Temposki window: no message box (there is no error), the launcher ends.</summary>
+    <Fact>
+    Public Sub Cancel_ShowsNoMessageBox_AndTheLauncherEnds()
+        Clean()
+        InReader({"Card", "credit"},
+            Sub(window)
+                ContractLauncher.Click(window, window.cmdCancel)
+                Assert.Throws(Of TimeoutException)(Function() MessageBoxes.Answer("OK", 5000))
+            End Sub)
+    End Sub
+
     ''' <summary>The launcher on Args (in French, as the desk runs it) with a card of the lot in the reader; Work works its Temposki window. Gives the card's data written back.</summary>
     Private Function InReader(ByVal Args() As String, ByVal Work As Action(Of GTempo.frmCard)) As String
         Dim local As String = Path.Combine(Path.GetTempPath(), "TempoEntry-" & Guid.NewGuid().ToString("N"))
