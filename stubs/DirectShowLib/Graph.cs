@@ -258,6 +258,9 @@ namespace DirectShowLib
             {
                 var picture = Picture;
                 if (picture != null) e.Graphics.DrawImage(picture, ClientRectangle);
+                // Mono copies its back buffer to the window before the buffer's Graphics is flushed, and
+                // libgdiplus holds back a frame drawn at its own size until then: flushed here, it is shown.
+                e.Graphics.Flush();
             }
         }
 

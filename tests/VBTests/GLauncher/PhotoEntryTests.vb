@@ -36,6 +36,8 @@ Public Class PhotoEntryTests
             Dim dlg As GPicture.frmPhotoClient = ContractLauncher.WaitForm(Of GPicture.frmPhotoClient)()
             ContractLauncher.Click(dlg, dlg.cmdCapture)
             ContractLauncher.WaitFor(Function() dlg.cmdOK.Enabled)
+            ' The live picture shows on screen, in its frame, what the photo took (the camera's frame).
+            ContractLauncher.WaitFor(Function() Shows(dlg.fraCapture, CType(dlg.picDisplay.Image, Drawing.Bitmap)))
             ContractLauncher.Click(dlg, dlg.cmdOK)
             Assert.Equal(photo, MessageBoxes.Answer("OK").Replace("\", "/"))
             LibraryLauncher.WaitEnded()
@@ -45,4 +47,14 @@ Public Class PhotoEntryTests
             StateData.Execute("GGClient", "DELETE FROM Client WHERE CompanyCode='1' AND Code='GLP1'")
         End Try
     End Sub
+
+    ''' <summary>True when the screen shows Photo in Frame (two points down its middle).</summary>
+    Private Shared Function Shows(ByVal Frame As Control, ByVal Photo As Drawing.Bitmap) As Boolean
+        Using screen As New Drawing.Bitmap(Frame.Width, Frame.Height)
+            Using g As Drawing.Graphics = Drawing.Graphics.FromImage(screen)
+                g.CopyFromScreen(Frame.PointToScreen(Drawing.Point.Empty), Drawing.Point.Empty, Frame.Size)
+            End Using
+            Return {60, 180}.All(Function(y) screen.GetPixel(Frame.Width \ 2, y) = Photo.GetPixel(Frame.Width \ 2, y))
+        End Using
+    End Function
 End Class
