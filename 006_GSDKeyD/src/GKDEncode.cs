@@ -5,6 +5,7 @@ using GDevice;
 using GKDLibCS;
 using GKDLibCS.Coding.Loyalty;
 using GKDLibCS.Coding.Privilege;
+using GKDLibCS.Coding.Rental;
 using GSDControl;
 using Microsoft.VisualBasic;
 using Microsoft.VisualBasic.CompilerServices;
@@ -439,14 +440,71 @@ public class GKDEncode
     }
     #endregion
 
-    #region Rentaldata - currently not implemented!
+    #region Rentaldata
+    /// <summary>
+    /// Reads the card's number and the rental layer of the request's company: its customer into
+    /// ClientCode and its divisions into RRentals (none when the card holds no rental); the status
+    /// is then Ok.
+    /// </summary>
     public static bool ReadRental(BLLDevice bll, GRequest request, bool bExternal)
     {
+        try
+        {
+            Directory kcdir = bll.ReadDirectory(BLLDevice.MakeReadingUnit(bExternal));
+            request.SerialNumber.Value = kcdir.Descriptor.ToString();
+            DirectoryEntry? rentalEnt = kcdir.FindEntry(CodeRental.Component, GetSDCompanyId(request.CompanyCode.Value));
+            if (rentalEnt is not null)
+            {
+                List<bm_division> divisions = CodeRental.DecodeLayer(bll.ReadLayer(new RFDataCarrier(kcdir), rentalEnt), out string clientCode);
+                request.ClientCode.Value = clientCode;
+                foreach (bm_division division in divisions)
+                {
+                    bool isTicket = division.State == DIVISION_STATE.STICKS;
+                    request.RRentals.Add(new GRRental { Division = division.nDivision, DivisionState = (int)division.State, TicketCode = isTicket ? division.Code : "", ArticleCode = isTicket ? "" : division.Code, Stick = division.bStick });
+                }
+            }
+        }
+        catch (Exception ex)
+        {
+            DevStatusAndInfo.UpdateRequestWithException(request, ex);
+            return false;
+        }
+        request.Status = GDeclaration.ERequestStatus.Ok;
         return true;
     }
     #endregion
+    /// <summary>
+    /// Writes the request's customer and rentals (RRentals) on the card as the rental layer of the
+    /// request's company, in place of the one it had, and gives the request the card's number.
+    /// </summary>
     public static bool RentalCode(BLLDevice bll, GRequest iRequest, bool iExternalAntenna)
     {
+        int nCompID = GetSDCompanyId(iRequest.CompanyCode.Value);
+        if (nCompID <= 0)
+        {
+            iRequest.Status = GDeclaration.ERequestStatus.UnknownClient;
+            return false;
+        }
+        try
+        {
+            Directory kcdir = bll.ReadDirectory(BLLDevice.MakeReadingUnit(iExternalAntenna));
+            iRequest.SerialNumber.Value = kcdir.Descriptor.ToString();
+            RFDataCarrier dc = new(kcdir);
+            dc.FindLayer(CodeRental.Component, nCompID)?.ChangeLayerAction(LayerActionEnum.laeDelete);
+            List<bm_division> divisions = new();
+            foreach (GRRental rental in iRequest.RRentals)
+            {
+                bool isTicket = rental.DivisionState == (int)DIVISION_STATE.STICKS;
+                divisions.Add(new bm_division { nDivision = (byte)rental.Division, State = (DIVISION_STATE)rental.DivisionState, Code = isTicket ? rental.TicketCode : rental.ArticleCode, bStick = rental.Stick });
+            }
+            CodeRental.MakeNewLayer(dc, nCompID, iRequest.ClientCode.Value, divisions);
+            bll.UpdateDataCarrier(dc);
+        }
+        catch (Exception ex)
+        {
+            DevStatusAndInfo.UpdateRequestWithException(iRequest, ex);
+            return false;
+        }
         return true;
     }
 

@@ -98,4 +98,59 @@ namespace GKDLibCS.Coding.Rental
         STICKS = DS_STATE_OWN,
         SCARCITY = DS_STATE_RETURNED_ITEM
     }
+
+    /// <summary>A division of the rental layer: its number, state, ticket or article code and stick.</summary>
+    public struct bm_division
+    {
+        public byte nDivision;
+        public DIVISION_STATE State;
+        public string Code;
+        public bool bStick;
+    }
+
+    /// <summary>
+    /// The rental layer (component 28) of a company: the customer's code (its length, then its
+    /// Latin-1 characters), then each division: its number, state, stick (1 byte each) and code
+    /// (its length, then its characters).
+    /// </summary>
+    public static class CodeRental
+    {
+        public const int Component = 28;
+
+        public static System.Collections.Generic.List<bm_division> DecodeLayer(RFLayer layer, out string clientCode)
+        {
+            byte[] d = layer.Data;
+            if (d == null || d.Length < 1 || d.Length < 1 + d[0])
+                throw new FormatException("Layer " + layer.LayerNumber + ": no rental customer");
+            clientCode = KDLink.Latin1.GetString(d, 1, d[0]);
+            var divisions = new System.Collections.Generic.List<bm_division>();
+            for (int i = 1 + d[0]; i + 4 <= d.Length && i + 4 + d[i + 3] <= d.Length; i += 4 + d[i + 3])
+                divisions.Add(new bm_division { nDivision = d[i], State = (DIVISION_STATE)d[i + 1], bStick = d[i + 2] != 0, Code = KDLink.Latin1.GetString(d, i + 4, d[i + 3]) });
+            return divisions;
+        }
+
+        /// <summary>A new rental layer of the company on the card, for the customer and the divisions, valid without end.</summary>
+        public static RFLayer MakeNewLayer(RFDataCarrier dataCarrier, int companyId, string clientCode, System.Collections.Generic.IEnumerable<bm_division> divisions)
+        {
+            var d = new System.Collections.Generic.List<byte>();
+            AddText(d, clientCode);
+            foreach (bm_division division in divisions)
+            {
+                d.Add(division.nDivision);
+                d.Add((byte)division.State);
+                d.Add((byte)(division.bStick ? 1 : 0));
+                AddText(d, division.Code);
+            }
+            return dataCarrier.NewLayer(Component, companyId, DateTime.MaxValue.Date, d.ToArray(), false);
+        }
+
+        private static void AddText(System.Collections.Generic.List<byte> data, string text)
+        {
+            byte[] t = KDLink.Latin1.GetBytes(text ?? "");
+            if (t.Length > 255)
+                Array.Resize(ref t, 255);
+            data.Add((byte)t.Length);
+            data.AddRange(t);
+        }
+    }
 }
