@@ -18,9 +18,10 @@ Friend Module GGlobal
     Public defaultEndDate As GBasic.GBDate
     Public defaultStartDate As GBasic.GBDate
 
-    ' Declaration Sleep for Win API
-    Public Declare Sub Sleep Lib "kernel32" Alias "Sleep" ( _
-      ByVal dwMilliseconds As Integer)
+    ' Sleep as the Win API's, on any system
+    Public Sub Sleep(ByVal dwMilliseconds As Integer)
+        Threading.Thread.Sleep(dwMilliseconds)
+    End Sub
 
     ''' <summary>
     ''' Background colours for estimate, real, difference and article values. They are defined once

@@ -127,7 +127,7 @@ Imports Microsoft.VisualBasic.Compatibility
         query = query & "," & Rental.InternalRef.VBtoSQL
         query = query & "," & Rental.ClientCode.VBtoSQL
         query = query & "," & Rental.BadgeNumber.VBtoSQL
-        query = query & "," & Rental.DivisionBadgeNumber.VBtoSQL
+        query = query & "," & If(Rental.DivisionBadgeNumber.Value = 0, "NULL", Rental.DivisionBadgeNumber.VBtoSQL)
         query = query & "," & Rental.TicketCode.VBtoSQL
         query = query & "," & Rental.TicketMinunit.VBtoSQL
         query = query & "," & Rental.articleCode.VBtoSQL
@@ -193,7 +193,7 @@ Imports Microsoft.VisualBasic.Compatibility
         ' CompanyCode, InternalRef and InsertDate are not changed. The first two identify the row.
         query = "UPDATE Rental SET ClientCode=" & Rental.ClientCode.VBtoSQL
         query = query & ", BadgeNumber=" & Rental.BadgeNumber.VBtoSQL
-        query = query & ", DivisionBadgeNumber=" & Rental.DivisionBadgeNumber.VBtoSQL
+        query = query & ", DivisionBadgeNumber=" & If(Rental.DivisionBadgeNumber.Value = 0, "NULL", Rental.DivisionBadgeNumber.VBtoSQL)
         query = query & ", TicketCode=" & Rental.TicketCode.VBtoSQL
         query = query & ", TicketMinUnit=" & Rental.TicketMinunit.VBtoSQL
         query = query & ", ArticleCode=" & Rental.articleCode.VBtoSQL

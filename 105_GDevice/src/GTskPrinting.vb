@@ -85,7 +85,7 @@ Public Class GTskPrinting
             Request.Status = ERequestStatus.UnknownDevice
             Request.StatusText = dev.Error.message.Message
         Else
-            Request.Status = ERequestStatus.InProcess
+            Request.Status = ERequestStatus.WaitResult
             Request.UpdateInProcess()
             Try
                 Request.Status = Execute(printer.PrinterDriver, Request)

@@ -31,6 +31,7 @@ namespace C1.Win.C1TrueDBGrid
 		private int _position = -1;
 		private int _col;
 		private bool _syncing;
+		private bool _binding;
 		private int _pushedCol = -1;
 		private bool _rowDirty;
 		private int _pendingCol = -1;
@@ -196,7 +197,10 @@ namespace C1.Win.C1TrueDBGrid
 		/// <summary>Binds the grid to a source; with holdFields false the columns are made anew from its fields.</summary>
 		public void SetDataBinding(object dataSource, string dataMember, bool holdFields)
 		{
-			Bind(dataSource, dataMember, holdFields);
+			// The first row a new binding makes current is no row change: the caller may still be filling the rows.
+			_binding = true;
+			try { Bind(dataSource, dataMember, holdFields); }
+			finally { _binding = false; }
 		}
 
 		/// <summary>Reads the data source again: its fields, its rows and their values.</summary>
@@ -289,7 +293,7 @@ namespace C1.Win.C1TrueDBGrid
 			StretchLastColumn();
 			_view.Invalidate();
 			_footer.Invalidate();
-			if (old != _position) RaiseRowColChange(old, _col);
+			if (old != _position && !_binding) RaiseRowColChange(old, _col);
 		}
 
 		internal object GetRaw(int row, C1DataColumn column)
