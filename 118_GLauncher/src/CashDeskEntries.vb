@@ -77,12 +77,14 @@ Friend Module CashDeskEntries
 
     ''' <summary>
     ''' DrariRia: the sale screen's rental window (new and additional rental, return, return without
-    ''' badge, deposits); the sale screen then writes the new rentals and settles the rentals
-    ''' returned to stock (ReturnArticle).
+    ''' badge, deposits), the badge read and coded on the keycard print support of the customers'
+    ''' card system by this machine's printing task; the sale screen then codes the new rentals on
+    ''' the badge and writes them, and settles the rentals returned to stock (ReturnArticle).
     ''' </summary>
     Friend Sub Rental()
+        GBasicCS.HandleException.ActivateExceptionHandler()
         Dim Rent As DrariRia.GDrariRia = New DrariRia.GRentGlobal().GRent
-        If Not Rent.Init(Company.Code, False) Then
+        If Not Rent.Init(Company.Code, False) OrElse Not GGCardSystem.GGCardSystemGlobal.GGCS.Init() Then
             GUI.GErrorMessage.Display(GBasicGlobal.GB.Error)
             Exit Sub
         End If
@@ -90,13 +92,24 @@ Friend Module CashDeskEntries
         Rent.BadgeRentals = New DrariRia.GCollectionGRental
         Rent.ReturnRentals = New DrariRia.GCollectionGRental
         Rent.ExchangeRentals = New DrariRia.GCollectionGRental
+        Dim CardSystem As New GGCardSystem.GCardSystem
+        CardSystem.Find(Company.Code, GGCLient.GGCLientGlobal.GGC.CConfig.CardSystemCode.Value)
+        Dim Badge As GData.GPrintSupport = GData.GPrintSupport.FindValidPrintSupport(Company.Code.Value, CardSystem.ViewSupportCode.Value, GDevice.GDeclaration.SupportTypeEnum.KeycardReaderWriter)
+        Rent.SetCodeDecodeParameter(Badge)
+        If Badge IsNot Nothing AndAlso Not GTskPrinting.StartTskPrinting() Then GUI.GErrorMessage.Display(GDeviceGlobal.GDev.Error)
         Dim Sale As New frmMain With {.Text = "DrariRia"}
         AddHandler Sale.Shown, Sub()
                                    Rent.ShowMainRental(Sale, AddressOf StandardReqPriceGroup, AddressOf PriceGroupOfContractCustomer, AddressOf FindTicketShortcutKey)
+                                   ' A new rental of the window, once sold, is coded on the customer's badge with the badge's other rentals; at a site with no badge coder, the badge takes the customer's code.
+                                   Dim NewRentals As List(Of DrariRia.GRental) = Rent.BadgeRentals.Cast(Of DrariRia.GRental)().Where(Function(r) Not r.IsOnBadge AndAlso r.InternalRef.Value = 0).ToList()
+                                   Dim Request As New GRequest
+                                   If Badge IsNot Nothing AndAlso NewRentals.Count > 0 AndAlso Not (Rent.CodeRental(True, Rent.BadgeRentals, Request) AndAlso Request.Status = ERequestStatus.Ok) Then
+                                       GUI.GErrorMessage.Display(GDeviceGlobal.GDev.Error, True, GRequest.GetStatus(Request.Status))
+                                       NewRentals.Clear()
+                                   End If
                                    For Each Returned As DrariRia.GRental In Rent.BadgeRentals
-                                       ' A new rental of the window, once sold, goes on the customer's badge: with no badge coder here, the badge takes the customer's code.
-                                       If Not Returned.IsOnBadge AndAlso Returned.InternalRef.Value = 0 Then
-                                           Returned.BadgeNumber.Value = Returned.ClientCode.Value
+                                       If NewRentals.Contains(Returned) Then
+                                           If Badge Is Nothing Then Returned.BadgeNumber.Value = Returned.ClientCode.Value
                                            If Not Returned.AddNew(True) Then GUI.GErrorMessage.Display(Rent.Error)
                                        End If
                                        If Returned.State = DrariRia.GDeclaration.ERentState.ERSStock AndAlso Not Returned.ReturnArticle(Rent.returnWithPayment, True) Then GUI.GErrorMessage.Display(Rent.Error)

@@ -1,3 +1,4 @@
+Imports System.IO
 Imports GBasic
 Imports DrariRia
 
@@ -15,6 +16,7 @@ Public Class RentalLauncherTests
     Public Sub New()
         Site.AddArticle("100001", "SKI", "160")
         Site.AddClient("1200CD678", "MARTIN")
+        RentalSite.Run("GGClient", "UPDATE Client SET UpdateDate = ? WHERE CompanyCode = ? AND Code = ?", Now, RentalSite.Company, "1200CD678")
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -23,7 +25,6 @@ Public Class RentalLauncherTests
 
     <Fact>
     Public Sub NewRental_ThenReturnWithoutBadge_ArchivesItPaid()
-        RentalSite.Run("GGClient", "UPDATE Client SET UpdateDate = ? WHERE CompanyCode = ? AND Code = ?", Now, RentalSite.Company, "1200CD678")
         Using New FrenchCulture()
             ' The launcher is a new sale screen: no customer chosen yet.
             GGCLient.GGCLientGlobal.GGC.Client = Nothing
@@ -72,6 +73,90 @@ Public Class RentalLauncherTests
         Assert.Empty(RentalSite.Rows("GRental", "SELECT ArticleCode FROM Rental"))
         Dim histo As List(Of Object()) = RentalSite.Rows("GRental", "SELECT ArticleCode, BadgeNumber, State, RealPayed FROM RentalHisto")
         Assert.Equal({"100001|1200CD678|1|1"}, histo.Select(Function(r) String.Join("|", r.Select(Function(v) CStr(v).Trim()))).ToArray())
+    End Sub
+
+    ''' <summary>
+    ''' At a site with a badge coder (a GSD 370 TX, printer 1 of the machine, the keycard print
+    ''' support BADGE of the customers' card system): the new rental is coded on the customer's
+    ''' badge, the additional rental reads it back, and the return reads the badge and archives it.
+    ''' </summary>
+    <Fact>
+    Public Sub NewRental_CodedOnTheBadge_IsReadBackByAdditionalRentalAndReturn()
+        Dim system As List(Of Object()) = RentalSite.Rows("GGCardSystem", "SELECT ViewSupportCode FROM CardSystem WHERE CompanyCode = ? AND Code = 2", RentalSite.Company)
+        If system.Count = 0 Then RentalSite.Run("GGCardSystem", "INSERT INTO CardSystem (CompanyCode, Code, Label) VALUES (?, 2, 'Badges')", RentalSite.Company)
+        RentalSite.Run("GGCardSystem", "UPDATE CardSystem SET ViewSupportCode = 'BADGE' WHERE CompanyCode = ? AND Code = 2", RentalSite.Company)
+        RentalSite.Run("GGClient", "UPDATE ClientConfig SET CardSystemCode = 2 WHERE CompanyCode = ?", RentalSite.Company)
+        RentalSite.Run("GData", "INSERT INTO Support (CompanyCode, Code, Label) VALUES (?, 'BADGE', 'Badge')", RentalSite.Company)
+        RentalSite.Run("GData", "INSERT INTO PrintSupport (CompanyCode, Support_Code, SupportType, PrinterCode, PrinterSource) VALUES (?, 'BADGE', 2, '1', '10')", RentalSite.Company)
+        File.WriteAllLines(Path.Combine(Site.Folder, "LocalIni", "GDevice.ini"), {"[Device]", "NumberOfPrinter=1", "[Printer1]", "Type=8", "Name=Badges", "Param=COM21,", "TimeOut=20"})
+        File.Copy(Path.Combine(SuiteFolders.DataFolder, "MODELLOCALINI", "GSD360.ini"), Path.Combine(Site.Folder, "LocalIni", "GSD360.ini"))
+        Dim coder As New KeycardCoder()
+        Environment.SetEnvironmentVariable("COM21", coder.Port.PortName)
+        Try
+            Assert.True(GBasicGlobal.GB.Init(True), GBasicGlobal.GB.Error.ToString())
+            GDevice.GDeviceGlobal.GDev.LoadConfig()
+            ' The rental library reads the company's customer settings once a process.
+            GGCLient.GGCLientGlobal.GGC.CConfig.Find(New GBString(RentalSite.Company))
+            Using New FrenchCulture()
+                GGCLient.GGCLientGlobal.GGC.Client = Nothing
+                Dim launcher As New EntryLauncher("DrariRia")
+                Dim main As frmMainRental = launcher.WaitForm(Of frmMainRental)()
+                ContractLauncher.Click(main, main.cmdRental)
+                Dim choice As Form = Nothing
+                WaitFor(Function()
+                            choice = Application.OpenForms.Cast(Of Form)().ToList().FirstOrDefault(Function(f) f.Controls.ContainsKey("lstItems") AndAlso FormHost.Shown(f))
+                            Return choice IsNot Nothing
+                        End Function)
+                Dim customers As ListBox = CType(choice.Controls("lstItems"), ListBox)
+                choice.Invoke(Sub() customers.SelectedIndex = customers.FindString("1200CD678"))
+                ContractLauncher.Click(choice, CType(choice.Controls("cmdOK"), Button))
+                Dim rent As frmRental = launcher.WaitForm(Of frmRental)()
+                rent.Invoke(Sub() rent.GcmbPriceGroup.BoundText = "LOC")
+                ContractLauncher.Click(rent, rent.cmdAdd)
+                Dim article As frmRentArticle = launcher.WaitForm(Of frmRentArticle)()
+                article.Invoke(Sub() article.GcmbArticle.BoundText = "SKI1")
+                ContractLauncher.Click(article, article.cmdOK)
+                WaitFor(Function() CStr(rent.Invoke(Function() rent.lblTotalPriceValue.Text)).StartsWith("20,00"))
+                ContractLauncher.Click(rent, rent.cmdOK)
+                launcher.WaitForEnd()
+                Dim rented As List(Of Object()) = RentalSite.Rows("GRental", "SELECT BadgeNumber, TicketCode FROM Rental")
+                Assert.Equal({KeycardCoder.Chip & "-" & KeycardCoder.Uid & "|SKI"}, rented.Select(Function(r) String.Join("|", r.Select(Function(v) CStr(v).Trim()))).ToArray())
+
+                ' The badge on the reader: the additional rental lists what it holds.
+                GGCLient.GGCLientGlobal.GGC.Client = Nothing
+                launcher = New EntryLauncher("DrariRia")
+                main = launcher.WaitForm(Of frmMainRental)()
+                ContractLauncher.Click(main, main.cmdAdditionnal)
+                MessageBoxes.Answer("Yes")
+                rent = launcher.WaitForm(Of frmRental)()
+                Assert.Equal("SKI1", rent.Invoke(Function() rent.TDBGrid.Columns(0).CellText(0)))
+                ContractLauncher.Click(rent, rent.cmdCancel)
+                launcher.WaitForEnd()
+
+                GGCLient.GGCLientGlobal.GGC.Client = Nothing
+                launcher = New EntryLauncher("DrariRia")
+                main = launcher.WaitForm(Of frmMainRental)()
+                ContractLauncher.Click(main, main.cmdReturn)
+                MessageBoxes.Answer("Yes")
+                Dim back As frmReturn = launcher.WaitForm(Of frmReturn)()
+                ContractLauncher.Click(back, back.cmdReturnAll)
+                ContractLauncher.Click(back, back.cmdOK)
+                launcher.WaitForEnd()
+            End Using
+            Assert.Empty(RentalSite.Rows("GRental", "SELECT TicketCode FROM Rental"))
+            Assert.Equal({KeycardCoder.Chip & "-" & KeycardCoder.Uid & "|SKI"}, RentalSite.Rows("GRental", "SELECT BadgeNumber, TicketCode FROM RentalHisto").Select(Function(r) String.Join("|", r.Select(Function(v) CStr(v).Trim()))).ToArray())
+        Finally
+            GDevice.GTskPrinting.StopTskPrinting(True)
+            coder.Dispose()
+            RentalSite.Run("GData", "DELETE FROM PrintSupport WHERE CompanyCode = ? AND Support_Code = 'BADGE'", RentalSite.Company)
+            RentalSite.Run("GData", "DELETE FROM Support WHERE CompanyCode = ? AND Code = 'BADGE'", RentalSite.Company)
+            RentalSite.Run("GGClient", "UPDATE ClientConfig SET CardSystemCode = NULL WHERE CompanyCode = ?", RentalSite.Company)
+            If system.Count = 0 Then
+                RentalSite.Run("GGCardSystem", "DELETE FROM CardSystem WHERE CompanyCode = ? AND Code = 2", RentalSite.Company)
+            Else
+                RentalSite.Run("GGCardSystem", "UPDATE CardSystem SET ViewSupportCode = ? WHERE CompanyCode = ? AND Code = 2", system(0)(0), RentalSite.Company)
+            End If
+        End Try
     End Sub
 
     Private Shared Sub WaitFor(ByVal Condition As Func(Of Boolean))
