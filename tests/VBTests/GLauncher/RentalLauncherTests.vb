@@ -26,30 +26,7 @@ Public Class RentalLauncherTests
     <Fact>
     Public Sub NewRental_ThenReturnWithoutBadge_ArchivesItPaid()
         Using New FrenchCulture()
-            ' The launcher is a new sale screen: no customer chosen yet.
-            GGCLient.GGCLientGlobal.GGC.Client = Nothing
-            Dim launcher As New EntryLauncher("DrariRia")
-            Dim main As frmMainRental = launcher.WaitForm(Of frmMainRental)()
-            ContractLauncher.Click(main, main.cmdRental)
-            ' The customers' list (GWGC.ShowClient).
-            Dim choice As Form = Nothing
-            WaitFor(Function()
-                        choice = Application.OpenForms.Cast(Of Form)().ToList().FirstOrDefault(Function(f) f.Controls.ContainsKey("lstItems") AndAlso FormHost.Shown(f))
-                        Return choice IsNot Nothing
-                    End Function)
-            Dim customers As ListBox = CType(choice.Controls("lstItems"), ListBox)
-            choice.Invoke(Sub() customers.SelectedIndex = customers.FindString("1200CD678"))
-            ContractLauncher.Click(choice, CType(choice.Controls("cmdOK"), Button))
-            Dim rent As frmRental = launcher.WaitForm(Of frmRental)()
-            rent.Invoke(Sub() rent.GcmbPriceGroup.BoundText = "LOC")
-            ContractLauncher.Click(rent, rent.cmdAdd)
-            Dim article As frmRentArticle = launcher.WaitForm(Of frmRentArticle)()
-            article.Invoke(Sub() article.GcmbArticle.BoundText = "SKI1")
-            ContractLauncher.Click(article, article.cmdOK)
-            ' The rental is listed, its price in the total.
-            WaitFor(Function() CStr(rent.Invoke(Function() rent.lblTotalPriceValue.Text)).StartsWith("20,00"))
-            ContractLauncher.Click(rent, rent.cmdOK)
-            launcher.WaitForEnd()
+            RentSkis()
         End Using
         Dim rented As List(Of Object()) = RentalSite.Rows("GRental", "SELECT ClientCode, BadgeNumber, TicketCode, PackagePriceGroup, EstimatePrice FROM Rental")
         Assert.Equal({"1200CD678|1200CD678|SKI|LOC|20"}, rented.Select(Function(r) String.Join("|", r.Select(Function(v) CStr(v).Trim()))).ToArray())
@@ -64,15 +41,26 @@ Public Class RentalLauncherTests
             Dim search As frmReturnWithoutBadge = launcher.WaitForm(Of frmReturnWithoutBadge)()
             search.Invoke(Sub() search.GmskCode.Text = "100001")
             ContractLauncher.Click(search, search.cmdOK)
-            Dim back As frmReturn = launcher.WaitForm(Of frmReturn)()
-            ContractLauncher.Click(back, back.cmdReturnAll)
-            ContractLauncher.Click(back, back.cmdOK)
-            launcher.WaitForEnd()
+            ReturnAll(launcher)
         End Using
 
         Assert.Empty(RentalSite.Rows("GRental", "SELECT ArticleCode FROM Rental"))
         Dim histo As List(Of Object()) = RentalSite.Rows("GRental", "SELECT ArticleCode, BadgeNumber, State, RealPayed FROM RentalHisto")
         Assert.Equal({"100001|1200CD678|1|1"}, histo.Select(Function(r) String.Join("|", r.Select(Function(v) CStr(v).Trim()))).ToArray())
+
+        ' No badge coder here: Retour, which reads the badge, tells the error, and the launcher ends with its window.
+        Using New FrenchCulture()
+            GGCLient.GGCLientGlobal.GGC.Client = Nothing
+            Dim launcher As New EntryLauncher("DrariRia")
+            Dim main As frmMainRental = launcher.WaitForm(Of frmMainRental)()
+            ' Clicked through the X server, as a user clicks: Mono drops an exception of a click made in code.
+            Dim at As Drawing.Point = CType(main.Invoke(Function() main.cmdReturn.PointToScreen(New Drawing.Point(main.cmdReturn.Width \ 2, main.cmdReturn.Height \ 2))), Drawing.Point)
+            Process.Start("xdotool", "mousemove " & at.X & " " & at.Y & " click 1").WaitForExit()
+            MessageBoxes.Answer("Yes")
+            Assert.NotEqual("", MessageBoxes.Answer("OK"))
+            main.Invoke(Sub() main.Close())
+            launcher.WaitForEnd()
+        End Using
     End Sub
 
     ''' <summary>
@@ -83,7 +71,7 @@ Public Class RentalLauncherTests
     <Fact>
     Public Sub NewRental_CodedOnTheBadge_IsReadBackByAdditionalRentalAndReturn()
         Dim system As List(Of Object()) = RentalSite.Rows("GGCardSystem", "SELECT ViewSupportCode FROM CardSystem WHERE CompanyCode = ? AND Code = 2", RentalSite.Company)
-        If system.Count = 0 Then RentalSite.Run("GGCardSystem", "INSERT INTO CardSystem (CompanyCode, Code, Label) VALUES (?, 2, 'Badges')", RentalSite.Company)
+        If system.Count = 0 Then RentalSite.Run("GGCardSystem", "INSERT INTO CardSystem (CompanyCode, Code, Label, DefaultCardType, WriteClientId) VALUES (?, 2, 'Cartes à clé', 4, 0)", RentalSite.Company)
         RentalSite.Run("GGCardSystem", "UPDATE CardSystem SET ViewSupportCode = 'BADGE' WHERE CompanyCode = ? AND Code = 2", RentalSite.Company)
         RentalSite.Run("GGClient", "UPDATE ClientConfig SET CardSystemCode = 2 WHERE CompanyCode = ?", RentalSite.Company)
         RentalSite.Run("GData", "INSERT INTO Support (CompanyCode, Code, Label) VALUES (?, 'BADGE', 'Badge')", RentalSite.Company)
@@ -98,50 +86,19 @@ Public Class RentalLauncherTests
             ' The rental library reads the company's customer settings once a process.
             GGCLient.GGCLientGlobal.GGC.CConfig.Find(New GBString(RentalSite.Company))
             Using New FrenchCulture()
-                GGCLient.GGCLientGlobal.GGC.Client = Nothing
-                Dim launcher As New EntryLauncher("DrariRia")
-                Dim main As frmMainRental = launcher.WaitForm(Of frmMainRental)()
-                ContractLauncher.Click(main, main.cmdRental)
-                Dim choice As Form = Nothing
-                WaitFor(Function()
-                            choice = Application.OpenForms.Cast(Of Form)().ToList().FirstOrDefault(Function(f) f.Controls.ContainsKey("lstItems") AndAlso FormHost.Shown(f))
-                            Return choice IsNot Nothing
-                        End Function)
-                Dim customers As ListBox = CType(choice.Controls("lstItems"), ListBox)
-                choice.Invoke(Sub() customers.SelectedIndex = customers.FindString("1200CD678"))
-                ContractLauncher.Click(choice, CType(choice.Controls("cmdOK"), Button))
-                Dim rent As frmRental = launcher.WaitForm(Of frmRental)()
-                rent.Invoke(Sub() rent.GcmbPriceGroup.BoundText = "LOC")
-                ContractLauncher.Click(rent, rent.cmdAdd)
-                Dim article As frmRentArticle = launcher.WaitForm(Of frmRentArticle)()
-                article.Invoke(Sub() article.GcmbArticle.BoundText = "SKI1")
-                ContractLauncher.Click(article, article.cmdOK)
-                WaitFor(Function() CStr(rent.Invoke(Function() rent.lblTotalPriceValue.Text)).StartsWith("20,00"))
-                ContractLauncher.Click(rent, rent.cmdOK)
-                launcher.WaitForEnd()
+                RentSkis()
                 Dim rented As List(Of Object()) = RentalSite.Rows("GRental", "SELECT BadgeNumber, TicketCode FROM Rental")
                 Assert.Equal({KeycardCoder.Chip & "-" & KeycardCoder.Uid & "|SKI"}, rented.Select(Function(r) String.Join("|", r.Select(Function(v) CStr(v).Trim()))).ToArray())
 
                 ' The badge on the reader: the additional rental lists what it holds.
-                GGCLient.GGCLientGlobal.GGC.Client = Nothing
-                launcher = New EntryLauncher("DrariRia")
-                main = launcher.WaitForm(Of frmMainRental)()
-                ContractLauncher.Click(main, main.cmdAdditionnal)
-                MessageBoxes.Answer("Yes")
-                rent = launcher.WaitForm(Of frmRental)()
+                Dim launcher As EntryLauncher = OnBadge(Function(main) main.cmdAdditionnal)
+                Dim rent As frmRental = launcher.WaitForm(Of frmRental)()
                 Assert.Equal("SKI1", rent.Invoke(Function() rent.TDBGrid.Columns(0).CellText(0)))
                 ContractLauncher.Click(rent, rent.cmdCancel)
                 launcher.WaitForEnd()
 
-                GGCLient.GGCLientGlobal.GGC.Client = Nothing
-                launcher = New EntryLauncher("DrariRia")
-                main = launcher.WaitForm(Of frmMainRental)()
-                ContractLauncher.Click(main, main.cmdReturn)
-                MessageBoxes.Answer("Yes")
-                Dim back As frmReturn = launcher.WaitForm(Of frmReturn)()
-                ContractLauncher.Click(back, back.cmdReturnAll)
-                ContractLauncher.Click(back, back.cmdOK)
-                launcher.WaitForEnd()
+                launcher = OnBadge(Function(main) main.cmdReturn)
+                ReturnAll(launcher)
             End Using
             Assert.Empty(RentalSite.Rows("GRental", "SELECT TicketCode FROM Rental"))
             Assert.Equal({KeycardCoder.Chip & "-" & KeycardCoder.Uid & "|SKI"}, RentalSite.Rows("GRental", "SELECT BadgeNumber, TicketCode FROM RentalHisto").Select(Function(r) String.Join("|", r.Select(Function(v) CStr(v).Trim()))).ToArray())
@@ -157,6 +114,51 @@ Public Class RentalLauncherTests
                 RentalSite.Run("GGCardSystem", "UPDATE CardSystem SET ViewSupportCode = ? WHERE CompanyCode = ? AND Code = 2", system(0)(0), RentalSite.Company)
             End If
         End Try
+    End Sub
+
+    ''' <summary>As the sale screen, a new launcher (no customer chosen yet): the customer 1200CD678 rents skis at the price group LOC, then OK.</summary>
+    Private Shared Sub RentSkis()
+        GGCLient.GGCLientGlobal.GGC.Client = Nothing
+        Dim launcher As New EntryLauncher("DrariRia")
+        Dim main As frmMainRental = launcher.WaitForm(Of frmMainRental)()
+        ContractLauncher.Click(main, main.cmdRental)
+        ' The customers' list (GWGC.ShowClient).
+        Dim choice As Form = Nothing
+        WaitFor(Function()
+                    choice = Application.OpenForms.Cast(Of Form)().ToList().FirstOrDefault(Function(f) f.Controls.ContainsKey("lstItems") AndAlso FormHost.Shown(f))
+                    Return choice IsNot Nothing
+                End Function)
+        Dim customers As ListBox = CType(choice.Controls("lstItems"), ListBox)
+        choice.Invoke(Sub() customers.SelectedIndex = customers.FindString("1200CD678"))
+        ContractLauncher.Click(choice, CType(choice.Controls("cmdOK"), Button))
+        Dim rent As frmRental = launcher.WaitForm(Of frmRental)()
+        rent.Invoke(Sub() rent.GcmbPriceGroup.BoundText = "LOC")
+        ContractLauncher.Click(rent, rent.cmdAdd)
+        Dim article As frmRentArticle = launcher.WaitForm(Of frmRentArticle)()
+        article.Invoke(Sub() article.GcmbArticle.BoundText = "SKI1")
+        ContractLauncher.Click(article, article.cmdOK)
+        ' The rental is listed, its price in the total.
+        WaitFor(Function() CStr(rent.Invoke(Function() rent.lblTotalPriceValue.Text)).StartsWith("20,00"))
+        ContractLauncher.Click(rent, rent.cmdOK)
+        launcher.WaitForEnd()
+    End Sub
+
+    ''' <summary>A new launcher's rental window: Button clicked, and the badge put on the reader as it asks.</summary>
+    Private Shared Function OnBadge(ByVal Button As Func(Of frmMainRental, Button)) As EntryLauncher
+        GGCLient.GGCLientGlobal.GGC.Client = Nothing
+        Dim launcher As New EntryLauncher("DrariRia")
+        Dim main As frmMainRental = launcher.WaitForm(Of frmMainRental)()
+        ContractLauncher.Click(main, Button(main))
+        MessageBoxes.Answer("Yes")
+        Return launcher
+    End Function
+
+    ''' <summary>In the return window the launcher shows: everything returned, then OK, and the launcher ends.</summary>
+    Private Shared Sub ReturnAll(ByVal Launcher As EntryLauncher)
+        Dim back As frmReturn = Launcher.WaitForm(Of frmReturn)()
+        ContractLauncher.Click(back, back.cmdReturnAll)
+        ContractLauncher.Click(back, back.cmdOK)
+        Launcher.WaitForEnd()
     End Sub
 
     Private Shared Sub WaitFor(ByVal Condition As Func(Of Boolean))
