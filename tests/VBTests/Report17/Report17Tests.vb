@@ -256,6 +256,7 @@ Public Class Report17Tests
                          Assert.Contains("Information : " & GGlobal.RPath & "\TCBookHB.rpt", text)
                          Assert.Contains("Classe : GReportDoc", text)
                          Assert.Contains("Méthode : PrintReport", text)
+                         host.WaitFor(Function() FormHost.Closable(box))
                          host.Invoke(Sub() box.Close())
                          host.WaitFor(Function() MessageBox() Is Nothing)
                          host.Invoke(Sub() f.Close())
