@@ -78,8 +78,10 @@ Friend Module CashDeskEntries
     ''' <summary>
     ''' DrariRia: the sale screen's rental window (new and additional rental, return, return without
     ''' badge, deposits), the badge read and coded on the keycard print support of the customers'
-    ''' card system by this machine's printing task; the sale screen then codes the new rentals on
-    ''' the badge and writes them, and settles the rentals returned to stock (ReturnArticle).
+    ''' card system by this machine's printing task; the sale screen then codes on the badge the
+    ''' rentals still rented of a badge read or a new rental (returned ones leave it), writes the new
+    ''' rentals, and settles the rentals returned to stock (ReturnArticle) and, when paid, the earlier
+    ''' returns (PaymentArticle).
     ''' </summary>
     Friend Sub Rental()
         GBasicCS.HandleException.ActivateExceptionHandler()
@@ -100,20 +102,26 @@ Friend Module CashDeskEntries
         Dim Sale As New frmMain With {.Text = "DrariRia"}
         AddHandler Sale.Shown, Sub()
                                    Rent.ShowMainRental(Sale, AddressOf StandardReqPriceGroup, AddressOf PriceGroupOfContractCustomer, AddressOf FindTicketShortcutKey)
-                                   ' A new rental of the window, once sold, is coded on the customer's badge with the badge's other rentals; at a site with no badge coder, the badge takes the customer's code.
+                                   ' After a new rental or a badge read, the badge is coded again with the window's rentals: CodeRental writes those still rented, so returned ones leave it. If coding fails, nothing is written. At a site with no badge coder, the badge takes the customer's code.
                                    Dim NewRentals As List(Of DrariRia.GRental) = Rent.BadgeRentals.Cast(Of DrariRia.GRental)().Where(Function(r) Not r.IsOnBadge AndAlso r.InternalRef.Value = 0).ToList()
                                    Dim Request As New GRequest
-                                   If Badge IsNot Nothing AndAlso NewRentals.Count > 0 AndAlso Not (Rent.CodeRental(True, Rent.BadgeRentals, Request) AndAlso Request.Status = ERequestStatus.Ok) Then
+                                   If Badge IsNot Nothing AndAlso (NewRentals.Count > 0 OrElse Rent.BadgeRentals.Cast(Of DrariRia.GRental)().Any(Function(r) r.IsOnBadge)) AndAlso Not (Rent.CodeRental(True, Rent.BadgeRentals, Request) AndAlso Request.Status = ERequestStatus.Ok) Then
                                        GUI.GErrorMessage.Display(GDeviceGlobal.GDev.Error, True, GRequest.GetStatus(Request.Status))
-                                       NewRentals.Clear()
-                                   End If
-                                   For Each Returned As DrariRia.GRental In Rent.BadgeRentals
-                                       If NewRentals.Contains(Returned) Then
-                                           If Badge Is Nothing Then Returned.BadgeNumber.Value = Returned.ClientCode.Value
-                                           If Not Returned.AddNew(True) Then GUI.GErrorMessage.Display(Rent.Error)
+                                   Else
+                                       For Each Returned As DrariRia.GRental In Rent.BadgeRentals
+                                           If NewRentals.Contains(Returned) Then
+                                               If Badge Is Nothing Then Returned.BadgeNumber.Value = Returned.ClientCode.Value
+                                               If Not Returned.AddNew(True) Then GUI.GErrorMessage.Display(Rent.Error)
+                                           End If
+                                           If Returned.State = DrariRia.GDeclaration.ERentState.ERSStock AndAlso Not Returned.ReturnArticle(Rent.returnWithPayment, True) Then GUI.GErrorMessage.Display(Rent.Error)
+                                       Next
+                                       ' A paid return also pays the customer's earlier returns, which the window counted in what remained to pay (PaymentArticle archives them).
+                                       If Rent.returnWithPayment.Value Then
+                                           For Each Earlier As DrariRia.GRental In Rent.ReturnRentals.Cast(Of DrariRia.GRental)().Where(Function(r) r.State = DrariRia.GDeclaration.ERentState.ERSStock).Except(Rent.BadgeRentals.Cast(Of DrariRia.GRental)())
+                                               If Not Earlier.PaymentArticle(True) Then GUI.GErrorMessage.Display(Rent.Error)
+                                           Next
                                        End If
-                                       If Returned.State = DrariRia.GDeclaration.ERentState.ERSStock AndAlso Not Returned.ReturnArticle(Rent.returnWithPayment, True) Then GUI.GErrorMessage.Display(Rent.Error)
-                                   Next
+                                   End If
                                    Sale.Close()
                                End Sub
         Application.Run(Sale)

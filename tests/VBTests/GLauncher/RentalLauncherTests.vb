@@ -25,11 +25,12 @@ Public Class RentalLauncherTests
 
     <Fact>
     Public Sub NewRental_ThenReturnWithoutBadge_ArchivesItPaid()
+        Dim price As String
         Using New FrenchCulture()
-            RentSkis()
+            price = RentSkis()
         End Using
         Dim rented As List(Of Object()) = RentalSite.Rows("GRental", "SELECT ClientCode, BadgeNumber, TicketCode, PackagePriceGroup, EstimatePrice FROM Rental")
-        Assert.Equal({"1200CD678|1200CD678|SKI|LOC|20"}, rented.Select(Function(r) String.Join("|", r.Select(Function(v) CStr(v).Trim()))).ToArray())
+        Assert.Equal({"1200CD678|1200CD678|SKI|LOC|" & price}, rented.Select(Function(r) String.Join("|", r.Select(Function(v) CStr(v).Trim()))).ToArray())
 
         ' The counter gives the customer article 100001 for his rental (the rental terminal's part).
         Dim shop As GDrariRia = New GRentGlobal().GRent
@@ -66,10 +67,11 @@ Public Class RentalLauncherTests
     ''' <summary>
     ''' At a site with a badge coder (a GSD 370 TX, printer 1 of the machine, the keycard print
     ''' support BADGE of the customers' card system): the new rental is coded on the customer's
-    ''' badge, the additional rental reads it back, and the return reads the badge and archives it.
+    ''' badge, the additional rental reads it back and adds boots; each return reads the badge and
+    ''' codes it again with what is still out, and the last one archives both rentals paid.
     ''' </summary>
     <Fact>
-    Public Sub NewRental_CodedOnTheBadge_IsReadBackByAdditionalRentalAndReturn()
+    Public Sub NewRental_CodedOnTheBadge_IsReadBackByAdditionalRentalAndReturns()
         Dim system As List(Of Object()) = RentalSite.Rows("GGCardSystem", "SELECT ViewSupportCode FROM CardSystem WHERE CompanyCode = ? AND Code = 2", RentalSite.Company)
         If system.Count = 0 Then RentalSite.Run("GGCardSystem", "INSERT INTO CardSystem (CompanyCode, Code, Label, DefaultCardType, WriteClientId) VALUES (?, 2, 'Cartes à clé', 4, 0)", RentalSite.Company)
         RentalSite.Run("GGCardSystem", "UPDATE CardSystem SET ViewSupportCode = 'BADGE' WHERE CompanyCode = ? AND Code = 2", RentalSite.Company)
@@ -90,18 +92,47 @@ Public Class RentalLauncherTests
                 Dim rented As List(Of Object()) = RentalSite.Rows("GRental", "SELECT BadgeNumber, TicketCode FROM Rental")
                 Assert.Equal({KeycardCoder.Chip & "-" & KeycardCoder.Uid & "|SKI"}, rented.Select(Function(r) String.Join("|", r.Select(Function(v) CStr(v).Trim()))).ToArray())
 
-                ' The badge on the reader: the additional rental lists what it holds.
+                ' The badge on the reader: the additional rental lists what it holds, and boots are added to it and paid.
                 Dim launcher As EntryLauncher = OnBadge(Function(main) main.cmdAdditionnal)
                 Dim rent As frmRental = launcher.WaitForm(Of frmRental)()
                 Assert.Equal("SKI1", rent.Invoke(Function() rent.TDBGrid.Columns(0).CellText(0)))
-                ContractLauncher.Click(rent, rent.cmdCancel)
+                rent.Invoke(Sub() rent.GcmbPriceGroup.BoundText = "LOC")
+                ContractLauncher.Click(rent, rent.cmdAdd)
+                Dim article As frmRentArticle = launcher.WaitForm(Of frmRentArticle)()
+                article.Invoke(Sub() article.GcmbArticle.BoundText = "BOOT1")
+                ContractLauncher.Click(article, article.cmdOK)
+                WaitFor(Function() CStr(rent.Invoke(Function() rent.TDBGrid.Columns(0).CellText(1))) = "BOOT1")
+                ContractLauncher.Click(rent, rent.cmdOK)
+                MessageBoxes.Answer("Yes")
                 launcher.WaitForEnd()
+                ' The badge's rental layer: the customer, then each division (number, state, stick, code).
+                Dim customer As String = "09" & String.Concat(Text.Encoding.ASCII.GetBytes("1200CD678").Select(Function(b) b.ToString("X2")))
+                Dim badge As Func(Of String) = Function() coder.Layers.Last(Function(l) l(1) = "28")(4)
+                Assert.Equal(customer & "00010003534B49" & "01010004424F4F54", badge())
 
+                ' The skis returned alone: the badge is coded again with the boots alone.
+                launcher = OnBadge(Function(main) main.cmdReturn)
+                Dim back As frmReturn = launcher.WaitForm(Of frmReturn)()
+                back.Invoke(Sub() back.TDBGrid.SelectedRows.Add(0))
+                ContractLauncher.Click(back, back.cmdReturn)
+                ContractLauncher.Click(back, back.cmdOK)
+                launcher.WaitForEnd()
+                Assert.Equal(customer & "01010004424F4F54", badge())
+
+                ' Then the boots, paid with the skis: the badge holds no rental, and Retour lists none.
                 launcher = OnBadge(Function(main) main.cmdReturn)
                 ReturnAll(launcher)
+                Assert.Equal(customer, badge())
+                launcher = OnBadge(Function(main) main.cmdReturn)
+                back = launcher.WaitForm(Of frmReturn)()
+                Assert.Equal("", back.Invoke(Function() back.TDBGrid.Columns(0).CellText(0)))
+                ContractLauncher.Click(back, back.cmdOK)
+                launcher.WaitForEnd()
             End Using
             Assert.Empty(RentalSite.Rows("GRental", "SELECT TicketCode FROM Rental"))
-            Assert.Equal({KeycardCoder.Chip & "-" & KeycardCoder.Uid & "|SKI"}, RentalSite.Rows("GRental", "SELECT BadgeNumber, TicketCode FROM RentalHisto").Select(Function(r) String.Join("|", r.Select(Function(v) CStr(v).Trim()))).ToArray())
+            Dim histo As List(Of Object()) = RentalSite.Rows("GRental", "SELECT BadgeNumber, TicketCode, RealPayed FROM RentalHisto ORDER BY TicketCode")
+            Dim badgeNumber As String = KeycardCoder.Chip & "-" & KeycardCoder.Uid
+            Assert.Equal({badgeNumber & "|BOOT|1", badgeNumber & "|SKI|1"}, histo.Select(Function(r) String.Join("|", r.Select(Function(v) CStr(v).Trim()))).ToArray())
         Finally
             GDevice.GTskPrinting.StopTskPrinting(True)
             coder.Dispose()
@@ -116,8 +147,12 @@ Public Class RentalLauncherTests
         End Try
     End Sub
 
-    ''' <summary>As the sale screen, a new launcher (no customer chosen yet): the customer 1200CD678 rents skis at the price group LOC, then OK.</summary>
-    Private Shared Sub RentSkis()
+    ''' <summary>
+    ''' As the sale screen, a new launcher (no customer chosen yet): the customer 1200CD678 rents skis
+    ''' at the price group LOC, then OK; gives the whole euros of the price the window showed (a day
+    ''' at 20, but a rental started late in the day runs into the next one).
+    ''' </summary>
+    Private Shared Function RentSkis() As String
         GGCLient.GGCLientGlobal.GGC.Client = Nothing
         Dim launcher As New EntryLauncher("DrariRia")
         Dim main As frmMainRental = launcher.WaitForm(Of frmMainRental)()
@@ -138,10 +173,15 @@ Public Class RentalLauncherTests
         article.Invoke(Sub() article.GcmbArticle.BoundText = "SKI1")
         ContractLauncher.Click(article, article.cmdOK)
         ' The rental is listed, its price in the total.
-        WaitFor(Function() CStr(rent.Invoke(Function() rent.lblTotalPriceValue.Text)).StartsWith("20,00"))
+        Dim total As String = ""
+        WaitFor(Function()
+                    total = CStr(rent.Invoke(Function() rent.lblTotalPriceValue.Text))
+                    Return Not total.StartsWith("0,00")
+                End Function)
         ContractLauncher.Click(rent, rent.cmdOK)
         launcher.WaitForEnd()
-    End Sub
+        Return total.Split(","c)(0)
+    End Function
 
     ''' <summary>A new launcher's rental window: Button clicked, and the badge put on the reader as it asks.</summary>
     Private Shared Function OnBadge(ByVal Button As Func(Of frmMainRental, Button)) As EntryLauncher
