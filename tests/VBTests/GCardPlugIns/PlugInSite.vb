@@ -44,9 +44,12 @@ Public NotInheritable Class PlugInSite
     Public Sub WaitClosed(ByVal f As Form)
         Main.WaitFor(Function() FormHost.Gone(f), 30000)
     End Sub
-    ''' <summary>Clicks OK once it is enabled: some of the window's fields are loaded by events that come later under load.</summary>
+    ''' <summary>
+    ''' Clicks OK once it is enabled (some of the window's fields are loaded by events that come later under load)
+    ''' and the window can be closed: Mono ignores its Close while the list is still the active modal window (FormHost.Closable).
+    ''' </summary>
     Public Sub ClickOK(ByVal f As Form)
-        Main.WaitFor(Function() Find(Of Button)(f, "cmdOK").Enabled, 30000)
+        Main.WaitFor(Function() Find(Of Button)(f, "cmdOK").Enabled AndAlso FormHost.Closable(f), 30000)
         Main.Invoke(Sub() Find(Of Button)(f, "cmdOK").PerformClick())
     End Sub
     Public Shared Function Find(Of T As Control)(ByVal f As Form, ByVal name As String) As T

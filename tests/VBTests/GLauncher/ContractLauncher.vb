@@ -66,6 +66,7 @@ Public NotInheritable Class ContractLauncher
         Do Until Window.IsHandleCreated AndAlso CBool(Window.Invoke(New Func(Of Boolean)(Function() Button.CanSelect AndAlso FormHost.Closable(Window)))) OrElse Now > limit
             Thread.Sleep(100)
         Loop
+        If Not Window.IsHandleCreated Then Throw New TimeoutException(Window.GetType().Name & " has no window to click; open: " & OpenWindows())
         Window.BeginInvoke(New Action(AddressOf Button.PerformClick))
     End Sub
 
