@@ -80,8 +80,8 @@ Friend Module CashDeskEntries
     ''' badge, deposits), the badge read and coded on the keycard print support of the customers'
     ''' card system by this machine's printing task; the sale screen then codes on the badge the
     ''' rentals still rented of a badge read or a new rental (returned ones leave it), writes the new
-    ''' rentals, and settles the rentals returned to stock (ReturnArticle) and, when paid, the earlier
-    ''' returns (PaymentArticle).
+    ''' rentals, and settles the rentals returned to stock (ReturnArticle), when paid the earlier
+    ''' returns (PaymentArticle), and the exchanged articles the window counted (TerminateExchange).
     ''' </summary>
     Friend Sub Rental()
         GBasicCS.HandleException.ActivateExceptionHandler()
@@ -121,6 +121,10 @@ Friend Module CashDeskEntries
                                                If Not Earlier.PaymentArticle(True) Then GUI.GErrorMessage.Display(Rent.Error)
                                            Next
                                        End If
+                                       ' The exchanges the window counted (Calculate) are settled as the return is (TerminateExchange).
+                                       For Each Exchanged As DrariRia.GRental In Rent.ExchangeRentals.Cast(Of DrariRia.GRental)().Where(Function(r) r.Calculate.Value)
+                                           If Not Exchanged.TerminateExchange(Rent.returnWithPayment, True) Then GUI.GErrorMessage.Display(Rent.Error)
+                                       Next
                                    End If
                                    Sale.Close()
                                End Sub

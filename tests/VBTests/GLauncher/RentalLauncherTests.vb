@@ -36,13 +36,7 @@ Public Class RentalLauncherTests
         Dim shop As GDrariRia = New GRentGlobal().GRent
         Assert.True(shop.SetArticleCode(New GBString(RentalSite.Company), New GBString("1200CD678"), New GBString("1200CD678"), New GBInteger(-1), New GBString("SKI"), New GBInteger(1), New GBString("100001"), True), shop.Error.ToString())
         Using New FrenchCulture()
-            Dim launcher As New EntryLauncher("DrariRia")
-            Dim main As frmMainRental = launcher.WaitForm(Of frmMainRental)()
-            ContractLauncher.Click(main, main.cmdReturnWithoutBadge)
-            Dim search As frmReturnWithoutBadge = launcher.WaitForm(Of frmReturnWithoutBadge)()
-            search.Invoke(Sub() search.GmskCode.Text = "100001")
-            ContractLauncher.Click(search, search.cmdOK)
-            ReturnAll(launcher)
+            ReturnAll(WithoutBadge("100001"))
         End Using
 
         Assert.Empty(RentalSite.Rows("GRental", "SELECT ArticleCode FROM Rental"))
@@ -60,6 +54,41 @@ Public Class RentalLauncherTests
             MessageBoxes.Answer("Yes")
             Assert.NotEqual("", MessageBoxes.Answer("OK"))
             main.Invoke(Sub() main.Close())
+            launcher.WaitForEnd()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Skis handed out yesterday as 100001 and exchanged today at the rental terminal for 100002:
+    ''' the old article's row stays as stock with its real price. The paid return of 100002 settles
+    ''' it (TerminateExchange), so a later Retour of the customer finds no exchange to count.
+    ''' </summary>
+    <Fact>
+    Public Sub ExchangedArticle_PaidReturn_SettlesTheExchange()
+        Site.AddArticle("100002", "SKI", "170")
+        Dim shop As GDrariRia = New GRentGlobal().GRent
+        Dim company As New GBString(RentalSite.Company)
+        Dim customer As New GBString("1200CD678")
+        ' No badge coder: the customer's code is the badge, its rentals have no division.
+        Dim division As New GBInteger(-1)
+        Dim exchanged As String = "SELECT RealPrice, RealPayed FROM Rental WHERE ArticleCode = '100001'"
+        Using New FrenchCulture()
+            RentSkis()
+            Assert.True(shop.SetArticleCode(company, customer, customer, division, New GBString("SKI"), New GBInteger(1), New GBString("100001"), True), shop.Error.ToString())
+            RentalSite.Run("GRental", "UPDATE Rental SET StartDate = ?", Today.AddDays(-1).AddHours(9))
+            Assert.True(shop.ExchangeArticle(company, customer, customer, division, New GBString("100001"), New GBString("100002")), shop.Error.ToString())
+            Dim price As Double = CDbl(RentalSite.Rows("GRental", exchanged).Single()(0))
+            Assert.NotEqual(0.0, price)
+
+            ReturnAll(WithoutBadge("100002"))
+            Assert.Equal({price, 1.0}, RentalSite.Rows("GRental", exchanged).Single().Select(Function(v) CDbl(v)).ToArray())
+
+            ' 100001 rented again: its Retour has no exchange to detail.
+            Assert.True(shop.AddArticle(company, customer, customer, division, New GBString("100001"), True), shop.Error.ToString())
+            Dim launcher As EntryLauncher = WithoutBadge("100001")
+            Dim back As frmReturn = launcher.WaitForm(Of frmReturn)()
+            Assert.False(CBool(back.Invoke(Function() back.cmdDetail.Visible)))
+            ContractLauncher.Click(back, back.cmdCancel)
             launcher.WaitForEnd()
         End Using
     End Sub
@@ -190,6 +219,18 @@ Public Class RentalLauncherTests
         Dim main As frmMainRental = launcher.WaitForm(Of frmMainRental)()
         ContractLauncher.Click(main, Button(main))
         MessageBoxes.Answer("Yes")
+        Return launcher
+    End Function
+
+    ''' <summary>A new launcher's Retour sans badge, for the badge that has Article rented.</summary>
+    Private Shared Function WithoutBadge(ByVal Article As String) As EntryLauncher
+        GGCLient.GGCLientGlobal.GGC.Client = Nothing
+        Dim launcher As New EntryLauncher("DrariRia")
+        Dim main As frmMainRental = launcher.WaitForm(Of frmMainRental)()
+        ContractLauncher.Click(main, main.cmdReturnWithoutBadge)
+        Dim search As frmReturnWithoutBadge = launcher.WaitForm(Of frmReturnWithoutBadge)()
+        search.Invoke(Sub() search.GmskCode.Text = Article)
+        ContractLauncher.Click(search, search.cmdOK)
         Return launcher
     End Function
 
