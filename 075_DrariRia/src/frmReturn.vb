@@ -237,6 +237,7 @@ Friend Class frmReturn
         lblPostValue.Text = GGCLientGGCGlobal_definst.GGC.Client.PostCode.Value
         lblTownValue.Text = GGCLientGGCGlobal_definst.GGC.Client.Town.Value
 
+		today_Renamed.Value = Now
         isOK = GRentI.FindForReturnArticle(GRentI.CompanyCode, _
                                            GGCLientGGCGlobal_definst.GGC.Client.Code, _
                                            BadgeNumber, _
@@ -259,7 +260,6 @@ Friend Class frmReturn
 		' canceled starts True so any close other than through OK is treated as a cancel.
 		nbReturned = 0
 		canceled = True
-		today_Renamed.Value = Now
 		
 		LoadMessage()
 		loadDurationTypes()

@@ -269,7 +269,9 @@ Public Class GBDate
         Return r.ToString()
     End Function
 
+    ''' <summary>As VB6's DateDiff: in days, the midnights crossed (the next day gives 1 at any hour), not the whole 24 hours.</summary>
     Public Shared Function GDateDiff(ByVal Interval As DateInterval, ByVal Date1 As Date, ByVal Date2 As Date) As Long
+        If Interval = DateInterval.Day Then Return DateDiff(Interval, Date1.Date, Date2.Date)
         Return DateDiff(Interval, Date1, Date2)
     End Function
 

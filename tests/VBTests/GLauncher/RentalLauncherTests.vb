@@ -35,6 +35,8 @@ Public Class RentalLauncherTests
         ' The counter gives the customer article 100001 for his rental (the rental terminal's part).
         Dim shop As GDrariRia = New GRentGlobal().GRent
         Assert.True(shop.SetArticleCode(New GBString(RentalSite.Company), New GBString("1200CD678"), New GBString("1200CD678"), New GBInteger(-1), New GBString("SKI"), New GBInteger(1), New GBString("100001"), True), shop.Error.ToString())
+        ' Handed out yesterday at 9:00, returned today.
+        RentalSite.Run("GRental", "UPDATE Rental SET StartDate = ?", Today.AddDays(-1).AddHours(9))
         Using New FrenchCulture()
             ReturnAll(WithoutBadge("100001"))
         End Using
@@ -42,6 +44,13 @@ Public Class RentalLauncherTests
         Assert.Empty(RentalSite.Rows("GRental", "SELECT ArticleCode FROM Rental"))
         Dim histo As List(Of Object()) = RentalSite.Rows("GRental", "SELECT ArticleCode, BadgeNumber, State, RealPayed FROM RentalHisto")
         Assert.Equal({"100001|1200CD678|1|1"}, histo.Select(Function(r) String.Join("|", r.Select(Function(v) CStr(v).Trim()))).ToArray())
+        ' Priced to the return, by the site's rules (db/DrariRia Config, no discount rates) at SKI's 20 a day: the first
+        ' day whole (9:00 is more than Coeff8HValue hours before EndHour 18:00, Coeff8H 1), no whole day between, the day of
+        ' the return free until AdditionalHalfDayHour 13:00, whole after it (Coeff8H, Coeff12H, Coeff16H 1).
+        Dim real As Object() = RentalSite.Rows("GRental", "SELECT RealEndDate, RealPrice FROM RentalHisto").Single()
+        Dim returned As Date = CDate(real(0))
+        Assert.Equal(Today, returned.Date)
+        Assert.Equal(If(returned.ToString("HH:mm") <= "13:00", 20.0, 40.0), CDbl(real(1)))
 
         ' No badge coder here: Retour, which reads the badge, tells the error, and the launcher ends with its window.
         Using New FrenchCulture()
@@ -82,6 +91,10 @@ Public Class RentalLauncherTests
 
             ReturnAll(WithoutBadge("100002"))
             Assert.Equal({price, 1.0}, RentalSite.Rows("GRental", exchanged).Single().Select(Function(v) CDbl(v)).ToArray())
+            ' The replacing article ran from its start to the return.
+            Dim replacing As Object() = RentalSite.Rows("GRental", "SELECT StartDate, RealEndDate FROM RentalHisto WHERE ArticleCode = '100002'").Single()
+            Assert.Equal(Today, CDate(replacing(1)).Date)
+            Assert.True(CDate(replacing(0)) <= CDate(replacing(1)))
 
             ' 100001 rented again: its Retour has no exchange to detail.
             Assert.True(shop.AddArticle(company, customer, customer, division, New GBString("100001"), True), shop.Error.ToString())
