@@ -421,7 +421,10 @@ namespace setsql
         {
 
             // Masquer les mots de passe
-            msg = msg.Replace("'" + SqlLiteral(UpgradeSupport.GBasicGBGlobal_definst.GB.Password) + "'", "'xxxx'");
+            if ( !string.IsNullOrEmpty(UpgradeSupport.GBasicGBGlobal_definst.GB.Password) )
+            {
+                msg = msg.Replace("'" + SqlLiteral(UpgradeSupport.GBasicGBGlobal_definst.GB.Password) + "'", "'xxxx'");
+            }
             // This is skipped when empty, so that an empty quoted literal is not rewritten
             // everywhere in the message.
             if ( !string.IsNullOrEmpty(UpgradeSupport.GBasicGBGlobal_definst.GB.ConsultPassword) )
