@@ -1242,12 +1242,32 @@ m_ConnectionPoint.Unadvise(SinkHelper.m_dwCookie);
         #region IDisposable Members
 
         /// <summary>
-        /// Only suppresses finalization. Helpers still in the list stay advised and
-        /// m_ConnectionPoint is not released here. Removing each handler is what ends the
-        /// connections.
+        /// Unadvises every helper still in the list, releases m_ConnectionPoint and then
+        /// suppresses finalization.
         /// </summary>
         public void Dispose()
         {
+        Monitor.Enter(this);
+        try
+        {
+            if(m_ConnectionPoint != null)
+            {
+                if(m_aEventSinkHelpers != null)
+                {
+                    foreach(_DfpPosterEvents_SinkHelper SinkHelper in m_aEventSinkHelpers)
+                    {
+                        m_ConnectionPoint.Unadvise(SinkHelper.m_dwCookie);
+                    }
+                    m_aEventSinkHelpers = null;
+                }
+                Marshal.ReleaseComObject(m_ConnectionPoint);
+                m_ConnectionPoint = null;
+            }
+        }
+        finally
+        {
+            Monitor.Exit(this);
+        }
         System.GC.SuppressFinalize(this);
         }
 
