@@ -594,9 +594,8 @@ namespace GPLApplication
 		public string GetApplicationTempIconPath(ApplicationEnum application)
 		{
 			string dateiname = System.IO.Path.Combine(System.IO.Path.GetTempPath(), application.ToString() + ".ico");
-			// The copy lets this method dispose the icon without touching the one
-			// GetApplicationIcon returned.
-			using (Icon icon = (Icon)this.GetApplicationIcon(application).Clone())
+			// GetApplicationIcon hands the caller its own icon, so this method disposes it.
+			using (Icon icon = this.GetApplicationIcon(application))
 			{
 				using (System.IO.FileStream fs = System.IO.File.OpenWrite(dateiname))
 				{
@@ -616,7 +615,10 @@ namespace GPLApplication
 		/// </summary>
 		public System.Drawing.Image GetApplicationImage(ApplicationEnum application)
 		{
-			return this.GetApplicationIcon(application).ToBitmap();
+			using (Icon icon = this.GetApplicationIcon(application))
+			{
+				return icon.ToBitmap();
+			}
 		}
 
 		/// <summary>
@@ -627,7 +629,7 @@ namespace GPLApplication
 		public string GetApplicationTempImagePath(ApplicationEnum application)
 		{
 			string file = System.IO.Path.Combine(System.IO.Path.GetTempPath(), application.ToString() + ".bmp");
-			using (Image img = (Image)this.GetApplicationImage(application).Clone())
+			using (Image img = this.GetApplicationImage(application))
 			{
 				img.Save(file);
 				img.Dispose();
@@ -660,7 +662,7 @@ namespace GPLApplication
 			// GuiSale gives GuiSaleLogo.bmp here and GuiSale.bmp in GetApplicationTempImagePath.
 			// For applications without a logo, the 1x1 bitmap is saved.
 			string file = System.IO.Path.Combine(System.IO.Path.GetTempPath(), application.ToString() + "Logo.bmp");
-			using (Image img = (Image)this.GetApplicationLogoSmall(application).Clone())
+			using (Image img = this.GetApplicationLogoSmall(application))
 			{
 				img.Save(file);
 				img.Dispose();
