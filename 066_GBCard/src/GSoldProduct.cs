@@ -218,9 +218,9 @@ namespace GBCard
 			this.mvarTicketUsage = 0;
 			this.mvarTicketVariableManualUnit = 0;
 			this.mvarPriceGroupCode.Value = "";
-			// This field receives the current date and time as text, not an empty string like the
+			// This field receives an empty string like the
 			// other codes.
-			this.mvarPriceGroupCompanyCode.Value = Conversions.ToString(DateAndTime.Now);
+			this.mvarPriceGroupCompanyCode.Value = "";
 			// Validity starts at the moment the product object is created.
 			this.mvarValidityStartDate.Value = Conversions.ToDate(DateAndTime.Now);
 			this.mvarAmount.Value = 0d;
