@@ -69,9 +69,13 @@ namespace GDTAImport
 			CreateContactRequest Requ;
 			CreateContactResponse Resp;
 			
-			// Transfert already creates the address on the service, so an address can exist there
-			// even if CreateContact then fails.
+			// The address is created on the service first, so an address can exist there even if
+			// CreateContact then fails.
 			B2BServ = Transfert(B2B);
+			//Les Addresses
+			B2BServ.AddressIds = TransfertAddress(B2B);
+			if (B2BServ.AddressIds == null && BuildAddress(B2B) != null)
+				return false;
 			Requ = new CreateContactRequest();
 			Requ.Contact = B2BServ;
 			
@@ -126,8 +130,8 @@ namespace GDTAImport
 					ErrorEventEvent (GGlobal.GDTAI.Error);
 				return false;
 			}
-			// Building the new contact also creates a fresh address on the service each time an
-			// update runs, whether or not it is used.
+			// Building the new contact does not create an address; the server's address ids are
+			// kept.
 			B2BServNew = Transfert(B2B);
 			//Est-ce un contact B2B
 			if (!(Result.Contact is B2BContact)) {
@@ -147,7 +151,7 @@ namespace GDTAImport
 			if (B2BServOld.AddressIds!=null)
 			{
 				// Only the first address id is compared and updated; further ids are ignored.
-				if (!CompareAddress(B2B, B2BServOld.AddressIds[0]))
+				if (!CompareAddress(B2B, B2BServOld.AddressIds[0]) && BuildAddress(B2B) != null)
 				{
 					//on Upload l'adresse
 					UpdateContactAddressRequest AdrRequest = new UpdateContactAddressRequest();
@@ -178,6 +182,8 @@ namespace GDTAImport
 				// created for a customer without one.
 				if (BuildAddress(B2B) != null) {
 					B2BServOld.AddressIds = TransfertAddress(B2B);
+					if (B2BServOld.AddressIds == null)
+						return false;
 					UpdateAddress = true;
 				}
 			}
@@ -186,6 +192,7 @@ namespace GDTAImport
 				UpdateContactRequest UpdateRequest = new UpdateContactRequest();
 				// The id comes from ExternalRef because Transfert builds the contact without one.
 				B2BServNew.Id = B2B.ExternalRef.Value;
+				B2BServNew.AddressIds = B2BServOld.AddressIds;
 				UpdateRequest.Contact = B2BServNew;
 				try {
 					GGlobal.ContactServ.UpdateContact(UpdateRequest);
@@ -217,8 +224,6 @@ namespace GDTAImport
 			B2BContact B2BServ = new B2BContact();
 			//Les différents champs
 			B2BServ.Abbreviation = B2B.Code.Value;
-			//Les Addresses
-			B2BServ.AddressIds = TransfertAddress(B2B);
 			if (!string.IsNullOrEmpty(B2B.Mail.Value))
 				B2BServ.Email = B2B.Mail.Value;
 			if (!string.IsNullOrEmpty(B2B.FaxNumber.Value))

@@ -127,6 +127,43 @@ namespace CSTests.GDTAImportTests
         }
 
         [Fact]
+        public void TransfertAndUpdate_OfARenamedCustomer_KeepsTheContactOnItsAddress()
+        {
+            DtaBackOffice.Run("INSERT INTO ContractCustomer (CompanyCode, Code, Name, Address1, PostCode, Town) VALUES ('1', 'DTAB2R', 'Hôtel du Lac', 'Quai du lac', '74000', 'Annecy')");
+            var customer = new GData.GContractCustomer();
+            Assert.True(GData.GDataGlobal.GD.FindContractCustomer(new GBString("1"), new GBString("DTAB2R"), ref customer));
+            var exporter = new GB2BExporter();
+            Assert.True(exporter.TransfertAndUpdate(customer));
+            var service = GAccessControlDTA.GetContactService();
+            var request = new GACDTA.ContactService.GetContactRequest { ContactId = customer.ExternalRef.Value };
+            string addressId = ((GACDTA.ContactService.B2BContact)service.GetContact(request).Contact).AddressIds[0];
+
+            customer.Name.Value = "Hôtel du Lac Bleu";
+            customer.Town.Value = "Sévrier";
+            Assert.True(exporter.TransfertAndUpdate(customer));
+
+            var contact = (GACDTA.ContactService.B2BContact)service.GetContact(request).Contact;
+            Assert.Equal("Hôtel du Lac Bleu", contact.Name);
+            Assert.Equal(addressId, contact.AddressIds[0]);
+            Assert.Equal("Sévrier", service.GetContactAddress(new GACDTA.ContactService.GetContactAddressRequest { AddressId = addressId }).Address.City);
+        }
+
+        [Fact]
+        public void TransfertAndUpdate_OfACustomerWhoseAddressWasCleared_Succeeds()
+        {
+            DtaBackOffice.Run("INSERT INTO ContractCustomer (CompanyCode, Code, Name, Address1, PostCode, Town) VALUES ('1', 'DTAB2X', 'Gîte des Prés', 'Chemin des prés', '73150', 'Val')");
+            var customer = new GData.GContractCustomer();
+            Assert.True(GData.GDataGlobal.GD.FindContractCustomer(new GBString("1"), new GBString("DTAB2X"), ref customer));
+            var exporter = new GB2BExporter();
+            Assert.True(exporter.TransfertAndUpdate(customer));
+
+            customer.Address1.Value = "";
+            customer.PostCode.Value = "";
+            customer.Town.Value = "";
+            Assert.True(exporter.TransfertAndUpdate(customer));
+        }
+
+        [Fact]
         public void TransfertAndUpdate_OfAContactTheBackOfficeDoesNotKnow_RaisesTheErrorAndFails()
         {
             DtaBackOffice.Run("INSERT INTO ContractCustomer (CompanyCode, Code, Name, ExternalRef) VALUES ('1', 'DTAGONE', 'Agence fermée', ?)", Guid.NewGuid().ToString());
