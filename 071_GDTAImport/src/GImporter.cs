@@ -71,6 +71,7 @@ namespace GDTAImport
                         bool update = false;
                         functionReturnValue = csm.AddNew(ref update);
                         GGlobal.Trace.Print(GBasicCS.TraceLevel.TraceNormal, GGlobal.MMessage.FindMessage((int)GSDEnum.EMessage.EMessageMetc, 22) + " " + csm.Label.Value + " ==> " + functionReturnValue.ToString());
+                        if (!functionReturnValue) return false;
                         //--- Link this sale profile at least with the current company
                         GBasic.GBBoolean AllCompany = new GBasic.GBBoolean(true);
                         update = false;
@@ -114,8 +115,9 @@ namespace GDTAImport
                         }
                     }
                 }
-                // Cleared on every path except the lookup error and the code-generation failure. A
-                // second call therefore never unlinks, even if the first call created the profile.
+                // Cleared on every path except the lookup error, the code-generation failure and the
+                // save failure. A second call therefore never unlinks, even if the first call created
+                // the profile.
                 this.firstShot = false;
                 //--- Function return true
                 functionReturnValue = (bool)true;
