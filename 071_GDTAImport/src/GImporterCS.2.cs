@@ -511,8 +511,8 @@ namespace GDTAImport
                 case TextPlaceHolderEnum.SellingUserCode: return GDeclaration.EInfoCode.TicketDescription3;
                 case TextPlaceHolderEnum.SellingUserName: return GDeclaration.EInfoCode.TicketDescription3;
 
-                case TextPlaceHolderEnum.NumberOfValidations: Isdate = true; return GDeclaration.EInfoCode.TicketInfo7;
-                case TextPlaceHolderEnum.LocationValidated: Isdate = true; return GDeclaration.EInfoCode.TicketInfo8;
+                case TextPlaceHolderEnum.NumberOfValidations: return GDeclaration.EInfoCode.TicketInfo7;
+                case TextPlaceHolderEnum.LocationValidated: return GDeclaration.EInfoCode.TicketInfo8;
                 case TextPlaceHolderEnum.LastValidationDateTime: Isdate = true; return GDeclaration.EInfoCode.TicketInfo9;
                 case TextPlaceHolderEnum.FirstValidationDateTime: Isdate = true; return GDeclaration.EInfoCode.TicketInfo10;
 
