@@ -53,8 +53,8 @@ namespace GGQuery
         }
 
         /// <summary>
-        /// Init runs its setup only while InitOk is false, and InitOk is set true even when a step
-        /// failed, so a failed setup is not retried by calling Init again.
+        /// Init runs its setup only while InitOk is false, and InitOk is set true only when every step
+        /// succeeded, so a failed setup is retried by calling Init again.
         /// </summary>
         [MethodImpl(MethodImplOptions.NoInlining | MethodImplOptions.NoOptimization)]
         public bool Init()
@@ -164,7 +164,7 @@ namespace GGQuery
                         }
                     }
                 }
-                GGLobal.InitOk = true;
+                GGLobal.InitOk = Ok;
             }
 
             return Ok;
@@ -172,6 +172,7 @@ namespace GGQuery
 
         public bool ConnectDB()
         {
+            DisconnectDB();
             GGLobal.MDB = new GBasic.GMDB();
             return GGLobal.MDB.Init(DSN);
         }
@@ -188,9 +189,12 @@ namespace GGQuery
         private void Class_Initialize_Renamed()
         {
             Config = new GBasic.GConfig();
-            GGLobal.MMessage = new GBasic.GMMessage();
-            GGLobal.MQuery = new GMQuery();
-            GGLobal.MDB = new GBasic.GMDB();
+            if (!GGLobal.InitOk)
+            {
+                GGLobal.MMessage = new GBasic.GMMessage();
+                GGLobal.MQuery = new GMQuery();
+                GGLobal.MDB = new GBasic.GMDB();
+            }
         }
 
         public GGGQuery()
