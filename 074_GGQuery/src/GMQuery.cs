@@ -63,11 +63,14 @@ namespace GGQuery
                 GGLobal.GGQI.Error_Renamed.Init(ref GGLobal.MMessage, 0, 0, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GMQuery", "FindFiFoQuery", "", "", 0, "");
             }
 
-            // rs is opened only when a row was found, so it is closed only on success; Rs is never
-            // closed here.
-            if (Ok)
+            // rs and Rs are each closed whenever they were opened.
+            if (rs != null)
             {
                 rs.Close();
+            }
+            if (Rs != null)
+            {
+                Rs.Close();
             }
 
             functionReturnValue = Ok;
@@ -129,7 +132,7 @@ namespace GGQuery
 
             if (GCommit)
             {
-                MDB.BeginTransaction();
+                Ok = MDB.BeginTransaction();
             }
 
             double InternalRef = Query.InternalRef.Value;
