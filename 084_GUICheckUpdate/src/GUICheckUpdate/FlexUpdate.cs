@@ -53,7 +53,7 @@ namespace GUICheckUpdate
 
         public override int GetHashCode()
         {
-            return ToString().GetHashCode();
+            return StringComparer.OrdinalIgnoreCase.GetHashCode(_filename);
         }
 
         public int CompareTo(object obj)
@@ -109,9 +109,11 @@ namespace GUICheckUpdate
 
         public static FlexUpdate[] FindUpdatesFromHttp(string baseUrl, FlexVersion searchFrom)
         {
-            WebClient client = new WebClient();
-            string response = client.DownloadString(baseUrl);
-            return FindUpdates(GetFilesFromHttp(baseUrl, response), searchFrom);
+            using (WebClient client = new WebClient())
+            {
+                string response = client.DownloadString(baseUrl);
+                return FindUpdates(GetFilesFromHttp(baseUrl, response), searchFrom);
+            }
         }
 
         private static string[] GetFilesFromHttp(string root, string directoryList)
@@ -176,7 +178,7 @@ namespace GUICheckUpdate
                         Program.Trace.Print(TraceLevel.Verbose, "Invalid service pack filename: " + f);
                         continue;
                     }
-                    if (latest == null || version.CompareTo(latest.Version) > 0)
+                    if (version.CompareTo(searchFrom) > 0 && (latest == null || version.CompareTo(latest.Version) > 0))
                         latest = new FlexUpdate(f, version);
                 }
             }

@@ -163,5 +163,15 @@ namespace CSTests.GUICheckUpdateTests
             // 18.0.2 is missing: the patch 18.0.3 can't follow 18.0.1, whose hotfix a ends the chain.
             Assert.Equal(new[] { "Flexible-ServicePack-V18.0.1.exe", "Flexible-HotFix-V18.0.1a.exe" }, found.Select(u => u.Path));
         }
+
+        [Fact]
+        public void AServicePackNotNewerThanTheInstalledVersion_IsNoUpdate()
+        {
+            GUICheckUpdate.Program.Trace = new GBasicCS.GTrace(GBasicCS.TraceSourceEnum.GUICheckUpdate);
+            var found = GUICheckUpdate.FlexUpdate.FindUpdates(new[] { "Flexible-ServicePack-V18.0.1.exe", "Flexible-Patch-V18.0.3.exe" },
+                GBasicCS.FlexVersion.Parse("18.0.2"));
+            // 18.0.1 is older than 18.0.2: only the patch 18.0.3 follows the installed version.
+            Assert.Equal(new[] { "Flexible-Patch-V18.0.3.exe" }, found.Select(u => u.Path));
+        }
     }
 }
