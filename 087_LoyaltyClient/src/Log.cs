@@ -221,9 +221,9 @@ namespace LoyaltyClient
 
         private void TraceFlow(string service, string requestId, string flowId, string msg)
         {
-            // "hh" is the 12-hour clock, so flows an exact twelve hours apart get the same file
-            // name and append to one file.
-            string fileName = flowId + "-" + DateTime.Now.ToString("yyyyMMddhhmmss") + ".log";
+            // "HH" is the 24-hour clock, so flows at morning and afternoon times get distinct file
+            // names that sort by time.
+            string fileName = flowId + "-" + DateTime.Now.ToString("yyyyMMddHHmmss") + ".log";
             WriteFlow(service, requestId, fileName, msg);
         }
 
