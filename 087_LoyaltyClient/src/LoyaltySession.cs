@@ -181,6 +181,11 @@ namespace LoyaltyClient
                             return string.Empty;
                         }
                     }
+                    else
+                    {
+                        LoyaltySystem.MyInstance.LogSim.Trace(TraceLevel.Error, "SaveB2C: Error on get last contact code");
+                        return string.Empty;
+                    }
                 }
                 else
                 {
