@@ -11,6 +11,7 @@ namespace LoyaltyClient
     public class LoyaltySystem
     {
         private static LoyaltySystem _myInstance;
+        private static readonly object _instanceLock = new object();
         public GGCGlobal MyGGClient = new GGCGlobal();
         public Log LogSim;
         private string _companyCode;
@@ -39,10 +40,13 @@ namespace LoyaltyClient
         {
             get
             {
-                if (_myInstance == null)
-                    _myInstance = new LoyaltySystem();
+                lock (_instanceLock)
+                {
+                    if (_myInstance == null)
+                        _myInstance = new LoyaltySystem();
 
-                return _myInstance;
+                    return _myInstance;
+                }
             }
         }
 
