@@ -46,15 +46,21 @@ namespace LoyaltyClient
         public Client[] GetLastModifiedB2C(System.DateTime MinModifDate)
         {
             LoyaltySession session = new LoyaltySession();
-            session.Open(AuthenticationHeaderValue);
-            string requestId = AuthenticationHeaderValue.Tenant + AuthenticationHeaderValue.UserName + DateTime.Now.ToString("yyyyMMddhhmmss");
-            session.TraceRequestFlow("GetLastModifiedB2C", requestId, MinModifDate);
+            try
+            {
+                session.Open(AuthenticationHeaderValue);
+                string requestId = AuthenticationHeaderValue.Tenant + AuthenticationHeaderValue.UserName + DateTime.Now.ToString("yyyyMMddHHmmss");
+                session.TraceRequestFlow("GetLastModifiedB2C", requestId, MinModifDate);
 
-            List<Client> list = session.GetClientFromLastModif(MinModifDate);
-            session.TraceResponseFlow("GetLastModifiedB2C", requestId, list);
-            session.Close();
+                List<Client> list = session.GetClientFromLastModif(MinModifDate);
+                session.TraceResponseFlow("GetLastModifiedB2C", requestId, list);
 
-            return list.ToArray();
+                return list.ToArray();
+            }
+            finally
+            {
+                session.Close();
+            }
         }
         
         [WebMethod]
@@ -69,15 +75,21 @@ namespace LoyaltyClient
         public Client GetB2C(string ClientId)
         {
             LoyaltySession session = new LoyaltySession();
-            session.Open(AuthenticationHeaderValue);
-            string requestId = AuthenticationHeaderValue.Tenant + AuthenticationHeaderValue.UserName + DateTime.Now.ToString("yyyyMMddhhmmss");
-            session.TraceRequestFlow("GetB2C", requestId, ClientId);
+            try
+            {
+                session.Open(AuthenticationHeaderValue);
+                string requestId = AuthenticationHeaderValue.Tenant + AuthenticationHeaderValue.UserName + DateTime.Now.ToString("yyyyMMddHHmmss");
+                session.TraceRequestFlow("GetB2C", requestId, ClientId);
 
-            Client client = session.GetClient(ClientId);
-            session.TraceResponseFlow("GetB2C", requestId, client);
-            session.Close();
+                Client client = session.GetClient(ClientId);
+                session.TraceResponseFlow("GetB2C", requestId, client);
 
-            return client;
+                return client;
+            }
+            finally
+            {
+                session.Close();
+            }
         }
 
         [WebMethod]
@@ -93,15 +105,21 @@ namespace LoyaltyClient
         public Client[] GetB2Cs(string Name, string SurName, System.DateTime BirthDate, string Mail)
         {
             LoyaltySession session = new LoyaltySession();
-            session.Open(AuthenticationHeaderValue);
-            string requestId = AuthenticationHeaderValue.Tenant + AuthenticationHeaderValue.UserName + DateTime.Now.ToString("yyyyMMddhhmmss");
-            string parms = "Name="+Name + ", Surname="+SurName+", Birthdate="+BirthDate.ToShortDateString()+", Mail="+Mail;
-            session.TraceRequestFlow("GetB2Cs", requestId, parms);
-            List<Client> list = session.GetClients(Name, SurName, BirthDate, Mail);
-            session.TraceResponseFlow("GetB2Cs", requestId, list);
-            session.Close();
+            try
+            {
+                session.Open(AuthenticationHeaderValue);
+                string requestId = AuthenticationHeaderValue.Tenant + AuthenticationHeaderValue.UserName + DateTime.Now.ToString("yyyyMMddHHmmss");
+                string parms = "Name="+Name + ", Surname="+SurName+", Birthdate="+BirthDate.ToShortDateString()+", Mail="+Mail;
+                session.TraceRequestFlow("GetB2Cs", requestId, parms);
+                List<Client> list = session.GetClients(Name, SurName, BirthDate, Mail);
+                session.TraceResponseFlow("GetB2Cs", requestId, list);
 
-            return list.ToArray();
+                return list.ToArray();
+            }
+            finally
+            {
+                session.Close();
+            }
         }
 
         [WebMethod]
@@ -116,14 +134,20 @@ namespace LoyaltyClient
         public string SaveB2C(Client client)
         {
             LoyaltySession session = new LoyaltySession();
-            session.Open(AuthenticationHeaderValue);
-            string requestId = AuthenticationHeaderValue.Tenant + AuthenticationHeaderValue.UserName + DateTime.Now.ToString("yyyyMMddhhmmss");
-            session.TraceRequestFlow("SaveB2C", requestId, client);
-            string clientId = session.SaveClient(client);
-            session.TraceResponseFlow("SaveB2C", requestId, clientId);
-            session.Close();
+            try
+            {
+                session.Open(AuthenticationHeaderValue);
+                string requestId = AuthenticationHeaderValue.Tenant + AuthenticationHeaderValue.UserName + DateTime.Now.ToString("yyyyMMddHHmmss");
+                session.TraceRequestFlow("SaveB2C", requestId, client);
+                string clientId = session.SaveClient(client);
+                session.TraceResponseFlow("SaveB2C", requestId, clientId);
 
-            return clientId;
+                return clientId;
+            }
+            finally
+            {
+                session.Close();
+            }
         }
 
         
@@ -140,15 +164,21 @@ namespace LoyaltyClient
         public PointDetail[] GetPointBalance(string clientId, System.DateTime MinModifDate)
         {
             LoyaltySession session = new LoyaltySession();
-            session.Open(AuthenticationHeaderValue);
-            string requestId = AuthenticationHeaderValue.Tenant + AuthenticationHeaderValue.UserName + DateTime.Now.ToString("yyyyMMddhhmmss");
-            string parms = "clientId=" + clientId + ", MinModifDate=" + MinModifDate.ToShortDateString();
-            session.TraceRequestFlow("GetPointBalance", requestId, parms);
-            List<PointDetail> points = session.GetPoints( clientId, MinModifDate );
-            session.TraceResponseFlow("GetPointBalance", requestId, points);
-            session.Close();
+            try
+            {
+                session.Open(AuthenticationHeaderValue);
+                string requestId = AuthenticationHeaderValue.Tenant + AuthenticationHeaderValue.UserName + DateTime.Now.ToString("yyyyMMddHHmmss");
+                string parms = "clientId=" + clientId + ", MinModifDate=" + MinModifDate.ToShortDateString();
+                session.TraceRequestFlow("GetPointBalance", requestId, parms);
+                List<PointDetail> points = session.GetPoints( clientId, MinModifDate );
+                session.TraceResponseFlow("GetPointBalance", requestId, points);
 
-            return points.ToArray();
+                return points.ToArray();
+            }
+            finally
+            {
+                session.Close();
+            }
         }
 
         [WebMethod]
@@ -163,14 +193,20 @@ namespace LoyaltyClient
         public bool SavePointBalance(string clientId, [System.Xml.Serialization.XmlArrayItemAttribute("PointList", Namespace = "http://www.torvozo.com/loyaltyclient/g7service/v1/common", IsNullable = false)] PointDetail[] points)
         {
             LoyaltySession session = new LoyaltySession();
-            session.Open(AuthenticationHeaderValue);
-            string requestId = AuthenticationHeaderValue.Tenant + AuthenticationHeaderValue.UserName + DateTime.Now.ToString("yyyyMMddhhmmss");
-            session.TraceRequestFlow("SavePointBalance", requestId, points);
-            bool res = session.SetPoints(clientId, points);
-            session.TraceResponseFlow("SavePointBalance", requestId, res);
-            session.Close();
+            try
+            {
+                session.Open(AuthenticationHeaderValue);
+                string requestId = AuthenticationHeaderValue.Tenant + AuthenticationHeaderValue.UserName + DateTime.Now.ToString("yyyyMMddHHmmss");
+                session.TraceRequestFlow("SavePointBalance", requestId, points);
+                bool res = session.SetPoints(clientId, points);
+                session.TraceResponseFlow("SavePointBalance", requestId, res);
 
-            return res;
+                return res;
+            }
+            finally
+            {
+                session.Close();
+            }
         }
 
         [WebMethod]
