@@ -200,6 +200,7 @@ namespace LoyaltyTester
             frmCli frmCliForm = new frmCli();
             frmCliForm.ShowDialog();
             LoyaltyClient.Client cli = frmCliForm.cli;
+            frmCliForm.Dispose();
             if (this.Header != null && !string.IsNullOrEmpty(loyCli.Url) && !string.IsNullOrEmpty(cli.Name))
             {
                 try
