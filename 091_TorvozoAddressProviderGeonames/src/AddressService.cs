@@ -90,11 +90,15 @@ namespace Torvozo.AddressProviderGeonames
                 addressData.Cities = cities.Count > 0 ? cities : null;
                 addressData.Address1stLine = string.IsNullOrEmpty(address1stLine) == false ? address1stLine : null;
             }
+            if (IsAddressSearchAvailable == false)
+            {
+                return addressData;
+            }
             if (_addresses.ContainsKey(countryCode) == false)
             {
                 _addresses[countryCode] = new Dictionary<string, AddressData>();
             }
-            // The result is stored even when null, so the same key is not searched again.
+            // A completed search's result is stored even when null, so the same key is not searched again.
             _addresses[countryCode][zipCode] = addressData;
             return _addresses[countryCode][zipCode];
         }
