@@ -190,13 +190,22 @@ namespace TorvoZo.Design.ActionPadPanelDesigner
             // is then recorded for undo and the document is not marked as modified.
             if( oldValue.CompareTo(newValue) != 0 )
             {
+                IComponentChangeService changeService = GetService(typeof(IComponentChangeService)) as IComponentChangeService;
+                PropertyDescriptor property = TypeDescriptor.GetProperties(button)["PredefinedSize"];
+
                 // Vor der Änderung wird vom Designer evtl. die Änderung "verweigert".
-                this.RaiseComponentChanging( TypeDescriptor.GetProperties(button)["PredefinedSize"] );
+                if( changeService != null )
+                {
+                    changeService.OnComponentChanging( button, property );
+                }
 
                 button.PredefinedSize = newValue;
 
                 // Nach der Änderung wird der Designer über die Änderung benachrichtigt.
-                this.RaiseComponentChanged( TypeDescriptor.GetProperties(button)["PredefinedSize"], oldValue, newValue );
+                if( changeService != null )
+                {
+                    changeService.OnComponentChanged( button, property, oldValue, newValue );
+                }
             }
         }
 
