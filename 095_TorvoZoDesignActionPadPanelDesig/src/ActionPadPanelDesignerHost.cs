@@ -271,9 +271,10 @@ namespace TorvoZo.Design.ActionPadPanelDesigner
             }
             catch
             {
-                // Any exception cancels the transaction and is not rethrown, so the caller sees no
+                // Any exception cancels the transaction and is rethrown, so the caller sees the
                 // failure.
                 trans.Cancel();
+                throw;
             }
         }
 
@@ -327,9 +328,10 @@ namespace TorvoZo.Design.ActionPadPanelDesigner
             }
             catch
             {
-                // The exception is swallowed. The control may already have its new location, name
+                // The exception is rethrown. The control may already have its new location, name
                 // and tab index.
                 trans.Cancel();
+                throw;
             }
         }
 
