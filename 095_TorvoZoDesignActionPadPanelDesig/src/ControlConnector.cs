@@ -172,6 +172,7 @@ namespace TorvoZo.Design.ActionPadPanelDesigner
                 {
                     // If any errors occur, roll back the transaction.
                     transaction.Cancel();
+                    throw;
                 }
             }
             else
@@ -184,8 +185,8 @@ namespace TorvoZo.Design.ActionPadPanelDesigner
                 }
             }
 
-            // SaveRequired is raised on every call, including when the property was read-only or
-            // when the transaction was cancelled.
+            // SaveRequired is raised on every call that completes, including when the property was
+            // read-only.
             OnSaveRequired( EventArgs.Empty );
         }
 
