@@ -99,8 +99,8 @@ namespace TorvoZo.Design.ActionPadPanelDesigner
 
         public object GetEditor(Type editorBaseType)
         {
-            // Editor lookup is made on this descriptor, not on the wrapped object.
-            return TypeDescriptor.GetEditor(this, editorBaseType, true);
+            // Editor lookup is made on the wrapped object.
+            return TypeDescriptor.GetEditor(_theObject, editorBaseType, true);
         }
 
         public EventDescriptorCollection GetEvents(Attribute[] attributes)
