@@ -85,14 +85,15 @@ namespace Torvozo.Helpers
             {
                 // Example: with no filePath, the entry assembly App.exe gives App.exe.Trace.log in
                 // the preferred folder.
-                FilePath = Assembly.GetEntryAssembly().Location;
+                var entryAssembly = Assembly.GetEntryAssembly();
+                FilePath = entryAssembly != null ? entryAssembly.Location : Process.GetCurrentProcess().MainModule.FileName;
 
             }
 
             if (lFileNameOnly)
             {
                 FilePath = Path.GetFileName(FilePath);
-                FilePath = Path.Combine(TraceHelper.TraceFilesPreferredFolder, FilePath);
+                FilePath = Path.Combine(TraceHelper.TraceFilesPreferredFolder ?? AppDomain.CurrentDomain.BaseDirectory, FilePath);
             }
 
             var directoryName = Path.GetDirectoryName(FilePath);
