@@ -138,7 +138,10 @@ namespace Torvozo.Helpers
             Write(message, TraceLevel.Info, group, method.DeclaringType.Assembly.GetName().Name);
             // Recorded after the entry line is written, so the time spent writing it is not
             // counted.
-            _traceMethodCompletionStartTime[method] = DateTime.Now;
+            lock (_traceMethodCompletionStartTime)
+            {
+                _traceMethodCompletionStartTime[method] = DateTime.Now;
+            }
         }
 
         public static void TraceMethodAdditionalInfo(MethodBase method, string additionalInfo)
@@ -171,10 +174,13 @@ namespace Torvozo.Helpers
             // MinValue marks a leave with no matching enter, and it is reported as 0.000s.
             // Example: a method entered 1.2345 seconds earlier reports "Completed in 1.235s".
             var elapsed = TimeSpan.MinValue;
-            if (_traceMethodCompletionStartTime.ContainsKey(method))
+            lock (_traceMethodCompletionStartTime)
             {
-                elapsed = DateTime.Now.Subtract(_traceMethodCompletionStartTime[method]);
-                _traceMethodCompletionStartTime.Remove(method);
+                if (_traceMethodCompletionStartTime.ContainsKey(method))
+                {
+                    elapsed = DateTime.Now.Subtract(_traceMethodCompletionStartTime[method]);
+                    _traceMethodCompletionStartTime.Remove(method);
+                }
             }
 
             var message = string.Empty;
