@@ -241,7 +241,10 @@ namespace Torvozo.Helpers
                     var xmlDocument = new XmlDocument();
                     // The Start file is loaded instead of the trace file, which has no root. The
                     // entity brings in every trace.
-                    xmlDocument.Load(FilePathStart);
+                    using (var startReader = new XmlTextReader(FilePathStart) { EntityHandling = EntityHandling.ExpandEntities, XmlResolver = new XmlUrlResolver() })
+                    {
+                        xmlDocument.Load(startReader);
+                    }
                     var navigator = xmlDocument.CreateNavigator();
 
                     var traces = navigator.SelectDescendants("trace", string.Empty, false);
@@ -249,11 +252,11 @@ namespace Torvozo.Helpers
                     if (traces != null && traces.Count > MaximumSize)
                     {
                         // XPath positions start at 1.
-                        navigator = navigator.SelectSingleNode("descendant::trace[" + MinimumSize + "]");
+                        var oldest = navigator.SelectSingleNode("descendant::trace[1]");
                         
-                        navigator.DeleteRange(navigator.SelectSingleNode("descendant::trace[" + (traces.Count - 1) + "]"));
+                        oldest.DeleteRange(navigator.SelectSingleNode("descendant::trace[" + (traces.Count - MinimumSize) + "]"));
                         
-                        xmlDocument.Save(FilePath);
+                        File.WriteAllText(FilePath, xmlDocument.DocumentElement.InnerXml, Encoding.UTF8);
                     }
                 }
             }
@@ -261,7 +264,7 @@ namespace Torvozo.Helpers
 
             try
             {
-                _writer = new XmlTextWriter(FilePath, Encoding.UTF8);
+                _writer = new XmlTextWriter(new FileStream(FilePath, FileMode.Append, FileAccess.Write, FileShare.Read), Encoding.UTF8);
                 _writer.Formatting = System.Xml.Formatting.Indented;
                 _writer.Indentation = 4;
                 _writer.IndentChar = ' ';

@@ -69,5 +69,33 @@ namespace CSTests.TorvozoHelpers
             Assert.Equal("", traces[1]["id"].InnerText);
             Assert.Equal("short message", traces[1]["message"].InnerText);
         }
+
+        [Fact]
+        public void XmlFile_ReopenedKeepsItsTraces_AndOverItsMaximumKeepsTheNewest()
+        {
+            var folder = NewFolder();
+            var path = Path.Combine(folder, "trace.xml");
+            var listener = new XmlFileTraceListener();
+            listener.Attributes["filePath"] = path;
+            listener.WriteLine("a");
+            listener.WriteLine("b");
+            listener.WriteLine("c");
+            listener.Dispose();
+
+            listener = new XmlFileTraceListener();
+            listener.Attributes["filePath"] = path;
+            listener.Attributes["minSize"] = "2";
+            listener.Attributes["maxSize"] = "2";
+            listener.WriteLine("d");
+            listener.Dispose();
+
+            var document = new XmlDocument();
+            var settings = new XmlReaderSettings { DtdProcessing = DtdProcessing.Parse, XmlResolver = new XmlUrlResolver() };
+            using (var reader = XmlReader.Create(Path.Combine(folder, "trace.Start.xml"), settings))
+            {
+                document.Load(reader);
+            }
+            Assert.Equal(new[] { "b", "c", "d" }, document.SelectNodes("/traces/trace/message").Cast<XmlNode>().Select(n => n.InnerText));
+        }
     }
 }
