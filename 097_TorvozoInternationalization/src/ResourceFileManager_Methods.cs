@@ -103,8 +103,8 @@ namespace Torvozo.Internationalization
                     // any other extension is resolved but not opened.
                     if (resourceFileName.EndsWith(".mdb"))
                     {
-                        // The connection is stored before it is opened; if Open fails it stays in
-                        // the dictionary while the name is not added to the list. The Jet stand-in's
+                        // The connection is stored before it is opened; if Open fails it is closed
+                        // and removed again, and the name is not added to the list. The Jet stand-in's
                         // mdb files are SQLite files, reached through the SQLite ODBC driver.
                         _mdbConnections[resourceFileName] = new System.Data.Odbc.OdbcConnection("Driver=SQLite3;Database=" + resourceFilePath + ";");
                         try
@@ -114,6 +114,7 @@ namespace Torvozo.Internationalization
                         catch (Exception ex)
                         {
                             TraceHelper.WriteException(ex, _cTraceGroup);
+                            CloseResourceFile_Private(resourceFileName);
                             return;
                         }
                         // Inserted at the front so the newest database is the last one evicted.
@@ -129,6 +130,7 @@ namespace Torvozo.Internationalization
                         catch (Exception ex)
                         {
                             TraceHelper.WriteException(ex, _cTraceGroup);
+                            _xmlDocuments.Remove(resourceFileName);
                             return;
                         }
                         _xmlFileNames.Add(resourceFileName);
@@ -139,15 +141,18 @@ namespace Torvozo.Internationalization
             {
                 // Runs on every exit path, including the early returns, to refresh the name's
                 // position and enforce the limit.
-                if (_mdbFileNames.Contains(resourceFileName))
+                lock (_locker)
                 {
-                    _mdbFileNames.Remove(resourceFileName);
-                    _mdbFileNames.Insert(0, resourceFileName);
+                    if (_mdbFileNames.Contains(resourceFileName))
+                    {
+                        _mdbFileNames.Remove(resourceFileName);
+                        _mdbFileNames.Insert(0, resourceFileName);
+                    }
+                    // Evicts from the tail, the least recently opened, until at most twenty remain;
+                    // CloseResourceFile takes the same lock, which this thread may already hold.
+                    while (_mdbFileNames.Count > _cMaxOpenedResources)
+                        CloseResourceFile(_mdbFileNames[_mdbFileNames.Count - 1]);
                 }
-                // Evicts from the tail, the least recently opened, until at most twenty remain;
-                // CloseResourceFile takes the same lock, which this thread may already hold.
-                while (_mdbFileNames.Count > _cMaxOpenedResources)
-                    CloseResourceFile(_mdbFileNames[_mdbFileNames.Count - 1]);
             }
         }
 
@@ -193,13 +198,16 @@ namespace Torvozo.Internationalization
         /// </summary>
         internal ResourceFileTypeEnum GetResourceFileType(string resourceFileName)
         {
-            if (!_mdbFileNames.Contains(resourceFileName) && !_xmlFileNames.Contains(resourceFileName))
-                OpenResourceFile(resourceFileName);
-            if (_mdbFileNames.Contains(resourceFileName))
-                return ResourceFileTypeEnum.Mdb;
-            if (_xmlFileNames.Contains(resourceFileName))
-                return ResourceFileTypeEnum.Xml;
-            return ResourceFileTypeEnum.Undefined;
+            lock (_locker)
+            {
+                if (!_mdbFileNames.Contains(resourceFileName) && !_xmlFileNames.Contains(resourceFileName))
+                    OpenResourceFile(resourceFileName);
+                if (_mdbFileNames.Contains(resourceFileName))
+                    return ResourceFileTypeEnum.Mdb;
+                if (_xmlFileNames.Contains(resourceFileName))
+                    return ResourceFileTypeEnum.Xml;
+                return ResourceFileTypeEnum.Undefined;
+            }
         }
 
         /// <summary>
@@ -304,9 +312,9 @@ namespace Torvozo.Internationalization
                 // appSettings: LocalizationPaths = Path1 ; Path2
                 foreach (var localizationPath in localizationPaths)
                 {
-                    if (String.IsNullOrEmpty(localizationPath) || (!Path.IsPathRooted(localizationPath))) continue;
+                    if (String.IsNullOrEmpty(localizationPath) || (Path.IsPathRooted(localizationPath))) continue;
                     filePath = Path.Combine(Path.GetDirectoryName(executingAssemblyLocation), localizationPath);
-                    filePath = Path.Combine(_cLocalization, resourceFileName);
+                    filePath = Path.Combine(filePath, _cLocalization);
                     filePath = Path.Combine(filePath, resourceFileName);
                     if (File.Exists(filePath)) return Path.GetFullPath(filePath);
                 }
