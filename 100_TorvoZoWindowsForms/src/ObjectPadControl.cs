@@ -817,6 +817,7 @@ namespace TorvoZo.Windows.Forms {
 			this.splitterAdvancedFilter.Name = "splitterAdvancedFilter";
 			this.splitterAdvancedFilter.ShadowColor = System.Drawing.Color.FromArgb(((int)(((byte)(31)))), ((int)(((byte)(60)))), ((int)(((byte)(97)))));
 			this.splitterAdvancedFilter.TabStop = false;
+			this.splitterAdvancedFilter.SplitterMoved += new System.Windows.Forms.SplitterEventHandler(this.splitterAdvancedFilter_SplitterMoved);
 			// 
 			// panelAdvancedFilter
 			// 
@@ -1694,6 +1695,7 @@ namespace TorvoZo.Windows.Forms {
 
 		private void ObjectPadManager_AdvancedFilterPadManagerChanged(object sender, EventArgs e) {
 			if (this.ObjectPadManager != null && this.ObjectPadManager.AdvancedFilterPadManager != null) {
+				oneToOneRelationFilter.BrowseButtonClicked -= new EventHandler(this.oneToOneRelationFilter_BrowseButtonClicked);
 				oneToOneRelationFilter.BrowseButtonClicked += new EventHandler(this.oneToOneRelationFilter_BrowseButtonClicked);
 			} else {
 				oneToOneRelationFilter.BrowseButtonClicked -= new EventHandler(this.oneToOneRelationFilter_BrowseButtonClicked);
@@ -1708,10 +1710,11 @@ namespace TorvoZo.Windows.Forms {
 			int newFocusedRow = this.FindRow(this.ObjectPadManager.FocusedId);
 			// Focus moves only when the id is found, the index is inside the table's row count,
 			// focus actually differs, and no refresh is in progress. In every other case,
-			// including an id that is no longer visible, focus is cleared to InvalidRowHandle.
+			// including an id that is no longer visible, focus is cleared to InvalidRowHandle
+			// unless it is already on that row.
 			if (newFocusedRow >= 0 && newFocusedRow < this.ObjectPadManager.ObjectTable.Rows.Count && gridView.FocusedRowHandle != newFocusedRow && !_dataIsRefreshing) {
 				gridView.FocusedRowHandle = newFocusedRow;
-			} else {
+			} else if (gridView.FocusedRowHandle != newFocusedRow) {
 				gridView.FocusedRowHandle = GridControl.InvalidRowHandle;
 			}
 
@@ -2336,7 +2339,8 @@ namespace TorvoZo.Windows.Forms {
 				}
 
 				// Use label pages to resize navigation zone
-				labelPages.Width = (int)(2 * Graphics.FromHwnd(labelPages.Handle).MeasureString("/" + this.ObjectPadManager.TotalPagesNumber.ToString(), labelPages.Font).Width);
+				using (Graphics graphics = Graphics.FromHwnd(labelPages.Handle))
+					labelPages.Width = (int)(2 * graphics.MeasureString("/" + this.ObjectPadManager.TotalPagesNumber.ToString(), labelPages.Font).Width);
 			} catch {
 			}
 
