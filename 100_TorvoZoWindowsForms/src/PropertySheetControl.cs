@@ -296,6 +296,11 @@ namespace TorvoZo.Windows.Forms
 				{
 					label.LinkClicked -= MassEditionLabel_LinkClicked;
 				}
+				if (formBoundObjects != null)
+				{
+					formBoundObjects.Dispose();
+					formBoundObjects = null;
+				}
 				if (components != null)
 				{
 					components.Dispose();
@@ -569,6 +574,7 @@ namespace TorvoZo.Windows.Forms
 			{
 				labelControlsTable.Remove(label);
 			}
+			label.LinkClicked -= MassEditionLabel_LinkClicked;
 			if (controls != null)
 			{
 				labelControlsTable.Add(label, controls);
@@ -594,7 +600,7 @@ namespace TorvoZo.Windows.Forms
 					{
 						// In mass edition, list fields are loaded with only the items common to
 						// all bound objects; scalar fields are left as they are here.
-						if (massEdition && linkedControl.Enabled && controlPropertyTable[linkedControl] != null && typeof(CollectionBase).IsAssignableFrom(controlPropertyTable[linkedControl].PropertyType))
+						if (massEdition && linkedControl.Enabled && controlPropertyTable.ContainsKey(linkedControl) && controlPropertyTable[linkedControl] != null && typeof(CollectionBase).IsAssignableFrom(controlPropertyTable[linkedControl].PropertyType))
 						{
 							SetWorkingObjectValue(controlPropertyTable[linkedControl], null);
 						}
@@ -811,7 +817,7 @@ namespace TorvoZo.Windows.Forms
 					{
 						SaveRequired(this, EventArgs.Empty);
 					}
-					PropertyInfo propertyInfo = controlPropertyTable[control];
+					PropertyInfo propertyInfo = controlPropertyTable.ContainsKey(control) ? controlPropertyTable[control] : null;
 					if (propertyInfo != null && typeof(CollectionBase).IsAssignableFrom(propertyInfo.PropertyType))
 					{
 						// Any earlier append choice is dropped on each toggle, so replace is the
