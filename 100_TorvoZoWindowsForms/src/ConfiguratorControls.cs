@@ -99,7 +99,7 @@ namespace TorvoZo.Windows.Forms
 		protected override void OnClick(EventArgs e)
 		{
 			base.OnClick(e);
-			if (Url != null) Process.Start(Url.ToString());
+			if (Url != null) using (Process.Start(Url.ToString())) { }
 		}
 	}
 }

@@ -99,7 +99,7 @@ namespace TorvoZo.Windows.Forms {
 							this.ValidationButtons = ValidationButtonsEnum.HelpClose;
 						}
 					} else {
-						if (lPropertySheet.HelpFilePath == null || lPropertySheet.HelpFilePath == string.Empty || !System.IO.File.Exists(lPropertySheet.HelpFilePath)) {
+						if (lPropertySheet.HelpFilePath != null && lPropertySheet.HelpFilePath != string.Empty && System.IO.File.Exists(lPropertySheet.HelpFilePath)) {
 							this.ValidationButtons = ValidationButtonsEnum.HelpOkApplyCancel;
 						}
 					}
@@ -512,10 +512,11 @@ namespace TorvoZo.Windows.Forms {
 		}
 	
 		protected override void OnHelpButtonClick(EventArgs e) {
-			System.Diagnostics.Process lProcess = new System.Diagnostics.Process();
-			lProcess.StartInfo.FileName = PropertySheetControl.HelpFilePath;
-			lProcess.StartInfo.CreateNoWindow = true;
-			lProcess.Start();
+			using (System.Diagnostics.Process lProcess = new System.Diagnostics.Process()) {
+				lProcess.StartInfo.FileName = PropertySheetControl.HelpFilePath;
+				lProcess.StartInfo.CreateNoWindow = true;
+				lProcess.Start();
+			}
 			base.OnHelpButtonClick(e);
 		}
 		/// <summary>
@@ -708,6 +709,7 @@ namespace TorvoZo.Windows.Forms {
 			ReportDocument lReport = this.PropertySheetControl.GetAdditionalReport(report);
 			if (withPreview && lReport != null) {
 				ReportPreviewForm lReportPreview = new ReportPreviewForm(lReport);
+				this.ManageReportPreviewForm(false, lReportPreview);
 				lReportPreview.WindowState = System.Windows.Forms.FormWindowState.Maximized;
 				lReportPreview.Icon = this.Manager != null ? this.Manager.TitleIcon : null;
 				// Build Report Title.
@@ -778,6 +780,8 @@ namespace TorvoZo.Windows.Forms {
 					this.dropDownMenuItemPreviewReportSheet.DefaultItem = lAtLeastOneChecked;
 					this.dropDownMenuPreviewReport.MenuItems.Add(this.dropDownMenuItemPreviewReportSheet);
 				}
+				this.dropDownMenuItemPreviewReportSheet.Checked = lAtLeastOneChecked;
+				this.dropDownMenuItemPreviewReportSheet.DefaultItem = lAtLeastOneChecked;
 				if (lAtLeastOneChecked) {
 					this.toolBarButtonPreview.ToolTipText = TorvoZo.Resources.Localization.GetText(Resources.FormPropertySheet_Preview, "PropertySheetForm_Preview") + ' ' + TorvoZo.Resources.Localization.GetText(Resources.FormPropertySheet_ReportSheet, "PropertySheetForm_ReportSheet");
 				}
@@ -789,6 +793,8 @@ namespace TorvoZo.Windows.Forms {
 					this.dropDownMenuItemPrintReportSheet.DefaultItem = lAtLeastOneChecked;
 					this.dropDownMenuPrintReport.MenuItems.Add(this.dropDownMenuItemPrintReportSheet);
 				}
+				this.dropDownMenuItemPrintReportSheet.Checked = lAtLeastOneChecked;
+				this.dropDownMenuItemPrintReportSheet.DefaultItem = lAtLeastOneChecked;
 				if (lAtLeastOneChecked) {
 					this.toolBarButtonPrint.ToolTipText = TorvoZo.Resources.Localization.GetText(Resources.FormPropertySheet_Print, "PropertySheetForm_Print") + ' ' + TorvoZo.Resources.Localization.GetText(Resources.FormPropertySheet_ReportSheet, "PropertySheetForm_ReportSheet");
 				}

@@ -133,7 +133,7 @@ namespace TorvoZo.Windows.Forms
 				Button help = new Button();
 				help.Name = "buttonHelp";
 				help.Text = "?";
-				help.Click += delegate { System.Diagnostics.Process.Start(_helpFilePath); };
+				help.Click += delegate { using (System.Diagnostics.Process.Start(_helpFilePath)) { } };
 				_panelButtons.Controls.Add(help);
 			}
 		}
