@@ -109,7 +109,8 @@ namespace TorvoZo.Windows.Forms {
 
         /// <summary>
         /// Swallows NullReferenceExceptions whose source is the Crystal Windows Forms assembly.
-        /// Every other UI-thread exception is only written to Trace and not rethrown.
+        /// Every other UI-thread exception is written to Trace and then shown in the standard
+        /// thread exception dialog, which can end the application.
         /// </summary>
         private void CrystalReport_UIThreadException(object sender, ThreadExceptionEventArgs t) {
             if (t != null && t.Exception is NullReferenceException && t.Exception.Source == "CrystalDecisions.Windows.Forms") {
@@ -118,6 +119,15 @@ namespace TorvoZo.Windows.Forms {
             if (t != null && t.Exception != null) {
                 Trace.WriteLine("\n\n!!! Exception caught !!!\n");
                 Trace.WriteLine(t.Exception);
+
+                DialogResult result;
+                using (ThreadExceptionDialog dialog = new ThreadExceptionDialog(t.Exception)) {
+                    result = dialog.ShowDialog();
+                }
+                if (result == DialogResult.Abort) {
+                    Application.Exit();
+                    Environment.Exit(0);
+                }
             }
         }
 
