@@ -1,6 +1,7 @@
 using System;
 using System.Windows.Forms;
 using System.Collections.Generic;
+using System.Linq;
 using System.Drawing;
 using TorvoZo.Resources;
 
@@ -144,7 +145,7 @@ namespace TorvoZo.Windows.Forms
           // Unhooks every tracked item before rebuilding, so the old menu items no longer update
           // buttons that are about to be disposed. It iterates over a copy because removing
           // entries while enumerating the dictionary would throw.
-          if (_dictionaryItemButton.Count > 0)
+          if (parent == this && _dictionaryItemButton.Count > 0)
           {
             var dictionaryItemButton = new Dictionary<ToolStripDropDownItem, ActionButton>(_dictionaryItemButton);
             foreach (var key in dictionaryItemButton.Keys)
@@ -160,7 +161,7 @@ namespace TorvoZo.Windows.Forms
           int   maxWidthButtons = 48;
           if (dropDownItem != null)
           {     
-            foreach (ToolStripDropDownItem dropDownItemSub in dropDownItem.DropDownItems)
+            foreach (ToolStripDropDownItem dropDownItemSub in dropDownItem.DropDownItems.OfType<ToolStripDropDownItem>())
             {
               // Items that are not Available get no button. A button is still created for an item
               // that only becomes available later, so visibility is tracked through
