@@ -693,6 +693,12 @@ namespace TorvoZo.Windows.Forms
 		/// <param name="controlTouchScreenB"></param>
 		private static void Add(ITouchScreenItemWrapper itemWrapper, Control controlTouchScreenA, Control controlTouchScreenB)
 		{
+			// An item already registered with the same pad keeps its registration, so the shared
+			// pad and the wrapper stay in place.
+			if (_associatedTouchScreenA.ContainsKey(itemWrapper) && _associatedTouchScreenA[itemWrapper] == controlTouchScreenA)
+			{
+				return;
+			}
 			// Any earlier registration of the same item is removed first. Without it, the
 			// Dictionary.Add below would fail for a duplicate key.
 			AssociatedControlRemoveOrDisposed(null, itemWrapper, false);
@@ -947,9 +953,14 @@ namespace TorvoZo.Windows.Forms
 						{
 							// Clearing the image list and toggling Scrollable twice makes the rows
 							// return to their normal height.
+							ImageList imageList = listView.SmallImageList;
 							listView.SmallImageList = null;
 							listView.Scrollable = !listView.Scrollable;
 							listView.Scrollable = !listView.Scrollable;
+							if (imageList != null)
+							{
+								imageList.Dispose();
+							}
 							_itemHeightBackup.Remove(listView);
 						}
 					}
