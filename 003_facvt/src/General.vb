@@ -96,7 +96,7 @@ Module General
                     End If
                     If InStr(def, "path_sav") > 0 Then
                         i = InStr(def, "=")
-                        VB.Right(def, Len(def) - i)
+                        DefPathS = VB.Right(def, Len(def) - i)
                     End If
 
                 Loop

@@ -87,7 +87,7 @@ Module General
 					End If
 					If InStr(a, "path_sav") > 0 Then
 						pos = InStr(a, "=")
-						b = Right(a, Len(a) - pos)
+						DefPathS = Right(a, Len(a) - pos)
 					End If
 				Loop 
 				
