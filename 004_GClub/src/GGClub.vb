@@ -74,7 +74,7 @@ Public Class GGClub
 		'
 		' GGlobal declarations
 		'
-		GGlobal.InitOK = True
+		GGlobal.InitOK = Init
 		Return Init
 	End Function
 	'
