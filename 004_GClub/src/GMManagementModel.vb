@@ -102,7 +102,7 @@ Friend Class GMManagementModel
         StrSql = StrSql & " Where CompanyCode" & ManagementModel.CompanyCode.VBtoSQLEgal
         StrSql = StrSql & " and CardType = " & ManagementModel.CardType
         StrSql = StrSql & " and Code" & ManagementModel.Code.VBtoSQLEgal
-        If GCommit Then
+        If GCommit And ReturnValue Then
             ReturnValue = GGlobal.MDB.BeginTransaction
         End If
         If ReturnValue Then
@@ -323,7 +323,7 @@ Friend Class GMManagementModel
             Else
                 DayMax = MaxPerDay - CardDayQuantity
                 GlobalMax = MaxQuantity - CardTotQuantity
-                CalculateMax = Min(DayMax, GlobalMax)
+                CalculateMax = System.Math.Min(DayMax, GlobalMax)
             End If
         End If
         If MinPerOperation = 0 Then
@@ -469,7 +469,8 @@ Friend Class GMManagementModel
         ' empty collection and False.
         ManagementModels = New Collection
 
-        StrSql = "SELECT CompanyCode,CardType,Code,Label,InsertDate,UpdateDate"
+        StrSql = "SELECT CompanyCode,CardType,Code,Label,SwallingCard,Valid,MinPerOperation,MaxQuantity,MaxPerDay"
+        StrSql = StrSql & ",PriceGroup_CompanyCode,PriceGroup_Code,ContractCustomer_Code,InsertDate,UpdateDate"
         StrSql = StrSql & " FROM ManagementModel"
         StrSql = StrSql & " WHERE CompanyCode" & GBasic.GBString.VBtoSQLEgal(CompanyCode)
         StrSql = StrSql & " AND CardType=" & CardType

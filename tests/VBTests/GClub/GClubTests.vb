@@ -35,6 +35,17 @@ Public Class GClubTests
         CardSite.Run("GCLUB", "DELETE FROM ManagementModel")
     End Sub
 
+    ''' <summary>All the company's club models are read, each with its limits.</summary>
+    <Fact>
+    Public Sub Models_AreAllReadWithTheirLimits()
+        CardSite.Run("GCLUB", "DELETE FROM ManagementModel")
+        CardSite.Run("GCLUB", "INSERT INTO ManagementModel (CompanyCode, CardType, Code, Label, SwallingCard, Valid, MinPerOperation, MaxQuantity, MaxPerDay) VALUES ('1', 3, 'CL4', 'Club quatre', 0, 1, 0, 20, 5)")
+        Dim models As Collection = Nothing
+        Assert.True(GCard.GGlobal.GCI.GetCardComponent(GData.GDeclaration.ECardType.EGDCLubCard).GetAllManagementModel("1", GData.GDeclaration.ECardType.EGDCLubCard, models))
+        Assert.Equal({"CL4|20|5"}, models.Cast(Of GClub.GManagementModel)().Select(Function(m) m.Code.Value & "|" & m.MaxQuantity & "|" & m.MaxPerDay).ToArray())
+        CardSite.Run("GCLUB", "DELETE FROM ManagementModel")
+    End Sub
+
     ''' <summary>Print in the model list: the report ClubModel.rpt shows the company's club models.</summary>
     <Fact>
     Public Sub ModelList_Print_ShowsTheModelsReport()
