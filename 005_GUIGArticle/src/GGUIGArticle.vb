@@ -39,7 +39,7 @@ Friend Class GGUIGArticle
 
         FResult = GGPLApplication_definst.Init
         'UPGRADE_WARNING: Couldn't resolve default property of object GUIGUI.Init(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-        FResult = GUIGUIGlobal_definst.GU.Init
+        FResult = GUIGUIGlobal_definst.GU.Init And FResult
         ' The splash stays up through every init step and is unloaded at the end whatever the
         ' result.
         GUIGUIGlobal_definst.GU.ShowSplash(GPLApplication.ApplicationEnum.GuiGArticle)
