@@ -789,7 +789,7 @@ Error_Renamed:
             If GCreate Then
                 bres = True
                 Ok = RModel.AddNew(bres)
-            Else
+            ElseIf Ok Then
                 bres = True
                 Ok = RModel.Update(bres)
             End If
