@@ -344,6 +344,8 @@ Friend Class frmConnect
 
                 vRs.MoveNext()
             End While
+
+            vRs.Close()
         End If
     End Sub
 End Class
