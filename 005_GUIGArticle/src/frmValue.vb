@@ -169,13 +169,13 @@ Friend Class frmValue
         End If
     End Sub
     ''' <summary>
-    ''' Pads the code with spaces to six characters, left-aligned, before the label, so Code "AB"
-    ''' with Label "Blue" gives "AB    Blue"; cmdOK relies on that first space to cut the code back
-    ''' out.
+    ''' Pads the code with spaces to six characters, left-aligned, then adds one space before the
+    ''' label, so Code "AB" with Label "Blue" gives "AB     Blue"; cmdOK relies on that first space
+    ''' to cut the code back out.
     ''' </summary>
     Private Function Formatlst(ByVal Code As String, ByVal Label As String) As String
         Dim strTemp As String
-        strTemp = Strings.Left(Microsoft.VisualBasic.Compatibility.VB6.Format(Code, "!" & New String("@"c, 6), FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1), 11) & Label
+        strTemp = Strings.Left(Microsoft.VisualBasic.Compatibility.VB6.Format(Code, "!" & New String("@"c, 6), FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1), 11) & " " & Label
         Formatlst = strTemp
     End Function
 

@@ -214,13 +214,13 @@ Friend Class frmValue
     End Sub
 
     ''' <summary>
-    ''' Pads the code on the right to 8 characters, then appends the label. For example "12" and
-    ''' "Lost" give "12      Lost".
+    ''' Pads the code on the right to 8 characters, then appends a space and the label. For example
+    ''' "12" and "Lost" give "12       Lost".
     ''' </summary>
     Private Function Formatlst(ByRef Code As String, ByRef Label As String) As String
 
 
-        Formatlst = Microsoft.VisualBasic.Left(VB6.Format(Code, "!" & New String("@"c, 8)), 15) & Label
+        Formatlst = Microsoft.VisualBasic.Left(VB6.Format(Code, "!" & New String("@"c, 8)), 15) & " " & Label
     End Function
 
     ''' <summary>
