@@ -425,6 +425,7 @@ Partial Friend Class mdiArticle
 			For Each Article In Articles
 				initArticle(Article)
 				ok = Article.Update(True)
+				If Not ok Then Exit For
 			Next Article
 		End If
 		
@@ -834,9 +835,9 @@ Partial Friend Class mdiArticle
 				RS.MoveNext()
 			Loop 
 			
-			' Past the six-digit limit the search starts again from code 1.
+			' Past the six-digit limit the search starts again from code 1000.
 			If Code > 999999 Then
-				firstAvailableCode = firstAvailableCode(1)
+				firstAvailableCode = firstAvailableCode(1000)
 			Else
 				firstAvailableCode = CStr(Code)
 			End If
