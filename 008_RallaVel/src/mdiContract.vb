@@ -142,7 +142,7 @@ Friend Class mdiContract
 		If Contract.Price.DoubleIsNull Or Contract.Price.Value = 0 Then
 			mskPrice.Text = ""
 		Else
-			mskPrice.Text = CStr(Int(Contract.Price.Value))
+			mskPrice.Text = CStr(Contract.Price.Value)
 		End If
 
 		Call GComboTax.SelectItemByCodeAndSuffix(Contract.TaxCode.Value, Contract.Tax_CompanyCode.Value)
@@ -258,19 +258,25 @@ Friend Class mdiContract
 
 	Private Sub mdiContract_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 		Dim Company As GData.GCompany = New GData.GCompany()
+		Dim Found As Boolean
 		' Tax use is read from the contract's own company, not from MyCompany.
-		Call GDataGDGlobal_definst.GD.FindCompany((Contract.CompanyCode), Company)
+		If GCreate Then
+			Company = MyCompany
+			Found = True
+		Else
+			Found = GDataGDGlobal_definst.GD.FindCompany((Contract.CompanyCode), Company)
+		End If
 		Modify = False
         mdiLoaded = True
 
-        ' Without tax, the tax is forced to the EXO entry of MyCompany and written at once with
-        ' Update(True), outside the OK transaction.
-        If Not (Company.UseTax.Value) Then
+        ' Without tax, the tax is forced to the EXO entry of MyCompany and, for an existing
+        ' contract, written at once with Update(True), outside the OK transaction.
+        If Found And Not (Company.UseTax.Value) And (GCreate Or MyCompany.Code.Value = Contract.CompanyCode.Value) Then
             GComboTax.SelectItemByCodeAndSuffix("EXO", MyCompany.Code.Value)
             GComboTax.GEnabled = False
             Contract.TaxCode.Value = GComboTax.GetSelectedCode()
             Contract.Tax_CompanyCode.Value = GComboTax.GetSelectedSuffix()
-            Contract.Update(True)
+            If Not GCreate Then Contract.Update(True)
         End If
 
         ' mdiLoaded was set just above. Before that, UpdateContext returns without doing anything.
