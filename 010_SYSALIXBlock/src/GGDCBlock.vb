@@ -10,7 +10,7 @@ Public Class GGDCBlock
     Public Error_Renamed As GError
 
     ''' <summary>
-    ''' Runs the start-up steps at most once per process, guarded by the shared InitOK flag. Each
+    ''' Runs the start-up steps until one call succeeds, guarded by the shared InitOK flag. Each
     ''' step runs only if every earlier step succeeded, and the first failure is reported through
     ''' ErrorInitMessage.
     ''' </summary>
@@ -76,9 +76,9 @@ Public Class GGDCBlock
                 GGlobal.MHelp.FileName = UpgradeSupport.GBasicGBGlobal_definst.GB.GHelpPath & "\" & HelpFile
             End If
 
-            ' This is set whether or not the steps succeeded, so a later call skips them and
-            ' returns True.
-            InitOK = True
+            ' This is set only when every step succeeded, so a later call after a failure runs
+            ' them again.
+            InitOK = Init
 
         End If
 
