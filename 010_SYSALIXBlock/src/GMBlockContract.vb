@@ -560,6 +560,7 @@ Friend Class GMBlockContract
                 PGIs.Add(PG, Nothing, Nothing, Nothing)
 				myresult.MoveNext()
 			Loop 
+			myresult.Close()
 		End If
 		FindAllPGInvoicing = Result
 	End Function
