@@ -69,14 +69,31 @@ Public Class frmMain
         txtDisplay.ResetText()
     End Sub
 
+    Private _browserTempName As String
+
     Public Sub DisplayInWebBrowser(ByVal xmldata As String)
         Dim filepath As String
+        Dim tempName As String
 
         ' The .xml suffix makes the browser control render the data as XML. GetTempFileName gives
         ' a new name on each call.
-        filepath = IO.Path.GetTempFileName() & ".xml"
+        tempName = IO.Path.GetTempFileName()
+        filepath = tempName & ".xml"
         System.IO.File.WriteAllText(filepath, xmldata)
         Me.WebBrowser1.Navigate(filepath)
+        DeleteBrowserFile()
+        _browserTempName = tempName
+    End Sub
+
+    Private Sub DeleteBrowserFile()
+        If _browserTempName Is Nothing Then Return
+        Try
+            IO.File.Delete(_browserTempName & ".xml")
+            IO.File.Delete(_browserTempName)
+        Catch ex As IO.IOException
+        Catch ex As UnauthorizedAccessException
+        End Try
+        _browserTempName = Nothing
     End Sub
 
     Public Sub ClearBrowser()
@@ -427,6 +444,7 @@ Public Class frmMain
 
     Private Sub Form1_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
         Disconnect()
+        DeleteBrowserFile()
     End Sub
 #End Region
 
