@@ -25,7 +25,9 @@ Public Class GGUIStock
         Dim Res As Boolean
 
         Res = GGlobal.GGPLApplication_definst.Init()
-        Res = GGlobal.GUIGUIGlobal_definst.GU.Init()
+        If Res Then
+            Res = GGlobal.GUIGUIGlobal_definst.GU.Init()
+        End If
 
         ' The splash is shown before the success check, so it appears even when startup then
         ' fails.
