@@ -153,12 +153,12 @@ Module GGlobal
                     tmp.Value = tmp.TranslateLikeCriteria(False) 'False car on veut LIKE (on accepte la sous-chaine)
                 End If
                 If Crit.Comparison = GStock.GDeclaration.EReportComparison.EEgal Then
-                    Deb = True
-                    If cpt > 1 Then
+                    If Deb Then
                         Rest = Rest & " OR "
                     Else
                         Rest = Rest & " AND ( "
                     End If
+                    Deb = True
                     ' The text NULL, in any case and with surrounding spaces, becomes IS NULL.
                     ' This applies only to Equal criteria.
                     If Trim(UCase(Crit.Val.Value)) = "NULL" Then
@@ -202,12 +202,12 @@ Module GGlobal
                 cpt = cpt + 1
                 tmp.Value = crit.Val.Value
                 If crit.Comparison = GStock.GDeclaration.EReportComparison.EEgal Then
-                    deb = True
-                    If cpt = 1 Then
-                        rest = rest & " AND ("
-                    Else
+                    If deb Then
                         rest = rest & " OR "
+                    Else
+                        rest = rest & " AND ("
                     End If
+                    deb = True
                 Else
                     If deb Then
                         deb = False

@@ -349,6 +349,26 @@ Public Class GUIStockTests
     End Sub
 
     ''' <summary>
+    ''' A contingent book filter of contingent not TC1 and then contingent TC2: the equal criterion
+    ''' opens its own group after the other one, as when it is alone.
+    ''' </summary>
+    <Fact>
+    Public Sub ContingentBook_FilterWithAnEqualCriterionAfterAnother()
+        Dim notTC1 As New GStock.GReportCriteria With {.Type = GStock.GDeclaration.EReportCriteriaType.EContingent, .Comparison = GStock.GDeclaration.EReportComparison.EDiff}
+        Dim isTC2 As New GStock.GReportCriteria With {.Type = GStock.GDeclaration.EReportCriteriaType.EContingent, .Comparison = GStock.GDeclaration.EReportComparison.EEgal}
+        notTC1.Val.Value = "TC1" : isTC2.Val.Value = "TC2"
+        Dim filter As Func(Of GStock.GReportCriteria(), String) =
+            Function(criteria)
+                Dim report As New GStock.GReport
+                For Each c As GStock.GReportCriteria In criteria
+                    report.criteriaList.Add(c)
+                Next
+                Return GGlobal.MakeQueryLimitWithNull(report, GStock.GDeclaration.EReportCriteriaType.EContingent, "D.Code")
+            End Function
+        Assert.Equal(filter({notTC1}) & filter({isTC2}), filter({notTC1, isTC2}))
+    End Sub
+
+    ''' <summary>
     ''' Menu Contingent book, New: the bookings of the period by contingent go into ContingentBook
     ''' with the contingent's maximum and are printed through the Crystal stand-in; the report saved
     ''' as model TK1 is then listed among the contingent book models and opens again.
