@@ -19,8 +19,8 @@ Module MReportContingent
     Public Function Make(ByVal Report As GStock.GReport) As Boolean
 
         Dim rs As GMDBResultSet = Nothing
-        ' One Qty instance is reused for every row, so any field not overwritten for a row keeps
-        ' the previous row's value.
+        ' One Qty instance is reused for every row; InitWithResult sets each of its fields, NULL
+        ' ones included, so no row keeps the previous row's value.
         Dim Qty As RQuantity = New RQuantity
         Dim Req As String
         Dim Col As GCollectionGBString = New GCollectionGBString
@@ -37,7 +37,7 @@ Module MReportContingent
             GGlobal.MakeColLabel(Report.Level1, Col)
             GGlobal.MakeColLabel(Report.Level2, Col)
 
-            Do While Not rs.EOF
+            Do While Make AndAlso Not rs.EOF
                 InitWithResult(rs, Qty)
 
                 ' obligatoire sinon ils sont vide dans la base de travail
@@ -72,7 +72,7 @@ Module MReportContingent
         cr.FFormulas(4) = "FWithDetail='" & IIf(report.WithDetail.Value, "1", "0") & "'"
         cr.FFormulas(5) = "FIsDate1='" & IIf(report.Level1 = EReportLevel.EFlowDate, "1", "0") & "'"
         cr.FFormulas(6) = "FIsDate2='" & IIf(report.Level2 = EReportLevel.EFlowDate, "1", "0") & "'"
-        cr.FFormulas(7) = "FLTotal='" & GGlobal.UI.GetGlobalMessage(GDeclaration.EGlobalMessage.ETotal) & "'"
+        cr.FFormulas(7) = "FLTotal='" & GGlobal.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.UI.GetGlobalMessage(GDeclaration.EGlobalMessage.ETotal)) & "'"
         cr.FFormulas(8) = "FLNone='" & _
                 GetMessage(EContingentBook.ENone) & "'"
         With GGlobal.GUIGUIGlobal_definst.GU.Translator
@@ -222,8 +222,8 @@ Module MReportContingent
 
     End Function
     ''' <summary>
-    ''' Column names must match the aliases in MakeQuery. The integer and enum fields are assigned
-    ''' only when not NULL.
+    ''' Column names must match the aliases in MakeQuery. The integer and enum fields are set to
+    ''' zero when NULL.
     ''' </summary>
     Private Sub InitWithResult(ByVal Res As GMDBResultSet, ByRef Qty As RQuantity)
         Qty.B2BCode.SQLToVB(Res.rdoColumns("B2BCode").Value)
@@ -231,6 +231,8 @@ Module MReportContingent
 
         If Not IsDBNull(Res.rdoColumns("CalendarType").Value) Then
             Qty.CalendarType = Res.rdoColumns("CalendarType").Value
+        Else
+            Qty.CalendarType = Nothing
         End If
         Qty.CompanyCode.SQLToVB(Res.rdoColumns("CompanyCode").Value)
         Qty.ContingentCode.SQLToVB(Res.rdoColumns("ContingentCode").Value)
@@ -246,6 +248,8 @@ Module MReportContingent
 
         If Not IsDBNull(Res.rdoColumns("MaxQTY").Value) Then
             Qty.MaxQTY = Res.rdoColumns("MaxQTY").Value
+        Else
+            Qty.MaxQTY = 0
         End If
 
         Qty.PeriodTypeCode.SQLToVB(Res.rdoColumns("PeriodTypeCode").Value)
@@ -253,6 +257,8 @@ Module MReportContingent
 
         If Not IsDBNull(Res.rdoColumns("Quantity").Value) Then
             Qty.Quantity = Res.rdoColumns("Quantity").Value
+        Else
+            Qty.Quantity = 0
         End If
 
     End Sub
