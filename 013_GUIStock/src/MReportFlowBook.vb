@@ -243,8 +243,7 @@ Friend Module MReportFlowBook
 
 	''' <summary>
 	''' Fills the FlowBook table with the flows of the report's date range, keyed on up to two
-	''' grouping levels. It returns False when the query fails, and after that it returns the
-	''' result of the last insert.
+	''' grouping levels. It returns False when the query, the reset or any insert fails.
 	''' </summary>
 	Public Function Make(ByVal report As GStock.GReport) As Boolean
 		Dim results As GBasic.GMDBResultSet = Nothing
@@ -269,14 +268,14 @@ Friend Module MReportFlowBook
 			' A single GRFlow is reused for every row. InitWithResult and InitCol overwrite
 			' its fields before each insert, and any field they do not set keeps its earlier
 			' value.
-			While Not results.EOF
+			While Make AndAlso Not results.EOF
 				'Initialise the result with a row in the DB
 				InitWithResult(results, RFlow)
 				InitCol(report.Level1, results, LabelColl, RFlow.Level1, RFlow.Label1)
 				InitCol(report.Level2, results, LabelColl, RFlow.Level2, RFlow.Label2)
 
 				'Add the Flow in the temporary table
-				Make = AddNewFlow(RFlow)
+				If Not AddNewFlow(RFlow) Then Make = False
 				results.MoveNext()
 			End While
 		End If
@@ -317,7 +316,7 @@ Friend Module MReportFlowBook
 		cr.FFormulas(6) = "FWithDetail='" & CStr(IIf(report.WithDetail.Value, "1", "0")) & "'"
 		cr.FFormulas(7) = "FIsDate1='" & CStr(IIf(report.Level1 = GStock.GDeclaration.EReportLevel.EFlowDate, "1", "0")) & "'"
 		cr.FFormulas(8) = "FIsDate2='" & CStr(IIf(report.Level2 = GStock.GDeclaration.EReportLevel.EFlowDate, "1", "0")) & "'"
-		cr.FFormulas(9) = "FLTotal='" & UI.GetGlobalMessage(GDeclaration.EGlobalMessage.ETotal) & "'"
+		cr.FFormulas(9) = "FLTotal='" & GBasicGBGlobal_definst.GB.VBtoCR(UI.GetGlobalMessage(GDeclaration.EGlobalMessage.ETotal)) & "'"
 
 		cr.FFormulas(10) = "FLNone='" & GetMessage(EFlowBook.ENone) & "'"
 		' The two flow type labels are codes 1 and 2 of the EFlowLabel message family.
