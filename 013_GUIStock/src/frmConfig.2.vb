@@ -35,6 +35,7 @@ Partial Friend Class frmConfig
 		' Admin users keep the current main-window background; only other users see it refreshed
 		' here.
 		If Not GGlobal.UI.Cashier.IsAdmin() Then
+			Dim OldImage As System.Drawing.Image = frmMain.DefInstance.BackgroundImage
 			If GGlobal.UI.Config.PicturePath <> "" Then
 				' A missing or unreadable image file clears the background instead of raising an
 				' error.
@@ -49,6 +50,7 @@ Partial Friend Class frmConfig
 				'UPGRADE_WARNING: Picture property frmMain.Image was upgraded to frmMain.BackgroundImage which has a new behavior. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6BA9B8D2-2A32-4B6E-8D36-44949974A5B4"'
 				frmMain.DefInstance.BackgroundImage = Nothing
 			End If
+			If Not OldImage Is Nothing AndAlso Not OldImage Is frmMain.DefInstance.BackgroundImage Then OldImage.Dispose()
 		End If
 
         ' The list code is saved together with the current company, the same company that filters
