@@ -247,7 +247,7 @@ Public Class frmContingent
     Private Sub GcmbCalendar_Change(ByVal Sender As Object, ByVal e As System.EventArgs) Handles GcmbCalendar.Change
 
         ' Period types depend on the chosen calendar and are reloaded for it.
-        CalendarCode.Value = Me.GcmbCalendar.Text
+        CalendarCode.Value = Me.GcmbCalendar.BoundText
         LoadGcmbPeriodType()
         UpdateContext()
         Modify = True
@@ -311,6 +311,8 @@ Public Class frmContingent
             End If
             If Me.BtnDay.Checked Then
                 Me.contingent.CalendarType = GData.GDeclaration.ECalendarType.EDay
+                Me.contingent.CalendarCompanyCode.Value = String.Empty
+                Me.contingent.CalendarCode.Value = String.Empty
             ElseIf Me.BtnPerformance.Checked Then
                 Me.contingent.CalendarType = GData.GDeclaration.ECalendarType.EPerformance
                 Me.contingent.CalendarCompanyCode.Value = GGlobal.UI.Company.Code.Value
@@ -326,7 +328,7 @@ Public Class frmContingent
 
             ' A period type is stored only together with a calendar. Without a calendar it is
             ' cleared.
-            Me.contingent.PeriodTypeCode.Value = CType(IIf(Me.GcmbCalendar.BoundText = "", "", Me.GcmbPeriodType.BoundText), String)
+            Me.contingent.PeriodTypeCode.Value = CType(IIf(Me.BtnDay.Checked OrElse Me.GcmbCalendar.BoundText = "", "", Me.GcmbPeriodType.BoundText), String)
 
             If String.IsNullOrEmpty(Me.GcmbPriceGroup.BoundText) Then
                 Me.contingent.PriceCategoryCompanyCode.Value = String.Empty
@@ -402,8 +404,9 @@ Public Class frmContingent
 
     Private Sub LoadGrid()
         Dim D As Dictionary(Of Date, Integer) = contingent.GetAllCapacities
-        ' The row count comes from nbFlow, counted once in Load. In create mode nbFlow is 0, so
-        ' the row bounds are 0 to -1.
+        nbFlow = D.Count
+        ' The row count comes from nbFlow, recounted each time the grid is built. With no flows
+        ' nbFlow is 0, so the row bounds are 0 to -1.
         XFlow.Redim(0, nbFlow - 1, 0, NBCOL - 1)
         Dim i As Integer = 0
         For Each item As KeyValuePair(Of Date, Integer) In D
@@ -477,6 +480,7 @@ Public Class frmContingent
                 contingent.DeleteFlow(New GBasic.GBDate(vD), True)
                 ' The grid is rebuilt so the deleted date disappears.
                 LoadGrid()
+                UpdateContext()
             End If
         End If
     End Sub
