@@ -658,8 +658,10 @@ Friend Class frmCriteria
         selectedItems = New GBasic.GItemList(True)
         itemsToSelect = New GBasic.GItemList(True)
         For Each code As String In selectedCodes
-            selectedItems.Add(allItemsDico(code))
-            allItemsDico.Remove(code)
+            If allItemsDico.ContainsKey(code) Then
+                selectedItems.Add(allItemsDico(code))
+                allItemsDico.Remove(code)
+            End If
         Next
 
 
