@@ -85,11 +85,11 @@ Public Class frmFlow
     Private Sub UpdateContext()
         Dim valid As Boolean
         valid = True
-        valid = valid And GGlobal.GUIGUIGlobal_definst.GU.IsFieldValid(IsNumeric(GnumQuantity.Text) And GnumQuantity.Text <> "0" And GnumQuantity.Text <> "", lblQuantity)
+        valid = valid And GGlobal.GUIGUIGlobal_definst.GU.IsFieldValid(IsNumeric(GnumQuantity.Text) AndAlso System.Math.Abs(CDbl(GnumQuantity.Text)) <= Integer.MaxValue And GnumQuantity.Text <> "0" And GnumQuantity.Text <> "", lblQuantity)
         ' A positive quantity labels the linked stock "From", a negative one "To"; non-numeric
         ' text keeps the previous label.
         If IsNumeric(GnumQuantity.Text) Then
-            If CInt(GnumQuantity.Text) > 0 Then
+            If CDbl(GnumQuantity.Text) > 0 Then
                 lblLinkedStock.Text = GGlobal.UI.GetGlobalMessage(GDeclaration.EGlobalMessage.EFrom) & " :"
             Else
                 lblLinkedStock.Text = GGlobal.UI.GetGlobalMessage(GDeclaration.EGlobalMessage.ETo) & " :"
@@ -120,7 +120,7 @@ Public Class frmFlow
         ' sees nothing saved.
         If Modify Then
             flow.Quantity = CInt(GnumQuantity.Text)
-            flow.ReasonCode.Value = GcmbReason.Text
+            flow.ReasonCode.Value = GcmbReason.BoundText
             ' An empty selection leaves any existing linked stock on the flow unchanged.
             If GcmbLinkedStock.BoundText <> "" Then
                 flow.LinkedStock_CompanyCode.Value = GGlobal.UI.Company.Code.Value
