@@ -252,6 +252,7 @@ Public Class frmContingentReport
                 cmdDelete.Enabled = True
                 UpdateContext()
             End If
+            .Dispose()
         End With
     End Sub
 
@@ -334,6 +335,7 @@ Err:
                 List.Refresh()
                 UpdateContext()
             End If
+            .Dispose()
         End With
 
     End Sub

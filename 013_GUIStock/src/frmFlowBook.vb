@@ -337,6 +337,7 @@ Public Class frmFlowBook
             Me.UpdateContext()
 
         End If
+        frmCriteria.Dispose()
 
 
     End Sub
@@ -447,6 +448,7 @@ ExitSub:
             UpdateContext()
 
         End If
+        frmCriteria.Dispose()
 
     End Sub
 
