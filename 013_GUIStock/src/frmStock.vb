@@ -144,7 +144,7 @@ Public Class frmStock
                             bOK = stock.AddNewFlow(flow, False)
                             ' A flow linked to another stock also writes its mirror flow. The
                             ' mirror's result then decides whether the loop continues.
-                            If flow.LinkedStock_Code.Value <> "" Then
+                            If bOK And flow.LinkedStock_Code.Value <> "" Then
                                 bOK = flow.GetMirror.AddNew(False)
                             End If
                         Case GDeclaration.EFlowState.EToBeUpdated
@@ -157,6 +157,7 @@ Public Class frmStock
 
                 'delete flow
                 For Each ref As Double In toBeDeleted
+                    If Not bOK Then Exit For
                     bOK = stock.DeleteFlow(ref, False)
                     If Not bOK Then Exit For
                 Next
