@@ -286,8 +286,12 @@ Public Class frmContingentList
         End If
     End Sub
     Private Sub TDBGrid1_RowColChange(ByVal sender As Object, ByVal e As C1.Win.C1TrueDBGrid.RowColChangeEventArgs) Handles TDBGrid1.RowColChange
-        ' The current row is added to the selection unless every row is already selected. CurRow
-        ' keeps its bookmark as text for RefreshList.
+        ' Moving to a row without Ctrl or Shift makes it the only selected row. With Ctrl or
+        ' Shift held, the row is added to the existing selection. CurRow keeps its bookmark as
+        ' text for RefreshList.
+        If (System.Windows.Forms.Control.ModifierKeys And (System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.Shift)) = System.Windows.Forms.Keys.None Then
+            MyList.SelBookmarks.Clear()
+        End If
         If MyList.SelBookmarks.Count < MyList.RowCount Then
             MyList.SelBookmarks.Add(TL.Bookmark, Nothing, Nothing, Nothing)
         End If

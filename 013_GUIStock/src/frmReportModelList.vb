@@ -264,7 +264,11 @@ Partial Public Class frmReportModelList
     End Sub
 
     Private Sub TDBGrid1_RowColChange(ByVal eventSender As System.Object, ByVal eventArgs As C1.Win.C1TrueDBGrid.RowColChangeEventArgs) Handles TL.RowColChange
-        ' The current row is added to the selection unless every row is already selected.
+        ' Moving to a row without Ctrl or Shift makes it the only selected row. With Ctrl or
+        ' Shift held, the row is added to the existing selection.
+        If (System.Windows.Forms.Control.ModifierKeys And (System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.Shift)) = System.Windows.Forms.Keys.None Then
+            MyList.SelBookmarks.Clear()
+        End If
         If MyList.SelBookmarks.Count < MyList.RowCount Then MyList.SelBookmarks.Add(TL.Bookmark)
         CurRow = TL.Bookmark
         UpdateContext()

@@ -149,6 +149,10 @@ Public Class GSelBookmarks
         mvarGrid.SelectedRows.Add(CInt(Bookmark))
     End Sub
 
+    Public Sub Clear()
+        mvarGrid.SelectedRows.Clear()
+    End Sub
+
     Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
         Return mvarGrid.SelectedRows.GetEnumerator()
     End Function
