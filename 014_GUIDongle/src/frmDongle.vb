@@ -106,7 +106,7 @@ Display_Error:
 
 	Private Sub optNoSale_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles optNoSale.CheckedChanged
         If eventSender.Checked Then
-			Me.optNoSale.Checked = True
+			Me.optWithSale.Checked = False
         End If
     End Sub
 
