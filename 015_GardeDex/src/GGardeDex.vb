@@ -42,7 +42,7 @@ Public Class GGardeDex
 
             End If
 
-            InitOk = True
+            InitOk = Init
         End If
 
     End Function
