@@ -369,7 +369,7 @@ Friend Class frmCreate
 	Private Sub GNumLastNumber_Change(ByVal eventSender As System.Object, ByVal eventArgs As GXNumeric.GNumeric.ChangeEventArgs) Handles GNumLastNumber.Change
 		If UpdateInterval Then
 			UpdateInterval = False
-			If IsNumeric(GNumLastNumber.Text) Then
+			If IsNumeric(GNumLastNumber.Text) And IsNumeric(GNumFirstNumber.Text) Then
 				GNumNumberOfCard.Text = CDbl(GNumLastNumber.Text) - CInt(GNumFirstNumber.Text) + 1
 			End If
 			UpdateContext()
@@ -383,7 +383,7 @@ Friend Class frmCreate
 	Private Sub GNumNumberOfCard_Change(ByVal eventSender As System.Object, ByVal eventArgs As GXNumeric.GNumeric.ChangeEventArgs) Handles GNumNumberOfCard.Change
 		If UpdateInterval Then
 			UpdateInterval = False
-			If IsNumeric(GNumNumberOfCard.Text) Then
+			If IsNumeric(GNumNumberOfCard.Text) And IsNumeric(GNumFirstNumber.Text) Then
 				GNumLastNumber.Text = CStr(CInt(GNumFirstNumber.Text) - 1 + CInt(GNumNumberOfCard.Text))
 			End If
 			UpdateContext()
@@ -682,8 +682,8 @@ Friend Class frmCreate
                         CType(Card, GBCard.GMoneticCard).Reset()
                     End If
 
-                    UpgradeSupport.GCardGCGlobal_definst.GC.MPrivateCard.CodeInfoCard(CardSystem, CType(Card, GBCard.GMoneticCard), info)
-                    status = CardSystem.WriteCard(info, "", True, source)
+                    status = UpgradeSupport.GCardGCGlobal_definst.GC.MPrivateCard.CodeInfoCard(CardSystem, CType(Card, GBCard.GMoneticCard), info)
+                    If status Then status = CardSystem.WriteCard(info, "", True, source)
 
 
                 End If
