@@ -96,8 +96,9 @@ Friend Class frmCreateFile
 		Dim NumCard As Integer
 		
 		Dim InfoCard As String
+		Dim ErrorText As String = ""
 		
-		Dim StreamFile As System.IO.StreamWriter
+		Dim StreamFile As System.IO.StreamWriter = Nothing
 		
 		Dim TempDrive As New GBasic.GDrive
 		
@@ -160,6 +161,13 @@ Friend Class frmCreateFile
             Catch ex As Exception
 
                 Ok = False
+                ErrorText = ex.Message
+
+            Finally
+
+                If Not (StreamFile Is Nothing) Then
+                    StreamFile.Close()
+                End If
 
             End Try
 
@@ -171,6 +179,10 @@ Friend Class frmCreateFile
         If Ok Then
 
             MsgBox(GGlobal.MMessage.FindMessage(2, 3), MsgBoxStyle.Information, Me.Text) 'Terminé
+
+        ElseIf ErrorText <> "" Then
+
+            MsgBox(ErrorText, MsgBoxStyle.Critical, Me.Text)
 
         Else
 
@@ -215,7 +227,9 @@ Friend Class frmCreateFile
                 rdo.MoveNext()
 
             Next indice
-            cmbCardType.SelectedIndex = 0
+            If cmbCardType.Items.Count > 0 Then
+                cmbCardType.SelectedIndex = 0
+            End If
 
         End If
 
@@ -249,6 +263,7 @@ Friend Class frmCreateFile
 	
 	Private Sub frmCreateFile_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 		Dim Counter As Integer
+		Dim ValidityDate As Date
 		
 		' The flag is set before the year and month are filled, so their change handlers already
 		' run during load.
@@ -270,7 +285,8 @@ Friend Class frmCreateFile
 		
 		' No month is selected yet when this fires UpdateEndValidity. Setting the month below
 		' recomputes EndValidity from both controls, so it must come last.
-		updnYear.Value = Year(EndValidity.Value)
+		ValidityDate = EndValidity.Value
+		updnYear.Value = Year(ValidityDate)
 		
 		For Counter = 1 To 12
 			
@@ -278,7 +294,7 @@ Friend Class frmCreateFile
 			
 		Next Counter
 		
-		cmbMonth.SelectedIndex = Month(EndValidity.Value) - 1
+		cmbMonth.SelectedIndex = Month(ValidityDate) - 1
 		
 		LoadMessage()
 		
@@ -380,7 +396,7 @@ Friend Class frmCreateFile
 			UpdateInterval = False
 			
 			
-			If IsNumeric(GNumLastNumber.Text) Then
+			If IsNumeric(GNumLastNumber.Text) And IsNumeric(GNumFirstNumber.Text) Then
 				
 				GNumNumberOfCard.Text = CStr(CDbl(GNumLastNumber.Text) - CInt(GNumFirstNumber.Text) + 1)
 				
@@ -401,7 +417,7 @@ Friend Class frmCreateFile
 			UpdateInterval = False
 			
 			
-			If IsNumeric(GNumNumberOfCard.Text) Then
+			If IsNumeric(GNumNumberOfCard.Text) And IsNumeric(GNumFirstNumber.Text) Then
 				
 				' The last number is first minus one plus count. For example, first 10 and count 5
 				' gives 14.
