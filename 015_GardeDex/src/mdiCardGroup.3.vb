@@ -148,7 +148,7 @@ Partial Friend Class mdiCardGroup
 			If OneNumberAllowed Then
 				GNumLastNumber.Text = GNumFirstNumber.Text
 			End If
-			If GUIGUIGlobal_definst.GU.IsLongFieldValid(GNumLastNumber.Text) Then
+			If GUIGUIGlobal_definst.GU.IsLongFieldValid(GNumLastNumber.Text) And GUIGUIGlobal_definst.GU.IsLongFieldValid(GNumFirstNumber.Text) Then
 				' Count is last minus first plus one. For example, first 100 and last 109 give 10
 				' cards. The Text strings are converted to numbers for the subtraction.
 				GNumNumberOfCard.Text = GNumLastNumber.Text - GNumFirstNumber.Text + 1
@@ -162,7 +162,7 @@ Partial Friend Class mdiCardGroup
 	Private Sub GNumLastNumber_Change(ByVal eventSender As System.Object, ByVal eventArgs As GXNumeric.GNumeric.ChangeEventArgs) Handles GNumLastNumber.Change
 		If UpdateInterval Then
 			UpdateInterval = False
-			If GUIGUIGlobal_definst.GU.IsLongFieldValid(GNumLastNumber.Text) Then
+			If GUIGUIGlobal_definst.GU.IsLongFieldValid(GNumLastNumber.Text) And GUIGUIGlobal_definst.GU.IsLongFieldValid(GNumFirstNumber.Text) Then
 				GNumNumberOfCard.Text = GNumLastNumber.Text - GNumFirstNumber.Text + 1
 			End If
 			modify = True
@@ -183,7 +183,7 @@ Partial Friend Class mdiCardGroup
 		If UpdateInterval Then
 			UpdateInterval = False
 			' Controle de integrite du nombre
-			If IsNumeric(GNumNumberOfCard.Text) Then
+			If IsNumeric(GNumNumberOfCard.Text) And IsNumeric(GNumFirstNumber.Text) Then
 				' Last is first minus one plus count. For example, first 100 and count 10 give
 				' 109. The left part is already numeric, so the "+" adds and does not concatenate.
 				GNumLastNumber.Text = GNumFirstNumber.Text - 1 + GNumNumberOfCard.Text
@@ -318,7 +318,7 @@ Partial Friend Class mdiCardGroup
 			CodeTemporary = Formatlst((Deb), (Fin))
 			bOK = True
 			For j = 0 To NbRow - 1
-				If Deb = Strings.Left(VB6.GetItemString(ListInCDM, j), PosDelim - 1) Then
+				If CodeTemporary = VB6.GetItemString(ListInCDM, j) Then
 					bOK = False
 					Exit For
 				End If
@@ -525,7 +525,7 @@ Partial Friend Class mdiCardGroup
 			CodeTemporary = Formatlst((Deb), (Fin))
 			bOK = True
 			For j = 0 To NbRow - 1
-				If Deb = Strings.Left(VB6.GetItemString(ListInCD, j), PosDelim - 1) Then
+				If CodeTemporary = VB6.GetItemString(ListInCD, j) Then
 					bOK = False
 					Exit For
 				End If
