@@ -178,9 +178,10 @@ Partial Friend Class mdiCardGroup
         OpenDialog = Nothing
         OpenLabel = mMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, ELabel.ETitleLoad) + " " + FileName
 
+        Dim FicIn As System.IO.StreamReader = Nothing
         '//Follow The Input
         Try
-            Dim FicIn As New System.IO.StreamReader(FileName, System.Text.Encoding.Unicode)
+            FicIn = New System.IO.StreamReader(FileName, System.Text.Encoding.Unicode)
             ' FileOpened set True marks a bad format, not an open file. An empty file is rejected
             ' here.
             If FicIn.EndOfStream Then
@@ -236,7 +237,9 @@ Partial Friend Class mdiCardGroup
             FicIn.Close()
         Catch ex As Exception
             LineContent = Err.Number & " " & Err.Description
+            Me.Cursor = System.Windows.Forms.Cursors.Default
             MsgBox(mMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, ELabel.EFileError) & vbCrLf & LineContent, MsgBoxStyle.Exclamation, OpenLabel)
+            If FicIn IsNot Nothing Then FicIn.Close()
             Exit Sub
         End Try
         Me.Cursor = System.Windows.Forms.Cursors.Default
@@ -287,10 +290,11 @@ Partial Friend Class mdiCardGroup
         '//Before to open and write the file ...
         '//Might change the cursor ...
         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
+        Dim FicOut As System.IO.StreamWriter = Nothing
         Try
             ' False overwrites any existing file. The Unicode encoding must match the one the
             ' loader reads with.
-            Dim FicOut As New System.IO.StreamWriter(FileName, False, System.Text.Encoding.Unicode)
+            FicOut = New System.IO.StreamWriter(FileName, False, System.Text.Encoding.Unicode)
             '// First Line To Write
             FicOut.WriteLine(GMaskOwnerCompany.Text + " " + CStr(lstCardNumbers.Items.Count))
             '// Rest Of File
@@ -303,6 +307,12 @@ Partial Friend Class mdiCardGroup
             ' Restore the cursor before the message box, since Exit Sub skips the restore below.
             Me.Cursor = System.Windows.Forms.Cursors.Default
             MsgBox(mMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, ELabel.EFileError) & vbCrLf & ex.Message)
+            If FicOut IsNot Nothing Then
+                Try
+                    FicOut.Close()
+                Catch
+                End Try
+            End If
             Exit Sub
         End Try
         Me.Cursor = System.Windows.Forms.Cursors.Default
