@@ -216,6 +216,7 @@ Public Class Form1
             TextAdder("" + vbCrLf + "Il y a " & Tickets.Count & " produits à traiter" + vbCrLf)
         Else
             TextAdder(("Erreur sur la collecte du nombre de produits" + vbCrLf))
+            System.IO.File.Delete(Path.Combine(MyGbasic.GB.GPath, "DB\gdataold.mdb"))
             Exit Sub
         End If
         Refresh()
@@ -338,6 +339,8 @@ Public Class Form1
             System.IO.File.Copy(Path.Combine(MyGbasic.GB.GPath, "DB\gdataold.mdb"), Path.Combine(MyGbasic.GB.GPath, "DB\gdata.mdb"))
         Catch ex As Exception
             TextAdder(vbCrLf + ex.Message + vbCrLf)
+            MsgBox("La base de données générale est utilisée, fermez toutes les applications G7 et relancez ce programme", MsgBoxStyle.Critical)
+            End
         End Try
         If Not System.IO.File.Exists(Path.Combine(MyGbasic.GB.GPath, "DB\gdata.mdb")) Then
             MsgBox("La base de données générale est utilisée, fermez toutes les applications G7 et relancez ce programme", MsgBoxStyle.Critical)
@@ -368,6 +371,8 @@ Public Class Form1
             System.IO.File.Copy(Path.Combine(MyGbasic.GB.GPath, "DB\gdatanew.mdb"), Path.Combine(MyGbasic.GB.GPath, "DB\gdata.mdb"))
         Catch ex As Exception
             TextAdder(vbCrLf + ex.Message + vbCrLf)
+            MsgBox("La base de données générale est utilisée, fermez toutes les applications G7 et relancez ce programme", MsgBoxStyle.Critical)
+            End
         End Try
         If Not System.IO.File.Exists(Path.Combine(MyGbasic.GB.GPath, "DB\gdata.mdb")) Then
             MsgBox("La base de données générale est utilisée, fermez toutes les applications G7 et relancez ce programme", MsgBoxStyle.Critical)
