@@ -231,7 +231,7 @@ Public Class GMManagementModel
       REReport.FFormulas(EReport.ERFGH1DebitGroup) = "FGH1DebitGroup='" & GB.VBtoCR(MMessage.FindMessage(1, 9)) & "'"
       REReport.FFormulas(EReport.ERFGH1DebitTicket) = "FGH1DebitTicket='" & GB.VBtoCR(MMessage.FindMessage(1, 10)) & "'"
       REReport.FFormulas(EReport.ERNoLimit) = "NoLimit='" & GB.VBtoCR(MMessage.FindMessage(1, 11)) & "'"
-      REReport.FFormulas(EReport.ERNoLimit) = "FGH3Period='" & GB.VBtoCR(MMessage.FindMessage(1, 12)) & "'"
+      REReport.FFormulas(EReport.ERFGH3Period) = "FGH3Period='" & GB.VBtoCR(MMessage.FindMessage(1, 12)) & "'"
       REReport.FFormulas(EReport.ERFGH3Period) = "FGH3Period='" & GB.VBtoCR(MMessage.FindMessage(1, 13)) & "'"
 
       Dim sReportName As String = String.Empty
@@ -447,12 +447,18 @@ Public Class GMManagementModel
 
             ' Liste des Miles
             GetAllContractPriceGroup = GetAllMiles(ManagementModel, ContractPriceGroup)
+            If Not GetAllContractPriceGroup Then
+               Exit While
+            End If
 
             ' The collection is keyed by price group code alone. A second row with the same code
             ' under another company code makes Add raise on the duplicate key.
             ManagementModel.Credit_PriceGroups.Add(ContractPriceGroup, ContractPriceGroup.Code.Value)
             myResult.MoveNext()
          End While
+      End If
+      If Not myResult Is Nothing Then
+         myResult.Close()
       End If
    End Function
 
@@ -581,6 +587,9 @@ Public Class GMManagementModel
             myQuery.MoveNext()
          End While
       End If
+      If Not myQuery Is Nothing Then
+         myQuery.Close()
+      End If
    End Function
 
    Private Function GetSaleProductMilesCredit(ByVal ManagementModel As GManagementModel, ByVal saleProduct As GSoldProduct, ByRef miles As Integer) As Boolean
@@ -657,9 +666,10 @@ Public Class GMManagementModel
                M = BasicTicket_Miles + CShort(NbUnit - NbMinUnit) * BasicTicket_MoreMiles
             End If
          Else
-            ' Fewer units than the minimum earn no miles. M stays -1 here while the function
-            ' result is left as it was.
+            ' Fewer units than the minimum earn no miles. M stays -1 here and the lookup counts
+            ' as failed.
             M = -1
+            FindBasicTicketMiles = False
          End If
       End If
 
@@ -695,9 +705,9 @@ Public Class GMManagementModel
 
       ' When no miles row is found and the linked contract group is not exclusive, the search is
       ' retried once with the model's basic price group. The retry cannot loop, because the basic
-      ' group matches Credit_BPG and so fails the last test. Item is read before that test, so the
-      ' basic group's code must also be a key in Credit_PriceGroups.
-      If Not BasicTicketMiles AndAlso Not CType(ManagementModel.Credit_PriceGroups.Item(PriceGroup.Code.Value), GContractPriceGroup).Exclusive.Value AndAlso (ManagementModel.Credit_BPGCompanyCode.Value <> PriceGroup.CompanyCode.Value OrElse ManagementModel.Credit_BPGCode.Value <> PriceGroup.Code.Value) Then
+      ' group matches Credit_BPG and so fails that test. Item is read after that test, so the
+      ' basic group's code need not be a key in Credit_PriceGroups.
+      If Not BasicTicketMiles AndAlso (ManagementModel.Credit_BPGCompanyCode.Value <> PriceGroup.CompanyCode.Value OrElse ManagementModel.Credit_BPGCode.Value <> PriceGroup.Code.Value) AndAlso Not CType(ManagementModel.Credit_PriceGroups.Item(PriceGroup.Code.Value), GContractPriceGroup).Exclusive.Value Then
          ' Si le ticket n'est pas dans le groupe associe, il a le tarif de base
          Dim BasicPriceGroup As GPriceGroup = New GPriceGroup
          BasicTicketMiles = GD.FindPriceGroup(ManagementModel.Credit_BPGCompanyCode, ManagementModel.Credit_BPGCode, BasicPriceGroup)

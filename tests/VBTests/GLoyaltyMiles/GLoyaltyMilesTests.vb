@@ -62,4 +62,28 @@ Public Class GLoyaltyMilesTests
         ' 10 miles for the ticket at its minimum unit, 2 more for each of the 2 units above it, twice.
         Assert.Equal({28S, -28S}, credit.SoldProducts.Cast(Of GBCard.GSoldProduct)().Select(Function(p) p.Credit).ToArray())
     End Sub
+
+    ''' <summary>A ticket without miles in the model earns none, also when the model's basic price group is not one of its groups.</summary>
+    <Fact>
+    Public Sub Credit_ATicketWithoutMiles_EarnsNone()
+        CardSite.Run("GLoyaltyMiles", "DELETE FROM Miles")
+        CardSite.Run("GLoyaltyMiles", "DELETE FROM ContractPriceGroup")
+        CardSite.Run("GLoyaltyMiles", "DELETE FROM ManagementModel")
+        CardSite.Run("GLoyaltyMiles", "INSERT INTO ManagementModel (CompanyCode, CardType, Code, Label, Credit_InitialAmount, Credit_BasicPGCompanyCode, Credit_BasicPGCode, Debit_MinUse, Debit_MaxUse, Debit_TicketMinUnit, Debit_Percent) VALUES ('1', 7, 'MI3', 'Miles', 0, '1', 'PGM3E', 0, 0, 0, 100)")
+        CardSite.Run("GLoyaltyMiles", "INSERT INTO ContractPriceGroup VALUES ('1', 7, 'MI3', '1', 'PGM3', 0)")
+        Dim GC As GCard.GGCard = New GCard.GCGlobal().GC
+        Dim model As GBCard.GCardManagementModel = Nothing
+        Assert.True(GC.FindManagementModel("1", GData.GDeclaration.ECardType.EGDCLoyaltyMilesCard, "MI3", model))
+        Dim card As GBCard.GCardCard = GC.GetCardComponent(GData.GDeclaration.ECardType.EGDCLoyaltyMilesCard).CreateCard()
+
+        Dim credit As New GBCard.GCreditParameter
+        Dim p As New GBCard.GSoldProduct With {.Type = GBCard.GDeclaration.ESoldProductType.ESPTSale, .Quantity = 2, .TicketMinUnit = 1, .TicketUsage = 3}
+        p.TicketCompanyCode.Value = "1"
+        p.TicketCode.Value = "TMPO"
+        p.PriceGroupCompanyCode.Value = "1"
+        p.PriceGroupCode.Value = "PGM3"
+        credit.SoldProducts.Add(p)
+        Assert.True(GC.GetCreditParameterFromTransaction(model, card, credit))
+        Assert.Equal(0S, p.Credit)
+    End Sub
 End Class
