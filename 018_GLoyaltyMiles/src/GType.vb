@@ -5,7 +5,7 @@ Public Class GType
     Inherits GBCard.GLoyaltyCard
 
     Private mvarOwnerCompanyCode As String
-    Private mvarCardType As ETypeCard
+    Private mvarCardType As ECardType
     Private mvarCardNumber As String
 
     Public Overrides ReadOnly Property OwnerCompanyCode As String
