@@ -123,6 +123,7 @@ Friend Class frmMilesDefinition
         ' Commits a cell still being edited into the bound array before it is read below.
         List.Update()
 
+        If Not CURRX Is Nothing Then
         For iX = CURRX.LowerBound(1) To CURRX.UpperBound(1)
 
           ' Only odd columns carry miles. The extension value sits in the next column, and both
@@ -173,6 +174,7 @@ Friend Class frmMilesDefinition
           Next iY
 
         Next iX
+        End If
 
       End With
 
@@ -315,7 +317,7 @@ Friend Class frmMilesDefinition
       KeyChar = Asc(eventArgs.KeyChar)
 
       'RETURN
-      If KeyChar = System.Windows.Forms.Keys.Enter Then Call cmdOk_Click(cmdOk, New System.EventArgs())
+      If KeyChar = System.Windows.Forms.Keys.Enter AndAlso AllowUpd Then Call cmdOk_Click(cmdOk, New System.EventArgs())
 
       'Touches no character
       If KeyChar = 0 Then eventArgs.Handled = True
@@ -543,6 +545,9 @@ Friend Class frmMilesDefinition
 
       List.Refresh()
 
+    Else
+      If Not TicketResultSet Is Nothing Then TicketResultSet.Close()
+      If Not PeriodeResultSet Is Nothing Then PeriodeResultSet.Close()
     End If
 
   End Sub
@@ -603,7 +608,7 @@ Friend Class frmMilesDefinition
       ' modified, so Cancel still discards the clear.
       ClearWasDone = True
       Modify = True
-      Call LoadMiles()
+      If Not CURRX Is Nothing Then Call LoadMiles()
 
       If NbrPeriod > 0 And NbrTicket > 0 Then
         chkMoreMiles.Checked = False
@@ -740,7 +745,7 @@ L0:
   Private Sub List_FormatText(ByVal sender As Object, ByVal e As C1.Win.C1TrueDBGrid.FormatTextEventArgs) Handles List.FormatText
 
     If Not String.IsNullOrEmpty(e.Value) AndAlso IsNumeric(e.Value) Then
-      e.Value = String.Format(e.Value, "#####0")
+      e.Value = Format(CDbl(e.Value), "#####0")
     End If
 
   End Sub
