@@ -81,13 +81,16 @@ Friend Class mdiManagementModel
                 .Label.Value = Me.mskLabel.Text
                 .Credit_InitialAmount = Me.numInitialCredit.Text
 
-                ' With no checked price group, the model keeps its previous Credit_BPG values.
+                ' With no checked price group, the model's Credit_BPG values are cleared.
                 Dim Index As Short = UpgradeSupport.GUIGUIGlobal_definst.GU.ExclusiveCheckList.FindSelectedItem(Me.lstInPG)
                 If Index >= 0 Then
                     With CType(Me.lstInPG.Items(Index), GBasic.GItem)
                         ManagementModel.Credit_BPGCompanyCode.Value = .Suffix
                         ManagementModel.Credit_BPGCode.Value = .Code
                     End With
+                Else
+                    ManagementModel.Credit_BPGCompanyCode.Value = ""
+                    ManagementModel.Credit_BPGCode.Value = ""
                 End If
 
                 ' An unlimited minimum or maximum is stored as 0. An unlimited percent is stored
@@ -282,8 +285,12 @@ L1:
 
     Private Sub LoadMessage()
 
-        Me.Text = GGlobal.MMessage.FindMessage(eMileDefinitionModels.EgDefinitionModel_Standards, ELabel.ETitle) _
-                  & " " & ManagementModel.Code.Value
+        If Create And Not CreateFrom Then
+            Me.Text = GGlobal.MMessage.FindMessage(eMileDefinitionModels.EgDefinitionModel_Standards, ELabel.ETitleNew)
+        Else
+            Me.Text = GGlobal.MMessage.FindMessage(eMileDefinitionModels.EgDefinitionModel_Standards, ELabel.ETitle) _
+                      & " " & ManagementModel.Code.Value
+        End If
         Me.fraId.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(EGGUIDglobalMessages.EIdentification)
         Me.lblCode.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(EGGUIDglobalMessages.ECode)
         Me.lblLabel.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(EGGUIDglobalMessages.ELabel)
@@ -490,8 +497,8 @@ L1:
         End If
 
         Me.cmdAddPG.Enabled = False
-        Me.cmdDeletePG.Enabled = True
-        Me.cmdOpen.Enabled = True
+        Me.cmdDeletePG.Enabled = AllowUpd
+        Me.cmdOpen.Enabled = AllowUpd
         UpdateContext()
 
     End Sub
