@@ -258,6 +258,7 @@ Friend Class FrmJournalJournees
                         If Not Res Then
                             MsgBox("Erreur sur l'insertion dans la table temporaire")
                             MakeJournalJournée = False
+                            Rs.Close()
                             Exit Function
                         End If
                     End If
@@ -332,6 +333,8 @@ Friend Class FrmJournalJournees
 
                 Rs.MoveNext()
             End While
+
+            Rs.Close()
 
             ' The last day has no following date change, so it is flushed here.
             If InsDay.Montant.Value > 0 Then
