@@ -275,7 +275,12 @@ Friend Class FrmJournal
 				LAux.Value = LPointVente_AV.Value
 			End If
 			'LCol= Numero de la pointe de vente
-			LPointVente = LGRDetail.FindItem(Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value))
+			If LGRDetail.ExistItem(Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value)) Then
+				LPointVente = LGRDetail.FindItem(Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value))
+			Else
+				MsgBox("Point de vente : " & Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value) & " non présent dans la config")
+				Exit Sub
+			End If
 			LCol = CShort(LPointVente.Value)
 			TabVente(LCol) = TabVente(LCol) + CDbl(CashDeskList.rdoColumns("Montant").Value)
 			CashDeskList.MoveNext()
@@ -360,13 +365,19 @@ Friend Class FrmJournal
 				LAux.Value = LPointVente_AV.Value
 			End If
 			'LCol= Numero de la pointe de vente
-			LPointVente = LGRDetail.FindItem(Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value))
+			If LGRDetail.ExistItem(Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value)) Then
+				LPointVente = LGRDetail.FindItem(Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value))
+			Else
+				MsgBox("Point de vente : " & Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value) & " non présent dans la config")
+				Exit Sub
+			End If
 			LCol = CShort(LPointVente.Value)
 			TabVente(LCol) = TabVente(LCol) + CDbl(CashDeskList.rdoColumns("Montant").Value)
 			CashDeskList.MoveNext()
 		Loop 
 		
 		'On paye les dernieres infos
+		If LNbRecord > 0 Then
 		UpgradeSupport.GDataGDGlobal_definst.GD.FindContractCustomer(UpgradeSupport.GDataGDGlobal_definst.GD.CompanyCode, LPointVente_AV, LCustomer)
 		LNum = 0.0
 		LSqlQuery = "INSERT INTO JournalTmp (Section, Code, Label,"
@@ -387,6 +398,7 @@ Friend Class FrmJournal
 		LFPayment.Value = LNum
 		LSqlQuery = LSqlQuery & ", " & LFPayment.VBtoSQL & ")"
 		bOK = UpgradeSupport.GSTATEGSGLobal_definst.GSTA.ExecuteQuery(LSqlQuery)
+		End If
 		
 		
 		
@@ -408,7 +420,12 @@ Friend Class FrmJournal
 		While Not CashDeskList.EOF()
 			'LCol= Numero de la pointe de vente
 			'CashDeskModelCode
-			LPointVente = LGRDetail.FindItem(Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value))
+			If LGRDetail.ExistItem(Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value)) Then
+				LPointVente = LGRDetail.FindItem(Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value))
+			Else
+				MsgBox("Point de vente : " & Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value) & " non présent dans la config")
+				Exit Sub
+			End If
 			LCol = CShort(LPointVente.Value)
 			' TabTotal is the only array kept for the whole run. It feeds CATOT now and the CANET
 			' and FANET rows later.
@@ -470,9 +487,9 @@ Friend Class FrmJournal
 				'LCol= Numero de la pointe de vente
 				'CashDeskModelCode
 				LPointVente = Nothing
-				' This is the only loop that checks the desk model against the configuration
-				' before looking it up. An unknown model stops the run here, after the earlier
-				' rows have already been inserted into JournalTmp.
+				' The desk model is checked against the configuration before it is looked up. An
+				' unknown model stops the run here, after the earlier rows have already been
+				' inserted into JournalTmp.
 				If LGRDetail.ExistItem(Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value)) Then
 					LPointVente = LGRDetail.FindItem(Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value))
 				Else
@@ -547,7 +564,12 @@ Friend Class FrmJournal
 				'LCol= Numero de la pointe de vente
 				'CashDeskModelCode
 				LPointVente = Nothing
-				LPointVente = LGRDetail.FindItem(Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value))
+				If LGRDetail.ExistItem(Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value)) Then
+					LPointVente = LGRDetail.FindItem(Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value))
+				Else
+					MsgBox("Point de vente : " & Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value) & " non présent dans la config")
+					Exit Sub
+				End If
 				LCol = CShort(LPointVente.Value)
 				TabCredit(LCol) = TabCredit(LCol) + CDbl(CashDeskList.rdoColumns("Montant").Value)
 				CashDeskList.MoveNext()
@@ -583,7 +605,12 @@ Friend Class FrmJournal
 			While Not CashDeskList.EOF()
 				'LCol= Numero de la pointe de vente
 				'CashDeskModelCode
-				LPointVente = LGRDetail.FindItem(Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value))
+				If LGRDetail.ExistItem(Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value)) Then
+					LPointVente = LGRDetail.FindItem(Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value))
+				Else
+					MsgBox("Point de vente : " & Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value) & " non présent dans la config")
+					Exit Sub
+				End If
 				LCol = CShort(LPointVente.Value)
 				' Payments made with anything other than the term payment on these same
 				' contract-customer sales are subtracted. Only the part left for the contract
@@ -667,7 +694,12 @@ Friend Class FrmJournal
 				'LCol= Numero de la pointe de vente
 				'CashDeskModelCode
 				LPointVente = Nothing
-				LPointVente = LGRDetail.FindItem(Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value))
+				If LGRDetail.ExistItem(Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value)) Then
+					LPointVente = LGRDetail.FindItem(Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value))
+				Else
+					MsgBox("Point de vente : " & Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value) & " non présent dans la config")
+					Exit Sub
+				End If
 				LCol = CShort(LPointVente.Value)
 				TabVente(LCol) = TabVente(LCol) + CDbl(CashDeskList.rdoColumns("Montant").Value)
 				CashDeskList.MoveNext()
@@ -715,7 +747,12 @@ Friend Class FrmJournal
 				'LCol= Numero de la pointe de vente
 				'CashDeskModelCode
 				LPointVente = Nothing
-				LPointVente = LGRDetail.FindItem(Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value))
+				If LGRDetail.ExistItem(Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value)) Then
+					LPointVente = LGRDetail.FindItem(Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value))
+				Else
+					MsgBox("Point de vente : " & Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value) & " non présent dans la config")
+					Exit Sub
+				End If
 				LCol = CShort(LPointVente.Value)
 				' Unlike the insurance credit, no payments are subtracted here, so DICRE is the
 				' full contract-customer sale amount.

@@ -116,6 +116,35 @@ Public Class GUIStateTests
         End Try
     End Sub
 
+    ''' <summary>A period without term payments gets no contract-customer (CREDI) row.</summary>
+    <Fact>
+    Public Sub SalesJournal_WithoutTermPayments_HasNoCreditRow()
+        Assert.True(Started)
+        Dim term As String = GD.GDConfig.TermPayment_Code.Value
+        RemoveData()
+        StateData.Execute("GData",
+            "INSERT INTO PaymentType (CompanyCode, Code, Label) VALUES ('1', 'GSESP', 'Espèces')",
+            "INSERT INTO CashState (CompanyCode, InternalRef, CashDeskModelCode, AccountingDate) VALUES ('1', 'GS3', 'CAISSE', '2031-02-12')",
+            "INSERT INTO PaymentOperation (CompanyCode, CashState_InternalRef, InternalRef, TransactionCode, PaymentTypeCode, Amount, ContractCustomerCode) VALUES ('1', 'GS3', 1, 5, 'GSESP', 999, NULL)")
+        GD.GDConfig.TermPayment_Code.Value = "GSTERM"
+        Dim output As String = StateData.NewReportFolder()
+        Try
+            WithForm(Function() FrmJournal.DefInstance,
+                     Sub(host, f)
+                         host.Invoke(Sub()
+                                         f.MaskDebut.Text = "12/02/2031"
+                                         f.MaskFin.Text = "13/02/2031"
+                                     End Sub)
+                         host.Form.BeginInvoke(Sub() f.CMDVAlider.PerformClick())
+                         Dim ca2 As String = StateData.WaitForReport(output, "JournalCA2.view.1.txt")
+                         Assert.Equal(New String() {"COMPT;GSESP;Espèces;999;0;999"}, StateData.Rows(ca2, "JournalTmp").ToArray())
+                     End Sub)
+        Finally
+            GD.GDConfig.TermPayment_Code.Value = term
+            RemoveData()
+        End Try
+    End Sub
+
     ''' <summary>
     ''' The insured-days journal: each day's sales of the main tickets (group JASS) count their
     ''' linked insurance tickets (group [Parameters] group) at the insured value of their price
