@@ -56,7 +56,7 @@ Friend Class FrmRepOrganismes
         Dim i As Integer
         Dim Titre, Tariff, DateFin1, DateDebut1 As String
         Dim DureeUsageCode As Short
-        Dim QTY As Short
+        Dim QTY As Integer
         Dim MONT As Single
         Dim TicketEnreg As GData.GTicket
         Dim SQLState As String
@@ -144,7 +144,10 @@ Friend Class FrmRepOrganismes
                     ' Closes the previous ticket's result set before the variable receives the
                     ' next one.
                     RDOSTCum.Close()
+                    RDOSTCum = Nothing
                 End If
+                Result = True
+                NroEnrgTitre = 0
                 If Result = True Then
                     SelectLigne = "SELECT SaleOperation.TicketUsage, Sum(SaleOperation.TicketQuantity) as Qty, Sum(SaleOperation.Amount) as Mont "
                     SelectLigne = SelectLigne & "FROM CashState INNER JOIN SaleOperation ON "
@@ -167,8 +170,8 @@ Friend Class FrmRepOrganismes
                     For del = 1 To NroEnrgTitre
 
                         DureeUsageCode = CShort(RDOSTCum.rdoColumns("TicketUsage").Value)
-                        ' CShort throws an OverflowException if a summed quantity exceeds 32767.
-                        QTY = CShort(RDOSTCum.rdoColumns("Qty").Value)
+                        ' CInt throws an OverflowException if a summed quantity exceeds 2147483647.
+                        QTY = CInt(RDOSTCum.rdoColumns("Qty").Value)
                         MONT = CSng(RDOSTCum.rdoColumns("Mont").Value)
 
                         ass = New GSTATE.GASSU
@@ -240,6 +243,15 @@ nextLigneTick:
 
             Next
 
+        End If
+
+        If Not RDOSTCum Is Nothing Then
+            RDOSTCum.Close()
+            RDOSTCum = Nothing
+        End If
+        If Not rdoTicks Is Nothing Then
+            rdoTicks.Close()
+            rdoTicks = Nothing
         End If
 
         UpgradeSupport.GSTATEGSGLobal_definst.GSTA.DisconnectGState()
