@@ -27,6 +27,8 @@ Friend Class Gregistry
     '-------------------------------------------------------------------------------
     Public Path As String 'To the directory end the \
 
+    Private Declare Function RegCloseKey Lib "advapi32.dll" (ByVal KeyHandle As Integer) As Integer
+
     '-------------------------------------------------------------------------------
     '
     '-------------------------------------------------------------------------------
@@ -63,6 +65,7 @@ Friend Class Gregistry
                     ValueBuffer = Left(ValueBuffer, ValueSize - 1)
                     Value = ValueBuffer
                 End If
+                RegCloseKey(KeyHandle)
             End If
         End If
     End Function
@@ -84,6 +87,7 @@ Friend Class Gregistry
                 ' as 4 bytes.
                 I = RegSetValueEx(KeyHandle, Key, 0, 1, Value, Len(Value) + 1)
                 If I <> 0 Then WriteString = False
+                RegCloseKey(KeyHandle)
             End If
         End If
     End Function
@@ -104,6 +108,7 @@ Friend Class Gregistry
                 ' Only the named value is removed; the key itself stays.
                 I = RegDeleteValue(KeyHandle, Key)
                 If I <> 0 Then Delete = False
+                RegCloseKey(KeyHandle)
             End If
         End If
     End Function
