@@ -56,7 +56,7 @@ Friend Class GGUIExport
 
         Status = UpgradeSupport.GGPLApplication_definst.Init()
 
-        Status = UpgradeSupport.GUIGUIGlobal_definst.GU.Init()
+        Status = UpgradeSupport.GUIGUIGlobal_definst.GU.Init() AndAlso Status
 
         UpgradeSupport.GUIGUIGlobal_definst.GU.ShowSplash(GPLApplication.ApplicationEnum.GuiGExport)
 
