@@ -108,7 +108,7 @@ Friend Module GGlobal
 
             OK = UpgradeSupport.GGExportGGExportGlobal_definst.GGEXP.ConnectDBUnderCompany()
 
-            OK = UpgradeSupport.GDataGDGlobal_definst.GD.FindCompany(Cashier.CompanyCode, UpgradeSupport.GGExportGGExportGlobal_definst.GGEXP.Company)
+            If OK Then OK = UpgradeSupport.GDataGDGlobal_definst.GD.FindCompany(Cashier.CompanyCode, UpgradeSupport.GGExportGGExportGlobal_definst.GGEXP.Company)
         End If
 
         ' Vérif saison courante (OrderID:2336)
