@@ -78,7 +78,7 @@ Friend Class GMCardSystem
         ' it was.
         If Ok Then
             Ok = True
-            ' The list is loaded only on the first call. Later calls return True without
+            ' The list is loaded only on the first successful call. Later calls return True without
             ' reloading, even for another cashier's company.
             If AllowedCardSystemList Is Nothing Then
                 AllowedCardSystemList = New Collection
@@ -101,6 +101,8 @@ Friend Class GMCardSystem
                         Result.MoveNext()
                     Loop
                     Call Result.Close()
+                Else
+                    AllowedCardSystemList = Nothing
                 End If
             End If
             LoadCardSystemList = Ok
