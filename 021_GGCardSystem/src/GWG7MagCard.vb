@@ -236,7 +236,7 @@ ErrorHandler:
     If valid Then valid = (Len(InfoCard) = 37)
     If valid Then valid = (Mid$(InfoCard, 1, 2) = "==")
     If valid Then valid = IsNumeric(Mid$(InfoCard, 3))
-    If valid Then valid = (VB6.Format(UpgradeSupport.GBasicGBGlobal_definst.GB.CalcCWISO2(InfoCard), "0000") = Mid$(InfoCard, 34, 4))
+    If valid Then valid = (VB6.Format(UpgradeSupport.GBasicGBGlobal_definst.GB.CalcCWISO2(Left$(InfoCard, 33)), "0000") = Mid$(InfoCard, 34, 4))
 
     If Not valid Then GGlobal.GGCSI.Error.InitWithString("Format de carte non reconnu", GBasic.GDeclaration.EErrorLevel.EError, CLASSNAME, "IsInfoCardValid", InfoCard, "", 0, "")
     IsInfoCardValid = valid
