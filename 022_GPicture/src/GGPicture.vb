@@ -40,9 +40,9 @@ Public Class GGPicture
             If Not Directory.Exists(SError) Then Directory.CreateDirectory(SError)
         End If
 
-        ' Runs whatever Init holds. InitOK is then set, so later calls return True at once.
+        ' Runs whatever Init holds. InitOK is then set to the result, so later calls return True at once only after a success.
         GDeviceGDevGlobal_definst.GDev.FindCamera(MyCamera)
-        InitOK = True
+        InitOK = Init
     End Function
 
     'Muc dich: chon va tra lai hinh anh dang file
@@ -69,6 +69,7 @@ Public Class GGPicture
         frmPhoto.Text = Title
         frmPhoto.ShowDialog()
         Show = ShowResult
+        frmPhoto.Dispose()
         frmPhoto = Nothing
     End Function
 
@@ -80,6 +81,7 @@ Public Class GGPicture
         Pho.PathFile = PathFile
         Pho.frmMain = frmMain
         Pho.ShowDialog()
+        Pho.Dispose()
     End Sub
     Public Function PrepareToEdit(ByVal Printer As GDevice.GPrinter, ByVal Source As String, ByVal Dest As String) As Boolean
         ' Copies Source into the printer's PRINT\PHOTO folder as Dest.jpg. For example, Dest "12"
