@@ -29,6 +29,7 @@ Friend Module Helper
             ' The 55/55 values match the preview, which shows a 320-wide image at x = -55 in a
             ' 210-wide frame (320 - 55 - 55 = 210).
             newimg = Tool.TrimBitmap(img, 55, 55, 0, 0)
+            If newimg IsNot img Then img.Dispose()
             ' Sets only the stored resolution to 300 dpi; the pixels are unchanged.
             newimg.SetResolution(300, 300)
             CaptureBitmap = newimg
