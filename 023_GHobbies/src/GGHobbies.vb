@@ -89,7 +89,7 @@ Public Class GGHobbies
 			GGlobal.MHelp.FileName = GB.GHelpPath + "\" + HelpFileName
 		End If
 
-        GGlobal.InitOK = True
+        GGlobal.InitOK = Init
 
     End Function
 
