@@ -87,7 +87,7 @@ Public Class GType
             V = GBasicGBGlobal_definst.GB.StringToDouble(Solde)
             Formated = GDataGDGlobal_definst.GD.FindCurrency(GDataGDGlobal_definst.GD.MainCurrency.Code, CurrentPrec)
             ' Dividing by the precision undoes the scaling done in Decode.
-            V = V / CurrentPrec.CurrencyPrecision.Value
+            V = Math.Round(V / CurrentPrec.CurrencyPrecision.Value)
             S = V
             ' The balance is zero-padded to six characters; a value printing longer than six makes
             ' N negative, which Left rejects.
