@@ -172,6 +172,7 @@ Friend Class frmCard
                         GGlobal.TicketCode = ManagementModel.RTicketCode.Value
                     End If
                 End If
+                F.Dispose()
             Else
                 bReloadDone = True
 
