@@ -79,6 +79,7 @@ L0:
         With New frmConfigureAndTest()
             .ObjTc = Me
             .ShowDialog()
+            .Dispose()
         End With
         Return True
     End Function
