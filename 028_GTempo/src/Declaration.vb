@@ -76,7 +76,7 @@ Public Class GGTEMPO
                Init = Config.ReadString("Help", "HelpFile", "", NotUsed, False)
                MHelp.FileName = UpgradeSupport.GBasicGBGlobal_definst.GB.GHelpPath & "\" & NotUsed
            End If
-           InitOK = True
+           InitOK = Init
        End Function
        
 	''' <summary>
@@ -215,6 +215,7 @@ Public Class GGTEMPO
 		Dim frm As New frmAuthorization
 		frm.CompanyCode = CompanyCode
 		frm.ShowDialog()
+		frm.Dispose()
 	End Sub
 	
 	Public Function FindTicketTempo(ByRef CompanyCode As GBasic.GBString, ByRef CardType As Byte, ByRef Code As GBasic.GBString, ByRef Ticket_Code As GBasic.GBString, ByRef Ticket_usage As Short, ByRef TicketTempo As Object) As Boolean
@@ -573,6 +574,7 @@ Public Class GManagementModel
 			PaymentAmount = .PaymentAmount
 		End With
 		' NewCard and OperationCard are read only after the modal dialog has closed.
+		mfrm.Dispose()
 		[Continue] = NewCard
 		Debit = OperationCard
 	End Function
@@ -594,6 +596,7 @@ Public Class GManagementModel
 			PCredit = .Credit
 			PDetailCredits = .DetailCredits
 		End With
+		mfrm.Dispose()
 		[Continue] = NewCard
 		Credit = OperationCard
 	End Function
@@ -621,6 +624,7 @@ Public Class GManagementModel
 			PaymentAmount = .PaymentAmount
 			MaxDebit = .MaxDebit
 		End With
+		mfrm.Dispose()
 		CreditInstant = OperationCard
 	End Function
 	
@@ -687,6 +691,7 @@ Public Class GManagementModel
                .CancelOnly = True
                .ShowDialog()
            End With
+           mfrm.Dispose()
            ShowCard = OperationCard And bShowError = False
        End Function
        Public Overrides Sub ShowModel(ByVal Cashier As GData.GCashier, ByVal mode As GBCard.GCardManagementModel.EShowModel)
@@ -705,6 +710,7 @@ Public Class GManagementModel
                .Cashier = Cashier
                .ManagementModel = Me
                .ShowDialog()
+               .Dispose()
            End With
        End Sub
        Public Overrides Function GetCreditParameterFromTransaction(ByVal Card As GBCard.GCardCard, ByVal CreditParam As GBCard.GCreditParameter) As Boolean

@@ -150,6 +150,7 @@ Friend Class mdiManagementModel
 			.ManagementModel = ManagementModel
 			.TicketTempo = MTicketTempo
 			.ShowDialog()
+			.Dispose()
 		End With
 		' A row is added only if the ticket dialog left a code on the object.
 		If MTicketTempo.Ticket_Code.Value <> "" Then 
