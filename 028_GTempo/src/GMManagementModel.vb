@@ -367,11 +367,10 @@ Friend Class GMManagementModel
             mySQL = mySQL & " and ManagementModel_Code " & TicketTempo.ManagementModel_Code.VBtoSQLEgal
             mySQL = mySQL & " and Ticket_Code " & TicketTempo.Ticket_Code.VBtoSQLEgal
             mySQL = mySQL & " and Ticket_Usage = " & TicketTempo.Ticket_usage
+            If GCommit Then myOK = GGlobal.MDB.BeginTransaction()
+            If myOK Then myOK = GGlobal.MDB.ExecuteQuery(mySQL)
+            If GCommit Then Call GGlobal.MDB.EndTransaction(myOK)
         End If
-
-        If GCommit Then myOK = GGlobal.MDB.BeginTransaction()
-        If myOK Then myOK = GGlobal.MDB.ExecuteQuery(mySQL)
-        If GCommit Then Call GGlobal.MDB.EndTransaction(myOK)
 
         If myOK Then
             mySQL = "Delete from QuarterTempo "
@@ -380,11 +379,10 @@ Friend Class GMManagementModel
             mySQL = mySQL & " and ManagementModel_Code " & TicketTempo.ManagementModel_Code.VBtoSQLEgal
             mySQL = mySQL & " and Ticket_Code " & TicketTempo.Ticket_Code.VBtoSQLEgal
             mySQL = mySQL & " and Ticket_Usage = " & TicketTempo.Ticket_usage
+            If GCommit Then myOK = GGlobal.MDB.BeginTransaction()
+            If myOK Then myOK = GGlobal.MDB.ExecuteQuery(mySQL)
+            If GCommit Then Call GGlobal.MDB.EndTransaction(myOK)
         End If
-
-        If GCommit Then myOK = GGlobal.MDB.BeginTransaction()
-        If myOK Then myOK = GGlobal.MDB.ExecuteQuery(mySQL)
-        If GCommit Then Call GGlobal.MDB.EndTransaction(myOK)
 
         If Not myOK Then
             GBCard.GCardComponent.Error.Class = "GMTicketTempo"
@@ -418,22 +416,20 @@ Friend Class GMManagementModel
             mySQL = mySQL & " Where CompanyCode " & ManagementModel.CompanyCode.VBtoSQLEgal
             mySQL = mySQL & " and CardType = " & ManagementModel.CardType
             mySQL = mySQL & " and ManagementModel_Code " & ManagementModel.Code.VBtoSQLEgal
+            If GCommit Then myOK = GGlobal.MDB.BeginTransaction()
+            If myOK Then myOK = GGlobal.MDB.ExecuteQuery(mySQL)
+            If GCommit Then Call GGlobal.MDB.EndTransaction(myOK)
         End If
-
-        If GCommit Then myOK = GGlobal.MDB.BeginTransaction()
-        If myOK Then myOK = GGlobal.MDB.ExecuteQuery(mySQL)
-        If GCommit Then Call GGlobal.MDB.EndTransaction(myOK)
 
         If myOK Then
             mySQL = "Delete from QuarterTempo "
             mySQL = mySQL & " Where CompanyCode " & ManagementModel.CompanyCode.VBtoSQLEgal
             mySQL = mySQL & " and CardType = " & ManagementModel.CardType
             mySQL = mySQL & " and ManagementModel_Code " & ManagementModel.Code.VBtoSQLEgal
+            If GCommit Then myOK = GGlobal.MDB.BeginTransaction()
+            If myOK Then myOK = GGlobal.MDB.ExecuteQuery(mySQL)
+            If GCommit Then Call GGlobal.MDB.EndTransaction(myOK)
         End If
-
-        If GCommit Then myOK = GGlobal.MDB.BeginTransaction()
-        If myOK Then myOK = GGlobal.MDB.ExecuteQuery(mySQL)
-        If GCommit Then Call GGlobal.MDB.EndTransaction(myOK)
 
         If Not myOK Then
             GBCard.GCardComponent.Error.Class = "GMTicketTempo"
@@ -509,11 +505,10 @@ Friend Class GMManagementModel
             mySQL = mySQL & " and ManagementModel_Code " & TicketTempo.ManagementModel_Code.VBtoSQLEgal
             mySQL = mySQL & " and Ticket_code " & TicketTempo.Ticket_Code.VBtoSQLEgal
             mySQL = mySQL & " and Ticket_usage = " & TicketTempo.Ticket_usage
+            If GCommit Then myOK = GGlobal.MDB.BeginTransaction()
+            If myOK Then myOK = GGlobal.MDB.ExecuteQuery(mySQL)
+            If GCommit Then Call GGlobal.MDB.EndTransaction(myOK)
         End If
-
-        If GCommit Then myOK = GGlobal.MDB.BeginTransaction()
-        If myOK Then myOK = GGlobal.MDB.ExecuteQuery(mySQL)
-        If GCommit Then Call GGlobal.MDB.EndTransaction(myOK)
 
         If Not myOK Then
             GBCard.GCardComponent.Error.Class = "GMTicketTempo"
@@ -736,6 +731,7 @@ Friend Class GMManagementModel
         ' The check digit covers the 13 digits built so far.
         myPart = CtrlCar(BarCode)
         BarCode = BarCode & myPart
+        CodeBarCode = True
 
     End Function
 
@@ -915,7 +911,7 @@ Friend Class GMManagementModel
         ' The model code and calendar come from the first row this query returns. The query
         ' filters on no company or card type.
         mySQL = "select Code,Calendar_CompanyCode,Calendar_Type,Calendar_code from managementModel"
-        If Not GGlobal.MDB.ExecuteQueryWithResult(mySQL, myResult, myNb) AndAlso myNb = 0 Then
+        If Not GGlobal.MDB.ExecuteQueryWithResult(mySQL, myResult, myNb) OrElse myNb = 0 Then
             CalculateCredit = False
             Exit Function
         End If
@@ -1263,7 +1259,7 @@ Friend Class GMManagementModel
         Dim MySQL As String
         Dim myAuthCompanyCode As GBasic.GBString
         '1 - delete config
-        MySQL = "DELETE FROM CreditCompany"
+        MySQL = "DELETE FROM CreditCompany WHERE CompanyCode" & CompanyCode.VBtoSQLEgal
         If Not GGlobal.MDB.ExecuteQuery(MySQL) Then
             Exit Function
         End If

@@ -101,6 +101,22 @@ Public Class GTempoTests
         End Try
     End Sub
 
+    ''' <summary>Saving one company's credited companies keeps those another company saved.</summary>
+    <Fact>
+    Public Sub Authorization_Save_KeepsTheOtherCompaniesRows()
+        CardSite.Run("GTEMPO", "DELETE FROM CreditCompany")
+        CardSite.Run("GTEMPO", "INSERT INTO CreditCompany (CompanyCode, AuthCompanyCode) VALUES ('2', 'M3C')")
+        Try
+            Dim tempo As GTempo.GGTEMPO = CType(New GCard.GCGlobal().GC.GetCardComponent(GData.GDeclaration.ECardType.EGDCSkiTimeCard), GTempo.GGTEMPO)
+            Dim companies As New Collection()
+            companies.Add(New GBString("M3D"), "M3D")
+            Assert.True(tempo.SaveConfigTempo(New GBString("1"), companies))
+            Assert.Equal({"1|M3D", "2|M3C"}, CardSite.Rows("GTEMPO", "SELECT CompanyCode, AuthCompanyCode FROM CreditCompany ORDER BY CompanyCode"))
+        Finally
+            CardSite.Run("GTEMPO", "DELETE FROM CreditCompany")
+        End Try
+    End Sub
+
     ''' <summary>Print in the model list: the report TempoModel.rpt shows the company's Temposki models.</summary>
     <Fact>
     Public Sub ModelList_Print_ShowsTheModelsReport()
