@@ -209,6 +209,7 @@ Public Class GTicketTempo
             .ManagementModel = ManagementModel
             .TicketTempo = Me
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
 End Class
