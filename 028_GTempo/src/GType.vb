@@ -178,6 +178,7 @@ Public Class GType
             .CancelOnly = True
             .ShowDialog()
         End With
+        frmCard.Dispose()
 
         ' This is always False when bShowError is set.
         Show = OperationCard And Not bShowError
