@@ -181,7 +181,7 @@ Partial Friend Class frmCard
 		End If
 		
 		If Mode = GDeclaration.EShowMode.ESMCredit Then
-			cmdNewCard.Text = GGlobal.MMessage.FindMessage(1, Label.EcmdNewCard)
+			cmdNewCard.Text = GGlobal.MMessage.FindMessage(1, Label.EcmdNewCardCredit)
 			lblCardCreditAfterCredit.Text = GGlobal.MMessage.FindMessage(1, Label.ElblCardCreditAfterCredit)
 		End If
 		
