@@ -68,7 +68,7 @@ Friend Class frmNewTicketTempo
             SQL = SQL & " where Ticket_code " & TicketTempo.Ticket_Code.VBtoSQLEgal()
             SQL = SQL & " and Ticket_Usage = " & CStr(TicketTempo.Ticket_usage)
 
-            RC = MDB.ExecuteQueryWithResult(SQL, Rs, NRow)
+            If RC Then RC = MDB.ExecuteQueryWithResult(SQL, Rs, NRow)
 
             ' A barcode number is issued only when this code and usage have no Barcode row yet. An
             ' existing one is kept.

@@ -72,7 +72,7 @@ Friend Class mdiTicketTempo
 	''' </summary>
 	Private Cal As Boolean
 	Private X As GUI.GXArray
-	Private OKT As Boolean
+	Private OKT As Boolean = True
 	Private OK As Boolean
 	Private AllowUpd As Boolean
 	
@@ -86,7 +86,7 @@ Friend Class mdiTicketTempo
 			TDBGrid.Update()
 			OKT = True
 			For i = 2 To nbrQuarter - 1
-				For j = 1 To NbrPeriod - 1
+				For j = 1 To NbrPeriod
 					If X.Value(i, j) <> 0 And X.Value(0, j) = 0 Then
 						OKT = False
 						CmdOK.Enabled = OKT
@@ -170,7 +170,7 @@ Friend Class mdiTicketTempo
 				TicketTempo.StartSkiStartHour.Value = False
 			End If
 			
-			RtnCSC = TicketTempo.Update(False)
+			If RtnCSC Then RtnCSC = TicketTempo.Update(False)
 			' Existing periods and quarters are removed and rebuilt from the grid inside the same
 			' transaction, so a failure rolls back the delete as well.
 			If RtnCSC Then RtnCSC = GGlobal.GTEMPI.DeleteAllPeriod(TicketTempo, False)
@@ -184,7 +184,7 @@ Friend Class mdiTicketTempo
 					' must stay equal to the PeriodType codes.
 					If X.Value(0, End_Renamed) <> 0 Or X.Value(1, End_Renamed) <> 0 Then
 						PCode.Value = Trim(TDBGrid.Columns(End_Renamed).Caption)
-						RtnCSC = GGlobal.GTEMPI.AddNewPeriod(TicketTempo, Line, Code, PCode, X.Value(0, End_Renamed), X.Value(1, End_Renamed), False)
+						If RtnCSC Then RtnCSC = GGlobal.GTEMPI.AddNewPeriod(TicketTempo, Line, Code, PCode, X.Value(0, End_Renamed), X.Value(1, End_Renamed), False)
 					End If
 				Next 
 				
@@ -195,7 +195,7 @@ Friend Class mdiTicketTempo
 						If (IsNumeric(X.Value(Start, End_Renamed)) AndAlso X.Value(Start, End_Renamed) <> 0) And IsDate(X.Value(Start, 0)) Then
 							PCode.Value = Trim(TDBGrid.Columns(End_Renamed).Caption)
 							dt.Value = X.Value(Start, 0)
-							RtnCSC = GGlobal.GTEMPI.AddNewQuarter(TicketTempo, Line, Code, PCode, dt, X.Value(Start, End_Renamed), False)
+							If RtnCSC Then RtnCSC = GGlobal.GTEMPI.AddNewQuarter(TicketTempo, Line, Code, PCode, dt, X.Value(Start, End_Renamed), False)
 						End If
 					Next 
 				Next 
@@ -311,7 +311,7 @@ Friend Class mdiTicketTempo
 		End If
 		
 		' Saving also needs the "SSKITIME" right read at load.
-		CmdOK.Enabled = OK And AllowUpd
+		CmdOK.Enabled = OK And OKT And AllowUpd
 	End Sub
 	
 	Private Sub LoadGrid()
@@ -592,14 +592,14 @@ Friend Class mdiTicketTempo
 					TDBGrid.Update()
 					OKT = True
 					For i = 2 To nbrQuarter - 1
-						For j = 1 To NbrPeriod - 1
+						For j = 1 To NbrPeriod
 							If (Not X.IsEmpty(i, j) AndAlso X.Value(i, j) <> 0) And (X.IsEmpty(0, j) OrElse X.Value(0, j) = 0) Then
 								OKT = False
-								CmdOK.Enabled = OKT
+								CmdOK.Enabled = OKT And OK And AllowUpd
 								Exit For
 							Else
 								OKT = True
-								CmdOK.Enabled = OKT
+								CmdOK.Enabled = OKT And OK And AllowUpd
 							End If
 						Next 
 						If Not OKT Then
@@ -608,7 +608,7 @@ Friend Class mdiTicketTempo
 					Next 
 				Else
 					OKT = True
-					CmdOK.Enabled = OKT
+					CmdOK.Enabled = OKT And OK And AllowUpd
 				End If
 			End If
 		End If
