@@ -163,7 +163,7 @@ Public Class GStock
         GGet.CompanyCode.Value = Me.CompanyCode.Value
         GGet.Code.Value = Me.Code.Value
         GGet.Label.Value = Me.Label.Value
-        GGet.Article_CompanyCode.Value = CompanyCode.Value
+        GGet.Article_CompanyCode.Value = Me.Article_CompanyCode.Value
         GGet.Article_Code.Value = Me.Article_Code.Value
         GGet.OwnerUserCode.Value = Me.OwnerUserCode.Value
         GGet.OwnerCashDeskModelCompanyCode.Value = Me.OwnerCashDeskModelCompanyCode.Value
