@@ -59,7 +59,8 @@ Public Class GFlow
 		NewFlow.InsertCashDeskModelCompanyCode.Value = InsertCashDeskModelCompanyCode.Value
 		NewFlow.InsertCashDeskModelCode.Value = InsertCashDeskModelCode.Value
 		NewFlow.InsertCompanyCode.Value = InsertCompanyCode.Value
-		' FlowDate is not copied above. InsertDate has no setter, so its value goes through the
+		NewFlow.FlowDate.Value = FlowDate.Value
+		' InsertDate has no setter, so its value goes through the
 		' GBDate object.
 		NewFlow.InsertDate.Value = InsertDate.Value
 		
