@@ -290,7 +290,9 @@ Public Class GGStock
             ret = MContingent.ResetAll(New GBString(CompanyCode), False)
         End If
         If (GCommit) Then
-            EndTransaction(ret)
+            If (EndTransaction(ret) = False) Then
+                ret = False
+            End If
         End If
 
         Return ret
