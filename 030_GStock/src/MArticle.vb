@@ -33,6 +33,8 @@ Module MArticle
         Dim req As String
 
         Update = True
+        'Transaction
+        If GCommit Then Update = GGStock.BeginTransaction()
         'Update
         If Update Then
             ' Only Label changes. CompanyCode and Code identify the row and cannot be changed
