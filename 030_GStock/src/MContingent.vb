@@ -38,9 +38,9 @@ Module MContingent
             query += " AND CalendarType=" + CStr(Contingent.CalendarType)
             query += " AND PeriodTypeCode" + Contingent.PeriodTypeCode.VBtoSQLEgal
         End If
-        ' A result of exactly one row counts as a duplicate.
+        ' A result of one or more rows counts as a duplicate.
         If GGStock.ExecuteQueryWithResult(query, res, returnRows) Then
-            If returnRows = 1 Then
+            If returnRows >= 1 Then
                 ExistContingent = True
             Else
                 ExistContingent = False
