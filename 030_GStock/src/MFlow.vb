@@ -120,6 +120,8 @@ Module MFlow
         request = request & " AND Stock_Code" & stock.Code.VBtoSQLEgal
         request = request & " ORDER BY InsertDate DESC"
 
+        If Not result Is Nothing Then result.Close()
+        result = Nothing
         FindFirstFlowFromStock = GGStock.ExecuteQueryWithResult(request, result, rowaffected)
 
         If FindFirstFlowFromStock Then
@@ -127,6 +129,7 @@ Module MFlow
                 Call InitWithResult(result, flow)
             Else
                 result.Close()
+                result = Nothing
                 FindFirstFlowFromStock = False
             End If
         End If
@@ -140,6 +143,7 @@ Module MFlow
     Public Function FindNextFlowFromStock(ByRef flow As GFlow) As Boolean
 
         FindNextFlowFromStock = FindNextFlowInResult(result, flow)
+        If Not FindNextFlowFromStock Then result = Nothing
 
     End Function
 
