@@ -89,6 +89,10 @@ Module MReport
     'Default return value
     Update = True
 
+    If GCommit = True Then
+      Update = BeginTransaction()
+    End If
+
     If Update = True Then
       SQL = "UPDATE Report SET Label=" & Report.Label.VBtoSQL()
       SQL = SQL & ",WithDetail=" & Report.WithDetail.VBtoSQL(BaseType)
@@ -245,6 +249,8 @@ Module MReport
 
     End If
 
+    If Rs IsNot Nothing Then Rs.Close()
+
   End Function
 
   Public Function DeleteAllCriteria(ByVal Report As GReport, ByVal GCommit As Boolean) As Boolean
@@ -292,8 +298,8 @@ Module MReport
     ' Save Criteria (VAL) as a concatenation of PICK Vals (DIMCODE) if num characters > 255
     GCriteria.Value = ReportCriteria.Val.Value
 
-    ' Each pass appends the next comma-separated piece. Val takes the run only while it fits in
-    ' 255 characters, and only then is the piece removed from GCriteria. A piece that would
+    ' Each pass appends the next comma-separated piece. Val takes the run while it fits in
+    ' 255 characters, or when a single piece alone is longer, and only then is the piece removed from GCriteria. A piece that would
     ' overflow stays in GCriteria and starts the next row. For example, with 100-character pieces,
     ' "p1,p2" is 201 characters and fits, but adding p3 makes 302. So the row stores p1,p2 and p3
     ' begins the next row.
@@ -302,7 +308,7 @@ Module MReport
       SubCriteria = SubCriteria & IIf(SubCriteria = "", "", ",") & BeginCriteria
 
       ' Down Len(SubCriteria) <= 255 to take in account the comma
-      If Len(SubCriteria) <= 255 Then
+      If Len(SubCriteria) <= 255 Or SubCriteria = BeginCriteria Then
         ReportCriteria.Val.Value = SubCriteria
         GCriteria.Value = EndCriteria
       End If
@@ -344,7 +350,7 @@ Module MReport
 
         ' Exit LOOP if no more Pick Vals
         ' Exit LOOP if AddNew failed, to raise error and undo previously done AddNew
-        If EndCriteria = "" Or AddNew = False Then Exit Do
+        If GCriteria.Value = "" Or AddNew = False Then Exit Do
       End If
     Loop
 
