@@ -93,11 +93,12 @@ Friend Module MStock
                 sql = sql & ")"
                 i = i + 1
             Next
+            If i = 1 Then sql = sql & "1=0"
             sql = sql & ")"
             IsOwnerUnique = GGStock.ExecuteQueryWithResult(sql, result, nbr)
-            ' Uniqueness is decided only by the row count: zero matching stocks means the owner is
-            ' unique.
-            IsOwnerUnique = nbr = 0
+            ' Once the query succeeds, uniqueness is decided by the row count: zero matching stocks
+            ' means the owner is unique.
+            IsOwnerUnique = IsOwnerUnique And nbr = 0
         End If
 
         If result IsNot Nothing Then result.Close()
@@ -135,12 +136,15 @@ Friend Module MStock
         ' The result set is kept open in the module field resultLinked so that FindNextStockLinked
         ' can continue from it. Only one linked-stock enumeration can run at a time, because a new
         ' call replaces the open cursor.
+        If resultLinked IsNot Nothing Then resultLinked.Close()
+        resultLinked = Nothing
         FindFirstStockLinked = GGStock.ExecuteQueryWithResult(sql, resultLinked, nbr)
         If FindFirstStockLinked Then
             ' When no row matches, the cursor is closed here. When rows exist, it stays open until
             ' FindNextStockLinked reaches EOF.
             If nbr = 0 Then
                 resultLinked.Close()
+                resultLinked = Nothing
                 FindFirstStockLinked = False
             Else
                 StockLinked = New GStock
@@ -155,6 +159,7 @@ Friend Module MStock
     ''' </summary>
     Public Function FindNextStockLinked(ByRef StockLinked As GStock) As Boolean
         FindNextStockLinked = FindNextStockInResult(resultLinked, StockLinked)
+        If Not FindNextStockLinked Then resultLinked = Nothing
     End Function
 
     Private Function FindNextStockInResult(ByVal result As GMDBResultSet, ByRef stock As GStock) As Boolean
@@ -181,6 +186,8 @@ Friend Module MStock
         '+=== Mandatory
         If Update Then Update = Mandatory(Stock)
 
+        If GCommit Then Update = Update And GGStock.BeginTransaction()
+
         If Update Then
             sql = "UPDATE Stock SET " _
             & "Label" & "=" & Stock.Label.VBtoSQL() _
@@ -199,8 +206,6 @@ Friend Module MStock
             Update = GGStock.ExecuteQuery(sql)
         End If
 
-        ' Update begins no transaction itself. With GCommit it only ends one, committing or
-        ' rolling back according to the result.
         If GCommit Then GGStock.EndTransaction(Update)
     End Function
 
