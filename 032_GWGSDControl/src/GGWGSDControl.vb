@@ -60,10 +60,12 @@ Public Class GGWGSDControl
                             ByRef SelectedPermissions As GSDControl.GPermissionCollection) As GDeclaration.DisplayActionEnum
         Dim fDisp As New frmDisplay
         Display = fDisp.Display(ReadData, CompanyCode, cashier, CurrentPriceGroup, AllowPermCancel, AllowPermRefund, SelectedPermissions)
+        fDisp.Dispose()
     End Function
     Public Function ShowBlocked(CompanyCode As String, ReadData As GSDControl.IReaderPermission.ReadPermissionData) As Boolean
         Dim f As New frmBlockKC
         ShowBlocked = f.Display(CompanyCode, ReadData)
+        f.Dispose()
     End Function
 
     ''' <summary>
@@ -95,8 +97,10 @@ Public Class GGWGSDControl
             Dim frmShow As New frmShowReport
             frmShow.Report = Report
             frmShow.ShowDialog()
+            Dim bBack As Boolean = frmShow.out_Back
+            frmShow.Dispose()
 
-            If Not frmShow.out_Back Then Exit While
+            If Not bBack Then Exit While
 
         End While
 
@@ -159,7 +163,9 @@ Public Class GGWGSDControl
                 frmShow = New GWGSDControl.frmShowReport
                 frmShow.Report = GSDControlGSDGlobal_definst.GGSDC.MakeReqWebRideHistory(sdChid & "-" & sdSerialNum, ControlNum, CashdeskNum, dStartDate, dEndDate)
                 frmShow.ShowDialog()
-                If Not frmShow.out_Back Then Exit Do
+                Dim bBack As Boolean = frmShow.out_Back
+                frmShow.Dispose()
+                If Not bBack Then Exit Do
                 ' After Back, forces the parameters prompt on the next pass.
                 b = False
             Loop
@@ -216,6 +222,7 @@ Public Class GGWGSDControl
                         Dim frmShow As New frmShowReport
                         frmShow.Report = fileName
                         frmShow.ShowDialog()
+                        frmShow.Dispose()
                         ' Back prompts again, Refresh rebuilds with the same number and dates, and
                         ' Exit returns True.
                         If frmShow.out_Back Then
