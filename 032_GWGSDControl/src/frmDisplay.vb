@@ -206,7 +206,9 @@ Friend Class frmDisplay
 					' hidden when that file is not accessible.
 					Fs.Path = GBasicGBGlobal_definst.GB.ConcatDirectoryFile(GGCLIENT.GGC.GClientPhotoPath, KCClient.Code.Value & ".jpg")
 					If Fs.IsAccessible = True Then
-						Photo.Image = System.Drawing.Image.FromFile(Fs.Path)
+						Using PhotoFile As System.Drawing.Image = System.Drawing.Image.FromFile(Fs.Path)
+							Photo.Image = New System.Drawing.Bitmap(PhotoFile)
+						End Using
 					Else
 						Photo.Visible = False
 					End If
