@@ -31,16 +31,17 @@ Friend Class frmGetParameters
 	' Gère la fiche
 	'==========================================================
 	Private MyForm As New GUI.GForm
-	Private Canceled As Boolean
+	Private Canceled As Boolean = True
 	'============================================================
 	'    Spécifique SHOWME
 	'============================================================
 	Public Shared Function ShowMe() As Boolean
 		Dim frm As New frmGetParameters
 		frm.ShowDialog()
-		' True only when cmdCancel was clicked. Escape reaches it through CancelButton, and every
-		' other way of closing leaves Canceled at False.
+		' False only when OK was clicked. Escape reaches cmdCancel through CancelButton, and every
+		' other way of closing leaves Canceled at True.
 		ShowMe = frm.Canceled
+		frm.Dispose()
 	End Function
 	'============================================================
 	'   Chargement des messages

@@ -77,6 +77,22 @@ Public Class GGWGSDControlTests
         Assert.True(done.Wait(10000))
     End Sub
 
+    ''' <summary>The parameters window closed from its title bar ends the report as Cancel does.</summary>
+    <Fact>
+    Public Sub RestPointReport_ParametersClosed_ShowsNoReport()
+        Dim done = Calling(Function()
+                               control.ShowReport(New GBString("1"), EReportControlName.ERCNRestPoint, ECallWindow.ECWSale)
+                               Return True
+                           End Function)
+        Dim parameters As frmGetParameters = WaitForm(Of frmGetParameters)()
+        parameters.Invoke(Sub() parameters.Close())
+        Dim ended As Boolean = done.Wait(10000)
+        For Each report As frmShowReport In Application.OpenForms.OfType(Of frmShowReport)().ToList()
+            report.Invoke(Sub() report.cmdExit.PerformClick())
+        Next
+        Assert.True(ended)
+    End Sub
+
     <Fact>
     Public Sub CardRead_IsBlockedForThePeriod_AfterConfirmation()
         Dim serial As String = (100000 + New Random().Next(800000)).ToString()
