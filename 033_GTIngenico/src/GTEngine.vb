@@ -50,6 +50,7 @@ ehInit:
 	End Function
 	
 	Public Sub Dispose() Implements IDisposable.Dispose
+		Timer1.Dispose()
 		If Not MyMsComm Is Nothing Then
 			Try 
 				With MyMsComm
@@ -194,6 +195,7 @@ ehInit:
 		ResPrec = State
 		' Cancel is handled before the state is looked at, so it ends any active state.
 		If Evt = EEvt.EvtCancel Then
+			Timer1.Enabled = False
 			State = EState.STCancel
 			Exit Sub
 		End If
