@@ -34,6 +34,7 @@ Friend Class frmMain
     End Sub
 
     Private Sub Send(ByVal strdata As String)
+        If MyComm Is Nothing OrElse Not MyComm.IsOpen Then Return
         With MyComm
             ' Unread replies are dropped before each command. FlushComm then blocks the UI thread
             ' until the output buffer is empty.
@@ -56,6 +57,7 @@ Friend Class frmMain
         Dim FileLen As Long
         Dim FileName As String
 
+        If MyComm Is Nothing OrElse Not MyComm.IsOpen Then Return False
         Try
             Dim FileInfo As New IO.FileInfo(strPathname)
             FileLen = FileInfo.Length
@@ -94,6 +96,10 @@ Friend Class frmMain
     End Function
 
     Private Sub Display(ByVal msg As String)
+        If txtDisplay.InvokeRequired Then
+            txtDisplay.BeginInvoke(New Action(Of String)(AddressOf Display), msg)
+            Return
+        End If
         With txtDisplay
             .SelectionStart = Len(.Text)
             .SelectedText = msg
@@ -107,6 +113,10 @@ Friend Class frmMain
     Private Sub DeleteChar(Optional ByVal nbchar As Integer = 1)
         Dim Start As Integer
 
+        If txtDisplay.InvokeRequired Then
+            txtDisplay.BeginInvoke(New Action(Of Integer)(AddressOf DeleteChar), nbchar)
+            Return
+        End If
         If Len(txtDisplay.Text) = 0 Then Return         'Rien a faire s'il n'y a pas de caracteres dans txtDisplay
         Start = Len(txtDisplay.Text) - nbchar
         If Start < 0 Then Start = 0
@@ -157,9 +167,8 @@ Friend Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Serial events arrive on a background thread, and this handler writes to txtDisplay directly.
-    ''' That only works because Activated sets CheckForIllegalCrossThreadCalls to False before the
-    ''' port is opened.
+    ''' Serial events arrive on a background thread; Display and DeleteChar pass each txtDisplay
+    ''' update to the UI thread, in the order received.
     ''' </summary>
     Private Sub MyComm_DataReceived(ByVal sender As System.Object, ByVal e As System.IO.Ports.SerialDataReceivedEventArgs) Handles MyComm.DataReceived
         ' Lecture des caracteres recus
