@@ -54,6 +54,28 @@ Public Class GDataTests
         End Try
     End Sub
 
+    ''' <summary>An update keeps the start date's time and the end date as AddNew stores them.</summary>
+    <Fact>
+    Public Sub ConfigRecord_Update_KeepsTheStartTime()
+        Assert.True(GD.BeginTransaction())
+        Try
+            Assert.True(GD.ExecuteQuery("DELETE FROM Config"))
+            Dim config As New GData.GConfig()
+            config.MainCurrency_CompanyCode.Value = "1"
+            config.MainCurrency_Code.Value = "EUR"
+            config.StartDate.Value = New Date(2024, 12, 1)
+            config.EndDate.Value = New Date(2025, 4, 30)
+            Assert.True(GMConfig.AddNew(config, False), GD.Error.ToString())
+            config.StartDate.Value = New Date(2025, 12, 1, 8, 30, 0)
+            Assert.True(GMConfig.Update(config, False))
+            Dim found As New GData.GConfig()
+            Assert.True(GMConfig.Find(found))
+            Assert.Equal(New Date(2025, 12, 1, 8, 30, 0), found.StartDate.Value)
+        Finally
+            GD.EndTransaction(False)
+        End Try
+    End Sub
+
     ''' <summary>
     ''' The login of a program's frmConnect (085_GUIGRental): the company, its services, the cashier
     ''' with his password, then the program's right.
