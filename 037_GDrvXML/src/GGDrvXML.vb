@@ -57,6 +57,8 @@ Class GGDrvXML
         frmTestAndConfigure.ObjPr = Me
         frmTestAndConfigure.allowConfig = allowConfig
         frmTestAndConfigure.ShowDialog()
+        frmTestAndConfigure.Dispose()
+        ConfigureAndTest = (GetStatus() = GDeclaration.ERequestStatus.Ready)
     End Function
 
 
