@@ -336,6 +336,7 @@ Friend Class GMManagementModel
         ' Only groups of the ticket-roll group type are read.
         mySQLQuery = mySQLQuery & " AND GT.Group_Type" & UpgradeSupport.GDataGDGlobal_definst.GD.GetGroupTypeCode(EGroupTypeCode.ETicketRoll).VBtoSQLEgal
         bErr = UpgradeSupport.GDataGDGlobal_definst.GD.ExecuteQueryWithResult(mySQLQuery, result, nbAuto)
+        Try
         While Not result.EOF
             'UPGRADE_WARNING: Couldn't resolve default property of object result.rdoColumns(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
             MinUnit = result.rdoColumns("minunit").Value
@@ -346,17 +347,21 @@ Friend Class GMManagementModel
             ' Each ticket gets one key per unit from MinUnit to MaxUnit inclusive, so ticket "AB"
             ' with units 1 to 3 gives "AB1", "AB2" and "AB3". If MinUnit is greater than MaxUnit,
             ' the ticket adds nothing. Collection.Add throws ArgumentException on a duplicate key,
-            ' so two rows that build the same string stop the method. Ticket "A1" unit 2 and
+            ' so a key already present is not added again. Ticket "A1" unit 2 and
             ' ticket "A" unit 12 both give "A12".
             For i = MinUnit To MaxUnit
                 'UPGRADE_WARNING: Couldn't resolve default property of object TicketCodeMinUnit. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                 TicketCodeMinUnit = TicketCode & i.ToString
                 'UPGRADE_WARNING: Couldn't resolve default property of object SaleParam.DiscountTickets.Add(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-                SaleParam.DiscountTickets.Add(TicketCodeMinUnit, TicketCodeMinUnit)
+                If Not SaleParam.DiscountTickets.Contains(TicketCodeMinUnit) Then
+                    SaleParam.DiscountTickets.Add(TicketCodeMinUnit, TicketCodeMinUnit)
+                End If
             Next
             result.MoveNext()
         End While
-        result.Close()
+        Finally
+            result.Close()
+        End Try
         'UPGRADE_WARNING: Couldn't resolve default property of object SaleParam.Discountrate. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
         'UPGRADE_WARNING: Couldn't resolve default property of object ManagementModel.Discountrate.Value. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
         SaleParam.Discountrate = ManagementModel.Discountrate.Value
@@ -478,7 +483,8 @@ Friend Class GMManagementModel
         Dim ManagementModel As New GManagementModel
         Dim nbAuto As Integer
         ManagementModels = New Collection
-        SQLQuery = "SELECT CompanyCode,CardType,Code,Label,InsertDate,UpdateDate"
+        SQLQuery = "SELECT CompanyCode,CardType,Code,Label,SwallingCard,Valid,DiscountRate,MaxDiscountAmount,"
+        SQLQuery = SQLQuery & "TGroup_CompanyCode,TGroup_Code,ContractCustomer_CompanyCode,ContractCustomer_Code,BusinessRoundRule,InsertDate,UpdateDate"
         SQLQuery = SQLQuery & " FROM ManagementModel"
         'UPGRADE_WARNING: Couldn't resolve default property of object CompanyCode.VBtoSQLEgal(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
         SQLQuery = SQLQuery & " WHERE CompanyCode" & GBasic.GBString.VBtoSQLEgal(CompanyCode)

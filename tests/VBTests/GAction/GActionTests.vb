@@ -41,6 +41,16 @@ Public Class GActionTests
         CardSite.Run("GACTION", "DELETE FROM ManagementModel")
     End Sub
 
+    <Fact>
+    Public Sub Models_AreAllReadForTheCompany_WithTheirSettings()
+        CardSite.Run("GACTION", "DELETE FROM ManagementModel")
+        CardSite.Run("GACTION", "INSERT INTO ManagementModel (CompanyCode, CardType, Code, Label, SwallingCard, Valid, DiscountRate, MaxDiscountAmount, BusinessRoundRule) VALUES ('1', 4, 'AC4', 'Action quatre', 0, 1, 12.5, 0, 0)")
+        Dim models As Collection = Nothing
+        Assert.True(GCard.GGlobal.GCI.GetCardComponent(GData.GDeclaration.ECardType.EGDCActionCard).GetAllManagementModel("1", GData.GDeclaration.ECardType.EGDCActionCard, models))
+        Assert.Equal({"AC4", "12.5"}, {CType(models(1), GAction.GManagementModel).Code.Value, CType(models(1), GAction.GManagementModel).Discountrate.Value.ToString(Globalization.CultureInfo.InvariantCulture)})
+        CardSite.Run("GACTION", "DELETE FROM ManagementModel")
+    End Sub
+
     ''' <summary>Print in the model list: the report ActionModel.rpt shows the company's action models.</summary>
     <Fact>
     Public Sub ModelList_Print_ShowsTheModelsReport()
