@@ -246,6 +246,7 @@ Public Class GManagementModel
             End If
 
             .ShowDialog()
+            .Dispose()
 
         End With
 
@@ -269,6 +270,7 @@ Public Class GManagementModel
             .Cashier = Cashier
             .ManagementModel = Me
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
 
