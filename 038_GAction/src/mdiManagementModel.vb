@@ -414,6 +414,12 @@ Friend Class mdiManagementModel
 		
 	End Sub
 	
+	Private Sub GComboCC_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles GComboCC.Enter
+		' <CONTROLE DES SAISIES>
+		GComboCCsav = GComboCC.Text
+		' </CONTROLE DES SAISIES>
+	End Sub
+	
 	Private Sub GCOMBOGT_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles GComboGT.Enter
 		' <CONTROLE DES SAISIES>
 		GComboGTsav = GComboGT.Text
