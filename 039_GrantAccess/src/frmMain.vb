@@ -51,6 +51,7 @@ Partial Friend Class frmMain
 		Dim QD As DAO.QueryDef
         Dim bExecProtectSQL As Boolean = False
         Dim bEncrypt As Boolean = False
+        Dim bScriptError As Boolean = False
 
         ' Errors do not throw anywhere in this handler. Err keeps the last error until it is
         ' cleared, so the check after the loop sees a failure from any statement, not only the
@@ -119,10 +120,10 @@ Partial Friend Class frmMain
                                 If ptr Then
                                     ptr = ptr + Len("create view")
                                     Request = Trim(Microsoft.VisualBasic.Mid(SaveLine, ptr))
-                                    ptr = InStr(1, Request, "as", CompareMethod.Text)
+                                    ptr = InStr(1, Request, " as", CompareMethod.Text)
                                     If ptr Then
                                         View = Trim(Microsoft.VisualBasic.Left(Request, ptr - 1))
-                                        ptr = ptr + Len("as")
+                                        ptr = ptr + Len(" as")
                                         Request = Trim(Microsoft.VisualBasic.Mid(Request, ptr))
                                         ptr = InStr(1, Request, "(", CompareMethod.Text)
                                         If ptr Then
@@ -140,10 +141,16 @@ Partial Friend Class frmMain
                                                 WriteAndDisplayLog("Exécution OK de : " & SaveLine, bDisplay, False, False)
                                                 SaveLine = ""
                                             End If
+                                        Else
+                                            MsgBox("Erreur de la requête SQL" & ChrW(13) & ChrW(10) & SaveLine)
+                                            WriteAndDisplayLog("Erreur d'éxécution de la requête : " & SaveLine, bDisplay, False, False)
+                                            bScriptError = True
+                                            Exit Do
                                         End If
                                     Else
                                         MsgBox("Erreur de la requête SQL" & ChrW(13) & ChrW(10) & SaveLine)
                                         WriteAndDisplayLog("Erreur d'éxécution de la requête : " & SaveLine, bDisplay, False, False)
+                                        bScriptError = True
                                         Exit Do
                                     End If
                                 Else
@@ -168,7 +175,7 @@ Partial Friend Class frmMain
                             End If
                         End If
                     Loop
-                    If Err.Number = 0 Then 'last line executed with no error
+                    If Err.Number = 0 And Not bScriptError Then 'last line executed with no error
                         wrk.CommitTrans()
                         DisplayStatus("Exécution terminée avec succès")
                         WriteAndDisplayLog(GetDisplayStatus, bDisplay, False, False)
@@ -267,9 +274,9 @@ Partial Friend Class frmMain
 		Dim FileName, Direcory As String
 		Dim Result As Boolean
 		
+        txtLog.Text = ""
         WriteAndDisplayLog("Début de l'application des droits à " & Now(), bDisplay, False, False)
 
-        txtLog.Text = ""
 		DisplayStatus("")
 		
 		If optDatabase_One.Checked Then 'one file
@@ -309,7 +316,7 @@ Partial Friend Class frmMain
 
 		If txtNewDatabase.Text <> "" Then
 			FileName = txtEmptyDataBase.Text & txtNewDatabase.Text
-			If System.IO.File.Exists(FileName) Then Result = MsgBox(("Le fichier """ & FileName & """ existe déjà !" & ChrW(13) & ChrW(10) & ChrW(13) & ChrW(10) & "Voulez-vous l'écraser ?"), MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.Critical, "Fichier déjà existant !")
+			If System.IO.File.Exists(FileName) Then Result = MsgBox(("Le fichier """ & FileName & """ existe déjà !" & ChrW(13) & ChrW(10) & ChrW(13) & ChrW(10) & "Voulez-vous l'écraser ?"), MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Fichier déjà existant !")
 			If Result = MsgBoxResult.Yes Then
                 Try
                     ' créer la base dans le rep prévu

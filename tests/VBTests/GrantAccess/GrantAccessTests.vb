@@ -120,6 +120,22 @@ Public Class GrantAccessTests
     End Sub
 
     <Fact>
+    Public Sub Script_ViewWhoseNameHoldsAs_IsSavedUnderItsWholeName()
+        Dim FileName As String = NewDatabase("GView.mdb")
+        Dim Script As String = Path.Combine(Folder, "CGView.txt")
+        File.WriteAllLines(Script, {"CREATE VIEW LastNames AS (SELECT Name FROM T WHERE N > 1)", "GO"})
+        Host.Invoke(Sub()
+                        Form.txtOneDataBase.Text = FileName
+                        Form.txtScript.Text = Script
+                        Form.cmdApplyScript.PerformClick()
+                    End Sub)
+        Assert.Equal("Exécution terminée avec succès", Status())
+        Dim Db As Database = New DBEngine().OpenDatabase(FileName)
+        Assert.Equal("two", Db.QueryDefs("LastNames").OpenRecordset().Fields(0).Value)
+        Db.Close()
+    End Sub
+
+    <Fact>
     Public Sub Script_WithAFailingStatement_IsRolledBackWhole()
         Dim FileName As String = NewDatabase("GFail.mdb")
         Dim Script As String = Path.Combine(Folder, "CGFail.txt")
