@@ -8,7 +8,7 @@ Public Class frmTraceLine
     ''' One file per form, rewritten on every entry; the .xml suffix makes the browser render it as
     ''' XML.
     ''' </summary>
-    Dim tmpFilePath As String = System.IO.Path.GetTempFileName() & ".xml"
+    Dim tmpFilePath As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), System.IO.Path.GetRandomFileName() & ".xml")
 
     Private Sub frmTraceLine_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         LoadMessage()
