@@ -181,7 +181,7 @@ FindContract_End:
             Call InitWithResult(myResult, Contract)
         End If
 FindContract_End:
-        myResult.Close()
+        If myResult IsNot Nothing Then myResult.Close()
         FindContractWithCustomer = myReturn
     End Function
     ''' <summary>
@@ -424,6 +424,7 @@ FindContract_End:
         Else
             FindContractPriceGroupLink = False
         End If
+        If myResult IsNot Nothing Then myResult.Close()
     End Function
     Public Sub InitContractPriceGroupLink(ByRef ContractPGLink As GContractPriceGroupLink, ByVal myResult As GMDBResultSet)
 
