@@ -341,6 +341,9 @@ Friend Class mdiContract
                         plink.RPriceGroup_CompanyCode.Value = tab(1)
 						plink.RPriceGroup_Code.Value = tab(0)
 						bOK = plink.AddNew(False)
+						If Not bOK Then
+							Exit For
+						End If
 					End If
 				Next aCode
 			End If
@@ -563,7 +566,7 @@ Friend Class mdiContract
             End If
             cmdDeletePG.Enabled = lstPGCustomer.Items.Count > 0
 
-            For i As Integer = X.LowerBound(1) To X.UpperBound(1)
+            For i As Integer = X.UpperBound(1) To X.LowerBound(1) Step -1
                 ' Rows are matched on the label and company that cmdAddPG or InitXArray stored.
                 If X.Value(i, CIPGCODE) = PG.Label Then
                     If X.Value(i, CIPGCOMPANY) = PG.Suffix Then
