@@ -52,6 +52,7 @@ Friend Class frmMain
         strPrevLanguage = MMsg.strLanguage
         Dim frm As New frmConfig
         frm.ShowDialog()
+        frm.Dispose()
         ' Captions are reloaded only when the config dialog actually changed the language.
         If strPrevLanguage <> MMsg.strLanguage Then
             Call LoadMessage()
@@ -72,6 +73,7 @@ Friend Class frmMain
         ' The dialog is modal, so the port stays open for the whole download and is closed only
         ' after it returns.
         frm.ShowDialog()
+        frm.Dispose()
         ClosePort()
     End Sub
 	Public Sub mnuQuit_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuQuit.Popup
