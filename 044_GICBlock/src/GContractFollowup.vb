@@ -169,6 +169,7 @@ Public Class GContractFollowup
             End If
             rs.MoveNext()
         End While
+        rs.Close()
         If UpgradeSupport.GDataGDGlobal_definst.GD.SecondCurrency IsNot Nothing Then
             RetBool = UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.Convert(TurnOverForDiscount.Value, UpgradeSupport.GDataGDGlobal_definst.GD.SecondCurrency, CAmountDouble)
             TurnOverForDiscountEUR.Value = CAmountDouble
@@ -216,7 +217,7 @@ Public Class GContractFollowup
         If RetBool Then
             GenerateDiscount()
         End If
-        ' GenerateDiscount only ever adds to Discount. Nothing in this class resets it.
+        ' GenerateDiscount recomputes Discount from zero on each call.
         InvoiceRest.Value = InvoiceRest.Value - (Discount.Value - DiscountInvoice.Value)
         If UpgradeSupport.GDataGDGlobal_definst.GD.SecondCurrency IsNot Nothing Then
             RetBool = UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.Convert(InvoiceRest.Value, UpgradeSupport.GDataGDGlobal_definst.GD.SecondCurrency, CAmountDouble)
@@ -290,6 +291,9 @@ Public Class GContractFollowup
             End If
             rs.Close()
         End If
+        If Rate = 0 Then
+            ReDim TaxRate(1, 2)
+        End If
 
         DateLimit.SetDateNull()
         ' DateLimit becomes the end date of the latest closed invoice that carried a contract
@@ -302,6 +306,7 @@ Public Class GContractFollowup
                 If NbTaxRate > 0 Then
                     DateLimit.SQLToVB(rs2.rdoColumns("EndDate").Value)
                 End If
+                rs2.Close()
             End If
             If DateLimit.DateIsNull Then
                 HasDiscountInvoice = False
@@ -334,6 +339,7 @@ Public Class GContractFollowup
                     GRCollection.Add(GroupCodeItem, Trim(rs.rdoColumns("Ticket_Code").Value) + Trim(Str(rs.rdoColumns("Ticket_MinUnit").Value)))
                     rs.MoveNext()
                 End While
+                rs.Close()
             End If
 
             ' Both branches have the same shape and differ only in the source table.
@@ -438,6 +444,7 @@ Public Class GContractFollowup
                 rs2.MoveNext()
 
             End While
+            rs2.Close()
 
             '   S'il y a une facture de remise on calcule sur le nouveau CA
             '   sinon on prends tout le CA
@@ -585,6 +592,7 @@ Public Class GContractFollowup
         OpDate.Value = DateAdd(DateInterval.Day, 1, Today)
         Call CalculateTurnOverForDiscount(OpDate)
 
+        Discount.Value = 0
         For i = 1 To Contract.DiscountDetails.Count
             ' Blocks whose start is not exceeded earn nothing.
             If TurnOverForDiscount.Value > Contract.DiscountDetails.Item(i).StartBlock.Value Then
@@ -625,6 +633,7 @@ Public Class GContractFollowup
                     DiscountInvoice.Value = rs.rdoColumns("SAmount").Value
                 End If
             End If
+            rs.Close()
         End If
 
         'Euros
@@ -663,6 +672,7 @@ Public Class GContractFollowup
                 ContractGroup.Add(StringGroupCode, Trim(rs.rdoColumns("Ticket_Code").Value) + Trim(Str(rs.rdoColumns("Ticket_MinUnit").Value)))
                 rs.MoveNext()
             End While
+            rs.Close()
 
         End If
 
