@@ -17,8 +17,8 @@ Public Class GGICBlock
         Dim _init As Boolean
         Dim Value As Short
         _init = True
-        ' InitOK is shared by every instance, so setup runs once per process and later calls
-        ' return True without repeating it.
+        ' InitOK is shared by every instance, so setup runs once per process after it succeeds and
+        ' later calls only fill this instance's error object, company and price group setting.
         If Not (InitOK) Then
             _init = GBasicGBGlobal_definst.GB.Init(True)
             Error_Renamed = GBasicGBGlobal_definst.GB.Error
@@ -41,16 +41,18 @@ Public Class GGICBlock
             End If
 
 
-            If _init Then
-                ' A missing key or 0 gives False; any other value, such as 2, gives True.
-                If Not (Config.ReadInteger("InvoiceConfig", "PriceGroup", 0, Value)) Or Value = 0 Then
-                    PriceGroup.Value = False
-                Else
-                    PriceGroup.Value = True
-                End If
+            InitOK = _init
+        Else
+            Error_Renamed = GBasicGBGlobal_definst.GB.Error
+            _init = GDataGDGlobal_definst.GD.FindCompany(companyCode, Company)
+        End If
+        If _init Then
+            ' A missing key or 0 gives False; any other value, such as 2, gives True.
+            If Not (Config.ReadInteger("InvoiceConfig", "PriceGroup", 0, Value)) Or Value = 0 Then
+                PriceGroup.Value = False
+            Else
+                PriceGroup.Value = True
             End If
-
-            InitOK = True
         End If
         innerReturn = _init
         Return innerReturn
@@ -76,10 +78,10 @@ Public Class GGICBlock
     End Function
 
     Private Sub Class_Initialize_Renamed()
-        ' Config and MMessage are module-level, so each new instance replaces them for all
-        ' instances.
-        Config = New GBasic.GConfig
-        MMessage = New GBasic.GMMessage
+        ' Config and MMessage are module-level and shared by all instances, so only the first
+        ' instance creates them.
+        If Config Is Nothing Then Config = New GBasic.GConfig
+        If MMessage Is Nothing Then MMessage = New GBasic.GMMessage
 
         Company = New GData.GCompany()
 

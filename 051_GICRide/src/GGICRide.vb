@@ -9,8 +9,9 @@ Public Class GGICRide
     Private PathFile As String
 
     ''' <summary>
-    ''' Runs its steps only once per process; later calls return True without retrying. Each step
-    ''' runs only if all earlier ones succeeded.
+    ''' Runs its steps once per process after they succeed; later calls only fill this instance's
+    ''' error object, company and price group setting. Each step runs only if all earlier ones
+    ''' succeeded.
     ''' </summary>
     Public Function Init(ByRef CompanyCode As GBasic.GBString) As Boolean
 
@@ -71,10 +72,12 @@ Public Class GGICRide
 
 
             'Post Ok activation
-            GGlobal.InitOK = True
+            GGlobal.InitOK = ok
 
         Else ' Instance already initialized
-
+            Error_Renamed = GBasicGBGlobal_definst.GB.Error
+            ok = GDataGDGlobal_definst.GD.FindCompany(CompanyCode, Company)
+            If ok Then LoadConfig()
         End If
 
         Init = ok
@@ -99,9 +102,10 @@ Public Class GGICRide
     End Function
 
     Private Sub Class_Initialize_Renamed()
-        ' Each new instance replaces the shared Config and MMessage, and becomes GGlobal.GICRI.
-        GGlobal.Config = New GBasic.GConfig
-        GGlobal.MMessage = New GBasic.GMMessage
+        ' Config and MMessage are shared by all instances, so only the first instance creates
+        ' them. Each new instance becomes GGlobal.GICRI.
+        If GGlobal.Config Is Nothing Then GGlobal.Config = New GBasic.GConfig
+        If GGlobal.MMessage Is Nothing Then GGlobal.MMessage = New GBasic.GMMessage
 
         Company = New GData.GCompany
         GGlobal.GICRI = Me

@@ -19,8 +19,9 @@ Public Class GGICComm
 		
 		Init = True
 		If Not GGlobal.InitOK Then
-			' InitOK is shared by every instance, so only the first call loads anything. Each
-			' later step runs only if every earlier one returned True.
+			' InitOK is shared by every instance, so the first call that succeeds loads everything;
+			' later calls only fill this instance's error object, company and price group setting.
+			' Each later step runs only if every earlier one returned True.
 			Init = GBasicGBGlobal_definst.GB.Init(True)
 			Error_Renamed = GBasicGBGlobal_definst.GB.Error
 			If Init Then Init = GDataGDGlobal_definst.GD.Init()
@@ -38,19 +39,20 @@ Public Class GGICComm
 					If Not Init Then GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(3) & " GICComm", Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name)
 				End If
 			End If
-			If Init Then
-				Res = GGlobal.Config.ReadInteger("InvoiceConfig", "PriceGroup", 0, PriceG)
-				' With Option Strict Off, False compares as 0. A failed read or a stored 0 turns
-				' price groups off; any other value turns them on.
-				If Not Res Or PriceG = False Then
-					PriceGroup.Value = False
-				Else
-					PriceGroup.Value = True
-				End If
+			GGlobal.InitOK = Init
+		Else
+			Error_Renamed = GBasicGBGlobal_definst.GB.Error
+			Init = GDataGDGlobal_definst.GD.FindCompany(CompanyCode, Company)
+		End If
+		If Init Then
+			Res = GGlobal.Config.ReadInteger("InvoiceConfig", "PriceGroup", 0, PriceG)
+			' With Option Strict Off, False compares as 0. A failed read or a stored 0 turns
+			' price groups off; any other value turns them on.
+			If Not Res Or PriceG = False Then
+				PriceGroup.Value = False
+			Else
+				PriceGroup.Value = True
 			End If
-			' This is set even when a step above returned False, so later calls return True
-			' without retrying.
-			GGlobal.InitOK = True
 		End If
 	End Function
 	
@@ -77,10 +79,10 @@ Public Class GGICComm
 	End Function
 	
 	Private Sub Class_Initialize_Renamed()
-		' Each new instance replaces the shared Config and MMessage and becomes GICCI. InitOK is
-		' not reset, so Init will not reload them.
-		GGlobal.Config = New GBasic.GConfig
-		GGlobal.MMessage = New GBasic.GMMessage
+		' Config and MMessage are shared by all instances, so only the first instance creates
+		' them. Each new instance becomes GICCI.
+		If GGlobal.Config Is Nothing Then GGlobal.Config = New GBasic.GConfig
+		If GGlobal.MMessage Is Nothing Then GGlobal.MMessage = New GBasic.GMMessage
 		Company = New GData.GCompany
 		GGlobal.GICCI = Me
 	End Sub

@@ -19,8 +19,8 @@ Public Class GGICReservation
 
         Dim Success As Boolean = True
 
-        ' InitOK is module-wide. Once it is set, every instance skips loading and Init returns
-        ' True.
+        ' InitOK is module-wide. Once loading has succeeded, later instances only fill their error
+        ' object, company and price group setting.
         If Not InitOK Then
 
             ' Each later step runs only if all earlier ones succeeded. Error_Renamed captures only
@@ -48,19 +48,22 @@ Public Class GGICReservation
                 End If
             End If
 
-            If Success Then
-                returnCode = _
-                Config.ReadInteger("InvoiceConfig", "PriceGroup", 0, valInteger)
-                ' Gives False when the read fails or the value is 0. Any other value gives True,
-                ' so PriceGroup=2 means True.
-                If returnCode = False Or valInteger = 0 Then
-                    Me.PriceGroup.Value = False
-                Else
-                    Me.PriceGroup.Value = True
-                End If
-            End If
+            InitOK = Success
+        Else
+            Error_Renamed = GBasicGBGlobal_definst.GB.Error
+            Success = GDataGDGlobal_definst.GD.FindCompany(companyCode, Company)
+        End If
 
-            InitOK = True
+        If Success Then
+            returnCode = _
+            Config.ReadInteger("InvoiceConfig", "PriceGroup", 0, valInteger)
+            ' Gives False when the read fails or the value is 0. Any other value gives True,
+            ' so PriceGroup=2 means True.
+            If returnCode = False Or valInteger = 0 Then
+                Me.PriceGroup.Value = False
+            Else
+                Me.PriceGroup.Value = True
+            End If
         End If
 
         Init = Success
@@ -89,8 +92,8 @@ Public Class GGICReservation
     End Function
 
     Private Sub Class_Initialize_Renamed()
-        Config = New GBasic.GConfig
-        MMessage = New GBasic.GMMessage
+        If Config Is Nothing Then Config = New GBasic.GConfig
+        If MMessage Is Nothing Then MMessage = New GBasic.GMMessage
         Company = New GData.GCompany
 
         ' GICRI refers to the most recently constructed instance.
