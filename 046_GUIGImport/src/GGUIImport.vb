@@ -16,7 +16,7 @@ Class GGUIImport
 
         ' The splash needs the GUI layer and is unloaded at the end whether Init succeeds or
         ' fails.
-        Init = GUIGUIGlobal_definst.GU.Init()
+        Init = GUIGUIGlobal_definst.GU.Init() And Init
 
         Call GUIGUIGlobal_definst.GU.ShowSplash(GPLApplication.ApplicationEnum.GUIGImport)
 
