@@ -177,10 +177,11 @@ Friend Class frmMain
 
     Public Sub mnuConfig_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuConfig.Click
         'Show the configuration dialog box
-        Dim c As New frmConfig()
+        Using c As New frmConfig()
 
-        ' The dialog is modal, so this call returns only after the configuration window is closed.
-        c.ShowDialog()
+            ' The dialog is modal, so this call returns only after the configuration window is closed.
+            c.ShowDialog()
+        End Using
     End Sub
 
     Public Sub mnuExit_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuExit.Popup
