@@ -94,8 +94,8 @@ Public Class GGFreeTime
     ' Copies the shared error so callers can read the cause from this component.
     [Error] = UpgradeSupport.GBasicGBGlobal_definst.GB.Error
 
-    ' InitOK is set whatever the result, so callers must rely on the return value.
-    InitOK = True
+    ' InitOK records the same result as the return value.
+    InitOK = Init
   End Function
 
   Public Overrides Function BeginTransaction() As Boolean
