@@ -192,19 +192,21 @@ Public Class GMManagementModel
 		Dim sSQL As String
 		
 		bOK = True
-		' The price group links are removed first. When GCommit is set, this runs in its own
-		' transaction before the model row's transaction begins.
-		bOK = DeleteAllContractPriceGroup(ManagementModel, GCommit)
+		' The price group links are removed first. When GCommit is set, this runs in the same
+		' transaction as the model row.
+		'Begin a new transaction
+		If GCommit Then 
+			bOK = MDB.BeginTransaction
+		End If
+		If bOK Then 
+			bOK = DeleteAllContractPriceGroup(ManagementModel, False)
+		End If
 		'Delete ManagementModel
 		If bOK Then 
 			sSQL = " DELETE FROM ManagementModel "
 			sSQL = sSQL & " WHERE CompanyCode" & ManagementModel.CompanyCode.VBtoSQLEgal
 			sSQL = sSQL & " AND CardType = " & ManagementModel.CardType
 			sSQL = sSQL & " AND Code" & ManagementModel.Code.VBtoSQLEgal
-			'Begin a new transaction
-			If GCommit Then 
-				bOK = MDB.BeginTransaction
-			End If
 			If bOK Then 
 				bOK = MDB.ExecuteQuery(sSQL)
 			End If
@@ -216,10 +218,10 @@ Public Class GMManagementModel
 			If bOK Then 
 				bOK = DeleteAllContractPriceGroup(ManagementModel, False)
 			End If
-			'End the transaction
-			If GCommit Then
-				MDB.EndTransaction(bOK)
-			End If
+		End If
+		'End the transaction
+		If GCommit Then
+			MDB.EndTransaction(bOK)
 		End If
 		
 		Delete = bOK
@@ -314,14 +316,14 @@ Public Class GMManagementModel
 		ManagementModel.InsertDate.Value = myResult.rdoColumns("InsertDate").Value
 		ManagementModel.UpdateDate.Value = myResult.rdoColumns("UpdateDate").Value
 		
-		ManagementModel.DayTicketCode.SQLToVB(myResult.rdoColumns("DayTicketCode"))
-		ManagementModel.HalfDayTicketCode.SQLToVB(myResult.rdoColumns("HalfDayTicketCode"))
-		ManagementModel.NightTicketCode.SQLToVB(myResult.rdoColumns("NightTicketCode"))
-		ManagementModel.InsuranceTicketCode.SQLToVB(myResult.rdoColumns("InsuranceTicketCode"))
-		ManagementModel.GuaranteeTicketCode.SQLToVB(myResult.rdoColumns("GuaranteeTicketCode"))
-		ManagementModel.AddOnTicketCode.SQLToVB(myResult.rdoColumns("AddOnTicketCode"))
-		ManagementModel.RepaymentTicketCode.SQLToVB(myResult.rdoColumns("RepaymentTicketCode"))
-		ManagementModel.LastYearPriceGroupCode.SQLToVB(myResult.rdoColumns("LastYearPriceGroupCode"))
+		ManagementModel.DayTicketCode.SQLToVB(myResult.rdoColumns("DayTicketCode").Value)
+		ManagementModel.HalfDayTicketCode.SQLToVB(myResult.rdoColumns("HalfDayTicketCode").Value)
+		ManagementModel.NightTicketCode.SQLToVB(myResult.rdoColumns("NightTicketCode").Value)
+		ManagementModel.InsuranceTicketCode.SQLToVB(myResult.rdoColumns("InsuranceTicketCode").Value)
+		ManagementModel.GuaranteeTicketCode.SQLToVB(myResult.rdoColumns("GuaranteeTicketCode").Value)
+		ManagementModel.AddOnTicketCode.SQLToVB(myResult.rdoColumns("AddOnTicketCode").Value)
+		ManagementModel.RepaymentTicketCode.SQLToVB(myResult.rdoColumns("RepaymentTicketCode").Value)
+		ManagementModel.LastYearPriceGroupCode.SQLToVB(myResult.rdoColumns("LastYearPriceGroupCode").Value)
 		
 	End Sub
 	
@@ -483,10 +485,12 @@ Public Class GMManagementModel
 		
 		' This loads price groups for every model in ManagementModels, including any the caller
 		' put in before the call. It stops at the first failure.
-		For	Each ManagementModel In ManagementModels
-			bOK = GetAllContractPriceGroup(ManagementModel)
-			If Not bOK Then Exit For
-		Next ManagementModel
+		If bOK Then
+			For	Each ManagementModel In ManagementModels
+				bOK = GetAllContractPriceGroup(ManagementModel)
+				If Not bOK Then Exit For
+			Next ManagementModel
+		End If
 		
 		GetAllManagementModel = bOK
 		
