@@ -143,6 +143,7 @@ Public Class GManagementModel 'Dans cette classe on ne doit contenir que ce qui 
       .ManagementModel = Me
       .ShowDialog()
     End With
+    mdiModel.Dispose()
   End Sub
 
   Public Overrides Function GetCreditParameterFromTransaction(ByVal Card As GBCard.GCardCard, ByVal CreditParam As GBCard.GCreditParameter) As Boolean
