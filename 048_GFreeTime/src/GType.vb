@@ -39,10 +39,12 @@ Public Class GType
 	
 	Public Sub ShowFreeTime(ByVal Param As GParamShow, ByRef Action As GDeclaration.EShowAction)
 		' The form is shown modally, and Action is read only after the dialog has closed.
-		With New frmCard
+		Using frm As New frmCard
+		With frm
 			.Init(Param)
 			.ShowDialog()
 			Action = .Action
 		End With
+		End Using
 	End Sub
 End Class
