@@ -220,7 +220,9 @@ Friend Class frmCard
     Private Sub LoadClientPicture(ByRef PathFile As String)
         On Error GoTo L0
         If PathFile <> "" Then
-            picClient.Image = Image.FromFile(PathFile)
+            Dim vFileImage As Image = Image.FromFile(PathFile)
+            picClient.Image = New System.Drawing.Bitmap(vFileImage)
+            vFileImage.Dispose()
         End If
         Exit Sub
 L0:
