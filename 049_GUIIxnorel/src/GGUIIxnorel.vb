@@ -6,8 +6,8 @@ Public Class GGUIIxnorel
 #Region "xxx Init - Terminate"
     ''' <summary>
     ''' Starts the modules in order, each only if the one before succeeded, then loads the messages.
-    ''' Returns False at the first failure. Once InitOK is set, later calls return True and start
-    ''' nothing again.
+    ''' Returns False at the first failure. Once Init has succeeded, later calls return True and
+    ''' start nothing again.
     ''' </summary>
     Public Function Init() As Boolean
         InitUpgradeSupport()
@@ -35,7 +35,7 @@ Public Class GGUIIxnorel
                 End If
             End If
 
-            InitOK = True
+            InitOK = Init
         End If
     End Function
 #End Region
@@ -53,6 +53,7 @@ Public Class GGUIIxnorel
         fp.StartDate = StartDate
         fp.EndDate = EndDate
         fp.ShowDialog()
+        fp.Dispose()
     End Sub
 
     ''' <summary>
@@ -63,17 +64,20 @@ Public Class GGUIIxnorel
         Dim crit As New frmCriteria
         crit.Init(icon, company, reportCriteria, pCriteria, pviList, startDate, endDate)
         ShowCriteria = crit.ShowDialog
+        crit.Dispose()
     End Function
 
     Public Function ShowCriteria(ByVal icon As System.Drawing.Icon, ByVal company As GData.GCompany, ByRef pCriteria As GCriteria, ByRef pviList As C1.Win.C1TrueDBGrid.ValueItems, ByRef startDate As GBasic.GBDate, ByRef endDate As GBasic.GBDate) As System.Windows.Forms.DialogResult
         Dim crit As New frmCriteria
         crit.Init(icon, company, pCriteria, pviList, startDate, endDate)
         ShowCriteria = crit.ShowDialog
+        crit.Dispose()
     End Function
     Public Function ShowCriteria(ByVal icon As System.Drawing.Icon, ByVal company As GData.GCompany, ByRef pCriteria As GCriteria, ByRef pviList As C1.Win.C1TrueDBGrid.ValueItems) As System.Windows.Forms.DialogResult
         Dim crit As New frmCriteria
         crit.Init(icon, company, pCriteria, pviList)
         ShowCriteria = crit.ShowDialog
+        crit.Dispose()
     End Function
 
 #End Region
