@@ -415,7 +415,7 @@ Partial Class frmCriteria
         Me.GridViewToSelect.OptionsView.RowAutoHeight = True
         Me.GridViewToSelect.OptionsView.ShowAutoFilterRow = True
         Me.GridViewToSelect.OptionsView.ShowDetailButtons = False
-        Me.GridViewSelected.OptionsView.ShowFilterPanelMode = DevExpress.XtraGrid.Views.Base.ShowFilterPanelMode.Never
+        Me.GridViewToSelect.OptionsView.ShowFilterPanelMode = DevExpress.XtraGrid.Views.Base.ShowFilterPanelMode.Never
         Me.GridViewToSelect.OptionsView.ShowGroupPanel = False
         Me.GridViewToSelect.OptionsView.ShowIndicator = False
         Me.GridViewToSelect.PaintStyleName = "WindowsXP"
