@@ -254,6 +254,16 @@ Friend Class frmCriteria
         _firstPresentation = False
     End Sub
 
+    Private Sub frmCriteria_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+        If (Me.DialogResult <> System.Windows.Forms.DialogResult.OK) AndAlso (Not Criteria Is Nothing) Then
+            Criteria.Criteria.Value = _oldCriteria
+            Criteria.Egality.Value = _oldEgality
+            Criteria.Label.Value = False
+            Criteria.Name.Value = _oldName
+            Criteria.Value.Value = _oldValue
+        End If
+    End Sub
+
     Private Sub LoadMessage()
         cmdOK.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EOK)
         cmdCancel.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECancel)
@@ -295,7 +305,7 @@ Friend Class frmCriteria
 
     ''' <summary>
     ''' Edits were written live, so all five fields are restored here. Escape also lands here
-    ''' through CancelButton, but closing from the title bar does not.
+    ''' through CancelButton; closing from the title bar restores them in FormClosing.
     ''' </summary>
     Private Sub cmdCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdCancel.Click
         Criteria.Criteria.Value = _oldCriteria
@@ -622,6 +632,15 @@ Friend Class frmCriteria
                         nbrOfRows = CInt(RS.rdoColumns("Nbr").Value)
                     End If
                 End If
+                query = "SELECT count(*) as Nbr"
+                query = query & " FROM CurrentOrder"
+                query = query & " WHERE CompanyCode=?"
+                If (ok) Then Ok = GGCLientGGCGlobal_definst.GGC.BASE.ExecuteParameterQueryWithResult(query, RS, _company.Code.Value)
+                If (ok) Then
+                    If Not RS.EOF Then
+                        nbrOfRows += CInt(RS.rdoColumns("Nbr").Value)
+                    End If
+                End If
                 ' UNION merges codes from both order tables and drops duplicates between them.
                 query = "(SELECT LTRIM(rtrim(Code)) AS Info, '' AS Label"
                 query = query & " FROM CurrentOrder"
@@ -840,8 +859,7 @@ Friend Class frmCriteria
     ''' <summary>
     ''' Returns True only when the list is non-empty and every stored code is in it. Selected items
     ''' then follow the stored order and the rest become selectable. An empty value returns True
-    ''' with everything selectable. A code listed twice in the value throws on its second lookup,
-    ''' because the first lookup removed it.
+    ''' with everything selectable. A code listed twice in the value is selected once.
     ''' </summary>
     Private Function GetSelectionInLists(ByVal allItems As GBasic.GItemList, ByRef itemsToSelect As GBasic.GItemList, ByRef selectedItems As GBasic.GItemList) As Boolean
         If (allItems Is Nothing) OrElse (allItems.Count = 0) Then
@@ -873,8 +891,10 @@ Friend Class frmCriteria
         selectedItems = New GBasic.GItemList(True, False)
         itemsToSelect = New GBasic.GItemList(True, False)
         For Each code As String In splitCriteria
-            selectedItems.Add(allItemsDictionary(code))
-            allItemsDictionary.Remove(code)
+            If (allItemsDictionary.ContainsKey(code)) Then
+                selectedItems.Add(allItemsDictionary(code))
+                allItemsDictionary.Remove(code)
+            End If
         Next
         For Each code As String In allItemsDictionary.Keys
             itemsToSelect.Add(allItemsDictionary(code))

@@ -202,4 +202,23 @@ Public Class GUIIxnorelTests
         Assert.Equal("Statut", criteria.Name.Value)
         Assert.Equal("False", criteria.Label.Value)
     End Sub
+
+    ''' <summary>The same choice, then the dialog closed from its title bar: the criterion stays as it was, as on Cancel.</summary>
+    <Fact>
+    Public Sub ShowCriteria_AChoiceClosedFromTheTitleBarLeavesTheCriterion()
+        Assert.True(Started)
+        Dim company As New GData.GCompany
+        Assert.True(GD.FindCompany(New GBString("1"), company))
+        Dim criteria As New GCriteria
+        criteria.Criteria.Value = CStr(GUIIxnorel.GDeclaration.EReportCriteria.ERCOrderStatus)
+        criteria.Value.Value = "C"
+        WithDialog(Of frmCriteria)(Sub() GUG.ShowCriteria(Nothing, company, criteria, CriteriaGrid().Columns(0).ValueItems),
+                                   Sub(host, f)
+                                       host.Invoke(Sub() f.RadioButtonChoiceTwo.Checked = True)
+                                       Assert.Equal("E", criteria.Value.Value)
+                                       host.Invoke(Sub() f.Close())
+                                   End Sub)
+        Assert.Equal("C", criteria.Value.Value)
+        Assert.Equal("False", criteria.Label.Value)
+    End Sub
 End Class
