@@ -114,9 +114,9 @@ Partial Friend Class frmPeriod
                 StartDate1 = Rst.rdoColumns("StartDate").Value
                 EndDate1 = Rst.rdoColumns("EndDate").Value
                 lstPeriods.Items.Add(FormatPeriod(Label, StartDate1, EndDate1))
-                ' Compares against Now including the time of day. The list allows one selection,
+                ' Compares the start against Now and the end day against today's date. The list allows one selection,
                 ' so when periods overlap the last matching one stays selected.
-                If Now >= Rst.rdoColumns("StartDate").Value And Now <= Rst.rdoColumns("EndDate").Value Then
+                If Now >= Rst.rdoColumns("StartDate").Value And Today <= EndDate1.Date Then
                     lstPeriods.SetSelected(lstPeriods.Items.Count - 1, True)
                     FoundCurrent = True
                 End If
