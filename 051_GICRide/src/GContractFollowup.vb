@@ -115,8 +115,8 @@ Public Class GContractFollowup
         ' Example: turnover 500 and billed 350 raise the rest by 150.
         InvoiceRest.Value = InvoiceRest.Value + (RTurnOver.Value - RTurnOverInvoice.Value)
         If Not UpgradeSupport.GDataGDGlobal_definst.GD.SecondCurrency Is Nothing Then
-            ' The result of the conversion replaces Generate.
-            Generate = UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.Convert(InvoiceRest.Value, UpgradeSupport.GDataGDGlobal_definst.GD.SecondCurrency, ARest)
+            ' The result of the conversion is combined with Generate.
+            Generate = UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.Convert(InvoiceRest.Value, UpgradeSupport.GDataGDGlobal_definst.GD.SecondCurrency, ARest) And Generate
             InvoiceRestEUR.Value = ARest
         End If
 
@@ -511,6 +511,7 @@ Public Class GContractFollowup
         GenerateRTurnOverInvoice = UpgradeSupport.GInvoicingGIGlobal_definst.GI.ExecuteQueryWithResultNoNbr(StrSql, RsSql)
         ' SUM gives NULL when no invoice matches, and the value then stays 0.
         If GenerateRTurnOverInvoice And Not IsDBNull(RsSql.rdoColumns("Amount").Value) Then RTurnOverInvoice.Value = RsSql.rdoColumns("Amount").Value
+        If RsSql IsNot Nothing Then RsSql.Close()
 
 
     End Function
@@ -615,6 +616,7 @@ Public Class GContractFollowup
         MDCNum = ""
 
         filters = InitializeFilters(ContractCustomer.CompanyCode, ContractCustomer.Code)
+        If filters Is Nothing Then Return False
         GICRI.Log.Print(TraceLevel.Debug, "GetRides _ RideFilters : " & filters.Count)
 
         InvoicedSales = GGInvoicing.GetAllInvoiceRides(ContractCustomer)
