@@ -147,7 +147,7 @@ Imports VB = Microsoft.VisualBasic
 	
 	''' <summary>
 	''' Succeeds only when Ncol is exactly 1. In that case a new GManagementModel replaces the
-	''' caller's reference. The result set is closed here only on the failure path.
+	''' caller's reference. The result set is closed here on both paths.
 	''' </summary>
 	Public Function FindManagementModel(ByRef CompanyCode As GBasic.GBString, ByRef CardType As Byte, ByRef Code As GBasic.GBString, ByRef ManagementModel As GManagementModel) As Boolean
 		Dim SQLQuery As String
@@ -166,6 +166,7 @@ Imports VB = Microsoft.VisualBasic
 		If (bSuccess And (Ncol = 1)) Then
 			ManagementModel = New GManagementModel
 			InitManagementModel(myResult, ManagementModel)
+			myResult.Close()
 		Else
 			bSuccess = False
 			myResult.Close()
@@ -415,8 +416,10 @@ Imports VB = Microsoft.VisualBasic
 		bSuccess = GGlobal.MDB.ExecuteQueryWithResult(SQLQuery, myResult, Ncol)
 		If (bSuccess And (Ncol = 1)) Then
 			InitAgeSectionModel(myResult, AgeSectionModel)
+			myResult.Close()
 		Else
 			bSuccess = False
+			If myResult IsNot Nothing Then myResult.Close()
 		End If
 		FindAgeSectionModel = bSuccess
 	End Function
@@ -529,6 +532,7 @@ Imports VB = Microsoft.VisualBasic
 				ManagementModel.AgeSections.Add(AgeSectionModel, AgeSectionModel.InternalRef.Value)
 				myResult.MoveNext()
 			Loop 
+			myResult.Close()
 		End If
 		
 		GetAllAgeSectionFromManagementModel = bSuccess
@@ -563,6 +567,7 @@ Imports VB = Microsoft.VisualBasic
 				ManagementModels.Add(ManagementModel)
 				myResult.MoveNext()
 			Loop 
+			myResult.Close()
 		Else
 			bSuccess = False
 			myResult.Close()
@@ -644,9 +649,6 @@ Imports VB = Microsoft.VisualBasic
 	Private Function CalculateAge(ByRef BirthDate As GBasic.GBDate, ByRef StartValidityDate As GBasic.GBDate) As Short
 		Dim nbSS As Short
 		nbSS = Year(StartValidityDate.Value) - Year(BirthDate.Value) - 1
-		' The clamp runs before the birthday check, so a start in or before the birth year yields
-		' 0 or 1, never a negative age.
-		If nbSS < 0 Then nbSS = 0
 		Dim diffMonths As Integer = Month(StartValidityDate.Value) - Month(BirthDate.Value)
 		If diffMonths > 0 Then
 			nbSS += 1
@@ -656,6 +658,9 @@ Imports VB = Microsoft.VisualBasic
 				nbSS += 1
 			End If
 		End If
+		' The clamp runs after the birthday check, so a start in or before the birth year yields
+		' 0, never a negative age.
+		If nbSS < 0 Then nbSS = 0
 		Return nbSS
 	End Function
 End Class

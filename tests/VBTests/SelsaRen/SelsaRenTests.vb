@@ -67,4 +67,21 @@ Public Class SelsaRenTests
         GC.GetSaleParameter(model, card, adult)
         Assert.Empty(adult.PriceGroupCodes.ToArray())
     End Sub
+
+    ''' <summary>A holder born earlier in the year the validity starts is aged 0 there, so the bracket of babies applies.</summary>
+    <Fact>
+    Public Sub SaleParameter_TakesAHolderBornInTheStartYearAsAged0()
+        CardSite.Run("SELSAREN", "DELETE FROM AgeSectionModel")
+        CardSite.Run("SELSAREN", "DELETE FROM ManagementModel")
+        CardSite.Run("SELSAREN", "INSERT INTO ManagementModel (CompanyCode, CardType, Code, Label, PrivilegedPriceGroup, InsertDate, UpdateDate) VALUES ('1', 20, 'SR3', 'Bébé', 'PGM3', now(), now())")
+        CardSite.Run("SELSAREN", "INSERT INTO AgeSectionModel (CompanyCode, CardType, Code, InternalRef, MinAge, MinSign, MaxAge, MaxSign, PriceGroup_CompanyCode, PriceGroup_Code) VALUES ('1', 20, 'SR3', '1', 0, 1, 0, 1, '1', 'PGM3E')")
+        Dim GC As GCard.GGCard = New GCard.GCGlobal().GC
+        Dim model As GBCard.GCardManagementModel = Nothing
+        Assert.True(GC.FindManagementModel("1", GData.GDeclaration.ECardType.EGDCSTGMLoyaltyCard, "SR3", model))
+        Dim card As GBCard.GCardCard = GC.GetCardComponent(GData.GDeclaration.ECardType.EGDCSTGMLoyaltyCard).CreateCard()
+
+        Dim baby As New GBCard.GSaleParameterCard With {.BirthDate = New GBDate(#3/1/2024#), .StartValidityDate = New GBDate(#9/1/2024#)}
+        GC.GetSaleParameter(model, card, baby)
+        Assert.Equal({"PGM3E"}, baby.PriceGroupCodes.ToArray())
+    End Sub
 End Class
