@@ -235,6 +235,7 @@ Public Class GManagementModel
         frm.ManagementModel = Me
         ' The form receives this instance itself, not a copy.
         frm.ShowDialog()
+        frm.Dispose()
         frm = Nothing
 
     End Sub
