@@ -92,7 +92,7 @@ Public Class GSelsaRen
 
         ' Copies the GBasic error so callers can see why initialisation stopped.
         [Error] = GBasicGBGlobal_definst.GB.Error
-        InitOK = True
+        InitOK = Init
     End Function
 
     ''' <summary>
@@ -186,6 +186,7 @@ Public Class GSelsaRen
         gfrm.InitCreate(CardSystem, NumberList)
         ' Modal. ShowCreate returns True whatever the form did.
         gfrm.ShowDialog()
+        gfrm.Dispose()
         gfrm = Nothing
         ShowCreate = True
 
