@@ -235,7 +235,7 @@ Friend Class frmCreate
                 '----------------------------------------------------------------
                 .UpdateInterval = False
                 '----------------------------------------------------------------
-                If IsNumeric(.GNumLastNumber.Text) Then
+                If IsNumeric(.GNumLastNumber.Text) AndAlso IsNumeric(.GNumFirstNumber.Text) Then
                     ' The count is Last - First + 1, e.g. 100 to 149 gives 50. UpdateInterval is
                     ' False here, so setting the count does not run its own handler and recompute
                     ' Last.
@@ -258,7 +258,7 @@ Friend Class frmCreate
                 '----------------------------------------------------------------
                 .UpdateInterval = False
                 '----------------------------------------------------------------
-                If IsNumeric(.GNumNumberOfCard.Text) Then
+                If IsNumeric(.GNumNumberOfCard.Text) AndAlso IsNumeric(.GNumFirstNumber.Text) Then
                     ' Last is First - 1 + Count, e.g. First 100 and Count 50 gives 149. A count of
                     ' 0 gives Last = First - 1, so Start prints nothing.
                     .GNumLastNumber.Text = CStr(CInt(.GNumFirstNumber.Text) - 1 + CInt(.GNumNumberOfCard.Text))
