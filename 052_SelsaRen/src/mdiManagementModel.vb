@@ -67,6 +67,7 @@ Friend Class mdiManagementModel
 				UpdateContextAS()
 				Modify = True
 			End If
+			.Dispose()
 		End With
 	End Sub
 	
@@ -90,6 +91,7 @@ Friend Class mdiManagementModel
 			List.Bookmark = 0
 		End If
 		List.Refresh()
+		UpdateContextAS()
 		Modify = True
 	End Sub
 	
@@ -155,6 +157,7 @@ PB_Error:
 				List.Refresh()
 				Modify = True
 			End If
+			.Dispose()
 		End With
 	End Sub
 	
@@ -209,6 +212,7 @@ PB_Error:
 			mskCode.Visible = True
 		End If
 		Me.UpdateContext()
+		Me.UpdateContextAS()
 		
 		picBoy.BackColor = System.Drawing.SystemColors.Control
 		
@@ -233,6 +237,7 @@ PB_Error:
 			Y = GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.QuestionDiscardChanges)
 			If Y = MsgBoxResult.No Then
 				e.Cancel = True
+				Cal = False
 			End If
 		End If
 	End Sub
@@ -241,7 +246,11 @@ PB_Error:
 		
 		' This title is built before CreateFrom clears the code, so it shows the source model's
 		' code.
-		Me.Text = GGlobal.MMessage.FindMessage(CShort(GBasic.GDeclaration.EForm.fAgeMgr), CShort(ELabel.ETitle)) & " " & ManagementModel.Code.Value
+		If Create And Not CreateFrom Then
+			Me.Text = GGlobal.MMessage.FindMessage(CShort(GBasic.GDeclaration.EForm.fAgeMgr), CShort(ELabel.ETitleNew))
+		Else
+			Me.Text = GGlobal.MMessage.FindMessage(CShort(GBasic.GDeclaration.EForm.fAgeMgr), CShort(ELabel.ETitle)) & " " & ManagementModel.Code.Value
+		End If
 		fraId.Text = GGlobal.MMessage.FindMessage(CShort(GBasic.GDeclaration.EForm.fAgeMgr), CShort(ELabel.ELfraId))
 		lblCode.Text = GGlobal.MMessage.FindMessage(CShort(GBasic.GDeclaration.EForm.fAgeMgr), CShort(ELabel.ELlblCode))
 		lblLabel.Text = GGlobal.MMessage.FindMessage(CShort(GBasic.GDeclaration.EForm.fAgeMgr), CShort(ELabel.ELlblLabel))
