@@ -250,8 +250,10 @@ Module GGlobal
         End If
         FileClose(nFile)
         TB_bDumpPending(nPort) = bDump
+        Exit Sub
 
 ErrEcrTrace:
+        FileClose(nFile)
     End Sub
 
     Public Function PadString(ByRef str_Renamed As String, ByRef nb As Short) As String
