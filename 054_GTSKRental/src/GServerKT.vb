@@ -216,7 +216,7 @@ Friend Class GServerKT
             Dim heelCodeLabel As String
             If UpgradeSupport.GGArticleGArticleGlobal_definst.GART.FindHeelsFromLength(GGlobal.MyCompanyCode, Article.SoleLength, listOfHeel) Then
                 For Each heel As GGArticle.GHeel In listOfHeel
-                    If i > 0 And (CStr(i) + CStr(1)) = 0 Then
+                    If i > 0 And (i And 1) = 0 Then
                         strSend = strSend & vbLf
                     End If
                     i = i + 1
