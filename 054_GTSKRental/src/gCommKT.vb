@@ -37,6 +37,7 @@ ERR_Renamed:
     ''' A second call does nothing, since Comm is cleared.
     ''' </summary>
     Public Sub Dispose() Implements IDisposable.Dispose
+        tmrRecv.Enabled = False
         If Not Comm Is Nothing Then
             Comm.PortOpen = False
             Comm = Nothing
