@@ -22,7 +22,7 @@ Public Class GGDrvBarCode
     End Enum
 
     Public Overrides Function ConfigureAndTest(ByVal allowConfig As Boolean) As Boolean
-        GGlobal.ConfigureAndTest()
+        ConfigureAndTest = GGlobal.ConfigureAndTest()
     End Function
 
     Public Overrides Function Init(ByVal Reader As GReader) As Boolean
@@ -46,6 +46,7 @@ Public Class GGDrvBarCode
         Dim frm As New frmReadBarCode
         Dim bOk As Boolean
         strData = frm.Display()
+        frm.Dispose()
 
         ' Blank or whitespace-only input counts as cancelled. The call returns False and records
         ' EInputCancelled in this driver's error domain.
@@ -91,6 +92,7 @@ Public Class GGDrvBarCode
         Dim strData As String
 
         strData = frm.Display()
+        frm.Dispose()
 
         Dim item As DataCarrierIdView = Nothing
         Dim response = ReadPermissionsBarCode(CompanyCode, strData, item)
