@@ -26,6 +26,7 @@ Module GGlobal
     Public Function ConfigureAndTest() As Boolean
         Dim frm As New frmConfigureAndTest
         frm.ShowDialog()
+        frm.Dispose()
         Return True
     End Function
 
