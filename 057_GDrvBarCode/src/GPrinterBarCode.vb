@@ -23,7 +23,7 @@ Public Class GPrinterBarCode
     End Function
 
     Public Overrides Function ConfigureAndTest(ByVal allowConfig As Boolean) As Boolean
-        GGlobal.ConfigureAndTest()
+        Return GGlobal.ConfigureAndTest()
     End Function
 
     Public Overrides Function Edit(Request As GDevice.GRequest, ByRef StringToPrint As String) As ERequestStatus
@@ -32,6 +32,7 @@ Public Class GPrinterBarCode
         If Request.SerialNumberToCheck Is Nothing OrElse String.IsNullOrEmpty(Request.SerialNumberToCheck.Value) Then
             Dim frm As New frmReadBarCode
             barcodeToClaim = frm.Display()
+            frm.Dispose()
             ' An empty scan fails the request without calling access control.
             If barcodeToClaim = "" Then
                 Request.Status = ERequestStatus.DeviceError
