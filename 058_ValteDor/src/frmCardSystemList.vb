@@ -101,6 +101,7 @@ Friend Class frmCardSystemList
     Private Sub LoadGrid()
         Dim R As Integer
         Dim CardSystem As GGCardSystem.GCardSystem
+        Dim SelR As Integer = -1
 
         R = 0
 
@@ -111,13 +112,14 @@ Friend Class frmCardSystemList
             FillRow(R, CardSystem)
 
             If Not IRefSelected Is Nothing Then
-                If CardSystem.Code = IRefSelected.Value Then TDBGrid1.Bookmark = R
+                If CardSystem.Code = IRefSelected.Value Then SelR = R
             End If
 
             R += 1
         Next
 
         X.BindToGrid(TDBGrid1)
+        If SelR >= 0 Then TDBGrid1.Bookmark = SelR
 
     End Sub
 
