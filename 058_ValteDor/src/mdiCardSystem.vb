@@ -244,7 +244,7 @@ Friend Class mdiCardSystem
             MMCode.Value = Trim(X.Value(CIndex, CDEFAULTMMCODE))
             LayoutCode.Value = Trim(X.Value(CIndex, CLAYOUTCODE))
             CCTypeI = X.Value(CIndex, CCARDTYPE)
-            Ok = GGCardSystemGCSGlobal_definst.GGCS.UpdateCardTypeInfos(CardSystem, CCTypeI, MMCode, LayoutCode, False)
+            Ok = Ok AndAlso GGCardSystemGCSGlobal_definst.GGCS.UpdateCardTypeInfos(CardSystem, CCTypeI, MMCode, LayoutCode, False)
 			If Not Ok Then
 				Exit For
 			End If
