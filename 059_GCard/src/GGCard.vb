@@ -108,9 +108,9 @@ Public Class GGCard
                 End If
             End If
 
-            ' Set whether or not the steps succeeded, so any later call skips every step and
-            ' returns True.
-            InitOK = True
+            ' Set only when every step succeeded, so a later call after a failure runs the steps
+            ' again.
+            InitOK = Result
         End If
 
         Init = Result
