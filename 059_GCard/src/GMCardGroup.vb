@@ -135,6 +135,7 @@ Friend Class GMCardGroup
         OK = True
         MySQL = "INSERT INTO CardGroup (CompanyCode,InternalRef,CardGroupType,CardSystem_Code,NumberingType"
         MySQL = MySQL & " ,OwnerCompanyCode,CardType,FirstCardNumber,LastCardNumber,Label,valid,InputSecretCode,SecretCode"
+        MySQL = MySQL & " , Calendar_CompanyCode,Calendar_Type,Calendar_Code"
         MySQL = MySQL & " , ManagementModel_CompanyCode,ManagementModel_Type,ManagementModel_Code "
         MySQL = MySQL & " , FamilyCard,InitialCredit,MaxDebitForCard,currencycode,OneDebitOnly,InsertDate, UpdateDate, ClientCode )"
         MySQL = MySQL & " VALUES ( " & CardGroup.CompanyCode.VBtoSQL
@@ -150,6 +151,9 @@ Friend Class GMCardGroup
         MySQL = MySQL & "," & CardGroup.Valid.VBtoSQL(MDB.BaseType)
         MySQL = MySQL & "," & CardGroup.InputSecretCode.VBtoSQL(MDB.BaseType)
         MySQL = MySQL & "," & CardGroup.SecretCode.VBtoSQL
+        MySQL = MySQL & "," & CardGroup.Calendar_CompanyCode.VBtoSQL
+        MySQL = MySQL & "," & CardGroup.Calendar_Type
+        MySQL = MySQL & "," & CardGroup.Calendar_Code.VBtoSQL
         MySQL = MySQL & "," & CardGroup.ManagementModel_CompanyCode.VBtoSQL
         MySQL = MySQL & "," & CardGroup.ManagementModel_Type
         MySQL = MySQL & "," & CardGroup.ManagementModel_Code.VBtoSQL
@@ -554,11 +558,10 @@ Friend Class GMCardGroup
             mssql = mssql & " AND CG.CardGroupType=" & 1
             mssql = mssql & " AND CG.CardType=" & Card.CardType
             mssql = mssql & " AND CG.CardSystem_Code=" & CardSystem.Code
-            ' This lookup converts the raw card number with CInt, so the number must be numeric
-            ' and fit an Integer. CInt raises an exception otherwise, for example on "12A4" or
-            ' "3000000000".
-            mssql = mssql & " AND CG.FirstCardNumber<=" & CInt(Card.CardNumber)
-            mssql = mssql & " AND CG.LastCardNumber>=" & CInt(Card.CardNumber)
+            ' This lookup uses SafeCardNumber, like the first range lookup, so a number that is
+            ' not all digits, for example "12A4", matches no row.
+            mssql = mssql & " AND CG.FirstCardNumber<=" & SafeCardNumber
+            mssql = mssql & " AND CG.LastCardNumber>=" & SafeCardNumber
             mStat = MDB.ExecuteQueryWithResult(mssql, mRst, mCount)
         End If
         ' *****************
