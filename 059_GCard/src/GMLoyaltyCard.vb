@@ -25,8 +25,8 @@ Public Class GMLoyaltyCard
         Dim CptCS As Integer
         _Init = True
         If Not InitOK Then
-            ' InitOK is set before any loading, so only the first call does the work. If that call
-            ' fails, later calls still return True without trying again.
+            ' InitOK is set before any loading, and kept only if that loading succeeds. If a call
+            ' fails, the next call tries again.
             InitOK = True
             CptCS = 0
             CompanyCode.Value = GGlobal.Cashier.CompanyCode.Value
@@ -49,6 +49,7 @@ Public Class GMLoyaltyCard
             ' Init succeeds only if the filtered list loaded and at least one card system's reader
             ' was initialised. An empty list counts as failure.
             _Init = _Init And (CptCS > 0)
+            InitOK = _Init
         End If
         Init = _Init
     End Function
