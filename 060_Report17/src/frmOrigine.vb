@@ -36,7 +36,7 @@ Friend Class frmOrigine
         Dim i As Boolean
 		Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
         i = Make(lstGrp.SelectedIndex)
-        fillReport(lstGrp.SelectedIndex)
+        If i Then fillReport(lstGrp.SelectedIndex)
 		Me.Cursor = System.Windows.Forms.Cursors.Default
         mdiMainForm.MyStatusBar.State(1, "")
 	End Sub
@@ -164,6 +164,7 @@ Friend Class frmOrigine
         End While
 
         myLog.CloseLog()
+        Make = True
     End Function
 
     ''' <summary>
@@ -362,7 +363,13 @@ Friend Class frmOrigine
             myWB.Parent.Windows(myWB.Name).Visible = True
             ' The old output is deleted first so SaveAs does not stop on an existing file.
             ' File.Delete throws if that file is still open.
-            File.Delete(RPath & "\Origine.xls")
+            Try
+                File.Delete(RPath & "\Origine.xls")
+            Catch ex As IOException
+                MsgBox(ex.Message)
+                myWB.Application.Visible = True
+                Exit Function
+            End Try
             myWB.SaveAs(RPath & "\Origine.xls")
             myWB.Application.Visible = True
             myWB.Application.ActiveWindow.WindowState = Excel.XlWindowState.xlMaximized
