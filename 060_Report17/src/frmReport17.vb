@@ -23,6 +23,7 @@ Friend Class frmReport17
         ' The dialog is modal, so this window waits until it closes.
         Dim f As New frmOrigine
         f.ShowDialog()
+        f.Dispose()
     End Sub
 
     Public Sub mnuQuit_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuQuit.Popup
@@ -40,5 +41,6 @@ Friend Class frmReport17
     Public Sub mnuToutCompris_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuToutCompris.Click
         Dim f As New frmToutCompris
         f.ShowDialog()
+        f.Dispose()
     End Sub
 End Class
