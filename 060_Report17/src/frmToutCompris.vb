@@ -42,7 +42,7 @@ Partial Friend Class frmToutCompris
 		
 		If datesModified Or rep = MsgBoxResult.Yes Then
 			Ok = [Make]()
-			datesModified = False
+			datesModified = Not Ok
 		End If
 		
 		If Ok Then
