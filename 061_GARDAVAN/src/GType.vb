@@ -72,7 +72,7 @@ Public Class GType
             DayVal = 0
             FirstPassage = Today
             LastPassage = Today
-            FirstInfo = ""
+            FirstInfo = New String("0"c, 13)
             EndInfo = "000"
         Else
             ' Month field plus one, day 1, then minus one day gives the last day of the expiry
@@ -130,7 +130,7 @@ Public Class GType
             DayVal = DateDiff(Microsoft.VisualBasic.DateInterval.Day, FirstPassage, DateVal)
             If DayVal < 0 Then
                 '-- Ancienne carte
-                infocard = infocard & FirstInfo
+                infocard = infocard & Mid(FirstInfo, 4)
             Else
                 infocard = infocard & VB6.Format(DayQuantity, "00")
                 infocard = infocard & GGBasic.ConvertDateToAJJJ(FirstPassage)
@@ -159,6 +159,7 @@ Public Class GType
             .bShowError = bShowError
             .CancelOnly = True
             .ShowDialog()
+            .Dispose()
         End With
 
         ' Always False when bShowError is set.
@@ -168,7 +169,9 @@ Public Class GType
     Public Overrides Function Update(ByVal Duration As Short, ByVal Quantity As Short, ByVal Discount As Double, ByVal TicketValidityDate As Date) As Boolean
 
         TotQuantity += Quantity
+        If TotQuantity > 999 Then TotQuantity = 999
         DayQuantity += Quantity
+        If DayQuantity > 99 Then DayQuantity = 99
         ' Capped at 99 to fit the two-digit passage field.
         If NumberOfPassage < 99 Then NumberOfPassage += 1
         DateVal = TicketValidityDate

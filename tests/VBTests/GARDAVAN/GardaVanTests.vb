@@ -65,4 +65,16 @@ Public Class GardaVanTests
         Assert.Contains("Parameter.PCardType=0", report)
         Assert.Contains(StateData.Rows(report, "ManagementModel"), Function(r) r.StartsWith("1;0;CM3;Contremarque trois;"))
     End Sub
+
+    ''' <summary>A blank card given a new expiry (Reload) is written whole: the expiry, then its counts and dates at zero.</summary>
+    <Fact>
+    Public Sub BlankCard_Reloaded_IsWrittenWithZeroCounts()
+        Dim GC As GCard.GGCard = New GCard.GCGlobal().GC
+        Dim card As GBCard.GMoneticCard = CType(GC.GetCardComponent(GData.GDeclaration.ECardType.EGDCCmq).CreateCard(), GBCard.GMoneticCard)
+        Assert.True(card.Decode(Space(13)))
+        card.Reload(Today.AddMonths(6))
+        Dim written As String = ""
+        Assert.True(card.Code(written))
+        Assert.Equal(Today.AddMonths(6).ToString("MMyy") & New String("0"c, 16), written)
+    End Sub
 End Class
