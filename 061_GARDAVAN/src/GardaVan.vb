@@ -99,7 +99,7 @@ Public Class CmqCardComponent
       MHelp.FileName = GBasicGBGlobal_definst.GB.GHelpPath & "\" & Helpfile
     End If
 
-    InitOK = True
+    InitOK = Init
 
   End Function
   ''' <summary>
@@ -466,6 +466,7 @@ Public Class GManagementModel
         End If
       End If
       .ShowDialog()
+      .Dispose()
     End With
     ' The result is True only when GGlobal.OperationCard is set after the dialog closes and errors
     ' were not to be shown. With bShowError True it is always False.
@@ -488,6 +489,7 @@ Public Class GManagementModel
       .Cashier = Cashier
       .ManagementModel = Me
       .ShowDialog()
+      .Dispose()
     End With
   End Sub
   ''' <summary>
