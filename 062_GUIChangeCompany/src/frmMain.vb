@@ -271,6 +271,11 @@ Public Class frmMain
         UpdateContext()
     End Sub
 
+    Private Sub CheckedListBox1_ItemCheck(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs) Handles CheckedListBox1.ItemCheck
+        ' The checked items are only updated after ItemCheck returns, so the refresh is queued.
+        If Me.IsHandleCreated Then Me.BeginInvoke(New MethodInvoker(AddressOf UpdateContext))
+    End Sub
+
     Private Sub txtOldCompanyCode_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtOldCompanyCode.TextChanged
         UpdateContext()
     End Sub
@@ -336,8 +341,9 @@ Public Class frmMain
         Me.dbKeys.Clear()
         Me.dbTables.Clear()
 
+        Dim db As GBasic.GMDBDAO = Nothing
         Try
-            Dim db As New GBasic.GMDBDAO
+            db = New GBasic.GMDBDAO
 
             ' Init database
             db.Init(dbPath)
@@ -424,12 +430,15 @@ Public Class frmMain
                 Me.dbViews.Add(queryDef.Name, queryDef.Name)
             Next
 
-            ' Close db
-            db.Dispose()
             Return True
         Catch ex As Exception
             MsgBox(ex.ToString)
             Return False
+        Finally
+            ' Close db
+            If db IsNot Nothing Then
+                db.Dispose()
+            End If
         End Try
 
     End Function
@@ -440,13 +449,16 @@ Public Class frmMain
         Me.dbKeys.Clear()
         Me.dbTables.Clear()
 
+        Dim sqlDb As GBasic.GMDBAdoSql = Nothing
+        Dim sqlTable As GBasic.GMDBResultSet = Nothing
+        Dim sqlFields As GBasic.GMDBResultSet = Nothing
         Try
-            Dim sqlDb As New GBasic.GMDBAdoSql
+            sqlDb = New GBasic.GMDBAdoSql
 
             ' Init database
             sqlDb.Init(System.Configuration.ConfigurationManager.AppSettings("SQLServer"), "GDTA10", False)
 
-            Dim sqlTable As GBasic.GMDBResultSet = Nothing
+            sqlTable = Nothing
             ' Type 'U' limits the list to user tables.
             If sqlDb.ExecuteQueryWithResultNoNbr("SELECT name FROM sysobjects WHERE type = 'U'", sqlTable) = True Then
 
@@ -469,8 +481,9 @@ Public Class frmMain
                     ' Single quotes are doubled so the table name can sit inside the SQL literal.
                     strRequest += String.Format("  AND [NAME] = '{0}')", mytable.Name.Replace("'", "''"))
                     strRequest += "  AND syscolumns.xtype= systypes.xtype"
+                    strRequest += "  AND systypes.xusertype = systypes.xtype"
 
-                    Dim sqlFields As GBasic.GMDBResultSet = Nothing
+                    sqlFields = Nothing
                     If sqlDb.ExecuteQueryWithResultNoNbr(strRequest, sqlFields) = True Then
 
                         '---------------------------------------------------
@@ -486,6 +499,7 @@ Public Class frmMain
                         Loop
                         If sqlFields IsNot Nothing Then
                             sqlFields.Close()
+                            sqlFields = Nothing
                         End If
                     End If
                     sqlTable.MoveNext()
@@ -493,6 +507,7 @@ Public Class frmMain
             End If
             If sqlTable IsNot Nothing Then
                 sqlTable.Close()
+                sqlTable = Nothing
             End If
 
             '---------------------------------------------------
@@ -549,6 +564,7 @@ Public Class frmMain
                 End If
                 If sqlTable IsNot Nothing Then
                     sqlTable.Close()
+                    sqlTable = Nothing
                 End If
 
                 strRequest = "SELECT KCU1.CONSTRAINT_NAME AS 'FK_CONSTRAINT_NAME'"
@@ -603,15 +619,25 @@ Public Class frmMain
                 End If
                 If sqlTable IsNot Nothing Then
                     sqlTable.Close()
+                    sqlTable = Nothing
                 End If
             Next
 
-            ' Close db
-            sqlDb.Dispose()
             Return True
         Catch ex As Exception
             MsgBox(ex.ToString)
             Return False
+        Finally
+            If sqlFields IsNot Nothing Then
+                sqlFields.Close()
+            End If
+            If sqlTable IsNot Nothing Then
+                sqlTable.Close()
+            End If
+            ' Close db
+            If sqlDb IsNot Nothing Then
+                sqlDb.Dispose()
+            End If
         End Try
 
     End Function
@@ -643,6 +669,7 @@ Public Class frmMain
                     .Size = 0
                     .Type = GTemplate.FieldTypeEnum.Binary
                 Case "BINARY"
+                    .Type = GTemplate.FieldTypeEnum.Binary
                 Case "TINYINT"
                     .Type = GTemplate.FieldTypeEnum.Byte
                 Case "SMALLINT"
@@ -944,8 +971,9 @@ Public Class frmMain
     Private Sub Describ(ByVal dbPath As String)
 
         ResetTrace()
+        Dim db As GBasic.GMDBDAO = Nothing
         Try
-            Dim db As New GBasic.GMDBDAO
+            db = New GBasic.GMDBDAO
 
             db.Init(dbPath)
 
@@ -1003,14 +1031,16 @@ Public Class frmMain
                 Me.ToolStripProgressBar1.PerformStep()
             Next
 
-            db.Dispose()
-
             Me.ToolStripProgressBar1.Value = 0
             Me.ToolStripStatusLabel1.Text = ""
             Me.StatusStrip1.Refresh()
 
         Catch ex As Exception
             MsgBox(ex.ToString)
+        Finally
+            If db IsNot Nothing Then
+                db.Dispose()
+            End If
         End Try
 
     End Sub
