@@ -52,7 +52,7 @@ Public Class GScript
     Public Function ChangeCompany(ByVal dbFilename As String, ByVal oldCompanyCode As String, ByVal newCompanyCode As String) As Boolean
         ' The steps run in order: drop the foreign keys, rewrite the codes, then recreate the
         ' keys. Rows that reference the company can then change without constraint checks. If the
-        ' update fails, the function returns before RestoreConstraints runs.
+        ' update fails, the keys are still recreated before the function returns.
         Dim mdb As New GMDBAdoOleDb
         If Not mdb.InitJet(dbFilename) Then
             MyTrace.Print(TraceLevel.Error, "Error opening <{0}> : {1}", dbFilename, GB.Error.ToString)
@@ -64,6 +64,7 @@ Public Class GScript
                 Return False
             End If
             If Not UpdateFields(mdb, oldCompanyCode, newCompanyCode) Then
+                RestoreConstraints(mdb)
                 Return False
             End If
             If Not RestoreConstraints(mdb) Then
@@ -177,7 +178,7 @@ Public Class GScript
         Try
             sr = New StreamReader(scriptFile, Encoding.Default)
         Catch ex As System.Exception
-            MyTrace.Print(TraceLevel.Error, "Error loading <" & scriptFile & "> : " & TraceLevel.Error, GB.Error.ToString)
+            MyTrace.Print(TraceLevel.Error, "Error loading <{0}> : {1}", scriptFile, ex.Message)
             GB.Error.InitWithString(ex.Message, GDeclaration.EErrorLevel.EError, Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, scriptFile)
             Return False
         End Try
@@ -273,10 +274,10 @@ Public Class GScript
 
                 Dim fk As New DBKey
                 fk.DBName = DBName
-                fk.TableName = tblName
+                fk.TableName = DBField.GetCleanName(splits(2))
                 ' The name is the sixth word, e.g. " ALTER TABLE [Season] ADD CONSTRAINT
                 ' CCODFK_CODE_Season FOREIGN KEY (Code)" gives CCODFK_CODE_Season. The key goes to
-                ' the table from the latest CREATE TABLE, so each ALTER must come after its table.
+                ' the table named by the third word, which must already be loaded.
                 fk.Name = DBField.GetCleanName(splits(5))
 
                 Dim idx1 As Integer = sqlConstraint.IndexOf("("c)
@@ -285,14 +286,14 @@ Public Class GScript
                 ' column must already be loaded, otherwise Item throws KeyNotFoundException.
                 splits = sqlConstraint.Substring(idx1 + 1, idx2 - idx1 - 1).Split(New String() {","}, StringSplitOptions.RemoveEmptyEntries)
                 For Each sp As String In splits
-                    Dim fld As DBField = scriptFields.Item(New DBField(DBName, tblName, sp.Trim).GetKey)
+                    Dim fld As DBField = scriptFields.Item(New DBField(DBName, fk.TableName, sp.Trim).GetKey)
                     fk.Fields.Add(fld.GetKey, fld)
                 Next
 
                 ' Foreign keys also keep their full text for dropping and restoring. UNIQUE counts
                 ' only when the statement is not a primary key. Other keys keep the default type.
                 If bld.ToString.ToUpper.Contains(" FOREIGN KEY".ToUpper) Then
-                    foreignKeys.Add(New ForeignKey(DBName, tblName, fk.Name, bld.ToString))
+                    foreignKeys.Add(New ForeignKey(DBName, fk.TableName, fk.Name, bld.ToString))
                     fk.Type = DBKey.KeyTypeEnum.Foreign
                 ElseIf Not bld.ToString.ToUpper.Contains(" PRIMARY KEY".ToUpper) AndAlso bld.ToString.ToUpper.Contains(" UNIQUE".ToUpper) Then
                     fk.Type = DBKey.KeyTypeEnum.Unique
@@ -300,7 +301,7 @@ Public Class GScript
 
                 ' Dictionary.Add throws ArgumentException when a key name repeats.
                 scriptKeys.Add(fk.GetKey, fk)
-                tbl.Keys.Add(fk.GetKey, fk)
+                scriptTables.Item(New DBTable(DBName, fk.TableName).GetKey).Keys.Add(fk.GetKey, fk)
 
             ElseIf line.ToUpper.Contains("CREATE INDEX") Then
                 Dim ridx As Integer
@@ -363,6 +364,7 @@ Public Class GScript
                 Dim sfld As DBField = DBField.GetFromScript(DBName, tblName, line)
                 If sfld Is Nothing Then
                     MyTrace.Print(TraceLevel.Error, "Error loading <{0}> Table <{1}> Line <{2}>", scriptFile, tblName, line)
+                    sr.Dispose()
                     Return False
                 End If
                 ' A repeated table and column pair throws ArgumentException.
