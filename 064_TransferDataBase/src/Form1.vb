@@ -70,7 +70,7 @@ Public Class Form1
         Dim myStream As New IO.StreamReader(filePath)
         Dim line As String = myStream.ReadLine
 
-        While (Not String.IsNullOrEmpty(line))
+        While (line IsNot Nothing)
             If (line.StartsWith("TABLE")) Then
                 Dim temp() As String
                 temp = line.Split("="c)
@@ -80,6 +80,7 @@ Public Class Form1
             End If
             line = myStream.ReadLine
         End While
+        myStream.Close()
         Return res
     End Function
 
@@ -125,6 +126,7 @@ Public Class Form1
                     If haltOnError Then
                         Return False
                     Else
+                        insertQuery &= "NULL"
                         Continue For
                     End If
 
@@ -260,10 +262,16 @@ Public Class Form1
         '' COPY MODEL DB
         Dim newDbPath As String
         newDbPath = IO.Path.ChangeExtension(srcPath, ".new.mdb")
-        IO.File.Copy(modelDbPath, newDbPath, True)
+        Try
+            IO.File.Copy(modelDbPath, newDbPath, True)
+        Catch
+            dbOld.Dispose()
+            Throw
+        End Try
 
         Dim dbNew As New GBasic.GMDBDAO
         If Not dbNew.Init(newDbPath) Then
+            dbOld.Dispose()
             ShowError("Cannot open destination database <" & newDbPath & "> : " & MyGbasic.GB.Error.ToString)
             Exit Sub
         End If

@@ -86,4 +86,15 @@ Public Class TransferDataBaseTests
         Assert.Equal(0, install.Run("TransferDataBase.exe", "batch gdata"))
         Assert.Matches(" I Database is OK : .*DB.gdata\.mdb", File.ReadAllText(Path.Combine(install.Folder, "Log", "TransferDataBase.log")))
     End Sub
+
+    ''' <summary>A blank line in the table list does not end it: the tables listed after it are checked too.</summary>
+    <Fact>
+    Public Sub BatchCheck_ChecksTheTablesListedAfterABlankLine()
+        Dim install As New SuiteInstall()
+        MakeInstallation(install.Folder, "INSERT INTO PriceGroup VALUES ('TOP', NULL)")
+        File.WriteAllText(Path.Combine(install.Folder, "ModelDB", "CGData.G7"), "[GData]" & vbCrLf & "TABLE=Company" & vbCrLf & vbCrLf & "TABLE=PriceGroup" & vbCrLf)
+        install.WriteFolders(install.Folder, "G7Path", "GPath", "GCurrentPath", "GLocalPath")
+        Assert.Equal(0, install.Run("TransferDataBase.exe", "batch GData"))
+        Assert.Matches(" E .*DB.GData\.mdb Database has some errors", File.ReadAllText(Path.Combine(install.Folder, "Log", "TransferDataBase.log")))
+    End Sub
 End Class
