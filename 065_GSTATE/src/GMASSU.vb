@@ -75,6 +75,7 @@ Option Explicit On
 			Else
 				FindAssByDuree = False
 			End If
+			rs.Close()
 		End If
 		If Not FindAssByDuree Then
 			GSTT.Error_Renamed.Class = "GMASSU"
@@ -235,6 +236,7 @@ Option Explicit On
             Else
                 FindTmp = False
             End If
+            rs.Close()
         End If
     End Function
 
@@ -358,6 +360,7 @@ Option Explicit On
             Else
                 FindValAssByPG = False
             End If
+            rs.Close()
         End If
     End Function
 
