@@ -40,7 +40,7 @@ Module Convert_05_00_00
         If OK Then
             For w_Reader = 1 To NumberOfReader
                 ' w_Printer only holds the reader type here; a missing Type counts as 1.
-                OK = GConfigDev.ReadInteger("Reader" & w_Reader, "Type", 1, w_Printer)
+                Call GConfigDev.ReadInteger("Reader" & w_Reader, "Type", 1, w_Printer)
                 If w_Printer = 3 Then
                     OK = False ' il y a deja le TC42
                     Exit For
