@@ -234,6 +234,7 @@ Module Convert_11_00_00
                     Dim C As New GCryptor(GCryptor.ECryptorCodingType.ECCTJpa)
                     Return C.Decrypt(vSection)
                 End If
+                Return ""
             End If
         Loop
 
