@@ -275,12 +275,8 @@ Friend Class FrmJournal
 				LAux.Value = LPointVente_AV.Value
 			End If
 			'LCol= Numero de la pointe de vente
-			If LGRDetail.ExistItem(Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value)) Then
-				LPointVente = LGRDetail.FindItem(Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value))
-			Else
-				MsgBox("Point de vente : " & Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value) & " non présent dans la config")
-				Exit Sub
-			End If
+			LPointVente = FindPointVente(LGRDetail, Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value))
+			If LPointVente Is Nothing Then Exit Sub
 			LCol = CShort(LPointVente.Value)
 			TabVente(LCol) = TabVente(LCol) + CDbl(CashDeskList.rdoColumns("Montant").Value)
 			CashDeskList.MoveNext()
@@ -365,12 +361,8 @@ Friend Class FrmJournal
 				LAux.Value = LPointVente_AV.Value
 			End If
 			'LCol= Numero de la pointe de vente
-			If LGRDetail.ExistItem(Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value)) Then
-				LPointVente = LGRDetail.FindItem(Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value))
-			Else
-				MsgBox("Point de vente : " & Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value) & " non présent dans la config")
-				Exit Sub
-			End If
+			LPointVente = FindPointVente(LGRDetail, Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value))
+			If LPointVente Is Nothing Then Exit Sub
 			LCol = CShort(LPointVente.Value)
 			TabVente(LCol) = TabVente(LCol) + CDbl(CashDeskList.rdoColumns("Montant").Value)
 			CashDeskList.MoveNext()
@@ -420,12 +412,8 @@ Friend Class FrmJournal
 		While Not CashDeskList.EOF()
 			'LCol= Numero de la pointe de vente
 			'CashDeskModelCode
-			If LGRDetail.ExistItem(Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value)) Then
-				LPointVente = LGRDetail.FindItem(Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value))
-			Else
-				MsgBox("Point de vente : " & Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value) & " non présent dans la config")
-				Exit Sub
-			End If
+			LPointVente = FindPointVente(LGRDetail, Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value))
+			If LPointVente Is Nothing Then Exit Sub
 			LCol = CShort(LPointVente.Value)
 			' TabTotal is the only array kept for the whole run. It feeds CATOT now and the CANET
 			' and FANET rows later.
@@ -490,12 +478,8 @@ Friend Class FrmJournal
 				' The desk model is checked against the configuration before it is looked up. An
 				' unknown model stops the run here, after the earlier rows have already been
 				' inserted into JournalTmp.
-				If LGRDetail.ExistItem(Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value)) Then
-					LPointVente = LGRDetail.FindItem(Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value))
-				Else
-					MsgBox("Point de vente : " & Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value) & " non présent dans la config")
-					Exit Sub
-				End If
+				LPointVente = FindPointVente(LGRDetail, Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value))
+				If LPointVente Is Nothing Then Exit Sub
 				LCol = CShort(LPointVente.Value)
 				' TabVente is zero on entry because the last CREDI flush cleared it. It collects
 				' insurance sales per column over every ticket in the group.
@@ -564,12 +548,8 @@ Friend Class FrmJournal
 				'LCol= Numero de la pointe de vente
 				'CashDeskModelCode
 				LPointVente = Nothing
-				If LGRDetail.ExistItem(Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value)) Then
-					LPointVente = LGRDetail.FindItem(Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value))
-				Else
-					MsgBox("Point de vente : " & Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value) & " non présent dans la config")
-					Exit Sub
-				End If
+				LPointVente = FindPointVente(LGRDetail, Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value))
+				If LPointVente Is Nothing Then Exit Sub
 				LCol = CShort(LPointVente.Value)
 				TabCredit(LCol) = TabCredit(LCol) + CDbl(CashDeskList.rdoColumns("Montant").Value)
 				CashDeskList.MoveNext()
@@ -605,12 +585,8 @@ Friend Class FrmJournal
 			While Not CashDeskList.EOF()
 				'LCol= Numero de la pointe de vente
 				'CashDeskModelCode
-				If LGRDetail.ExistItem(Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value)) Then
-					LPointVente = LGRDetail.FindItem(Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value))
-				Else
-					MsgBox("Point de vente : " & Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value) & " non présent dans la config")
-					Exit Sub
-				End If
+				LPointVente = FindPointVente(LGRDetail, Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value))
+				If LPointVente Is Nothing Then Exit Sub
 				LCol = CShort(LPointVente.Value)
 				' Payments made with anything other than the term payment on these same
 				' contract-customer sales are subtracted. Only the part left for the contract
@@ -694,12 +670,8 @@ Friend Class FrmJournal
 				'LCol= Numero de la pointe de vente
 				'CashDeskModelCode
 				LPointVente = Nothing
-				If LGRDetail.ExistItem(Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value)) Then
-					LPointVente = LGRDetail.FindItem(Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value))
-				Else
-					MsgBox("Point de vente : " & Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value) & " non présent dans la config")
-					Exit Sub
-				End If
+				LPointVente = FindPointVente(LGRDetail, Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value))
+				If LPointVente Is Nothing Then Exit Sub
 				LCol = CShort(LPointVente.Value)
 				TabVente(LCol) = TabVente(LCol) + CDbl(CashDeskList.rdoColumns("Montant").Value)
 				CashDeskList.MoveNext()
@@ -747,12 +719,8 @@ Friend Class FrmJournal
 				'LCol= Numero de la pointe de vente
 				'CashDeskModelCode
 				LPointVente = Nothing
-				If LGRDetail.ExistItem(Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value)) Then
-					LPointVente = LGRDetail.FindItem(Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value))
-				Else
-					MsgBox("Point de vente : " & Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value) & " non présent dans la config")
-					Exit Sub
-				End If
+				LPointVente = FindPointVente(LGRDetail, Trim(CashDeskList.rdoColumns("CashDeskModelCode").Value))
+				If LPointVente Is Nothing Then Exit Sub
 				LCol = CShort(LPointVente.Value)
 				' Unlike the insurance credit, no payments are subtracted here, so DICRE is the
 				' full contract-customer sale amount.
@@ -905,6 +873,16 @@ Friend Class FrmJournal
 		System.Windows.Forms.Cursor.Current = Cursors.Default
 		
 	End Sub
+	''' <summary>
+	''' The sales-point column of a cash desk model in the configuration, or Nothing after telling
+	''' the user that the configuration lacks the model.
+	''' </summary>
+	Private Function FindPointVente(ByVal LGRDetail As GCollectionGBString, ByVal ModelCode As String) As GBString
+		If LGRDetail.ExistItem(ModelCode) Then Return LGRDetail.FindItem(ModelCode)
+		MsgBox("Point de vente : " & ModelCode & " non présent dans la config")
+		Return Nothing
+	End Function
+	
 	''' <summary>
 	''' Pressing Enter in either date box runs the same journal build as the Valider button.
 	''' </summary>

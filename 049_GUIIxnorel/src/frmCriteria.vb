@@ -255,13 +255,7 @@ Friend Class frmCriteria
     End Sub
 
     Private Sub frmCriteria_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-        If (Me.DialogResult <> System.Windows.Forms.DialogResult.OK) AndAlso (Not Criteria Is Nothing) Then
-            Criteria.Criteria.Value = _oldCriteria
-            Criteria.Egality.Value = _oldEgality
-            Criteria.Label.Value = False
-            Criteria.Name.Value = _oldName
-            Criteria.Value.Value = _oldValue
-        End If
+        If (Me.DialogResult <> System.Windows.Forms.DialogResult.OK) AndAlso (Not Criteria Is Nothing) Then RestoreCriteria()
     End Sub
 
     Private Sub LoadMessage()
@@ -308,12 +302,17 @@ Friend Class frmCriteria
     ''' through CancelButton; closing from the title bar restores them in FormClosing.
     ''' </summary>
     Private Sub cmdCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdCancel.Click
+        RestoreCriteria()
+		Me.Close()
+	End Sub
+
+    ''' <summary>Puts back the five fields that the edits wrote live.</summary>
+    Private Sub RestoreCriteria()
         Criteria.Criteria.Value = _oldCriteria
         Criteria.Egality.Value = _oldEgality
 		Criteria.Label.Value = False
 		Criteria.Name.Value = _oldName
         Criteria.Value.Value = _oldValue
-		Me.Close()
 	End Sub
 
 	''' <summary>
