@@ -512,6 +512,7 @@ TheEnd:
                 .ExecuteQuery(strSQL)
             End If
         End With
+        MyDBDAO.Dispose()
     End Sub
 
     ''' <summary>
