@@ -11,11 +11,12 @@ Public Class frmNewInstall
     ''' Blocks until the dialog closes and returns the trimmed text whatever the DialogResult.
     ''' </summary>
     Public Shared Function GetGPath() As String
-        Dim Form As New frmNewInstall()
+        Using Form As New frmNewInstall()
 
-        Form.ShowDialog()
+            Form.ShowDialog()
 
-        Return Form.InstallPath
+            Return Form.InstallPath
+        End Using
     End Function
 
     Private ReadOnly Property InstallPath As String
@@ -30,13 +31,14 @@ Public Class frmNewInstall
     End Sub
 
     Private Sub cmdBrowse_Click(sender As Object, e As EventArgs) Handles cmdBrowse.Click
-        Dim folderBrowserDialog As New FolderBrowserDialog()
-        folderBrowserDialog.ShowNewFolderButton = True
-        folderBrowserDialog.SelectedPath = DEFAULT_PATH
-        folderBrowserDialog.Description = lblPath.Text
-        If (folderBrowserDialog.ShowDialog() = DialogResult.OK) Then
-            txtPath.Text = folderBrowserDialog.SelectedPath
-        End If
+        Using folderBrowserDialog As New FolderBrowserDialog()
+            folderBrowserDialog.ShowNewFolderButton = True
+            folderBrowserDialog.SelectedPath = DEFAULT_PATH
+            folderBrowserDialog.Description = lblPath.Text
+            If (folderBrowserDialog.ShowDialog() = DialogResult.OK) Then
+                txtPath.Text = folderBrowserDialog.SelectedPath
+            End If
+        End Using
     End Sub
 
     Private Sub txtPath_TextChanged(sender As Object, e As EventArgs) Handles txtPath.TextChanged
@@ -60,7 +62,7 @@ Public Class frmNewInstall
 
     Private Function CheckPath() As Boolean
         ' Relative paths are refused because they would depend on the current directory.
-        If (Path.IsPathRooted(InstallPath) = False) Then
+        If (IsFullyQualified(InstallPath) = False) Then
             ShowErrorInvalidPath()
             Return False
         End If
@@ -95,6 +97,14 @@ Public Class frmNewInstall
         End Try
 
         Return True
+    End Function
+
+    Private Shared Function IsFullyQualified(p As String) As Boolean
+        ' Without drive letters (Mono on Unix) a rooted path is already fully qualified.
+        If (Path.VolumeSeparatorChar = Path.DirectorySeparatorChar) Then Return Path.IsPathRooted(p)
+        Dim isSep = Function(c As Char) c = Path.DirectorySeparatorChar OrElse c = Path.AltDirectorySeparatorChar
+        If (p.Length >= 2 AndAlso isSep(p(0)) AndAlso isSep(p(1))) Then Return True
+        Return p.Length >= 3 AndAlso Char.IsLetter(p(0)) AndAlso p(1) = ":"c AndAlso isSep(p(2))
     End Function
 
     Private Sub ShowErrorInvalidPath(Optional errMessage As String = Nothing)
