@@ -601,7 +601,12 @@ Public Class GControlSale
 
                     InsertFileInControlSale = trans
 
+                Else
+                    rsC.Close()
+                    MDBCSissue.Dispose()
                 End If
+            Else
+                MDBCSissue.Dispose()
             End If
         End If
 
@@ -638,20 +643,20 @@ Public Class GControlSale
         End If
     End Function
     ''' <summary>
-    ''' Rows are matched by user, model, cash desk, position and accounting date, not by
+    ''' Rows are matched by company, user, model, cash desk, position and accounting date, not by
     ''' InternalRef. The result reflects only the CCashState delete.
     ''' </summary>
     Public Function DeleteCCashState(ByRef CompanyCode As GBasic.GBString, ByRef CCashState As GCCashState) As Boolean
         Dim req As String
 
-        req = "DELETE FROM SCashStateControl WHERE UserCode" & CCashState.UserCode.VBtoSQLEgal
+        req = "DELETE FROM SCashStateControl WHERE CompanyCode" & CompanyCode.VBtoSQLEgal & " AND UserCode" & CCashState.UserCode.VBtoSQLEgal
         req = req & " AND CashDeskModelCode" & CCashState.CashDeskModelCode.VBtoSQLEgal
         req = req & " AND CashDeskCode" & CCashState.CashDeskCode.VBtoSQLEgal
         req = req & " AND PositionNumber= " & CCashState.PositionNumber
         req = req & " AND AccountingDate=" & CCashState.AccountingDate.DateVBtoSQL(CType(1, GBasic.GDeclaration.EDBDriverType))
         MyGGUISale.ExecuteQuery(req)
 
-        req = "DELETE FROM CCashState WHERE UserCode" & CCashState.UserCode.VBtoSQLEgal
+        req = "DELETE FROM CCashState WHERE CompanyCode" & CompanyCode.VBtoSQLEgal & " AND UserCode" & CCashState.UserCode.VBtoSQLEgal
         req = req & " AND CashDeskModelCode" & CCashState.CashDeskModelCode.VBtoSQLEgal
         req = req & " AND CashDeskCode" & CCashState.CashDeskCode.VBtoSQLEgal
         req = req & " AND PositionNumber= " & CCashState.PositionNumber

@@ -112,4 +112,29 @@ Public Class ControlSaleTests
             Directory.Delete(drive, True)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub DeleteCCashState_LeavesTheSameCashStateOfAnotherCompany()
+        Dim company As New GBString("1")
+        Dim drive As String = Start(company)
+        Dim cs As New GControlSale()
+        Assert.True(cs.ConnectGControlSale())
+        Try
+            For Each c As String In {"1", "2"}
+                Run(cs.MDBCS, "INSERT INTO CCashState (CompanyCode, InternalRef, UserCode, CashDeskCode, CashDeskModelCode, PositionNumber, AccountingDate) VALUES ('" & c & "', 'GADM-D" & c & "', 'ADMIN', '07', 'M1', 1, #03/05/2024#)")
+            Next
+            Dim state As New GCCashState()
+            state.CashDeskCode.Value = "07"
+            state.CashDeskModelCode.Value = "M1"
+            state.UserCode.Value = "ADMIN"
+            state.PositionNumber = 1
+            state.AccountingDate.Value = New Date(2024, 3, 5)
+            Assert.True(cs.DeleteCCashState(company, state))
+            Assert.Equal({"GADM-D2|||1"}, Rows(cs))
+        Finally
+            cs.MDBCS.ExecuteQuery("DELETE FROM CCashState WHERE InternalRef LIKE 'GADM-D%'")
+            cs.DisconnectGControlSale()
+            Directory.Delete(drive, True)
+        End Try
+    End Sub
 End Class
