@@ -384,7 +384,7 @@ Public Class GTransactionService
                 If TicketGuarantee.CompanyCode.Value = Link_lTk.CompanyCode.Value And TicketGuarantee.Code.Value = Link_lTk.Code.Value And TicketGuarantee.MinUnit = Link_lTk.MinUnit Then
                     Return False
                 End If
-            Loop While TicketGuarantee.FindNextLinkTicketInPG(Link_lTk, Link_Type, Link_TkP, Link_TLP, Link_Amount, Link_ReservationSalesTerminalNumber, Link_OnlyDepotAllowed, Link_IsHidden)
+            Loop While TicketMain.FindNextLinkTicketInPG(Link_lTk, Link_Type, Link_TkP, Link_TLP, Link_Amount, Link_ReservationSalesTerminalNumber, Link_OnlyDepotAllowed, Link_IsHidden)
         End If
 
         GGlobal.logFile.Log(TraceLevel.DebugLevel, String.Format("Deposit (guarantee) product found ({0})", TicketGuarantee.Label))
