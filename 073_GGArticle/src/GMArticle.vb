@@ -114,10 +114,12 @@ Public Class GMArticle
         If GCommit = True Then Success = GGlobal.MDB.BeginTransaction()
 
         ' execute query
-        Success = GGlobal.MDB.ExecuteQuery(Query)
+        If Success = True Then
+            Success = GGlobal.MDB.ExecuteQuery(Query)
 
-        ' commit transaction
-        If GCommit = True Then GGlobal.MDB.EndTransaction(Success)
+            ' commit transaction
+            If GCommit = True Then GGlobal.MDB.EndTransaction(Success)
+        End If
 
         DeleteArticle = Success
 
