@@ -82,7 +82,9 @@ Public Class GMHeel
         If GCommit = True Then Success = GGlobal.MDB.BeginTransaction()
 
         ' execute query
-        Success = GGlobal.MDB.ExecuteQuery(Query)
+        If Success = True Then
+            Success = GGlobal.MDB.ExecuteQuery(Query)
+        End If
 
         ' commit transaction
         If GCommit = True Then GGlobal.MDB.EndTransaction(Success)
