@@ -64,11 +64,13 @@ Public Class GMRArticleBook
         ' begin transaction
         If GCommit = True Then Success = GGlobal.RMDB.BeginTransaction()
 
-        ' execute query
-        Success = GGlobal.RMDB.ExecuteQuery(Query)
+        If Success = True Then
+            ' execute query
+            Success = GGlobal.RMDB.ExecuteQuery(Query)
 
-        ' commit transaction
-        If GCommit = True Then GGlobal.RMDB.EndTransaction(Success)
+            ' commit transaction
+            If GCommit = True Then GGlobal.RMDB.EndTransaction(Success)
+        End If
 
         If Success = False Then
             ' On failure the class and method names are left in the shared GB error object for the
@@ -106,11 +108,13 @@ Public Class GMRArticleBook
         ' begin transaction
         If GCommit = True Then Success = GGlobal.RMDB.BeginTransaction()
 
-        ' execute query
-        Success = GGlobal.RMDB.ExecuteQuery(Query)
+        If Success = True Then
+            ' execute query
+            Success = GGlobal.RMDB.ExecuteQuery(Query)
 
-        ' commit transaction
-        If GCommit = True Then GGlobal.RMDB.EndTransaction(Success)
+            ' commit transaction
+            If GCommit = True Then GGlobal.RMDB.EndTransaction(Success)
+        End If
 
         If Success = False Then
             GBasicGBGlobal_definst.GB.Error.Class = "GMRArticleBook"
