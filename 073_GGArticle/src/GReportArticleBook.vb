@@ -132,15 +132,15 @@ Public Class GReportArticleBook
                     tmp.Value = Types.Item(i).Value.Value
                     tmp.Value = tmp.TranslateLikeCriteria(False)
                     If Types.Item(i).Egality.Value Then
-                        OneMoreCriteria = True
-                        ' Equality items are ORed together inside one bracket that opens at item
-                        ' 1. An inequality item closes that bracket and is ANDed on its own. For
+                        ' Equality items are ORed together inside one bracket that opens at the
+                        ' first equality item. An inequality item closes that bracket and is ANDed on its own. For
                         ' example, items =A, =B, <>C give AND ( =A OR =B ) AND <>C.
-                        If i = 1 Then
+                        If Not OneMoreCriteria Then
                             Query += " AND ( "
                         Else
                             Query += " OR "
                         End If
+                        OneMoreCriteria = True
                         Query += GBasicGBGlobal_definst.GB.CreateSQLLimitation(True, " tmpGT.Ticket_Code ", tmp.Value, False)
                     Else
                         If OneMoreCriteria Then
@@ -167,12 +167,12 @@ Public Class GReportArticleBook
                     tmp.Value = Status.Item(i).Value.Value
                     tmp.Value = tmp.TranslateLikeCriteria(False)
                     If Status.Item(i).Egality.Value Then
-                        OneMoreCriteria = True
-                        If i = 1 Then
+                        If Not OneMoreCriteria Then
                             Query += " AND ( "
                         Else
                             Query += " OR "
                         End If
+                        OneMoreCriteria = True
                         Query += GBasicGBGlobal_definst.GB.CreateSQLLimitation(True, " A.StatusCode ", tmp.Value, False)
                     Else
                         If OneMoreCriteria Then
@@ -196,12 +196,12 @@ Public Class GReportArticleBook
                     tmp.Value = Models.Item(i).Value.Value
                     tmp.Value = tmp.TranslateLikeCriteria(False)
                     If Models.Item(i).Egality.Value Then
-                        OneMoreCriteria = True
-                        If i = 1 Then
+                        If Not OneMoreCriteria Then
                             Query += " AND ( "
                         Else
                             Query += " OR "
                         End If
+                        OneMoreCriteria = True
                         Query += GBasicGBGlobal_definst.GB.CreateSQLLimitation(True, " A.ModelCode ", tmp.Value, False)
                     Else
                         If OneMoreCriteria Then
@@ -225,12 +225,12 @@ Public Class GReportArticleBook
                     tmp.Value = Marques.Item(i).Value.Value
                     tmp.Value = tmp.TranslateLikeCriteria(False)
                     If Marques.Item(i).Egality.Value Then
-                        OneMoreCriteria = True
-                        If i = 1 Then
+                        If Not OneMoreCriteria Then
                             Query += " AND ( "
                         Else
                             Query += " OR "
                         End If
+                        OneMoreCriteria = True
                         Query += GBasicGBGlobal_definst.GB.CreateSQLLimitation(True, " A.MarqueCode ", tmp.Value, False)
                     Else
                         If OneMoreCriteria Then
@@ -254,12 +254,12 @@ Public Class GReportArticleBook
                     tmp.Value = Sizes.Item(i).Value.Value
                     tmp.Value = tmp.TranslateLikeCriteria(False)
                     If Sizes.Item(i).Egality.Value Then
-                        OneMoreCriteria = True
-                        If i = 1 Then
+                        If Not OneMoreCriteria Then
                             Query += " AND ( "
                         Else
                             Query += " OR "
                         End If
+                        OneMoreCriteria = True
                         Query += GBasicGBGlobal_definst.GB.CreateSQLLimitation(True, "A.Size", tmp.Value, False)
                     Else
                         If OneMoreCriteria Then
@@ -283,12 +283,12 @@ Public Class GReportArticleBook
                     tmp.Value = Sites.Item(i).Value.Value
                     tmp.Value = tmp.TranslateLikeCriteria(False)
                     If Sites.Item(i).Egality.Value Then
-                        OneMoreCriteria = True
-                        If i = 1 Then
+                        If Not OneMoreCriteria Then
                             Query += " AND ( "
                         Else
                             Query += " OR "
                         End If
+                        OneMoreCriteria = True
                         Query += GBasicGBGlobal_definst.GB.CreateSQLLimitation(True, "A.SiteCode", tmp.Value, False)
                     Else
                         If OneMoreCriteria Then
@@ -312,12 +312,12 @@ Public Class GReportArticleBook
                     tmp.Value = Suppliers.Item(i).Value.Value
                     tmp.Value = tmp.TranslateLikeCriteria(False)
                     If Suppliers.Item(i).Egality.Value Then
-                        OneMoreCriteria = True
-                        If i = 1 Then
+                        If Not OneMoreCriteria Then
                             Query += " AND ( "
                         Else
                             Query += " OR "
                         End If
+                        OneMoreCriteria = True
                         Query += GBasicGBGlobal_definst.GB.CreateSQLLimitation(True, "A.SupplierCode", tmp.Value, False)
                     Else
                         If OneMoreCriteria Then
@@ -341,12 +341,12 @@ Public Class GReportArticleBook
                     tmp.Value = Groups.Item(i).Value.Value
                     tmp.Value = tmp.TranslateLikeCriteria(False)
                     If Groups.Item(i).Egality.Value Then
-                        OneMoreCriteria = True
-                        If i = 1 Then
+                        If Not OneMoreCriteria Then
                             Query += " AND ( "
                         Else
                             Query += " OR "
                         End If
+                        OneMoreCriteria = True
                         Query += GBasicGBGlobal_definst.GB.CreateSQLLimitation(True, "tmpGT.Group_Code", tmp.Value, False)
                     Else
                         If OneMoreCriteria Then
@@ -483,7 +483,7 @@ Public Class GReportArticleBook
                 Result.MoveNext()
             End While
         End If
-        Return False
+        Return res
     End Function
     ''' <summary>
     ''' This sets the heading, company, currency and criterion captions of the report.

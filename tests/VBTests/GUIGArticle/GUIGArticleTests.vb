@@ -196,6 +196,30 @@ Public Class GUIGArticleTests
                  End Sub)
     End Sub
 
+    ''' <summary>The article book of the statuses other than REP and equal to DISP (an exclusion before an inclusion) lists the DISP article.</summary>
+    <Fact>
+    Public Sub ArticleBook_OfAnExcludedThenAnIncludedStatus_ListsTheArticlesOfThatStatus()
+        Assert.True(Started)
+        RemoveData()
+        AddArticle("1", "SKI", "DISP", 120)
+        AddArticle("2", "BOOT", "REP", 80)
+        Dim status As New GGArticle.GCollectionGRModelCriteria()
+        For Each code As String In {"REP", "DISP"}
+            Dim item As New GGArticle.GRModelCriteria()
+            item.Value.Value = code
+            item.Egality.Value = (code = "DISP")
+            status.Add(item)
+        Next
+        Dim byStatus As GGArticle.GDeclaration.EReportCriteria = GGArticle.GDeclaration.EReportCriteria.ERCStatus
+        Assert.True(New GGArticle.GReportArticleBook().Make(New GBasic.GBString("1"), byStatus, byStatus, 1, Nothing, status, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing))
+        Dim report As New GBasic.GMDBDAO(), rs As DAO.Recordset = Nothing, n As Integer
+        Assert.True(report.Init(IO.Path.Combine(SuiteFolders.DataFolder, "DB", "ReportArticle.mdb")))
+        Assert.True(report.ExecuteQueryWithResult("SELECT Code FROM ArticleBook", rs, n))
+        Assert.Equal("1|1", n & "|" & CStr(rs.Fields(0).Value))
+        rs.Close()
+        report.Dispose()
+    End Sub
+
     ''' <summary>The program started as its users start it shows its login window.</summary>
     <Fact>
     Public Sub StartedAsAProgram_ShowsTheLoginWindow()
