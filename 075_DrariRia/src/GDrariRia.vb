@@ -735,7 +735,7 @@ ErrorHandler:
             Loop
             RequestRental = bOk
         Else
-            Request.WaitUntilBeginningTreatingRequest(10)  ' pour tuer le message device
+            Request.DeleteWait()  ' pour tuer le message device
             GDev.StopPausePrint(Request.LocalPrinterCode)
 
             ' bOk was never set in this branch, so the result is False.
