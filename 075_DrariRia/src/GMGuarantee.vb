@@ -37,6 +37,7 @@ Imports GGQuery
             If RowCount <> 1 Then
 
                 GGlobal.GRentI.Error.Init(GGlobal.MMessage, 1, 0, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GMGuarantee", "FindFiFoGuarantee", "", "", 0, "")
+                rs.Close()
                 found = False
             Else
                 Guarantee.CompanyCode.SQLToVB(rs.rdoColumns("CompanyCode").Value)
@@ -159,7 +160,7 @@ Imports GGQuery
             Query.Query.Value = SQLStmt
             If Found Then Found = Query.AddNew(True)
         Else
-            If GCommit Then GGlobal.MDB.BeginTransaction()
+            If GCommit Then Found = GGlobal.MDB.BeginTransaction()
             If Found Then Found = GGlobal.MDB.ExecuteQuery(SQLStmt)
             If GCommit Then GGlobal.MDB.EndTransaction(Found)
             If Not Found Then
@@ -195,6 +196,7 @@ Imports GGQuery
             If RowCount <> 1 Then
 
                 GGlobal.GRentI.Error.Init(GGlobal.MMessage, 1, 0, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GMGuarantee", "FindFiFoGuarantee", "", "", 0, "")
+                rs.Close()
                 Found = False
             Else
 
