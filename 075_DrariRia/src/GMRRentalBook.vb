@@ -19,7 +19,9 @@ Public Class GMRRentalBook
         End If
 
         SQLQuery = "DELETE FROM RentalBook"
-        Result = GGlobal.MDBReport.ExecuteQuery(SQLQuery)
+        If Result Then
+            Result = GGlobal.MDBReport.ExecuteQuery(SQLQuery)
+        End If
 
         If GCommit = True Then
             ' EndTransaction is passed whether the delete succeeded.
