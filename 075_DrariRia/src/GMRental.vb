@@ -263,7 +263,7 @@ Imports Microsoft.VisualBasic.Compatibility
             metok = Myquery.AddNew(GCommit)
         Else
             If GCommit Then
-                GGlobal.MDB.BeginTransaction()
+                metok = GGlobal.MDB.BeginTransaction()
             End If
 
             If metok Then
@@ -301,7 +301,7 @@ Imports Microsoft.VisualBasic.Compatibility
             metok = Myquery.AddNew(GCommit)
         Else
             If GCommit Then
-                GGlobal.MDB.BeginTransaction()
+                metok = GGlobal.MDB.BeginTransaction()
             End If
 
             If metok Then
@@ -328,7 +328,7 @@ Imports Microsoft.VisualBasic.Compatibility
 
         metok = True
 
-        query = "SELECT CompanyCode,State,ClientCode,BadgeNumber,DivisionBadgeNumber,"
+        query = "SELECT CompanyCode,InternalRef,State,ClientCode,BadgeNumber,DivisionBadgeNumber,"
         query = query & "TicketCode,TicketMinUnit,ArticleCode,ArticleSize,ArticleModelCode,StartDate,EstimateDiscountRate,EstimateEndDate,"
         query = query & "RealDiscountRate,RealEndDate,EstimatePrice,RealPrice,EstimatePayed,RealPayed,"
         query = query & "PackagePriceGroup,OldExchangeCode,NewExchangeCode,DurationExchange,SeveralDayExchange,"
@@ -408,7 +408,7 @@ Imports Microsoft.VisualBasic.Compatibility
 
         metok = True
 
-        query = "SELECT CompanyCode,State,ClientCode,BadgeNumber,DivisionBadgeNumber,"
+        query = "SELECT CompanyCode,InternalRef,State,ClientCode,BadgeNumber,DivisionBadgeNumber,"
         query = query & "TicketCode,TicketMinUnit,ArticleCode,ArticleSize,ArticleModelCode,StartDate,EstimateDiscountRate,EstimateEndDate,"
         query = query & "RealDiscountRate,RealEndDate,EstimatePrice,RealPrice,EstimatePayed,RealPayed,"
         query = query & "PackagePriceGroup,OldExchangeCode,NewExchangeCode,DurationExchange,SeveralDayExchange,"
@@ -489,9 +489,10 @@ Imports Microsoft.VisualBasic.Compatibility
         For Each myrental In myrentals
             ' Only articles still rented give a client.
             If myrental.State = GDeclaration.ERentState.ERSRent Then
+                myclient = New GGCLient.GClient
                 metok = UpgradeSupport.GGCLientGGCGlobal_definst.GGC.FindClient(CompanyCode, myrental.ClientCode, myclient)
                 If metok Then
-                    Clients.Add(myclient, myclient.Code.Value)
+                    If Not Clients.Contains(myclient.Code.Value) Then Clients.Add(myclient, myclient.Code.Value)
                 Else
                     metok = False
                 End If
@@ -634,8 +635,7 @@ ERR_Renamed:
 
         query = "UPDATE Rental SET ArticleCode=" & articleCode.VBtoSQL
 
-        metok = LArticle.Find(CompanyCode, articleCode)
-        If metok Then
+        If LArticle.Find(CompanyCode, articleCode) Then
             query = query & ", ticketCode = " & LArticle.TicketCode.VBtoSQL
             query = query & ", ArticleSize = " & LArticle.Size.VBtoSQL
             query = query & ", ArticleModelCode = " & LArticle.ModelCode.VBtoSQL
@@ -698,11 +698,9 @@ ERR_Renamed:
         End If
         query2 = query2 & " AND NewExchangeCode" & articleCode.VBtoSQLEgal
 
-        metok = LArticle.Find(CompanyCode, NewArticleCode)
-
         ' When the new article is not found, only the code changes and size and model are kept.
         query = "UPDATE Rental SET ArticleCode=" & NewArticleCode.VBtoSQL
-        If metok Then
+        If LArticle.Find(CompanyCode, NewArticleCode) Then
             query = query & ", ArticleSize =" & LArticle.Size.VBtoSQL
             query = query & ", ArticleModelCode =" & LArticle.ModelCode.VBtoSQL
         End If
@@ -830,7 +828,12 @@ ERR_Renamed:
         ' LRental1 becomes the new rental.
         metok = FindArticleOnBadge(CompanyCode, ClientCode, BadgeNumber, DivisionBadgeNumber, articleCode, LRental)
 
-        metok = FindArticleOnBadge(CompanyCode, ClientCode, BadgeNumber, DivisionBadgeNumber, articleCode, LRental1)
+        If metok Then metok = FindArticleOnBadge(CompanyCode, ClientCode, BadgeNumber, DivisionBadgeNumber, articleCode, LRental1)
+        If Not metok Then
+            Exchange = False
+            ExchangeArticle = False
+            Exit Function
+        End If
 
         ExchangeDate.Value = Now
         ' An exchange never takes effect before the rental starts. A rental whose start is still
@@ -863,6 +866,11 @@ ERR_Renamed:
         LRental.State = GDeclaration.ERentState.ERSStock
 
         metok = LArticle.Find(CompanyCode, NewArticleCode)
+        If Not metok Then
+            Exchange = False
+            ExchangeArticle = False
+            Exit Function
+        End If
 
         ' These fields come from the article looked up just above.
         LRental1.TicketCode.Value = LArticle.TicketCode.Value
@@ -1546,13 +1554,14 @@ ERR_Renamed:
         metok = GGlobal.MDB.ExecuteQueryWithResult(query, MyResult, nbRecord)
 
         Amount.Value = 0
+        If Not metok Then Return False
         Do While Not MyResult.EOF
             nbexist = True
             Myinternalref = MyResult.rdoColumns("InternalRef").Value
             ' A row already present in BadgeRentals is reloaded into that same object, so the new
             ' values reach the shared collection.
-            metok = FindBR(Myinternalref, MyRental1)
-            If metok Then
+            Myret = FindBR(Myinternalref, MyRental1)
+            If Myret Then
                 LoadFindRental(MyRental1)
                 myrental = MyRental1
             Else
@@ -1580,8 +1589,8 @@ ERR_Renamed:
                     metok = CalculateDR(myrental.startDate, EndDate, DR)
                     If metok Then
                         Myinternalref = myrental.InternalRef.Value
-                        metok = FindBR(Myinternalref, MyRental1)
-                        If metok Then
+                        Myret = FindBR(Myinternalref, MyRental1)
+                        If Myret Then
                             If myrental.articleCode.Value <> "" Then
                                 myrental.realPrice.Value = ComputeNumberOfDay.Value * (1 - DR.Value / 100)
                                 myrental.realPrice.Value = UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.CalculateBusinessAmount(myrental.realPrice.Value, GData.GDeclaration.ERoundMode.ERMRound)
@@ -1723,7 +1732,11 @@ ERR_Renamed:
 
         GGlobal.MDB.ExecuteQueryWithResult(myquery, Mysrs, nbRecord)
 
-        FindNextDivisionBadgeNumber = CShort(Mysrs.rdoColumns("MaxDBN").Value) + 1
+        If IsDBNull(Mysrs.rdoColumns("MaxDBN").Value) Then
+            FindNextDivisionBadgeNumber = 1
+        Else
+            FindNextDivisionBadgeNumber = CShort(Mysrs.rdoColumns("MaxDBN").Value) + 1
+        End If
 
         If Not Mysrs Is Nothing Then
             Mysrs.Close()
@@ -1813,7 +1826,7 @@ ERR_Renamed:
             Myquery.DSN.Value = GRentI.DSN
             Myquery.Query.Value = query
             metok = Myquery.AddNew(GCommit)
-            If metok And Rental.RealPayed.Value Then
+            If metok And RealPayed.Value Then
                 Myquery.Query.Value = querydelete
                 metok = Myquery.AddNew(GCommit)
             End If
@@ -1992,6 +2005,7 @@ ERR_Renamed:
         Dim exchangeDone As Boolean
         Dim Myrental As GRental
         Dim MypreviousExchangeCode As GBasic.GBString
+        Dim Visited As New Collection
 
         'Init the variable and to treat the problem of mistake in the 
         'display on ecran
@@ -2002,10 +2016,13 @@ ERR_Renamed:
 
         Do While Not exchangeDone
             If MypreviousExchangeCode.Value <> "" Then
+                exchangeDone = True
                 For Each Myrental In GRentI.ExchangeRentals
-                    If Myrental.articleCode.Value = MypreviousExchangeCode.Value Then
+                    If Myrental.articleCode.Value = MypreviousExchangeCode.Value And Not Visited.Contains(CStr(Myrental.InternalRef.Value)) Then
+                        Visited.Add(Myrental, CStr(Myrental.InternalRef.Value))
                         Myrental.Calculate.Value = True
                         MypreviousExchangeCode.Value = Myrental.OldExchangeCode.Value
+                        exchangeDone = False
                         Exit For
                     End If
                 Next Myrental
@@ -2107,6 +2124,7 @@ ERR_Renamed:
                     MyResult.MoveNext()
                 Loop
                 mys.ShowDialog()
+                mys.Dispose()
 
                 ' The choice comes back through GRentI.SelectBadge. It is cleared after use, so a
                 ' later call cannot reuse it.

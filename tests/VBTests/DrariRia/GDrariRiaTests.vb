@@ -44,6 +44,20 @@ Public Class GDrariRiaTests
         End Using
     End Sub
 
+    ''' <summary>The rentals of an article (the rental-articles list): the rented skis, with their key.</summary>
+    <Fact>
+    Public Sub FindRentalWithArticleCode_GivesTheArticlesRental()
+        Dim company As New GBString(RentalSite.Company)
+        Using New FrenchCulture()
+            Assert.True(shop.Rent.AddArticle(company, New GBString("1200CD678"), New GBString("BADGE-9"), New GBInteger(1), New GBString("100001"), True), shop.Rent.Error.ToString())
+        End Using
+        Dim rentals As New Collection
+        Assert.True(shop.Rent.FindRentalWithArticleCode(company, New GBString("100001"), rentals), shop.Rent.Error.ToString())
+        Dim rental As GRental = CType(rentals(1), GRental)
+        Assert.Equal("BADGE-9", rental.BadgeNumber.Value.Trim())
+        Assert.Equal(rental.InternalRef.Value, CDbl(RentalSite.Rows("GRental", "SELECT InternalRef FROM Rental").Single()(0)))
+    End Sub
+
     Private Sub ReturnWithoutBadge()
         Dim company As New GBString(RentalSite.Company)
         For Each article As String In {"100001", "100002"}
