@@ -256,7 +256,7 @@ Public Class GRConfig
                UpgradeSupport.GBasicGBGlobal_definst.GB.SQLConverter.GFormatDate(GGlobal.MDB.BaseType, "ApplicationHour", "hh:nn:ss")
         SQLQuery = SQLQuery & " as aHour FROM PostPone "
         Result = GGlobal.MDB.ExecuteQueryWithResultNoNbr(SQLQuery, ResultSet)
-        While Not ResultSet.EOF
+        While Result AndAlso Not ResultSet.EOF
             aPostPone = New GPostpone
             aPostPone.LabelPostPone = GBasic.GBString.ConvertFromSQL(ResultSet.rdoColumns("LabelPostPone").Value)
             aPostPone.HourPostPone = ResultSet.rdoColumns("hpostpone").Value
