@@ -138,17 +138,17 @@ Public Class GReportRentalBook
 					iCountD1 = StartDates.Count
 					For I = 1 To iCountD1
 						date1.Value = StartDates.Item(I).Value.Value
-						' Equality items are ORed inside one bracket, which "AND (" opens when the
-						' first item is an equality; other items are ANDed. iadd marks an open
+						' Equality items are ORed inside one bracket, which "AND (" opens when no
+						' bracket is open yet; other items are ANDed. iadd marks an open
 						' bracket so it is closed before an AND term and after the loop. Example:
 						' =A, =B, <>C gives AND ( A OR B ) AND not C.
 						If StartDates.Item(I).Egality.Value Then
-							iadd = True
-							If I = 1 Then
-								SQLqueryword = SQLqueryword & " AND ( "
-							Else
+							If iadd Then
 								SQLqueryword = SQLqueryword & " OR "
+							Else
+								SQLqueryword = SQLqueryword & " AND ( "
 							End If
+							iadd = True
 							SQLqueryword = SQLqueryword & " StartDate = " & date1.DateTimeVBtoSQL(GGlobal.MDB.BaseType)
 						Else
 							If iadd Then
@@ -188,12 +188,12 @@ Public Class GReportRentalBook
 					For I = 1 To iCountD1
 						date1.Value = EstEndDates.Item(I).Value.Value
 						If EstEndDates.Item(I).Egality.Value Then
-							iadd = True
-							If I = 1 Then
+							If Not iadd Then
 								SQLqueryword = SQLqueryword & " AND ( "
 							Else
 								SQLqueryword = SQLqueryword & " OR "
 							End If
+							iadd = True
 							SQLqueryword = SQLqueryword & " EstimateEndDate = " & date1.DateTimeVBtoSQL(GGlobal.MDB.BaseType)
 						Else
 							If iadd Then
@@ -228,12 +228,12 @@ Public Class GReportRentalBook
 					For I = 1 To iCountD1
 						date1.Value = RealEndDates.Item(I).Value.Value
 						If RealEndDates.Item(I).Egality.Value Then
-							iadd = True
-							If I = 1 Then
+							If Not iadd Then
 								SQLqueryword = SQLqueryword & " AND ( "
 							Else
 								SQLqueryword = SQLqueryword & " OR "
 							End If
+							iadd = True
 							SQLqueryword = SQLqueryword & " RealEndDate = " & date1.DateTimeVBtoSQL(GGlobal.MDB.BaseType)
 						Else
 							If iadd Then
@@ -271,12 +271,12 @@ Public Class GReportRentalBook
 						' CreateSQLLimitation; date and status criteria are used as given.
 						Value.Value = Value.TranslateLikeCriteria(False)
 						If Clients.Item(I).Egality.Value Then
-							iadd = True
-							If I = 1 Then
+							If Not iadd Then
 								SQLqueryword = SQLqueryword & " AND ( "
 							Else
 								SQLqueryword = SQLqueryword & " OR "
 							End If
+							iadd = True
 							SQLqueryword = SQLqueryword & GBasicGBGlobal_definst.GB.CreateSQLLimitation(True, " ClientCode ", Value.Value, False)
 						Else
 							If iadd Then
@@ -299,12 +299,12 @@ Public Class GReportRentalBook
 						Value.Value = ArticleTypes.Item(I).Value.Value
 						Value.Value = Value.TranslateLikeCriteria(False)
 						If ArticleTypes.Item(I).Egality.Value Then
-							iadd = True
-							If I = 1 Then
+							If Not iadd Then
 								SQLqueryword = SQLqueryword & " AND ( "
 							Else
 								SQLqueryword = SQLqueryword & " OR "
 							End If
+							iadd = True
 							SQLqueryword = SQLqueryword & GBasicGBGlobal_definst.GB.CreateSQLLimitation(True, " TicketCode ", Value.Value, False)
 						Else
 							If iadd Then
@@ -327,12 +327,12 @@ Public Class GReportRentalBook
 						Value.Value = Articles.Item(I).Value.Value
 						Value.Value = Value.TranslateLikeCriteria(False)
 						If Articles.Item(I).Egality.Value Then
-							iadd = True
-							If I = 1 Then
+							If Not iadd Then
 								SQLqueryword = SQLqueryword & " AND ( "
 							Else
 								SQLqueryword = SQLqueryword & " OR "
 							End If
+							iadd = True
 							SQLqueryword = SQLqueryword & GBasicGBGlobal_definst.GB.CreateSQLLimitation(True, " ArticleCode ", Value.Value, False)
 						Else
 							If iadd Then
@@ -355,12 +355,12 @@ Public Class GReportRentalBook
 						' Status codes go straight into the SQL text as numbers.
 						Value.Value = Statuss.Item(I).Value.Value
 						If Statuss.Item(I).Egality.Value Then
-							iadd = True
-							If I = 1 Then
+							If Not iadd Then
 								SQLqueryword = SQLqueryword & " AND ( "
 							Else
 								SQLqueryword = SQLqueryword & " OR "
 							End If
+							iadd = True
 							' PrevRent is not a stored state. It is a Rent row with no article
 							' yet, so the criterion is rewritten as state Rent plus a null or
 							' non-null ArticleCode test.
@@ -403,12 +403,12 @@ Public Class GReportRentalBook
 						Value.Value = PGs.Item(I).Value.Value
 						Value.Value = Value.TranslateLikeCriteria(False)
 						If PGs.Item(I).Egality.Value Then
-							iadd = True
-							If I = 1 Then
+							If Not iadd Then
 								SQLqueryword = SQLqueryword & " AND ( "
 							Else
 								SQLqueryword = SQLqueryword & " OR "
 							End If
+							iadd = True
 							SQLqueryword = SQLqueryword & GBasicGBGlobal_definst.GB.CreateSQLLimitation(True, " PackagePriceGroup ", Value.Value, False)
 						Else
 							If iadd Then
@@ -431,12 +431,12 @@ Public Class GReportRentalBook
 						Value.Value = BNs.Item(I).Value.Value
 						Value.Value = Value.TranslateLikeCriteria(False)
 						If BNs.Item(I).Egality.Value Then
-							iadd = True
-							If I = 1 Then
+							If Not iadd Then
 								SQLqueryword = SQLqueryword & " AND ( "
 							Else
 								SQLqueryword = SQLqueryword & " OR "
 							End If
+							iadd = True
 							SQLqueryword = SQLqueryword & GBasicGBGlobal_definst.GB.CreateSQLLimitation(True, " BadgeNumber ", Value.Value, False)
 						Else
 							If iadd Then
@@ -648,9 +648,9 @@ Public Class GReportRentalBook
 	                ' For status, the label replaces the numeric code in Col1 and Col2 stays
 	                ' empty. If the code has no label, the number is kept.
 	                Case ERentalBookGrpCriteria.ETBGCStatus
-	                    rtb.Col1.SQLToVB(rdoResults.rdoColumns("State"))
+	                    rtb.Col1.Value = CStr(CInt(rtb.State))
 	                    rtb.Col2.Value = ""
-	                    Dim key As String = Trim(rdoResults.rdoColumns("State").Value)
+	                    Dim key As String = CStr(CInt(rtb.State))
 	                    OK = findStatus(key, resultitem)
 	                    If OK Then
 	                        rtb.Col1.SQLToVB(resultitem)
@@ -723,9 +723,9 @@ Public Class GReportRentalBook
 	                        rtb.Col3.Value = tempstart.DateFormatStringRevDB()
 	                        rtb.Col4.Value = tempstart.DateFormatString()
 						Case ERentalBookGrpCriteria.ETBGCStatus
-	                        rtb.Col3.SQLToVB(rdoResults.rdoColumns("state"))
+	                        rtb.Col3.Value = CStr(CInt(rtb.State))
 	                        rtb.Col4.Value = ""
-	                        Dim key As String = Trim(rdoResults.rdoColumns("state").Value)
+	                        Dim key As String = CStr(CInt(rtb.State))
 							OK = findStatus(key, resultitem)
 							If OK Then
 								rtb.Col3.SQLToVB(resultitem)
@@ -794,9 +794,9 @@ Public Class GReportRentalBook
 	                        rtb.Col5.Value = tempstart.DateFormatStringRevDB()
 	                        rtb.Col6.Value = tempstart.DateFormatString()
 						Case ERentalBookGrpCriteria.ETBGCStatus
-	                        rtb.Col5.SQLToVB(rdoResults.rdoColumns("State"))
+	                        rtb.Col5.Value = CStr(CInt(rtb.State))
 	                        rtb.Col6.Value = ""
-	                        Dim key As String = Trim(rdoResults.rdoColumns("State").Value)
+	                        Dim key As String = CStr(CInt(rtb.State))
 							OK = findStatus(key, resultitem)
 							If OK Then
 	                            rtb.Col5.SQLToVB(resultitem)
@@ -835,6 +835,7 @@ Public Class GReportRentalBook
 			Loop 
 			rdoResults.Close()
 		Loop
+		Make = True
 		
 	End Function
 	
@@ -995,7 +996,7 @@ Public Class GReportRentalBook
 		End If
 		
 		
-		GRentI.CR.FFormulas(iret + 22) = "FSymbolPlace='" & IIf(GDataGDGlobal_definst.GD.MainCurrency.SymbolFirst.Value, "Before", "After") & "'"
+		GRentI.CR.FFormulas(iret + 24) = "FSymbolPlace='" & IIf(GDataGDGlobal_definst.GD.MainCurrency.SymbolFirst.Value, "Before", "After") & "'"
 		
 		' Detail picks the configuration key: Report for the detailed layout, ReportSimple
 		' otherwise. The file name is joined to G7Path, so an empty setting leaves only the folder
