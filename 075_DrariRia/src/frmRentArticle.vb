@@ -288,9 +288,9 @@ Partial Friend Class frmRentArticle
         ' leaves the modifier bits: Ctrl+F gives &H20046 \ &H10000 = 2.
         Dim shift As Short = eventArgs.KeyData \ &H10000
         Dim newFocusShortcut As String = ""
-        ' Enter runs Next when it is enabled and OK otherwise.
+        ' Enter runs Next when it is offered and enabled, and OK otherwise.
         If KeyCode = System.Windows.Forms.Keys.Return Or KeyCode = System.Windows.Forms.Keys.Separator Then
-            If Me.cmdNext.Enabled Then
+            If Me.cmdNext.Enabled AndAlso GCreate AndAlso Not GCreateAll Then
                 cmdNext_Click(cmdNext, New System.EventArgs())
             ElseIf Me.cmdOK.Enabled Then 
                 cmdOK_Click(cmdOK, New System.EventArgs())
