@@ -428,7 +428,7 @@ Friend Class frmRental
 			booCancel = True
 			
 		ElseIf KeyCode = 107 Or KeyCode = 187 And Shift = 1 Then
-			cmdAdd_Click(cmdAdd, New System.EventArgs())
+			If cmdAdd.Enabled Then cmdAdd_Click(cmdAdd, New System.EventArgs())
 			booCancel = True
 			
 		ElseIf KeyCode = 109 Or KeyCode = 54 And Shift = 0 Then
@@ -436,7 +436,7 @@ Friend Class frmRental
 			booCancel = True
 			
 		ElseIf KeyCode = 106 Or KeyCode = 220 And Shift = 0 Then
-			cmdAddAll_Click(cmdAddAll, New System.EventArgs())
+			If cmdAddAll.Enabled Then cmdAddAll_Click(cmdAddAll, New System.EventArgs())
 			booCancel = True
 			
 		ElseIf KeyCode = 35 Then
