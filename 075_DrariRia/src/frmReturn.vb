@@ -207,10 +207,10 @@ Friend Class frmReturn
 			For Each bm In GTDBGrid.GetSelBookmarks(TDBGrid)
 				' Without the price-change permission, every selected row is marked as in stock
 				' and recalculated directly, with no dialog.
+				If GRentI.BadgeRentals.Item(bm + 1).State <> GDeclaration.ERentState.ERSStock Then nbReturned = nbReturned + 1
 				GRentI.BadgeRentals.Item(bm + 1).State = GDeclaration.ERentState.ERSStock
 				GRentI.BadgeRentals.Item(bm + 1).Calculate.Value = True
                 GRentI.BadgeRentals.Item(bm + 1).CalculateExchange()
-                nbReturned = nbReturned + 1
 			Next 
 			refreshGrid()
 			
@@ -363,7 +363,7 @@ Friend Class frmReturn
                     X.Value(r, CDIFFDUR) = NbDays.Value & " " & DurationTypes(CStr(type))
                 End If
             End If
-            X.Value(r, CDIFFDUR) = rental.EstimateEndDate.FormatString("dd/mm/yyyy hh:mm")
+            If rental.EstimateEndDate.DateIsNull Or rental.RealEndDate.DateIsNull Then X.Value(r, CDIFFDUR) = rental.EstimateEndDate.FormatString("dd/mm/yyyy hh:mm")
             ' The difference is shown on every row but counted in totalDiffPrice only for rentals
             ' in stock. An estimate of 20 and a real price of 26 gives 6.
             diffPrice = rental.realPrice.Value - rental.EstimatePrice.Value
