@@ -145,6 +145,7 @@ Friend Class frmMainRental
                 ' Badge holds the value filled in by DecodeRental above.
                 frmReturnDEV.BadgeNumber = Badge
                 frmReturnDEV.ShowDialog()
+                frmReturnDEV.Dispose()
                 Me.Close()
             End If
         End With

@@ -82,6 +82,7 @@ Friend Class frmReturnWithoutBadge
             f.BadgeNumber = BadgeNumber
             f.ShowDialog()
             f.Close()
+            f.Dispose()
         Else
             Dim i As Short
             ' The loop bound is read once. Removing index 1 on each pass empties the list because
