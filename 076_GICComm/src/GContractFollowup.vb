@@ -382,6 +382,10 @@ Public Class GContractFollowup
             SQLstr = SQLstr & ",S.TicketCode,S.TicketMinUnit"
         End If
         BResult = GAccountGAGlobal_definst.GA.ExecuteQueryWithResultNoNbr(SQLstr, myRS)
+        If Not BResult Then
+            CalculateMoreInvoiceDetail = False
+            Exit Function
+        End If
         Dim myCol As New GBasic.GGenericCollection(Of Double)
         Dim RTax As Double
         Dim Tmp As Double
@@ -868,6 +872,7 @@ Public Class GContractFollowup
                     Tmp.Value = (myRS.rdoColumns("SAmount").Value - myRS.rdoColumns("SAmount").Value * TRateDiscount.Value * 0.01)
                     TurnOverForMoreCom.Value = TurnOverForMoreCom.Value + myRS.rdoColumns("SAmount").Value
                 Else
+                    Tmp.Value = myRS.rdoColumns("SAmount").Value
                     TurnOverForMoreCom.Value = TurnOverForMoreCom.Value + Tmp.Value
                 End If
                 ' A null Contract.Discount adds nothing to MoreCommission.
