@@ -118,6 +118,7 @@ Friend Class frmTicketList
 
 
         ret = GDataGDGlobal_definst.GD.ExecuteQueryWithResultNoNbr(sqlString, rs)
+        If Not ret Or rs Is Nothing Then Exit Sub
 
         Do While Not rs.EOF
             tempStr = rs.rdoColumns("TCode").Value
