@@ -410,6 +410,8 @@ Public Class GContractFollowup
                         If CalculateInvoiceResourceDetail Then CalculateInvoiceResourceDetail = GD.FindPriceWithDate(GT, GT.MinUnit, UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.Code, LInvoiceDetail.OperationDate, GPrice, False)
                         If Not CalculateInvoiceResourceDetail Then GPrice.Value = 0
                         LInvoiceDetail.UnitPrice.Value = GPrice.Value
+                    Else
+                        GPrice.Value = 0
                     End If
                     ' LNbMinute is the length of one billing unit in minutes. The Qte column holds
                     ' the booked minutes, and dividing by LNbMinute gives the billed quantity.
@@ -429,16 +431,16 @@ Public Class GContractFollowup
                             Case GData.GDeclaration.ERefUnit.EUnitMinute
                                 LNbMinute = GU.NumberOfRefUnit.Value
                             Case GData.GDeclaration.ERefUnit.EUnitDay
-                                LNbMinute = GU.NumberOfRefUnit.Value * 30 * 24
+                                LNbMinute = GU.NumberOfRefUnit.Value * 24 * 60
                             Case GData.GDeclaration.ERefUnit.EUnitSecond
                                 ' The / operator gives a Double, which is then stored in an
                                 ' Integer and so rounded half to even. For example, 90 gives 2,
                                 ' and 30 gives 0, which makes the line quantity 0.
                                 LNbMinute = GU.NumberOfRefUnit.Value / 60
                             Case GData.GDeclaration.ERefUnit.EWeek
-                                LNbMinute = GU.NumberOfRefUnit.Value * 7 * 24
+                                LNbMinute = GU.NumberOfRefUnit.Value * 7 * 24 * 60
                             Case GData.GDeclaration.ERefUnit.EYear
-                                LNbMinute = GU.NumberOfRefUnit.Value * 365 * 24
+                                LNbMinute = GU.NumberOfRefUnit.Value * 365 * 24 * 60
                         End Select
                         If LNbMinute = 0 Then
                             LInvoiceDetail.Quantity.Value = 0
@@ -577,13 +579,13 @@ Public Class GContractFollowup
                         Case RallaVel.GDeclaration.ERefUnit.EUnitMinute
                             ResourceNb = ResourceNb
                         Case RallaVel.GDeclaration.ERefUnit.EUnitDay
-                            ResourceNb = ResourceNb * 30 * 24
+                            ResourceNb = ResourceNb * 24 * 60
                         Case RallaVel.GDeclaration.ERefUnit.EUnitSecond
-                            ResourceNb = ResourceNb * 60
+                            ResourceNb = ResourceNb / 60
                         Case RallaVel.GDeclaration.ERefUnit.EWeek
-                            ResourceNb = ResourceNb * 7 * 24
+                            ResourceNb = ResourceNb * 7 * 24 * 60
                         Case RallaVel.GDeclaration.ERefUnit.EYear
-                            ResourceNb = ResourceNb * 365 * 24
+                            ResourceNb = ResourceNb * 365 * 24 * 60
                     End Select
                     ' Quantity is the head count times booked minutes divided by the contract
                     ' duration in minutes. Example: EUnitHour with Duration 2 gives 120, so 10
@@ -708,13 +710,13 @@ Public Class GContractFollowup
                         Case RallaVel.GDeclaration.ERefUnit.EUnitMinute
                             ResourceNb = ResourceNb
                         Case RallaVel.GDeclaration.ERefUnit.EUnitDay
-                            ResourceNb = ResourceNb * 30 * 24
+                            ResourceNb = ResourceNb * 24 * 60
                         Case RallaVel.GDeclaration.ERefUnit.EUnitSecond
-                            ResourceNb = ResourceNb * 60
+                            ResourceNb = ResourceNb / 60
                         Case RallaVel.GDeclaration.ERefUnit.EWeek
-                            ResourceNb = ResourceNb * 7 * 24
+                            ResourceNb = ResourceNb * 7 * 24 * 60
                         Case RallaVel.GDeclaration.ERefUnit.EYear
-                            ResourceNb = ResourceNb * 365 * 24
+                            ResourceNb = ResourceNb * 365 * 24 * 60
                     End Select
 
 
@@ -777,13 +779,13 @@ Public Class GContractFollowup
                         Case RallaVel.GDeclaration.ERefUnit.EUnitMinute
                             ResourceNb = ResourceNb
                         Case RallaVel.GDeclaration.ERefUnit.EUnitDay
-                            ResourceNb = ResourceNb * 30 * 24
+                            ResourceNb = ResourceNb * 24 * 60
                         Case RallaVel.GDeclaration.ERefUnit.EUnitSecond
-                            ResourceNb = ResourceNb * 60
+                            ResourceNb = ResourceNb / 60
                         Case RallaVel.GDeclaration.ERefUnit.EWeek
-                            ResourceNb = ResourceNb * 7 * 24
+                            ResourceNb = ResourceNb * 7 * 24 * 60
                         Case RallaVel.GDeclaration.ERefUnit.EYear
-                            ResourceNb = ResourceNb * 365 * 24
+                            ResourceNb = ResourceNb * 365 * 24 * 60
                     End Select
 
                     LGNumber.Value = LGNumber.Value * (ResourceUnit / ResourceNb)
@@ -864,6 +866,8 @@ Public Class GContractFollowup
                         GenerateResourceTurnOver = UpgradeSupport.GDataGDGlobal_definst.GD.FindPriceGroup(Contract.IPriceGroup_CompanyCode, Contract.IPriceGroup_Code, GP)
                         If GenerateResourceTurnOver Then GenerateResourceTurnOver = GP.FindPriceWithDate(GT, GT.MinUnit, UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.Code, LTurnOverDetail.OpDate, LPrice, False)
                         If GenerateResourceTurnOver = False Then LPrice.Value = 0
+                    Else
+                        LPrice.Value = 0
                     End If
                     GenerateResourceTurnOver = UpgradeSupport.GDataGDGlobal_definst.GD.FindUnit(GT.CompanyCode, GT.Unit_Code, GU)
                     If GenerateResourceTurnOver Then
@@ -877,13 +881,13 @@ Public Class GContractFollowup
                             Case GData.GDeclaration.ERefUnit.EUnitMinute
                                 LNbMinute = GU.NumberOfRefUnit.Value
                             Case GData.GDeclaration.ERefUnit.EUnitDay
-                                LNbMinute = GU.NumberOfRefUnit.Value * 30 * 24
+                                LNbMinute = GU.NumberOfRefUnit.Value * 24 * 60
                             Case GData.GDeclaration.ERefUnit.EUnitSecond
                                 LNbMinute = GU.NumberOfRefUnit.Value / 60
                             Case GData.GDeclaration.ERefUnit.EWeek
-                                LNbMinute = GU.NumberOfRefUnit.Value * 7 * 24
+                                LNbMinute = GU.NumberOfRefUnit.Value * 7 * 24 * 60
                             Case GData.GDeclaration.ERefUnit.EYear
-                                LNbMinute = GU.NumberOfRefUnit.Value * 365 * 24
+                                LNbMinute = GU.NumberOfRefUnit.Value * 365 * 24 * 60
                         End Select
                         If LNbMinute = 0 Then
                             LQuantity.Value = 0
@@ -937,6 +941,8 @@ Public Class GContractFollowup
                         GenerateResourceTurnOver = UpgradeSupport.GDataGDGlobal_definst.GD.FindPriceGroup(Contract.IPriceGroup_CompanyCode, Contract.IPriceGroup_Code, GP)
                         If GenerateResourceTurnOver Then GenerateResourceTurnOver = GP.FindPriceWithDate(GT, GT.MinUnit, UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.Code, LTurnOverDetail.OpDate, LPrice, False)
                         If GenerateResourceTurnOver = False Then LPrice.Value = 0
+                    Else
+                        LPrice.Value = 0
                     End If
                     GenerateResourceTurnOver = UpgradeSupport.GDataGDGlobal_definst.GD.FindUnit(GT.CompanyCode, GT.Unit_Code, GU)
                     If GenerateResourceTurnOver Then
@@ -950,13 +956,13 @@ Public Class GContractFollowup
                             Case GData.GDeclaration.ERefUnit.EUnitMinute
                                 LNbMinute = GU.NumberOfRefUnit.Value
                             Case GData.GDeclaration.ERefUnit.EUnitDay
-                                LNbMinute = GU.NumberOfRefUnit.Value * 30 * 24
+                                LNbMinute = GU.NumberOfRefUnit.Value * 24 * 60
                             Case GData.GDeclaration.ERefUnit.EUnitSecond
                                 LNbMinute = GU.NumberOfRefUnit.Value / 60
                             Case GData.GDeclaration.ERefUnit.EWeek
-                                LNbMinute = GU.NumberOfRefUnit.Value * 7 * 24
+                                LNbMinute = GU.NumberOfRefUnit.Value * 7 * 24 * 60
                             Case GData.GDeclaration.ERefUnit.EYear
-                                LNbMinute = GU.NumberOfRefUnit.Value * 365 * 24
+                                LNbMinute = GU.NumberOfRefUnit.Value * 365 * 24 * 60
                         End Select
                         If LNbMinute = 0 Then
                             LQuantity.Value = 0
@@ -1045,6 +1051,8 @@ Public Class GContractFollowup
         ' For a down payment with GCommit set, transactions are opened on both GI and GGR. The
         ' invoice is then validated without its own commit, so that it joins them.
         Dim SQL As String
+        Dim LGIStarted As Boolean
+        Dim LGGRStarted As Boolean
         '****************************************************************************************************
         '* raz resultat
         '****************************************************************************************************
@@ -1052,8 +1060,10 @@ Public Class GContractFollowup
         ValidateInvoice = True
         If Invoice.IType = GInvoicing.GDeclaration.EInvoiceType.EAcompt Then
             If GCommit Then ValidateInvoice = UpgradeSupport.GInvoicingGIGlobal_definst.GI.BeginTransaction()
-            If GCommit And ValidateInvoice Then ValidateInvoice = UpgradeSupport.GGResourceGGRGlobal_definst.GGR.BeginTransaction()
-            ValidateInvoice = Invoice.Validate(False)
+            LGIStarted = GCommit And ValidateInvoice
+            If LGIStarted Then ValidateInvoice = UpgradeSupport.GGResourceGGRGlobal_definst.GGR.BeginTransaction()
+            LGGRStarted = LGIStarted And ValidateInvoice
+            If ValidateInvoice Then ValidateInvoice = Invoice.Validate(False)
             If ValidateInvoice Then
                 ' The update is made only after validation succeeds. It stamps the invoice code on
                 ' the customer's reservations in the invoice window that are still without one,
@@ -1069,8 +1079,8 @@ Public Class GContractFollowup
             End If
             ' Both transactions close with the same outcome, GGR before GI. When GCommit is False,
             ' the caller owns the transaction.
-            If GCommit Then UpgradeSupport.GGResourceGGRGlobal_definst.GGR.EndTransaction(ValidateInvoice)
-            If GCommit Then UpgradeSupport.GInvoicingGIGlobal_definst.GI.EndTransaction(ValidateInvoice)
+            If LGGRStarted Then UpgradeSupport.GGResourceGGRGlobal_definst.GGR.EndTransaction(ValidateInvoice)
+            If LGIStarted Then UpgradeSupport.GInvoicingGIGlobal_definst.GI.EndTransaction(ValidateInvoice)
         Else
             ' Other invoice types handle their own commit through Validate.
             ValidateInvoice = Invoice.Validate(GCommit)

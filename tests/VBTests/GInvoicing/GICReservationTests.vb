@@ -63,4 +63,14 @@ Public Class GICReservationTests
         CF = FollowUp()
         Assert.Equal({1300.0, 1300.0, 0.0}, {CF.DTurnOver.Value, CF.DTurnOverInvoice.Value, CF.InvoiceRest.Value})
     End Sub
+
+    <Fact>
+    Public Sub AGroupContractInSeconds_BillsLikeTheSameLengthInHours()
+        Exec(GD.RallaVel, "UPDATE Contract SET Duration=3600, DurationUnit=2 WHERE Code='TIV'")
+        Dim CF As GICReservation.GContractFollowup = FollowUp()
+        Assert.Equal(1300.0, CF.DTurnOver.Value)
+        Dim nb As Short = 0
+        Assert.True(CF.AddNewInvoice(New GBDate(), New GBDate(New Date(2026, 1, 31)), New GBDate(New Date(2026, 1, 31)), Nothing, New GCollectionGBString(), GInvoicing.GDeclaration.EIDateMode.EIDMFixedDate, nb), GBasicGlobal.GB.Error.ToString())
+        Assert.Equal({"20|50|1000", "6|50|300"}, Table(GI, "SELECT Quantity, UnitPrice, Amount FROM InvoiceDetail WHERE Invoice_Code IN (SELECT Code FROM Invoice WHERE ContractCustomer_Code='TIV') ORDER BY Num"))
+    End Sub
 End Class
