@@ -1060,6 +1060,7 @@ Public Class GInvoice
 
         Result = True
         Result = ValidateDelete()
+        If Not Result Then Return False
         If GCommit Then Result = GGlobal.GII.BeginTransaction
         If Result Then
             Result = GGlobal.MInvoice.DeleteAllInvoiceRide(Me, False)
@@ -1900,7 +1901,7 @@ Public Class GInvoice
         Query = Query & " FROM " & ViewName
         Query = Query & " WHERE Invoice_code" & InvoiceCode.VBtoSQLEgal
         Success = GGlobal.MDB.ExecuteQueryWithResultNoNbr(Query, R)
-        If Success And (IsDBNull(R.rdoColumns("mx").Value) = False) Then
+        If Success AndAlso (IsDBNull(R.rdoColumns("mx").Value) = False) Then
             ' The longest trimmed text of the quantity minus its GCFix part decides the decimal
             ' places. A length of 1, such as 0, gives 0 decimals. Any other length gives length
             ' minus 2, so 0.25 (length 4) gives 2 and 0.5 (length 3) gives 1.

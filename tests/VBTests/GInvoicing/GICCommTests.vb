@@ -63,5 +63,8 @@ Public Class GICCommTests
         Assert.Equal({"1|1"}, Table(GA, "SELECT BInvoice, BDiscount FROM SaleOperation WHERE CashState_InternalRef='TIC1'"))
         CF = FollowUp()
         Assert.Equal({800.0, 80.0}, {CF.TurnOverInvoice.Value, CF.MonthCommissionInvoice.Value})
+        ' A validated invoice is not recalculated: its lines stay.
+        Assert.False(CF.CalculateInvoice(Invoice, True, False))
+        Assert.Equal(2, Table(GI, "SELECT Num FROM InvoiceDetail WHERE Invoice_Code='" & Invoice.Code.Value & "'").Count)
     End Sub
 End Class
