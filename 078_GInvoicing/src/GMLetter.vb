@@ -145,6 +145,7 @@ Class GMLetter
             GII.Error_Renamed.Class = "GMLetter"
             GII.Error_Renamed.Method = "FindLetter"
             GII.Error_Renamed.Info = InternalRef.Value.ToString()
+            If result IsNot Nothing Then result.Close()
             Succeed = False
         End If
 
@@ -160,7 +161,7 @@ Class GMLetter
         ' Detail rows are removed before the letter, so none is left pointing at a deleted
         ' InternalRef. GCommit is passed as False so this delete runs inside whatever transaction
         ' is open here, not one of its own.
-        Succeed = DeleteLetterDetailsOfLetter(Letter, False)
+        If (Succeed) Then Succeed = DeleteLetterDetailsOfLetter(Letter, False)
         If (Succeed) Then Succeed = MDB.ExecuteQuery(DeleteSQL)
 
         If (GCommit) Then MDB.EndTransaction(Succeed)
@@ -366,6 +367,7 @@ Class GMLetter
             GII.Error_Renamed.Class = "GMLetter"
             GII.Error_Renamed.Method = "FindLetterDetail"
             GII.Error_Renamed.Info = LetterInternalRef.Value.ToString() & " " & ItemCode.Value
+            If result IsNot Nothing Then result.Close()
             Succeed = False
         End If
 
@@ -443,7 +445,7 @@ Class GMLetter
 
         If GCommit Then Succeed = MDB.BeginTransaction()
 
-        Succeed = MDB.ExecuteQuery(DeleteSQL)
+        If Succeed Then Succeed = MDB.ExecuteQuery(DeleteSQL)
 
         If GCommit Then MDB.EndTransaction(Succeed)
 
@@ -468,7 +470,7 @@ Class GMLetter
 
         If GCommit Then Succeed = MDB.BeginTransaction()
 
-        Succeed = MDB.ExecuteQuery(DeleteSQL)
+        If Succeed Then Succeed = MDB.ExecuteQuery(DeleteSQL)
 
         If GCommit Then MDB.EndTransaction(Succeed)
 
@@ -581,6 +583,7 @@ Class GMLetter
             GII.Error_Renamed.Class = "GMLetter"
             GII.Error_Renamed.Method = "FindLetterConfig"
             GII.Error_Renamed.Info = Level.ToString() & " " & Nationality.Value
+            If result IsNot Nothing Then result.Close()
             Succeed = False
         End If
 
@@ -703,6 +706,7 @@ Class GMLetter
             GII.Error_Renamed.Class = "GMLetter"
             GII.Error_Renamed.Method = "FindLanguage"
             GII.Error_Renamed.Info = item.CompanyCode.Value & " " & item.InfoList_Code.Value & " " & item.Code.Value
+            If result IsNot Nothing Then result.Close()
             Succeed = False
         End If
 
@@ -730,9 +734,9 @@ Class GMLetter
                 Dim Language = New GLanguage
                 InitLanguage(result, Language)
                 ' The key is InfoListItem_Code alone, although rows are spread over every list of
-                ' the company. Two rows with the same item code in different lists make
-                ' Dictionary.Add throw ArgumentException.
-                Languages.Add(Language.InfoListItem_Code.Value, Language)
+                ' the company. Of two rows with the same item code in different lists, the later
+                ' one replaces the earlier.
+                Languages(Language.InfoListItem_Code.Value) = Language
                 result.MoveNext()
             Loop
 
