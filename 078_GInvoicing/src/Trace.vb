@@ -15,7 +15,7 @@ Public Class Trace
         Write(context, level, String.Format("Completed in {0:F3}s", Duration.TotalSeconds))
     End Sub
     Public Shared Sub Write(ByVal context As String, ByVal level As GBasicCS.TraceLevel, ByVal msg As String)
-        WriteArgs(context, level, msg)
+        WriteArgs(context, level, "{0}", msg)
     End Sub
     Public Shared Sub WriteStatus(ByVal context As String, ByVal level As GBasicCS.TraceLevel, ByVal msg As String, ByVal StatusOK As Boolean)
         If StatusOK Then
