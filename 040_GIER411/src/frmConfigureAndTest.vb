@@ -53,7 +53,7 @@ Friend Class frmConfigureAndTest
     Private Sub cmdSendBinary_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdSendBinary.Click
         Using dlg As New OpenFileDialog
             If dlg.ShowDialog(Me) = DialogResult.OK Then
-                ObjPr.Send(System.Text.Encoding.GetEncoding(28591).GetString(IO.File.ReadAllBytes(dlg.FileName)))
+                ObjPr.Send(System.Text.Encoding.GetEncoding(1252).GetString(IO.File.ReadAllBytes(dlg.FileName)))
             End If
         End Using
     End Sub

@@ -230,13 +230,14 @@ Friend Class frmConfigureAndTest
 		
 		If dlg.ShowDialog = Windows.Forms.DialogResult.OK Then
 			Try
-                ' The file is decoded as UTF-16 text unless its byte order mark names another
-                ' encoding, and the result is sent as one string.
-                Dim reader As New System.IO.StreamReader(dlg.FileName, System.Text.Encoding.Unicode)
+                ' Each byte of the file becomes one character (code page 1252, which the port turns
+                ' back into the same bytes; byte order marks ignored), and the result is sent as one string.
+                Dim reader As New System.IO.StreamReader(dlg.FileName, System.Text.Encoding.GetEncoding(1252), False)
                 strBinary = reader.ReadToEnd
                 reader.Close()
                 ObjPr.Send(strBinary, False)
 			Catch ex As Exception
+				MsgBox(ex.Message, MsgBoxStyle.Exclamation, Text)
 			End Try
 		End If
 	End Sub
