@@ -155,8 +155,8 @@ Module GGlobal
                         T.Value = T.TranslateLikeCriteria(False) 'type*
                     End If
                     If limits(Rows).Egality.Value Then
-                        AddParenthese = True
-                        If Rows = 1 Then
+                        If Not AddParenthese Then
+                            AddParenthese = True
                             MakeLimit = MakeLimit & " AND ("
                         Else
                             MakeLimit = MakeLimit & " OR "
@@ -204,8 +204,8 @@ Module GGlobal
                         T.Value = T.TranslateLikeCriteria(False) 'type*
                     End If
                     If limits(Rows).Egality.Value Then
-                        AddParenthese = True
-                        If Rows = 1 Then
+                        If Not AddParenthese Then
+                            AddParenthese = True
                             MakeLimitForOperationType = MakeLimitForOperationType & " AND ("
                         Else
                             MakeLimitForOperationType = MakeLimitForOperationType & " OR "
@@ -246,8 +246,8 @@ Module GGlobal
                         T.Value = T.TranslateLikeCriteria(False) 'type*
                     End If
                     If limits(Rows).Egality.Value Then
-                        AddParenthese = True
-                        If Rows = 1 Then
+                        If Not AddParenthese Then
+                            AddParenthese = True
                             MakeLimitForLeftJoin = MakeLimitForLeftJoin & " AND ("
                         Else
                             MakeLimitForLeftJoin = MakeLimitForLeftJoin & " OR "
@@ -320,10 +320,10 @@ Module GGlobal
                         MyTicket.Value = MyTicket.TranslateLikeCriteria(False)
                     End If
                     If Tickets(Rows).Egality.Value Then
-                        AddParenthese = True
-                        If Rows > 1 Then
+                        If AddParenthese Then
                             MakeLimit = MakeLimit & " OR "
                         Else
+                            AddParenthese = True
                             MakeLimit = MakeLimit & " AND ( "
                         End If
                         If InStr(MyTicket.Value, ",") = 0 Then
@@ -405,10 +405,10 @@ Module GGlobal
                         T.Value = T.TranslateLikeCriteria(False) 'type*
                     End If
                     If CCs(Rows).Egality.Value Then
-                        AddParenthese = True
-                        If Rows > 1 Then
+                        If AddParenthese Then
                             MakeCCLimit = MakeCCLimit & " OR "
                         Else
+                            AddParenthese = True
                             MakeCCLimit = MakeCCLimit & " AND ( "
                         End If
                         ' The text NULL, trimmed and in any letter case, becomes an IS NULL test.
@@ -507,7 +507,7 @@ Module GGlobal
                                 If Not GD.IsLongProductCode Then
                                     Length = Len(MyTicket.Value)
                                     If Length < 5 Then
-                                        If posS < 4 Then
+                                        If posS > 0 And posS < 4 Then
                                             ' quand produit*
                                             MyTicket.Value = Left(MyTicket.Value, posS)
                                         End If
@@ -516,7 +516,7 @@ Module GGlobal
                                 Else
                                     Length = Len(MyTicket.Value)
                                     If Length < 7 Then
-                                        If posS < 6 Then
+                                        If posS > 0 And posS < 6 Then
                                             ' quand produit*
                                             MyTicket.Value = Left(MyTicket.Value, posS)
                                         End If
@@ -704,8 +704,8 @@ Module GGlobal
                     End If
 
                     If Status(Rows).Egality.Value Then
-                        AddParenthese = True
-                        If Rows = 1 Then
+                        If Not AddParenthese Then
+                            AddParenthese = True
                             MakeStatusLimit = MakeStatusLimit & " AND ( "
                         Else
                             MakeStatusLimit = MakeStatusLimit & " OR "

@@ -147,6 +147,24 @@ Public Class GReportClientTests
         End Try
     End Sub
 
+    ''' <summary>A customer filter whose exclusion comes before its inclusion: the sales of the included customer.</summary>
+    <Fact>
+    Public Sub SaleHisto_ExclusionBeforeInclusion_KeepsTheIncludedCustomer()
+        Assert.True(Started)
+        EnterData()
+        Try
+            Dim codes As New GUIIxnorel.GCollectionGCriteria
+            codes.Add(New GUIIxnorel.GCriteria) : codes.Item(1).Value.Value = "GSC2" : codes.Item(1).Egality.Value = False
+            codes.Add(New GUIIxnorel.GCriteria) : codes.Item(2).Value.Value = "GSC1"
+            Dim grp As RC.EJounalGrpCriteria = RC.EJounalGrpCriteria.EJGCPriceGroup
+            Assert.True(New GReportSaleHisto().Make(Company.Code, codes, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing,
+                                                    DateDeb, DateEnd, Nothing, grp, grp, grp, 1, True, True, StatusBar), Failure())
+            Assert.Equal(2, LocalRows("SELECT * FROM SaleHisto").Length)
+        Finally
+            RemoveData()
+        End Try
+    End Sub
+
     ''' <summary>The payment history by payment type: the period's payments of the customers, counted and summed by type.</summary>
     <Fact>
     Public Sub PaymentHisto_SumsThePeriodsPaymentsByType()
