@@ -10,7 +10,7 @@
 
         SQL = "DELETE FROM OrderHisto"
 
-        DeleteAllGROrderHisto = GGlobal.MDB.ExecuteQuery(SQL)
+        If DeleteAllGROrderHisto = True Then DeleteAllGROrderHisto = GGlobal.MDB.ExecuteQuery(SQL)
 
         If GCommit = True Then GGlobal.MDB.EndTransaction(DeleteAllGROrderHisto)
 
