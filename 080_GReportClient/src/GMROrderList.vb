@@ -10,10 +10,10 @@ Public Class GMROrderList
         If GCommit = True Then DeleteAllGROrderList = GGlobal.MDB.BeginTransaction
 
         SQL = "DELETE FROM SOOrderList"
-        DeleteAllGROrderList = GGlobal.MDB.ExecuteQuery(SQL)
+        If DeleteAllGROrderList = True Then DeleteAllGROrderList = GGlobal.MDB.ExecuteQuery(SQL)
 
         SQL = "DELETE FROM OrderList"
-        DeleteAllGROrderList = GGlobal.MDB.ExecuteQuery(SQL)
+        If DeleteAllGROrderList = True Then DeleteAllGROrderList = GGlobal.MDB.ExecuteQuery(SQL)
 
         If GCommit = True Then GGlobal.MDB.EndTransaction(DeleteAllGROrderList)
 
