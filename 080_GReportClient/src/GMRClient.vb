@@ -17,7 +17,9 @@ Friend Class GMRClient
             DeleteAllGRClient = GGlobal.MDB.BeginTransaction
         End If
         SQL = "DELETE FROM Client"
-        DeleteAllGRClient = GGlobal.MDB.ExecuteQuery(SQL)
+        If DeleteAllGRClient Then
+            DeleteAllGRClient = GGlobal.MDB.ExecuteQuery(SQL)
+        End If
         If GCommit Then
             GGlobal.MDB.EndTransaction(DeleteAllGRClient)
         End If
@@ -38,7 +40,9 @@ Friend Class GMRClient
             DeleteAllGRFamily = GGlobal.MDB.BeginTransaction
         End If
         SQL = "DELETE FROM Family"
-        DeleteAllGRFamily = GGlobal.MDB.ExecuteQuery(SQL)
+        If DeleteAllGRFamily Then
+            DeleteAllGRFamily = GGlobal.MDB.ExecuteQuery(SQL)
+        End If
         If GCommit Then
             GGlobal.MDB.EndTransaction(DeleteAllGRFamily)
         End If

@@ -12,7 +12,7 @@ Friend Class GMRClientFollowup
 		If GCommit = True Then DeleteAllGRClientFollowup = GGlobal.MDB.BeginTransaction
 		
 		SQL = "DELETE FROM ClientFollowup"
-		DeleteAllGRClientFollowup = GGlobal.MDB.ExecuteQuery(SQL)
+		If DeleteAllGRClientFollowup = True Then DeleteAllGRClientFollowup = GGlobal.MDB.ExecuteQuery(SQL)
 		
 		If GCommit = True Then GGlobal.MDB.EndTransaction(DeleteAllGRClientFollowup)
 		

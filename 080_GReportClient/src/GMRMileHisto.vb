@@ -8,7 +8,7 @@ Friend Class GMRMileHisto
 		DeleteAllGRMileHisto = True
 		If GCommit = True Then DeleteAllGRMileHisto = GGlobal.MDB.BeginTransaction
 		
-		DeleteAllGRMileHisto = GGlobal.MDB.ExecuteQuery("DELETE FROM MileHisto")
+		If DeleteAllGRMileHisto = True Then DeleteAllGRMileHisto = GGlobal.MDB.ExecuteQuery("DELETE FROM MileHisto")
 		If GCommit = True Then GGlobal.MDB.EndTransaction(DeleteAllGRMileHisto)
 		If DeleteAllGRMileHisto = False Then
 			GGlobal.GRCI.Error.Class = "GMRMileHisto"

@@ -11,7 +11,7 @@ Friend Class GMRPaymentHisto
         If GCommit = True Then DeleteAllGRPaymentHisto = GGlobal.MDB.BeginTransaction
 
         SQL = "DELETE FROM PaymentHisto"
-        DeleteAllGRPaymentHisto = GGlobal.MDB.ExecuteQuery(SQL)
+        If DeleteAllGRPaymentHisto = True Then DeleteAllGRPaymentHisto = GGlobal.MDB.ExecuteQuery(SQL)
 
         If GCommit = True Then GGlobal.MDB.EndTransaction(DeleteAllGRPaymentHisto)
 
