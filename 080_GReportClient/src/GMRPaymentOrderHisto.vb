@@ -10,7 +10,7 @@
         If GCommit = True Then DeleteAllGRPaymentOrderHisto = GGlobal.MDB.BeginTransaction
 
         SQL = "DELETE FROM PaymentOrderHisto"
-        DeleteAllGRPaymentOrderHisto = GGlobal.MDB.ExecuteQuery(SQL)
+        If DeleteAllGRPaymentOrderHisto = True Then DeleteAllGRPaymentOrderHisto = GGlobal.MDB.ExecuteQuery(SQL)
 
         If GCommit = True Then GGlobal.MDB.EndTransaction(DeleteAllGRPaymentOrderHisto)
 
