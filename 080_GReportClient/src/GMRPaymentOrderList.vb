@@ -12,7 +12,7 @@ Friend Class GMRPaymentOrderList
 		If GCommit = True Then DeleteAllGRPaymentOrderList = GGlobal.MDB.BeginTransaction
 		
 		SQL = "DELETE FROM PaymentOrderList"
-		DeleteAllGRPaymentOrderList = GGlobal.MDB.ExecuteQuery(SQL)
+		If DeleteAllGRPaymentOrderList = True Then DeleteAllGRPaymentOrderList = GGlobal.MDB.ExecuteQuery(SQL)
 		
 		If GCommit = True Then GGlobal.MDB.EndTransaction(DeleteAllGRPaymentOrderList)
         If DeleteAllGRPaymentOrderList = False Then
