@@ -17,7 +17,9 @@ Friend Class GMRSaleHisto
             DeleteAllGRSaleHisto = GGlobal.MDB.BeginTransaction
         End If
         SQL = "DELETE FROM SaleHisto"
-        DeleteAllGRSaleHisto = GGlobal.MDB.ExecuteQuery(SQL)
+        If (DeleteAllGRSaleHisto) Then
+            DeleteAllGRSaleHisto = GGlobal.MDB.ExecuteQuery(SQL)
+        End If
         ' EndTransaction is called only when this call began the transaction, so a caller passing
         ' False keeps control of its own.
         If GCommit Then
