@@ -26,8 +26,8 @@ Public Class GGReportClient
         DBF = ""
         Registry = New GBasic.GRegistry
         Init = True
-        ' Initialisation runs only once. InitOK is set at the end even when a step failed, so any
-        ' later call skips this block and returns True.
+        ' Initialisation runs only once when it succeeds. InitOK is set at the end only when every
+        ' step succeeded, so a later call after a failure runs this block again.
         If Not InitOK Then
             If Init Then Init = UpgradeSupport.GBasicGBGlobal_definst.GB.Init(True)
             If Init Then Init = UpgradeSupport.GDataGDGlobal_definst.GD.Init()
@@ -64,7 +64,7 @@ Public Class GGReportClient
                 If Not Init Then UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage(GBasic.GGBasic.MessageForInit(GBasic.GGBasic.EInitMessages.EIMFile) & " GReportClient.mdb", Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, "")
             End If
             DATEFORM = GBasic.GBDate.StringFormatOfDate
-            InitOK = True
+            InitOK = Init
         End If
     End Function
     ''' <summary>
@@ -528,7 +528,7 @@ Public Class GMMailingClient
         MailingClient.Comment.Value = Client.Comment.Value
         MailingClient.HeadingCode.Value = Client.Heading_ListCode.Value
         MailingClient.HeadingLabel.Value = FindInfo(Client.CompanyCode, UpgradeSupport.GGCLientGGCGlobal_definst.GGC.CConfig.InfoListHeading, Client.Heading_ListCode).Value
-        If (MailingClient Is Nothing And MailingClient.Name.Value = "") Then
+        If (MailingClient Is Nothing OrElse MailingClient.Name.Value = "") Then
             CopyClientToMailingClient = False
         End If
     End Function
