@@ -104,13 +104,13 @@ Public Class GReportMileHisto
 
         ' Labels for each grouping are loaded once here and looked up per row in FillData. Col4
         ' and Col6 are filled only for the groupings in use.
-        Success = MakeColLabel(Col2, Company, grp1)
+        Success = MakeColLabel(Col2, Company, grp1) AndAlso Success
 
         If NbGrp >= 2 Then
-            Success = MakeColLabel(Col4, Company, grp2)
+            Success = MakeColLabel(Col4, Company, grp2) AndAlso Success
         End If
         If NbGrp >= 3 Then
-            Success = MakeColLabel(Col6, Company, grp3)
+            Success = MakeColLabel(Col6, Company, grp3) AndAlso Success
         End If
 
         If Success Then
@@ -251,7 +251,11 @@ Public Class GReportMileHisto
         Dim tmpCode As New GBasic.GBString()
         Select Case grp
             Case GDeclaration.EJounalMilesGrpCriteria.EJGCTime
-                colCode.Value = Ticket.Unit_Code.Value & TicketUsage.ToString("00")
+                If Ticket IsNot Nothing Then
+                    colCode.Value = Ticket.Unit_Code.Value & TicketUsage.ToString("00")
+                Else
+                    colCode.Value = MilesLabel.Value
+                End If
             Case GDeclaration.EJounalMilesGrpCriteria.EJGCTicket
                 tmpCode.Value = ""
                 If Ticket IsNot Nothing Then
@@ -326,7 +330,11 @@ Public Class GReportMileHisto
                 End If
 
             Case GDeclaration.EJounalMilesGrpCriteria.EJGCTime
-                colLabel.Value = FindBestValidityLabel(Ticket.Unit_CompanyCode.Value, Ticket.Unit_Code.Value, TicketUsage)
+                If Ticket IsNot Nothing Then
+                    colLabel.Value = FindBestValidityLabel(Ticket.Unit_CompanyCode.Value, Ticket.Unit_Code.Value, TicketUsage)
+                Else
+                    colLabel.Value = ""
+                End If
             Case Else
                 colLabel.Value = FindStringValue(LabelList, tmpCode.Value)
         End Select

@@ -339,19 +339,17 @@ Public Class GReportPaymentHisto
             Return B
         End If
 
-        ' The results of these two loads are overwritten. Only the last MakeColLabel result
-        ' decides whether any row is read.
         B = MakePaymentType()
-        B = MakeCurrencies()
+        B = MakeCurrencies() AndAlso B
 
         'Make collection label
-        B = GGlobal.MakeColLabel(Col2, Company, grp1)
+        B = GGlobal.MakeColLabel(Col2, Company, grp1) AndAlso B
         ' Level labels are loaded only for the levels NbGrp puts in use.
         If NbGrp >= 2 Then
-            B = GGlobal.MakeColLabel(Col4, Company, grp2)
+            B = GGlobal.MakeColLabel(Col4, Company, grp2) AndAlso B
         End If
         If NbGrp >= 3 Then
-            B = GGlobal.MakeColLabel(Col6, Company, grp3)
+            B = GGlobal.MakeColLabel(Col6, Company, grp3) AndAlso B
         End If
 
         If B Then

@@ -91,8 +91,7 @@ Public Class GReportSaleHisto
             End If
         End If
         ' Make is reassigned by each step below. The results of DeleteAllGRSaleHisto and
-        ' MakeTMPPeriods are replaced by the query result, so only ExecuteQueryWithResultNoNbr
-        ' decides whether rows are read.
+        ' MakeTMPPeriods are replaced by the query result, so neither decides whether rows are read.
         Make = True
         '** creation requete
         ReqInit = ""
@@ -182,12 +181,12 @@ Public Class GReportSaleHisto
         '** creation de la requete
         '** creation du ENTETE
         Make = GGlobal.MakeTs(Company, Tickets, Cols)
-        Make = GGlobal.MakeColLabel(Me.Col2, Company, grp1)
+        Make = GGlobal.MakeColLabel(Me.Col2, Company, grp1) AndAlso Make
         If NbGrp >= 2 Then
-            Make = GGlobal.MakeColLabel(Me.Col4, Company, grp2)
+            Make = GGlobal.MakeColLabel(Me.Col4, Company, grp2) AndAlso Make
         End If
         If NbGrp >= 3 Then
-            Make = GGlobal.MakeColLabel(Me.Col6, Company, grp3)
+            Make = GGlobal.MakeColLabel(Me.Col6, Company, grp3) AndAlso Make
         End If
         ' Each criterion collection is split into included and excluded codes. These four filters
         ' are not part of the SQL; they are checked per row against the ticket record from

@@ -318,6 +318,20 @@ Public Class GReportClientTests
         End Try
     End Sub
 
+    ''' <summary>The miles history by validity: the miles given by hand have no ticket and are listed under their label.</summary>
+    <Fact>
+    Public Sub MileHisto_ByValidity_ListsTheMilesGivenByHand()
+        Assert.True(Started)
+        EnterData()
+        Try
+            Dim grp As RC.EJounalMilesGrpCriteria = RC.EJounalMilesGrpCriteria.EJGCTime
+            Assert.True(New GReportMileHisto().Make(Company.Code, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, DateDeb, DateEnd, Nothing, grp, grp, grp, 1, True, True, StatusBar), Failure())
+            Assert.Contains("Bonus;", LocalRows("SELECT Col1, Col2 FROM MileHisto"))
+        Finally
+            RemoveData()
+        End Try
+    End Sub
+
     ''' <summary>The duplicate badges: printed straight from the client database's badges and customers.</summary>
     <Fact>
     Public Sub DupBadge_PrintsFromTheClientDatabase()
