@@ -244,17 +244,17 @@ Public Class GReportOrderHisto
             ' Fill the array passed by all tickets
             result = GGlobal.MakeTs(Company, Tickets, Ts)
             ' And the array containing the group 1 label
-            result = GGlobal.MakeColLabel(Col2, Company, grp1)
+            result = GGlobal.MakeColLabel(Col2, Company, grp1) AndAlso result
             ' Now if there is a second group then create the array
             ' containing the group labels
             If NbGrp >= 2 Then
-                result = GGlobal.MakeColLabel(Col4, Company, grp2)
+                result = GGlobal.MakeColLabel(Col4, Company, grp2) AndAlso result
             End If
             If NbGrp >= 3 Then
-                result = GGlobal.MakeColLabel(Col6, Company, grp3)
+                result = GGlobal.MakeColLabel(Col6, Company, grp3) AndAlso result
             End If
             ' Then read the result set and fill the journal
-            result = FillTable(Ts, grp1, grp2, grp3, NbGrp, rsOrders, calendarcode, Detail, DetailGroup, Units, ProductTypes, CustomerTypes, Validities)
+            If result Then result = FillTable(Ts, grp1, grp2, grp3, NbGrp, rsOrders, calendarcode, Detail, DetailGroup, Units, ProductTypes, CustomerTypes, Validities)
         End If
         ' Closed whether or not the fill succeeded.
         If rsOrders IsNot Nothing Then
@@ -280,8 +280,8 @@ Public Class GReportOrderHisto
                 For i = 1 To OrderType.Count
                     strCrit = "CO.IsQuote = " & New GBBoolean(CBool(OrderType.Item(i).Value.Value)).VBtoSQL(GGCLientGGCGlobal_definst.GGC.BaseType)
                     If OrderType.Item(i).Egality.Value = True Then
-                        Other = True
-                        If i = 1 Then
+                        If Not Other Then
+                            Other = True
                             Result += " AND ( "
                         Else
                             Result += " OR "
@@ -326,8 +326,8 @@ Public Class GReportOrderHisto
                     End If
 
                     If PartialProd.Item(i).Egality.Value = True Then
-                        Other = True
-                        If i = 1 Then
+                        If Not Other Then
+                            Other = True
                             Result += " AND ( "
                         Else
                             Result += " OR "
@@ -976,7 +976,7 @@ Public Class GReportOrderHisto
         ' Slots 16, 17, 24 and 25 are written only when a second currency exists. Otherwise they
         ' keep what Reset left.
         If GDataGDGlobal_definst.GD.SecondCurrency IsNot Nothing Then
-            GGlobal.GRCI.CR.FFormulas(PageNum + 10) = "FCodeAlphaEuro=' " & strSymbol & "'"
+            GGlobal.GRCI.CR.FFormulas(PageNum + 10) = "FCodeAlphaEuro=' " & GDataGDGlobal_definst.GD.SecondCurrency.CodeAlpha.VBtoCR & "'"
             GGlobal.GRCI.CR.FFormulas(PageNum + 11) = "FFormatEuro='" & GDataGDGlobal_definst.GD.SecondCurrency.CFormat.VBtoCR & "'"
         End If
 
