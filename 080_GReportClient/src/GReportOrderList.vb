@@ -77,12 +77,13 @@ Public Class GReportOrderList
                         GRL.StatusLabel.Value = ""
                     End If
                     GRL.ClientCode.SQLToVB(MyResult.rdoColumns("CCode").Value)
-                    ' A client that is not found leaves ClientName as the same GRL object held for
-                    ' the previous row. It does not end the loop, because AddNew below sets LRC
-                    ' again.
+                    ' A client that is not found leaves ClientName blank. It does not end the
+                    ' loop, because AddNew below sets LRC again.
                     LRC = GGCLientGGCGlobal_definst.GGC.FindClient(GGCLientGGCGlobal_definst.GGC.CompanyCode, GRL.ClientCode, MyCust)
                     If LRC Then
                         GRL.ClientName.SQLToVB(MyCust.Name.Value & " " & MyCust.SurName.Value)
+                    Else
+                        GRL.ClientName.Value = ""
                     End If
                     If IsDBNull(MyResult.rdoColumns("ExpectedSaleDate").Value) Then
                         GRL.SaleDate.SetDateTimeNull()
@@ -103,6 +104,7 @@ Public Class GReportOrderList
                     ' reference. Otherwise both code and label stay blank.
                     If GRL.EditionDate.DateIsNull OrElse IsDBNull(MyResult.rdoColumns("InternalRef").Value) Then
                         GRL.CashdeskCode.Value = ""
+                        GRL.CashdeskLabel.Value = ""
                     Else
                         GRL.CashdeskCode.SQLToVB(MyResult.rdoColumns("InternalRef").Value)
                         Dim cdkCode As String
@@ -112,16 +114,17 @@ Public Class GReportOrderList
                         ' characters makes Substring throw ArgumentOutOfRangeException.
                         cdkCode = GRL.CashdeskCode.Value.Substring(GRL.CashdeskCode.Value.Length - 16, 2)
                         GRL.CashdeskCode.Value = cdkCode
-                        ' Codes with no known label leave CashdeskLabel as it was for the previous
-                        ' row.
+                        ' Codes with no known label leave CashdeskLabel blank.
                         If cdkLabels.ContainsKey(cdkCode) Then
                             GRL.CashdeskLabel.Value = cdkLabels.Item(cdkCode)
+                        Else
+                            GRL.CashdeskLabel.Value = ""
                         End If
                     End If
-                    If IsDBNull(MyResult.rdoColumns("ExternalRef")) Then
+                    If IsDBNull(MyResult.rdoColumns("ExternalRef").Value) Then
                         GRL.ExternalRef.Value = ""
                     Else
-                        GRL.ExternalRef.SQLToVB(MyResult.rdoColumns("ExternalRef"))
+                        GRL.ExternalRef.SQLToVB(MyResult.rdoColumns("ExternalRef").Value)
                     End If
                     GRL.SendToHome.Value = MyResult.rdoColumns("SendToHome").Value
                     GRL.Amount.SQLToVB((MyResult.rdoColumns("TotalAmount").Value))
@@ -391,8 +394,8 @@ Public Class GReportOrderList
                 LRC = GRSO.AddNew(True)
                 If LRC Then
                     'CALCULATE THE TOTAL AMOUNTS
-                    Quantity.Value = MyResult.rdoColumns("TaxRate").Value
-                    Amount.Value = MyResult.rdoColumns("Amount").Value
+                    Quantity.Value = If(IsDBNull(MyResult.rdoColumns("TaxRate").Value), 0.0, MyResult.rdoColumns("TaxRate").Value)
+                    Amount.Value = If(IsDBNull(MyResult.rdoColumns("Amount").Value), 0.0, MyResult.rdoColumns("Amount").Value)
                     VATAmount.Value = GDataGDGlobal_definst.GD.ExtractTax(Amount, Quantity).Value
                     ' Gross amounts and their tax are added up separately, and net is their
                     ' difference. For example, lines of 120 and 60 with tax of 20 and 10 give TTC
@@ -520,7 +523,7 @@ Public Class GReportOrderList
                 GGlobal.GRCI.CR.FFormulas(formulaIndex) = "FNo='" & GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(3, EOrderDetail.ERDFNo)) & "'"
                 'the label in the info list status is not kept as d ERDStatus bt in the order table
                 formulaIndex += 1
-                GGlobal.GRCI.CR.FFormulas(formulaIndex) = "FRHInternalStatus='" & StatusLabel & "'"
+                GGlobal.GRCI.CR.FFormulas(formulaIndex) = "FRHInternalStatus='" & GBasicGBGlobal_definst.GB.VBtoCR(StatusLabel) & "'"
 
                 ' After this switch the formula slots restart at 0 for the Tickets subreport. The
                 ' switch must stay before these slots and be cleared before InitCR.
