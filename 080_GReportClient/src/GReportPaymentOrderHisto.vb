@@ -277,13 +277,13 @@ Option Explicit On
 
 		Found = MakePaymentType()
 
-		Found = MakeCurrencies()
+		Found = MakeCurrencies() AndAlso Found
 
 		' Each grouping gets its own label collection: Col2 for grp1, Col4 for grp2 and Col6 for
 		' grp3, matching the even display columns filled in the loop.
-		Found = MakeColLabel(Col2, Company, grp1)
-		If NbGrp >= 2 Then Found = MakeColLabel(Col4, Company, grp2)
-		If NbGrp >= 3 Then Found = MakeColLabel(Col6, Company, grp3)
+		Found = MakeColLabel(Col2, Company, grp1) AndAlso Found
+		If NbGrp >= 2 Then Found = MakeColLabel(Col4, Company, grp2) AndAlso Found
+		If NbGrp >= 3 Then Found = MakeColLabel(Col6, Company, grp3) AndAlso Found
 		
 		
 		If Found Then
@@ -349,7 +349,7 @@ Option Explicit On
 									HistoPaymentOrder.Col1.Value = DateOp.DateFormatStringRevDB
 									val1.Value = ""
 								Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCClientCode
-									Call HistoPaymentOrder.Col1.SQLToVB(RS.rdoColumns("Code").Value)
+									Call HistoPaymentOrder.Col1.SQLToVB(RS.rdoColumns("ClientCode").Value)
 									val1.Value = ""
 								Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCClientName 
 									Call HistoPaymentOrder.Col1.SQLToVB(RS.rdoColumns("Name").Value)
@@ -364,7 +364,7 @@ Option Explicit On
 									Call HistoPaymentOrder.Col1.SQLToVB(RS.rdoColumns("ClientType").Value)
 									val1.Value = ""
 								Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCClientCodeNameSurname 
-									Call HistoPaymentOrder.Col1.SQLToVB(TrimObj(RS.rdoColumns("Code").Value) & " " & TrimObj(RS.rdoColumns("Name").Value) & " " & TrimObj(RS.rdoColumns("Surname").Value))
+									Call HistoPaymentOrder.Col1.SQLToVB(TrimObj(RS.rdoColumns("ClientCode").Value) & " " & TrimObj(RS.rdoColumns("Name").Value) & " " & TrimObj(RS.rdoColumns("Surname").Value))
 									val1.Value = ""
 								Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCContractCustomer
 									Call HistoPaymentOrder.Col1.SQLToVB(RS.rdoColumns("ContractCustomer_Code").Value)
@@ -422,7 +422,7 @@ Option Explicit On
 										HistoPaymentOrder.Col3.Value = DateOp.DateFormatStringRevDB
 										val1.Value = ""
 									Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCClientCode
-										Call HistoPaymentOrder.Col3.SQLToVB(RS.rdoColumns("Code").Value)
+										Call HistoPaymentOrder.Col3.SQLToVB(RS.rdoColumns("ClientCode").Value)
 										val1.Value = ""
 									Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCClientName
 										Call HistoPaymentOrder.Col3.SQLToVB(RS.rdoColumns("Name").Value)
@@ -437,7 +437,7 @@ Option Explicit On
 										Call HistoPaymentOrder.Col3.SQLToVB(RS.rdoColumns("ClientType").Value)
 										val1.Value = ""
 									Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCClientCodeNameSurname
-										Call HistoPaymentOrder.Col3.SQLToVB(TrimObj(RS.rdoColumns("Code").Value) & " " & TrimObj(RS.rdoColumns("Name").Value) & " " & TrimObj(RS.rdoColumns("Surname").Value))
+										Call HistoPaymentOrder.Col3.SQLToVB(TrimObj(RS.rdoColumns("ClientCode").Value) & " " & TrimObj(RS.rdoColumns("Name").Value) & " " & TrimObj(RS.rdoColumns("Surname").Value))
 										val1.Value = ""
 									Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCContractCustomer
 										Call HistoPaymentOrder.Col3.SQLToVB(RS.rdoColumns("ContractCustomer_Code").Value)
@@ -484,7 +484,7 @@ Option Explicit On
 										HistoPaymentOrder.Col5.Value = DateOp.DateFormatStringRevDB
 										val1.Value = ""
 									Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCClientCode
-										Call HistoPaymentOrder.Col5.SQLToVB(RS.rdoColumns("Code").Value)
+										Call HistoPaymentOrder.Col5.SQLToVB(RS.rdoColumns("ClientCode").Value)
 										val1.Value = ""
 									Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCClientName 
 										Call HistoPaymentOrder.Col5.SQLToVB(RS.rdoColumns("Name").Value)
@@ -499,7 +499,7 @@ Option Explicit On
 										Call HistoPaymentOrder.Col5.SQLToVB(RS.rdoColumns("ClientType").Value)
 										val1.Value = ""
 									Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCClientCodeNameSurname 
-										Call HistoPaymentOrder.Col5.SQLToVB(TrimObj(RS.rdoColumns("Code").Value) & " " & TrimObj(RS.rdoColumns("Name").Value) & " " & TrimObj(RS.rdoColumns("Surname").Value))
+										Call HistoPaymentOrder.Col5.SQLToVB(TrimObj(RS.rdoColumns("ClientCode").Value) & " " & TrimObj(RS.rdoColumns("Name").Value) & " " & TrimObj(RS.rdoColumns("Surname").Value))
 										val1.Value = ""
 									Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCContractCustomer
 										Call HistoPaymentOrder.Col5.SQLToVB(RS.rdoColumns("ContractCustomer_Code").Value)
@@ -577,7 +577,7 @@ Option Explicit On
 		Select Case grp1
 			Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCClientCode
 				
-				extractSelect = extractSelect & ", C.Code"
+				extractSelect = extractSelect & ", C.Code AS ClientCode"
 				
 			Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCClientName
 				
@@ -593,7 +593,7 @@ Option Explicit On
 				
 			Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCClientCodeNameSurname
 				
-				extractSelect = extractSelect & ", C.Code, C.Name, C.Surname"
+				extractSelect = extractSelect & ", C.Code AS ClientCode, C.Name, C.Surname"
 				
 			Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCClientType
 				
@@ -628,7 +628,7 @@ Option Explicit On
 			Select Case grp2
 				Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCClientCode
 					
-					extractSelect = extractSelect & ", C.Code"
+					extractSelect = extractSelect & ", C.Code AS ClientCode"
 					
 				Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCClientName
 					
@@ -644,7 +644,7 @@ Option Explicit On
 					
 				Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCClientCodeNameSurname
 					
-					extractSelect = extractSelect & ", C.Code, C.Name, C.Surname"
+					extractSelect = extractSelect & ", C.Code AS ClientCode, C.Name, C.Surname"
 					
 				Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCClientType
 					
@@ -676,7 +676,7 @@ Option Explicit On
 			Select Case grp3
 				Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCClientCode
 					
-					extractSelect = extractSelect & ", C.Code"
+					extractSelect = extractSelect & ", C.Code AS ClientCode"
 					
 				Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCClientName
 					
@@ -692,7 +692,7 @@ Option Explicit On
 					
 				Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCClientCodeNameSurname
 					
-					extractSelect = extractSelect & ", C.Code, C.Name, C.Surname"
+					extractSelect = extractSelect & ", C.Code AS ClientCode, C.Name, C.Surname"
 					
 				Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCClientType
 					
@@ -1206,7 +1206,7 @@ Option Explicit On
 			Do While Not RS.EOF
 				Curr = New GData.GCurrency
 				Curr.Code.Value = RS.rdoColumns("Code").Value
-				Curr.Label.SQLToVB(RS.rdoColumns("Label"))
+				Curr.Label.SQLToVB(RS.rdoColumns("Label").Value)
 				Curr.CodeAlpha.Value = Trim(RS.rdoColumns("CodeAlpha").Value)
 				Curr.CFormat.Value = Trim(RS.rdoColumns("Format").Value)
 				Currencies.Add(Curr, Trim(RS.rdoColumns("Code").Value))
