@@ -86,6 +86,8 @@ Option Explicit On
                     Ret = GGC.FindClient(GGC.CompanyCode, RPaymentOrderList.ClientCode, Client)
                     If Ret Then
                         RPaymentOrderList.ClientName.SQLToVB(Client.Name.Value & " " & Client.SurName.Value)
+                    Else
+                        RPaymentOrderList.ClientName.Value = ""
                     End If
 
                     If IsDbNull(paymentorderlist.rdoColumns("PTCode").Value) Then
@@ -97,6 +99,8 @@ Option Explicit On
                             ' Label and code are joined for display, e.g. label "Transfer" and
                             ' code "TR" give "Transfer (TR)".
                             RPaymentOrderList.PaymentType.SQLToVB(PaymentType.Label.Value & " (" & PaymentType.Code.Value & ")")
+                        Else
+                            RPaymentOrderList.PaymentType.Value = ""
                         End If
                     End If
 
@@ -109,6 +113,8 @@ Option Explicit On
                         Ret = GD.FindCurrency(PaymentTypeCode, PaymentCurrency)
                         If Ret Then
                             RPaymentOrderList.CurrencyLabel.SQLToVB(PaymentCurrency.Label.Value & " (" & PaymentCurrency.Code.Value & ")")
+                        Else
+                            RPaymentOrderList.CurrencyLabel.Value = ""
                         End If
                     End If
 
@@ -121,11 +127,13 @@ Option Explicit On
 
                     If Not IsDbNull(paymentorderlist.rdoColumns("ExternalRef").Value) Then
                         RPaymentOrderList.ExternalRef.SQLToVB(paymentorderlist.rdoColumns("ExternalRef").Value)
+                    Else
+                        RPaymentOrderList.ExternalRef.Value = ""
                     End If
 
                     ' Ret is overwritten here, so only the AddNew result decides whether the loop
-                    ' continues; a failed client, type or currency lookup just skips assigning
-                    ' that label.
+                    ' continues; a failed client, type or currency lookup leaves that label
+                    ' blank.
                     Ret = RPaymentOrderList.AddNew(True)
 
                     If Ret Then paymentorderlist.MoveNext()
@@ -376,7 +384,7 @@ Option Explicit On
                 GRCI.CR.set_FFormulas(11, "FRHComment='" & GB.VBtoCR(MMessage.FindMessage(5, 13)) & "'")
                 GRCI.CR.set_FFormulas(12, "FRHAmount='" & GB.VBtoCR(MMessage.FindMessage(5, 14)) & "'")
 
-                GRCI.CR.set_FFormulas(13, "FRHInternalStatus='" & StatusLabel & "'")
+                GRCI.CR.set_FFormulas(13, "FRHInternalStatus='" & GB.VBtoCR(StatusLabel) & "'")
 
                 ' PaymentCurrency is the currency MakeDetail found for the last row read; if
                 ' MakeDetail did not run, it is whatever Make or New left there.
