@@ -699,6 +699,9 @@ Friend Class frmConfigureAndTest
         Catch e
             deviceInfo = New DevStatusAndInfo(e)
             Me.Display(deviceInfo.ToString)
+            If (bBack = False) Then
+                CoErr = Me.ObjPr.CO370.CO_ExitTicket
+            End If
             Exit Sub
 
         End Try
