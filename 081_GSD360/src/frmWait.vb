@@ -19,8 +19,9 @@ Friend Class frmWait
         Dim current, max As Integer
         ' The dialog opens only when the read succeeds and the head is below its limit.
         If GetCo370().CO_ReadHeadTemperature(current, max) = GKDLibCS.CO_ERROR.NOERROR And current < max Then
-            Dim window As New frmWait
-            window.ShowDialog()
+            Using window As New frmWait
+                window.ShowDialog()
+            End Using
         End If
     End Sub
 
