@@ -166,6 +166,7 @@ Friend Class frmConfigureAndTest
         End If
 
         DisplayValue()
+        If Not resu Then cmdDefault.Enabled = False
     End Sub
 
     Private Sub ParameterSet()
@@ -225,10 +226,8 @@ Friend Class frmConfigureAndTest
             resu = cfg.ReadInteger("Param", "Debug", 0, DBG)
             resu = cfg.ReadInteger("Param", "LMIN", 0, LMIN)
         Else
-            ' Cancelling the dialog resets every value to the defaults rather than keeping the
-            ' current ones.
-            InitDefaultValue()
-            If cmdDefault.Enabled Then cmdDefault.Enabled = False
+            ' Cancelling the dialog keeps the current values.
+            Exit Sub
         End If
         DisplayValue()
     End Sub
@@ -289,18 +288,14 @@ Friend Class frmConfigureAndTest
 
     Private Sub cmdSendBinary_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdSendBinary.Click
         Dim cdlSend As OpenFileDialog
-        Dim FileNum As Short
         Dim LineData As String
 
         cdlSend = New OpenFileDialog
         With cdlSend
             If .ShowDialog() = DialogResult.OK Then
-                FileNum = FreeFile()
-                FileOpen(FileNum, .FileName, OpenMode.Input, OpenAccess.Default, OpenShare.Default, -1)
-                ' Input reads one field only and stops at a comma or line end, so only that first
-                ' field is sent.
-                Input(FileNum, LineData)
-                FileClose(FileNum)
+                ' The whole file is sent, each byte as one character of code page 1252, which the
+                ' port turns back into the same bytes.
+                LineData = System.Text.Encoding.GetEncoding(1252).GetString(IO.File.ReadAllBytes(.FileName))
                 ObjPr.Send(LineData)
             End If
         End With
@@ -353,9 +348,9 @@ Friend Class frmConfigureAndTest
     End Sub
 
     Private Sub txtDF_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtDF.TextChanged
-        ' IsNumeric accepts text such as "1.5" or "40000". CShort rounds "1.5" to 2 and throws an
-        ' OverflowException above 32767, and this box has no length limit.
-        If IsNumeric(txtDF.Text) Then
+        ' IsNumeric accepts text such as "1.5" or "40000". CShort rounds "1.5" to 2, and values
+        ' outside Short range are treated as invalid text, as this box has no length limit.
+        If IsNumeric(txtDF.Text) AndAlso CDbl(txtDF.Text) >= Short.MinValue AndAlso CDbl(txtDF.Text) <= Short.MaxValue Then
             DF = CShort(txtDF.Text)
             cmdDefault.Enabled = True
         ElseIf txtDF.Text <> "" Then
@@ -372,7 +367,7 @@ Friend Class frmConfigureAndTest
 
     Private Sub txtDK_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtDK.TextChanged
         If Not bComponentsLoaded Then Return
-        If IsNumeric(txtDK.Text) Then
+        If IsNumeric(txtDK.Text) AndAlso CDbl(txtDK.Text) >= Short.MinValue AndAlso CDbl(txtDK.Text) <= Short.MaxValue Then
             DK = CShort(txtDK.Text)
             cmdDefault.Enabled = True
         ElseIf txtDK.Text <> "" Then
@@ -388,7 +383,7 @@ Friend Class frmConfigureAndTest
 
     Private Sub txtDX_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtDX.TextChanged
         If Not bComponentsLoaded Then Return
-        If IsNumeric(txtDX.Text) Then
+        If IsNumeric(txtDX.Text) AndAlso CDbl(txtDX.Text) >= Short.MinValue AndAlso CDbl(txtDX.Text) <= Short.MaxValue Then
             DX = CShort(txtDX.Text)
             cmdDefault.Enabled = True
         ElseIf txtDX.Text <> "" Then
@@ -405,7 +400,7 @@ Friend Class frmConfigureAndTest
 
     Private Sub txtDY_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtDY.TextChanged
         If Not bComponentsLoaded Then Return
-        If IsNumeric(txtDY.Text) Then
+        If IsNumeric(txtDY.Text) AndAlso CDbl(txtDY.Text) >= Short.MinValue AndAlso CDbl(txtDY.Text) <= Short.MaxValue Then
             DY = CShort(txtDY.Text)
             cmdDefault.Enabled = True
         ElseIf txtDY.Text <> "" Then
@@ -421,7 +416,7 @@ Friend Class frmConfigureAndTest
 
     Private Sub txtLMin_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtLMin.TextChanged
         If Not bComponentsLoaded Then Return
-        If IsNumeric(txtLMin.Text) Then
+        If IsNumeric(txtLMin.Text) AndAlso CDbl(txtLMin.Text) >= Short.MinValue AndAlso CDbl(txtLMin.Text) <= Short.MaxValue Then
             LMIN = CShort(txtLMin.Text)
             cmdDefault.Enabled = True
         ElseIf txtLMin.Text <> "" Then

@@ -132,4 +132,22 @@ Public Class GUBI401Tests
 
         Pty.WaitFor("^[^X0^Y0^T40101^LFOND1^z^]")
     End Sub
+
+    <Fact>
+    Public Sub ConfigureAndTest_AnOffsetTooLargeForTheBox_KeepsTheLastValue()
+        Configure(EPrinterType.UBI401, "COM14,9600,n,8,1", "GUBI401.ini")
+        Answers = Function(received)
+                      If received.EndsWith(ENQ) Then Return ChrW(0)
+                      If received.EndsWith("^[^?^]") Then Return String.Join(vbCrLf, "CONTRAST,6", "DETECTION,LSS ADJUST,110", "SERVICE,MEDIA SIZE,WIDTH,832",
+                          "SERVICE,MEDIA SIZE,LENGTH,1800", "SERVICE,MEDIA TYPE,TICKET (w MARK)", "SERVICE,PRINT DEFS,PAPER TYPE,UBI HP 20", "SERVICE,PERFORMANCE,HIGH", "")
+                      If received.EndsWith("^[^?P^]") Then Return "ID=UBI 401@DF=130@DK=130@DX=3@DY=4@C=1@DBG=0@LMIN=0"
+                      Return Nothing
+                  End Function
+
+        ConfigureAndTest(Of GUBI401.frmConfigureAndTest)(
+            Sub(form)
+                form.txtDF.Text = "40000"
+                Assert.Equal("130", form.txtDF.Text)
+            End Sub)
+    End Sub
 End Class
