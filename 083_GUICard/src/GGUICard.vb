@@ -26,7 +26,7 @@ Class GGUICard
 
         MyRetValue = True
         MyRetValue = GGPLApplication_definst.Init
-        MyRetValue = GUIGUIGlobal_definst.GU.Init
+        MyRetValue = MyRetValue And GUIGUIGlobal_definst.GU.Init
         GUIGUIGlobal_definst.GU.ShowSplash(GPLApplication.ApplicationEnum.GUICard)
         ' Each subsystem starts only if every step before it succeeded, so this order is also the
         ' dependency order.
