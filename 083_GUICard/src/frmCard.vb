@@ -489,7 +489,7 @@ Partial Friend Class frmCard
 		Me.Cursor = System.Windows.Forms.Cursors.Default
 		
         If Not bFound Then
-			GUI.GErrorMessage.Display(UpgradeSupport.GCardGCGlobal_definst.GC.Error, True, "")
+			GUI.GErrorMessage.Display(UpgradeSupport.GGCardSystemGCSGlobal_definst.GGCS.Error, True, "")
 		End If
 	End Sub
 	
