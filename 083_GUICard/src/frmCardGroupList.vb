@@ -844,6 +844,9 @@ Friend Class frmCardGroupList
             Case 5
                 s = ""
                 ReportSort = ""
+            Case 6
+                s = " ORDER BY " & "CardSystem_Code"
+                ReportSort = "{CardGroup.CardSystem_Code}"
         End Select
 
         If s <> "" Then
