@@ -76,7 +76,7 @@ Friend Class frmConnect
         lCashDesk = New GData.GCashDesk
         lCompletion = True
 
-        GGlobal.UI.Company.Code.Value = GComboExp.Text
+        GGlobal.UI.Company.Code.Value = GComboExp.BoundText
         zUserCode = New GBasic.GBString
         zUserCode.Value = mskUserCode.Text
         zUserPassword = New GBasic.GBString
