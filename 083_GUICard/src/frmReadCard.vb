@@ -178,14 +178,24 @@ Friend Class frmReadCard
         ' 8-13 first number, 14-15 month, 16-17 year, 18-33 data. A read that does not start with
         ' "==" clears every field.
         If Mid(infocard, 1, 2) = "==" Then
+            Try
             Me.txtCardType.Text = m_cardsCollection.Item(Mid(infocard, 6, 2))
-            ' CInt drops leading zeros, so "007" shows as "7". A non-numeric slice throws here.
+            ' CInt drops leading zeros, so "007" shows as "7". A non-numeric slice throws, and the Catch
+            ' below clears every field.
             Me.GmaskCompany.Text = CStr(CInt(Mid(infocard, 3, 3)))
             Me.GMaskNumBegin.Text = CStr(CInt(Mid(infocard, 8, 6)))
             Me.GnumMonth.Text = Mid(infocard, 14, 2)
             Me.GnumYear.Text = Mid(infocard, 16, 2)
             ' 16 characters, the same as the MaxLength of GMaskData.
             Me.GMaskData.Text = Mid(infocard, 18, 16)
+            Catch
+                Me.txtCardType.Text = ""
+                Me.GmaskCompany.Text = ""
+                Me.GMaskNumBegin.Text = ""
+                Me.GnumMonth.Text = ""
+                Me.GnumYear.Text = ""
+                Me.GMaskData.Text = ""
+            End Try
         Else
             Me.txtCardType.Text = ""
             Me.GmaskCompany.Text = ""
