@@ -124,11 +124,11 @@ Friend Class mdiRentalBook
 		item = List.Bookmark
 		
 		If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.EDeleteConfirm) = MsgBoxResult.Yes Then
-			nbList = nbList - 1
-			If nbList <> 0 Then
+			If nbList <> 1 Then
 				List.Update()
 			End If
 			X.Delete(1, item)
+			nbList = nbList - 1
 			If nbList > 0 Then
 				' The selection moves to the previous row, or stays on the first row.
 				If item > 0 Then
@@ -1130,10 +1130,12 @@ L0:
 		DrariRiaGRentGlobal_definst.GRent.EndTransaction(bool)
 		GGlobal.UI.StartDate.Value = CDate(mskDateDeb.Text)
 		GGlobal.UI.EndDate.Value = CDate(mskDateEnd.Text)
-		' From here on, saving updates this model instead of adding a new one.
-		create = False
-		Me.Text = GGlobal.MMessage.FindMessage(5, 0)
-		Me.Text = Me.Text & " - " & Report.Code.Value
+		If bool Then
+			' From here on, saving updates this model instead of adding a new one.
+			create = False
+			Me.Text = GGlobal.MMessage.FindMessage(5, 0)
+			Me.Text = Me.Text & " - " & Report.Code.Value
+		End If
 		GGlobal.MDIMainWindow.Cursor = System.Windows.Forms.Cursors.Default
 	End Sub
 End Class
