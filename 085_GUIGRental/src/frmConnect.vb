@@ -33,7 +33,7 @@ Partial Friend Class frmConnect
 		
 		mOK = True
 		
-		UI.Company.Code.Value = GComboExp.Text
+		UI.Company.Code.Value = GComboExp.BoundText
 		mUser.Value = mskUserCode.Text
 		mPassword.Value = mskPassword.Text
 		
