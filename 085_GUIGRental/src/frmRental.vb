@@ -248,7 +248,7 @@ Friend Class frmRental
         Dim MDI As Object
 
         For Each MDI In GGlobal.MDIMainWindow.MDIs
-            If MDI.GetType.Equals(Name_Renamed) Then
+            If MDI.GetType.Name = Name_Renamed Then
                 Return True
             End If
         Next
