@@ -269,7 +269,11 @@ Friend Class FrmLetterList
                 Vals = Vals & "3"
             End If
 
-            MakeFilter = MakeFilter & " AND LetterLevel IN(" & Vals & ")"
+            If Vals = String.Empty Then
+                MakeFilter = MakeFilter & " AND 1=0"
+            Else
+                MakeFilter = MakeFilter & " AND LetterLevel IN(" & Vals & ")"
+            End If
         End If
 
         ' Index 0 (both) and -1 (after reset) add no filter. Index 1 selects unprinted and 2
