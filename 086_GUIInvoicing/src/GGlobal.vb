@@ -353,6 +353,7 @@ Private Function InvoiceAuto(CompanyCode As String, invoicingDate As GBDate, con
                 _log.Log("Une erreur s'est produite", True, True)
                 _log.Log(UI.Error_Renamed.message.Message, True, True)
                 InvoiceAuto = False
+                Continue For
             End If
             ' Automatic runs invoice block contracts without discount and commission contracts
             ' without commission. The casts rely on FindFollowup having created the matching
