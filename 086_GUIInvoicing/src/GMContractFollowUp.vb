@@ -15,7 +15,7 @@ Friend Class GMContractFollowUp
         DeleteAllContractFollowUp = True
         If GCommit Then DeleteAllContractFollowUp = MDB.BeginTransaction
         Query = "DELETE FROM ContractFollowUp"
-        DeleteAllContractFollowUp = MDB.ExecuteQuery(Query)
+        If DeleteAllContractFollowUp Then DeleteAllContractFollowUp = MDB.ExecuteQuery(Query)
         ' The doubled parentheses pass the result by value, so EndTransaction cannot change what
         ' this method returns.
         If GCommit Then MDB.EndTransaction((DeleteAllContractFollowUp))
@@ -63,7 +63,7 @@ Friend Class GMContractFollowUp
         DeleteAllContractFollowUpDetail = True
         If GCommit Then DeleteAllContractFollowUpDetail = MDB.BeginTransaction
         Query = "DELETE FROM ContractFollowUpDetail"
-        DeleteAllContractFollowUpDetail = MDB.ExecuteQuery(Query)
+        If DeleteAllContractFollowUpDetail Then DeleteAllContractFollowUpDetail = MDB.ExecuteQuery(Query)
         If GCommit Then MDB.EndTransaction((DeleteAllContractFollowUpDetail))
 
         If Not DeleteAllContractFollowUpDetail Then
