@@ -10,7 +10,7 @@ Friend Class GMControlDetail
         If GCommit Then DeleteAllControlDetail = MDB.BeginTransaction
         ' Removes every row, with no filter.
         Query = "Delete From ControlDetail"
-        DeleteAllControlDetail = MDB.ExecuteQuery(Query)
+        If DeleteAllControlDetail Then DeleteAllControlDetail = MDB.ExecuteQuery(Query)
         If GCommit Then MDB.EndTransaction(DeleteAllControlDetail)
         If Not DeleteAllControlDetail Then
             GB.Error.Class = "GMControlDetail"
