@@ -12,7 +12,7 @@ Friend Class GMCustomerAccountDetail
         Query = "DELETE FROM CustomerAccountDetail"
         ' The delete result becomes the return value. With GCommit False the delete belongs to the
         ' caller's transaction.
-        DeleteAllCustomerAccountDetail = MDB.ExecuteQuery(Query)
+        If DeleteAllCustomerAccountDetail Then DeleteAllCustomerAccountDetail = MDB.ExecuteQuery(Query)
         If GCommit Then MDB.EndTransaction(DeleteAllCustomerAccountDetail)
         If Not DeleteAllCustomerAccountDetail Then
             GB.Error.Class = "GMCustomerAccountDetail"
@@ -64,7 +64,7 @@ Friend Class GMCustomerAccountDetail
         If GCommit Then DeleteAllCustomerAccount = MDB.BeginTransaction
         ' Removes every account row, with no filter.
         Query = "DELETE FROM CustomerAccount"
-        DeleteAllCustomerAccount = MDB.ExecuteQuery(Query)
+        If DeleteAllCustomerAccount Then DeleteAllCustomerAccount = MDB.ExecuteQuery(Query)
         If GCommit Then MDB.EndTransaction(DeleteAllCustomerAccount)
         If Not DeleteAllCustomerAccount Then
             GB.Error.Class = "GMCustomerAccount"
