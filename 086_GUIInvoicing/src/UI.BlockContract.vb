@@ -96,6 +96,7 @@ Friend Class mdiBlockContract
 		F.CType_Renamed = GData.GDeclaration.EContractCUType.iContractBlock
 		F.Custs.Add(Acc)
 		F.ShowDialog()
+		F.Dispose()
 		If F.cal = False Then
 			Me.Close()
 		End If
@@ -106,11 +107,13 @@ Friend Class mdiBlockContract
 	' SANS TOUT RELOADER
 	Private Sub mdiBlockContract_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Activated
 		' ADD TO MDI LIST
-		MDIKey = Trim(Str(GGlobal.mdiMainForm.MDIKey))
-		' The key is the counter value at activation time. The counter then moves on so the next
-		' registration gets a different key. Closed removes only the key stored last.
-		GGlobal.mdiMainForm.MDIs.Add(Me, MDIKey)
-		GGlobal.mdiMainForm.MDIKey = GGlobal.mdiMainForm.MDIKey + 1
+		If MDIKey = "" Then
+			MDIKey = Trim(Str(GGlobal.mdiMainForm.MDIKey))
+			' The key is the counter value at first activation. The counter then moves on so the next
+			' registration gets a different key. Closed removes the key stored here.
+			GGlobal.mdiMainForm.MDIs.Add(Me, MDIKey)
+			GGlobal.mdiMainForm.MDIKey = GGlobal.mdiMainForm.MDIKey + 1
+		End If
 	End Sub
 	'UPGRADE_WARNING: Event mdiBlockContract.Load may fire when form is initialized. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="88B12AE1-6DE0-48A0-86F1-60C0686C026A"'
 	Private Sub mdiBlockContract_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
@@ -138,6 +141,7 @@ Friend Class mdiBlockContract
 			GInvoicing.Trace.WriteArgs("Generate follow up", GBasicCS.TraceLevel.Section, "{0} ({1})", Me.ContractFollowUp.ContractCustomer.Name, Me.ContractFollowUp.ContractCustomer.Code)
 			'UPGRADE_WARNING: Couldn't resolve default property of object Me.ContractFollowUp.Generate(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 			Ok = Me.ContractFollowUp.Generate()
+			If Ok Then
 			' The turnover list must load before InitFac, because InitFac starts from the
 			' AuMoinsUn flag set there.
 			LoadTurnOver()
@@ -184,6 +188,7 @@ Friend Class mdiBlockContract
 			Me.lblDiscountInvV.Text = UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.FormatCurr(Me.ContractFollowUp.DiscountInvoice.Value)
 			'UPGRADE_WARNING: Couldn't resolve default property of object Me.GD. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 			Me.lblCADiscount.Text = UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.FormatCurr(Me.ContractFollowUp.TurnOverForDiscount.Value)
+			End If
 			' InitFac runs after all lists and totals are loaded, so it has the last say on
 			' cmdFac. It is skipped when no follow-up is found.
 			InitFac()
