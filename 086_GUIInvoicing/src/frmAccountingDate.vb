@@ -140,7 +140,9 @@ Friend Class frmAccountingDate
 		
 		' Without a user and a cash-desk model no shift can be opened. found2 then selects the
 		' first error message.
-		If GGlobal.UI.User.Value <> "" And GGlobal.UI.CashDeskModel.Value <> "" Then
+		If Not ConcatThread Then
+			GInvoicing.Trace.Write(ThisMethod, GBasicCS.TraceLevel.TL2_WARNING, "No cash desk for the lock key")
+		ElseIf GGlobal.UI.User.Value <> "" And GGlobal.UI.CashDeskModel.Value <> "" Then
 			' An already open shift for this user, model and desk stops the run before anything is
 			' written, and its file is left in place.
 			ConcatThread = GSaleGSLGlobal_definst.GSL.GetCurrentSCashState(GGlobal.UI.Company.Code, GGlobal.UI.User, GGlobal.UI.CashDeskModel, CashDesk.Code)
@@ -191,7 +193,7 @@ Friend Class frmAccountingDate
                     SOperation.InternalRef = 0
                     SOperation.TransactionCode = 0
                     GInvoicing.Trace.Write(ThisMethod, GBasicCS.TraceLevel.TL3_EXTERN, "BlockDiscount")
-                    found = AdjBlockDiscount(TaxTickets, SOperation)
+                    ConcatThread = AdjBlockDiscount(TaxTickets, SOperation)
 				End If
 			End If
 			
@@ -265,9 +267,14 @@ Friend Class frmAccountingDate
 				ConcatThread = GAccountGAGlobal_definst.GA.Init(GGlobal.UI.Company.Code)
 				If ConcatThread Then ConcatThread = GAccountGAGlobal_definst.GA.LoadSCashStates(SCashState, GGlobal.UI.Company.AutomaticMoreInfoCancel.Value, StcCode, SCCode, StefCode, PTCode)
 			End If
-            ' This message follows any run that posted rows, whatever closing and loading
-            ' returned.
-            MsgBox(GGlobal.MMessage.FindMessage(49, ELabel.EEndMess), MsgBoxStyle.Information, GGlobal.MMessage.FindMessage(49, ELabel.EAdjTitle))
+            ' The end message is shown only when closing and loading succeeded; otherwise the
+            ' shift's file is kept.
+            If ConcatThread Then
+                MsgBox(GGlobal.MMessage.FindMessage(49, ELabel.EEndMess), MsgBoxStyle.Information, GGlobal.MMessage.FindMessage(49, ELabel.EAdjTitle))
+            Else
+                DirtyLock = True
+                MsgBox(GGlobal.MMessage.FindMessage(49, ELabel.EError2Mess1), MsgBoxStyle.OkOnly, GGlobal.MMessage.FindMessage(49, ELabel.EAdjTitle))
+            End If
         Else
             ' found2 is set only when the user or model was missing.
             If found2 Then
@@ -280,8 +287,8 @@ Friend Class frmAccountingDate
         ' Runs on every path that reached here, so the shift is disconnected before its file is
         ' removed.
         GSaleGSLGlobal_definst.GSL.DisconnectSCashState()
-        ' The shift's local file is removed after the run. DirtyLock is only True on the path that
-        ' has already returned.
+        ' The shift's local file is removed after the run. DirtyLock keeps it when the shift could
+        ' not be closed or loaded.
         If GBasicGBGlobal_definst.GB.FileIsAccessible(SDBName, False) And Not DirtyLock Then Kill(SDBName)
 		CashDesk = Nothing
 
