@@ -104,6 +104,7 @@ Friend Class frmBedDayContractList
         InvoiceForm.CType_Renamed = GData.GDeclaration.EContractCUType.ECCBedDay
         Cursor = System.Windows.Forms.Cursors.Default
 		InvoiceForm.ShowDialog()
+		InvoiceForm.Dispose()
 		' If cal is set after the dialog, this list stays open. Otherwise the list closes once
 		' invoicing is done.
 		If InvoiceForm.cal Then
@@ -407,6 +408,7 @@ Friend Class frmBedDayContractList
         End While
         SQLSelect = "SELECT Code, ContractCustomer_code FROM Invoice"
         SQLSelect = SQLSelect & " WHERE Status=" & CStr(GData.GDeclaration.EInvoiceStatus.EIvVState)
+        SQLSelect = SQLSelect & " AND ContractCustomer_CompanyCode " & UI.Company.Code.VBtoSQLEgal
 
         Success = GInvoicingGIGlobal_definst.GI.ExecuteQueryWithResult(SQLSelect, Rs, RowCount)
         If Success Then
@@ -417,6 +419,7 @@ Friend Class frmBedDayContractList
                 ClientFactures.Add(Trim(CStr(Rs.rdoColumns("Code").Value)), Nothing, Nothing, Nothing)
                 Rs.MoveNext()
             Loop
+            Rs.Close()
         End If
     End Sub
 	Private Sub RefreshGrid()
@@ -450,6 +453,7 @@ Friend Class frmBedDayContractList
                 X.Value(i, CFAC) = Facture
                 rs.MoveNext()
             Next i
+            rs.Close()
         End If
     End Sub
 	Private Function MakeClientReq() As String
@@ -532,6 +536,7 @@ Friend Class frmBedDayContractList
         Criteria.Value = Facture
         Request = "SELECT ContractCustomer_code FROM invoice"
         Request = Request & " WHERE Status=" & CStr(GData.GDeclaration.EInvoiceStatus.EIvVState)
+        Request = Request & " AND ContractCustomer_CompanyCode " & UI.Company.Code.VBtoSQLEgal
         Request = Request & " AND " & GBasicGBGlobal_definst.GB.CreateSQLLimitation(True, "Code", Criteria.TranslateLikeCriteria(False), False)
         result = GInvoicingGIGlobal_definst.GI.ExecuteQueryWithResult(Request, rs, RowCount)
         If result Then
@@ -539,6 +544,7 @@ Friend Class frmBedDayContractList
                 Customers.Add(Trim(CStr(rs.rdoColumns("ContractCustomer_code").Value)), Nothing, Nothing, Nothing)
                 rs.MoveNext()
             Loop
+            rs.Close()
         End If
 
     End Sub

@@ -115,6 +115,7 @@ Friend Class frmReservationContractList
             MyForm.CType_Renamed = GData.GDeclaration.EContractCUType.ECUTRContract
 			Cursor = System.Windows.Forms.Cursors.Default
             MyForm.ShowDialog()
+            MyForm.Dispose()
             If MyForm.cal Then
             Else
                 Close()
@@ -436,6 +437,7 @@ Friend Class frmReservationContractList
 
         SQL = "SELECT Code, ContractCustomer_code FROM Invoice"
         SQL = SQL & " WHERE Status=" & GData.GDeclaration.EIState.EISToBeValidated
+        SQL = SQL & " AND ContractCustomer_CompanyCode " & UI.Company.Code.VBtoSQLEgal
         Dim n As Integer
 		OK = GInvoicingGIGlobal_definst.GI.ExecuteQueryWithResult(SQL, RS, n)
         If OK Then
@@ -444,6 +446,7 @@ Friend Class frmReservationContractList
                 ClientFactures.Add(Trim(RS.rdoColumns("Code").Value))
                 RS.MoveNext()
             Loop
+            RS.Close()
         End If
 
     End Sub
@@ -480,6 +483,7 @@ Friend Class frmReservationContractList
 				X.Value(i, CFAC) = MyFacture
                 RS.MoveNext()
             Next i
+            RS.Close()
 		End If
 	End Sub
 
@@ -569,6 +573,7 @@ Friend Class frmReservationContractList
         MyFacture.Value = Facture
         SQL = "SELECT ContractCustomer_code FROM Invoice"
         SQL = SQL & " WHERE Status=" & GData.GDeclaration.EIState.EISToBeValidated
+        SQL = SQL & " AND ContractCustomer_CompanyCode " & UI.Company.Code.VBtoSQLEgal
         SQL = SQL & " AND " & GBasicGBGlobal_definst.GB.CreateSQLLimitation(True, "Code", MyFacture.TranslateLikeCriteria(False), False)
         OK = GInvoicingGIGlobal_definst.GI.ExecuteQueryWithResult(SQL, RS, n)
         If OK Then
@@ -576,6 +581,7 @@ Friend Class frmReservationContractList
                 Customers.Add(Trim(RS.rdoColumns("ContractCustomer_code").Value))
                 RS.MoveNext()
             Loop
+            RS.Close()
         End If
 
     End Sub
@@ -587,7 +593,7 @@ Friend Class frmReservationContractList
 
 		Dim i As Short
 		GetCustomerFacture = ""
-		For i = 1 To ClientFactures.Count
+		For i = 1 To ClientFactures.Count Step 2
 			If Trim(Customer) = Trim(ClientFactures.Item(i)) Then
 				If (GetCustomerFacture <> "") Then
 					GetCustomerFacture = GetCustomerFacture & "-" & Trim(ClientFactures.Item(i + 1))
