@@ -128,6 +128,7 @@ Friend Class frmBlockContractList
             NewInvoice.CType_Renamed = GData.GDeclaration.EContractCUType.iContractBlock
             Me.Cursor = Windows.Forms.Cursors.Default
             NewInvoice.ShowDialog()
+            NewInvoice.Dispose()
 
             ' The list closes unless NewInvoice.cal is True after the dialog.
             If Not NewInvoice.cal Then
@@ -426,6 +427,7 @@ Friend Class frmBlockContractList
 
         St = "SELECT Code, ContractCustomer_code FROM Invoice"
         St = St & " WHERE Status=" & CStr(GData.GDeclaration.ECustomerFactureStatus.EACFRecorded)
+        St = St & " AND ContractCustomer_CompanyCode " & GGlobal.UI.Company.Code.VBtoSQLEgal()
         cr = UpgradeSupport.GInvoicingGIGlobal_definst.GI.ExecuteQueryWithResult(St, rqHis, 0)
 
         If cr Then
@@ -436,6 +438,7 @@ Friend Class frmBlockContractList
                 ClientFactures.Add(Trim(CStr(rqHis.rdoColumns("Code").Value)))
                 rqHis.MoveNext()
             Loop
+            rqHis.Close()
         End If
 
     End Sub
@@ -470,6 +473,7 @@ Friend Class frmBlockContractList
                 X.Value(i, 3) = Fac
                 rs.MoveNext()
             Next
+            rs.Close()
         End If
 
     End Sub
@@ -562,6 +566,7 @@ Friend Class frmBlockContractList
         B.Value = Facture
         St = "SELECT ContractCustomer_code from invoice"
         St = St & " WHERE Status=" & CStr(GData.GDeclaration.ECustomerFactureStatus.EACFRecorded)
+        St = St & " AND ContractCustomer_CompanyCode " & GGlobal.UI.Company.Code.VBtoSQLEgal()
         St = St & " AND " & UpgradeSupport.GBasicGBGlobal_definst.GB.CreateSQLLimitation(True, "Code", B.TranslateLikeCriteria(False), False)
         cr = UpgradeSupport.GInvoicingGIGlobal_definst.GI.ExecuteQueryWithResult(St, rsFac, r)
 
@@ -570,6 +575,7 @@ Friend Class frmBlockContractList
                 Customers.Add(Trim(CStr(rsFac.rdoColumns("ContractCustomer_code").Value)))
                 rsFac.MoveNext()
             Loop
+            rsFac.Close()
         End If
 
     End Sub
@@ -592,7 +598,7 @@ Friend Class frmBlockContractList
                     St = Trim(ClientFactures(i + 1))
                 End If
             End If
-            i = i + 1
+            i = i + 2
         Loop
         GetCustomerFacture = St
 
