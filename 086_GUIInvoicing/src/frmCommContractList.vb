@@ -136,6 +136,7 @@ Friend Class frmCommContractList
         If NewFactu.cal = False Then
             Me.Close()
         End If
+        NewFactu.Dispose()
     End Sub
 
     Private Sub cmdMoreCom_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdMoreCom.Click
@@ -524,6 +525,7 @@ Friend Class frmCommContractList
 
         Req = "SELECT Code, ContractCustomer_code FROM Invoice"
         Req = Req & " WHERE Status=" & CShort(GData.GDeclaration.EInvoiceStatus.EInvoiceActive)
+        Req = Req & " AND ContractCustomer_CompanyCode " & GGlobal.UI.Company.Code.VBtoSQLEgal
         rslt = UpgradeSupport.GInvoicingGIGlobal_definst.GI.ExecuteQueryWithResult(Req, rdoInv, Count)
         If rslt Then
             Do While Not rdoInv.EOF
@@ -533,6 +535,7 @@ Friend Class frmCommContractList
                 ClientFactures.Add(Trim(rdoInv.rdoColumns("Code").Value))
                 rdoInv.MoveNext()
             Loop
+            rdoInv.Close()
         End If
     End Sub
     Private Sub RefreshGrid()
@@ -573,6 +576,7 @@ Friend Class frmCommContractList
                 rs.MoveNext()
 
             Next Row
+            rs.Close()
 
         End If
     End Sub
@@ -668,6 +672,7 @@ Friend Class frmCommContractList
         Req = "SELECT ContractCustomer_code FROM invoice"
         Req = Req & " WHERE Status=" & CShort(GData.GDeclaration.EInvoiceStatus.EInvoiceActive)
 
+        Req = Req & " AND ContractCustomer_CompanyCode " & GGlobal.UI.Company.Code.VBtoSQLEgal
         Req = Req & " AND " & UpgradeSupport.GBasicGBGlobal_definst.GB.CreateSQLLimitation(True, "Code", F.TranslateLikeCriteria(False), False)
         rslt = UpgradeSupport.GInvoicingGIGlobal_definst.GI.ExecuteQueryWithResult(Req, rdoInv, Count)
         If rslt Then
@@ -675,6 +680,7 @@ Friend Class frmCommContractList
                 Customers.Add(Trim(rdoInv.rdoColumns("ContractCustomer_code").Value))
                 rdoInv.MoveNext()
             Loop
+            rdoInv.Close()
         End If
     End Sub
 
@@ -688,7 +694,7 @@ Friend Class frmCommContractList
 
         Facture = ""
         R = 1
-        ' ClientFactures is 1-based, so the loop runs R from 1 to Count.
+        ' ClientFactures is 1-based and holds pairs, so R visits only the customer positions.
         Do While R < ClientFactures.Count + 1
             If Trim(Customer) = Trim(ClientFactures.Item(R)) Then
                 If Facture <> "" Then
@@ -697,7 +703,7 @@ Friend Class frmCommContractList
                     Facture = Trim(ClientFactures.Item(R + 1))
                 End If
             End If
-            R = R + 1
+            R = R + 2
         Loop
         Return Facture
 
