@@ -38,21 +38,14 @@ Friend Class frmConnect
 
         Status = UpgradeSupport.GDataGDGlobal_definst.GD.FindCompany(GGlobal.UI.Company.Code, GGlobal.UI.Company)
 
-        If Not (UserCode.Value = "ADMIN" And Password.Value = "<admin-password>") Then
-            If Status Then
+        If Status Then
 
-                Status = UpgradeSupport.GDataGDGlobal_definst.GD.Connect(GGlobal.UI.Company.Code, UserCode, Password, True, GGlobal.UI.Cashier, MyCashier)
+            Status = UpgradeSupport.GDataGDGlobal_definst.GD.Connect(GGlobal.UI.Company.Code, UserCode, Password, True, GGlobal.UI.Cashier, MyCashier)
 
-            End If
-
-            If Status Then Status = GGlobal.UI.Cashier.Allow("SFacturation")
-            GGlobal.UI.UserAdmin = False
-
-        Else
-
-
-            GGlobal.UI.UserAdmin = True
         End If
+
+        If Status Then Status = GGlobal.UI.Cashier.Allow("SFacturation")
+        GGlobal.UI.UserAdmin = False
 
 
         If Status Then
