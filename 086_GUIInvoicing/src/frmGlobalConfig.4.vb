@@ -357,6 +357,8 @@ Partial Friend Class frmGlobalConfig
             RsTmp.MoveNext()
         Next
 
+        If Ok Then RsTmp.Close()
+
         Request = "SELECT Code"
         Request = Request & " FROM TGroup"
         Request = Request & " WHERE CompanyCode" & UI.Company.Code.VBtoSQLEgal()
@@ -385,6 +387,9 @@ Partial Friend Class frmGlobalConfig
             RsTmp.MoveNext()
 
         Next
+
+        If Ok Then RsTmp.Close()
+
         IC.BindToGrid(ListIC)
         ' When no group of the IC type exists, the grid is hidden rather than shown empty.
         If NbrIC = 0 Then
