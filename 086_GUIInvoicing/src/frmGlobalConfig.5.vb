@@ -132,10 +132,9 @@ Partial Friend Class frmGlobalConfig
         ' path is preselected.
         FolderBrowserDialog1.Reset()
         FolderBrowserDialog1.SelectedPath = UpgradeSupport.GBasicGBGlobal_definst.GB.GCurrentPath
-        ' The dialog result is not checked. After a cancel, SelectedPath keeps the value preset
-        ' above, so the text box can still be set to it.
-        FolderBrowserDialog1.ShowDialog()
-        If Not String.IsNullOrEmpty(FolderBrowserDialog1.SelectedPath) Then
+        ' The text box is set only when the user confirms a folder; after a cancel it keeps its
+        ' current value.
+        If FolderBrowserDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK AndAlso Not String.IsNullOrEmpty(FolderBrowserDialog1.SelectedPath) Then
             ' Assigning a different Text raises txtStoreFolder_TextChanged, which also sets Modify
             ' and calls UpdateContext.
             txtStoreFolder.Text = FolderBrowserDialog1.SelectedPath
