@@ -414,7 +414,7 @@ Partial Class frmInvoiceList
         Me.GMaskFrom.PasswordChar = ""
         Me.GMaskFrom.PromptInclude = True
         Me.GMaskFrom.Size = New System.Drawing.Size(93, 23)
-        Me.GMaskFrom.TabIndex = 12
+        Me.GMaskFrom.TabIndex = 10
         Me.GMaskFrom.UpperLower = True
         '
         'cmdcontrol
