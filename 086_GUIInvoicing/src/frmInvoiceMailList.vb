@@ -278,7 +278,7 @@ Public Class frmInvoiceMailList
             .Destination = GReportViewer.DestinationEnum.crptToWindow
 
             .Formulas(0) = "FRHNow='" & GB.VBtoCR(MMessage.FindMessage(61, ELabel.ECREdit)) & " " & Now & "'"
-            .Formulas(1) = "FHRCompany = '" & UI.Company.Name.Value & "(" & UI.Company.Code.Value & ")'"
+            .Formulas(1) = "FHRCompany = '" & GB.VBtoCR(UI.Company.Name.Value & "(" & UI.Company.Code.Value & ")") & "'"
 
             .Formulas(2) = "FPHInvoiceDateLbl = '" & GB.VBtoCR(MMessage.FindMessage(61, ELabel.EColInDate)) & "'"
             .Formulas(3) = "FPHInvoiceCodeLbl = '" & GB.VBtoCR(MMessage.FindMessage(61, ELabel.EColCode)) & "'"
