@@ -1800,7 +1800,7 @@ L0:
         Req = MakeReqTotal()
 
         rep = GInvoicingGIGlobal_definst.GI.ExecuteQueryWithResultNoNbr(Req, Rs)
-        rep = rep And Not IsDBNull(Rs.rdoColumns("TotalAmount").Value)
+        rep = rep AndAlso Not IsDBNull(Rs.rdoColumns("TotalAmount").Value)
         If (rep) Then
             result = CObj(GDataGDGlobal_definst.GD.MainCurrency).FormatCurrency(Rs.rdoColumns("TotalAmount").Value, True)
         End If

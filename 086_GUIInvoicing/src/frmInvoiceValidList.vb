@@ -1162,7 +1162,7 @@ ErrorHandler:
         Found = UpgradeSupport.GInvoicingGIGlobal_definst.GI.ExecuteQueryWithResultNoNbr(Req, Rs)
         ' SUM over no matching rows returns NULL. In that case both footers are cleared instead of
         ' showing a stale total.
-        Found = Found And Not IsDBNull(Rs.rdoColumns("TotalAmount").Value)
+        Found = Found AndAlso Not IsDBNull(Rs.rdoColumns("TotalAmount").Value)
         If Found Then
             TotalAmountRestSTR = UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.FormatCurrency(Rs.rdoColumns("TotalAmountRest").Value, True)
             TotalAmountSTR = UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.FormatCurrency(Rs.rdoColumns("TotalAmount").Value, True)
@@ -1185,7 +1185,7 @@ ErrorHandler:
         DDR.Formulas(1) = "FPHDateLbl = '" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(31, EReportInvoiceVentil.ERIVDate)) & "'"
         DDR.Formulas(6) = "FPHAmount = '" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(31, EReportInvoiceVentil.ERIVAmount)) & "'"
         DDR.Formulas(7) = "FPHCode = '" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(31, EReportInvoiceVentil.ERIVCode)) & "'"
-        DDR.Formulas(9) = "FHRCompany = '" & GGlobal.UI.Company.Name.Value & "(" & GGlobal.UI.Company.Code.Value & ")'"
+        DDR.Formulas(9) = "FHRCompany = '" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.UI.Company.Name.Value & "(" & GGlobal.UI.Company.Code.Value & ")") & "'"
         DDR.Formulas(10) = "FPHPayTypeCode='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(31, EReportInvoiceVentil.ERIVPaymentType)) & "'"
         DDR.Formulas(11) = "FPHComment='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(31, EReportInvoiceVentil.ERIVComment)) & "'"
         DDR.Formulas(12) = "FPHRemain='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(31, EReportInvoiceVentil.ERIVRemain)) & "'"
