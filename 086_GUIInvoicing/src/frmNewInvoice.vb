@@ -168,8 +168,14 @@ Friend Class frmNewInvoice
 		IDateMode = IIf(Me.optLastDate.Checked, GInvoicing.GDeclaration.EIDateMode.EIDMLastAccountingDate, GInvoicing.GDeclaration.EIDateMode.EIDMFixedDate)
 		
 		If Custs.Count > 1 Then
+			CFollow = New GInvoicing.GCollectionGAbstractContractFollowup
 			For lc = 1 To Custs.Count
 				r = GGlobal.FindFollowup(CType_Renamed, Custs.Item(lc), Follow)
+				If Not r Then
+					System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
+					Call GUI.GErrorMessage.Display(GGlobal.UI.Error_Renamed, True)
+					Exit Sub
+				End If
 				If CType_Renamed = GData.GDeclaration.EContractCUType.iContractBlock Then
 					' For block contracts the discount follows the checkbox. For commission
 					' contracts WithComm is always forced off.
@@ -307,6 +313,13 @@ Friend Class frmNewInvoice
 		If Custs.Count = 1 Then
 			If FStart Then
 				FStart = GGlobal.FindFollowup(CType_Renamed, Custs.Item(1), Follow)
+			End If
+			If Not FStart Then
+				GGlobal.mdiMainForm.Cursor = Cursors.Default
+				Call GUI.GErrorMessage.Display(GGlobal.UI.Error_Renamed, True)
+				cal = True
+				Me.Close()
+				Exit Sub
 			End If
 			If Follow.ContractCustomer.InvoicingWithGroup.Value Then
 				UseGroup = True
@@ -510,6 +523,8 @@ Friend Class frmNewInvoice
 		' customer.
 		r = GDataGDGlobal_definst.GD.FindContractCustomer(GGlobal.UI.Company.Code, Custs.Item(1), xCustomer)
 		If Not r Then
+			Me.Cursor = Cursors.Default
+			Call GUI.GErrorMessage.Display(GBasicGBGlobal_definst.GB.Error, True)
 			Exit Sub
 		End If
 		
