@@ -61,6 +61,7 @@ Friend Class frmNewPayment
         End If
 
         ' If no lookup succeeds, the dialog stays open.
+        Me.Cursor = System.Windows.Forms.Cursors.Default
         If retrieve Then
             PayForm = New mdiPayment
             PayForm.Create = True
@@ -142,7 +143,7 @@ Friend Class frmNewPayment
     Private Sub GComboCC_Change(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles GComboCC.Change
         ' A new non-empty customer code is stored in CodeCC and narrows the invoice list to that
         ' customer.
-        If GComboCC.BoundText <> "" And GComboCC.BoundText <> CodeCC.Value Then
+        If GComboCC.BoundText <> "" Then
             CodeCC.Value = GComboCC.BoundText
             LoadInvoice(False)
         Else
