@@ -249,6 +249,9 @@ Partial Friend Class frmPaymentList
             FormToShow = mdi
             ShowAction = GGlobal.EShowAction.EShowMdi
             Me.Close()
+        Else
+            Cursor = Windows.Forms.Cursors.Default
+            GUI.GErrorMessage.Display(GDataGDGlobal_definst.GD.Error, True)
         End If
     End Sub
 
@@ -388,7 +391,7 @@ L0:
         Ok = GInvoicingGIGlobal_definst.GI.ExecuteQueryWithResultNoNbr(req, rec)
         ' SUM over no matching rows returns NULL. In that case both footers are left empty instead
         ' of showing a formatted zero.
-        Ok = Ok And Not IsDBNull(rec.rdoColumns("TotalAmount").Value)
+        Ok = Ok AndAlso Not IsDBNull(rec.rdoColumns("TotalAmount").Value)
         If Ok Then
             AmountRest = GDataGDGlobal_definst.GD.MainCurrency.FormatCurrency(rec.rdoColumns("TotalAmountRest").Value, True)
             Amount = GDataGDGlobal_definst.GD.MainCurrency.FormatCurrency(rec.rdoColumns("TotalAmount").Value, True)
@@ -933,7 +936,7 @@ L0:
         CR1.Formulas(1) = "FPHDateLbl = '" & GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(53, ECARReportLabel.ECARDate)) & "'"
         CR1.Formulas(6) = "FPHPayAmountLbl = '" & GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(53, ECARReportLabel.ECARPaymentAmount)) & "'"
         CR1.Formulas(7) = "FPHPayCodeLbl = '" & GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(53, ECARReportLabel.ECARPaymentCode)) & "'"
-        CR1.Formulas(9) = "FHRCompany = '" & UI.Company.Name.Value & "(" & UI.Company.Code.Value & ")'"
+        CR1.Formulas(9) = "FHRCompany = '" & GBasicGBGlobal_definst.GB.VBtoCR(UI.Company.Name.Value & "(" & UI.Company.Code.Value & ")") & "'"
         CR1.Formulas(10) = "FPHPayTypeCode='" & GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(53, ECARReportLabel.ECARPaymentTypeCode)) & "'"
         CR1.Formulas(11) = "FPHComment='" & GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(53, ECARReportLabel.ECARComment)) & "'"
         CR1.Formulas(12) = "FPHRemain='" & GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(53, ECARReportLabel.ECARPaymentRest)) & "'"
@@ -972,7 +975,7 @@ L0:
         CR1.Formulas(6) = "FPHPayAmountLbl = '" & GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(53, ECARReportLabel.ECARPaymentAmount)) & "'"
         CR1.Formulas(7) = "FPHPayCodeLbl = '" & GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(53, ECARReportLabel.ECARPaymentCode)) & "'"
         CR1.Formulas(8) = "FPHPayRestLbl = '" & GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(53, ECARReportLabel.ECARPaymentRest)) & "'"
-        CR1.Formulas(9) = "FHRCompany = '" & UI.Company.Name.Value & "(" & UI.Company.Code.Value & ")'"
+        CR1.Formulas(9) = "FHRCompany = '" & GBasicGBGlobal_definst.GB.VBtoCR(UI.Company.Name.Value & "(" & UI.Company.Code.Value & ")") & "'"
         CR1.Formulas(10) = "FPHInsertDate='" & GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(53, ECARReportLabel.ECARInsertDate)) & "'"
         CR1.Formulas(11) = "FPHPayTypeCode='" & GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(53, ECARReportLabel.ECARPaymentTypeCode)) & "'"
         CR1.Formulas(12) = "FPHExternalRef='" & GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(53, ECARReportLabel.ECARExternalRef)) & "'"
