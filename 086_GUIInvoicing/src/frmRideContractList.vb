@@ -126,6 +126,7 @@ Friend Class frmRideContractList
 		
 		' Nothing selected means no invoice dialog is opened.
 		If MyList.SelBookmarks.Count = 0 Then
+			NewB2BInvoice.Dispose()
 			Return
 		End If
 		
@@ -147,6 +148,7 @@ Friend Class frmRideContractList
 		If Not NewB2BInvoice.cal Then
 			Me.Close()
 		End If
+		NewB2BInvoice.Dispose()
 	End Sub
 	
 	Private Sub CmdList_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdList.Click
@@ -565,6 +567,7 @@ Friend Class frmRideContractList
 		
 		ReqSQL = "SELECT Code, ContractCustomer_code FROM Invoice"
 		ReqSQL = ReqSQL & " WHERE Status=" & CStr(GInvoicing.GDeclaration.EInvoiceStatus.EISControl)
+		ReqSQL = ReqSQL & " AND ContractCustomer_CompanyCode " & GGlobal.UI.Company.Code.VBtoSQLEgal
 		NoError = UpgradeSupport.GInvoicingGIGlobal_definst.GI.ExecuteQueryWithResult(ReqSQL, rdoTmpQy, NbRows)
 		If NoError Then
 			While Not rdoTmpQy.EOF
@@ -574,6 +577,7 @@ Friend Class frmRideContractList
 				ClientFactures.Add(Trim(rdoTmpQy.rdoColumns("Code").Value))
 				rdoTmpQy.MoveNext()
 			End While
+			rdoTmpQy.Close()
 		End If
 		
 	End Sub
@@ -615,6 +619,7 @@ Friend Class frmRideContractList
 				X.Value(i, CFAC) = Facture
 				rdoTmpQy2.MoveNext()
 			Next i
+			rdoTmpQy2.Close()
 		End If
 		
 	End Sub
@@ -709,6 +714,7 @@ Friend Class frmRideContractList
 		OneString.Value = Facture
 		ReqSQL = "SELECT ContractCustomer_code FROM invoice"
 		ReqSQL = ReqSQL & " WHERE Status=" & CStr(GInvoicing.GDeclaration.EInvoiceStatus.EISControl)
+		ReqSQL = ReqSQL & " AND ContractCustomer_CompanyCode " & GGlobal.UI.Company.Code.VBtoSQLEgal
 		ReqSQL = ReqSQL & " AND " & UpgradeSupport.GBasicGBGlobal_definst.GB.CreateSQLLimitation(True, "Code", OneString.TranslateLikeCriteria(False), False)
 		NoError = UpgradeSupport.GInvoicingGIGlobal_definst.GI.ExecuteQueryWithResult(ReqSQL, rdoTmpQy, NbRows)
 		If NoError Then
@@ -716,6 +722,7 @@ Friend Class frmRideContractList
 				Customers.Add(Trim(rdoTmpQy.rdoColumns("ContractCustomer_code").Value))
 				rdoTmpQy.MoveNext()
 			End While
+			rdoTmpQy.Close()
 		End If
 		
 	End Sub
@@ -736,7 +743,7 @@ Friend Class frmRideContractList
 					GetCustomerFacture = Trim(ClientFactures.Item(c + 1))
 				End If
 			End If
-			c = c + 1
+			c = c + 2
 		End While
 		
 	End Function
