@@ -134,6 +134,7 @@ Friend Class frmStdContractList
             If Not f.cal Then
                 Me.Close()
             End If
+            f.Dispose()
         End If
     End Sub
 
@@ -564,6 +565,7 @@ Friend Class frmStdContractList
         LocalSQL = "SELECT Code, ContractCustomer_code"
         LocalSQL = LocalSQL & " FROM Invoice"
         LocalSQL = LocalSQL & " WHERE Status=" & CStr(GData.GDeclaration.EFactureStatus.EFacFactured)
+        LocalSQL = LocalSQL & " AND ContractCustomer_CompanyCode " & GGlobal.UI.Company.Code.VBtoSQLEgal()
 
         Result = UpgradeSupport.GInvoicingGIGlobal_definst.GI.ExecuteQueryWithResult(LocalSQL, rdoSel, Count)
 
@@ -636,6 +638,7 @@ Friend Class frmStdContractList
         LocalSQL = "SELECT ContractCustomer_code"
         LocalSQL = LocalSQL & " FROM Invoice"
         LocalSQL = LocalSQL & " WHERE Status=" & CStr(GData.GDeclaration.EFactureStatus.EFacFactured)
+        LocalSQL = LocalSQL & " AND ContractCustomer_CompanyCode " & GGlobal.UI.Company.Code.VBtoSQLEgal()
         LocalSQL = LocalSQL & " AND " & UpgradeSupport.GBasicGBGlobal_definst.GB.CreateSQLLimitation(True, "Code", Str.TranslateLikeCriteria(False), False)
         Result = UpgradeSupport.GInvoicingGIGlobal_definst.GI.ExecuteQueryWithResult(LocalSQL, rdoSel, Count)
         If Result Then
@@ -644,6 +647,8 @@ Friend Class frmStdContractList
                 Customers.Add(Trim(CStr(rdoSel.rdoColumns("ContractCustomer_code").Value)))
                 rdoSel.MoveNext()
             Loop
+
+            rdoSel.Close()
 
         End If
 
