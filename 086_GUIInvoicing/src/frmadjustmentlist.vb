@@ -426,8 +426,9 @@ L0:
         Ok = True
 
         Req = "SELECT count(*) as Nbr "
-        Req = Req & " FROM Adjustment "
-        Req = Req & " WHERE CompanyCode " & UI.Company.Code.VBtoSQLEgal
+        Req = Req & " FROM AdjustmentOperation, B2BLabel "
+        Req = Req & " WHERE AdjustmentOperation.CompanyCode " & UI.Company.Code.VBtoSQLEgal
+        Req = Req & " AND ContractCustomerCode = Code"
         Req = Req & MakeQueryLimit
 
         Ok = UpgradeSupport.GInvoicingGIGlobal_definst.GI.ExecuteQueryWithResult(Req, RS, Nbr)
