@@ -115,9 +115,11 @@ Friend Class mdiBedDayContract
         InvoiceEditor.ShowDialog()
         ' If the invoice editor's Cal is False, this window closes too.
         If Not InvoiceEditor.Cal Then Me.Close()
+        InvoiceEditor.Dispose()
     End Sub
 
     Private Sub mdiBedDayContract_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Activated
+        If MDIKey <> "" Then Exit Sub
         ' The key is taken from the main form's counter, which is then increased so the next
         ' window gets a different key.
         MDIKey = Trim(Str(GGlobal.mdiMainForm.MDIKey))
@@ -148,6 +150,7 @@ Friend Class mdiBedDayContract
             ' Generate fills the totals and detail collections that the Load methods and labels
             ' below read, so it must run first.
             Res = ContractFollowUp.Generate()
+            If Res Then
 
             LoadTurnOverD()
             LoadTurnOver()
@@ -184,6 +187,7 @@ Friend Class mdiBedDayContract
             lblSPMain.Text = UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.FormatCurr(ContractFollowUp.SalePayment.Value)
             lblTerm.Text = UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.FormatCurr(ContractFollowUp.TermPayment.Value)
 
+            End If
             ' Must come after LoadTurnOverD, which would otherwise turn the button back on.
             InitFac()
         End If
