@@ -80,6 +80,7 @@ Partial Friend Class mdiCommContract
 		If theNewInvoice.cal = False Then
 			Me.Close()
 		End If
+		theNewInvoice.Dispose()
 	End Sub
 
 	Private Sub mdiCommContract_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Activated
@@ -88,9 +89,11 @@ Partial Friend Class mdiCommContract
 		'Sont ouvertes et donc de les fermer proprement dans le cas d'une
 		'fermeture du poste. A la fermeture de la fiche, on la retire de
 		'la collection
-		MDIKey = Trim(Str(mdiMainForm.MDIKey))
-		mdiMainForm.MDIs.Add(Me, MDIKey, Nothing, Nothing)
-		mdiMainForm.MDIKey = mdiMainForm.MDIKey + 1
+		If MDIKey = "" Then
+			MDIKey = Trim(Str(mdiMainForm.MDIKey))
+			mdiMainForm.MDIs.Add(Me, MDIKey, Nothing, Nothing)
+			mdiMainForm.MDIKey = mdiMainForm.MDIKey + 1
+		End If
 	End Sub
 
 	Private Sub mdiCommContract_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
@@ -112,6 +115,7 @@ Partial Friend Class mdiCommContract
 		Verif = UI.GICC.FindContractFollowup(UI.Company.Code, CCCode, ContractFollowUp)
 		If Verif = True Then
 			Verif = ContractFollowUp.Generate()
+			If Verif = True Then
 			Call LoadTurnOver()
 			Call LoadSalePayment()
 			Call LoadTermPayment()
@@ -151,6 +155,7 @@ Partial Friend Class mdiCommContract
 				lblTotalComEuro.Text = ""
 				lblAlreadyEuro.Text = ""
 				lblMAlreadyEuro.Text = ""
+			End If
 			End If
 			Call InitFac()
 		End If
