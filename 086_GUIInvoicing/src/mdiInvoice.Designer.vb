@@ -951,12 +951,13 @@ Partial Class mdiInvoice
 		'
 		'lblTTC
 		'
+		Me.lblTTC.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
 		Me.lblTTC.AutoSize = True
 		Me.lblTTC.BackColor = System.Drawing.SystemColors.Control
 		Me.lblTTC.Cursor = System.Windows.Forms.Cursors.Default
 		Me.lblTTC.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
 		Me.lblTTC.ForeColor = System.Drawing.SystemColors.ControlText
-		Me.lblTTC.Location = New System.Drawing.Point(519, 280)
+		Me.lblTTC.Location = New System.Drawing.Point(502, 251)
 		Me.lblTTC.Name = "lblTTC"
 		Me.lblTTC.RightToLeft = System.Windows.Forms.RightToLeft.No
 		Me.lblTTC.Size = New System.Drawing.Size(56, 16)
@@ -1125,11 +1126,12 @@ Partial Class mdiInvoice
 		'
 		'lblSalePay
 		'
+		Me.lblSalePay.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
 		Me.lblSalePay.BackColor = System.Drawing.SystemColors.Control
 		Me.lblSalePay.Cursor = System.Windows.Forms.Cursors.Default
 		Me.lblSalePay.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
 		Me.lblSalePay.ForeColor = System.Drawing.SystemColors.ControlText
-		Me.lblSalePay.Location = New System.Drawing.Point(340, 280)
+		Me.lblSalePay.Location = New System.Drawing.Point(326, 248)
 		Me.lblSalePay.Name = "lblSalePay"
 		Me.lblSalePay.RightToLeft = System.Windows.Forms.RightToLeft.No
 		Me.lblSalePay.Size = New System.Drawing.Size(141, 24)
