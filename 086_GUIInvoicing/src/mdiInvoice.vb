@@ -276,9 +276,11 @@ Friend Class mdiInvoice
 	Private Sub mdiInvoice_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Activated
 		
 		' MDIKey holds the key under which the form is added to MDIs. Closing removes that key.
-		MDIKey = VB.Trim(Str(mdiMainForm.MDIKey))
-		mdiMainForm.MDIs.Add((Me), MDIKey, Nothing, Nothing)
-		mdiMainForm.MDIKey = mdiMainForm.MDIKey + 1
+		If MDIKey = "" Then
+			MDIKey = VB.Trim(Str(mdiMainForm.MDIKey))
+			mdiMainForm.MDIs.Add((Me), MDIKey, Nothing, Nothing)
+			mdiMainForm.MDIKey = mdiMainForm.MDIKey + 1
+		End If
 		MyListSP.Refresh()
 		MyListID.Refresh()
 		
@@ -996,8 +998,8 @@ Friend Class mdiInvoice
 	''' </summary>
 	Private Sub UpdateContext()
 		
-		cmdOK.Enabled = Not NeedRecalculate
-		cmdValid.Enabled = Not NeedRecalculate
+		cmdOK.Enabled = Not NeedRecalculate And GGlobal.UI.Cashier.Allow("SFInvoiceUpd")
+		cmdValid.Enabled = Not NeedRecalculate And GGlobal.UI.Cashier.Allow("SFInvoiceUpd")
 		cmdPrint.Enabled = Not NeedRecalculate
 		cmdCancel.Enabled = Not Recalculated
 		
