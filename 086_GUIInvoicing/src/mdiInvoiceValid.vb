@@ -227,9 +227,11 @@ Partial Friend Class mdiInvoiceValid
         ' VB Str puts a leading space before positive numbers, so Trim is needed: a counter of 5
         ' gives " 5" and the key "5". The counter is then advanced so the next window gets a
         ' different key.
-        MDIKey = Trim(VB.Str(GGlobal.mdiMainForm.MDIKey))
-        GGlobal.mdiMainForm.MDIs.Add(Me, MDIKey)
-        GGlobal.mdiMainForm.MDIKey += 1
+        If MDIKey Is Nothing Then
+            MDIKey = Trim(VB.Str(GGlobal.mdiMainForm.MDIKey))
+            GGlobal.mdiMainForm.MDIs.Add(Me, MDIKey)
+            GGlobal.mdiMainForm.MDIKey += 1
+        End If
         ' Mise à jour de la fiche
         MyListSP.Refresh()
         MyListID.Refresh()
