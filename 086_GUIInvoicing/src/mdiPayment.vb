@@ -113,6 +113,7 @@ Friend Class mdiPayment
         sSQL = sSQL & " AND Amount=" & lAmount.VBtoSQL
         sSQL = sSQL & " AND PType=" & CInt(PayType)
         Ok = GInvoicingGIGlobal_definst.GI.ExecuteQueryWithResult(sSQL, rs, Nb)
+        If Not rs Is Nothing Then rs.Close()
         ' A failed query also gives False, so the save goes on without the warning.
         Ok = Ok And Nb > 0
 
@@ -264,6 +265,11 @@ Friend Class mdiPayment
             If Ok Then
                 cc = New GData.GContractCustomer
                 If Ok Then Ok = GDataGDGlobal_definst.GD.FindContractCustomer(GGlobal.UI.Company.Code, Payment.ContractCustomer_Code, cc)
+            Else
+                GGlobal.mdiMainForm.Cursor = System.Windows.Forms.Cursors.Default
+                GUI.GErrorMessage.Display(GInvoicingGIGlobal_definst.GI.Error_Renamed, True)
+                Close()
+                Return
             End If
         End If
 
