@@ -86,14 +86,17 @@ Friend Class mdiReservationContract
         If FNewInvoice.cal = False Then
             Me.Close()
         End If
+        FNewInvoice.Dispose()
     End Sub
 
     Private Sub mdiReservationContract_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Activated
         ' The current counter becomes this window's key in MDIs, and it is then advanced so the
         ' next window gets a different key.
-        MDIKey = Trim(Str(GGlobal.mdiMainForm.MDIKey))
-        GGlobal.mdiMainForm.MDIs.Add((Me), MDIKey)
-        GGlobal.mdiMainForm.MDIKey = GGlobal.mdiMainForm.MDIKey + 1
+        If MDIKey = "" Then
+            MDIKey = Trim(Str(GGlobal.mdiMainForm.MDIKey))
+            GGlobal.mdiMainForm.MDIs.Add((Me), MDIKey)
+            GGlobal.mdiMainForm.MDIKey = GGlobal.mdiMainForm.MDIKey + 1
+        End If
     End Sub
 
     Private Sub mdiReservationContract_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
@@ -115,6 +118,7 @@ Friend Class mdiReservationContract
         If Found Then
             Me.CCODE.Value = Me.ContractFollowUp.Contract.Code.Value
             Found = Me.ContractFollowUp.Generate()
+            If Found Then
             ' ON CHARGE LE CA TOTAUX
             Me.LoadTurnOverD()
             ' ON CHARGE LE CA TOTAUX
@@ -138,6 +142,7 @@ Friend Class mdiReservationContract
             Me.lblSPMain.Text = UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.FormatCurr(Me.ContractFollowUp.SalePayment.Value)
             Me.lblTerm.Text = UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.FormatCurr(Me.ContractFollowUp.TermPayment.Value)
 
+            End If
             ' InitFac can only disable cmdFac, so it has to run after LoadTurnOverD has set the
             ' button; this way a missing permission always wins over rows left to invoice.
             Me.InitFac()
