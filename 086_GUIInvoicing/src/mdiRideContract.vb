@@ -96,6 +96,7 @@ Friend Class mdiRideContract
 		If Not NewInvoice.cal Then
 			Me.Close()
 		End If
+		NewInvoice.Dispose()
 		
 	End Sub
 	
@@ -124,9 +125,9 @@ Friend Class mdiRideContract
 			OK = ContractFollowUp.Generate()
 		End If
 		' Captions are loaded whether or not the follow-up was found and generated.
+		If OK Then CCODE.Value = ContractFollowUp.Contract.Code.Value
 		LoadMessage()
 		If OK Then
-			CCODE.Value = ContractFollowUp.Contract.Code.Value
 			LoadTurnOver()
 			LoadSalePayment()
 			LoadTermPayment()
