@@ -102,6 +102,7 @@ Friend Class mdiStdContract
         If Not X.cal Then
             Me.Close()
         End If
+        X.Dispose()
 
     End Sub
 
@@ -111,6 +112,7 @@ Friend Class mdiStdContract
     Private Sub mdiStdContract_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Activated
         ' The key comes from the main form counter, which is then incremented so the next window
         ' gets a different key. Closed uses the same key to remove this window.
+        If MDIKey <> "" Then Exit Sub
         MDIKey = Trim(Str(mdiMainForm.MDIKey))
         mdiMainForm.MDIs.Add(Me, MDIKey, Nothing, Nothing)
         mdiMainForm.MDIKey = mdiMainForm.MDIKey + 1
@@ -163,6 +165,7 @@ Friend Class mdiStdContract
             GInvoicing.Trace.WriteArgs(TraceTitle, GBasicCS.TraceLevel.Info, "{0} ({1})", New Object() {ContractFollowUp.ContractCustomer.Name, ContractFollowUp.ContractCustomer.Code})
 
             R = ContractFollowUp.Generate()
+            If R Then
             LoadTurnOver()
             LoadSalePayment()
             LoadTermPayment()
@@ -193,6 +196,7 @@ Friend Class mdiStdContract
                 lblTOEUR.Text = ""
                 lblSPEUR.Text = ""
                 lblTermEuro.Text = ""
+            End If
             End If
             ' This must run after LoadTurnOver because it reads AuMoinsUn, which LoadTurnOver
             ' sets.

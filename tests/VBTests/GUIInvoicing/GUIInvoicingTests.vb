@@ -376,4 +376,26 @@ Public Class GUIInvoicingTests
         Assert.True(Invoices("TU1").Count = 1, String.Join(" / ", said))
         Assert.Equal({"0|1|800"}, Invoices("TU1"))
     End Sub
+
+    ''' <summary>
+    ''' Standard contracts: a follow-up window activated again (the user went to another window and
+    ''' back) is registered once, so closing it shows the list again.
+    ''' </summary>
+    <Fact>
+    Public Sub StandardContract_FollowUpActivatedAgainThenClosedShowsTheList()
+        AddStandardCustomer("TU1")
+        Dim list As frmStdContractList = OpenList(Of frmStdContractList)(GGlobal.mdiMainForm.mnuStdContrat)
+        Main.Invoke(Sub() list.GComboCClient.BoundText = "TU1")
+        Main.Invoke(Sub() list.cmdList.PerformClick())
+        SelectRow(list.List, 0, "TU1")
+        Click(list.cmdOpen)
+        Dim mdi As mdiStdContract = StockData.WaitForForm(Of mdiStdContract)(Main)
+        Dim activated As Reflection.MethodInfo = GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+        Main.Invoke(Sub()
+                        activated.Invoke(mdi, {EventArgs.Empty})
+                        activated.Invoke(mdi, {EventArgs.Empty})
+                    End Sub)
+        Click(mdi.cmdClose)
+        StockData.WaitForForm(Of frmStdContractList)(Main)
+    End Sub
 End Class
