@@ -229,6 +229,7 @@ Module Gesept
 
             respay.MoveNext()
         Loop
+        respay.Close()
 
 
     End Sub
@@ -265,7 +266,7 @@ Module Gesept
                         Dim mont As Double = VB6.Format(respay.rdoColumns("Mont").Value, "#0.00")
 
                         If Not checkreg("ECEU", "978", reg) Then
-                            MsgBox("code reglement : " & respay.rdoColumns("PaymentTypeCode").Value & " ( devise : " & respay.rdoColumns("CurrencyCode").Value & ") inconnu")
+                            MsgBox("code reglement : ECEU ( devise : 978) inconnu")
                             End
                         Else
 
@@ -296,6 +297,7 @@ Module Gesept
 
             respay.MoveNext()
         Loop
+        respay.Close()
 
     End Sub
 
