@@ -22,9 +22,10 @@ Public Class frmReservation
     ''' Blocks until the form closes. Returns OK only when Produce was clicked.
     ''' </summary>
     Public Shared Function ShowReservation() As ReservationAction
-        Dim frm As New frmReservation()
-        frm.ShowDialog()
-        Return frm.action
+        Using frm As New frmReservation()
+            frm.ShowDialog()
+            Return frm.action
+        End Using
     End Function
 
     Private Sub frmReservation_Load(sender As Object, e As EventArgs) Handles MyBase.Load
