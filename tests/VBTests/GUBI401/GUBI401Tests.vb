@@ -107,16 +107,19 @@ Public Class GUBI401Tests
         Assert.Empty(Frames("^[", "^]"))
     End Sub
 
+    ''' <summary>The printer's answers to the configure-and-test window: ready, its settings and its parameters.</summary>
+    Private Shared Function ParametersAnswers(ByVal received As String) As String
+        If received.EndsWith(ENQ) Then Return ChrW(0)
+        If received.EndsWith("^[^?^]") Then Return String.Join(vbCrLf, "CONTRAST,6", "DETECTION,LSS ADJUST,110", "SERVICE,MEDIA SIZE,WIDTH,832",
+            "SERVICE,MEDIA SIZE,LENGTH,1800", "SERVICE,MEDIA TYPE,TICKET (w MARK)", "SERVICE,PRINT DEFS,PAPER TYPE,UBI HP 20", "SERVICE,PERFORMANCE,HIGH", "")
+        If received.EndsWith("^[^?P^]") Then Return "ID=UBI 401@DF=130@DK=130@DX=3@DY=4@C=1@DBG=0@LMIN=0"
+        Return Nothing
+    End Function
+
     <Fact>
     Public Sub ConfigureAndTest_ShowsThePrintersParameters_AndPrintsTheBackgroundChosen()
         Configure(EPrinterType.UBI401, "COM14,9600,n,8,1", "GUBI401.ini")
-        Answers = Function(received)
-                      If received.EndsWith(ENQ) Then Return ChrW(0)
-                      If received.EndsWith("^[^?^]") Then Return String.Join(vbCrLf, "CONTRAST,6", "DETECTION,LSS ADJUST,110", "SERVICE,MEDIA SIZE,WIDTH,832",
-                          "SERVICE,MEDIA SIZE,LENGTH,1800", "SERVICE,MEDIA TYPE,TICKET (w MARK)", "SERVICE,PRINT DEFS,PAPER TYPE,UBI HP 20", "SERVICE,PERFORMANCE,HIGH", "")
-                      If received.EndsWith("^[^?P^]") Then Return "ID=UBI 401@DF=130@DK=130@DX=3@DY=4@C=1@DBG=0@LMIN=0"
-                      Return Nothing
-                  End Function
+        Answers = AddressOf ParametersAnswers
 
         ConfigureAndTest(Of GUBI401.frmConfigureAndTest)(
             Sub(form)
@@ -136,13 +139,7 @@ Public Class GUBI401Tests
     <Fact>
     Public Sub ConfigureAndTest_AnOffsetTooLargeForTheBox_KeepsTheLastValue()
         Configure(EPrinterType.UBI401, "COM14,9600,n,8,1", "GUBI401.ini")
-        Answers = Function(received)
-                      If received.EndsWith(ENQ) Then Return ChrW(0)
-                      If received.EndsWith("^[^?^]") Then Return String.Join(vbCrLf, "CONTRAST,6", "DETECTION,LSS ADJUST,110", "SERVICE,MEDIA SIZE,WIDTH,832",
-                          "SERVICE,MEDIA SIZE,LENGTH,1800", "SERVICE,MEDIA TYPE,TICKET (w MARK)", "SERVICE,PRINT DEFS,PAPER TYPE,UBI HP 20", "SERVICE,PERFORMANCE,HIGH", "")
-                      If received.EndsWith("^[^?P^]") Then Return "ID=UBI 401@DF=130@DK=130@DX=3@DY=4@C=1@DBG=0@LMIN=0"
-                      Return Nothing
-                  End Function
+        Answers = AddressOf ParametersAnswers
 
         ConfigureAndTest(Of GUBI401.frmConfigureAndTest)(
             Sub(form)

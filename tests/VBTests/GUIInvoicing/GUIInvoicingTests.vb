@@ -156,6 +156,16 @@ Public Class GUIInvoicingTests
                     End Sub)
     End Sub
 
+    ''' <summary>Lists the standard contract customer given and opens its follow-up.</summary>
+    Private Shared Function OpenStandardFollowUp(ByVal Customer As String) As mdiStdContract
+        Dim list As frmStdContractList = OpenList(Of frmStdContractList)(GGlobal.mdiMainForm.mnuStdContrat)
+        Main.Invoke(Sub() list.GComboCClient.BoundText = Customer)
+        Main.Invoke(Sub() list.cmdList.PerformClick())
+        SelectRow(list.List, 0, Customer)
+        Click(list.cmdOpen)
+        Return StockData.WaitForForm(Of mdiStdContract)(Main)
+    End Function
+
     ''' <summary>Lists the invoice given (dates emptied) and selects it.</summary>
     Private Shared Sub ListInvoice(ByVal Code As String, ByVal DateFrom As Control, ByVal DateTo As Control, ByVal Invoice As Control, ByVal List As Button, ByVal Grid As C1.Win.C1TrueDBGrid.C1TrueDBGrid)
         Main.Invoke(Sub()
@@ -357,12 +367,7 @@ Public Class GUIInvoicingTests
     <Fact>
     Public Sub StandardContract_FollowUpThenInvoice()
         AddStandardCustomer("TU1")
-        Dim list As frmStdContractList = OpenList(Of frmStdContractList)(GGlobal.mdiMainForm.mnuStdContrat)
-        Main.Invoke(Sub() list.GComboCClient.BoundText = "TU1")
-        Main.Invoke(Sub() list.cmdList.PerformClick())
-        SelectRow(list.List, 0, "TU1")
-        Click(list.cmdOpen)
-        Dim mdi As mdiStdContract = StockData.WaitForForm(Of mdiStdContract)(Main)
+        Dim mdi As mdiStdContract = OpenStandardFollowUp("TU1")
         Main.WaitFor(Function() mdi.lblTOMain.Text <> "")
         Assert.Equal({GD.MainCurrency.FormatCurr(800), GD.MainCurrency.FormatCurr(800)}, Main.Invoke(Function() New String() {mdi.lblTOMain.Text, mdi.lblFac.Text}))
 
@@ -384,12 +389,7 @@ Public Class GUIInvoicingTests
     <Fact>
     Public Sub StandardContract_FollowUpActivatedAgainThenClosedShowsTheList()
         AddStandardCustomer("TU1")
-        Dim list As frmStdContractList = OpenList(Of frmStdContractList)(GGlobal.mdiMainForm.mnuStdContrat)
-        Main.Invoke(Sub() list.GComboCClient.BoundText = "TU1")
-        Main.Invoke(Sub() list.cmdList.PerformClick())
-        SelectRow(list.List, 0, "TU1")
-        Click(list.cmdOpen)
-        Dim mdi As mdiStdContract = StockData.WaitForForm(Of mdiStdContract)(Main)
+        Dim mdi As mdiStdContract = OpenStandardFollowUp("TU1")
         Dim activated As Reflection.MethodInfo = GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
         Main.Invoke(Sub()
                         activated.Invoke(mdi, {EventArgs.Empty})
