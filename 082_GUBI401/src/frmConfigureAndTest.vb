@@ -347,10 +347,15 @@ Friend Class frmConfigureAndTest
         cmdDefault.Enabled = True
     End Sub
 
+    ''' <summary>True for numeric text within Short range, which CShort takes without overflow.</summary>
+    Private Shared Function FitsShort(ByVal Text As String) As Boolean
+        Return IsNumeric(Text) AndAlso CDbl(Text) >= Short.MinValue AndAlso CDbl(Text) <= Short.MaxValue
+    End Function
+
     Private Sub txtDF_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtDF.TextChanged
         ' IsNumeric accepts text such as "1.5" or "40000". CShort rounds "1.5" to 2, and values
         ' outside Short range are treated as invalid text, as this box has no length limit.
-        If IsNumeric(txtDF.Text) AndAlso CDbl(txtDF.Text) >= Short.MinValue AndAlso CDbl(txtDF.Text) <= Short.MaxValue Then
+        If FitsShort(txtDF.Text) Then
             DF = CShort(txtDF.Text)
             cmdDefault.Enabled = True
         ElseIf txtDF.Text <> "" Then
@@ -367,7 +372,7 @@ Friend Class frmConfigureAndTest
 
     Private Sub txtDK_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtDK.TextChanged
         If Not bComponentsLoaded Then Return
-        If IsNumeric(txtDK.Text) AndAlso CDbl(txtDK.Text) >= Short.MinValue AndAlso CDbl(txtDK.Text) <= Short.MaxValue Then
+        If FitsShort(txtDK.Text) Then
             DK = CShort(txtDK.Text)
             cmdDefault.Enabled = True
         ElseIf txtDK.Text <> "" Then
@@ -383,7 +388,7 @@ Friend Class frmConfigureAndTest
 
     Private Sub txtDX_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtDX.TextChanged
         If Not bComponentsLoaded Then Return
-        If IsNumeric(txtDX.Text) AndAlso CDbl(txtDX.Text) >= Short.MinValue AndAlso CDbl(txtDX.Text) <= Short.MaxValue Then
+        If FitsShort(txtDX.Text) Then
             DX = CShort(txtDX.Text)
             cmdDefault.Enabled = True
         ElseIf txtDX.Text <> "" Then
@@ -400,7 +405,7 @@ Friend Class frmConfigureAndTest
 
     Private Sub txtDY_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtDY.TextChanged
         If Not bComponentsLoaded Then Return
-        If IsNumeric(txtDY.Text) AndAlso CDbl(txtDY.Text) >= Short.MinValue AndAlso CDbl(txtDY.Text) <= Short.MaxValue Then
+        If FitsShort(txtDY.Text) Then
             DY = CShort(txtDY.Text)
             cmdDefault.Enabled = True
         ElseIf txtDY.Text <> "" Then
@@ -416,7 +421,7 @@ Friend Class frmConfigureAndTest
 
     Private Sub txtLMin_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtLMin.TextChanged
         If Not bComponentsLoaded Then Return
-        If IsNumeric(txtLMin.Text) AndAlso CDbl(txtLMin.Text) >= Short.MinValue AndAlso CDbl(txtLMin.Text) <= Short.MaxValue Then
+        If FitsShort(txtLMin.Text) Then
             LMIN = CShort(txtLMin.Text)
             cmdDefault.Enabled = True
         ElseIf txtLMin.Text <> "" Then
