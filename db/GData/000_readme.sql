@@ -1,1 +1,1 @@
--- The suite's general database (DSN GData): tables come with the issue whose job first needs them.
+-- The suite's general database (DSN GData): its tables, in one file per module that first uses them.
