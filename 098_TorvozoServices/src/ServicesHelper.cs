@@ -32,16 +32,16 @@ namespace Torvozo.Services
             }
             // Captures frames without file info. Frame 0 is this method, frame 1 is the stub that
             // passed "method", and frame 2 is whoever called that stub.
-            StackTrace tracess = new StackTrace(false);
-            if (tracess.FrameCount >= 2)
+            StackTrace stackTrace = new StackTrace(false);
+            if (stackTrace.FrameCount >= 2)
             {
                 // Frame 2 is read when FrameCount is at least 2. With exactly two frames,
                 // GetFrame(2) is past the end and returns null.
-                MethodBase method2 = tracess.GetFrame(2).GetMethod();
+                MethodBase callerMethod = stackTrace.GetFrame(2).GetMethod();
                 // True when the caller has the same name and its type derives from the stub's
                 // type, meaning an override deliberately delegated to the base.
-                bool flag = (method2.Name == method.Name) && method.DeclaringType.IsAssignableFrom(method2.DeclaringType);
-                if (!flag)
+                bool calledByOverride = (callerMethod.Name == method.Name) && method.DeclaringType.IsAssignableFrom(callerMethod.DeclaringType);
+                if (!calledByOverride)
                 {
                     Helpers.TraceHelper.TraceMethodAdditionalInfo(method, "METHOD IS NOT IMPLEMENTED");
                 }
@@ -94,8 +94,8 @@ namespace Torvozo.Services
                     {
                         MethodInfo methodInfo = registeredService.GetType().GetMethod(methodBase.Name,
                         BindingFlags.Public | BindingFlags.Instance,
-                        (Binder)null, methodParameterTypes.ToArray(),
-                        (ParameterModifier[])null);
+                        null, methodParameterTypes.ToArray(),
+                        null);
                         // A service without the method is skipped like one the invoker rejects.
                         if (methodInfo == null) throw new TargetException();
                         if (Torvozo.Helpers.TraceHelper.UseMethodCallTracking)
@@ -199,8 +199,8 @@ namespace Torvozo.Services
                     {
                         MethodInfo methodInfo = registeredService.GetType().GetMethod(methodBase.Name,
                         BindingFlags.Public | BindingFlags.Instance,
-                        (Binder)null, methodParameterTypes.ToArray(),
-                        (ParameterModifier[])null);
+                        null, methodParameterTypes.ToArray(),
+                        null);
                         // A service without the method is skipped like one the invoker rejects.
                         if (methodInfo == null) throw new TargetException();
                         if (Torvozo.Helpers.TraceHelper.UseMethodCallTracking)
@@ -385,8 +385,8 @@ namespace Torvozo.Services
                     {
                         MethodInfo methodInfo = registeredService.GetType().GetMethod(methodBase.Name,
                         BindingFlags.Public | BindingFlags.Instance,
-                        (Binder)null, methodParameterTypes.ToArray(),
-                        (ParameterModifier[])null);
+                        null, methodParameterTypes.ToArray(),
+                        null);
                         // A service without the method is skipped like one the invoker rejects.
                         if (methodInfo == null) throw new TargetException();
                         if (Torvozo.Helpers.TraceHelper.UseMethodCallTracking)
