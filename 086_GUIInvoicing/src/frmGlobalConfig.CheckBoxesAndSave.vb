@@ -279,12 +279,12 @@ Partial Friend Class frmGlobalConfig
                 For i = 0 To CType(NbrX - 1, Short)
                     ' Only rows with a numeric value in column 2 are saved. Blank rows are
                     ' dropped, and the delete above has already removed them.
-                    If IsNumeric(X.Value(i, 2)) Then
-                        sCode.Value = CStr(X.Value(i, 0))
+                    If IsNumeric(X.Value(i, XVAL)) Then
+                        sCode.Value = CStr(X.Value(i, XCODE))
                         ' Column 0 holds the code, which is looked up in the bill date info list.
                         ' Column 2 holds the rate.
                         Result = GDataGDGlobal_definst.GD.FindInfoListItem(GGlobal.UI.Company.Code, New GBasic.GBString(GDataGDGlobal_definst.GD.GetSystemInfoList(GData.GDeclaration.EInfoListType.PAYDATECALC).Code), sCode, item)
-                        nRate = X.Value(i, 2)
+                        nRate = X.Value(i, XVAL)
                         If Result Then Result = GInvoicingGIGlobal_definst.GI.IConfig.AddNewPaymentDateCalculation(item, nRate, False)
                     End If
                     ' The loop stops at the first failed lookup or insert. Result is then False,
@@ -295,12 +295,12 @@ Partial Friend Class frmGlobalConfig
             If Result Then
                 'Save Contract Calculation View
                 For i = 0 To CType(NbrY - 1, Short)
-                    If IsNumeric(Y.Value(i, 2)) Then
-                        sCode.Value = CStr(Y.Value(i, 0))
+                    If IsNumeric(Y.Value(i, YVAL)) Then
+                        sCode.Value = CStr(Y.Value(i, YCODE))
                         Result = GDataGDGlobal_definst.GD.FindInfoListItem(GGlobal.UI.Company.Code, New GBasic.GBString(GDataGDGlobal_definst.GD.GetSystemInfoList(GData.GDeclaration.EInfoListType.START_PAYDATECALC).Code), sCode, item)
                         ' Column 2 holds the start date calculation as a number, and it is stored
                         ' as the enum value.
-                        eContractCalculation = CShort(Y.Value(i, 2))
+                        eContractCalculation = CShort(Y.Value(i, YVAL))
                         If Result Then Result = GInvoicingGIGlobal_definst.GI.IConfig.AddNewStartPaymentDateCalculation(item, eContractCalculation, False)
                     End If
                     If Not Result Then Exit For
@@ -311,13 +311,13 @@ Partial Friend Class frmGlobalConfig
                 For i = 0 To CType(NbrIC - 1, Short)
                     ' An invoice code is saved only when both the prefix in column 1 and the
                     ' number in column 2 are filled in.
-                    If Trim(IC.Value(i, 2)) <> "" And Trim(IC.Value(i, 1)) <> "" Then
-                        sCode.Value = CStr(IC.Value(i, 0))
+                    If Trim(IC.Value(i, CICNUM)) <> "" And Trim(IC.Value(i, CICCODE)) <> "" Then
+                        sCode.Value = CStr(IC.Value(i, CICGroup))
                         ' Column 0 names a group of the invoice code group type.
                         Result = GDataGDGlobal_definst.GD.FindGroup(GGlobal.UI.Company.Code, GDataGDGlobal_definst.GD.GetGroupTypeCode(GData.GDeclaration.EGroupTypeCode.EGTCInvoice), sCode, oGroup)
                         ' The group invoice code keeps the number as text, so leading zeros
                         ' survive: "ab" and "007" give "AB007".
-                        oInvoiceCode.Value = UCase(Trim(IC.Value(i, 1))) & Trim(IC.Value(i, 2))
+                        oInvoiceCode.Value = UCase(Trim(IC.Value(i, CICCODE))) & Trim(IC.Value(i, CICNUM))
                         If Result Then Result = GInvoicingGIGlobal_definst.GI.IConfig.AddNewInvoiceCode(oGroup, oInvoiceCode, False)
                     End If
                     If Not Result Then Exit For

@@ -235,16 +235,16 @@ Partial Friend Class frmGlobalConfig
         For i = 0 To NbrX - 1
 
             PayCode.SQLToVB(RsTmp.rdoColumns("Code").Value)
-            X.Value(i, 0) = PayCode.Value
+            X.Value(i, XCODE) = PayCode.Value
             PayLabel.SQLToVB(RsTmp.rdoColumns("Label").Value)
-            X.Value(i, 1) = PayCode.Value & " " & PayLabel.Value
+            X.Value(i, XLAB) = PayCode.Value & " " & PayLabel.Value
             ' Days are matched by item code. Items with no PaymentDateCalculation row show an
             ' empty day count.
             Freq = Coll.FindItem(PayCode.Value)
             If Freq Is Nothing Then
-                X.Value(i, 2) = ""
+                X.Value(i, XVAL) = ""
             Else
-                X.Value(i, 2) = CStr(Freq.Value)
+                X.Value(i, XVAL) = CStr(Freq.Value)
             End If
 
             RsTmp.MoveNext()
@@ -269,7 +269,7 @@ Partial Friend Class frmGlobalConfig
         Ok = True
 
         Dim Value As C1.Win.C1TrueDBGrid.ValueItem
-        With ListStart.Columns(2).ValueItems
+        With ListStart.Columns(YVAL).ValueItems
             Value = New C1.Win.C1TrueDBGrid.ValueItem
             Value.Value = 1
             Value.DisplayValue = MMessage.FindMessage(12, 1)
@@ -315,14 +315,14 @@ Partial Friend Class frmGlobalConfig
         For i = 0 To NbrY - 1
 
             StartCode.SQLToVB(RsTmp.rdoColumns("Code").Value)
-            Y.Value(i, 0) = StartCode.Value
+            Y.Value(i, YCODE) = StartCode.Value
             StartLabel.SQLToVB(RsTmp.rdoColumns("Label").Value)
-            Y.Value(i, 1) = StartCode.Value & " " & StartLabel.Value
+            Y.Value(i, YLAB) = StartCode.Value & " " & StartLabel.Value
             Start = GBasicGBGlobal_definst.GB.FindColItem(coll, StartCode.Value)
             ' Items with no StartPaymentDateCalculation row leave column 2 unset.
             If Not Start Is Nothing Then
                 StartType = Start.Value
-                Y.Value(i, 2) = StartType
+                Y.Value(i, YVAL) = StartType
             End If
 
             RsTmp.MoveNext()
@@ -371,18 +371,18 @@ Partial Friend Class frmGlobalConfig
         For i = 0 To NbrIC - 1
 
             ICCode.SQLToVB(RsTmp.rdoColumns("Code").Value)
-            IC.Value(i, 0) = ICCode.Value
+            IC.Value(i, CICGroup) = ICCode.Value
             ICText = coll.FindItem(ICCode.Value)
             If Not ICText Is Nothing Then
                 CodeIC = ICText.Value
                 ' The stored invoice code is split into a two-character prefix and a number, so
                 ' "FA123" becomes "FA" and "123". The two grid columns are shown and edited
                 ' separately.
-                IC.Value(i, 1) = Mid(CodeIC, 1, 2)
-                IC.Value(i, 2) = Mid(CodeIC, 3)
+                IC.Value(i, CICCODE) = Mid(CodeIC, 1, 2)
+                IC.Value(i, CICNUM) = Mid(CodeIC, 3)
             Else
-                IC.Value(i, 1) = ""
-                IC.Value(i, 2) = ""
+                IC.Value(i, CICCODE) = ""
+                IC.Value(i, CICNUM) = ""
             End If
             RsTmp.MoveNext()
 
@@ -403,7 +403,7 @@ Partial Friend Class frmGlobalConfig
         ' order.
         Index = ListIC.Bookmark
         ' Only the prefix and number columns are copied back. Column 0 holds the group code.
-        If e.ColIndex = 2 Or e.ColIndex = 1 Then
+        If e.ColIndex = CICNUM Or e.ColIndex = CICCODE Then
             IC.Value(Index, e.ColIndex) = ListIC.Columns(e.ColIndex).Value
         End If
         Modify = True
@@ -413,14 +413,14 @@ Partial Friend Class frmGlobalConfig
         Dim Index As Short
         Index = ListPay.Bookmark
         ' Only the day count in column 2 is editable back into X.
-        If e.ColIndex = 2 Then
+        If e.ColIndex = XVAL Then
             X.Value(Index, e.ColIndex) = ListPay.Columns(e.ColIndex).Value
         End If
         Modify = True
     End Sub
 
     Private Sub ListIC_BeforeColUpdate(ByVal sender As Object, ByVal e As C1.Win.C1TrueDBGrid.BeforeColUpdateEventArgs) Handles ListIC.BeforeColUpdate
-        If e.ColIndex = 2 Then
+        If e.ColIndex = CICNUM Then
             If ListIC.Columns(e.ColIndex).Value = "" Then Exit Sub
             On Error GoTo NOK
 
@@ -430,7 +430,7 @@ Partial Friend Class frmGlobalConfig
             ' error and jumps to NOK. A decimal such as "12.7" converts, so it is accepted.
             Result = CInt(ListIC.Columns(e.ColIndex).Value)
             Exit Sub
-        ElseIf e.ColIndex = 1 Then
+        ElseIf e.ColIndex = CICCODE Then
             If Trim(ListIC.Columns(e.ColIndex).Value) = "" Then
                 Exit Sub
             Else
@@ -450,7 +450,7 @@ NOK:
     End Sub
 
     Private Sub ListPay_BeforeColUpdate(ByVal sender As Object, ByVal e As C1.Win.C1TrueDBGrid.BeforeColUpdateEventArgs) Handles ListPay.BeforeColUpdate
-        If e.ColIndex = 2 Then
+        If e.ColIndex = XVAL Then
             If ListPay.Columns(e.ColIndex).Value = "" Then Exit Sub
             On Error GoTo NOK
 
@@ -471,7 +471,7 @@ NOK:
         Dim Index As Short
 
         Index = ListStart.Bookmark
-        If e.ColIndex = 2 Then
+        If e.ColIndex = YVAL Then
             Y.Value(Index, e.ColIndex) = ListStart.Columns(e.ColIndex).Value
         End If
         Modify = True
@@ -533,7 +533,7 @@ NOK:
             On Error Resume Next
             SSTabFAC.SelectedIndex = 2
             On Error GoTo 0
-            GInvoicingGIGlobal_definst.GI.Error_Renamed.Init(MMessage, 3, 131, GBasic.GDeclaration.EErrorLevel.EError, "", "", "", "", 0, "")
+            GInvoicingGIGlobal_definst.GI.Error_Renamed.Init(MMessage, 3, ELabel.EErrSameLettering, GBasic.GDeclaration.EErrorLevel.EError, "", "", "", "", 0, "")
             GUI.GErrorMessage.Display(GInvoicingGIGlobal_definst.GI.Error_Renamed, False, "")
         End If
 

@@ -683,19 +683,19 @@ Partial Friend Class frmGlobalConfig
         res = GData.GDataGlobal.GD.FindInfoList(GGlobal.UI.Company.Code, New GBasic.GBString(GData.GDataGlobal.GD.GetSystemInfoList(GData.GDeclaration.EInfoListType.GPaymentType).Code), TInfoList)
         ' The column captions come from the labels of the system info lists for payment type and
         ' start date. TInfoList is reused for the second lookup.
-        ListPay.Columns.Item(1).Caption = TInfoList.Label.Value ''Mode de payement
-        ListPay.Columns.Item(2).Caption = GGlobal.MMessage.FindMessage(3, 90)  ''Délais
+        ListPay.Columns.Item(XLAB).Caption = TInfoList.Label.Value ''Mode de payement
+        ListPay.Columns.Item(XVAL).Caption = GGlobal.MMessage.FindMessage(3, 90)  ''Délais
         'grille des démarrages
         '2013/08/29 - ESC-5413 -> no more PIL
 
         res = GData.GDataGlobal.GD.FindInfoList(GGlobal.UI.Company.Code, New GBasic.GBString(GData.GDataGlobal.GD.GetSystemInfoList(GData.GDeclaration.EInfoListType.GStartDate).Code), TInfoList)
 
-        ListStart.Columns.Item(1).Caption = TInfoList.Label.Value ''Type de démarrages
-        ListStart.Columns.Item(2).Caption = GGlobal.MMessage.FindMessage(3, 92)  ''Délais
+        ListStart.Columns.Item(YLAB).Caption = TInfoList.Label.Value ''Type de démarrages
+        ListStart.Columns.Item(YVAL).Caption = GGlobal.MMessage.FindMessage(3, 92)  ''Délais
         'grille des Informations 
-        ListIC.Columns.Item(0).Caption = GGlobal.MMessage.FindMessage(3, 94) ''Colonne
-        ListIC.Columns.Item(1).Caption = GGlobal.MMessage.FindMessage(3, 95) ''Description Informations
-        ListIC.Columns.Item(2).Caption = GGlobal.MMessage.FindMessage(3, 96) ''Libellé par défaut
+        ListIC.Columns.Item(CICGroup).Caption = GGlobal.MMessage.FindMessage(3, 94) ''Colonne
+        ListIC.Columns.Item(CICCODE).Caption = GGlobal.MMessage.FindMessage(3, 95) ''Description Informations
+        ListIC.Columns.Item(CICNUM).Caption = GGlobal.MMessage.FindMessage(3, 96) ''Libellé par défaut
         '----------------------------------------
 
         'Libellé de l'email
