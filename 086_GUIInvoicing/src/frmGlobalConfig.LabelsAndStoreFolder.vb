@@ -12,7 +12,7 @@ Partial Friend Class frmGlobalConfig
 		Edt = 5 'The current date
 		ESStabIHM = 7 'Interface tab
 		ESStabAdjust = 8 'Accounting informations tab
-        ' GAP-CFG1 - Accounting informations - frame companies 1-4
+        ' Accounting informations - frame companies 1-4
         ESStabfac1 = 47 'Invoice
         ESStabfac2 = 48 'Credit
         ESStabfac3 = 49 'Regularize
@@ -53,7 +53,7 @@ Partial Friend Class frmGlobalConfig
         EXVal = 90
         ESStabDate = 91 'Lettering tab
         EYVal = 92
-        ' GAP-CFG-DOS - Configure most of the settings
+        ' Configure most of the settings
         EchkMoreinfo = 93 ' Other informations
         EICGroup = 94
         EICCode = 95
@@ -78,9 +78,8 @@ Partial Friend Class frmGlobalConfig
         eOptVoucherNoTax = 136
         eoptDateNoTax = 137
         eoptRefNoTax = 138
-        ' GAP-CFG-DOS - Cashing
+        ' Cashing
         EchkTaxCashing = 139
-        ' GAP-MAIL-0
         ELblMargin = 140
         ESStabMail = 141
         ElblMailFrom = 142
@@ -98,7 +97,7 @@ Partial Friend Class frmGlobalConfig
         ElblSub2 = 154
         ElblLang1 = 155
         ElblLang2 = 156
-        ' IRIS-5515 Store Invoices
+        ' Store Invoices
         EgrpStoreInvoice = 157
         EchkStoreInvoice = 158
         ElblStoreFolder = 159

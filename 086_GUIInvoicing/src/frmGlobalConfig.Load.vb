@@ -14,7 +14,7 @@ Partial Friend Class frmGlobalConfig
     Private Sub frmGlobalConfig_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         Dim mOpening As New GBasic.GBString
         Dim mClosing As New GBasic.GBString
-        Dim actif As Boolean ''ESC - 5302
+        Dim actif As Boolean
         Dim index As Short
         ' frmLoaded stays False until every control below has been filled. It is set back to True
         ' only as the last state change before UpdateContext.
@@ -108,14 +108,12 @@ Partial Friend Class frmGlobalConfig
             chkICCoord.CheckState = System.Windows.Forms.CheckState.Unchecked
         End If
 
-        ''ESC 4997 06/06/2001
         If (GI.IConfig.ICompanyPresentation And 64) = 64 Then
             chkICAccount.CheckState = System.Windows.Forms.CheckState.Checked
         Else
             chkICAccount.CheckState = System.Windows.Forms.CheckState.Unchecked
         End If
 
-        '4713
         If GGlobal.UI.Company.UseTax.Value = True Then
             ' Bit 128 only counts when the company uses tax. Otherwise the box is forced unchecked
             ' and disabled, whatever the stored bit.
@@ -146,7 +144,6 @@ Partial Friend Class frmGlobalConfig
         Else
             chkICCRef.CheckState = System.Windows.Forms.CheckState.Unchecked
         End If
-        'ESC 4997 06/06/2001
         If (GI.IConfig.IContractCustomerPresentation And 2) = 2 Then
             chkICCActivityCode.CheckState = System.Windows.Forms.CheckState.Checked
         Else
@@ -184,7 +181,6 @@ Partial Friend Class frmGlobalConfig
             chkICCLimitOfPayment.CheckState = System.Windows.Forms.CheckState.Unchecked
         End If
 
-        '4713
         If GGlobal.UI.Company.UseTax.Value = True Then
             ' Bit 256 is ignored and the box is disabled when the company does not use tax, the
             ' same rule as for the company tax ID.
@@ -215,7 +211,6 @@ Partial Friend Class frmGlobalConfig
         Else
             chkTTCarryOver.CheckState = System.Windows.Forms.CheckState.Unchecked
         End If
-        '5689
         If GI.IConfig.IMoreInfo.Value Then
             chkMoreInfo.CheckState = System.Windows.Forms.CheckState.Checked
         Else
@@ -229,7 +224,7 @@ Partial Friend Class frmGlobalConfig
         chkNullInvoiceCancel.CheckState = IIf((GI.IConfig.NullInvoice And 4) = 4, System.Windows.Forms.CheckState.Checked, System.Windows.Forms.CheckState.Unchecked)
         chkNullInvoiceSalePay.CheckState = IIf((GI.IConfig.NullInvoice And 2) = 2, System.Windows.Forms.CheckState.Checked, System.Windows.Forms.CheckState.Unchecked)
 
-        'ESC-2424 19/10/2004: ability to disable field for taxe management
+        '19/10/2004: ability to disable field for taxe management
         If GGlobal.UI.Company.UseTax.Value = True Then
             ' Like the other tax options, this is forced unchecked and disabled when the company
             ' does not use tax.
@@ -251,7 +246,7 @@ Partial Friend Class frmGlobalConfig
             chkPTotals.CheckState = System.Windows.Forms.CheckState.Unchecked
         End If
 
-        'ESC-2424 27/09/2004 : ability to disable  field for taxe management
+        '27/09/2004 : ability to disable  field for taxe management
         If GGlobal.UI.Company.UseTax.Value = True Then
             If (GI.IConfig.ITotalsPresentation And 4) = 4 Then
                 chkTax.CheckState = System.Windows.Forms.CheckState.Checked
@@ -280,22 +275,18 @@ Partial Friend Class frmGlobalConfig
 
         mskCodeFac.Text = Mid(GI.IConfig.IInvoiceCode.Value, 1, 2)
         mskCodeReg.Text = Mid(GI.IConfig.IPaymentCode.Value, 1, 2)
-        'ESC-1203 18/12/2002
         mskCreditCode.Text = Mid(GI.IConfig.ICreditCode.Value, 1, 2)
         ' Each stored code is a two-character prefix followed by the number. For example,
         ' "FA00123" gives "FA" and "00123". For a value of two characters or fewer, Mid returns an
         ' empty string as the number.
         mskNumFac.Text = Mid(GI.IConfig.IInvoiceCode.Value, 3)
         mskNumReg.Text = Mid(GI.IConfig.IPaymentCode.Value, 3)
-        'ESC-1203 18/12/2002
         mskCreditNum.Text = Mid(GI.IConfig.ICreditCode.Value, 3)
         mskLegalCom.Text = GI.IConfig.IComment.Value
 
 
-        '2008-05-12: #4515
         mskDuplicate.Text = GI.IConfig.Duplicate.Value
 
-        '2009-06-21 3997
 
         If GI.IConfig.Logo IsNot Nothing Then
             ' The logo picture is only replaced when a logo is stored. Without one, the control
@@ -470,7 +461,6 @@ Partial Friend Class frmGlobalConfig
         End If
 
     End Sub
-    '3292
     ''' <summary>
     ''' Checks if model are copied
     ''' </summary>
@@ -535,7 +525,6 @@ Partial Friend Class frmGlobalConfig
         ' extension in a search pattern matches longer extensions that start with it. GetFiles
         ' throws when the model folder does not exist.
         Dim folder As String = GetModelTemplateFolder()
-        '3292
         Return System.IO.Directory.GetFiles(folder, "*.dot")
     End Function
 
@@ -591,10 +580,9 @@ Partial Friend Class frmGlobalConfig
         chkICRef.Text = GGlobal.MMessage.FindMessage(3, 56) ''Référence compagnie
         chkICActivityCode.Text = GGlobal.MMessage.FindMessage(3, 57) ''Code Activité Compagnie
         chkICLegalStatus.Text = GGlobal.MMessage.FindMessage(3, 58) ''Statut légal Compagnie
-        chkICTaxID.Text = GGlobal.MMessage.FindMessage(3, 135) ''ESC-3757: tax Id 27/03/2006
+        chkICTaxID.Text = GGlobal.MMessage.FindMessage(3, 135)
         chkICCapital.Text = GGlobal.MMessage.FindMessage(3, 59) ''Capital Compagnie
         chkICCoord.Text = GGlobal.MMessage.FindMessage(3, 60) ''Adresse Compagnie
-        ''ESC 4997 06/06/2001
 
         chkICAccount.Text = GGlobal.MMessage.FindMessage(3, 61) ''Compte comptable Compagnie
 
@@ -604,18 +592,16 @@ Partial Friend Class frmGlobalConfig
         ' The customer activity code reuses message 57, the same text as the company activity
         ' code.
         chkICCActivityCode.Text = GGlobal.MMessage.FindMessage(3, 57)
-        chkICCLegalStatus.Text = GGlobal.MMessage.FindMessage(3, 64) ''ESC 4997 06/06/2001 statut légal
+        chkICCLegalStatus.Text = GGlobal.MMessage.FindMessage(3, 64) ''statut légal
         chkICCDateOfPay.Text = GGlobal.MMessage.FindMessage(3, 65)  ''Date de prélèvement
         chkICCDateOfPayType.Text = GGlobal.MMessage.FindMessage(3, 66) ''Type de prélèvement
         chkICCBillingPeriod.Text = GGlobal.MMessage.FindMessage(3, 67) ''Périodicité de facturation
         chkICCLimitOfPayment.Text = GGlobal.MMessage.FindMessage(3, 68) ''Limite de paiement
         chkICCPaymentType.Text = GGlobal.MMessage.FindMessage(3, 69) ''Type de paiement
-        ''ESC-3757: tax Id 27/03/2006
         chkICCTaxID.Text = GGlobal.MMessage.FindMessage(3, 135)
 
         ''- Décompte
         '' ---------
-        ''ESC-3757: tax Id 27/03/2006
         If GGlobal.UI.Company.UseTax.Value Then
             ' The detail options use messages 70 to 72 with tax and 136 to 138 without, so both
             ' sets must be kept in step.
@@ -657,16 +643,15 @@ Partial Friend Class frmGlobalConfig
 
 
         ''- null invoice
-        fraNullInvoice.Text = GGlobal.MMessage.FindMessage(3, 97) & " " & GData.GDataGlobal.GD.MainCurrency.CodeAlpha.Value 'ESC-3641J  31/01/2006
+        fraNullInvoice.Text = GGlobal.MMessage.FindMessage(3, 97) & " " & GData.GDataGlobal.GD.MainCurrency.CodeAlpha.Value
         chkNullInvoiceCancel.Text = GGlobal.MMessage.FindMessage(3, 132)
         chkNullInvoiceFree.Text = GGlobal.MMessage.FindMessage(3, 133)
         chkNullInvoiceSalePay.Text = GGlobal.MMessage.FindMessage(3, 134)
         optShowNegativeAmount.Text = GGlobal.MMessage.FindMessage(3, 122)
         optShowPositiveAmount.Text = GGlobal.MMessage.FindMessage(3, 123)
-        fraNegativeInvoice.Text = GGlobal.MMessage.FindMessage(3, 121) 'ESC-5487 20110420
+        fraNegativeInvoice.Text = GGlobal.MMessage.FindMessage(3, 121)
         chkTax.Text = GGlobal.MMessage.FindMessage(3, 99)
         chkHT.Text = GGlobal.MMessage.FindMessage(3, 98)
-        'ESC-3757: tax Id 27/04/2006
         chkTaxCashing.Text = GGlobal.MMessage.FindMessage(3, 139)
 
         'Lettre de relance attention 19/03/2010
@@ -678,7 +663,7 @@ Partial Friend Class frmGlobalConfig
 
         'la grille des règles de paiement
         'Selon le guide 7 les payement sont définis par une propriétés, pas par type de MOP
-        '2013/08/29 - ESC-5413 -> no more PIL
+        '2013/08/29 -> no more PIL
 
         res = GData.GDataGlobal.GD.FindInfoList(GGlobal.UI.Company.Code, New GBasic.GBString(GData.GDataGlobal.GD.GetSystemInfoList(GData.GDeclaration.EInfoListType.GPaymentType).Code), TInfoList)
         ' The column captions come from the labels of the system info lists for payment type and
@@ -686,7 +671,7 @@ Partial Friend Class frmGlobalConfig
         ListPay.Columns.Item(XLAB).Caption = TInfoList.Label.Value ''Mode de payement
         ListPay.Columns.Item(XVAL).Caption = GGlobal.MMessage.FindMessage(3, 90)  ''Délais
         'grille des démarrages
-        '2013/08/29 - ESC-5413 -> no more PIL
+        '2013/08/29 -> no more PIL
 
         res = GData.GDataGlobal.GD.FindInfoList(GGlobal.UI.Company.Code, New GBasic.GBString(GData.GDataGlobal.GD.GetSystemInfoList(GData.GDeclaration.EInfoListType.GStartDate).Code), TInfoList)
 
