@@ -44,7 +44,7 @@ Partial Friend Class GGUIInvoicing
     ''' user settings are optional.
     ''' </summary>
     Public Function Init(Optional ByVal withSplash As Boolean = True) As Boolean
-        Dim Messag As String = ""
+        Dim SettingValue As String = ""
         Dim Ok As Boolean
         Dim PriceCalculation As Short
         Dim HelpFile As String = ""
@@ -102,12 +102,12 @@ Partial Friend Class GGUIInvoicing
         If Init Then
             ' If these optional settings cannot be read, the current values stay as they are, and
             ' Init is not affected.
-            Ok = Config.ReadString("Adjustment", "CashDeskModel", "", Messag, False)
-            If Ok Then CashDeskModel.Value = Messag
+            Ok = Config.ReadString("Adjustment", "CashDeskModel", "", SettingValue, False)
+            If Ok Then CashDeskModel.Value = SettingValue
         End If
         If Init Then
-            Ok = Config.ReadString("Adjustment", "User", "", Messag, False)
-            If Ok Then User.Value = Messag
+            Ok = Config.ReadString("Adjustment", "User", "", SettingValue, False)
+            If Ok Then User.Value = SettingValue
         End If
 
         ' The splash is removed whether Init succeeded or not.
@@ -697,7 +697,7 @@ Partial Friend Class GGUIInvoicing
                 If MakeReportDetail Then
                     ' Shows progress in the main form's status bar as contract code and position,
                     ' for example "(3/12)".
-                    GGlobal.mdiMainForm.MyStatusBar.State(1, MMessage.FindMessage(42, 0) & " " & AContractFollowup.Contract.Code.value & " (" & i & "/" & CCodes.Count & ")")
+                    GGlobal.mdiMainForm.MyStatusBar.State(1, MMessage.FindMessage(42, EReportDetail.ERDWorkingOnContract) & " " & AContractFollowup.Contract.Code.value & " (" & i & "/" & CCodes.Count & ")")
                     MakeReportDetail = AContractFollowup.Generate()
                 End If
                 If MakeReportDetail Then
@@ -1119,8 +1119,8 @@ Partial Friend Class GGUIInvoicing
                     ' Example: the last letter was sent 10 days ago and the calendar gives 15
                     ' days, so the next letter is allowed in 5 days and 0 is returned. The check
                     ' uses Now, so the time of day counts as well.
-                    Dim tomorrow As DateTime = LastDate.AddDays(days)
-                    If tomorrow > Now Then
+                    Dim nextLetterDate As DateTime = LastDate.AddDays(days)
+                    If nextLetterDate > Now Then
                         Return 0
                     End If
                 End If
@@ -1182,11 +1182,11 @@ Partial Friend Class GGUIInvoicing
     ''' (code, date, amount) to line up with the header.
     ''' </summary>
     Private Function MakeSubItemInString(ByVal items As List(Of GInvoicing.GLetterDetail)) As String
-        Dim str As String = String.Empty
+        Dim fields As String = String.Empty
         Dim cpt As Integer = 0
         If Not items Is Nothing Then
             For Each item In items
-                str = str & ";" & item.ToString()
+                fields = fields & ";" & item.ToString()
                 cpt = cpt + 1
             Next
         End If
@@ -1194,9 +1194,9 @@ Partial Friend Class GGUIInvoicing
         ' strings followed by 6 times ";;;". With 8 items nothing is added; more than 8 would
         ' produce columns the header does not have.
         For i = cpt To 7
-            str = str & ";;;"
+            fields = fields & ";;;"
         Next
-        Return str
+        Return fields
     End Function
 
  
@@ -1355,8 +1355,8 @@ Partial Friend Class GGUIInvoicing
             document.Close(wDoNotSave, _missing, _missing)
             If Marshal.IsComObject(document) Then Marshal.ReleaseComObject(document)
 
-        Catch expat As Exception
-            Error_Renamed.InitWithString(String.Format("Error PrintDocument {0} on {1} copies={2} : {3}", fileName, printerName, copiesQuantity, expat.ToString), _
+        Catch ex As Exception
+            Error_Renamed.InitWithString(String.Format("Error PrintDocument {0} on {1} copies={2} : {3}", fileName, printerName, copiesQuantity, ex.ToString), _
                                        GBasic.GDeclaration.EErrorLevel.EError, "GGUIInvoicing", "PrintDocument", "", "", 0, "")
 
             Return False
@@ -1459,12 +1459,12 @@ Partial Friend Class GGUIInvoicing
     ''' </summary>
     Public Function GetWinWordVersion() As Integer
         Dim wordVersion As Integer = 0
-        Dim paths As String = GetWordPath()
+        Dim wordPath As String = GetWordPath()
 
-        If File.Exists(paths) Then
+        If File.Exists(wordPath) Then
             Try
-                Dim dtwr As FileVersionInfo = FileVersionInfo.GetVersionInfo(paths)
-                wordVersion = dtwr.FileMajorPart
+                Dim versionInfo As FileVersionInfo = FileVersionInfo.GetVersionInfo(wordPath)
+                wordVersion = versionInfo.FileMajorPart
             Catch ex As Exception
             End Try
         End If
