@@ -204,10 +204,10 @@ Friend Class mdiBlockContract
 		' shows just the customer name and code.
 		If Me.CCODE.Value <> "" Then
 			'UPGRADE_WARNING: Couldn't resolve default property of object GUI.MMessage.FindMessage(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-			Me.Text = GGlobal.MMessage.FindMessage(37, 0) & " " & Me.CCODE.Value & " - " & Me.ContractFollowUp.ContractCustomer.Name.Value & " (" & Me.ContractFollowUp.ContractCustomer.Code.Value & ")"
+			Me.Text = GGlobal.MMessage.FindMessage(37, ELabel.ETitle) & " " & Me.CCODE.Value & " - " & Me.ContractFollowUp.ContractCustomer.Name.Value & " (" & Me.ContractFollowUp.ContractCustomer.Code.Value & ")"
 		Else
 			'UPGRADE_WARNING: Couldn't resolve default property of object GUI.MMessage.FindMessage(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-			Me.Text = GGlobal.MMessage.FindMessage(37, 0) & " " & Me.ContractFollowUp.ContractCustomer.Name.Value & " (" & Me.ContractFollowUp.ContractCustomer.Code.Value & ")"
+			Me.Text = GGlobal.MMessage.FindMessage(37, ELabel.ETitle) & " " & Me.ContractFollowUp.ContractCustomer.Name.Value & " (" & Me.ContractFollowUp.ContractCustomer.Code.Value & ")"
 		End If
 		'UPGRADE_WARNING: Couldn't resolve default property of object Me.SSTab1.Tab. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 		Me.SSTab1.TabPages.Item(0).Text = GGlobal.MMessage.FindMessage(37, ELabel.ETab1)

@@ -30,9 +30,9 @@ Friend Class frmDeleteInvoice
     End Sub
 
     Private Sub LoadMessage()
-        Text = GGlobal.MMessage.FindMessage(54, 0) 'delete invoice
-        cmdOK.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(CType(IIf(ModeQuestion, CType(1, GUI.GDeclaration.EGGUIDglobalMessages), CType(5, GUI.GDeclaration.EGGUIDglobalMessages)), GUI.GDeclaration.EGGUIDglobalMessages))
-        cmdCancel.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(CType(2, GUI.GDeclaration.EGGUIDglobalMessages))
+        Text = GGlobal.MMessage.FindMessage(54, EfrmDeleteInvoice.ETitle) 'delete invoice
+        cmdOK.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(CType(IIf(ModeQuestion, GUI.GDeclaration.EGGUIDglobalMessages.EOK, GUI.GDeclaration.EGGUIDglobalMessages.EClose), GUI.GDeclaration.EGGUIDglobalMessages))
+        cmdCancel.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECancel)
         txtMessage.Text = GGlobal.MMessage.FindMessage(54, CInt(IIf(ModeQuestion, EfrmDeleteInvoice.EQuestionMsg, EfrmDeleteInvoice.EInformationMsg)))
     End Sub
 

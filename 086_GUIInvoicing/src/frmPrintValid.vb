@@ -25,12 +25,12 @@ Friend Class frmPrintValid
 		' Any other status keeps the designer title.
 		Select Case GGlobal.InvoiceStatus
             Case EInvoiceStatus.EISControl
-                Me.Text = GGlobal.MMessage.FindMessage(26, 0)
+                Me.Text = GGlobal.MMessage.FindMessage(26, ELabel.ETitle)
             Case EInvoiceStatus.EISValid
-                Me.Text = GGlobal.MMessage.FindMessage(26, 6)
+                Me.Text = GGlobal.MMessage.FindMessage(26, ELabel.ETitle2)
         End Select
 
-        Me.cmdCancel.Text = GGlobal.MMessage.FindMessage(26, 2)
+        Me.cmdCancel.Text = GGlobal.MMessage.FindMessage(26, ELabel.ELCancel)
     End Sub
 	Private Sub cmdCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdCancel.Click
 		OkPrint = False

@@ -236,7 +236,7 @@ Friend Class frmRideContractList
 			Report.ReportFileName = UpgradeSupport.GBasicGBGlobal_definst.GB.G7Path & "\" & GGlobal.UI.GICRide.GetRideDetailReportName
 			Report.SubreportToChange = ""
 			GGlobal.UI.connectCR(Report)
-			Report.ReportTitle = GGlobal.MMessage.FindMessage(57, 0) & " (" & Code.Value & ")"
+			Report.ReportTitle = GGlobal.MMessage.FindMessage(57, EIRideDetail.EIRDTitle) & " (" & Code.Value & ")"
 			Report.WindowTitle = Report.ReportTitle
 			
 			Report.Formulas(0) = "FRHNow='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGlobalNow))) & " : " & Now & " - " & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(UpgradeSupport.GBasicGBGlobal_definst.GB.ActiveSeasonLabel) & "'"
@@ -253,13 +253,13 @@ Friend Class frmRideContractList
 			End If
 			Report.Formulas(3) = "FCodeAlpha='" & CrDisplayString & "'"
 			Report.Formulas(4) = "FFormat='" & UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.CFormat.VBtoCR & "'"
-			Report.Formulas(5) = "FRHSerialNumber='" & GGlobal.MMessage.FindMessage(57, 1) & "'"
-			Report.Formulas(6) = "FGFRideDate='" & GGlobal.MMessage.FindMessage(57, 4) & "'"
-			Report.Formulas(7) = "FRFGeneral='" & GGlobal.MMessage.FindMessage(57, 4) & "'"
-			Report.Formulas(8) = "FRHQuantity='" & GGlobal.MMessage.FindMessage(57, 2) & "'"
-			Report.Formulas(9) = "FRHAmount='" & GGlobal.MMessage.FindMessage(57, 3) & "'"
-			Report.Formulas(10) = "FRHTicketCode='" & GGlobal.MMessage.FindMessage(57, 5) & "'"
-			Report.Formulas(11) = "FRHPermissionId='" & GGlobal.MMessage.FindMessage(57, 6) & "'"
+			Report.Formulas(5) = "FRHSerialNumber='" & GGlobal.MMessage.FindMessage(57, EIRideDetail.EIRDFRHSerialNumber) & "'"
+			Report.Formulas(6) = "FGFRideDate='" & GGlobal.MMessage.FindMessage(57, EIRideDetail.EIRDTotal) & "'"
+			Report.Formulas(7) = "FRFGeneral='" & GGlobal.MMessage.FindMessage(57, EIRideDetail.EIRDTotal) & "'"
+			Report.Formulas(8) = "FRHQuantity='" & GGlobal.MMessage.FindMessage(57, EIRideDetail.EIRDFRHQuantity) & "'"
+			Report.Formulas(9) = "FRHAmount='" & GGlobal.MMessage.FindMessage(57, EIRideDetail.EIRDFRHAmount) & "'"
+			Report.Formulas(10) = "FRHTicketCode='" & GGlobal.MMessage.FindMessage(57, EIRideDetail.EIRDFRHTicketCode) & "'"
+			Report.Formulas(11) = "FRHPermissionId='" & GGlobal.MMessage.FindMessage(57, EIRideDetail.EIRDFRHPermissionId) & "'"
 			Report.Formulas(13) = "FRHStartDate='" & UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EStartDate)) & ": " & StartDate.DateFormatString & "'"
 			Report.Formulas(14) = "FRHEndDate='" & UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EEndDate)) & ": " & EndDate.DateFormatString & "'"
 			Report.Formulas(15) = "FSymbolPlace='" & VB.IIf(UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.SymbolFirst.Value, "Before", "After") & "'"

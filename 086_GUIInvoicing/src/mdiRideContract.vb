@@ -186,36 +186,36 @@ Friend Class mdiRideContract
 	Private Sub LoadMessage()
 		
 		If (CCODE.Value <> "") Then
-			Text = GGlobal.MMessage.FindMessage(55, 0) & " " & CCODE.Value & " - " & ContractFollowUp.ContractCustomer.Name.Value & " (" & ContractFollowUp.ContractCustomer.Code.Value & ")"
+			Text = GGlobal.MMessage.FindMessage(55, ELabel.ETitle) & " " & CCODE.Value & " - " & ContractFollowUp.ContractCustomer.Name.Value & " (" & ContractFollowUp.ContractCustomer.Code.Value & ")"
 		Else
-			Text = GGlobal.MMessage.FindMessage(55, 0) & " " & ContractFollowUp.ContractCustomer.Name.Value & " (" & ContractFollowUp.ContractCustomer.Code.Value & ")"
+			Text = GGlobal.MMessage.FindMessage(55, ELabel.ETitle) & " " & ContractFollowUp.ContractCustomer.Name.Value & " (" & ContractFollowUp.ContractCustomer.Code.Value & ")"
 		End If
 		
-		SSTab1.TabPages(0).Text = GGlobal.MMessage.FindMessage(55, 20)
-		SSTab1.TabPages(1).Text = GGlobal.MMessage.FindMessage(55, 4)
-		SSTab1.TabPages(2).Text = GGlobal.MMessage.FindMessage(55, 5)
-		SSTab1.TabPages(3).Text = GGlobal.MMessage.FindMessage(55, 15)
+		SSTab1.TabPages(0).Text = GGlobal.MMessage.FindMessage(55, ELabel.ETabRIDE)
+		SSTab1.TabPages(1).Text = GGlobal.MMessage.FindMessage(55, ELabel.ETabTO)
+		SSTab1.TabPages(2).Text = GGlobal.MMessage.FindMessage(55, ELabel.ETabSP)
+		SSTab1.TabPages(3).Text = GGlobal.MMessage.FindMessage(55, ELabel.ETabTERM)
 		
-		cmdClose.Text = GGlobal.MMessage.FindMessage(55, 1)
-		cmdFac.Text = GGlobal.MMessage.FindMessage(55, 3)
+		cmdClose.Text = GGlobal.MMessage.FindMessage(55, ELabel.EcmdClose)
+		cmdFac.Text = GGlobal.MMessage.FindMessage(55, ELabel.EcmdFac)
 		
-		ListRide.Columns(0).Caption = GGlobal.MMessage.FindMessage(55, 18)
-		ListRide.Columns(1).Caption = GGlobal.MMessage.FindMessage(55, 19)
-		ListRide.Columns(2).Caption = GGlobal.MMessage.FindMessage(55, 21)
-		ListTO.Columns(0).Caption = GGlobal.MMessage.FindMessage(55, 6)
-		ListTO.Columns(1).Caption = GGlobal.MMessage.FindMessage(55, 7)
-		ListTO.Columns(2).Caption = GGlobal.MMessage.FindMessage(55, 8)
-		ListTO.Columns(3).Caption = GGlobal.MMessage.FindMessage(55, 9)
-		ListSP.Columns(0).Caption = GGlobal.MMessage.FindMessage(55, 6)
-		ListSP.Columns(1).Caption = GGlobal.MMessage.FindMessage(55, 11)
-		ListTerm.Columns(0).Caption = GGlobal.MMessage.FindMessage(55, 6)
-		ListTerm.Columns(1).Caption = GGlobal.MMessage.FindMessage(55, 11)
+		ListRide.Columns(0).Caption = GGlobal.MMessage.FindMessage(55, ELabel.Ecrdate)
+		ListRide.Columns(1).Caption = GGlobal.MMessage.FindMessage(55, ELabel.Ecrqty)
+		ListRide.Columns(2).Caption = GGlobal.MMessage.FindMessage(55, ELabel.Ecramo)
+		ListTO.Columns(0).Caption = GGlobal.MMessage.FindMessage(55, ELabel.ECTOACC)
+		ListTO.Columns(1).Caption = GGlobal.MMessage.FindMessage(55, ELabel.ECTOGRP)
+		ListTO.Columns(2).Caption = GGlobal.MMessage.FindMessage(55, ELabel.ECTOAMO)
+		ListTO.Columns(3).Caption = GGlobal.MMessage.FindMessage(55, ELabel.ECTOFAC)
+		ListSP.Columns(0).Caption = GGlobal.MMessage.FindMessage(55, ELabel.ECTOACC)
+		ListSP.Columns(1).Caption = GGlobal.MMessage.FindMessage(55, ELabel.ECSPAMO)
+		ListTerm.Columns(0).Caption = GGlobal.MMessage.FindMessage(55, ELabel.ECTOACC)
+		ListTerm.Columns(1).Caption = GGlobal.MMessage.FindMessage(55, ELabel.ECSPAMO)
 		
-		fraTotal.Text = GGlobal.MMessage.FindMessage(55, 12)
-		fraSP.Text = GGlobal.MMessage.FindMessage(55, 13)
-		fraFac.Text = GGlobal.MMessage.FindMessage(55, 14)
-		fraTerm.Text = GGlobal.MMessage.FindMessage(55, 16)
-		fraRide.Text = GGlobal.MMessage.FindMessage(55, 17)
+		fraTotal.Text = GGlobal.MMessage.FindMessage(55, ELabel.ElblTO)
+		fraSP.Text = GGlobal.MMessage.FindMessage(55, ELabel.Elblsp)
+		fraFac.Text = GGlobal.MMessage.FindMessage(55, ELabel.EfraFac)
+		fraTerm.Text = GGlobal.MMessage.FindMessage(55, ELabel.Efraterm)
+		fraRide.Text = GGlobal.MMessage.FindMessage(55, ELabel.EfraRide)
 		
 	End Sub
 	
