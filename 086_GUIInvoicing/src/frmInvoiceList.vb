@@ -318,7 +318,7 @@ Friend Class frmInvoiceList
                     PackAllInvoices(MinCodes)
                     ' RowCount is recounted because renumbering changes the codes the grid shows.
                     MyList.RowCount = CountReq()
-                    MyList.Refresh()    'correction bug 9985
+                    MyList.Refresh()
                 End If
             End If
 
@@ -382,7 +382,7 @@ Friend Class frmInvoiceList
         If Not String.IsNullOrEmpty(GInvoicingGIGlobal_definst.GI.IConfig.MailFrom.Value) Then
             MailPrm.MSMail_From = GInvoicingGIGlobal_definst.GI.IConfig.MailFrom.Value
         End If
-        'FB 26148 lecture de l'objet et de la body du mail du général plutôt que le hard codé 
+        'lecture de l'objet et de la body du mail du général plutôt que le hard codé 
         If Not String.IsNullOrEmpty(GInvoicingGIGlobal_definst.GI.IConfig.MailBody.Value) Then
             MailPrm.MSMail_Message = GInvoicingGIGlobal_definst.GI.IConfig.MailBody.Value
         End If
@@ -395,7 +395,6 @@ Friend Class frmInvoiceList
                 Return
             End If
         End If
-        'FIN FB 26148 
         Activate()
 
 

@@ -215,7 +215,6 @@ Friend Class frmReservationContractList
 		GMaskFacture.Text = VGMaskFacture
 		On Error GoTo 0
 
-        ' Bug 123046
         ' the current code select oly code factures with line or contract
         ' change
         SelectCustomerFacture()
