@@ -156,27 +156,27 @@ Friend Class frmBlockContractList
     Private Sub cmdPrint_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdPrint.Click
         Dim aString As GBasic.GBString
         Dim i As Object
-        Dim abgs As New GBasic.GCollectionGBString
-        Dim abc As New frmPrintList
+        Dim CustomerList As New GBasic.GCollectionGBString
+        Dim SelectPrint As New frmPrintList
         Dim Rep As New GUI.GReportDoc
         Dim CanPrint As Boolean = True
         CanPrint = True
         If MyList.SelBookmarks.Count <> 0 Then
-            abc.ShowButtons = True
-            abc.ShowDate1 = False
-            abc.PrintList = GDeclaration.EUIInvoicingDomain.EUIIDBlockContractList
-            abc.ShowDialog()
+            SelectPrint.ShowButtons = True
+            SelectPrint.ShowDate1 = False
+            SelectPrint.PrintList = GDeclaration.EUIInvoicingDomain.EUIIDBlockContractList
+            SelectPrint.ShowDialog()
             Me.Cursor = Windows.Forms.Cursors.WaitCursor
             ' Only the printer choice produces output. Any other choice leaves CanPrint True and
             ' shows no error.
-            Select Case abc.ReportItem
+            Select Case SelectPrint.ReportItem
                 Case enumReportItems.ePrinter
                     For Each i In MyList.SelBookmarks
                         aString = New GBasic.GBString
                         aString.Value = List.Columns(CCODE).CellText(i)
-                        abgs.Add(aString)
+                        CustomerList.Add(aString)
                     Next i
-                    CanPrint = GGlobal.UI.PrintContractFollowUp(abgs, GData.GDeclaration.EContractCUType.iContractBlock, Rep, abc.Destination)
+                    CanPrint = GGlobal.UI.PrintContractFollowUp(CustomerList, GData.GDeclaration.EContractCUType.iContractBlock, Rep, SelectPrint.Destination)
             End Select
             Me.Cursor = Windows.Forms.Cursors.Default
         End If

@@ -145,7 +145,7 @@ Friend Class frmCustomerAccountList
 		Dim I As Short, CRDest As Short
 
         Dim MyCollec As New GBasic.GCollectionGBString
-        Dim GBCustomerXXX As Object
+        Dim bookMarkVar As Object
 
 		' The print dialog opens only when at least one grid row is selected; otherwise this
 		' handler does nothing.
@@ -168,21 +168,21 @@ Friend Class frmCustomerAccountList
                 ' is one statement per selected row, and 2 is the detailed list. Any other value
                 ' prints nothing and leaves OK True.
                 Case CStr(0)
-                    For Each GBCustomerXXX In MyList.SelBookmarks
+                    For Each bookMarkVar In MyList.SelBookmarks
                         Dim Val As New GBasic.GBString
-                        Val.Value = List.Columns(CCODE).CellText(CInt(GBCustomerXXX))
+                        Val.Value = List.Columns(CCODE).CellText(CInt(bookMarkVar))
                         MyCollec.Add(Val, Nothing, Nothing, Nothing)
-                    Next GBCustomerXXX
+                    Next bookMarkVar
                     OK = PrintAccount(MyCollec, CRDest)
                 Case CStr(1)
-                    For Each GBCustomerXXX In MyList.SelBookmarks
-                        CodeStr = List.Columns(CCODE).CellText(CInt(GBCustomerXXX))
+                    For Each bookMarkVar In MyList.SelBookmarks
+                        CodeStr = List.Columns(CCODE).CellText(CInt(bookMarkVar))
                         OK = PrintAccountReport(CodeStr, CRDest)
                         If Not OK Then Exit For
                         ' PrintAccountReport only prepares CR1; this line launches it once per
                         ' customer. The loop stops at the first customer whose preparation fails.
                         CR1.Action = 1
-                    Next GBCustomerXXX
+                    Next bookMarkVar
                 Case CStr(2)
                     ' The detailed list covers every row held in X, not only the selected rows.
                     For I = 0 To CountReq - 1

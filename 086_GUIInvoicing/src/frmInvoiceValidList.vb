@@ -221,7 +221,7 @@ Friend Class frmInvoiceValidList
     Private Sub cmdPrint_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles cmdPrint.Click
         Dim MyInvoice As GBasic.GBString
         Dim Findex As Object
-        Dim VarToBeDefined As New GInvoicing.GInvoice()
+        Dim SelectedInvoice As New GInvoicing.GInvoice()
         Dim IFound As Boolean
         Dim destination As Short
         Dim ReportItem As String
@@ -250,16 +250,16 @@ Friend Class frmInvoiceValidList
         End If
         destination = MyForm.Destination
         If MyForm.Destination = GUI.GReportViewer.DestinationEnum.Mail Then
-            Dim MyVarFrmMsg As New GUI.frmMailMessage
-            MyVarFrmMsg.MailParam = mymsparam
-            MyVarFrmMsg.mode = GUI.frmMailMessage.EmsgMode.MsgModify
+            Dim MailForm As New GUI.frmMailMessage
+            MailForm.MailParam = mymsparam
+            MailForm.mode = GUI.frmMailMessage.EmsgMode.MsgModify
             ' Cancelling the message editor aborts the whole print before any invoice is
             ' processed.
-            If MyVarFrmMsg.ShowDialog() <> Windows.Forms.DialogResult.OK Then
+            If MailForm.ShowDialog() <> Windows.Forms.DialogResult.OK Then
                 Exit Sub
             End If
         End If
-        VarToBeDefined.SetSubjectAndBody(mymsparam.MSMail_Subject, mymsparam.MSMail_Message, mymsparam.MSMail_ccList, mymsparam.MSMail_bccList, mymsparam.MSMail_From)
+        SelectedInvoice.SetSubjectAndBody(mymsparam.MSMail_Subject, mymsparam.MSMail_Message, mymsparam.MSMail_ccList, mymsparam.MSMail_bccList, mymsparam.MSMail_From)
         ReportItem = MyForm.ReportItem
         Me.Cursor = Cursors.WaitCursor
         Select Case ReportItem
@@ -269,9 +269,9 @@ Friend Class frmInvoiceValidList
                 For Each Findex In MyList.SelBookmarks
                     MyInvoice = New GBasic.GBString()
                     MyInvoice.Value = TL.Columns(0).CellText(CInt(Findex))
-                    IFound = UpgradeSupport.GInvoicingGIGlobal_definst.GI.FindInvoice(GGlobal.UI.Company.Code, MyInvoice, VarToBeDefined)
+                    IFound = UpgradeSupport.GInvoicingGIGlobal_definst.GI.FindInvoice(GGlobal.UI.Company.Code, MyInvoice, SelectedInvoice)
                     If IFound Then
-                        VarToBeDefined.Edition(destination, CDbl(ReportItem) = 1)
+                        SelectedInvoice.Edition(destination, CDbl(ReportItem) = 1)
                     End If
                     If Not IFound Then Exit For
                 Next
@@ -315,7 +315,7 @@ Friend Class frmInvoiceValidList
     Private Sub cmdUnvalidate_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdUnvalidate.Click
         Dim MyInvoice As GBasic.GBString
         Dim Findex As Object
-        Dim VarToBeDefined As New GInvoicing.GInvoice()
+        Dim SelectedInvoice As New GInvoicing.GInvoice()
         Dim IFound As Boolean
         Dim MyInvoiceBis As New GInvoicing.GInvoice
         Dim ExternalRef As GData.GGroup
@@ -350,26 +350,26 @@ Friend Class frmInvoiceValidList
             MyInvoice = New GBasic.GBString()
             MyInvoice.Value = TL.Columns(0).CellText(CInt(Findex))
 
-            IFound = UpgradeSupport.GInvoicingGIGlobal_definst.GI.FindInvoice((GGlobal.UI.Company.Code), MyInvoice, VarToBeDefined)
+            IFound = UpgradeSupport.GInvoicingGIGlobal_definst.GI.FindInvoice((GGlobal.UI.Company.Code), MyInvoice, SelectedInvoice)
 
             If IFound Then
                 ' Adjusted, already-sent and blocked invoices are skipped with a warning. IFound
                 ' stays True in those cases, so the batch goes on. They count in JIndex but not in
                 ' IndexOK.
-                If VarToBeDefined.Adjustment.Value Then
-                    MSG = GGlobal.MMessage.FindMessage(10, ELabel.EMsgAdjusted) + " " + VarToBeDefined.Code.Value
+                If SelectedInvoice.Adjustment.Value Then
+                    MSG = GGlobal.MMessage.FindMessage(10, ELabel.EMsgAdjusted) + " " + SelectedInvoice.Code.Value
                     MsgBox(MSG, MsgBoxStyle.Exclamation, GGlobal.MMessage.FindMessage(10, ELabel.ETitleUnvalidate))
                 Else
-                    If VarToBeDefined.IsAlreadySent.Value = True Then
-                        MSG = GGlobal.MMessage.FindMessage(10, ELabel.EMsgTransmitted) + " " + VarToBeDefined.Code.Value
+                    If SelectedInvoice.IsAlreadySent.Value = True Then
+                        MSG = GGlobal.MMessage.FindMessage(10, ELabel.EMsgTransmitted) + " " + SelectedInvoice.Code.Value
                         MsgBox(MSG, MsgBoxStyle.Exclamation, GGlobal.MMessage.FindMessage(10, ELabel.ETitleUnvalidate))
                     Else
                         ' Only an invoice with a group looks up that group; otherwise Nothing is
                         ' passed as the group below. A group that cannot be found sets IFound
                         ' False, which shows the error and ends the batch.
-                        If VarToBeDefined.Group_Code.Value <> "" Then
+                        If SelectedInvoice.Group_Code.Value <> "" Then
                             ExternalRef = New GData.GGroup
-                            IFound = UpgradeSupport.GDataGDGlobal_definst.GD.FindGroup(VarToBeDefined.Group_CompanyCode, VarToBeDefined.Group_Type, VarToBeDefined.Group_Code, ExternalRef)
+                            IFound = UpgradeSupport.GDataGDGlobal_definst.GD.FindGroup(SelectedInvoice.Group_CompanyCode, SelectedInvoice.Group_Type, SelectedInvoice.Group_Code, ExternalRef)
                         Else
                             ExternalRef = Nothing
                         End If
@@ -377,23 +377,23 @@ Friend Class frmInvoiceValidList
                             ' Another invoice for the same contract customer, group and type
                             ' blocks unvalidation. Credit and standard invoices also check the
                             ' opposite type of the two.
-                            InvoiceFound = UpgradeSupport.GInvoicingGIGlobal_definst.GI.FindInvoiceWithContractCustomer(VarToBeDefined.ContractCustomer_CompanyCode, VarToBeDefined.ContractCustomer_Code, ExternalRef, VarToBeDefined.IType, MyInvoiceBis)
-                            If Not InvoiceFound And (VarToBeDefined.IType = GInvoicing.GDeclaration.EInvoiceType.EITContractDiscount Or VarToBeDefined.IType = GInvoicing.GDeclaration.EInvoiceType.EITStandard) Then
-                                If VarToBeDefined.IType = GInvoicing.GDeclaration.EInvoiceType.EITContractDiscount Then
-                                    InvoiceFound = UpgradeSupport.GInvoicingGIGlobal_definst.GI.FindInvoiceWithContractCustomer(VarToBeDefined.ContractCustomer_CompanyCode, VarToBeDefined.ContractCustomer_Code, ExternalRef, GInvoicing.GDeclaration.EInvoiceType.EITStandard, MyInvoiceBis)
+                            InvoiceFound = UpgradeSupport.GInvoicingGIGlobal_definst.GI.FindInvoiceWithContractCustomer(SelectedInvoice.ContractCustomer_CompanyCode, SelectedInvoice.ContractCustomer_Code, ExternalRef, SelectedInvoice.IType, MyInvoiceBis)
+                            If Not InvoiceFound And (SelectedInvoice.IType = GInvoicing.GDeclaration.EInvoiceType.EITContractDiscount Or SelectedInvoice.IType = GInvoicing.GDeclaration.EInvoiceType.EITStandard) Then
+                                If SelectedInvoice.IType = GInvoicing.GDeclaration.EInvoiceType.EITContractDiscount Then
+                                    InvoiceFound = UpgradeSupport.GInvoicingGIGlobal_definst.GI.FindInvoiceWithContractCustomer(SelectedInvoice.ContractCustomer_CompanyCode, SelectedInvoice.ContractCustomer_Code, ExternalRef, GInvoicing.GDeclaration.EInvoiceType.EITStandard, MyInvoiceBis)
                                 End If
-                                If VarToBeDefined.IType = GInvoicing.GDeclaration.EInvoiceType.EITStandard Then
-                                    InvoiceFound = UpgradeSupport.GInvoicingGIGlobal_definst.GI.FindInvoiceWithContractCustomer(VarToBeDefined.ContractCustomer_CompanyCode, VarToBeDefined.ContractCustomer_Code, ExternalRef, GInvoicing.GDeclaration.EInvoiceType.EITContractDiscount, MyInvoiceBis)
+                                If SelectedInvoice.IType = GInvoicing.GDeclaration.EInvoiceType.EITStandard Then
+                                    InvoiceFound = UpgradeSupport.GInvoicingGIGlobal_definst.GI.FindInvoiceWithContractCustomer(SelectedInvoice.ContractCustomer_CompanyCode, SelectedInvoice.ContractCustomer_Code, ExternalRef, GInvoicing.GDeclaration.EInvoiceType.EITContractDiscount, MyInvoiceBis)
                                 End If
                             End If
                         End If
 
                         If IFound And Not (InvoiceFound) Then
                             GInvoicing.Trace.WriteSectionSeparator()
-                            GInvoicing.Trace.WriteArgs("Unvalidate", GBasicCS.TraceLevel.Infos, "[Invoice {0}]", VarToBeDefined.Code.Value)
+                            GInvoicing.Trace.WriteArgs("Unvalidate", GBasicCS.TraceLevel.Infos, "[Invoice {0}]", SelectedInvoice.Code.Value)
                             ' A failed UnValidate leaves IFound False, which shows the invoicing
                             ' error and stops the loop on the next bookmark.
-                            IFound = VarToBeDefined.UnValidate(False)
+                            IFound = SelectedInvoice.UnValidate(False)
                             IndexOK = IndexOK + 1S
                         Else
                             If InvoiceFound Then
