@@ -1590,11 +1590,11 @@ namespace TorvoZo.Windows.Forms {
 			}
 			// Add a new drop down menu item
 			else if (newTypeDisplay != null && newTypeDisplay.HasValue) {
-				ToolStripMenuItem menuItem2 = new ToolStripMenuItem(newTypeDisplay.Value.SingularText);
-				menuItem2.Click += new EventHandler(DropDownMenuTypeClick);
-				menuItem2.Tag = newTypeDisplay.Value.Type;
-				menuItem2.Checked = isChecked;
-				buttonAddSplit.DropDownItems.Add(menuItem2);
+				ToolStripMenuItem menuItem = new ToolStripMenuItem(newTypeDisplay.Value.SingularText);
+				menuItem.Click += new EventHandler(DropDownMenuTypeClick);
+				menuItem.Tag = newTypeDisplay.Value.Type;
+				menuItem.Checked = isChecked;
+				buttonAddSplit.DropDownItems.Add(menuItem);
 			}
 		}
 
@@ -1605,11 +1605,11 @@ namespace TorvoZo.Windows.Forms {
 		private void ObjectPadControl_WaitingFormIsRequired(object sender, EventArgs e) {
 			System.Windows.Forms.Form thisForm = this.FindForm();
 			if (thisForm != null) {
-				AbortableTask thread = (AbortableTask)sender;
-				thread.WaitingFormMessage = ((ObjectPadManager)this.ObjectPadManager).WaitingMessage;
-				thread.WaitingFormOwner = thisForm;
-				thread.WaitingFormIcon = thisForm.Icon;
-				thread.WaitingFormCaption = thisForm.Text;
+				AbortableTask task = (AbortableTask)sender;
+				task.WaitingFormMessage = ((ObjectPadManager)this.ObjectPadManager).WaitingMessage;
+				task.WaitingFormOwner = thisForm;
+				task.WaitingFormIcon = thisForm.Icon;
+				task.WaitingFormCaption = thisForm.Text;
 			}
 		}
 
@@ -2263,12 +2263,12 @@ namespace TorvoZo.Windows.Forms {
 			bool isFilterActive = gridView.IsEditing;
 			gridView.HideEditor();
 
-			bool filtersAreOn = false;
+			bool cancelledByUser = false;
 			// Filter datas from user control filter
 			if (oneToOneRelationFilter.SelectedObject is IAdvancedFilter) {
 				this.ObjectPadManager.ApplyFilter(
 					oneToOneRelationFilter.SelectedObject as IAdvancedFilter,
-					out filtersAreOn
+					out cancelledByUser
 				);
 			}
 			// Filter from grid
@@ -2297,13 +2297,13 @@ namespace TorvoZo.Windows.Forms {
 					this.ObjectPadManager.ApplyFilter(
 						columnFilters.ToArray(),
 						_lastAdditionalFilters,
-						out filtersAreOn
+						out cancelledByUser
 					);
 				} else {
 					// Filter with list with none filtered additional filters
 					this.ObjectPadManager.ApplyFilter(
 						columnFilters.ToArray(),
-						out filtersAreOn
+						out cancelledByUser
 					);
 				}
 			}
@@ -2312,7 +2312,7 @@ namespace TorvoZo.Windows.Forms {
 			this.UpdateLabelPages();
 
 			// Update apply filter enabled actions
-			this.UpdateObjectPadActions(filtersAreOn);
+			this.UpdateObjectPadActions(cancelledByUser);
 
 			// Update grid title
 			this.UpdateGridHeaderFooter();

@@ -14,7 +14,7 @@ namespace TorvoZo.Windows.Forms
 				/// <summary>
 				/// Default constructor
 				/// </summary>
-				public ObjectPadForm ()	:	this ((IObjectPadManager) null)
+				public ObjectPadForm ()	:	this (null)
 				{
 				}
 

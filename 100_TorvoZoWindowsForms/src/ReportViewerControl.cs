@@ -813,10 +813,10 @@ namespace TorvoZo.Windows.Forms {
             this._hyperLinkClickEventArgs.ObjectValue = objectInfo.Text;
             this._hyperLinkClickEventArgs.HyperLinkValue = objectInfo.Hyperlink;
 
-            AbortableTask t = new AbortableTask();
-            t.WaitingFormOwner = this.ParentForm;
-            t.WaitingFormMessage = Localization.GetText(Properties.Resources.ReportViewerControl_AbortableTaskMessage, "ReportViewerControl_AbortableTask_Message");
-            if (t.DoAbortableWork(RaiseHyperLinkEvent, this.WaitingFormTimeoutInSeconds) || this._hyperLinkClickEventArgs.NewReportDocument == null) {
+            AbortableTask task = new AbortableTask();
+            task.WaitingFormOwner = this.ParentForm;
+            task.WaitingFormMessage = Localization.GetText(Properties.Resources.ReportViewerControl_AbortableTaskMessage, "ReportViewerControl_AbortableTask_Message");
+            if (task.DoAbortableWork(RaiseHyperLinkEvent, this.WaitingFormTimeoutInSeconds) || this._hyperLinkClickEventArgs.NewReportDocument == null) {
                 this.UseWaitCursor = false;
                 this.Cursor = Cursors.Default;
                 if (this._reportViewerTabControl != null && this._reportViewerTabControl.SelectedTab != null && this._reportViewerTabControl.SelectedTab.Controls.Count > 0 && this._reportViewerTabControl.SelectedTab.Controls[0] is PageControl) {
@@ -1066,10 +1066,10 @@ namespace TorvoZo.Windows.Forms {
             bool visible = objectInfo != null && !String.IsNullOrEmpty(objectInfo.Hyperlink);
             this.followLinkMenuToolStripMenuItem.Visible = visible;
 
-            bool visible2 = objectInfo != null && objectInfo.ObjectType != ObjectType.SubreportObject && !String.IsNullOrEmpty(objectInfo.Text);
-            this.copyToolStripMenuItem.Visible = visible2;
+            bool copyVisible = objectInfo != null && objectInfo.ObjectType != ObjectType.SubreportObject && !String.IsNullOrEmpty(objectInfo.Text);
+            this.copyToolStripMenuItem.Visible = copyVisible;
 
-            e.Cancel = !visible && !visible2;
+            e.Cancel = !visible && !copyVisible;
         }
 
         private void followLinkMenuToolStripMenuItem_Click(object sender, EventArgs e) {
