@@ -55,12 +55,12 @@ namespace TorvoZo.Windows.Forms
             // Click is only unhooked for buttons this pad created and still tracks in
             // _noActivationActionButton.
             if (c is NoActivationActionButton && _noActivationActionButton.Contains((NoActivationActionButton)c))
-              ((Control)(NoActivationActionButton)c).Click -= new EventHandler(ActionButtonClick);                      
+              c.Click -= new EventHandler(ActionButtonClick);                      
 
             if (c is NoActivationForm)
             {              
-              ((Control)(NoActivationForm)c).VisibleChanged -= new EventHandler(DropDownPanelVisibleChanged);
-              ((Form)(NoActivationForm)c).Close();
+              c.VisibleChanged -= new EventHandler(DropDownPanelVisibleChanged);
+              ((NoActivationForm)c).Close();
             }
             
           }
@@ -78,10 +78,10 @@ namespace TorvoZo.Windows.Forms
             }
 
             if (parent is NoActivationActionButton && _noActivationActionButton.Contains((NoActivationActionButton)parent))
-              ((Control)(NoActivationActionButton)parent).Click -= new EventHandler(ActionButtonClick);
+              parent.Click -= new EventHandler(ActionButtonClick);
 
             if (parent is NoActivationForm)            
-              ((Control)(NoActivationForm)parent).VisibleChanged -= new EventHandler(DropDownPanelVisibleChanged);
+              parent.VisibleChanged -= new EventHandler(DropDownPanelVisibleChanged);
             
             // Drops the child from the tracking lists before disposing it, so Dispose(bool) does
             // not dispose it a second time.

@@ -750,14 +750,14 @@ namespace TorvoZo.Windows.Forms
 			}
 			foreach (ITouchScreenItemWrapper itemWrapper in itemWrappersToBeRemoved)
 			{
-				object obj = TouchScreenItemWrapperFactory.GetItemKey(itemWrapper);
-				if (obj is Control)
+				object toolStripItemOrControl = TouchScreenItemWrapperFactory.GetItemKey(itemWrapper);
+				if (toolStripItemOrControl is Control)
 				{
-					TouchScreenExtension.Remove((Control)obj);
+					TouchScreenExtension.Remove((Control)toolStripItemOrControl);
 				}
-				else if (obj is ToolStripItem)
+				else if (toolStripItemOrControl is ToolStripItem)
 				{
-					TouchScreenExtension.Remove((ToolStripItem)obj);
+					TouchScreenExtension.Remove((ToolStripItem)toolStripItemOrControl);
 				}
 			}
 			foreach (Control control in _associatedTouchScreenB.Keys)
@@ -2043,14 +2043,14 @@ namespace TorvoZo.Windows.Forms
 		/// <param name="iWrapper"></param>
 		private static void ShowTouchScreenExtension(ITouchScreenItemWrapper iWrapper)
 		{
-			object obj = TouchScreenItemWrapperFactory.GetItemKey(iWrapper);
-			if (obj is Control)
+			object toolStripItemOrControl = TouchScreenItemWrapperFactory.GetItemKey(iWrapper);
+			if (toolStripItemOrControl is Control)
 			{
-				ShowTouchScreenExtension((Control)obj);
+				ShowTouchScreenExtension((Control)toolStripItemOrControl);
 			}
-			else if (obj is ToolStripItem)
+			else if (toolStripItemOrControl is ToolStripItem)
 			{
-				ShowTouchScreenExtension((ToolStripItem)obj);
+				ShowTouchScreenExtension((ToolStripItem)toolStripItemOrControl);
 			}
 		}
 		#endregion
