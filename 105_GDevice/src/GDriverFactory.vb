@@ -52,8 +52,7 @@ Namespace Global.GDriverFactory
                 Catch ex As IO.FileNotFoundException
                     asm = Assembly.LoadFrom(IO.Path.Combine(GBasicGlobal.GB.G7Path, "Driver", parts(0) & ".dll"))
                 End Try
-                Dim t As Type = asm.GetType(parts(1), True)
-                Return t
+                Return asm.GetType(parts(1), True)
             Catch ex As Exception
                 dev.Error.InitWithString(ex.Message, EErrorLevel.EError, "GDriverFactory", "DriverClass", Device & " " & Name, ex.ToString())
                 Return Nothing

@@ -45,7 +45,7 @@ Public Class DataCarrierIdView
     End Sub
     ''' <summary>From a card library's descriptor (its text is the carrier's number).</summary>
     Public Sub New(ByVal Descriptor As Object)
-        Me.New(CStr(If(Descriptor, "").ToString()))
+        Me.New(If(Descriptor, "").ToString())
     End Sub
 
     ''' <summary>The Luhn check digit of chip and serial.</summary>
