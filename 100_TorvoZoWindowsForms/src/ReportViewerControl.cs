@@ -1031,8 +1031,7 @@ namespace TorvoZo.Windows.Forms {
                 height += SystemInformation.HorizontalScrollBarHeight;
             }
 
-            Size size = this.flowLayoutPanelTop.ClientSize;
-            if (size.Height != height) {
+            if (this.flowLayoutPanelTop.ClientSize.Height != height) {
                 this.flowLayoutPanelTop.ClientSize = new Size(this.flowLayoutPanelTop.ClientSize.Width, height);
             }
 
