@@ -112,16 +112,16 @@ namespace TorvoZo.Windows.Forms {
         /// Every other UI-thread exception is written to Trace and then shown in the standard
         /// thread exception dialog, which can end the application.
         /// </summary>
-        private void CrystalReport_UIThreadException(object sender, ThreadExceptionEventArgs t) {
-            if (t != null && t.Exception is NullReferenceException && t.Exception.Source == "CrystalDecisions.Windows.Forms") {
+        private void CrystalReport_UIThreadException(object sender, ThreadExceptionEventArgs e) {
+            if (e != null && e.Exception is NullReferenceException && e.Exception.Source == "CrystalDecisions.Windows.Forms") {
                 return;
             }
-            if (t != null && t.Exception != null) {
+            if (e != null && e.Exception != null) {
                 Trace.WriteLine("\n\n!!! Exception caught !!!\n");
-                Trace.WriteLine(t.Exception);
+                Trace.WriteLine(e.Exception);
 
                 DialogResult result;
-                using (ThreadExceptionDialog dialog = new ThreadExceptionDialog(t.Exception)) {
+                using (ThreadExceptionDialog dialog = new ThreadExceptionDialog(e.Exception)) {
                     result = dialog.ShowDialog();
                 }
                 if (result == DialogResult.Abort) {
