@@ -118,10 +118,8 @@ Module GGlobal
     Public Function GetCurRows(ByRef Key As Short) As String
 
         'Given the screen number, collection CurRows return user rows
-        Dim v As String
         ' Fails if no rows were stored for this key.
-        v = CurRows.Item(Trim(Str(Key)))
-        GetCurRows = v
+        GetCurRows = CurRows.Item(Trim(Str(Key)))
     End Function
 
     Public Sub SaveCurRows(ByRef Key As Short, ByRef nbr As Short, ByRef v As String)

@@ -223,7 +223,7 @@ Friend Class GMGUIRental
             ' Zero rows and more than one row both count as failure. Report is filled only when
             ' exactly one row matches.
             If nCount <> 1 Then
-                GDataGDGlobal_definst.GD.Error.Init(GGlobal.MMessage, 12, Error_Renamed.EFindReport, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GMTicketReport", "FindReport", CompanyCode.Value & " " & Code.Value, "", 0, "")
+                GDataGDGlobal_definst.GD.Error.Init(GGlobal.MMessage, GDeclaration.EUIDataDomain.EUIADGMGUIRental, Error_Renamed.EFindReport, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GMTicketReport", "FindReport", CompanyCode.Value & " " & Code.Value, "", 0, "")
                 GResult = False
             Else
                 ' Report must already be an instance. Its held objects are filled in place through

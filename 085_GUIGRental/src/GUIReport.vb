@@ -264,17 +264,17 @@ Friend Class GUIReport
         ' Fields are checked in the order CompanyCode, Code, Label. Once one check fails the rest
         ' are skipped, so only the first missing field is recorded as the error.
         If mvarCompanyCode.Value = "" Then
-            GDataGDGlobal_definst.GD.Error.Init(GGlobal.MMessage, 13, Error_Renamed.EMandatoryCompanyCode, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GAccount", "Mandatory", "", "", 0, "")
+            GDataGDGlobal_definst.GD.Error.Init(GGlobal.MMessage, GDeclaration.EUIDataDomain.EUIADGUIREport, Error_Renamed.EMandatoryCompanyCode, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GAccount", "Mandatory", "", "", 0, "")
             GAnswer = False
         End If
 
         If GAnswer And mvarCode.Value = "" Then
-            GDataGDGlobal_definst.GD.Error.Init(GGlobal.MMessage, 13, Error_Renamed.EMandatoryCode, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GAccount", "Mandatory", "", "", 0, "")
+            GDataGDGlobal_definst.GD.Error.Init(GGlobal.MMessage, GDeclaration.EUIDataDomain.EUIADGUIREport, Error_Renamed.EMandatoryCode, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GAccount", "Mandatory", "", "", 0, "")
             GAnswer = False
         End If
 
         If GAnswer And mvarLabel.Value = "" Then
-            GDataGDGlobal_definst.GD.Error.Init(GGlobal.MMessage, 13, Error_Renamed.EMandatoryLabel, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GAccount", "Mandatory", "", "", 0, "")
+            GDataGDGlobal_definst.GD.Error.Init(GGlobal.MMessage, GDeclaration.EUIDataDomain.EUIADGUIREport, Error_Renamed.EMandatoryLabel, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GAccount", "Mandatory", "", "", 0, "")
             GAnswer = False
         End If
 

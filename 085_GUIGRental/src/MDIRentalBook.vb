@@ -148,14 +148,14 @@ L0:
 	
 	Private Sub CmdSave_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdSave.Click
 		
-		' A new model first needs its code and label from frmNewModel. If o.cal is set, nothing is
+		' A new model first needs its code and label from frmNewModel. If NewModel.cal is set, nothing is
 		' saved.
 		If create Then
-			Dim o As New frmNewModel
-			o.Report = Report
-			o.RType = GDeclaration.EReportType.ERTRentalBook
-			o.ShowDialog()
-			If o.cal Then
+			Dim NewModel As New frmNewModel
+			NewModel.Report = Report
+			NewModel.RType = GDeclaration.EReportType.ERTRentalBook
+			NewModel.ShowDialog()
+			If NewModel.cal Then
 				Exit Sub
 			End If
 		End If
@@ -243,24 +243,24 @@ L0:
 	''' caption of cmdClose.
 	''' </summary>
 	Private Sub LoadMessage()
-		Me.Text = GGlobal.MMessage.FindMessage(5, 0)
-		cmdClose.Text = GGlobal.MMessage.FindMessage(5, 1)
-		lblexp.Text = GGlobal.MMessage.FindMessage(5, 6)
-		SSTab1.TabPages(0).Text = GGlobal.MMessage.FindMessage(5, 10)
-		SSTab1.TabPages(1).Text = GGlobal.MMessage.FindMessage(5, 11)
-		cmdReport.Text = GGlobal.MMessage.FindMessage(5, 12)
-		cmdSave.Text = GGlobal.MMessage.FindMessage(5, 18)
-		fraDate.Text = GGlobal.MMessage.FindMessage(5, 13)
-		lblDeb.Text = GGlobal.MMessage.FindMessage(5, 14)
-		lblEnd.Text = GGlobal.MMessage.FindMessage(5, 15)
-		se1 = GGlobal.MMessage.FindMessage(5, 16)
-		se2 = GGlobal.MMessage.FindMessage(5, 17)
-		List.Columns(0).Caption = GGlobal.MMessage.FindMessage(5, 2)
-		List.Columns(2).Caption = GGlobal.MMessage.FindMessage(5, 3)
-		chkDetail.Text = GGlobal.MMessage.FindMessage(5, 19)
-		CmdNew.Text = GGlobal.MMessage.FindMessage(5, 4)
-		CmdDelete.Text = GGlobal.MMessage.FindMessage(5, 5)
-		CmdSaveTo.Text = GGlobal.MMessage.FindMessage(5, 20)
+		Me.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRentalBook, Elabel.ETitle)
+		cmdClose.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRentalBook, Elabel.ELClose)
+		lblexp.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRentalBook, Elabel.elblexp)
+		SSTab1.TabPages(0).Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRentalBook, Elabel.ETab1)
+		SSTab1.TabPages(1).Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRentalBook, Elabel.ETab2)
+		cmdReport.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRentalBook, Elabel.ECmdReport)
+		cmdSave.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRentalBook, Elabel.EcmdSave)
+		fraDate.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRentalBook, Elabel.EFraDates)
+		lblDeb.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRentalBook, Elabel.EDateDeb)
+		lblEnd.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRentalBook, Elabel.EDateFin)
+		se1 = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRentalBook, Elabel.e1)
+		se2 = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRentalBook, Elabel.e2)
+		List.Columns(0).Caption = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRentalBook, Elabel.EColCrit)
+		List.Columns(2).Caption = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRentalBook, Elabel.EColvalue)
+		chkDetail.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRentalBook, Elabel.EchkDetail)
+		CmdNew.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRentalBook, Elabel.EcmdNew)
+		CmdDelete.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRentalBook, Elabel.EcmdSup)
+		CmdSaveTo.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRentalBook, Elabel.ECmdSaveTo)
 	End Sub
 	
 	Private Sub LoadList()
@@ -486,17 +486,17 @@ L0:
 		lstgrp.DatabaseName = GGlobal.UI.MDataBaseName
 		lstgrp.Language = GBasicGBGlobal_definst.GB.Language
 		' All three grouping lists use the same domain and start on value "0".
-		lstgrp.Domain = CStr(7)
+		lstgrp.Domain = CStr(GDeclaration.EUIDataDomain.EUIADRentalBookGrpCriteria)
 		lstgrp.BoundText = CStr(0)
 		
 		lstgrp2.DatabaseName = GGlobal.UI.MDataBaseName
 		lstgrp2.Language = GBasicGBGlobal_definst.GB.Language
-		lstgrp2.Domain = CStr(7)
+		lstgrp2.Domain = CStr(GDeclaration.EUIDataDomain.EUIADRentalBookGrpCriteria)
 		lstgrp2.BoundText = CStr(0)
 		
 		lstgrp3.DatabaseName = GGlobal.UI.MDataBaseName
 		lstgrp3.Language = GBasicGBGlobal_definst.GB.Language
-		lstgrp3.Domain = CStr(7)
+		lstgrp3.Domain = CStr(GDeclaration.EUIDataDomain.EUIADRentalBookGrpCriteria)
 		lstgrp3.BoundText = CStr(0)
 	End Sub
 	
@@ -554,8 +554,7 @@ L0:
 		GrpCrit3 = lstgrp3.BoundText
 		
 		GGlobal.UI.GiveGrp(GrpCrit1, GrpCrit2, GrpCrit3, DateCrit)
-		' A CheckState of 1 means Checked.
-		If chkDetail.CheckState = 1 Then
+		If chkDetail.CheckState = System.Windows.Forms.CheckState.Checked Then
 			bpvdetail = True
 		Else
 			bpvdetail = False
@@ -585,7 +584,7 @@ L0:
 	End Sub
 	
 	Private Sub InitCollections()
-		Dim CritClient As DrariRia.GCriteria
+		Dim Crit As DrariRia.GCriteria
 		Dim CritStatus As DrariRia.GCriteria
 		Dim CritBadgeNumber As DrariRia.GCriteria
 		Dim nbval As Short
@@ -628,168 +627,168 @@ L0:
 					' ends up as Nothing and "*" below.
 					If Trim(X.Value(nbval, 2)) <> "" And Trim(X.Value(nbval, 2)) <> "*" Then
 						If X.Value(nbval, 0) = GDeclaration.EReportCriteria.ERCStartDate Then
-							CritClient = New DrariRia.GCriteria
-							CritClient.Value.Value = Trim(X.Value(nbval, 2))
-							CritClient.Egality.Value = (X.Value(nbval, 1) = GDeclaration.EEgalCriteria.EEgal)
-							CritClient.Comparaison = X.Value(nbval, 1)
+							Crit = New DrariRia.GCriteria
+							Crit.Value.Value = Trim(X.Value(nbval, 2))
+							Crit.Egality.Value = (X.Value(nbval, 1) = GDeclaration.EEgalCriteria.EEgal)
+							Crit.Comparaison = X.Value(nbval, 1)
 							If Trim(SStartDates) <> "" Then
 								SStartDates = SStartDates & ", "
 							End If
-							If CritClient.Egality.Value Then
-								SStartDates = SStartDates & CritClient.Value.Value
+							If Crit.Egality.Value Then
+								SStartDates = SStartDates & Crit.Value.Value
 							Else
 								' The numeric operator code decides the prefix shown before the
 								' value in the header summary.
-								Select Case CritClient.Comparaison
-									Case 1 : SStartDates = SStartDates & "(-)" & CritClient.Value.Value
-									Case 2 : SStartDates = SStartDates & "(>)" & CritClient.Value.Value
-									Case 3 : SStartDates = SStartDates & "(<)" & CritClient.Value.Value
-									Case 4 : SStartDates = SStartDates & "(>=)" & CritClient.Value.Value
-									Case 5 : SStartDates = SStartDates & "(<=)" & CritClient.Value.Value
+								Select Case Crit.Comparaison
+									Case GDeclaration.EEgalCriteria.ENoEgal : SStartDates = SStartDates & "(-)" & Crit.Value.Value
+									Case GDeclaration.EEgalCriteria.ESup : SStartDates = SStartDates & "(>)" & Crit.Value.Value
+									Case GDeclaration.EEgalCriteria.EInf : SStartDates = SStartDates & "(<)" & Crit.Value.Value
+									Case GDeclaration.EEgalCriteria.ESupEgal : SStartDates = SStartDates & "(>=)" & Crit.Value.Value
+									Case GDeclaration.EEgalCriteria.EInfEgal : SStartDates = SStartDates & "(<=)" & Crit.Value.Value
 								End Select
 							End If
-							StartDates.Add(CritClient)
+							StartDates.Add(Crit)
 						End If
 						If X.Value(nbval, 0) = GDeclaration.EReportCriteria.ERCEstEndDate Then
-							CritClient = New DrariRia.GCriteria
-							CritClient.Value.Value = Trim(X.Value(nbval, 2))
-							CritClient.Egality.Value = (X.Value(nbval, 1) = GDeclaration.EEgalCriteria.EEgal)
-							CritClient.Comparaison = X.Value(nbval, 1)
+							Crit = New DrariRia.GCriteria
+							Crit.Value.Value = Trim(X.Value(nbval, 2))
+							Crit.Egality.Value = (X.Value(nbval, 1) = GDeclaration.EEgalCriteria.EEgal)
+							Crit.Comparaison = X.Value(nbval, 1)
 							If Trim(SEstEndDates) <> "" Then
 								SEstEndDates = SEstEndDates & ", "
 							End If
-							If CritClient.Egality.Value Then
-								SEstEndDates = SEstEndDates & CritClient.Value.Value
+							If Crit.Egality.Value Then
+								SEstEndDates = SEstEndDates & Crit.Value.Value
 							Else
-								Select Case CritClient.Comparaison
-									Case 1 : SEstEndDates = SEstEndDates & "(-)" & CritClient.Value.Value
-									Case 2 : SEstEndDates = SEstEndDates & "(>)" & CritClient.Value.Value
-									Case 3 : SEstEndDates = SEstEndDates & "(<)" & CritClient.Value.Value
-									Case 4 : SEstEndDates = SEstEndDates & "(>=)" & CritClient.Value.Value
-									Case 5 : SEstEndDates = SEstEndDates & "(<=)" & CritClient.Value.Value
+								Select Case Crit.Comparaison
+									Case GDeclaration.EEgalCriteria.ENoEgal : SEstEndDates = SEstEndDates & "(-)" & Crit.Value.Value
+									Case GDeclaration.EEgalCriteria.ESup : SEstEndDates = SEstEndDates & "(>)" & Crit.Value.Value
+									Case GDeclaration.EEgalCriteria.EInf : SEstEndDates = SEstEndDates & "(<)" & Crit.Value.Value
+									Case GDeclaration.EEgalCriteria.ESupEgal : SEstEndDates = SEstEndDates & "(>=)" & Crit.Value.Value
+									Case GDeclaration.EEgalCriteria.EInfEgal : SEstEndDates = SEstEndDates & "(<=)" & Crit.Value.Value
 								End Select
 							End If
-							EstEndDates.Add(CritClient)
+							EstEndDates.Add(Crit)
 						End If
 						If X.Value(nbval, 0) = GDeclaration.EReportCriteria.ERCRealEndDate Then
-							CritClient = New DrariRia.GCriteria
-							CritClient.Value.Value = Trim(X.Value(nbval, 2))
-							CritClient.Egality.Value = (X.Value(nbval, 1) = GDeclaration.EEgalCriteria.EEgal)
-							CritClient.Comparaison = X.Value(nbval, 1)
+							Crit = New DrariRia.GCriteria
+							Crit.Value.Value = Trim(X.Value(nbval, 2))
+							Crit.Egality.Value = (X.Value(nbval, 1) = GDeclaration.EEgalCriteria.EEgal)
+							Crit.Comparaison = X.Value(nbval, 1)
 							If Trim(SRealEndDates) <> "" Then
 								SRealEndDates = SRealEndDates & ", "
 							End If
-							If CritClient.Egality.Value Then
-								SRealEndDates = SRealEndDates & CritClient.Value.Value
+							If Crit.Egality.Value Then
+								SRealEndDates = SRealEndDates & Crit.Value.Value
 							Else
-								Select Case CritClient.Comparaison
-									Case 1 : SRealEndDates = SRealEndDates & "(-)" & CritClient.Value.Value
-									Case 2 : SRealEndDates = SRealEndDates & "(>)" & CritClient.Value.Value
-									Case 3 : SRealEndDates = SRealEndDates & "(<)" & CritClient.Value.Value
-									Case 4 : SRealEndDates = SRealEndDates & "(>=)" & CritClient.Value.Value
-									Case 5 : SRealEndDates = SRealEndDates & "(<=)" & CritClient.Value.Value
+								Select Case Crit.Comparaison
+									Case GDeclaration.EEgalCriteria.ENoEgal : SRealEndDates = SRealEndDates & "(-)" & Crit.Value.Value
+									Case GDeclaration.EEgalCriteria.ESup : SRealEndDates = SRealEndDates & "(>)" & Crit.Value.Value
+									Case GDeclaration.EEgalCriteria.EInf : SRealEndDates = SRealEndDates & "(<)" & Crit.Value.Value
+									Case GDeclaration.EEgalCriteria.ESupEgal : SRealEndDates = SRealEndDates & "(>=)" & Crit.Value.Value
+									Case GDeclaration.EEgalCriteria.EInfEgal : SRealEndDates = SRealEndDates & "(<=)" & Crit.Value.Value
 								End Select
 							End If
-							RealEndDates.Add(CritClient)
+							RealEndDates.Add(Crit)
 						End If
 						If X.Value(nbval, 0) = GDeclaration.EReportCriteria.ERCClient Then
-							CritClient = New DrariRia.GCriteria
-							CritClient.Value.Value = Trim(X.Value(nbval, 2))
-							CritClient.Egality.Value = (X.Value(nbval, 1) = GDeclaration.EEgalCriteria.EEgal)
+							Crit = New DrariRia.GCriteria
+							Crit.Value.Value = Trim(X.Value(nbval, 2))
+							Crit.Egality.Value = (X.Value(nbval, 1) = GDeclaration.EEgalCriteria.EEgal)
 							If Trim(SClients) <> "" Then
 								SClients = SClients & ", "
 							End If
-							If CritClient.Egality.Value Then
-								SClients = SClients & CritClient.Value.Value
+							If Crit.Egality.Value Then
+								SClients = SClients & Crit.Value.Value
 							Else
-								SClients = SClients & "(-)" & CritClient.Value.Value
+								SClients = SClients & "(-)" & Crit.Value.Value
 							End If
-							Clients.Add(CritClient)
+							Clients.Add(Crit)
 						End If
 						If X.Value(nbval, 0) = GDeclaration.EReportCriteria.ERCArticleType Then
-							CritClient = New DrariRia.GCriteria
-							CritClient.Value.Value = Trim(X.Value(nbval, 2))
-							CritClient.Egality.Value = (X.Value(nbval, 1) = GDeclaration.EEgalCriteria.EEgal)
+							Crit = New DrariRia.GCriteria
+							Crit.Value.Value = Trim(X.Value(nbval, 2))
+							Crit.Egality.Value = (X.Value(nbval, 1) = GDeclaration.EEgalCriteria.EEgal)
 							If Trim(SArticleTypes) <> "" Then
 								SArticleTypes = SArticleTypes & ", "
 							End If
-							If CritClient.Egality.Value Then
-								SArticleTypes = SArticleTypes & CritClient.Value.Value
+							If Crit.Egality.Value Then
+								SArticleTypes = SArticleTypes & Crit.Value.Value
 							Else
-								SArticleTypes = SArticleTypes & "(-)" & CritClient.Value.Value
+								SArticleTypes = SArticleTypes & "(-)" & Crit.Value.Value
 							End If
-							ArticleTypes.Add(CritClient)
+							ArticleTypes.Add(Crit)
 						End If
 						If X.Value(nbval, 0) = GDeclaration.EReportCriteria.ERCArticle Then
-							CritClient = New DrariRia.GCriteria
-							CritClient.Value.Value = Trim(X.Value(nbval, 2))
-							CritClient.Egality.Value = (X.Value(nbval, 1) = GDeclaration.EEgalCriteria.EEgal)
+							Crit = New DrariRia.GCriteria
+							Crit.Value.Value = Trim(X.Value(nbval, 2))
+							Crit.Egality.Value = (X.Value(nbval, 1) = GDeclaration.EEgalCriteria.EEgal)
 							If Trim(SArticles) <> "" Then
 								SArticles = SArticles & ", "
 							End If
-							If CritClient.Egality.Value Then
-								SArticles = SArticles & CritClient.Value.Value
+							If Crit.Egality.Value Then
+								SArticles = SArticles & Crit.Value.Value
 							Else
-								SArticles = SArticles & "(-)" & CritClient.Value.Value
+								SArticles = SArticles & "(-)" & Crit.Value.Value
 							End If
-							Articles.Add(CritClient)
+							Articles.Add(Crit)
 						End If
 						' Status is handled differently from the other kinds. Statuss keeps the
-						' raw code for the query. CritClient only carries the translated label
+						' raw code for the query. Crit only carries the translated label
 						' into SStatuss and is never added to any collection.
 						If X.Value(nbval, 0) = GDeclaration.EReportCriteria.ERCStatus Then
-							CritClient = New DrariRia.GCriteria
+							Crit = New DrariRia.GCriteria
 							CritStatus = New DrariRia.GCriteria
 							CritStatus.Value.Value = Trim(X.Value(nbval, 2))
 							CritStatus.Egality.Value = (X.Value(nbval, 1) = GDeclaration.EEgalCriteria.EEgal)
 							Statuss.Add(CritStatus)
 							
-							CritClient.Value.Value = Trim(X.Value(nbval, 2))
-							CritClient.Egality.Value = (X.Value(nbval, 1) = GDeclaration.EEgalCriteria.EEgal)
+							Crit.Value.Value = Trim(X.Value(nbval, 2))
+							Crit.Egality.Value = (X.Value(nbval, 1) = GDeclaration.EEgalCriteria.EEgal)
 							
-							StatusCode = CritClient.Value.Value
+							StatusCode = Crit.Value.Value
 							' If the code has no label, findStatus returns False and the summary
 							' shows the raw code.
 							If findStatus(StatusCode, statusLabel) Then
-								CritClient.Value.Value = statusLabel
+								Crit.Value.Value = statusLabel
 							End If
 							
 							If Trim(SStatuss) <> "" Then
 								SStatuss = SStatuss & ", "
 							End If
-							If CritClient.Egality.Value Then
-								SStatuss = SStatuss & CritClient.Value.Value
+							If Crit.Egality.Value Then
+								SStatuss = SStatuss & Crit.Value.Value
 							Else
-								SStatuss = SStatuss & "(-)" & CritClient.Value.Value
+								SStatuss = SStatuss & "(-)" & Crit.Value.Value
 							End If
 						End If
 						If X.Value(nbval, 0) = GDeclaration.EReportCriteria.ERCPriceGroup Then
-							CritClient = New DrariRia.GCriteria
-							CritClient.Value.Value = Trim(X.Value(nbval, 2))
-							CritClient.Egality.Value = (X.Value(nbval, 1) = GDeclaration.EEgalCriteria.EEgal)
+							Crit = New DrariRia.GCriteria
+							Crit.Value.Value = Trim(X.Value(nbval, 2))
+							Crit.Egality.Value = (X.Value(nbval, 1) = GDeclaration.EEgalCriteria.EEgal)
 							If Trim(SPGs) <> "" Then
 								SPGs = SPGs & ", "
 							End If
-							If CritClient.Egality.Value Then
-								SPGs = SPGs & CritClient.Value.Value
+							If Crit.Egality.Value Then
+								SPGs = SPGs & Crit.Value.Value
 							Else
-								SPGs = SPGs & "(-)" & CritClient.Value.Value
+								SPGs = SPGs & "(-)" & Crit.Value.Value
 							End If
-							PGs.Add(CritClient)
+							PGs.Add(Crit)
 						End If
 						If X.Value(nbval, 0) = GDeclaration.EReportCriteria.ERCBadgeNumber Then
-							CritClient = New DrariRia.GCriteria
-							CritClient.Value.Value = Trim(X.Value(nbval, 2))
-							CritClient.Egality.Value = (X.Value(nbval, 1) = GDeclaration.EEgalCriteria.EEgal)
+							Crit = New DrariRia.GCriteria
+							Crit.Value.Value = Trim(X.Value(nbval, 2))
+							Crit.Egality.Value = (X.Value(nbval, 1) = GDeclaration.EEgalCriteria.EEgal)
 							If Trim(SBNs) <> "" Then
 								SBNs = SBNs & ", "
 							End If
-							If CritClient.Egality.Value Then
-								SBNs = SBNs & CritClient.Value.Value
+							If Crit.Egality.Value Then
+								SBNs = SBNs & Crit.Value.Value
 							Else
-								SBNs = SBNs & "(-)" & CritClient.Value.Value
+								SBNs = SBNs & "(-)" & Crit.Value.Value
 							End If
-							BNs.Add(CritClient)
+							BNs.Add(Crit)
 						End If
 					End If
 				End If
@@ -838,15 +837,15 @@ L0:
 		End If
 	End Sub
 	
-	Private Sub AddVICrit(ByVal vv As GDeclaration.EReportCriteria)
+	Private Sub AddVICrit(ByVal Criterion As GDeclaration.EReportCriteria)
 		' The grid stores the enum number, and Translate shows the message text from group 4 in
 		' its place.
-		List.Columns(0).ValueItems.Values.Add(New C1.Win.C1TrueDBGrid.ValueItem(CStr(vv), GGlobal.MMessage.FindMessage(4, vv)))
+		List.Columns(0).ValueItems.Values.Add(New C1.Win.C1TrueDBGrid.ValueItem(CStr(Criterion), GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIADReportCriteria, Criterion)))
 	End Sub
 	
-	Private Sub AddVIEgal(ByVal vv As GDeclaration.EEgalCriteria)
+	Private Sub AddVIEgal(ByVal Comparison As GDeclaration.EEgalCriteria)
 		' The operator column works the same way, with its text taken from message group 8.
-		List.Columns(1).ValueItems.Values.Add(New C1.Win.C1TrueDBGrid.ValueItem(CStr(vv), GGlobal.MMessage.FindMessage(8, vv)))
+		List.Columns(1).ValueItems.Values.Add(New C1.Win.C1TrueDBGrid.ValueItem(CStr(Comparison), GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIADEgalCriteria, Comparison)))
 	End Sub
 	
 	Private Sub initList()
@@ -965,11 +964,11 @@ L0:
 	Private Sub LoadStatus()
 		' Status codes "0" to "4" are keys whose labels come from message group 9 at the Estatus
 		' values 4 to 8.
-		LibStatuss.Add(GGlobal.MMessage.FindMessage(9, Estatus.ELRental), "0")
-		LibStatuss.Add(GGlobal.MMessage.FindMessage(9, Estatus.ELStock), "1")
-		LibStatuss.Add(GGlobal.MMessage.FindMessage(9, Estatus.ELLost), "2")
-		LibStatuss.Add(GGlobal.MMessage.FindMessage(9, Estatus.ELOther), "3")
-		LibStatuss.Add(GGlobal.MMessage.FindMessage(9, Estatus.ELPrevRent), "4")
+		LibStatuss.Add(GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIADValue, Estatus.ELRental), "0")
+		LibStatuss.Add(GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIADValue, Estatus.ELStock), "1")
+		LibStatuss.Add(GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIADValue, Estatus.ELLost), "2")
+		LibStatuss.Add(GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIADValue, Estatus.ELOther), "3")
+		LibStatuss.Add(GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIADValue, Estatus.ELPrevRent), "4")
 	End Sub
 	
 	Private Function findStatus(ByRef Code As String, ByRef resultitem As String) As Boolean
@@ -1006,7 +1005,7 @@ L0:
 			Report.CumulType = CShort(lstgrp.BoundText)
 			Report.CumulType2 = CShort(lstgrp2.BoundText)
 			Report.CumulType3 = CShort(lstgrp3.BoundText)
-			If chkDetail.CheckState = 1 Then
+			If chkDetail.CheckState = System.Windows.Forms.CheckState.Checked Then
 				Report.detail.Value = True
 			Else
 				Report.detail.Value = False
@@ -1133,7 +1132,7 @@ L0:
 		If bool Then
 			' From here on, saving updates this model instead of adding a new one.
 			create = False
-			Me.Text = GGlobal.MMessage.FindMessage(5, 0)
+			Me.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRentalBook, Elabel.ETitle)
 			Me.Text = Me.Text & " - " & Report.Code.Value
 		End If
 		GGlobal.MDIMainWindow.Cursor = System.Windows.Forms.Cursors.Default

@@ -116,12 +116,12 @@ Partial Friend Class frmConnect
 	
 	Private Sub LoadMessage()
 		
-		cmdOK.Text = GGlobal.MMessage.FindMessage(1, 1)
-		cmdCancel.Text = GGlobal.MMessage.FindMessage(1, 2)
-		lblPassword.Text = GGlobal.MMessage.FindMessage(1, 3)
-		lblUserCode.Text = GGlobal.MMessage.FindMessage(1, 4)
-		lblCompanyCode.Text = GGlobal.MMessage.FindMessage(1, 5)
-		fraUser.Text = GGlobal.MMessage.FindMessage(1, 6)
+		cmdOK.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDConnect, Elabel.ELOK)
+		cmdCancel.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDConnect, Elabel.ELCancel)
+		lblPassword.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDConnect, Elabel.ELlblPassword)
+		lblUserCode.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDConnect, Elabel.ELlblUserCode)
+		lblCompanyCode.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDConnect, Elabel.ELlblCompanyCode)
+		fraUser.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDConnect, Elabel.ELFraUser)
 		
 	End Sub
 	

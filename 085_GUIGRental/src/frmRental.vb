@@ -71,7 +71,7 @@ Friend Class frmRental
     ''' </summary>
     Public Sub mnuCompact_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuCompact.Click
         Dim Succed As Boolean = True
-        If MsgBox(GGlobal.MMessage.FindMessage(0, Elabel.EmsgCompact), MsgBoxStyle.YesNo + MsgBoxStyle.Question, GGlobal.MMessage.FindMessage(0, Elabel.EmsgCompactTitle)) = vbYes Then
+        If MsgBox(GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRental, Elabel.EmsgCompact), MsgBoxStyle.YesNo + MsgBoxStyle.Question, GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRental, Elabel.EmsgCompactTitle)) = vbYes Then
             DrariRiaGRentGlobal_definst.GRent.DisconnectDB()
 
             Cursor = Cursors.WaitCursor
@@ -122,8 +122,8 @@ Friend Class frmRental
         DrariRiaGRentGlobal_definst.GRent.ShowStock(GGlobal.UI.SiteCode, "")
     End Sub
     Public Sub mnuRentalArticleAll_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuRentalArticleAll.Click
-        Dim FClient As New frmRentalArticleAll
-        FClient.ShowDialog()
+        Dim FArticles As New frmRentalArticleAll
+        FArticles.ShowDialog()
     End Sub
     Public Sub mnuReportRentalModel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuReportRentalModel.Click
         GGlobal.ShowForm(New frmModelRentalList)
@@ -171,23 +171,23 @@ Friend Class frmRental
     End Sub
 
     Private Sub LoadMessage()
-        mnuRental.Text = GGlobal.MMessage.FindMessage(0, Elabel.EmnuConfig)
-        mnuParam.Text = GGlobal.MMessage.FindMessage(0, Elabel.EmnuParam)
-        mnuCompact.Text = GGlobal.MMessage.FindMessage(0, Elabel.EmnuCompact)
-        mnuExit.Text = GGlobal.MMessage.FindMessage(0, Elabel.EmnuExit)
-        mnuFollowRental.Text = GGlobal.MMessage.FindMessage(0, Elabel.EmnuFollowRental)
-        mnuReportRentalNew.Text = GGlobal.MMessage.FindMessage(0, Elabel.EmnuReportRentalNew)
-        mnuReportRentalModel.Text = GGlobal.MMessage.FindMessage(0, Elabel.EmnuReportRentalModel)
-        mnuRentalList.Text = GGlobal.MMessage.FindMessage(0, Elabel.EmnuRental)
-        mnuCurrentRental.Text = GGlobal.MMessage.FindMessage(0, Elabel.EmnuCurrentRental)
-        mnuHistoRental.Text = GGlobal.MMessage.FindMessage(0, Elabel.EmnuHistoRental)
+        mnuRental.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRental, Elabel.EmnuConfig)
+        mnuParam.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRental, Elabel.EmnuParam)
+        mnuCompact.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRental, Elabel.EmnuCompact)
+        mnuExit.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRental, Elabel.EmnuExit)
+        mnuFollowRental.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRental, Elabel.EmnuFollowRental)
+        mnuReportRentalNew.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRental, Elabel.EmnuReportRentalNew)
+        mnuReportRentalModel.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRental, Elabel.EmnuReportRentalModel)
+        mnuRentalList.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRental, Elabel.EmnuRental)
+        mnuCurrentRental.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRental, Elabel.EmnuCurrentRental)
+        mnuHistoRental.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRental, Elabel.EmnuHistoRental)
 
-        mnuHelp.Text = GGlobal.MMessage.FindMessage(0, Elabel.EmnuHelp)
-        mnuMainHelp.Text = GGlobal.MMessage.FindMessage(0, Elabel.EmnuMainHelp)
-        mnuAbout.Text = GGlobal.MMessage.FindMessage(0, Elabel.EmnuAbout)
+        mnuHelp.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRental, Elabel.EmnuHelp)
+        mnuMainHelp.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRental, Elabel.EmnuMainHelp)
+        mnuAbout.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRental, Elabel.EmnuAbout)
 
-        mnuRentalArticle.Text = GGlobal.MMessage.FindMessage(0, Elabel.EmnuRentalArticle)
-        mnuRentalArticleAll.Text = GGlobal.MMessage.FindMessage(0, Elabel.EmnuRentalArticleAll)
+        mnuRentalArticle.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRental, Elabel.EmnuRentalArticle)
+        mnuRentalArticleAll.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRental, Elabel.EmnuRentalArticleAll)
 
     End Sub
 

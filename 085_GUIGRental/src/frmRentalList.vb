@@ -97,32 +97,32 @@ Friend Class frmRentalList
     Private Sub cmdDelete_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdDelete.Click
         Dim R As New DrariRia.GRental
         Dim Wch As New GBasic.GBString
-        Dim FirstTime As Boolean
+        Dim Ok As Boolean
         Dim Row As Object
 
-        ' FirstTime also carries the result of the last delete: once a delete fails it turns
+        ' Ok carries the result of the last delete: once a delete fails it turns
         ' False, later rows are skipped and the error is shown.
-        FirstTime = True
+        Ok = True
         If GUI.GMessageBox.Display(ETypeMessageBox.EDeleteConfirm) = MsgBoxResult.Yes Then
             Cursor = Cursors.WaitCursor
             For Each Row In MyList.SelBookmarks
                 Wch.Value = TL.Columns(CCliCODE).CellText(CInt(Row))
                 ' Rows whose client already has an open rental window are skipped, not deleted.
                 If IsOpen(Wch.Value) Is Nothing Then
-                    If FirstTime Then
+                    If Ok Then
                         R.CompanyCode.Value = GGlobal.UI.Company.Code.Value
                         R.InternalRef.Value = CDbl(TL.Columns(CIR).CellText(CInt(Row)))
                         If GGlobal.MDIMainWindow.RentalType = GDeclaration.ERentalType.ERTCurrent Then
-                            FirstTime = R.Delete(True)
+                            Ok = R.Delete(True)
                         Else
-                            FirstTime = UpgradeSupport.DrariRiaGRentGlobal_definst.GRent.DeleteRentalHisto(R, True)
+                            Ok = UpgradeSupport.DrariRiaGRentGlobal_definst.GRent.DeleteRentalHisto(R, True)
                         End If
                     End If
-                    If Not FirstTime Then Exit For
+                    If Not Ok Then Exit For
                 End If
             Next Row
             
-            If Not FirstTime Then
+            If Not Ok Then
                 GUI.GErrorMessage.Display(UpgradeSupport.GDataGDGlobal_definst.GD.Error, True, "")
             End If
             
@@ -140,14 +140,14 @@ Friend Class frmRentalList
     Private Sub cmdOpen_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOpen.Click
         ' An already open window only gets focus; otherwise a new one is built from the hidden
         ' InternalRef column. The caller shows GGlobal.FormToShow after this form closes.
-        Dim frm As mdiRental = IsOpen(TL.Columns(0).Text)
+        Dim frm As mdiRental = IsOpen(TL.Columns(CCliCODE).Text)
 
         If Not frm Is Nothing Then
             GGlobal.ShowAction = GGlobal.EShowAction.EFocusMdi
         Else
             GGlobal.ShowAction = GGlobal.EShowAction.EShowMdi
             frm = New mdiRental
-            frm.Internalref.Value = CDbl(TL.Columns(5).Text)
+            frm.Internalref.Value = CDbl(TL.Columns(CIR).Text)
             Me.Cursor = Cursors.Default
         End If
         GGlobal.FormToShow = frm
@@ -283,28 +283,28 @@ MoveNext:
 
     Private Sub LoadMessage()
 
-        TL.Columns(CCliCODE).Caption = GGlobal.MMessage.FindMessage(15, Elabel.EColCodeCli)
-        TL.Columns(CTicketCode).Caption = GGlobal.MMessage.FindMessage(15, Elabel.EColArticleType)
-        TL.Columns(CArticleCode).Caption = GGlobal.MMessage.FindMessage(15, Elabel.EColArticle)
-        TL.Columns(CSTARTDATE).Caption = GGlobal.MMessage.FindMessage(15, Elabel.EColstartdate)
-        TL.Columns(CBADGENUMBER).Caption = GGlobal.MMessage.FindMessage(15, Elabel.EColBadgeNumber)
+        TL.Columns(CCliCODE).Caption = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRentalList, Elabel.EColCodeCli)
+        TL.Columns(CTicketCode).Caption = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRentalList, Elabel.EColArticleType)
+        TL.Columns(CArticleCode).Caption = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRentalList, Elabel.EColArticle)
+        TL.Columns(CSTARTDATE).Caption = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRentalList, Elabel.EColstartdate)
+        TL.Columns(CBADGENUMBER).Caption = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRentalList, Elabel.EColBadgeNumber)
         If GGlobal.MDIMainWindow.RentalType = GDeclaration.ERentalType.ERTCurrent Then
-            Text = GGlobal.MMessage.FindMessage(15, Elabel.ETitleCurrent)
+            Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRentalList, Elabel.ETitleCurrent)
         Else
-            Text = GGlobal.MMessage.FindMessage(15, Elabel.ETitleHisto)
+            Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRentalList, Elabel.ETitleHisto)
         End If
         ' Message numbers are read from group 15 and follow the Elabel values.
-        StatusMessage = GGlobal.MMessage.FindMessage(15, Elabel.Estatus)
-        cmdOpen.Text = GGlobal.MMessage.FindMessage(15, Elabel.ELOpen)
-        cmdDelete.Text = GGlobal.MMessage.FindMessage(15, Elabel.ELDelete)
-        cmdClose.Text = GGlobal.MMessage.FindMessage(15, Elabel.ELClose)
-        cmdReset.Text = GGlobal.MMessage.FindMessage(15, Elabel.ECmdReset)
-        lblCliCode.Text = GGlobal.MMessage.FindMessage(15, Elabel.ElblCliCode)
-        lblBadgeNumber.Text = GGlobal.MMessage.FindMessage(15, Elabel.ElblBadgeNumber)
-        lblArticleType.Text = GGlobal.MMessage.FindMessage(15, Elabel.ElblArticleType)
-        lblArticleCode.Text = GGlobal.MMessage.FindMessage(15, Elabel.ElblArticleCode)
-        lblState.Text = GGlobal.MMessage.FindMessage(15, Elabel.ElblState)
-        cmdFind.Text = GGlobal.MMessage.FindMessage(15, Elabel.EcmdFind)
+        StatusMessage = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRentalList, Elabel.Estatus)
+        cmdOpen.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRentalList, Elabel.ELOpen)
+        cmdDelete.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRentalList, Elabel.ELDelete)
+        cmdClose.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRentalList, Elabel.ELClose)
+        cmdReset.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRentalList, Elabel.ECmdReset)
+        lblCliCode.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRentalList, Elabel.ElblCliCode)
+        lblBadgeNumber.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRentalList, Elabel.ElblBadgeNumber)
+        lblArticleType.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRentalList, Elabel.ElblArticleType)
+        lblArticleCode.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRentalList, Elabel.ElblArticleCode)
+        lblState.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRentalList, Elabel.ElblState)
+        cmdFind.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRentalList, Elabel.EcmdFind)
 
     End Sub
 
@@ -358,7 +358,7 @@ MoveNext:
         GEComboState.Language = UpgradeSupport.GBasicGBGlobal_definst.GB.Language
         GEComboState.DatabaseName = GGlobal.UI.MDataBaseName
         ' The status list is loaded only after the grid is filled on first activation.
-        GEComboState.Domain = CStr(20)
+        GEComboState.Domain = CStr(GDeclaration.EUIDataDomain.EUIDDState2)
 
     End Sub
 

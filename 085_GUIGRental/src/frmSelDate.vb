@@ -7,8 +7,7 @@ Friend Class frmSelDate
 	Inherits System.Windows.Forms.Form
 	
 	''' <summary>
-	''' Positions in message group 21. LoadMessage uses these numbers as literals, so change both
-	''' together.
+	''' Positions in message group 21 (EUIDDSelDate), as LoadMessage reads them.
 	''' </summary>
 	Private Enum Label
 		ETitle = 0
@@ -83,16 +82,16 @@ Friend Class frmSelDate
     Private Sub LoadMessage()
         Dim i As Short
 
-        Text = GGlobal.MMessage.FindMessage(21, 0)
+        Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDSelDate, Label.ETitle)
         i = TypeList
 
         ' The caption suffix sits four places below TypeList in message group 21; a TypeList of 7
         ' reads message 3.
-        Text = Text & " " & GGlobal.MMessage.FindMessage(21, i - 4)
-        cmdCancel.Text = GGlobal.MMessage.FindMessage(21, 1)
-        cmdOk.Text = GGlobal.MMessage.FindMessage(21, 2)
-        lblHour.Text = GGlobal.MMessage.FindMessage(21, 7)
-        lblDate.Text = GGlobal.MMessage.FindMessage(21, 6)
+        Text = Text & " " & GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDSelDate, i - 4)
+        cmdCancel.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDSelDate, Label.ELCancel)
+        cmdOk.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDSelDate, Label.ELOK)
+        lblHour.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDSelDate, Label.ElblHour)
+        lblDate.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDSelDate, Label.ElblDate)
     End Sub
 
     Private Sub UpdateContext()

@@ -91,22 +91,22 @@ Friend Class frmValue
     Private Sub LoadMessage()
 
         'Set Captions from MMessages
-        Me.Text = MMessage.FindMessage(9, Label.EUTitle)
+        Me.Text = MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIADValue, Label.EUTitle)
         Dim tmp As Short
         tmp = CType(TypeList, Short)
         ' This replaces the caption set just above. The title is the group 10 message whose number
         ' is the numeric value of TypeList.
-        Me.Text = MMessage.FindMessage(10, tmp)
+        Me.Text = MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIADValueTitle, tmp)
 
-        cmdCancel.Text = MMessage.FindMessage(9, Label.ELCancel)
+        cmdCancel.Text = MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIADValue, Label.ELCancel)
 
-        cmdOK.Text = MMessage.FindMessage(9, Label.ELOK)
+        cmdOK.Text = MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIADValue, Label.ELOK)
 
     End Sub
 
     Private Sub LoadList()
-        Dim SelectQuery, str2, str3 As String
-        Dim obj As GBasic.GMDBResultSet = Nothing
+        Dim SelectQuery, ItemLabel, ItemCode As String
+        Dim Result As GBasic.GMDBResultSet = Nothing
         Dim CursorType As Integer
         Dim TextList As String
         ' Every list type fills ListNotSorted, so items keep the query's ORDER BY order.
@@ -121,13 +121,13 @@ Friend Class frmValue
                 SelectQuery = SelectQuery & " WHERE CompanyCode" & CompanyCode.VBtoSQLEgal
                 SelectQuery = SelectQuery & " ORDER BY Code"
 
-                GGC.ExecuteQueryWithResultNoNbr(SelectQuery, obj)
-                Do While Not obj.EOF
-                    str3 = obj.rdoColumns("TCode").Value
-                    str2 = obj.rdoColumns("TLabel").Value
-                    TextList = Formatlst(str3, str2)
+                GGC.ExecuteQueryWithResultNoNbr(SelectQuery, Result)
+                Do While Not Result.EOF
+                    ItemCode = Result.rdoColumns("TCode").Value
+                    ItemLabel = Result.rdoColumns("TLabel").Value
+                    TextList = Formatlst(ItemCode, ItemLabel)
                     ListNotSorted.Items.Add(TextList)
-                    obj.MoveNext()
+                    Result.MoveNext()
                 Loop
             Case EReportCriteria.ERCArticle
                 'Article Label
@@ -137,23 +137,23 @@ Friend Class frmValue
                 SelectQuery = SelectQuery & " WHERE CompanyCode" & CompanyCode.VBtoSQLEgal
                 SelectQuery = SelectQuery & " ORDER BY Code"
 
-                GART.ExecuteQueryWithResult(SelectQuery, obj, CursorType)
-                Do While Not obj.EOF
-                    str3 = obj.rdoColumns("tCode").Value
-                    str2 = obj.rdoColumns("tLabel").Value
-                    TextList = Formatlst(str3, str2)
+                GART.ExecuteQueryWithResult(SelectQuery, Result, CursorType)
+                Do While Not Result.EOF
+                    ItemCode = Result.rdoColumns("tCode").Value
+                    ItemLabel = Result.rdoColumns("tLabel").Value
+                    TextList = Formatlst(ItemCode, ItemLabel)
                     ListNotSorted.Items.Add(TextList)
-                    obj.MoveNext()
+                    Result.MoveNext()
                 Loop
             ' Statuses come from fixed codes 0 to 4 rather than a query; the digit is what lands
             ' in the cell.
             Case EReportCriteria.ERCStatus
                 'Article status
-                ListNotSorted.Items.Add(Formatlst("0", MMessage.FindMessage(9, Label.ELRental)))
-                ListNotSorted.Items.Add(Formatlst("1", MMessage.FindMessage(9, Label.ELStock)))
-                ListNotSorted.Items.Add(Formatlst("2", MMessage.FindMessage(9, Label.ELLost)))
-                ListNotSorted.Items.Add(Formatlst("3", MMessage.FindMessage(9, Label.ELOther)))
-                ListNotSorted.Items.Add(Formatlst("4", MMessage.FindMessage(9, Label.ELPrevRent)))
+                ListNotSorted.Items.Add(Formatlst("0", MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIADValue, Label.ELRental)))
+                ListNotSorted.Items.Add(Formatlst("1", MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIADValue, Label.ELStock)))
+                ListNotSorted.Items.Add(Formatlst("2", MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIADValue, Label.ELLost)))
+                ListNotSorted.Items.Add(Formatlst("3", MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIADValue, Label.ELOther)))
+                ListNotSorted.Items.Add(Formatlst("4", MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIADValue, Label.ELPrevRent)))
             Case EReportCriteria.ERCArticleType
                 'Article Type
                 SelectQuery = "SELECT LTRIM(rtrim(ticket_Code)) AS TCode,ltrim(rtrim(label)) AS TLabel"
@@ -167,13 +167,13 @@ Friend Class frmValue
                 SelectQuery = SelectQuery & " AND Ticket_MinUnit = Ticket.MinUnit"
                 SelectQuery = SelectQuery & " ORDER BY ticket_Code"
 
-                GD.ExecuteQueryWithResultNoNbr(SelectQuery, obj)
-                Do While Not obj.EOF
-                    str3 = obj.rdoColumns("tCode").Value
-                    str2 = obj.rdoColumns("tLabel").Value
-                    TextList = Formatlst(str3, str2)
+                GD.ExecuteQueryWithResultNoNbr(SelectQuery, Result)
+                Do While Not Result.EOF
+                    ItemCode = Result.rdoColumns("tCode").Value
+                    ItemLabel = Result.rdoColumns("tLabel").Value
+                    TextList = Formatlst(ItemCode, ItemLabel)
                     ListNotSorted.Items.Add(TextList)
-                    obj.MoveNext()
+                    Result.MoveNext()
                 Loop
             Case Is = EReportCriteria.ERCPriceGroup
                 'Price Group
@@ -184,13 +184,13 @@ Friend Class frmValue
                 SelectQuery = SelectQuery & " AND Code" & GD.ReservedPriceGroup.VBtoSQLDiff
                 SelectQuery = SelectQuery & " ORDER BY Code"
 
-                GD.ExecuteQueryWithResultNoNbr(SelectQuery, obj)
-                Do While Not obj.EOF
-                    str3 = obj.rdoColumns("tCode").Value
-                    str2 = obj.rdoColumns("tLabel").Value
-                    TextList = Formatlst(str3, str2)
+                GD.ExecuteQueryWithResultNoNbr(SelectQuery, Result)
+                Do While Not Result.EOF
+                    ItemCode = Result.rdoColumns("tCode").Value
+                    ItemLabel = Result.rdoColumns("tLabel").Value
+                    TextList = Formatlst(ItemCode, ItemLabel)
                     ListNotSorted.Items.Add(TextList)
-                    obj.MoveNext()
+                    Result.MoveNext()
                 Loop
             Case EReportCriteria.ERCBadgeNumber
                 ' Trimming goes through the SQL converter for the rental database type. Badges
@@ -200,13 +200,13 @@ Friend Class frmValue
                 SelectQuery = SelectQuery & " WHERE CompanyCode" & CompanyCode.VBtoSQLEgal
                 SelectQuery = SelectQuery & " ORDER BY BadgeNumber"
 
-                GRent.ExecuteQueryWithResultNoNbr(SelectQuery, obj)
-                Do While Not obj.EOF
-                    str3 = obj.rdoColumns("tCode").Value
-                    str2 = " "
-                    TextList = Formatlst(str3, str2)
+                GRent.ExecuteQueryWithResultNoNbr(SelectQuery, Result)
+                Do While Not Result.EOF
+                    ItemCode = Result.rdoColumns("tCode").Value
+                    ItemLabel = " "
+                    TextList = Formatlst(ItemCode, ItemLabel)
                     ListNotSorted.Items.Add(TextList)
-                    obj.MoveNext()
+                    Result.MoveNext()
                 Loop
 
         End Select

@@ -270,43 +270,43 @@ Partial Friend Class mdiRental
 
         GEComboState.Language = UpgradeSupport.GBasicGBGlobal_definst.GB.Language
         GEComboState.DatabaseName = UI.MDataBaseName
-        GEComboState.Domain = CStr(16)
+        GEComboState.Domain = CStr(GDeclaration.EUIDataDomain.EUIDDState)
 
     End Sub
 
     Private Sub LoadMessage()
 
-        Text = MMessage.FindMessage(17, CInt(IIf(MDIMainWindow.RentalType = GDeclaration.ERentalType.ERTCurrent, Elabel.ELtitleCurrent, Elabel.ELtitleHisto)))
-        cmdOK.Text = MMessage.FindMessage(17, Elabel.ELOK)
-        cmdCancel.Text = MMessage.FindMessage(17, Elabel.ELCancel)
+        Text = MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDMDIRental, CInt(IIf(MDIMainWindow.RentalType = GDeclaration.ERentalType.ERTCurrent, Elabel.ELtitleCurrent, Elabel.ELtitleHisto)))
+        cmdOK.Text = MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDMDIRental, Elabel.ELOK)
+        cmdCancel.Text = MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDMDIRental, Elabel.ELCancel)
 
-        lblCodeCli.Text = MMessage.FindMessage(17, Elabel.ELlblCodeCli)
+        lblCodeCli.Text = MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDMDIRental, Elabel.ELlblCodeCli)
 
-        lblClientName.Text = MMessage.FindMessage(17, Elabel.ELlblClientName)
-        lblBadgeNumber.Text = MMessage.FindMessage(17, Elabel.ELlblBadgeNumber)
-        lblArticleCode.Text = MMessage.FindMessage(17, Elabel.ELlblArticleCode)
-        lblArticleType.Text = MMessage.FindMessage(17, Elabel.ELlblArticleType)
-        lblStartDate.Text = MMessage.FindMessage(17, Elabel.ELlblStartDate)
-        lblPriceGroup.Text = MMessage.FindMessage(17, Elabel.ELlblPriceGroup)
-        lblEEndDate.Text = MMessage.FindMessage(17, Elabel.ELlblEndDate)
-        lblREndDate.Text = MMessage.FindMessage(17, Elabel.ELlblEndDate)
-        lblEPrice.Text = MMessage.FindMessage(17, Elabel.ELlblPrice)
-        lblRPrice.Text = MMessage.FindMessage(17, Elabel.ELlblPrice)
+        lblClientName.Text = MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDMDIRental, Elabel.ELlblClientName)
+        lblBadgeNumber.Text = MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDMDIRental, Elabel.ELlblBadgeNumber)
+        lblArticleCode.Text = MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDMDIRental, Elabel.ELlblArticleCode)
+        lblArticleType.Text = MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDMDIRental, Elabel.ELlblArticleType)
+        lblStartDate.Text = MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDMDIRental, Elabel.ELlblStartDate)
+        lblPriceGroup.Text = MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDMDIRental, Elabel.ELlblPriceGroup)
+        lblEEndDate.Text = MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDMDIRental, Elabel.ELlblEndDate)
+        lblREndDate.Text = MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDMDIRental, Elabel.ELlblEndDate)
+        lblEPrice.Text = MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDMDIRental, Elabel.ELlblPrice)
+        lblRPrice.Text = MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDMDIRental, Elabel.ELlblPrice)
 
-        lblEDiscountRate.Text = MMessage.FindMessage(17, Elabel.ELlblDiscounRate)
-        lblRDiscountRate.Text = MMessage.FindMessage(17, Elabel.ELlblDiscounRate)
+        lblEDiscountRate.Text = MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDMDIRental, Elabel.ELlblDiscounRate)
+        lblRDiscountRate.Text = MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDMDIRental, Elabel.ELlblDiscounRate)
 
-        chkEstimatePayed.Text = MMessage.FindMessage(17, Elabel.ELchkPayed)
-        chkRealPayed.Text = MMessage.FindMessage(17, Elabel.ELchkPayed)
+        chkEstimatePayed.Text = MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDMDIRental, Elabel.ELchkPayed)
+        chkRealPayed.Text = MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDMDIRental, Elabel.ELchkPayed)
 
-        lblOldArticle.Text = MMessage.FindMessage(17, Elabel.ELlblOldArticle)
-        lblNewArticle.Text = MMessage.FindMessage(17, Elabel.ELlblNewArticle)
-        chkCalculate.Text = MMessage.FindMessage(17, Elabel.ELchkCalculate)
-        lblState.Text = MMessage.FindMessage(17, Elabel.ELlblState)
-        frmId.Text = MMessage.FindMessage(17, Elabel.ELfrmId)
-        frmEstimate.Text = MMessage.FindMessage(17, Elabel.ELfrmEstimate)
-        frmReal.Text = MMessage.FindMessage(17, Elabel.ELfrmReal)
-        frameExchange.Text = MMessage.FindMessage(17, Elabel.ELframeExchange)
+        lblOldArticle.Text = MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDMDIRental, Elabel.ELlblOldArticle)
+        lblNewArticle.Text = MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDMDIRental, Elabel.ELlblNewArticle)
+        chkCalculate.Text = MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDMDIRental, Elabel.ELchkCalculate)
+        lblState.Text = MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDMDIRental, Elabel.ELlblState)
+        frmId.Text = MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDMDIRental, Elabel.ELfrmId)
+        frmEstimate.Text = MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDMDIRental, Elabel.ELfrmEstimate)
+        frmReal.Text = MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDMDIRental, Elabel.ELfrmReal)
+        frameExchange.Text = MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDMDIRental, Elabel.ELframeExchange)
 
 
     End Sub
