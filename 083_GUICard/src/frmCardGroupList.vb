@@ -51,7 +51,7 @@ Friend Class frmCardGroupList
         EFHPSecretCode
     End Enum
     ''' <summary>
-    ''' These numbers match the second argument of FindMessage(10, n) in printCardGroup.
+    ''' The message numbers printCardGroup reads from domain EUIDDReportCardGroup.
     ''' </summary>
     Private Enum EReportCardGroup
         ' Content Formula message  ------------
@@ -183,7 +183,7 @@ Friend Class frmCardGroupList
             Else
 
                 ' --- Refreshing the list ---
-                GGlobal.ChangeCurRows(4, CStr(TL.Bookmark))
+                GGlobal.ChangeCurRows(GDeclaration.EUIDataDomain.EUIDDCMQList, CStr(TL.Bookmark))
 
                 ' The row is saved before the refresh so the list can reposition near the deleted
                 ' row.
@@ -325,7 +325,7 @@ Friend Class frmCardGroupList
         Dim oDest As GUI.GReportViewer.DestinationEnum
 
         ' -- Print Dialog Box  --
-        GGlobal.MMessage.GetList(9, oMessages) ' Load all the messages. 
+        GGlobal.MMessage.GetList(GDeclaration.EUIDataDomain.EUIDDPrintCardGroupList, oMessages) ' Load all the messages. 
 
         Call UpgradeSupport.GUIGUIGlobal_definst.GU.ShowPrintList(oMessages, oDest, sSetting)
 
@@ -349,7 +349,7 @@ Friend Class frmCardGroupList
         ' -- Reset report --
         CR1.Reset()
         ' -- Report title --
-        Dim Str As String = GGlobal.MMessage.FindMessage(4, CInt(IIf((GGlobal.TypeLot = ECardGroupType.ECGTAllowed), ELabel.ETitleLot, ELabel.ETitleLotInter)))
+        Dim Str As String = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDCMQList, CInt(IIf((GGlobal.TypeLot = ECardGroupType.ECGTAllowed), ELabel.ETitleLot, ELabel.ETitleLotInter)))
 
         ' -- Appending the lot's label --
         Str = Str & " - " & CardLabel & " - " & TL.Columns(CLABEL).Text
@@ -358,24 +358,24 @@ Friend Class frmCardGroupList
         CR1.WindowTitle = Str
         CR1.ReportTitle = Str
 
-        CR1.Formulas(0) = "FHIdentification='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(10, 1)) & "'"
+        CR1.Formulas(0) = "FHIdentification='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDReportCardGroup, EReportCardGroup.EFHIdentification)) & "'"
 
         ' Header formula --
-        CR1.Formulas(1) = "FHParam='" & GGlobal.MMessage.FindMessage(10, 2) & "'"
-        CR1.Formulas(2) = "FHNumbering='" & GGlobal.MMessage.FindMessage(10, 3) & "'"
-        CR1.Formulas(3) = "FHLimit='" & GGlobal.MMessage.FindMessage(10, 4) & "'"
-        CR1.Formulas(4) = "FHOwner='" & GGlobal.MMessage.FindMessage(10, 5) & "'"
+        CR1.Formulas(1) = "FHParam='" & GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDReportCardGroup, EReportCardGroup.EFHParam) & "'"
+        CR1.Formulas(2) = "FHNumbering='" & GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDReportCardGroup, EReportCardGroup.EFHNumbering) & "'"
+        CR1.Formulas(3) = "FHLimit='" & GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDReportCardGroup, EReportCardGroup.EFHLimit) & "'"
+        CR1.Formulas(4) = "FHOwner='" & GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDReportCardGroup, EReportCardGroup.EFHOwner) & "'"
 
         ' Formula Computed Label (Model management if exit + ":")
         CR1.Formulas(5) = "FHLabel='" & UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ELabel) & " :") & "'"
 
-        CR1.Formulas(6) = "FHManagementModel='" & GGlobal.MMessage.FindMessage(10, 7) & "'"
+        CR1.Formulas(6) = "FHManagementModel='" & GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDReportCardGroup, EReportCardGroup.EFHManagementModel) & "'"
 
-        CR1.Formulas(7) = "FHCalendar='" & GGlobal.MMessage.FindMessage(10, 9) & "'"
-        CR1.Formulas(8) = "FHClient='" & GGlobal.MMessage.FindMessage(10, 10) & "'"
-        CR1.Formulas(9) = "FHFirstNumber='" & GGlobal.MMessage.FindMessage(10, 11) & "'"
-        CR1.Formulas(10) = "FHLastNumber='" & GGlobal.MMessage.FindMessage(10, 12) & "'"
-        CR1.Formulas(11) = "FHQuantity='" & GGlobal.MMessage.FindMessage(10, 13) & "'"
+        CR1.Formulas(7) = "FHCalendar='" & GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDReportCardGroup, EReportCardGroup.EFHCalendar) & "'"
+        CR1.Formulas(8) = "FHClient='" & GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDReportCardGroup, EReportCardGroup.EFHClient) & "'"
+        CR1.Formulas(9) = "FHFirstNumber='" & GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDReportCardGroup, EReportCardGroup.EFHFirstNumber) & "'"
+        CR1.Formulas(10) = "FHLastNumber='" & GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDReportCardGroup, EReportCardGroup.EFHLastNumber) & "'"
+        CR1.Formulas(11) = "FHQuantity='" & GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDReportCardGroup, EReportCardGroup.EFHQuantity) & "'"
         ' --- End Header Formula --
 
         'Formulas Company code and name in '() => one field
@@ -392,11 +392,11 @@ Friend Class frmCardGroupList
         CR1.SubreportToChange = "CASHDESK"
         ' Slot 12 held FHRCompany above. It is set again here after the subreport switch, so the
         ' order of SubreportToChange and formula assignments must be kept.
-        CR1.Formulas(12) = "FHLimitCashDesk='" & GGlobal.MMessage.FindMessage(10, 14) & "'"
+        CR1.Formulas(12) = "FHLimitCashDesk='" & GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDReportCardGroup, EReportCardGroup.EFHLimitCashDesk) & "'"
 
         ' --- Sub-report Cash Desk Model: Formula Limitation --
         CR1.SubreportToChange = "CASHDESKMODEL"
-        CR1.Formulas(13) = "FHLimitCashDeskModel='" & GGlobal.MMessage.FindMessage(10, 15) & "'"
+        CR1.Formulas(13) = "FHLimitCashDeskModel='" & GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDReportCardGroup, EReportCardGroup.EFHLimitCashDeskModel) & "'"
 
         ' -- Displaying report --
         CR1.WindowState = System.Windows.Forms.FormWindowState.Maximized
@@ -423,21 +423,21 @@ Friend Class frmCardGroupList
 
         CR1.Reset()
 
-        CR1.WindowTitle = GGlobal.MMessage.FindMessage(8, 0)
-        CR1.ReportTitle = GGlobal.MMessage.FindMessage(8, 0)
+        CR1.WindowTitle = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDReportCardGroupList, EReport.ERTitle)
+        CR1.ReportTitle = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDReportCardGroupList, EReport.ERTitle)
 
         ' Paper header infos
-        CR1.Formulas(CShort(EReport.ERTitle)) = "FRHNow='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(8, 1)) & " " & Now & "'"
+        CR1.Formulas(CShort(EReport.ERTitle)) = "FRHNow='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDReportCardGroupList, EReport.EREdit)) & " " & Now & "'"
 
         'Paper header formulas
-        CR1.Formulas(1) = "FHPOwnerCompany='" & GGlobal.MMessage.FindMessage(8, 2) & "'"
-        CR1.Formulas(2) = "FHPCardNumber='" & GGlobal.MMessage.FindMessage(8, 3) & "'"
-        CR1.Formulas(3) = "FHPFirst='" & GGlobal.MMessage.FindMessage(8, 4) & "'"
-        CR1.Formulas(4) = "FHPEnd='" & GGlobal.MMessage.FindMessage(8, 5) & "'"
-        CR1.Formulas(5) = "FHPLibelle='" & GGlobal.MMessage.FindMessage(8, 6) & "'"
-        CR1.Formulas(6) = "FHPCalendar='" & GGlobal.MMessage.FindMessage(8, 7) & "'"
-        CR1.Formulas(7) = "FHPManagementModel='" & GGlobal.MMessage.FindMessage(8, 8) & "'"
-        CR1.Formulas(8) = "FHPSecretCode='" & GGlobal.MMessage.FindMessage(8, 9) & "'"
+        CR1.Formulas(1) = "FHPOwnerCompany='" & GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDReportCardGroupList, EReport.EFHPOwnerCompany) & "'"
+        CR1.Formulas(2) = "FHPCardNumber='" & GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDReportCardGroupList, EReport.EFHPCardNumber) & "'"
+        CR1.Formulas(3) = "FHPFirst='" & GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDReportCardGroupList, EReport.EFHPFirst) & "'"
+        CR1.Formulas(4) = "FHPEnd='" & GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDReportCardGroupList, EReport.EFHPEnd) & "'"
+        CR1.Formulas(5) = "FHPLibelle='" & GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDReportCardGroupList, EReport.EFHPLibelle) & "'"
+        CR1.Formulas(6) = "FHPCalendar='" & GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDReportCardGroupList, EReport.EFHPCalendar) & "'"
+        CR1.Formulas(7) = "FHPManagementModel='" & GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDReportCardGroupList, EReport.EFHPManagementModel) & "'"
+        CR1.Formulas(8) = "FHPSecretCode='" & GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDReportCardGroupList, EReport.EFHPSecretCode) & "'"
 
         ' -- Adding parameter fields
         CR1.ParameterFields(0) = ("PCardType;" + CStr(GGlobal.TypeCard) + ";TRUE")
@@ -638,30 +638,30 @@ Friend Class frmCardGroupList
     End Sub
 
     Private Sub LoadMessage()
-        fraCriteria.Text = GGlobal.MMessage.FindMessage(4, ELabel.EfraCriteria)
-        lblClient.Text = GGlobal.MMessage.FindMessage(4, ELabel.ElblClient)
-        lblCardNumber.Text = GGlobal.MMessage.FindMessage(4, ELabel.ElblCardNumber)
-        cmdList.Text = GGlobal.MMessage.FindMessage(4, ELabel.EcmdList)
-        cmdClear.Text = GGlobal.MMessage.FindMessage(4, ELabel.EcmdClear)
+        fraCriteria.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDCMQList, ELabel.EfraCriteria)
+        lblClient.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDCMQList, ELabel.ElblClient)
+        lblCardNumber.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDCMQList, ELabel.ElblCardNumber)
+        cmdList.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDCMQList, ELabel.EcmdList)
+        cmdClear.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDCMQList, ELabel.EcmdClear)
         ' -- Legend at column header --
-        TL.Columns(COWNERCOMPANY).Caption = GGlobal.MMessage.FindMessage(4, ELabel.EColOwnerCompany)
-        TL.Columns(CFIRSTNUMBER).Caption = GGlobal.MMessage.FindMessage(4, ELabel.EColFisrtNumber)
-        TL.Columns(CLASTNUMBER).Caption = GGlobal.MMessage.FindMessage(4, ELabel.EColLastNumber)
-        TL.Columns(CLABEL).Caption = GGlobal.MMessage.FindMessage(4, ELabel.EColLabel)
-        TL.Columns(CNUM).Caption = GGlobal.MMessage.FindMessage(4, ELabel.EColNum)
-        TL.Columns(CCARDSYSTEM).Caption = GGlobal.MMessage.FindMessage(4, ELabel.EColCardSystem)
+        TL.Columns(COWNERCOMPANY).Caption = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDCMQList, ELabel.EColOwnerCompany)
+        TL.Columns(CFIRSTNUMBER).Caption = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDCMQList, ELabel.EColFisrtNumber)
+        TL.Columns(CLASTNUMBER).Caption = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDCMQList, ELabel.EColLastNumber)
+        TL.Columns(CLABEL).Caption = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDCMQList, ELabel.EColLabel)
+        TL.Columns(CNUM).Caption = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDCMQList, ELabel.EColNum)
+        TL.Columns(CCARDSYSTEM).Caption = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDCMQList, ELabel.EColCardSystem)
 
         ' -- Form title --
 
-        Text = GGlobal.MMessage.FindMessage(4, CInt(IIf((GGlobal.TypeLot = ECardGroupType.ECGTAllowed), ELabel.ETitleLot, ELabel.ETitleLotInter))) & " - " & CardLabel
-        Text = Text & GGlobal.MMessage.FindMessage(4, ELabel.ETitleList)
+        Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDCMQList, CInt(IIf((GGlobal.TypeLot = ECardGroupType.ECGTAllowed), ELabel.ETitleLot, ELabel.ETitleLotInter))) & " - " & CardLabel
+        Text = Text & GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDCMQList, ELabel.ETitleList)
         ' -- Right menu options --
-        cmdOpen.Text = GGlobal.MMessage.FindMessage(4, ELabel.ELOpen)
-        cmdNew.Text = GGlobal.MMessage.FindMessage(4, ELabel.ELNew)
-        cmdDelete.Text = GGlobal.MMessage.FindMessage(4, ELabel.ELDelete)
-        cmdPrint.Text = GGlobal.MMessage.FindMessage(4, ELabel.ELPrint)
-        cmdClose.Text = GGlobal.MMessage.FindMessage(4, ELabel.ELClose)
-        cmdNewCopy.Text = GGlobal.MMessage.FindMessage(4, ELabel.ECmdNewCopy)
+        cmdOpen.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDCMQList, ELabel.ELOpen)
+        cmdNew.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDCMQList, ELabel.ELNew)
+        cmdDelete.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDCMQList, ELabel.ELDelete)
+        cmdPrint.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDCMQList, ELabel.ELPrint)
+        cmdClose.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDCMQList, ELabel.ELClose)
+        cmdNewCopy.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDCMQList, ELabel.ECmdNewCopy)
 
     End Sub
 
@@ -892,11 +892,11 @@ Friend Class frmCardGroupList
     End Function
 
     ''' <summary>
-    ''' The row count and bookmark are stored under list number 4 for the next opening.
+    ''' The row count and bookmark are stored under the list's domain (EUIDDCMQList) for the next opening.
     ''' </summary>
     Private Sub frmCardGroupList_Closed(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Closed
         ' -- Memorizing the current row --
-        GGlobal.SaveCurRows(4, CShort(MyList.RowCount), CStr(TL.Bookmark))
+        GGlobal.SaveCurRows(GDeclaration.EUIDataDomain.EUIDDCMQList, CShort(MyList.RowCount), CStr(TL.Bookmark))
 
     End Sub
 

@@ -92,13 +92,13 @@ Friend Class frmConfig
     Private Sub LoadMessage()
 
         ' Dialog texts come from message group 3, indexed by ELabel.
-        Text = GGlobal.MMessage.FindMessage(3, CInt(ELabel.ETitle))
-        cmdOK.Text = GGlobal.MMessage.FindMessage(3, CInt(ELabel.ELOK))
-        cmdCancel.Text = GGlobal.MMessage.FindMessage(3, CInt(ELabel.ELCancel))
-        CmdHelp.Text = GGlobal.MMessage.FindMessage(3, CInt(ELabel.ELHelp))
-        lblPathPict.Text = GGlobal.MMessage.FindMessage(3, CInt(ELabel.EPathPict))
-        cmdSearch.Text = GGlobal.MMessage.FindMessage(3, CInt(ELabel.EcmdSearch)) & " ..."
-        dt = GGlobal.MMessage.FindMessage(3, CInt(ELabel.Edt)) & " ..."
+        Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDConfig, CInt(ELabel.ETitle))
+        cmdOK.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDConfig, CInt(ELabel.ELOK))
+        cmdCancel.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDConfig, CInt(ELabel.ELCancel))
+        CmdHelp.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDConfig, CInt(ELabel.ELHelp))
+        lblPathPict.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDConfig, CInt(ELabel.EPathPict))
+        cmdSearch.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDConfig, CInt(ELabel.EcmdSearch)) & " ..."
+        dt = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDConfig, CInt(ELabel.Edt)) & " ..."
     End Sub
 
     ''' <summary>

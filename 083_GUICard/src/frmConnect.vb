@@ -202,12 +202,12 @@ Friend Class frmConnect
     '/// </summary>
     '=======================================================
     Private Sub LoadMessage()
-        Me.cmdOK.Text = GGlobal.MMessage.FindMessage(2, ELabel.ELOK)
-        Me.cmdCancel.Text = GGlobal.MMessage.FindMessage(2, ELabel.ELCancel)
-        Me.lblPassword.Text = GGlobal.MMessage.FindMessage(2, ELabel.ELlblPassword)
-        Me.lblUserCode.Text = GGlobal.MMessage.FindMessage(2, ELabel.ELlblUserCode)
-        Me.lblCompanyCode.Text = GGlobal.MMessage.FindMessage(2, ELabel.ELlblCompanyCode)
-        Me.fraUser.Text = GGlobal.MMessage.FindMessage(2, ELabel.ELFraUser)
+        Me.cmdOK.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDConnect, ELabel.ELOK)
+        Me.cmdCancel.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDConnect, ELabel.ELCancel)
+        Me.lblPassword.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDConnect, ELabel.ELlblPassword)
+        Me.lblUserCode.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDConnect, ELabel.ELlblUserCode)
+        Me.lblCompanyCode.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDConnect, ELabel.ELlblCompanyCode)
+        Me.fraUser.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDConnect, ELabel.ELFraUser)
     End Sub
 #End Region
 

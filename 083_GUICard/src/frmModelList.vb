@@ -214,18 +214,18 @@ Partial Friend Class frmModelList
 
 
     Private Sub LoadMessage()
-        Text = GGlobal.MMessage.FindMessage(5, ELabel.ETitleModel)
+        Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDModelCMQList, ELabel.ETitleModel)
         Text = Text & " - " & CardLabel
-        Text = Text & GGlobal.MMessage.FindMessage(5, ELabel.ETitleList)
+        Text = Text & GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDModelCMQList, ELabel.ETitleList)
 
-        TL.Columns(CCODE).Caption = GGlobal.MMessage.FindMessage(5, ELabel.EColOwnerCompany)
-        TL.Columns(CLABEL).Caption = GGlobal.MMessage.FindMessage(5, ELabel.EColLabel)
+        TL.Columns(CCODE).Caption = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDModelCMQList, ELabel.EColOwnerCompany)
+        TL.Columns(CLABEL).Caption = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDModelCMQList, ELabel.EColLabel)
 
-        cmdOpen.Text = GGlobal.MMessage.FindMessage(5, ELabel.ELOpen)
-        cmdNew.Text = GGlobal.MMessage.FindMessage(5, ELabel.ELNew)
-        cmdDelete.Text = GGlobal.MMessage.FindMessage(5, ELabel.ELDelete)
-        cmdPrint.Text = GGlobal.MMessage.FindMessage(5, ELabel.ELPrint)
-        cmdClose.Text = GGlobal.MMessage.FindMessage(5, ELabel.ELClose)
+        cmdOpen.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDModelCMQList, ELabel.ELOpen)
+        cmdNew.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDModelCMQList, ELabel.ELNew)
+        cmdDelete.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDModelCMQList, ELabel.ELDelete)
+        cmdPrint.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDModelCMQList, ELabel.ELPrint)
+        cmdClose.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDModelCMQList, ELabel.ELClose)
         cmdCreateFrom.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.GCreateFrom)
     End Sub
 

@@ -61,7 +61,7 @@ Friend Class frmReadCard
 
     Private Sub cmdOk_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdok.Click
         Dim read As Boolean
-        Dim num As Integer
+        Dim CardsRead As Integer
 
         cmdok.Enabled = False
         cmdCancel.Enabled = False
@@ -75,10 +75,10 @@ Friend Class frmReadCard
             read = reader.ReaderDriver.ReadCard(GDevice.GDeclaration.EPaperSource.ESourceA, infocard, "", False)
             If read Then
                 LoadScreen()
-                num = num + 1
+                CardsRead = CardsRead + 1
                 ' Reads 1 to 10 are only added. From the 11th on, the oldest entry is dropped
                 ' first, so the list always holds the last ten.
-                If num < 11 Then
+                If CardsRead < 11 Then
                     listBox.Items.Add(infocard)
                 Else
                     listBox.Items.RemoveAt(0)
