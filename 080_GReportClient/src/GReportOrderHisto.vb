@@ -5,7 +5,6 @@ Imports GData
 Public Class GReportOrderHisto
     ''' <summary>
     ''' Each value is a message number in message group 9, so the members must not be renumbered.
-    ''' Some calls pass the raw number instead, e.g. 68 is LOrderCode and 67 is LVATRate.
     ''' </summary>
     Private Enum Label
         LTitle = 0
@@ -758,13 +757,13 @@ Public Class GReportOrderHisto
                 Usage.Value = GGlobal.TrimObj(myResult.rdoColumns("TicketCompanyCode").Value) & colCode.Value
             Case EJounalGrpCriteria.EJGCOrder
                 colCode.SQLToVB(myResult.rdoColumns("OrderCode").Value)
-                ' The key here is the text of message 68, which is LOrderCode, not a code value.
-                Usage.Value = GGlobal.MMessage.FindMessage(9, 68)
+                ' The key here is the text of message LOrderCode, not a code value.
+                Usage.Value = GGlobal.MMessage.FindMessage(9, Label.LOrderCode)
             Case EJounalGrpCriteria.EJGCVATRate
                 colCode.SQLToVB(CDbl(GGlobal.TrimObj(myResult.rdoColumns("TaxRate").Value)))
                 ' The code becomes the VAT caption, the rate and a percent sign, e.g. "<caption>
                 ' 20 %" for a rate shown as 20.
-                colCode.Value = GGlobal.MMessage.FindMessage(9, 67) & " " & colCode.Value & " %"
+                colCode.Value = GGlobal.MMessage.FindMessage(9, Label.LVATRate) & " " & colCode.Value & " %"
                 Usage.Value = ""
             Case EJounalGrpCriteria.EJGCClientCode
                 colCode.SQLToVB(myResult.rdoColumns("ClientCode").Value)
@@ -951,14 +950,14 @@ Public Class GReportOrderHisto
 
         ' Slots 6 to 29 belong to Edit. Header writes slots 0 to 4.
         PageNum = 6
-        GGlobal.GRCI.CR.FFormulas(PageNum + 0) = "FGH1Company='" & GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(9, 42)) & "'"
-        GGlobal.GRCI.CR.FFormulas(PageNum + 1) = "FGH1Ticket='" & GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(9, 43)) & "'"
-        GGlobal.GRCI.CR.FFormulas(PageNum + 2) = "FGH1Label='" & GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(9, 44)) & "'"
-        GGlobal.GRCI.CR.FFormulas(PageNum + 3) = "FGH1Price='" & GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(9, 45)) & "'"
-        GGlobal.GRCI.CR.FFormulas(PageNum + 4) = "FGH1Quantity='" & GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(9, 46)) & "'"
-        GGlobal.GRCI.CR.FFormulas(PageNum + 5) = "FGH1Amount='" & GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(9, 47)) & "'"
-        GGlobal.GRCI.CR.FFormulas(PageNum + 6) = "FGF1Total='" & GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(9, 48)) & "'"
-        GGlobal.GRCI.CR.FFormulas(PageNum + 7) = "FRFGeneral='" & GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(9, 49)) & "'"
+        GGlobal.GRCI.CR.FFormulas(PageNum + 0) = "FGH1Company='" & GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(9, Label.LCompany)) & "'"
+        GGlobal.GRCI.CR.FFormulas(PageNum + 1) = "FGH1Ticket='" & GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(9, Label.LTicket)) & "'"
+        GGlobal.GRCI.CR.FFormulas(PageNum + 2) = "FGH1Label='" & GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(9, Label.LLabel)) & "'"
+        GGlobal.GRCI.CR.FFormulas(PageNum + 3) = "FGH1Price='" & GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(9, Label.LPrice)) & "'"
+        GGlobal.GRCI.CR.FFormulas(PageNum + 4) = "FGH1Quantity='" & GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(9, Label.LQuantity)) & "'"
+        GGlobal.GRCI.CR.FFormulas(PageNum + 5) = "FGH1Amount='" & GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(9, Label.LAmount)) & "'"
+        GGlobal.GRCI.CR.FFormulas(PageNum + 6) = "FGF1Total='" & GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(9, Label.LTotal)) & "'"
+        GGlobal.GRCI.CR.FFormulas(PageNum + 7) = "FRFGeneral='" & GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(9, Label.LGeneral)) & "'"
 
         strSymbol = GDataGDGlobal_definst.GD.MainCurrency.CodeAlpha.VBtoCR
 
@@ -1005,17 +1004,17 @@ Public Class GReportOrderHisto
             GGlobal.GRCI.CR.FFormulas(PageNum + 17) = "FCalendarCode=''"
         End If
         If GDataGDGlobal_definst.GD.SecondCurrency IsNot Nothing Then
-            GGlobal.GRCI.CR.FFormulas(PageNum + 18) = "FGH1EuroPrice='" & GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(9, 50) & " " & GDataGDGlobal_definst.GD.SecondCurrency.Label.Value) & "'"
-            GGlobal.GRCI.CR.FFormulas(PageNum + 19) = "FGH1AmountEuro='" & GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(9, 51) & " " & GDataGDGlobal_definst.GD.SecondCurrency.Label.Value) & "'"
+            GGlobal.GRCI.CR.FFormulas(PageNum + 18) = "FGH1EuroPrice='" & GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(9, Label.LPriceEuro) & " " & GDataGDGlobal_definst.GD.SecondCurrency.Label.Value) & "'"
+            GGlobal.GRCI.CR.FFormulas(PageNum + 19) = "FGH1AmountEuro='" & GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(9, Label.LAmountEuro) & " " & GDataGDGlobal_definst.GD.SecondCurrency.Label.Value) & "'"
         End If
-        GGlobal.GRCI.CR.FFormulas(PageNum + 20) = "FCurrent='" & GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(9, 70)) & "'"
-        GGlobal.GRCI.CR.FFormulas(PageNum + 21) = "FEdit='" & GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(9, 71)) & "'"
+        GGlobal.GRCI.CR.FFormulas(PageNum + 20) = "FCurrent='" & GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(9, Label.LCurrent)) & "'"
+        GGlobal.GRCI.CR.FFormulas(PageNum + 21) = "FEdit='" & GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(9, Label.LEdit)) & "'"
 
         ' Detail picks the "Report" entry of the OrderHisto section and the price-group heading.
         ' Otherwise the "ReportSimple" entry is used and slot 28 is emptied.
         If Detail Then
             result = GGlobal.Config.ReadString("OrderHisto", "Report", "", Value, False)
-            GGlobal.GRCI.CR.FFormulas(PageNum + 22) = "FGH1PriceGroupCode='" & GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(9, 52)) & "'"
+            GGlobal.GRCI.CR.FFormulas(PageNum + 22) = "FGH1PriceGroupCode='" & GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(9, Label.LPriceGroup)) & "'"
         Else
             result = GGlobal.Config.ReadString("OrderHisto", "ReportSimple", "", Value, False)
             GGlobal.GRCI.CR.FFormulas(PageNum + 22) = ""
@@ -1048,27 +1047,27 @@ Public Class GReportOrderHisto
         GGlobal.GRCI.CR.Reset()
 
         m_i = 0
-        GGlobal.GRCI.CR.FFormulas(m_i) = "FRHNow='" & GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(9, 53)) & " " & Now & " - " & GBasicGBGlobal_definst.GB.VBtoCR(GBasicGBGlobal_definst.GB.ActiveSeasonLabel) & "'"
+        GGlobal.GRCI.CR.FFormulas(m_i) = "FRHNow='" & GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(9, Label.ELEdit)) & " " & Now & " - " & GBasicGBGlobal_definst.GB.VBtoCR(GBasicGBGlobal_definst.GB.ActiveSeasonLabel) & "'"
         GGlobal.GRCI.CR.FFormulas(1) = "FRHEditComp='" & Company.Name.VBtoCR & " (" & Company.Code.VBtoCR & ")'"
-        GGlobal.GRCI.CR.FFormulas(2) = "FRHCompany='" & GGlobal.MMessage.FindMessage(9, 54) & " " & GBasicGBGlobal_definst.GB.VBtoCR(companys) & "'"
+        GGlobal.GRCI.CR.FFormulas(2) = "FRHCompany='" & GGlobal.MMessage.FindMessage(9, Label.ELHCompany) & " " & GBasicGBGlobal_definst.GB.VBtoCR(companys) & "'"
 
         ' With a calendar only slot 3 is written, showing the calendar code in place of dates.
         ' Slot 4 stays as Reset left it.
         If calendarcode Is Nothing Then
-            GGlobal.GRCI.CR.FFormulas(3) = "FRHBeginDate='" & GBasicGBGlobal_definst.GB.Tabul(GGlobal.MMessage.FindMessage(9, 63), TABUC) & ": " & DateDeb.DateFormatString() & "'"
-            GGlobal.GRCI.CR.FFormulas(4) = "FRHEndDate='" & GBasicGBGlobal_definst.GB.Tabul(GGlobal.MMessage.FindMessage(9, 64), TABUP) & ": " & DateEnd.DateFormatString() & "'"
+            GGlobal.GRCI.CR.FFormulas(3) = "FRHBeginDate='" & GBasicGBGlobal_definst.GB.Tabul(GGlobal.MMessage.FindMessage(9, Label.ELBeginDate), TABUC) & ": " & DateDeb.DateFormatString() & "'"
+            GGlobal.GRCI.CR.FFormulas(4) = "FRHEndDate='" & GBasicGBGlobal_definst.GB.Tabul(GGlobal.MMessage.FindMessage(9, Label.ELEndDate), TABUP) & ": " & DateEnd.DateFormatString() & "'"
         Else
-            GGlobal.GRCI.CR.FFormulas(3) = "FRHBeginDate='" & GBasicGBGlobal_definst.GB.Tabul(GGlobal.MMessage.FindMessage(9, 65), TABUC) & ": " & calendarcode.Value & "'"
+            GGlobal.GRCI.CR.FFormulas(3) = "FRHBeginDate='" & GBasicGBGlobal_definst.GB.Tabul(GGlobal.MMessage.FindMessage(9, Label.ELCalendar), TABUC) & ": " & calendarcode.Value & "'"
         End If
         GGlobal.ClearReportFilter()
         GGlobal.MakeReportFilter(GBasicGBGlobal_definst.GB.Tabul(GGlobal.MMessage.FindMessage(9, Label.ELHOrderCode), TABUC) & ": ", Orders)
 
-        GGlobal.MakeReportFilter(GBasicGBGlobal_definst.GB.Tabul(GGlobal.MMessage.FindMessage(9, 55), TABUC) & ": ", Codes)
-        GGlobal.MakeReportFilter(GBasicGBGlobal_definst.GB.Tabul(GGlobal.MMessage.FindMessage(9, 56), TABUC) & ": ", Names)
-        GGlobal.MakeReportFilter(GBasicGBGlobal_definst.GB.Tabul(GGlobal.MMessage.FindMessage(9, 57), TABUC) & ": ", Surnames)
-        GGlobal.MakeReportFilter(GBasicGBGlobal_definst.GB.Tabul(GGlobal.MMessage.FindMessage(9, 58), TABUC) & ": ", Types)
-        GGlobal.MakeReportFilter(GBasicGBGlobal_definst.GB.Tabul(GGlobal.MMessage.FindMessage(9, 59), TABUC) & ": ", Status)
-        GGlobal.MakeReportFilter(GBasicGBGlobal_definst.GB.Tabul(GGlobal.MMessage.FindMessage(9, 60), TABUC) & ": ", Tickets)
+        GGlobal.MakeReportFilter(GBasicGBGlobal_definst.GB.Tabul(GGlobal.MMessage.FindMessage(9, Label.ELHCode), TABUC) & ": ", Codes)
+        GGlobal.MakeReportFilter(GBasicGBGlobal_definst.GB.Tabul(GGlobal.MMessage.FindMessage(9, Label.ELHName), TABUC) & ": ", Names)
+        GGlobal.MakeReportFilter(GBasicGBGlobal_definst.GB.Tabul(GGlobal.MMessage.FindMessage(9, Label.ELHSurname), TABUC) & ": ", Surnames)
+        GGlobal.MakeReportFilter(GBasicGBGlobal_definst.GB.Tabul(GGlobal.MMessage.FindMessage(9, Label.ELHType), TABUC) & ": ", Types)
+        GGlobal.MakeReportFilter(GBasicGBGlobal_definst.GB.Tabul(GGlobal.MMessage.FindMessage(9, Label.ELHStatus), TABUC) & ": ", Status)
+        GGlobal.MakeReportFilter(GBasicGBGlobal_definst.GB.Tabul(GGlobal.MMessage.FindMessage(9, Label.ELHTicket), TABUC) & ": ", Tickets)
 
         GGlobal.MakeReportFilter(GBasicGBGlobal_definst.GB.Tabul(GGlobal.MMessage.FindMessage(9, Label.ELHUnit), TABUC) & ": ", Units)
         GGlobal.MakeReportFilter(GBasicGBGlobal_definst.GB.Tabul(GGlobal.MMessage.FindMessage(9, Label.ELHProductType), TABUC) & ": ", ProductTypes)

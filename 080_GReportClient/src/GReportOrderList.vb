@@ -205,7 +205,7 @@ Public Class GReportOrderList
         Dim OIL As New GInfoListItem
         Dim MyCDM As New GCashDeskModel
         Dim MyCust As New GClient
-        Dim Str1 As New GBString
+        Dim LookupCode As New GBString
         Dim LRC As Boolean = True
         'fill the report
         If Not MyResult.EOF Then
@@ -222,10 +222,10 @@ Public Class GReportOrderList
                 If IsDBNull(MyResult.rdoColumns("Status_ListCode").Value) Then
                     GRO.StatusLabel.Value = ""
                 Else
-                    Str1.SQLToVB(MyResult.rdoColumns("Status_ListCode").Value)
-                    ' Str1 is reused for every code lookup in this row, so each lookup must load
+                    LookupCode.SQLToVB(MyResult.rdoColumns("Status_ListCode").Value)
+                    ' LookupCode is reused for every code lookup in this row, so each lookup must load
                     ' it just before the call.
-                    LRC = GDataGDGlobal_definst.GD.FindInfoListItem(GRO.CompanyCode, GGCLientGGCGlobal_definst.GGC.CConfig.OrderStatusList, Str1, OIL)
+                    LRC = GDataGDGlobal_definst.GD.FindInfoListItem(GRO.CompanyCode, GGCLientGGCGlobal_definst.GGC.CConfig.OrderStatusList, LookupCode, OIL)
                     If LRC Then
                         GRO.StatusLabel.SQLToVB(OIL.Label)
                     End If
@@ -234,8 +234,8 @@ Public Class GReportOrderList
                 If IsDBNull(MyResult.rdoColumns("OrderSource_ListCode").Value) Then
                     GRO.SourceLabel.Value = ""
                 Else
-                    Str1.SQLToVB(MyResult.rdoColumns("OrderSource_ListCode").Value)
-                    LRC = GDataGDGlobal_definst.GD.FindInfoListItem(GRO.CompanyCode, GGCLientGGCGlobal_definst.GGC.CConfig.OrderSourceList, Str1, OIL)
+                    LookupCode.SQLToVB(MyResult.rdoColumns("OrderSource_ListCode").Value)
+                    LRC = GDataGDGlobal_definst.GD.FindInfoListItem(GRO.CompanyCode, GGCLientGGCGlobal_definst.GGC.CConfig.OrderSourceList, LookupCode, OIL)
                     If LRC Then
                         GRO.SourceLabel.SQLToVB(OIL.Label)
                     End If
@@ -251,11 +251,11 @@ Public Class GReportOrderList
                     GRO.CashdeskModelCode.Value = ""
                     GRO.CashdeskModelLabel.Value = ""
                 Else
-                    Str1.SQLToVB(MyResult.rdoColumns("SaleCashDeskModel").Value)
-                    LRC = GDataGDGlobal_definst.GD.FindCashDeskModel(GRO.CompanyCode, Str1, MyCDM)
+                    LookupCode.SQLToVB(MyResult.rdoColumns("SaleCashDeskModel").Value)
+                    LRC = GDataGDGlobal_definst.GD.FindCashDeskModel(GRO.CompanyCode, LookupCode, MyCDM)
                     ' The model code is stored even when the model is not found, and then the
                     ' label is left unchanged.
-                    GRO.CashdeskModelCode.SQLToVB(Str1)
+                    GRO.CashdeskModelCode.SQLToVB(LookupCode)
                     If LRC Then
                         GRO.CashdeskModelLabel.Value = MyCDM.Label.Value
                     End If
@@ -287,8 +287,8 @@ Public Class GReportOrderList
                 If IsDBNull(MyResult.rdoColumns("Country_ListCode").Value) Then
                     GRO.CountryLabel.Value = ""
                 Else
-                    Str1.SQLToVB(MyResult.rdoColumns("Country_ListCode").Value)
-                    LRC = GDataGDGlobal_definst.GD.FindInfoListItem(GRO.CompanyCode, GGCLientGGCGlobal_definst.GGC.CConfig.InfoListCountry, Str1, OIL)
+                    LookupCode.SQLToVB(MyResult.rdoColumns("Country_ListCode").Value)
+                    LRC = GDataGDGlobal_definst.GD.FindInfoListItem(GRO.CompanyCode, GGCLientGGCGlobal_definst.GGC.CConfig.InfoListCountry, LookupCode, OIL)
                     If LRC Then
                         GRO.CountryLabel.SQLToVB(OIL.Label)
                     End If
@@ -305,8 +305,8 @@ Public Class GReportOrderList
                 If IsDBNull(MyResult.rdoColumns("CancelReason_ListCode").Value) Then
                     GRO.CancelReasonLabel.Value = ""
                 Else
-                    Str1.SQLToVB(MyResult.rdoColumns("CancelReason_ListCode").Value)
-                    LRC = GDataGDGlobal_definst.GD.FindInfoListItem(GRO.CompanyCode, GGCLientGGCGlobal_definst.GGC.CConfig.OrderCancelReasonList, Str1, OIL)
+                    LookupCode.SQLToVB(MyResult.rdoColumns("CancelReason_ListCode").Value)
+                    LRC = GDataGDGlobal_definst.GD.FindInfoListItem(GRO.CompanyCode, GGCLientGGCGlobal_definst.GGC.CConfig.OrderCancelReasonList, LookupCode, OIL)
                     If LRC Then
                         GRO.CancelReasonLabel.SQLToVB(OIL.Label)
                     End If
@@ -447,17 +447,14 @@ Public Class GReportOrderList
                 ' Parameter text has the form name;value;TRUE. The company shows as its name
                 ' followed by its code in brackets.
                 GGlobal.GRCI.CR.ParameterFields(0) = "PCompany;" & MyComp.Name.Value & " (" & MyComp.Code.Value & ");TRUE"
-                ' The message numbers in group 2 match the EOrderList values: 2 date, 3 code, 4
-                ' amount, 5 client, 6 name, 7 sale date, 8 model, 9 external reference. Keep them
-                ' in step.
-                GGlobal.GRCI.CR.FFormulas(1) = "FRHDate='" & GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(2, 2)) & "'"
-                GGlobal.GRCI.CR.FFormulas(2) = "FRHCode='" & GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(2, 3)) & "'"
-                GGlobal.GRCI.CR.FFormulas(3) = "FRHClient='" & GBasicGBGlobal_definst.GB.Tabul(GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(2, 5)), NBSPACE) _
-                    & GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(2, 6)) & "'"
-                GGlobal.GRCI.CR.FFormulas(4) = "FRHSaleDate='" & GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(2, 7)) & "'"
-                GGlobal.GRCI.CR.FFormulas(5) = "FRHCDM='" & GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(2, 8)) & "'"
-                GGlobal.GRCI.CR.FFormulas(6) = "FRHAmount='" & GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(2, 4)) & "'"
-                GGlobal.GRCI.CR.FFormulas(7) = "FRHExternalRef='" & GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(2, 9)) & "'"
+                GGlobal.GRCI.CR.FFormulas(1) = "FRHDate='" & GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(2, EOrderList.ERLFRHDate)) & "'"
+                GGlobal.GRCI.CR.FFormulas(2) = "FRHCode='" & GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(2, EOrderList.ERLFRHCode)) & "'"
+                GGlobal.GRCI.CR.FFormulas(3) = "FRHClient='" & GBasicGBGlobal_definst.GB.Tabul(GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(2, EOrderList.ERLFRHClient)), NBSPACE) _
+                    & GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(2, EOrderList.ERLFRHNameSurname)) & "'"
+                GGlobal.GRCI.CR.FFormulas(4) = "FRHSaleDate='" & GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(2, EOrderList.ERLFRHSaleDate)) & "'"
+                GGlobal.GRCI.CR.FFormulas(5) = "FRHCDM='" & GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(2, EOrderList.ERLFRHCDM)) & "'"
+                GGlobal.GRCI.CR.FFormulas(6) = "FRHAmount='" & GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(2, EOrderList.ERLFRHAmount)) & "'"
+                GGlobal.GRCI.CR.FFormulas(7) = "FRHExternalRef='" & GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(2, EOrderList.ERLFRHExternalRef)) & "'"
                 'Numeric format
                 GGlobal.GRCI.CR.FFormulas(8) = "FFormat='" & GDataGDGlobal_definst.GD.MainCurrency.CFormat.VBtoCR() & "'"
                 'Insert the currency symbol

@@ -120,7 +120,7 @@ Option Explicit On
 		' Regroup can still switch them on later.
 		If CCs IsNot Nothing Then HasContractCustomerLimit = CCs.Count > 0
 		
-		StatusBar.State(1, MMessage.FindMessage(11, 35) & "...")
+		StatusBar.State(1, MMessage.FindMessage(11, Label.EStbConsultingDB) & "...")
 		
 		
 		' Empties the report table before it is refilled, so each call starts from no rows.
@@ -546,7 +546,7 @@ Option Explicit On
 						If Found Then
 							count = count + 1
 							If count Mod 50 = 0 Then
-								StatusBar.State(1, MMessage.FindMessage(11, 36) & " (" & count & ")")
+								StatusBar.State(1, MMessage.FindMessage(11, Label.EStbBuildingInfo) & " (" & count & ")")
 							End If
 						End If
 					End If
@@ -879,19 +879,19 @@ Option Explicit On
 	Public Sub Header(ByRef Company As GData.GCompany, ByRef companys As String, ByRef Codes As GCollectionGCriteria, ByRef Names As GCollectionGCriteria, ByRef Surnames As GCollectionGCriteria, ByRef Types As GCollectionGCriteria, ByRef Status As GCollectionGCriteria, ByRef Payments As GCollectionGCriteria, ByRef CCs As GCollectionGCriteria, ByRef DateDeb As GBasic.GBDate, ByRef DateEnd As GBasic.GBDate, ByRef calendarcode As GBasic.GBString)
 		
 		GRCI.CR.Reset()
-		GRCI.CR.FFormulas(0) = "FRHNow='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(10, 0)) & " " & Now & " - " & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(UpgradeSupport.GBasicGBGlobal_definst.GB.ActiveSeasonLabel) & "'"
+		GRCI.CR.FFormulas(0) = "FRHNow='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(10, ELabelHeader.ELEdit)) & " " & Now & " - " & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(UpgradeSupport.GBasicGBGlobal_definst.GB.ActiveSeasonLabel) & "'"
 		GRCI.CR.FFormulas(1) = "FRHEditComp='" & Company.Name.VBtoCR & " (" & Company.Code.VBtoCR & ")'"
 		
-		GRCI.CR.FFormulas(2) = "FRHCompany='" & MMessage.FindMessage(10, 11) & " " & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(companys) & "'"
+		GRCI.CR.FFormulas(2) = "FRHCompany='" & MMessage.FindMessage(10, ELabelHeader.ELHCompany) & " " & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(companys) & "'"
 		' With a calendar, the begin-date line shows the calendar code instead and the end-date
 		' formula is left empty.
 		If calendarcode Is Nothing Then
 			
-			GRCI.CR.FFormulas(3) = "FRHBeginDate='" & UpgradeSupport.GBasicGBGlobal_definst.GB.Tabul(MMessage.FindMessage(10, 7), 10) & ": " & DateDeb.DateFormatString & "'"
+			GRCI.CR.FFormulas(3) = "FRHBeginDate='" & UpgradeSupport.GBasicGBGlobal_definst.GB.Tabul(MMessage.FindMessage(10, ELabelHeader.ELBeginDate), TABUD) & ": " & DateDeb.DateFormatString & "'"
 			
-			GRCI.CR.FFormulas(4) = "FRHEndDate='" & UpgradeSupport.GBasicGBGlobal_definst.GB.Tabul(MMessage.FindMessage(10, 8), 8) & ": " & DateEnd.DateFormatString & "'"
+			GRCI.CR.FFormulas(4) = "FRHEndDate='" & UpgradeSupport.GBasicGBGlobal_definst.GB.Tabul(MMessage.FindMessage(10, ELabelHeader.ELEndDate), TABUF) & ": " & DateEnd.DateFormatString & "'"
 		Else
-			GRCI.CR.FFormulas(3) = "FRHBeginDate='" & UpgradeSupport.GBasicGBGlobal_definst.GB.Tabul(MMessage.FindMessage(10, 9), 10) & ": " & calendarcode.Value & "'"
+			GRCI.CR.FFormulas(3) = "FRHBeginDate='" & UpgradeSupport.GBasicGBGlobal_definst.GB.Tabul(MMessage.FindMessage(10, ELabelHeader.ELCalendar), TABUD) & ": " & calendarcode.Value & "'"
 			
 			GRCI.CR.FFormulas(4) = ""
 		End If
@@ -900,19 +900,19 @@ Option Explicit On
 		' label widened with Tabul to 22.
 		ClearReportFilter()
 		
-		MakeReportFilter(UpgradeSupport.GBasicGBGlobal_definst.GB.Tabul(MMessage.FindMessage(10, 1), 22) & ": ", Codes)
+		MakeReportFilter(UpgradeSupport.GBasicGBGlobal_definst.GB.Tabul(MMessage.FindMessage(10, ELabelHeader.ELHClientCode), TABU) & ": ", Codes)
 		
-		MakeReportFilter(UpgradeSupport.GBasicGBGlobal_definst.GB.Tabul(MMessage.FindMessage(10, 2), 22) & ": ", Names)
+		MakeReportFilter(UpgradeSupport.GBasicGBGlobal_definst.GB.Tabul(MMessage.FindMessage(10, ELabelHeader.ELHName), TABU) & ": ", Names)
 		
-		MakeReportFilter(UpgradeSupport.GBasicGBGlobal_definst.GB.Tabul(MMessage.FindMessage(10, 3), 22) & ": ", Surnames)
+		MakeReportFilter(UpgradeSupport.GBasicGBGlobal_definst.GB.Tabul(MMessage.FindMessage(10, ELabelHeader.ELHSurname), TABU) & ": ", Surnames)
 		
-		MakeReportFilter(UpgradeSupport.GBasicGBGlobal_definst.GB.Tabul(MMessage.FindMessage(10, 4), 22) & ": ", Types)
+		MakeReportFilter(UpgradeSupport.GBasicGBGlobal_definst.GB.Tabul(MMessage.FindMessage(10, ELabelHeader.ELHType), TABU) & ": ", Types)
 		
-		MakeReportFilter(UpgradeSupport.GBasicGBGlobal_definst.GB.Tabul(MMessage.FindMessage(10, 12), 22) & ": ", Status)
+		MakeReportFilter(UpgradeSupport.GBasicGBGlobal_definst.GB.Tabul(MMessage.FindMessage(10, ELabelHeader.ELHStatus), TABU) & ": ", Status)
 		
-		MakeReportFilter(UpgradeSupport.GBasicGBGlobal_definst.GB.Tabul(MMessage.FindMessage(10, 5), 22) & ": ", Payments)
+		MakeReportFilter(UpgradeSupport.GBasicGBGlobal_definst.GB.Tabul(MMessage.FindMessage(10, ELabelHeader.ELHPayment), TABU) & ": ", Payments)
 		
-		MakeReportFilter(UpgradeSupport.GBasicGBGlobal_definst.GB.Tabul(MMessage.FindMessage(10, 6), 22) & ": ", CCs)
+		MakeReportFilter(UpgradeSupport.GBasicGBGlobal_definst.GB.Tabul(MMessage.FindMessage(10, ELabelHeader.ELHContractCustomer), TABU) & ": ", CCs)
 		
 	End Sub
 	
@@ -938,81 +938,81 @@ Option Explicit On
 				
 				Select Case grp1
 					Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCPaymentDate
-						GRCI.CR.ReportTitle = MMessage.FindMessage(11, 0)
+						GRCI.CR.ReportTitle = MMessage.FindMessage(11, Label.ELTitlePaymentDate)
 						
 					Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCClientCode
-						GRCI.CR.ReportTitle = MMessage.FindMessage(11, 1)
+						GRCI.CR.ReportTitle = MMessage.FindMessage(11, Label.ELTitleClient)
 						
 					Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCClientName
-						GRCI.CR.ReportTitle = MMessage.FindMessage(11, 2)
+						GRCI.CR.ReportTitle = MMessage.FindMessage(11, Label.ELTitleName)
 						
 					Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCClientSurname
-						GRCI.CR.ReportTitle = MMessage.FindMessage(11, 3)
+						GRCI.CR.ReportTitle = MMessage.FindMessage(11, Label.ELTitleSurname)
 						
 					Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCClientNameSurname
-						GRCI.CR.ReportTitle = MMessage.FindMessage(11, 4)
+						GRCI.CR.ReportTitle = MMessage.FindMessage(11, Label.ELTitleNameSurname)
 						
 					Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCClientCodeNameSurname
-						GRCI.CR.ReportTitle = MMessage.FindMessage(11, 5)
+						GRCI.CR.ReportTitle = MMessage.FindMessage(11, Label.ELTitleClientNameSurname)
 						
 					Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCClientType
-						GRCI.CR.ReportTitle = MMessage.FindMessage(11, 6)
+						GRCI.CR.ReportTitle = MMessage.FindMessage(11, Label.ELTitleClientType)
 						
 					Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCContractCustomer
-						GRCI.CR.ReportTitle = MMessage.FindMessage(11, 7)
+						GRCI.CR.ReportTitle = MMessage.FindMessage(11, Label.ELTitleContractcustomer)
 						
 					Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCPaymentOrderCode
-						GRCI.CR.ReportTitle = MMessage.FindMessage(11, 8)
+						GRCI.CR.ReportTitle = MMessage.FindMessage(11, Label.ELTitlePaymentOrderCode)
 					Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCPaymentType
-						GRCI.CR.ReportTitle = MMessage.FindMessage(11, 9)
+						GRCI.CR.ReportTitle = MMessage.FindMessage(11, Label.ELTitlePaymentType)
 						
 					Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCCurrency
-						GRCI.CR.ReportTitle = MMessage.FindMessage(11, 10)
+						GRCI.CR.ReportTitle = MMessage.FindMessage(11, Label.ELTitleCurrency)
 					Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCEndValidityDate
-						GRCI.CR.ReportTitle = MMessage.FindMessage(11, 37)
+						GRCI.CR.ReportTitle = MMessage.FindMessage(11, Label.ELTitleEndValidityDate)
 					Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCEncashDate
-						GRCI.CR.ReportTitle = MMessage.FindMessage(11, 38)
+						GRCI.CR.ReportTitle = MMessage.FindMessage(11, Label.ELTitleEncashDate)
 				End Select
 				
 				If NbGrp >= 2 Then
 					
 					Select Case grp2
 						Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCPaymentDate
-							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, 11)
+							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, Label.ELTitlePaymentDate2)
 						Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCClientCode
-							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, 12)
+							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, Label.ELTitleClient2)
 							
 						Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCClientName
-							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, 13)
+							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, Label.ELTitleName2)
 							
 						Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCClientSurname
-							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, 14)
+							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, Label.ELTitleSurname2)
 							
 						Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCClientNameSurname 
-							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, 15)
+							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, Label.ELTitleNameSurname2)
 							
 						Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCClientCodeNameSurname 
-							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, 16)
+							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, Label.ELTitleClientNameSurname2)
 							
 						Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCClientType
-							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, 17)
+							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, Label.ELTitleClientType2)
 							
 						Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCContractCustomer
 							
-							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, 18)
+							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, Label.ELTitleContractcustomer2)
 						Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCPaymentOrderCode
 							
-							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, 19)
+							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, Label.ELTitlePaymentOrderCode2)
 						Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCPaymentType
 							
-							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, 20)
+							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, Label.ELTitlePaymentType2)
 							
 						Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCCurrency
-							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, 21)
+							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, Label.ELTitleCurrency2)
 						Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCEndValidityDate
-							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, 39)
+							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, Label.ELTitleEndValidityDate2)
 						Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCEncashDate
-							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, 40)
+							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, Label.ELTitleEncashDate2)
 					End Select
 					
 				End If
@@ -1021,53 +1021,53 @@ Option Explicit On
 					
 					Select Case grp3
 						Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCPaymentDate
-							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, 11)
+							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, Label.ELTitlePaymentDate2)
 						Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCClientCode
-							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, 12)
+							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, Label.ELTitleClient2)
 
 						Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCClientName
-							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, 13)
+							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, Label.ELTitleName2)
 
 						Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCClientSurname
-							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, 14)
+							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, Label.ELTitleSurname2)
 
 						Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCClientNameSurname
-							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, 15)
+							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, Label.ELTitleNameSurname2)
 
 						Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCClientCodeNameSurname
-							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, 16)
+							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, Label.ELTitleClientNameSurname2)
 
 						Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCClientType
-							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, 17)
+							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, Label.ELTitleClientType2)
 
 						Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCContractCustomer
-							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, 18)
+							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, Label.ELTitleContractcustomer2)
 						Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCPaymentOrderCode
 
-							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, 19)
+							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, Label.ELTitlePaymentOrderCode2)
 						Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCPaymentType
 
-							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, 20)
+							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, Label.ELTitlePaymentType2)
 
 						Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCCurrency
-							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, 21)
+							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, Label.ELTitleCurrency2)
 						Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCEndValidityDate
-							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, 39)
+							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, Label.ELTitleEndValidityDate2)
 						Case GDeclaration.EPaymentHistoGrpCriteria.EPHGCEncashDate
-							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, 40)
+							GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, Label.ELTitleEncashDate2)
 					End Select
 					
 				End If
 				
 				If Detail Then
 					
-					GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, 22)
+					GRCI.CR.ReportTitle = GRCI.CR.ReportTitle & " " & MMessage.FindMessage(11, Label.ELTitleDetail)
 					
 				End If
 				
 			Else
 				
-				GRCI.CR.ReportTitle = MMessage.FindMessage(11, 23)
+				GRCI.CR.ReportTitle = MMessage.FindMessage(11, Label.ELTitleSimple)
 				
 			End If
 			
@@ -1079,13 +1079,13 @@ Option Explicit On
 		GRCI.CR.WindowTitle = GRCI.CR.ReportTitle
 		lid = 5
 		
-		GRCI.CR.FFormulas(lid + 0) = "FGH1NbOperation='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(11, 24)) & "'"
-		GRCI.CR.FFormulas(lid + 1) = "FGH1Amount='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(11, 25)) & "'"
-		GRCI.CR.FFormulas(lid + 2) = "FGH1Payment='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(11, 30)) & "'"
-		GRCI.CR.FFormulas(lid + 3) = "FGH1AmountCurrency='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(11, 29)) & "'"
-		GRCI.CR.FFormulas(lid + 4) = "FGH1Difference='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(11, 32)) & "'"
-		GRCI.CR.FFormulas(lid + 5) = "FGF1Total='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(11, 26)) & "'"
-		GRCI.CR.FFormulas(lid + 6) = "FRFGeneral='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(11, 27)) & "'"
+		GRCI.CR.FFormulas(lid + 0) = "FGH1NbOperation='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(11, Label.ELNbOperation)) & "'"
+		GRCI.CR.FFormulas(lid + 1) = "FGH1Amount='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(11, Label.ELAmount)) & "'"
+		GRCI.CR.FFormulas(lid + 2) = "FGH1Payment='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(11, Label.ELPayment)) & "'"
+		GRCI.CR.FFormulas(lid + 3) = "FGH1AmountCurrency='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(11, Label.ELAmountCurrency)) & "'"
+		GRCI.CR.FFormulas(lid + 4) = "FGH1Difference='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(11, Label.ELDifference)) & "'"
+		GRCI.CR.FFormulas(lid + 5) = "FGF1Total='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(11, Label.ELTotal)) & "'"
+		GRCI.CR.FFormulas(lid + 6) = "FRFGeneral='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(11, Label.ELGeneral)) & "'"
 		s = UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.CodeAlpha.VBtoCR
 		' WithBlank puts a space on the side facing the amount: after the code when the symbol
 		' comes first ('ABC '), before it otherwise (' ABC').
@@ -1106,7 +1106,7 @@ Option Explicit On
 			
 			GRCI.CR.FFormulas(lid + 10) = "FFormatSecond='" & UpgradeSupport.GDataGDGlobal_definst.GD.SecondCurrency.CFormat.VBtoCR & "'"
 			
-			GRCI.CR.FFormulas(lid + 11) = "FGH1AmountSecond='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(11, 28) & " " & UpgradeSupport.GDataGDGlobal_definst.GD.SecondCurrency.Label.Value) & "'"
+			GRCI.CR.FFormulas(lid + 11) = "FGH1AmountSecond='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(11, Label.ELAmountSecond) & " " & UpgradeSupport.GDataGDGlobal_definst.GD.SecondCurrency.Label.Value) & "'"
 			
 		End If
 		
@@ -1143,9 +1143,9 @@ Option Explicit On
 		
 		GRCI.CR.FFormulas(lid + 22) = IIf(grp3 = GDeclaration.EPaymentHistoGrpCriteria.EPHGCCurrency Or grp2 = GDeclaration.EPaymentHistoGrpCriteria.EPHGCCurrency Or grp1 = GDeclaration.EPaymentHistoGrpCriteria.EPHGCCurrency, "FCurrency3='1'", "FCurrency3='0'")
 		
-		GRCI.CR.FFormulas(lid + 23) = "FGH1OperationDate='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(11, 31)) & "'"
+		GRCI.CR.FFormulas(lid + 23) = "FGH1OperationDate='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(11, Label.ELOperationDate)) & "'"
 		
-		GRCI.CR.FFormulas(lid + 24) = "FRFTotalTurnOver='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(11, 33)) & "'"
+		GRCI.CR.FFormulas(lid + 24) = "FRFTotalTurnOver='" & UpgradeSupport.GBasicGBGlobal_definst.GB.VBtoCR(MMessage.FindMessage(11, Label.EFRFTotalTurnOver)) & "'"
 		
 		
 		If Detail Then

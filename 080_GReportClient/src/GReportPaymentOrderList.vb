@@ -326,7 +326,7 @@ Option Explicit On
 
 
                 ' The status label gets an "s" suffix, so "Paid" gives "<message> Paids".
-                GRCI.CR.WindowTitle = MMessage.FindMessage(4, 1) & " " & StatusLabel & "s"
+                GRCI.CR.WindowTitle = MMessage.FindMessage(4, EPaymentOrderList.ERLTitle) & " " & StatusLabel & "s"
 
                 GRCI.CR.ReportTitle = GRCI.CR.WindowTitle
 
@@ -334,15 +334,15 @@ Option Explicit On
                 ' The parameter string is name;value;TRUE, e.g. "PCompany;North (01);TRUE".
                 GRCI.CR.ParameterFields(0) = "PCompany;" & Company.Name.Value & " (" & Company.Code.Value & ");TRUE"
 
-                GRCI.CR.set_FFormulas(1, "FRHDate='" & GB.VBtoCR(MMessage.FindMessage(4, 2)) & "'")
-                GRCI.CR.set_FFormulas(2, "FRHCode='" & GB.VBtoCR(MMessage.FindMessage(4, 3)) & "'")
-                GRCI.CR.set_FFormulas(3, "FRHCurrency='" & GB.VBtoCR(MMessage.FindMessage(4, 4)) & "'")
+                GRCI.CR.set_FFormulas(1, "FRHDate='" & GB.VBtoCR(MMessage.FindMessage(4, EPaymentOrderList.ERLFRHDate)) & "'")
+                GRCI.CR.set_FFormulas(2, "FRHCode='" & GB.VBtoCR(MMessage.FindMessage(4, EPaymentOrderList.ERLFRHCode)) & "'")
+                GRCI.CR.set_FFormulas(3, "FRHCurrency='" & GB.VBtoCR(MMessage.FindMessage(4, EPaymentOrderList.ERLFRHCurrency)) & "'")
                 ' The client and name/surname headings share one formula; the first goes through
                 ' GB.Tabul with NBSPACE (13) before the second is appended.
-                GRCI.CR.set_FFormulas(4, "FRHClient='" & GB.Tabul(GB.VBtoCR(MMessage.FindMessage(4, 5)), NBSPACE) & GB.VBtoCR(MMessage.FindMessage(4, 6)) & "'")
-                GRCI.CR.set_FFormulas(5, "FRHPaymentType='" & GB.VBtoCR(MMessage.FindMessage(4, 7)) & "'")
-                GRCI.CR.set_FFormulas(6, "FRHReference='" & GB.VBtoCR(MMessage.FindMessage(4, 8)) & "'")
-                GRCI.CR.set_FFormulas(7, "FRHAmount='" & GB.VBtoCR(MMessage.FindMessage(4, 9)) & "'")
+                GRCI.CR.set_FFormulas(4, "FRHClient='" & GB.Tabul(GB.VBtoCR(MMessage.FindMessage(4, EPaymentOrderList.ERLFRHClient)), NBSPACE) & GB.VBtoCR(MMessage.FindMessage(4, EPaymentOrderList.ERLFRHNameSurname)) & "'")
+                GRCI.CR.set_FFormulas(5, "FRHPaymentType='" & GB.VBtoCR(MMessage.FindMessage(4, EPaymentOrderList.ERLFRHPaymentType)) & "'")
+                GRCI.CR.set_FFormulas(6, "FRHReference='" & GB.VBtoCR(MMessage.FindMessage(4, EPaymentOrderList.ERLFRHReference)) & "'")
+                GRCI.CR.set_FFormulas(7, "FRHAmount='" & GB.VBtoCR(MMessage.FindMessage(4, EPaymentOrderList.ERLFRHAmount)) & "'")
 
 
                 'FFFixed: montant en devise principale
@@ -366,23 +366,23 @@ Option Explicit On
 
             Case CStr(EOrderDetail.ERDTitle) 'Pour le détaillé
 
-                GRCI.CR.WindowTitle = MMessage.FindMessage(5, 1)
+                GRCI.CR.WindowTitle = MMessage.FindMessage(5, EOrderDetail.ERDTitle)
 
                 GRCI.CR.ReportTitle = GRCI.CR.WindowTitle
 
                 GRCI.CR.ParameterFields(0) = "PCompanyName;" & Company.Name.Value & ";TRUE"
-                GRCI.CR.set_FFormulas(1, "FRHPaymentCode='" & GB.VBtoCR(MMessage.FindMessage(5, 2)) & "'")
-                GRCI.CR.set_FFormulas(2, "FRHRecord='" & GB.VBtoCR(MMessage.FindMessage(5, 3)) & "'")
-                GRCI.CR.set_FFormulas(3, "FRHPaymentDate='" & GB.VBtoCR(MMessage.FindMessage(5, 4)) & "'")
-                GRCI.CR.set_FFormulas(4, "FRHEndValidity='" & GB.VBtoCR(MMessage.FindMessage(5, 5)) & "'")
-                GRCI.CR.set_FFormulas(5, "FRHClient='" & GB.VBtoCR(MMessage.FindMessage(5, 7)) & "'")
-                GRCI.CR.set_FFormulas(6, "FRHEncash='" & GB.VBtoCR(MMessage.FindMessage(5, 6)) & "'")
-                GRCI.CR.set_FFormulas(7, "FRHCancel='" & GB.VBtoCR(MMessage.FindMessage(5, 8)) & "'")
-                GRCI.CR.set_FFormulas(8, "FRHReason='" & GB.VBtoCR(MMessage.FindMessage(5, 9)) & "'")
-                GRCI.CR.set_FFormulas(9, "FRHPaymentType='" & GB.VBtoCR(MMessage.FindMessage(5, 10)) & "'")
-                GRCI.CR.set_FFormulas(10, "FRHRef='" & GB.VBtoCR(MMessage.FindMessage(5, 12)) & "'")
-                GRCI.CR.set_FFormulas(11, "FRHComment='" & GB.VBtoCR(MMessage.FindMessage(5, 13)) & "'")
-                GRCI.CR.set_FFormulas(12, "FRHAmount='" & GB.VBtoCR(MMessage.FindMessage(5, 14)) & "'")
+                GRCI.CR.set_FFormulas(1, "FRHPaymentCode='" & GB.VBtoCR(MMessage.FindMessage(5, EOrderDetail.ERDFRHPaymentCode)) & "'")
+                GRCI.CR.set_FFormulas(2, "FRHRecord='" & GB.VBtoCR(MMessage.FindMessage(5, EOrderDetail.ERDFRHRecord)) & "'")
+                GRCI.CR.set_FFormulas(3, "FRHPaymentDate='" & GB.VBtoCR(MMessage.FindMessage(5, EOrderDetail.ERDFRHPaymentDate)) & "'")
+                GRCI.CR.set_FFormulas(4, "FRHEndValidity='" & GB.VBtoCR(MMessage.FindMessage(5, EOrderDetail.ERDFRHEndValidityDate)) & "'")
+                GRCI.CR.set_FFormulas(5, "FRHClient='" & GB.VBtoCR(MMessage.FindMessage(5, EOrderDetail.ERDFRHClient)) & "'")
+                GRCI.CR.set_FFormulas(6, "FRHEncash='" & GB.VBtoCR(MMessage.FindMessage(5, EOrderDetail.ERDFRHEncash)) & "'")
+                GRCI.CR.set_FFormulas(7, "FRHCancel='" & GB.VBtoCR(MMessage.FindMessage(5, EOrderDetail.ERDFRHCancel)) & "'")
+                GRCI.CR.set_FFormulas(8, "FRHReason='" & GB.VBtoCR(MMessage.FindMessage(5, EOrderDetail.ERDFRHReason)) & "'")
+                GRCI.CR.set_FFormulas(9, "FRHPaymentType='" & GB.VBtoCR(MMessage.FindMessage(5, EOrderDetail.ERDFRHPaymentType)) & "'")
+                GRCI.CR.set_FFormulas(10, "FRHRef='" & GB.VBtoCR(MMessage.FindMessage(5, EOrderDetail.ERDFRHRef)) & "'")
+                GRCI.CR.set_FFormulas(11, "FRHComment='" & GB.VBtoCR(MMessage.FindMessage(5, EOrderDetail.ERDFRHComment)) & "'")
+                GRCI.CR.set_FFormulas(12, "FRHAmount='" & GB.VBtoCR(MMessage.FindMessage(5, EOrderDetail.ERDFRHAmount)) & "'")
 
                 GRCI.CR.set_FFormulas(13, "FRHInternalStatus='" & GB.VBtoCR(StatusLabel) & "'")
 
