@@ -283,14 +283,14 @@ Exit_Cancel:
             Return True
         End If
 
-        Dim t As Integer, c As Integer
-        If Co370.CO_ReadHeadTemperature(t, c) = NOERROR And t >= Param.MinTemperature Then
+        Dim current As Integer, target As Integer
+        If Co370.CO_ReadHeadTemperature(current, target) = NOERROR And current >= Param.MinTemperature Then
             Return True
         End If
 
         InitHeating()
 
-        If Co370.CO_ReadHeadTemperature(t, c) <> NOERROR Or t < Param.MinTemperature Then
+        If Co370.CO_ReadHeadTemperature(current, target) <> NOERROR Or current < Param.MinTemperature Then
             request.Status = GDevice.GDeclaration.ERequestStatus.SystemError
             Return False
         End If
@@ -758,11 +758,11 @@ Exit_Edit:
     ''' port value 301 + n - 1. Example: "xyz2,..." gives 2 and port value 302.
     ''' </summary>
     Private Function GetPrinterPort() As GKDLibCS.KDLibPort
-        Dim bidon As Integer, port As GKDLibCS.KDLibPort
+        Dim portNumber As Integer, port As GKDLibCS.KDLibPort
 
-        bidon = CInt(Mid(Left(Pr.Param, InStr(Pr.Param, ",") - 1), 4))
+        portNumber = CInt(Mid(Left(Pr.Param, InStr(Pr.Param, ",") - 1), 4))
 
-        port = CType(301 + bidon - 1, GKDLibCS.KDLibPort)
+        port = CType(GKDLibCS.KDLibPort.ComPortId + portNumber - 1, GKDLibCS.KDLibPort)
 
         Return port
     End Function

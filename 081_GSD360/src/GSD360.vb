@@ -39,7 +39,7 @@ Friend Class GParam
 
     Public Function Load(ByVal cfg As GBasic.GConfig) As Boolean
         Dim hr As GKDLibCS.CO_ERROR
-        Dim temp As Integer
+        Dim target As Integer
         Dim dummy As Integer
 
         'Param
@@ -54,21 +54,21 @@ Friend Class GParam
         ' These defaults apply only when the key is absent, and both are True here.
         cfg.ReadBoolean("Param", "PreInsert", True, PreInsert)
         cfg.ReadBoolean("Param", "DeleteExpiredLevels", True, DeleteExpiredLevels)
-        hr = GGlobal.GetCo370().CO_ReadHeadTemperature(dummy, temp)
+        hr = GGlobal.GetCo370().CO_ReadHeadTemperature(dummy, target)
         ' Any non-success code falls back to the fixed reading of 57.
         If hr <> GKDLibCS.CO_ERROR.NOERROR Then
-            temp = 57
+            target = 57
         End If
-        ' The working minimum is three degrees below the current head reading. For example, a
+        ' The working minimum is three degrees below the head's target temperature. For example, a
         ' failed read gives 57 - 3 = 54.
-        MinTemperature = temp - 3
+        MinTemperature = target - 3
 
         Return True
     End Function
 
     Public Sub LoadDefaultValues()
         Dim hr As GKDLibCS.CO_ERROR
-        Dim temp As Integer
+        Dim target As Integer
         Dim dummy As Integer
 
         RecycleUp = False
@@ -81,11 +81,11 @@ Friend Class GParam
         PreInsert = False
         DeleteExpiredLevels = True
 
-        hr = GGlobal.GetCo370().CO_ReadHeadTemperature(dummy, temp)
+        hr = GGlobal.GetCo370().CO_ReadHeadTemperature(dummy, target)
         If hr <> GKDLibCS.CO_ERROR.NOERROR Then
-            temp = 57
+            target = 57
         End If
-        MinTemperature = temp - 3
+        MinTemperature = target - 3
     End Sub
 
     Public Function IsAutoRecycle(ByVal paperSource As GDevice.GDeclaration.EPaperSource) As Boolean

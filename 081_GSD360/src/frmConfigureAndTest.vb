@@ -139,7 +139,7 @@ Friend Class frmConfigureAndTest
     ''' <summary>
     ''' This is the message domain for every FindMessage call in this form.
     ''' </summary>
-    Private Const MyDomain As Integer = 5
+    Private Const MyDomain As Integer = GGlobal.EGSD360Domain.EGSDConfigTest
 
     Public Sub New()
         MyBase.New()
@@ -326,11 +326,9 @@ Friend Class frmConfigureAndTest
                 ' thrown.
                 GGlobal._bll.Disconnect()
                 If frmFirmwareUpdate.UpdateSingleFirmware(Me.ObjPr, New GFirmwareUpdate(fdlg.FileName)) Then
-                    ' The literal 5 is the same domain as MyDomain, and 62 and 63 are
-                    ' EGCUpdateSucceded and EGCUpdateFailed.
-                    lblResult.Text = GGlobal.MMessage.FindMessage(5, 62) & " " & filePath
+                    lblResult.Text = GGlobal.MMessage.FindMessage(MyDomain, EGSD360CFG.EGCUpdateSucceded) & " " & filePath
                 Else
-                    lblResult.Text = GGlobal.MMessage.FindMessage(5, 63) & " " & filePath
+                    lblResult.Text = GGlobal.MMessage.FindMessage(MyDomain, EGSD360CFG.EGCUpdateFailed) & " " & filePath
                 End If
 
                 Try
@@ -411,26 +409,26 @@ Friend Class frmConfigureAndTest
 
             ' The literal 5 matches MyDomain. Labels are drawn at y = 5, and values at y = 25 or
             ' 37 on the same x.
-            DrawText(70, 5, GGlobal.MMessage.FindMessage(5, 78)) '"Type Imprimante"
+            DrawText(70, 5, GGlobal.MMessage.FindMessage(MyDomain, EGSD360CFG.EGCPrinterType)) '"Type Imprimante"
             If GGlobal.IsPrinterTX Then
-                DrawText(70, 25, GGlobal.MMessage.FindMessage(5, 79)) 'TX
+                DrawText(70, 25, GGlobal.MMessage.FindMessage(MyDomain, EGSD360CFG.EGCPrinterTX)) 'TX
             Else
-                DrawText(70, 25, GGlobal.MMessage.FindMessage(5, 80)) 'TD
+                DrawText(70, 25, GGlobal.MMessage.FindMessage(MyDomain, EGSD360CFG.EGCPrinterTD)) 'TD
             End If
 
-            DrawText(67, 5, GGlobal.MMessage.FindMessage(5, 81)) '"N ° Série imprimante"
-            sRes = Me.ObjPr.Co370.CO_PollPrinterVersion(CType(0, CO_PRINTERVERSION))
+            DrawText(67, 5, GGlobal.MMessage.FindMessage(MyDomain, EGSD360CFG.EGCSerialNumber)) '"N ° Série imprimante"
+            sRes = Me.ObjPr.Co370.CO_PollPrinterVersion(CO_PRINTERVERSION.CO_PV_SERIAL_NUMBER)
             DrawText(67, 25, sRes)
 
-            DrawText(64, 5, GGlobal.MMessage.FindMessage(5, 82)) '"Nbr Bacs"
+            DrawText(64, 5, GGlobal.MMessage.FindMessage(MyDomain, EGSD360CFG.EGCNumberOfStacks)) '"Nbr Bacs"
             DrawText(64, 25, CStr(Me.ObjPr.Co370.CO_ReadNbTrays))
 
-            DrawText(59, 5, GGlobal.MMessage.FindMessage(5, 84)) '"Barcode"
+            DrawText(59, 5, GGlobal.MMessage.FindMessage(MyDomain, EGSD360CFG.EGCBarCodeReader)) '"Barcode"
             CoErr = Me.ObjPr.Co370.CO_CheckBarcodeScanner()
             If CoErr = 0 Then
-                DrawText(59, 37, GGlobal.MMessage.FindMessage(5, 85)) '"Dectecté"
+                DrawText(59, 37, GGlobal.MMessage.FindMessage(MyDomain, EGSD360CFG.EGCBarCodeReaderPresent)) '"Dectecté"
             Else
-                DrawText(59, 37, GGlobal.MMessage.FindMessage(5, 86)) '"Non Dectecté"
+                DrawText(59, 37, GGlobal.MMessage.FindMessage(MyDomain, EGSD360CFG.EGCBarCodeReaderMissing)) '"Non Dectecté"
             End If
 
             DrawText(54, 5, GGlobal.MMessage.FindMessage(5, 88)) '"Vitesse moteur"
@@ -438,8 +436,8 @@ Friend Class frmConfigureAndTest
             DrawText(54, 37, sRes)
 
             '* Version Logiciel Imprimante
-            DrawText(50, 5, GGlobal.MMessage.FindMessage(5, 83)) '"Version Logicielle Imprimante"
-            sRes = Me.ObjPr.Co370.CO_PollPrinterVersion(CType(1, CO_PRINTERVERSION))
+            DrawText(50, 5, GGlobal.MMessage.FindMessage(MyDomain, EGSD360CFG.EGCFirmwaresVersions)) '"Version Logicielle Imprimante"
+            sRes = Me.ObjPr.Co370.CO_PollPrinterVersion(CO_PRINTERVERSION.CO_PV_FIRMWARE_CODE)
             DrawText(47, 9, sRes)
 
             sRes = Me.ObjPr.Co370.CO_PollPrinterVersion(CType(2, CO_PRINTERVERSION))
