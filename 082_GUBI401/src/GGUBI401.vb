@@ -1000,7 +1000,7 @@ fin:
     Public Overrides Function GetStatus() As GDevice.GDeclaration.ERequestStatus
         Dim i As Integer
         Dim returnStatus As Short
-        Dim temp As Object
+        Dim Reply As Object
         Dim statusdone As Short
         Dim ret As Boolean = True
 
@@ -1025,14 +1025,14 @@ fin:
         ' Polls for up to 6000 ms and leaves early only on a ready byte. Any other status keeps it
         ' listening until the timeout, so a printer that is not ready costs about 6 s per call. If
         ' no byte arrives, the result stays itNoCom.
-        i = CType(GetTickCount(), Integer)
+        i = GetTickCount()
         '
-        While GetStatus <> GDevice.GDeclaration.ERequestStatus.Ok And CType(GetTickCount(), Integer) - i <= 6000
+        While GetStatus <> GDevice.GDeclaration.ERequestStatus.Ok And GetTickCount() - i <= 6000
             If (MyMsComm.InBufferCount > 0) Then
                 MyMsComm.InputMode = MSCommLib.InputModeConstants.comInputModeBinary
-                temp = MyMsComm.Input
+                Reply = MyMsComm.Input
                 Dim bytearr() As Byte
-                bytearr = CType(temp, Byte())
+                bytearr = CType(Reply, Byte())
                 returnStatus = bytearr(0)
                 ' A repeated byte is skipped and only a change of value is decoded again. Bytes
                 ' not listed below map to itNoCom.

@@ -339,10 +339,10 @@ Friend Class frmConfigureAndTest
     End Sub
 
     Private Sub trkContrast_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles trkContrast.Scroll
-        Dim obj As TrackBar = CType(sender, TrackBar)
+        Dim Bar As TrackBar = CType(sender, TrackBar)
         ' Scroll fires only on user moves, not when DisplayValue sets Value, so DisplayValue
         ' updates txtContrast itself.
-        Contrast = CShort(obj.Value)
+        Contrast = CShort(Bar.Value)
         txtContrast.Text = Contrast.ToString
         cmdDefault.Enabled = True
     End Sub
