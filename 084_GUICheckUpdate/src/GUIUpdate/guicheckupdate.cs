@@ -36,8 +36,8 @@ namespace GUIUpdate
 
             FileStream f = new FileStream(Filename, FileMode.Open);
 
-            XmlSerializer XmlReader = new XmlSerializer(typeof(UpdateParam));
-            UpdateParam param = (UpdateParam)XmlReader.Deserialize(f);
+            XmlSerializer xs = new XmlSerializer(typeof(UpdateParam));
+            UpdateParam param = (UpdateParam)xs.Deserialize(f);
             f.Close();
             return param;
         }
