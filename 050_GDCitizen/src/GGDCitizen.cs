@@ -28,34 +28,31 @@ namespace GDCitizen
         /// </summary>
         public override bool Init()
         {
-            bool flag;
-            bool initOK = this.InitOK;
-            if (initOK)
+            bool result;
+            if (this.InitOK)
             {
-                initOK = true;
-                flag = initOK;
+                result = true;
             }
             else if (!UpgradeSupport.GBasicGBGlobal_definst.GB.Init(true))
             {
-                initOK = false;
-                flag = initOK;
+                result = false;
             }
             else
             {
                 // InStr is 1-based and returns 0 when there is no comma, so the whole Param is
                 // taken as the port name. For "COM3,x" it returns 5 and Left keeps "COM3".
-                int trace = Strings.InStr(this.m_Display.Param, ",", CompareMethod.Binary);
+                int commaPos = Strings.InStr(this.m_Display.Param, ",", CompareMethod.Binary);
                 checked
                 {
-                    if (trace == 0)
+                    if (commaPos == 0)
                     {
-                        trace = Strings.Len(this.m_Display.Param) + 1;
+                        commaPos = Strings.Len(this.m_Display.Param) + 1;
                     }
-                    string str = Strings.Left(this.m_Display.Param, trace - 1);
+                    string portName = Strings.Left(this.m_Display.Param, commaPos - 1);
                     this._comm = new SerialPort();
                     try
                     {
-                        this._comm.PortName = str;
+                        this._comm.PortName = portName;
                         this._comm.BaudRate = 9600;
                         this._comm.Parity = Parity.None;
                         this._comm.DataBits = 8;
@@ -66,18 +63,15 @@ namespace GDCitizen
                         this._comm.RtsEnable = true;
                         this._comm.Open();
                     }
-                    catch (Exception exception1)
+                    catch (Exception ex)
                     {
-                        ProjectData.SetProjectError(exception1);
-                        Exception ex = exception1;
-                        UpgradeSupport.GBasicGBGlobal_definst.GB.Error.InitWithStringAndLog(GBasicCS.TraceLevel.TraceError, "Erreur lors de l'initialisation de l'afficheur Citizen", "GGDCitizen", "Init", str, ex.ToString());
+                        ProjectData.SetProjectError(ex);
+                        UpgradeSupport.GBasicGBGlobal_definst.GB.Error.InitWithStringAndLog(GBasicCS.TraceLevel.TraceError, "Erreur lors de l'initialisation de l'afficheur Citizen", "GGDCitizen", "Init", portName, ex.ToString());
                         // Clearing the field makes Send, Clear and ClosePort skip the port instead
                         // of writing to one that never opened.
                         this._comm = null;
-                        initOK = false;
-                        flag = initOK;
                         ProjectData.ClearProjectError();
-                        return flag;
+                        return false;
                     }
                     // The start-up codes are sent in this order with one Write per code; a write
                     // failure is only logged as a warning, so Init still reports success.
@@ -88,12 +82,10 @@ namespace GDCitizen
                     this.Send("\u001b_\0");
                     this.Send("\u001b*\u0004");
                     this.InitOK = true;
-                    initOK = true;
-                    flag = initOK;
-                    return flag;
+                    return true;
                 }
             }
-            return flag;
+            return result;
         }
 
         /// <summary>
@@ -109,14 +101,13 @@ namespace GDCitizen
                 {
                     this._comm.Write(s);
                 }
-                catch (Exception exception1)
+                catch (Exception ex)
                 {
-                    ProjectData.SetProjectError(exception1);
-                    Exception ex = exception1;
-                    string str = "GGDCitizen Send Error";
+                    ProjectData.SetProjectError(ex);
+                    string message = "GGDCitizen Send Error";
                     // Logged as a warning, not an error, and never rethrown, so a lost write does
                     // not interrupt the sale.
-                    UpgradeSupport.GBasicGBGlobal_definst.GB.Error.InitWithString(ref str, GBasic.GDeclaration.EErrorLevel.EErrorWarning, "GGDCitizen", "Send", this.m_Display.Param, ex.ToString(), 0, "");
+                    UpgradeSupport.GBasicGBGlobal_definst.GB.Error.InitWithString(ref message, GBasic.GDeclaration.EErrorLevel.EErrorWarning, "GGDCitizen", "Send", this.m_Display.Param, ex.ToString(), 0, "");
                     ProjectData.ClearProjectError();
                 }
             }
@@ -133,10 +124,9 @@ namespace GDCitizen
                 {
                     this._comm.Write(arr, 0, arr.Length);
                 }
-                catch (Exception exception1)
+                catch (Exception ex)
                 {
-                    ProjectData.SetProjectError(exception1);
-                    Exception ex = exception1;
+                    ProjectData.SetProjectError(ex);
                     UpgradeSupport.GBasicGBGlobal_definst.GB.Error.InitWithStringAndLog(GBasicCS.TraceLevel.TraceError, "GGDCitizen Send Error", "GGDCitizen", "Send", this.m_Display.Param, ex.ToString());
                     ProjectData.ClearProjectError();
                 }
@@ -202,245 +192,244 @@ namespace GDCitizen
             input = input.Replace(Strings.Chr(160), Strings.Chr(32));
             input = input.Replace('€', 'E');
             // An empty input gives a zero-length array and the loop does not run.
-            byte[] numArray = new byte[checked(input.Length - 1 + 1)];
+            byte[] bytes = new byte[input.Length];
             checked
             {
-                int num = input.Length - 1;
-                for (int i = 0; i <= num; i++)
+                for (int i = 0; i < input.Length; i++)
                 {
-                    string str = Conversions.ToString(input[i]);
+                    string character = Conversions.ToString(input[i]);
                     // Asc returns the code of the character in the system ANSI code page; the
                     // branches below compare against those codes.
-                    int num1 = Strings.Asc(str);
-                    if (num1 == 128)
+                    int code = Strings.Asc(character);
+                    if (code == 128)
                     {
-                        str = "E";
+                        character = "E";
                     }
-                    else if (num1 == 129)
+                    else if (code == 129)
                     {
-                        str = " ";
+                        character = " ";
                     }
-                    else if (num1 == 130)
+                    else if (code == 130)
                     {
-                        str = ",";
+                        character = ",";
                     }
-                    else if (num1 == 131)
+                    else if (code == 131)
                     {
-                        str = Conversions.ToString(Strings.Chr(159));
+                        character = Conversions.ToString(Strings.Chr(159));
                     }
-                    else if (num1 == 138)
+                    else if (code == 138)
                     {
-                        str = "S";
+                        character = "S";
                     }
-                    else if (num1 == 142)
+                    else if (code == 142)
                     {
-                        str = "Z";
+                        character = "Z";
                     }
-                    else if (num1 == 154)
+                    else if (code == 154)
                     {
-                        str = "s";
+                        character = "s";
                     }
-                    else if (num1 == 158)
+                    else if (code == 158)
                     {
-                        str = "z";
+                        character = "z";
                     }
-                    else if (num1 == 159)
+                    else if (code == 159)
                     {
-                        str = "Y";
+                        character = "Y";
                     }
-                    else if (num1 == 161)
+                    else if (code == 161)
                     {
-                        str = Conversions.ToString(Strings.Chr(173));
+                        character = Conversions.ToString(Strings.Chr(173));
                     }
-                    else if (num1 == 163)
+                    else if (code == 163)
                     {
-                        str = Conversions.ToString(Strings.Chr(156));
+                        character = Conversions.ToString(Strings.Chr(156));
                     }
-                    else if (num1 == 165)
+                    else if (code == 165)
                     {
-                        str = Conversions.ToString(Strings.Chr(157));
+                        character = Conversions.ToString(Strings.Chr(157));
                     }
-                    else if (num1 == 171)
+                    else if (code == 171)
                     {
-                        str = Conversions.ToString(Strings.Chr(174));
+                        character = Conversions.ToString(Strings.Chr(174));
                     }
-                    else if (num1 == 176 || num1 == 186)
+                    else if (code == 176 || code == 186)
                     {
-                        str = Conversions.ToString(Strings.Chr(248));
+                        character = Conversions.ToString(Strings.Chr(248));
                     }
-                    else if (num1 == 177)
+                    else if (code == 177)
                     {
-                        str = Conversions.ToString(Strings.Chr(241));
+                        character = Conversions.ToString(Strings.Chr(241));
                     }
-                    else if (num1 == 178)
+                    else if (code == 178)
                     {
-                        str = Conversions.ToString(Strings.Chr(253));
+                        character = Conversions.ToString(Strings.Chr(253));
                     }
-                    else if (num1 == 187)
+                    else if (code == 187)
                     {
-                        str = Conversions.ToString(Strings.Chr(175));
+                        character = Conversions.ToString(Strings.Chr(175));
                     }
-                    else if (num1 == 188)
+                    else if (code == 188)
                     {
-                        str = Conversions.ToString(Strings.Chr(172));
+                        character = Conversions.ToString(Strings.Chr(172));
                     }
-                    else if (num1 == 189)
+                    else if (code == 189)
                     {
-                        str = Conversions.ToString(Strings.Chr(171));
+                        character = Conversions.ToString(Strings.Chr(171));
                     }
-                    else if (num1 == 191)
+                    else if (code == 191)
                     {
-                        str = Conversions.ToString(Strings.Chr(168));
+                        character = Conversions.ToString(Strings.Chr(168));
                     }
-                    else if (num1 >= 192 && num1 <= 197)
+                    else if (code >= 192 && code <= 197)
                     {
-                        str = "A";
+                        character = "A";
                     }
-                    else if (num1 == 199)
+                    else if (code == 199)
                     {
-                        str = Conversions.ToString(Strings.Chr(128));
+                        character = Conversions.ToString(Strings.Chr(128));
                     }
-                    else if (num1 >= 200 && num1 <= 203)
+                    else if (code >= 200 && code <= 203)
                     {
-                        str = "E";
+                        character = "E";
                     }
-                    else if (num1 >= 204 && num1 <= 207)
+                    else if (code >= 204 && code <= 207)
                     {
-                        str = "I";
+                        character = "I";
                     }
-                    else if (num1 == 209)
+                    else if (code == 209)
                     {
-                        str = Conversions.ToString(Strings.Chr(165));
+                        character = Conversions.ToString(Strings.Chr(165));
                     }
-                    else if (num1 == 210)
+                    else if (code == 210)
                     {
-                        str = Conversions.ToString(Strings.Chr(149));
+                        character = Conversions.ToString(Strings.Chr(149));
                     }
-                    else if (num1 == 211)
+                    else if (code == 211)
                     {
-                        str = Conversions.ToString(Strings.Chr(162));
+                        character = Conversions.ToString(Strings.Chr(162));
                     }
-                    else if (num1 == 214)
+                    else if (code == 214)
                     {
-                        str = Conversions.ToString(Strings.Chr(153));
+                        character = Conversions.ToString(Strings.Chr(153));
                     }
-                    else if (num1 >= 217 && num1 <= 220)
+                    else if (code >= 217 && code <= 220)
                     {
-                        str = "U";
+                        character = "U";
                     }
-                    else if (num1 == 221)
+                    else if (code == 221)
                     {
-                        str = "Y";
+                        character = "Y";
                     }
-                    else if (num1 == 224)
+                    else if (code == 224)
                     {
-                        str = Conversions.ToString(Strings.Chr(133));
+                        character = Conversions.ToString(Strings.Chr(133));
                     }
-                    else if (num1 == 225)
+                    else if (code == 225)
                     {
-                        str = Conversions.ToString(Strings.Chr(160));
+                        character = Conversions.ToString(Strings.Chr(160));
                     }
-                    else if (num1 >= 226 && num1 <= 227)
+                    else if (code >= 226 && code <= 227)
                     {
-                        str = "a";
+                        character = "a";
                     }
-                    else if (num1 == 228)
+                    else if (code == 228)
                     {
-                        str = Conversions.ToString(Strings.Chr(132));
+                        character = Conversions.ToString(Strings.Chr(132));
                     }
-                    else if (num1 == 229)
+                    else if (code == 229)
                     {
-                        str = Conversions.ToString(Strings.Chr(134));
+                        character = Conversions.ToString(Strings.Chr(134));
                     }
-                    else if (num1 == 230)
+                    else if (code == 230)
                     {
-                        str = Conversions.ToString(Strings.Chr(145));
+                        character = Conversions.ToString(Strings.Chr(145));
                     }
-                    else if (num1 == 231)
+                    else if (code == 231)
                     {
-                        str = Conversions.ToString(Strings.Chr(135));
+                        character = Conversions.ToString(Strings.Chr(135));
                     }
-                    else if (num1 == 232)
+                    else if (code == 232)
                     {
-                        str = Conversions.ToString(Strings.Chr(138));
+                        character = Conversions.ToString(Strings.Chr(138));
                     }
-                    else if (num1 == 233)
+                    else if (code == 233)
                     {
-                        str = Conversions.ToString(Strings.Chr(130));
+                        character = Conversions.ToString(Strings.Chr(130));
                     }
-                    else if (num1 == 234)
+                    else if (code == 234)
                     {
-                        str = Conversions.ToString(Strings.Chr(136));
+                        character = Conversions.ToString(Strings.Chr(136));
                     }
-                    else if (num1 == 235)
+                    else if (code == 235)
                     {
-                        str = Conversions.ToString(Strings.Chr(137));
+                        character = Conversions.ToString(Strings.Chr(137));
                     }
-                    else if (num1 == 236)
+                    else if (code == 236)
                     {
-                        str = Conversions.ToString(Strings.Chr(141));
+                        character = Conversions.ToString(Strings.Chr(141));
                     }
-                    else if (num1 == 237)
+                    else if (code == 237)
                     {
-                        str = Conversions.ToString(Strings.Chr(161));
+                        character = Conversions.ToString(Strings.Chr(161));
                     }
-                    else if (num1 == 238)
+                    else if (code == 238)
                     {
-                        str = Conversions.ToString(Strings.Chr(140));
+                        character = Conversions.ToString(Strings.Chr(140));
                     }
-                    else if (num1 == 239)
+                    else if (code == 239)
                     {
-                        str = Conversions.ToString(Strings.Chr(139));
+                        character = Conversions.ToString(Strings.Chr(139));
                     }
-                    else if (num1 == 241)
+                    else if (code == 241)
                     {
-                        str = Conversions.ToString(Strings.Chr(164));
+                        character = Conversions.ToString(Strings.Chr(164));
                     }
-                    else if (num1 == 242)
+                    else if (code == 242)
                     {
-                        str = Conversions.ToString(Strings.Chr(149));
+                        character = Conversions.ToString(Strings.Chr(149));
                     }
-                    else if (num1 == 243)
+                    else if (code == 243)
                     {
-                        str = Conversions.ToString(Strings.Chr(162));
+                        character = Conversions.ToString(Strings.Chr(162));
                     }
-                    else if (num1 == 244)
+                    else if (code == 244)
                     {
-                        str = Conversions.ToString(Strings.Chr(147));
+                        character = Conversions.ToString(Strings.Chr(147));
                     }
-                    else if (num1 == 246)
+                    else if (code == 246)
                     {
-                        str = Conversions.ToString(Strings.Chr(148));
+                        character = Conversions.ToString(Strings.Chr(148));
                     }
-                    else if (num1 == 249)
+                    else if (code == 249)
                     {
-                        str = Conversions.ToString(Strings.Chr(151));
+                        character = Conversions.ToString(Strings.Chr(151));
                     }
-                    else if (num1 == 250)
+                    else if (code == 250)
                     {
-                        str = Conversions.ToString(Strings.Chr(163));
+                        character = Conversions.ToString(Strings.Chr(163));
                     }
-                    else if (num1 == 251)
+                    else if (code == 251)
                     {
-                        str = Conversions.ToString(Strings.Chr(150));
+                        character = Conversions.ToString(Strings.Chr(150));
                     }
-                    else if (num1 == 252)
+                    else if (code == 252)
                     {
-                        str = Conversions.ToString(Strings.Chr(129));
+                        character = Conversions.ToString(Strings.Chr(129));
                     }
-                    else if (num1 == 253)
+                    else if (code == 253)
                     {
-                        str = "y";
+                        character = "y";
                     }
-                    else if (num1 == 255)
+                    else if (code == 255)
                     {
-                        str = Conversions.ToString(Strings.Chr(152));
+                        character = Conversions.ToString(Strings.Chr(152));
                     }
                     // Characters with no branch keep their own code. The byte cast is checked, so
                     // a character whose code is outside 0 to 255 throws OverflowException.
-                    numArray[i] = (byte)Strings.Asc(str);
+                    bytes[i] = (byte)Strings.Asc(character);
                 }
-                return numArray;
+                return bytes;
             }
         }
     }
