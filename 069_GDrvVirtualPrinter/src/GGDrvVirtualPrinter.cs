@@ -454,15 +454,15 @@ namespace GDrvVirtualPrinter
             // is 26 by 31 mm.
             if (field.XDim != 0 && field.YDim != 0)
             {
-                xdim = (int)field.XDim;
-                ydim = (int)field.YDim;
+                xdim = field.XDim;
+                ydim = field.YDim;
             }
             else
             {
                 xdim = 26;
                 ydim = 31;
             }
-            int rotation = (int)field.WritingDirection;
+            int rotation = field.WritingDirection;
             Bitmap originalImage = new Bitmap(filename);
 
             // Only 90, 180 and 270 rotate the picture; any other value draws it unrotated.
@@ -507,7 +507,7 @@ namespace GDrvVirtualPrinter
             // On card paper the layout is rotated a quarter turn: x comes from the field's y, and
             // y counts back from the card's long edge. Example with _height 86, field at (10, 20)
             // and zero offsets: the point is (20, 76).
-            return new PointF((float)ymm, (float)(_height - xmm));
+            return new PointF(ymm, _height - xmm);
         }
     }
 
