@@ -18,38 +18,32 @@ namespace GGQuery
 
         public bool BeginTransaction()
         {
-            bool functionReturnValue = GGLobal.MDB.BeginTransaction();
-            return functionReturnValue;
+            return GGLobal.MDB.BeginTransaction();
         }
 
         public bool EndTransaction(ref bool result)
         {
-            bool functionReturnValue = GGLobal.MDB.EndTransaction(result);
-            return functionReturnValue;
+            return GGLobal.MDB.EndTransaction(result);
         }
 
         public bool ExecuteQuery(ref string req)
         {
-            bool functionReturnValue = GGLobal.MDB.ExecuteQuery(req);
-            return functionReturnValue;
+            return GGLobal.MDB.ExecuteQuery(req);
         }
 
         public bool ExecuteQueryWithResult(ref string req, ref GBasic.GMDBResultSet result, ref int nbr)
         {
-            bool functionReturnValue = GGLobal.MDB.ExecuteQueryWithResult(req, ref result, ref nbr);
-            return functionReturnValue;
+            return GGLobal.MDB.ExecuteQueryWithResult(req, ref result, ref nbr);
         }
 
         public bool ExecuteQueryWithResultNoNbr(ref string Query, ref GBasic.GMDBResultSet result)
         {
-            bool functionReturnValue = GGLobal.MDB.ExecuteQueryWithResultNoNbr(Query, ref result);
-            return functionReturnValue;
+            return GGLobal.MDB.ExecuteQueryWithResultNoNbr(Query, ref result);
         }
 
         public bool FindFiFoQuery(ref GQuery Query)
         {
-            bool functionReturnValue = GGLobal.MQuery.FindFiFoQuery(ref Query);
-            return functionReturnValue;
+            return GGLobal.MQuery.FindFiFoQuery(ref Query);
         }
 
         /// <summary>
@@ -144,7 +138,6 @@ namespace GGQuery
                                         Req = Req + ";SystemDB=" + gB.SystemDB;
                                     }
 
-                                    string E = "Microsoft Access Driver (*.mdb)";
                                     // The registration result is overwritten by the second Init,
                                     // so only the retried connection decides Ok.
                                     Ok = GBasic.GDsn.MakeDsnAccess(DSN, LibPath + "\\" + FileDB).AddNew(true);

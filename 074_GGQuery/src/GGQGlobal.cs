@@ -6,8 +6,7 @@ namespace GGQuery
         {
             get
             {
-                GGGQuery GGQ = GGLobal.GGQI;
-                return GGQ;
+                return GGLobal.GGQI;
             }
         }
 

@@ -19,22 +19,21 @@ namespace GGQuery
         /// </summary>
         public bool FindFiFoQuery(ref GQuery Query)
         {
-            bool functionReturnValue;
-            GBasic.GMDBResultSet rs = default, Rs = default;
+            GBasic.GMDBResultSet rs = default, minRs = default;
             bool Ok = true;
 
             string sSdtFreeQuery = "SELECT min(InternalRef) AS IR   ";
             sSdtFreeQuery = sSdtFreeQuery + " FROM Query ";
             int RowNbr = 0;
-            Ok = GGLobal.MDB.ExecuteQueryWithResult(sSdtFreeQuery, ref Rs, ref RowNbr);
+            Ok = GGLobal.MDB.ExecuteQueryWithResult(sSdtFreeQuery, ref minRs, ref RowNbr);
 
             // On an empty table min() returns NULL; the detail query is then skipped and RowNbr
             // still holds the single row of the min() query.
-            if (Ok & !(Information.IsDBNull(Rs.get_rdoColumns("IR").Value)))
+            if (Ok & !(Information.IsDBNull(minRs.get_rdoColumns("IR").Value)))
             {
                 sSdtFreeQuery = "SELECT InternalRef,DSN,query ";
                 sSdtFreeQuery = sSdtFreeQuery + " FROM Query ";
-                sSdtFreeQuery = Conversions.ToString(Operators.ConcatenateObject(sSdtFreeQuery + " WHERE InternalRef = ", Rs.get_rdoColumns("IR").Value));
+                sSdtFreeQuery = Conversions.ToString(Operators.ConcatenateObject(sSdtFreeQuery + " WHERE InternalRef = ", minRs.get_rdoColumns("IR").Value));
                 Ok = GGLobal.MDB.ExecuteQueryWithResult(sSdtFreeQuery, ref rs, ref RowNbr);
             }
 
@@ -47,7 +46,7 @@ namespace GGQuery
                     GGLobal.GGQI.Error_Renamed.Init(ref GGLobal.MMessage, 0, 0, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GMQuery", "FindFiFoQuery", "", "", 0, "");
                     Ok = false;
                 }
-                else if (!(Information.IsDBNull(Rs.get_rdoColumns("IR").Value)))
+                else if (!(Information.IsDBNull(minRs.get_rdoColumns("IR").Value)))
                 {
                     Query.InternalRef.Value = Conversions.ToDouble(rs.get_rdoColumns("InternalRef").Value);
                     Query.DSN.SQLToVB(rs.get_rdoColumns("DSN").Value);
@@ -63,33 +62,31 @@ namespace GGQuery
                 GGLobal.GGQI.Error_Renamed.Init(ref GGLobal.MMessage, 0, 0, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GMQuery", "FindFiFoQuery", "", "", 0, "");
             }
 
-            // rs and Rs are each closed whenever they were opened.
+            // rs and minRs are each closed whenever they were opened.
             if (rs != null)
             {
                 rs.Close();
             }
-            if (Rs != null)
+            if (minRs != null)
             {
-                Rs.Close();
+                minRs.Close();
             }
 
-            functionReturnValue = Ok;
-            return functionReturnValue;
+            return Ok;
         }
 
         public bool AddNewQuery(ref GQuery Query, ref bool GCommit)
         {
-            bool functionReturnValue;
             string sSdtFreeQuery;
             GBasic.GMDB MDB = GGLobal.MDB;
             GError Error = GGLobal.GGQI.Error_Renamed;
             bool Ok = true;
             // A fresh reference is taken for each insert, so the stored InternalRef never comes
             // from the caller's GQuery.
-            double dbl1 = UpgradeSupport.GBasicGBGlobal_definst.GB.InternalRef();
+            double internalRef = UpgradeSupport.GBasicGBGlobal_definst.GB.InternalRef();
 
             sSdtFreeQuery = " INSERT INTO Query (InternalRef,DSN,query) ";
-            sSdtFreeQuery = sSdtFreeQuery + " VALUES (" + Conversions.ToString(dbl1);
+            sSdtFreeQuery = sSdtFreeQuery + " VALUES (" + Conversions.ToString(internalRef);
             sSdtFreeQuery = sSdtFreeQuery + "," + Query.DSN.VBtoSQL();
             sSdtFreeQuery = sSdtFreeQuery + "," + Query.Query.VBtoSQL();
             sSdtFreeQuery = sSdtFreeQuery + ")";
@@ -115,16 +112,14 @@ namespace GGQuery
             {
                 Error.Class = "GMQuery";
                 Error.Method = "AddNewQuery";
-                Error.Info = Conversions.ToString(dbl1) + " " + Query.DSN.Value;
+                Error.Info = Conversions.ToString(internalRef) + " " + Query.DSN.Value;
             }
 
-            functionReturnValue = Ok;
-            return functionReturnValue;
+            return Ok;
         }
 
         public bool DeleteQuery(ref GQuery Query, ref bool GCommit)
         {
-            bool functionReturnValue;
             bool Ok = true;
             string sSdtFreeQuery;
             GBasic.GMDB MDB = GGLobal.MDB;
@@ -157,8 +152,7 @@ namespace GGQuery
                 Error.Info = Conversions.ToString(Query.InternalRef.Value) + " " + Query.DSN.Value;
             }
 
-            functionReturnValue = Ok;
-            return functionReturnValue;
+            return Ok;
         }
     }
 }

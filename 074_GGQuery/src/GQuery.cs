@@ -19,7 +19,6 @@ namespace GGQuery
         /// </summary>
         public bool AddNew(ref bool GCommit)
         {
-            bool functionReturnValue;
             bool Ok = true;
             Ok = ValidateAddNew();
             if (Ok)
@@ -27,8 +26,7 @@ namespace GGQuery
                 GQuery self = this;
                 Ok = GGLobal.MQuery.AddNewQuery(ref self, ref GCommit);
             }
-            functionReturnValue = Ok;
-            return functionReturnValue;
+            return Ok;
         }
 
         /// <summary>
@@ -37,7 +35,6 @@ namespace GGQuery
         /// </summary>
         public bool Delete(ref bool GCommit)
         {
-            bool functionReturnValue;
             bool Ok = true;
 
             Ok = ValidateDelete();
@@ -47,16 +44,14 @@ namespace GGQuery
                 Ok = GGLobal.MQuery.DeleteQuery(ref self, ref GCommit);
             }
 
-            functionReturnValue = Ok;
-            return functionReturnValue;
+            return Ok;
         }
 
         public GBasic.GBDouble InternalRef
         {
             get
             {
-                GBasic.GBDouble InternalRef = mvarInternalRef;
-                return InternalRef;
+                return mvarInternalRef;
             }
 
             set
@@ -69,8 +64,7 @@ namespace GGQuery
         {
             get
             {
-                GBasic.GBString DSN = mvarDSN;
-                return DSN;
+                return mvarDSN;
             }
 
             set
@@ -83,8 +77,7 @@ namespace GGQuery
         {
             get
             {
-                GBasic.GBString Query = mvarQuery;
-                return Query;
+                return mvarQuery;
             }
 
             set
@@ -99,8 +92,7 @@ namespace GGQuery
         /// </summary>
         private bool Mandatory()
         {
-            bool functionReturnValue = true;
-            return functionReturnValue;
+            return true;
         }
 
         /// <summary>
@@ -108,14 +100,12 @@ namespace GGQuery
         /// </summary>
         private bool ValidateDelete()
         {
-            bool functionReturnValue = true;
-            return functionReturnValue;
+            return true;
         }
 
         private bool ValidateAddNew()
         {
-            bool functionReturnValue = Mandatory();
-            return functionReturnValue;
+            return Mandatory();
         }
 
         private void Class_Initialize_Renamed()
