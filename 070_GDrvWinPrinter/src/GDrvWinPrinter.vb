@@ -593,7 +593,6 @@ EndEdit:
             ' 25.4 ≈ 23.62. Once PageUnit is set to millimetres, every Graphics coordinate on this
             ' page is in mm, so field positions reach DrawImage without conversion.
             _printContext = New PrintContext(0, 0, CSng(.DpiY / 25.4))
-            'Fix #2643
             .PageUnit = GraphicsUnit.Millimeter
         End With
 
