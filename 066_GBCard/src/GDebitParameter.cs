@@ -178,7 +178,7 @@ namespace GBCard
 			this.mvarPriceGroupCode.Value = "";
 			this.mvarPriceGroupCompanyCode.Value = "";
 			// Validity starts at construction time, not at the time of the sale.
-			this.mvarStartValidityDate.Value = Conversions.ToDate(DateAndTime.Now);
+			this.mvarStartValidityDate.Value = DateAndTime.Now;
 			this.mvarCreditUnit = 0;
 			// Empty list, so callers can add products without a null check.
 			this.mvarSoldProducts = new GBCard.GCollectionSoldProduct();

@@ -222,7 +222,7 @@ namespace GBCard
 			// other codes.
 			this.mvarPriceGroupCompanyCode.Value = "";
 			// Validity starts at the moment the product object is created.
-			this.mvarValidityStartDate.Value = Conversions.ToDate(DateAndTime.Now);
+			this.mvarValidityStartDate.Value = DateAndTime.Now;
 			this.mvarAmount.Value = 0d;
 			this.mvarCredit = 0;
 		}
