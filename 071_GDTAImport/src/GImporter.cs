@@ -44,9 +44,9 @@ namespace GDTAImport
                     //--- Creation of a new sale profile
                     //--- we need a new unused code
                     GBasic.GBString gcode = csm.Code; string sgcode = gcode.Value;
-                    // The generator fills a plain string by ref, and line 52 copies it back into
-                    // the object's code. Without that copy the new profile would be saved with its
-                    // old, empty code.
+                    // The generator fills a plain string by ref, and the line after the call copies it
+                    // back into the object's code. Without that copy the new profile would be saved
+                    // with its old, empty code.
                     Boolean found = GData.GCodeGenerator.GetNextCashDeskModelCode(GGlobal.GDTAI.Company, ref sgcode);
                     gcode.Value = sgcode;
                     if (found)
@@ -120,7 +120,7 @@ namespace GDTAImport
                 // the profile.
                 this.firstShot = false;
                 //--- Function return true
-                functionReturnValue = (bool)true;
+                functionReturnValue = true;
             }
 
             return functionReturnValue;
