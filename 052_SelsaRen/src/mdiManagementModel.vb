@@ -257,12 +257,12 @@ PB_Error:
 		lblPriceGroup.Text = GGlobal.MMessage.FindMessage(CShort(GBasic.GDeclaration.EForm.fAgeMgr), CShort(ELabel.ELlblPriceGroup))
 		fraAge.Text = GGlobal.MMessage.FindMessage(CShort(GBasic.GDeclaration.EForm.fAgeMgr), CShort(ELabel.ELfraAge))
 		
-		List.Columns.Item(1).Caption = GGlobal.MMessage.FindMessage(CShort(GBasic.GDeclaration.EForm.fAgeMgr), CShort(ELabel.ELcolMinAge))
-		List.Columns.Item(2).Caption = GGlobal.MMessage.FindMessage(CShort(GBasic.GDeclaration.EForm.fAgeMgr), CShort(ELabel.ELcolMinSign))
-		List.Columns.Item(5).Caption = GGlobal.MMessage.FindMessage(CShort(GBasic.GDeclaration.EForm.fAgeMgr), CShort(ELabel.ELcolMaxAge))
-		List.Columns.Item(4).Caption = GGlobal.MMessage.FindMessage(CShort(GBasic.GDeclaration.EForm.fAgeMgr), CShort(ELabel.ELcolMaxSign))
-		List.Columns.Item(6).Caption = GGlobal.MMessage.FindMessage(CShort(GBasic.GDeclaration.EForm.fAgeMgr), CShort(ELabel.ELcolPriceGroup))
-		List.Columns.Item(7).Caption = GGlobal.MMessage.FindMessage(CShort(GBasic.GDeclaration.EForm.fAgeMgr), CShort(ELabel.ELcolCustomerType))
+		List.Columns.Item(CMINA).Caption = GGlobal.MMessage.FindMessage(CShort(GBasic.GDeclaration.EForm.fAgeMgr), CShort(ELabel.ELcolMinAge))
+		List.Columns.Item(CMINS).Caption = GGlobal.MMessage.FindMessage(CShort(GBasic.GDeclaration.EForm.fAgeMgr), CShort(ELabel.ELcolMinSign))
+		List.Columns.Item(CMAXA).Caption = GGlobal.MMessage.FindMessage(CShort(GBasic.GDeclaration.EForm.fAgeMgr), CShort(ELabel.ELcolMaxAge))
+		List.Columns.Item(CMAXS).Caption = GGlobal.MMessage.FindMessage(CShort(GBasic.GDeclaration.EForm.fAgeMgr), CShort(ELabel.ELcolMaxSign))
+		List.Columns.Item(CPRICE).Caption = GGlobal.MMessage.FindMessage(CShort(GBasic.GDeclaration.EForm.fAgeMgr), CShort(ELabel.ELcolPriceGroup))
+		List.Columns.Item(CCUST).Caption = GGlobal.MMessage.FindMessage(CShort(GBasic.GDeclaration.EForm.fAgeMgr), CShort(ELabel.ELcolCustomerType))
 		
 		cmdAdd.Text = GGlobal.MMessage.FindMessage(CShort(GBasic.GDeclaration.EForm.fAgeMgr), CShort(ELabel.ELcmdAdd))
 		cmdUpdate.Text = GGlobal.MMessage.FindMessage(CShort(GBasic.GDeclaration.EForm.fAgeMgr), CShort(ELabel.ELcmdUpdate))
@@ -311,7 +311,7 @@ PB_Error:
 		
 		' Init List
 		'------------
-		With List.Columns.Item(2).ValueItems
+		With List.Columns.Item(CMINS).ValueItems
 			.Translate = True
 			Cnt = GGlobal.MMessage.FindFirstMessage(3, A)
 			Do While Cnt
@@ -323,7 +323,7 @@ PB_Error:
 			Loop 
 		End With
 		
-		With List.Columns.Item(4).ValueItems
+		With List.Columns.Item(CMAXS).ValueItems
 			.Translate = True
 			Cnt = GGlobal.MMessage.FindFirstMessage(3, A)
 			Do While Cnt
@@ -335,7 +335,7 @@ PB_Error:
 			Loop 
 		End With
 		
-		With List.Columns.Item(6).ValueItems
+		With List.Columns.Item(CPRICE).ValueItems
 			.Translate = True
 			' Price groups and customer types are read for the model's company, so the lookups
 			' match the sections' company codes.
@@ -349,7 +349,7 @@ PB_Error:
 			Loop 
 		End With
 
-		With List.Columns.Item(7).ValueItems
+		With List.Columns.Item(CCUST).ValueItems
 			.Translate = True
 			Cnt = GDataGDGlobal_definst.GD.FindFirstCustomerType(ManagementModel.CompanyCode, CT)
 			Do While Cnt
