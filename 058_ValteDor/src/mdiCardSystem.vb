@@ -64,9 +64,9 @@ Friend Class mdiCardSystem
 	
 	Private Sub LoadMessage()
 		title = GGlobal.MMessage.FindMessage(3, EmdiCardGroup.ETitle)
-		TDBGrid1.Columns(1).Caption = GGlobal.MMessage.FindMessage(3, EmdiCardGroup.ECCardTypeName)
-		TDBGrid1.Columns(2).Caption = GGlobal.MMessage.FindMessage(3, EmdiCardGroup.ECDefaultMMCode)
-		TDBGrid1.Columns(3).Caption = GGlobal.MMessage.FindMessage(3, EmdiCardGroup.ECLayoutCode)
+		TDBGrid1.Columns(CCARDTYPENAME).Caption = GGlobal.MMessage.FindMessage(3, EmdiCardGroup.ECCardTypeName)
+		TDBGrid1.Columns(CDEFAULTMMCODE).Caption = GGlobal.MMessage.FindMessage(3, EmdiCardGroup.ECDefaultMMCode)
+		TDBGrid1.Columns(CLAYOUTCODE).Caption = GGlobal.MMessage.FindMessage(3, EmdiCardGroup.ECLayoutCode)
 		
 		
 		fraId.Text = GGlobal.MMessage.FindMessage(3, EmdiCardGroup.EfraId)
