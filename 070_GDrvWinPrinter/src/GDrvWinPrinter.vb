@@ -270,11 +270,11 @@ EndEdit:
                         End If
                         ' Item is 1-based here. For a specimen, the first ticket code is created
                         ' if missing and receives the field's value.
-                        CurrentEditRequest.RTicketsCodes.Item(CInt(1)).PermissionSerialNumber = rField.Info
+                        CurrentEditRequest.RTicketsCodes.Item(1).PermissionSerialNumber = rField.Info
                     Else
                         If CurrentEditRequest.RTicketsCodes IsNot Nothing Then
                             If CurrentEditRequest.RTicketsCodes.Count > 0 Then
-                                If CurrentEditRequest.RTicketsCodes.Item(CInt(1)).PermissionSerialNumber = "" Then
+                                If CurrentEditRequest.RTicketsCodes.Item(1).PermissionSerialNumber = "" Then
                                     Dim beginTime As Date = Now
                                     Dim request As New GRequest
                                     ' This is the same 250 ms / 5 s wait as for the serial number,
@@ -282,15 +282,15 @@ EndEdit:
                                     Do
                                         Dim bRet As Boolean = GDeviceGDevGlobal_definst.GDev.FindRequestInProcess(CurrentEditRequest.CashDeskCode, CurrentEditRequest.Code, CurrentEditRequest.LocalPrinterCode, CurrentEditRequest.DistantPrinterCode, request)
                                         GBasicGBGlobal_definst.GB.FSystem.Sleep(250)
-                                    Loop While (request.RTicketsCodes.Item(CInt(1)).PermissionSerialNumber = "") And DateDiff(DateInterval.Second, beginTime, Now) < 5
-                                    CurrentEditRequest.RTicketsCodes.Item(CInt(1)).PermissionSerialNumber = request.RTicketsCodes.Item(CInt(1)).PermissionSerialNumber
+                                    Loop While (request.RTicketsCodes.Item(1).PermissionSerialNumber = "") And DateDiff(DateInterval.Second, beginTime, Now) < 5
+                                    CurrentEditRequest.RTicketsCodes.Item(1).PermissionSerialNumber = request.RTicketsCodes.Item(1).PermissionSerialNumber
                                 End If
                             End If
                         End If
                     End If
                     If CurrentEditRequest.RTicketsCodes IsNot Nothing Then
                         If CurrentEditRequest.RTicketsCodes.Count > 0 Then
-                            rField.Info = CurrentEditRequest.RTicketsCodes.Item(CInt(1)).PermissionSerialNumber
+                            rField.Info = CurrentEditRequest.RTicketsCodes.Item(1).PermissionSerialNumber
                             EditTextField(rField)
                         End If
                     End If
