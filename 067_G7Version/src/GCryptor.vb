@@ -115,9 +115,9 @@ Public Class GCryptor
         Return str
     End Function
     Private Function StringToBytes(ByVal value As String) As Byte()
-        Dim str As String() = value.Split("|"c)
+        Dim parts As String() = value.Split("|"c)
         Dim Res As New List(Of Byte)
-        For Each val As String In str
+        For Each val As String In parts
             ' Empty pieces, such as the one after the trailing "|", are skipped.
             If val <> String.Empty Then
                 Dim byt As Byte
