@@ -783,52 +783,52 @@ namespace AxSCHEDOCXLib {
     }
     
     /// <summary>
-    /// Forwards the event to whatever handler is stored in a. With no handler attached the event is
+    /// Forwards the event to whatever handler is stored in TS1MajorRightDoubleClickEvent. With no handler attached the event is
     /// dropped silently, so an event the host has not subscribed to costs nothing and never throws.
     /// </summary>
     internal void RaiseOnTS1MajorRightDoubleClick(object sender, _DSchedOCXEvents_TS1MajorRightDoubleClickEvent e) {
         // The handler is read twice, once in the test and once in the call. If the handler is
         // detached on another thread between the two reads, the call can see null, so handlers
         // should be attached and detached on the UI thread that raises these events.
-        if ((this.a != null)) {
-            this.a(sender, e);
+        if ((this.TS1MajorRightDoubleClickEvent != null)) {
+            this.TS1MajorRightDoubleClickEvent(sender, e);
         }
     }
     
     /// <summary>
-    /// Forwards the event to the handler in b, and does nothing when no handler is attached.
+    /// Forwards the event to the handler in TS1MajorRightSingleClickEvent, and does nothing when no handler is attached.
     /// </summary>
     internal void RaiseOnTS1MajorRightSingleClick(object sender, _DSchedOCXEvents_TS1MajorRightSingleClickEvent e) {
-        if ((this.b != null)) {
-            this.b(sender, e);
+        if ((this.TS1MajorRightSingleClickEvent != null)) {
+            this.TS1MajorRightSingleClickEvent(sender, e);
         }
     }
     
     /// <summary>
-    /// Forwards the event to the handler in c, and does nothing when no handler is attached.
+    /// Forwards the event to the handler in TS1MajorSingleClickEvent, and does nothing when no handler is attached.
     /// </summary>
     internal void RaiseOnTS1MajorSingleClick(object sender, _DSchedOCXEvents_TS1MajorSingleClickEvent e) {
-        if ((this.c != null)) {
-            this.c(sender, e);
+        if ((this.TS1MajorSingleClickEvent != null)) {
+            this.TS1MajorSingleClickEvent(sender, e);
         }
     }
     
     /// <summary>
-    /// Forwards the event to the handler in d, and does nothing when no handler is attached.
+    /// Forwards the event to the handler in TS1MinorDoubleClickEvent, and does nothing when no handler is attached.
     /// </summary>
     internal void RaiseOnTS1MinorDoubleClick(object sender, _DSchedOCXEvents_TS1MinorDoubleClickEvent e) {
-        if ((this.d != null)) {
-            this.d(sender, e);
+        if ((this.TS1MinorDoubleClickEvent != null)) {
+            this.TS1MinorDoubleClickEvent(sender, e);
         }
     }
     
     /// <summary>
-    /// Forwards the event to the handler in f, and does nothing when no handler is attached. The
+    /// Forwards the event to the handler in TS1MinorRightDoubleClickEvent, and does nothing when no handler is attached. The
     /// sender and event arguments pass through unchanged.
     /// </summary>
     internal void RaiseOnTS1MinorRightDoubleClick(object sender, _DSchedOCXEvents_TS1MinorRightDoubleClickEvent e) {
-        if ((this.f != null)) {
-            this.f(sender, e);
+        if ((this.TS1MinorRightDoubleClickEvent != null)) {
+            this.TS1MinorRightDoubleClickEvent(sender, e);
         }
     }
 

@@ -16,29 +16,29 @@ namespace AxSCHEDOCXLib {
                 // Delegate.Combine returns a new delegate, so readers that already copied the old
                 // value never see a half-built list. A null field combined with a handler gives
                 // just that handler.
-                bp = (_DSchedOCXEvents_TBDurChangedEventHandler)System.Delegate.Combine(bp, value);
+                tbDurChangedSubscribers = (_DSchedOCXEvents_TBDurChangedEventHandler)System.Delegate.Combine(tbDurChangedSubscribers, value);
             }
             [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
             remove {
                 // Removing a handler that was never added leaves the field unchanged. Removing the
                 // last handler sets the field to null, so whatever raises the event has to check
                 // for null first.
-                bp = (_DSchedOCXEvents_TBDurChangedEventHandler)System.Delegate.Remove(bp, value);
+                tbDurChangedSubscribers = (_DSchedOCXEvents_TBDurChangedEventHandler)System.Delegate.Remove(tbDurChangedSubscribers, value);
             }
         }
 
         /// <summary>
-        /// This follows the same pattern as TBDurChanged, with the bq field as the store for its
+        /// This follows the same pattern as TBDurChanged, with the tbEndChangedSubscribers field as the store for its
         /// subscribers.
         /// </summary>
         public event _DSchedOCXEvents_TBEndChangedEventHandler TBEndChanged {
             [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
             add {
-                bq = (_DSchedOCXEvents_TBEndChangedEventHandler)System.Delegate.Combine(bq, value);
+                tbEndChangedSubscribers = (_DSchedOCXEvents_TBEndChangedEventHandler)System.Delegate.Combine(tbEndChangedSubscribers, value);
             }
             [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
             remove {
-                bq = (_DSchedOCXEvents_TBEndChangedEventHandler)System.Delegate.Remove(bq, value);
+                tbEndChangedSubscribers = (_DSchedOCXEvents_TBEndChangedEventHandler)System.Delegate.Remove(tbEndChangedSubscribers, value);
             }
         }
 
@@ -49,22 +49,22 @@ namespace AxSCHEDOCXLib {
         public event _DSchedOCXEvents_TBPullDownEventHandler TBPullDown {
             [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
             add {
-                br = (_DSchedOCXEvents_TBPullDownEventHandler)System.Delegate.Combine(br, value);
+                tbPullDownSubscribers = (_DSchedOCXEvents_TBPullDownEventHandler)System.Delegate.Combine(tbPullDownSubscribers, value);
             }
             [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
             remove {
-                br = (_DSchedOCXEvents_TBPullDownEventHandler)System.Delegate.Remove(br, value);
+                tbPullDownSubscribers = (_DSchedOCXEvents_TBPullDownEventHandler)System.Delegate.Remove(tbPullDownSubscribers, value);
             }
         }
 
         public event _DSchedOCXEvents_TBPullDownEndEventHandler TBPullDownEnd {
             [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
             add {
-                bs = (_DSchedOCXEvents_TBPullDownEndEventHandler)System.Delegate.Combine(bs, value);
+                tbPullDownEndSubscribers = (_DSchedOCXEvents_TBPullDownEndEventHandler)System.Delegate.Combine(tbPullDownEndSubscribers, value);
             }
             [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
             remove {
-                bs = (_DSchedOCXEvents_TBPullDownEndEventHandler)System.Delegate.Remove(bs, value);
+                tbPullDownEndSubscribers = (_DSchedOCXEvents_TBPullDownEndEventHandler)System.Delegate.Remove(tbPullDownEndSubscribers, value);
             }
         }
 
@@ -76,93 +76,93 @@ namespace AxSCHEDOCXLib {
         public event _DSchedOCXEvents_TS0MajorDoubleClickEventHandler TS0MajorDoubleClick {
             [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
             add {
-                bt = (_DSchedOCXEvents_TS0MajorDoubleClickEventHandler)System.Delegate.Combine(bt, value);
+                ts0MajorDoubleClickSubscribers = (_DSchedOCXEvents_TS0MajorDoubleClickEventHandler)System.Delegate.Combine(ts0MajorDoubleClickSubscribers, value);
             }
             [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
             remove {
-                bt = (_DSchedOCXEvents_TS0MajorDoubleClickEventHandler)System.Delegate.Remove(bt, value);
+                ts0MajorDoubleClickSubscribers = (_DSchedOCXEvents_TS0MajorDoubleClickEventHandler)System.Delegate.Remove(ts0MajorDoubleClickSubscribers, value);
             }
         }
 
         public event _DSchedOCXEvents_TS0MajorRightDoubleClickEventHandler TS0MajorRightDoubleClick {
             [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
             add {
-                bu = (_DSchedOCXEvents_TS0MajorRightDoubleClickEventHandler)System.Delegate.Combine(bu, value);
+                ts0MajorRightDoubleClickSubscribers = (_DSchedOCXEvents_TS0MajorRightDoubleClickEventHandler)System.Delegate.Combine(ts0MajorRightDoubleClickSubscribers, value);
             }
             [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
             remove {
-                bu = (_DSchedOCXEvents_TS0MajorRightDoubleClickEventHandler)System.Delegate.Remove(bu, value);
+                ts0MajorRightDoubleClickSubscribers = (_DSchedOCXEvents_TS0MajorRightDoubleClickEventHandler)System.Delegate.Remove(ts0MajorRightDoubleClickSubscribers, value);
             }
         }
 
         public event _DSchedOCXEvents_TS0MajorRightSingleClickEventHandler TS0MajorRightSingleClick {
             [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
             add {
-                bv = (_DSchedOCXEvents_TS0MajorRightSingleClickEventHandler)System.Delegate.Combine(bv, value);
+                ts0MajorRightSingleClickSubscribers = (_DSchedOCXEvents_TS0MajorRightSingleClickEventHandler)System.Delegate.Combine(ts0MajorRightSingleClickSubscribers, value);
             }
             [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
             remove {
-                bv = (_DSchedOCXEvents_TS0MajorRightSingleClickEventHandler)System.Delegate.Remove(bv, value);
+                ts0MajorRightSingleClickSubscribers = (_DSchedOCXEvents_TS0MajorRightSingleClickEventHandler)System.Delegate.Remove(ts0MajorRightSingleClickSubscribers, value);
             }
         }
 
         public event _DSchedOCXEvents_TS0MajorSingleClickEventHandler TS0MajorSingleClick {
             [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
             add {
-                bw = (_DSchedOCXEvents_TS0MajorSingleClickEventHandler)System.Delegate.Combine(bw, value);
+                ts0MajorSingleClickSubscribers = (_DSchedOCXEvents_TS0MajorSingleClickEventHandler)System.Delegate.Combine(ts0MajorSingleClickSubscribers, value);
             }
             [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
             remove {
-                bw = (_DSchedOCXEvents_TS0MajorSingleClickEventHandler)System.Delegate.Remove(bw, value);
+                ts0MajorSingleClickSubscribers = (_DSchedOCXEvents_TS0MajorSingleClickEventHandler)System.Delegate.Remove(ts0MajorSingleClickSubscribers, value);
             }
         }
 
         public event _DSchedOCXEvents_TS0MinorDoubleClickEventHandler TS0MinorDoubleClick {
             [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
             add {
-                bx = (_DSchedOCXEvents_TS0MinorDoubleClickEventHandler)System.Delegate.Combine(bx, value);
+                ts0MinorDoubleClickSubscribers = (_DSchedOCXEvents_TS0MinorDoubleClickEventHandler)System.Delegate.Combine(ts0MinorDoubleClickSubscribers, value);
             }
             [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
             remove {
-                bx = (_DSchedOCXEvents_TS0MinorDoubleClickEventHandler)System.Delegate.Remove(bx, value);
+                ts0MinorDoubleClickSubscribers = (_DSchedOCXEvents_TS0MinorDoubleClickEventHandler)System.Delegate.Remove(ts0MinorDoubleClickSubscribers, value);
             }
         }
 
         /// <summary>
-        /// The field name skips from bx to bz here. The link between an event and its field is only
+        /// The link between an event and its field is only
         /// the name in these accessors, so when editing, check the field name and not just the
         /// order of the fields.
         /// </summary>
         public event _DSchedOCXEvents_TS0MinorRightDoubleClickEventHandler TS0MinorRightDoubleClick {
             [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
             add {
-                bz = (_DSchedOCXEvents_TS0MinorRightDoubleClickEventHandler)System.Delegate.Combine(bz, value);
+                ts0MinorRightDoubleClickSubscribers = (_DSchedOCXEvents_TS0MinorRightDoubleClickEventHandler)System.Delegate.Combine(ts0MinorRightDoubleClickSubscribers, value);
             }
             [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
             remove {
-                bz = (_DSchedOCXEvents_TS0MinorRightDoubleClickEventHandler)System.Delegate.Remove(bz, value);
+                ts0MinorRightDoubleClickSubscribers = (_DSchedOCXEvents_TS0MinorRightDoubleClickEventHandler)System.Delegate.Remove(ts0MinorRightDoubleClickSubscribers, value);
             }
         }
 
         public event _DSchedOCXEvents_TS0MinorRightSingleClickEventHandler TS0MinorRightSingleClick {
             [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
             add {
-                ca = (_DSchedOCXEvents_TS0MinorRightSingleClickEventHandler)System.Delegate.Combine(ca, value);
+                ts0MinorRightSingleClickSubscribers = (_DSchedOCXEvents_TS0MinorRightSingleClickEventHandler)System.Delegate.Combine(ts0MinorRightSingleClickSubscribers, value);
             }
             [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
             remove {
-                ca = (_DSchedOCXEvents_TS0MinorRightSingleClickEventHandler)System.Delegate.Remove(ca, value);
+                ts0MinorRightSingleClickSubscribers = (_DSchedOCXEvents_TS0MinorRightSingleClickEventHandler)System.Delegate.Remove(ts0MinorRightSingleClickSubscribers, value);
             }
         }
 
         public event _DSchedOCXEvents_TS0MinorSingleClickEventHandler TS0MinorSingleClick {
             [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
             add {
-                cb = (_DSchedOCXEvents_TS0MinorSingleClickEventHandler)System.Delegate.Combine(cb, value);
+                ts0MinorSingleClickSubscribers = (_DSchedOCXEvents_TS0MinorSingleClickEventHandler)System.Delegate.Combine(ts0MinorSingleClickSubscribers, value);
             }
             [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
             remove {
-                cb = (_DSchedOCXEvents_TS0MinorSingleClickEventHandler)System.Delegate.Remove(cb, value);
+                ts0MinorSingleClickSubscribers = (_DSchedOCXEvents_TS0MinorSingleClickEventHandler)System.Delegate.Remove(ts0MinorSingleClickSubscribers, value);
             }
         }
 
@@ -173,44 +173,44 @@ namespace AxSCHEDOCXLib {
         public event _DSchedOCXEvents_TS0ScrollPastBegEventHandler TS0ScrollPastBeg {
             [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
             add {
-                cc = (_DSchedOCXEvents_TS0ScrollPastBegEventHandler)System.Delegate.Combine(cc, value);
+                ts0ScrollPastBegSubscribers = (_DSchedOCXEvents_TS0ScrollPastBegEventHandler)System.Delegate.Combine(ts0ScrollPastBegSubscribers, value);
             }
             [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
             remove {
-                cc = (_DSchedOCXEvents_TS0ScrollPastBegEventHandler)System.Delegate.Remove(cc, value);
+                ts0ScrollPastBegSubscribers = (_DSchedOCXEvents_TS0ScrollPastBegEventHandler)System.Delegate.Remove(ts0ScrollPastBegSubscribers, value);
             }
         }
 
         public event _DSchedOCXEvents_TS0ScrollPastEndEventHandler TS0ScrollPastEnd {
             [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
             add {
-                cd = (_DSchedOCXEvents_TS0ScrollPastEndEventHandler)System.Delegate.Combine(cd, value);
+                ts0ScrollPastEndSubscribers = (_DSchedOCXEvents_TS0ScrollPastEndEventHandler)System.Delegate.Combine(ts0ScrollPastEndSubscribers, value);
             }
             [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
             remove {
-                cd = (_DSchedOCXEvents_TS0ScrollPastEndEventHandler)System.Delegate.Remove(cd, value);
+                ts0ScrollPastEndSubscribers = (_DSchedOCXEvents_TS0ScrollPastEndEventHandler)System.Delegate.Remove(ts0ScrollPastEndSubscribers, value);
             }
         }
 
         public event _DSchedOCXEvents_TS0DateTimeViewChangedEventHandler TS0DateTimeViewChanged {
             [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
             add {
-                ce = (_DSchedOCXEvents_TS0DateTimeViewChangedEventHandler)System.Delegate.Combine(ce, value);
+                ts0DateTimeViewChangedSubscribers = (_DSchedOCXEvents_TS0DateTimeViewChangedEventHandler)System.Delegate.Combine(ts0DateTimeViewChangedSubscribers, value);
             }
             [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
             remove {
-                ce = (_DSchedOCXEvents_TS0DateTimeViewChangedEventHandler)System.Delegate.Remove(ce, value);
+                ts0DateTimeViewChangedSubscribers = (_DSchedOCXEvents_TS0DateTimeViewChangedEventHandler)System.Delegate.Remove(ts0DateTimeViewChangedSubscribers, value);
             }
         }
 
         public event _DSchedOCXEvents_TS0SizeChangedEventHandler TS0SizeChanged {
             [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
             add {
-                cf = (_DSchedOCXEvents_TS0SizeChangedEventHandler)System.Delegate.Combine(cf, value);
+                ts0SizeChangedSubscribers = (_DSchedOCXEvents_TS0SizeChangedEventHandler)System.Delegate.Combine(ts0SizeChangedSubscribers, value);
             }
             [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
             remove {
-                cf = (_DSchedOCXEvents_TS0SizeChangedEventHandler)System.Delegate.Remove(cf, value);
+                ts0SizeChangedSubscribers = (_DSchedOCXEvents_TS0SizeChangedEventHandler)System.Delegate.Remove(ts0SizeChangedSubscribers, value);
             }
         }
 
@@ -221,11 +221,11 @@ namespace AxSCHEDOCXLib {
         public event _DSchedOCXEvents_TS1MajorDoubleClickEventHandler TS1MajorDoubleClick {
             [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
             add {
-                cg = (_DSchedOCXEvents_TS1MajorDoubleClickEventHandler)System.Delegate.Combine(cg, value);
+                ts1MajorDoubleClickSubscribers = (_DSchedOCXEvents_TS1MajorDoubleClickEventHandler)System.Delegate.Combine(ts1MajorDoubleClickSubscribers, value);
             }
             [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
             remove {
-                cg = (_DSchedOCXEvents_TS1MajorDoubleClickEventHandler)System.Delegate.Remove(cg, value);
+                ts1MajorDoubleClickSubscribers = (_DSchedOCXEvents_TS1MajorDoubleClickEventHandler)System.Delegate.Remove(ts1MajorDoubleClickSubscribers, value);
             }
         }
 

@@ -142,30 +142,30 @@ namespace AxSCHEDOCXLib
 
     public partial class AxSchedOCX
     {
-        private _DSchedOCXEvents_TBDurChangedEventHandler bp;
-        private _DSchedOCXEvents_TBEndChangedEventHandler bq;
-        private _DSchedOCXEvents_TBPullDownEventHandler br;
-        private _DSchedOCXEvents_TBPullDownEndEventHandler bs;
-        private _DSchedOCXEvents_TS0MajorDoubleClickEventHandler bt;
-        private _DSchedOCXEvents_TS0MajorRightDoubleClickEventHandler bu;
-        private _DSchedOCXEvents_TS0MajorRightSingleClickEventHandler bv;
-        private _DSchedOCXEvents_TS0MajorSingleClickEventHandler bw;
-        private _DSchedOCXEvents_TS0MinorDoubleClickEventHandler bx;
-        private _DSchedOCXEvents_TS0MinorRightDoubleClickEventHandler bz;
-        private _DSchedOCXEvents_TS0MinorRightSingleClickEventHandler ca;
-        private _DSchedOCXEvents_TS0MinorSingleClickEventHandler cb;
-        private _DSchedOCXEvents_TS0ScrollPastBegEventHandler cc;
-        private _DSchedOCXEvents_TS0ScrollPastEndEventHandler cd;
-        private _DSchedOCXEvents_TS0DateTimeViewChangedEventHandler ce;
-        private _DSchedOCXEvents_TS0SizeChangedEventHandler cf;
-        private _DSchedOCXEvents_TS1MajorDoubleClickEventHandler cg;
+        private _DSchedOCXEvents_TBDurChangedEventHandler tbDurChangedSubscribers;
+        private _DSchedOCXEvents_TBEndChangedEventHandler tbEndChangedSubscribers;
+        private _DSchedOCXEvents_TBPullDownEventHandler tbPullDownSubscribers;
+        private _DSchedOCXEvents_TBPullDownEndEventHandler tbPullDownEndSubscribers;
+        private _DSchedOCXEvents_TS0MajorDoubleClickEventHandler ts0MajorDoubleClickSubscribers;
+        private _DSchedOCXEvents_TS0MajorRightDoubleClickEventHandler ts0MajorRightDoubleClickSubscribers;
+        private _DSchedOCXEvents_TS0MajorRightSingleClickEventHandler ts0MajorRightSingleClickSubscribers;
+        private _DSchedOCXEvents_TS0MajorSingleClickEventHandler ts0MajorSingleClickSubscribers;
+        private _DSchedOCXEvents_TS0MinorDoubleClickEventHandler ts0MinorDoubleClickSubscribers;
+        private _DSchedOCXEvents_TS0MinorRightDoubleClickEventHandler ts0MinorRightDoubleClickSubscribers;
+        private _DSchedOCXEvents_TS0MinorRightSingleClickEventHandler ts0MinorRightSingleClickSubscribers;
+        private _DSchedOCXEvents_TS0MinorSingleClickEventHandler ts0MinorSingleClickSubscribers;
+        private _DSchedOCXEvents_TS0ScrollPastBegEventHandler ts0ScrollPastBegSubscribers;
+        private _DSchedOCXEvents_TS0ScrollPastEndEventHandler ts0ScrollPastEndSubscribers;
+        private _DSchedOCXEvents_TS0DateTimeViewChangedEventHandler ts0DateTimeViewChangedSubscribers;
+        private _DSchedOCXEvents_TS0SizeChangedEventHandler ts0SizeChangedSubscribers;
+        private _DSchedOCXEvents_TS1MajorDoubleClickEventHandler ts1MajorDoubleClickSubscribers;
 
         // The names the RaiseOn methods read, each the storage of its event.
-        private _DSchedOCXEvents_TS1MajorRightDoubleClickEventHandler a { get { return TS1MajorRightDoubleClick; } }
-        private _DSchedOCXEvents_TS1MajorRightSingleClickEventHandler b { get { return TS1MajorRightSingleClick; } }
-        private _DSchedOCXEvents_TS1MajorSingleClickEventHandler c { get { return TS1MajorSingleClick; } }
-        private _DSchedOCXEvents_TS1MinorDoubleClickEventHandler d { get { return TS1MinorDoubleClick; } }
-        private _DSchedOCXEvents_TS1MinorRightDoubleClickEventHandler f { get { return TS1MinorRightDoubleClick; } }
+        private _DSchedOCXEvents_TS1MajorRightDoubleClickEventHandler TS1MajorRightDoubleClickEvent { get { return TS1MajorRightDoubleClick; } }
+        private _DSchedOCXEvents_TS1MajorRightSingleClickEventHandler TS1MajorRightSingleClickEvent { get { return TS1MajorRightSingleClick; } }
+        private _DSchedOCXEvents_TS1MajorSingleClickEventHandler TS1MajorSingleClickEvent { get { return TS1MajorSingleClick; } }
+        private _DSchedOCXEvents_TS1MinorDoubleClickEventHandler TS1MinorDoubleClickEvent { get { return TS1MinorDoubleClick; } }
+        private _DSchedOCXEvents_TS1MinorRightDoubleClickEventHandler TS1MinorRightDoubleClickEvent { get { return TS1MinorRightDoubleClick; } }
         private _DSchedOCXEvents_TS1MinorRightSingleClickEventHandler TS1MinorRightSingleClickEvent { get { return TS1MinorRightSingleClick; } }
         private _DSchedOCXEvents_TS1MinorSingleClickEventHandler TS1MinorSingleClickEvent { get { return TS1MinorSingleClick; } }
         private _DSchedOCXEvents_TS1ScrollPastBegEventHandler TS1ScrollPastBegEvent { get { return TS1ScrollPastBeg; } }
@@ -218,23 +218,23 @@ namespace AxSCHEDOCXLib
         private _DSchedOCXEvents_TBBegChangedEventHandler TBBegChangedEvent { get { return TBBegChanged; } }
         private _DSchedOCXEvents_TBChangeBeginEventHandler TBChangeBeginEvent { get { return TBChangeBegin; } }
         private _DSchedOCXEvents_TBChangedEventHandler TBChangedEvent { get { return TBChanged; } }
-        private _DSchedOCXEvents_TBDurChangedEventHandler TBDurChangedEvent { get { return bp; } }
-        private _DSchedOCXEvents_TBEndChangedEventHandler TBEndChangedEvent { get { return bq; } }
-        private _DSchedOCXEvents_TBPullDownEventHandler TBPullDownEvent { get { return br; } }
-        private _DSchedOCXEvents_TBPullDownEndEventHandler TBPullDownEndEvent { get { return bs; } }
-        private _DSchedOCXEvents_TS0MajorDoubleClickEventHandler TS0MajorDoubleClickEvent { get { return bt; } }
-        private _DSchedOCXEvents_TS0MajorRightDoubleClickEventHandler TS0MajorRightDoubleClickEvent { get { return bu; } }
-        private _DSchedOCXEvents_TS0MajorRightSingleClickEventHandler TS0MajorRightSingleClickEvent { get { return bv; } }
-        private _DSchedOCXEvents_TS0MajorSingleClickEventHandler TS0MajorSingleClickEvent { get { return bw; } }
-        private _DSchedOCXEvents_TS0MinorDoubleClickEventHandler TS0MinorDoubleClickEvent { get { return bx; } }
-        private _DSchedOCXEvents_TS0MinorRightDoubleClickEventHandler TS0MinorRightDoubleClickEvent { get { return bz; } }
-        private _DSchedOCXEvents_TS0MinorRightSingleClickEventHandler TS0MinorRightSingleClickEvent { get { return ca; } }
-        private _DSchedOCXEvents_TS0MinorSingleClickEventHandler TS0MinorSingleClickEvent { get { return cb; } }
-        private _DSchedOCXEvents_TS0ScrollPastBegEventHandler TS0ScrollPastBegEvent { get { return cc; } }
-        private _DSchedOCXEvents_TS0ScrollPastEndEventHandler TS0ScrollPastEndEvent { get { return cd; } }
-        private _DSchedOCXEvents_TS0DateTimeViewChangedEventHandler TS0DateTimeViewChangedEvent { get { return ce; } }
-        private _DSchedOCXEvents_TS0SizeChangedEventHandler TS0SizeChangedEvent { get { return cf; } }
-        private _DSchedOCXEvents_TS1MajorDoubleClickEventHandler TS1MajorDoubleClickEvent { get { return cg; } }
+        private _DSchedOCXEvents_TBDurChangedEventHandler TBDurChangedEvent { get { return tbDurChangedSubscribers; } }
+        private _DSchedOCXEvents_TBEndChangedEventHandler TBEndChangedEvent { get { return tbEndChangedSubscribers; } }
+        private _DSchedOCXEvents_TBPullDownEventHandler TBPullDownEvent { get { return tbPullDownSubscribers; } }
+        private _DSchedOCXEvents_TBPullDownEndEventHandler TBPullDownEndEvent { get { return tbPullDownEndSubscribers; } }
+        private _DSchedOCXEvents_TS0MajorDoubleClickEventHandler TS0MajorDoubleClickEvent { get { return ts0MajorDoubleClickSubscribers; } }
+        private _DSchedOCXEvents_TS0MajorRightDoubleClickEventHandler TS0MajorRightDoubleClickEvent { get { return ts0MajorRightDoubleClickSubscribers; } }
+        private _DSchedOCXEvents_TS0MajorRightSingleClickEventHandler TS0MajorRightSingleClickEvent { get { return ts0MajorRightSingleClickSubscribers; } }
+        private _DSchedOCXEvents_TS0MajorSingleClickEventHandler TS0MajorSingleClickEvent { get { return ts0MajorSingleClickSubscribers; } }
+        private _DSchedOCXEvents_TS0MinorDoubleClickEventHandler TS0MinorDoubleClickEvent { get { return ts0MinorDoubleClickSubscribers; } }
+        private _DSchedOCXEvents_TS0MinorRightDoubleClickEventHandler TS0MinorRightDoubleClickEvent { get { return ts0MinorRightDoubleClickSubscribers; } }
+        private _DSchedOCXEvents_TS0MinorRightSingleClickEventHandler TS0MinorRightSingleClickEvent { get { return ts0MinorRightSingleClickSubscribers; } }
+        private _DSchedOCXEvents_TS0MinorSingleClickEventHandler TS0MinorSingleClickEvent { get { return ts0MinorSingleClickSubscribers; } }
+        private _DSchedOCXEvents_TS0ScrollPastBegEventHandler TS0ScrollPastBegEvent { get { return ts0ScrollPastBegSubscribers; } }
+        private _DSchedOCXEvents_TS0ScrollPastEndEventHandler TS0ScrollPastEndEvent { get { return ts0ScrollPastEndSubscribers; } }
+        private _DSchedOCXEvents_TS0DateTimeViewChangedEventHandler TS0DateTimeViewChangedEvent { get { return ts0DateTimeViewChangedSubscribers; } }
+        private _DSchedOCXEvents_TS0SizeChangedEventHandler TS0SizeChangedEvent { get { return ts0SizeChangedSubscribers; } }
+        private _DSchedOCXEvents_TS1MajorDoubleClickEventHandler TS1MajorDoubleClickEvent { get { return ts1MajorDoubleClickSubscribers; } }
 
         /// <summary>The control's properties can be read once it is created.</summary>
         private bool PropsValid()
