@@ -49,7 +49,7 @@ public class GGSDKeyD
         }
 
         // The ini path is built from GB.GPath, so GB must be initialised before this line.
-        GGlobal.Config.Init(UpgradeSupport.GBasicGBGlobal_definst.GB.GPath + $@"\INI\{"GSDKeyD.ini"}");
+        GGlobal.Config.Init(UpgradeSupport.GBasicGBGlobal_definst.GB.GPath + @"\INI\GSDKeyD.ini");
         if (!GGlobal.Config.ReadString("Database", "Message", "", ref sMessageFile, ref bUsedDefault))
         {
             UpgradeSupport.GBasicGBGlobal_definst.GB.ErrorInitMessage(GGBasic.MessageForInit(GGBasic.EInitMessages.EIMFile) + @" " + "GSDKeyD.ini", GetType().Name, MethodBase.GetCurrentMethod().Name);

@@ -329,7 +329,7 @@ public class GKDEncode
 
         Rq.MoneticSerialNumber = kcdir.Descriptor.ToString();
         // Component 26 holds the money data, looked up under the company id given in the request.
-        DirectoryEntry? monEnt = kcdir.FindEntry(26, (int)Rq.MoneticCompId);
+        DirectoryEntry? monEnt = kcdir.FindEntry(CodePrivilege.Component, Rq.MoneticCompId);
         if (monEnt is null)
         {
             Rq.Status = GDeclaration.ERequestStatus.MoneticCompNotFound;
@@ -398,7 +398,7 @@ public class GKDEncode
 
         Rq.MoneticSerialNumber = sNewSerialNumber;
         // Reading uses Rq.MoneticCompId, but writing always uses 1399.
-        DirectoryEntry? monEnt = kcdir.FindEntry(26, 1399);
+        DirectoryEntry? monEnt = kcdir.FindEntry(CodePrivilege.Component, CodePrivilege.CompanyId);
         RFDataCarrier dc = new(kcdir);
         if (monEnt is not null)
         {
