@@ -559,7 +559,7 @@ namespace setsql
                         {
                             // A DBNull name becomes an empty string and is then kept by the
                             // empty-name check below.
-                            string login = (string)row["name"].ToString();
+                            string login = row["name"].ToString();
                             // Not \\SYSTEM account
                             if ( login.ToUpper().Contains("\\SYSTEM") )
                             {
