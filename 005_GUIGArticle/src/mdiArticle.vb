@@ -141,22 +141,22 @@ Partial Friend Class mdiArticle
 	End Sub
 	
 	Private Sub UpdateContext()
-		Dim A As Boolean
+		Dim NoError As Boolean
 		
 		' Without the update right all three save buttons stay disabled whatever is filled in.
-		A = AllowUpd
+		NoError = AllowUpd
 		
 		' And binds tighter than Or: a field is valid when filled, or when several articles are
 		' edited and its tick box is off. So in multi editing only ticked fields must be filled,
 		' and the code is required only for a single article.
-		A = A And UpgradeSupport.GUIGUIGlobal_definst.GU.IsFieldValid(Trim(GmskCode.Text) <> "" Or Not Simple, lblCode)
-		A = A And UpgradeSupport.GUIGUIGlobal_definst.GU.IsFieldValid(Trim(txtLabel.Text) <> "" Or Not Simple And chkMultiLabel.CheckState = System.Windows.Forms.CheckState.Unchecked, lblLabel)
-		A = A And UpgradeSupport.GUIGUIGlobal_definst.GU.IsFieldValid(Trim(GCmbType.BoundText) <> "" Or Not Simple And chkMultiType.CheckState = System.Windows.Forms.CheckState.Unchecked, lblType)
-		A = A And UpgradeSupport.GUIGUIGlobal_definst.GU.IsFieldValid(Trim(GCmbStatus.BoundText) <> "" Or Not Simple And chkMultiStatus.CheckState = System.Windows.Forms.CheckState.Unchecked, lblStatus)
+		NoError = NoError And UpgradeSupport.GUIGUIGlobal_definst.GU.IsFieldValid(Trim(GmskCode.Text) <> "" Or Not Simple, lblCode)
+		NoError = NoError And UpgradeSupport.GUIGUIGlobal_definst.GU.IsFieldValid(Trim(txtLabel.Text) <> "" Or Not Simple And chkMultiLabel.CheckState = System.Windows.Forms.CheckState.Unchecked, lblLabel)
+		NoError = NoError And UpgradeSupport.GUIGUIGlobal_definst.GU.IsFieldValid(Trim(GCmbType.BoundText) <> "" Or Not Simple And chkMultiType.CheckState = System.Windows.Forms.CheckState.Unchecked, lblType)
+		NoError = NoError And UpgradeSupport.GUIGUIGlobal_definst.GU.IsFieldValid(Trim(GCmbStatus.BoundText) <> "" Or Not Simple And chkMultiStatus.CheckState = System.Windows.Forms.CheckState.Unchecked, lblStatus)
 		
-		cmdCreate.Enabled = A
-		cmdOK.Enabled = A
-		cmdUpdate.Enabled = A
+		cmdCreate.Enabled = NoError
+		cmdOK.Enabled = NoError
+		cmdUpdate.Enabled = NoError
 	End Sub
 	
 	Private Sub chkComment_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkComment.CheckStateChanged
