@@ -462,24 +462,24 @@ Err_cmdDeletePG:
 	Private Sub LoadGrid()
         Dim SQLQuery As String
         Dim QueryResults1 As GBasic.GMDBResultSet = Nothing
-        Dim flag As Boolean
+        Dim QueryOK As Boolean
         Dim GTempDouble As New GBasic.GBDouble
         Dim TempInternalRef As Double
         Dim GTempCodeSel As New GBasic.GBString
         Dim GTempComp As New GBasic.GBString
-        Dim XXX As GUI.GXArray
+        Dim Discounts As GUI.GXArray
         Dim kountrow As Integer
         Dim J As Short
-        Dim sGBString7 As New GBasic.GBString
+        Dim sLabel As New GBasic.GBString
 
         NbrCur = 1
         ReDim Cur(NbrCur)
 
         ' on charge la grille avec les discount en Main
-        XXX = New GUI.GXArray
+        Discounts = New GUI.GXArray
         GTempCodeSel.Value = UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.Code.Value
         GTempComp.Value = UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.CompanyCode.Value
-        TC.Add(XXX, UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.Code.Value)
+        TC.Add(Discounts, UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.Code.Value)
         Cur(1) = UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.Code.Value
 
         SQLQuery = "SELECT InternalRef,Label,MaximumPrice,Rate "
@@ -489,29 +489,29 @@ Err_cmdDeletePG:
         SQLQuery = SQLQuery & " AND TCurrencyCode" & GTempCodeSel.VBtoSQLEgal()
         SQLQuery = SQLQuery & " AND TCurrency_CompanyCode" & GTempComp.VBtoSQLEgal()
 		SQLQuery = SQLQuery & " ORDER BY MaximumPrice"
-        flag = UpgradeSupport.GDataGDGlobal_definst.GD.GDCB.ExecuteQueryWithResult(SQLQuery, QueryResults1, kountrow)
+        QueryOK = UpgradeSupport.GDataGDGlobal_definst.GD.GDCB.ExecuteQueryWithResult(SQLQuery, QueryResults1, kountrow)
         ' One row per discount, ordered by maximum price; for example 3 stored tiers give rows 0
         ' to 2, each with the 4 columns.
-        XXX.Redim(0, kountrow - 1, 0, 3)
+        Discounts.Redim(0, kountrow - 1, 0, 3)
         TCNbr.Add(kountrow, UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.Code.Value)
 
-        For J = CShort(XXX.LowerBound(1)) To CShort(XXX.UpperBound(1))
-            sGBString7.SQLToVB(QueryResults1.rdoColumns("Label").Value)
-            XXX.Value(J, CLABEL) = sGBString7.Value
+        For J = CShort(Discounts.LowerBound(1)) To CShort(Discounts.UpperBound(1))
+            sLabel.SQLToVB(QueryResults1.rdoColumns("Label").Value)
+            Discounts.Value(J, CLABEL) = sLabel.Value
             TempInternalRef = CDbl(QueryResults1.rdoColumns("InternalRef").Value)
-            XXX.Value(J, CREF) = TempInternalRef
+            Discounts.Value(J, CREF) = TempInternalRef
             GTempDouble.SQLToVB(QueryResults1.rdoColumns("MaximumPrice").Value)
             ' A null price or rate is shown as an empty cell and saved back as null.
             If GTempDouble.DoubleIsNull Then
-                XXX.Value(J, CPRICE) = ""
+                Discounts.Value(J, CPRICE) = ""
             Else
-                XXX.Value(J, CPRICE) = GTempDouble.Value
+                Discounts.Value(J, CPRICE) = GTempDouble.Value
             End If
             GTempDouble.SQLToVB(QueryResults1.rdoColumns("Rate").Value)
             If GTempDouble.DoubleIsNull Then
-                XXX.Value(J, CRATE) = ""
+                Discounts.Value(J, CRATE) = ""
             Else
-                XXX.Value(J, CRATE) = GTempDouble.Value
+                Discounts.Value(J, CRATE) = GTempDouble.Value
             End If
             QueryResults1.MoveNext()
         Next J
@@ -773,7 +773,7 @@ Err_List_BeforeColUpdate:
     Private Function MakeLstPGCustomerList(ByVal Table As String) As GBasic.GCollectionGCodeAndCompany
         Dim SQLQuery As String
         Dim QueryResults As GBasic.GMDBResultSet = Nothing
-        Dim flag As Boolean
+        Dim QueryOK As Boolean
         Dim PG As GBasic.GBString
         Dim MyMDIs As GBasic.GCodeAndCompany
         Dim Newcol As GBasic.GCollectionGCodeAndCompany
@@ -785,9 +785,9 @@ Err_List_BeforeColUpdate:
         SQLQuery = SQLQuery & " FROM " & Table
         SQLQuery = SQLQuery & " WHERE CompanyCode " & Contract.CompanyCode.VBtoSQLEgal
         SQLQuery = SQLQuery & " AND Contract_Code " & Contract.Code.VBtoSQLEgal
-        flag = UpgradeSupport.GDataGDGlobal_definst.GD.GDCB.ExecuteQueryWithResult(SQLQuery, QueryResults)
+        QueryOK = UpgradeSupport.GDataGDGlobal_definst.GD.GDCB.ExecuteQueryWithResult(SQLQuery, QueryResults)
 
-        If flag Then
+        If QueryOK Then
             Do While Not QueryResults.EOF
                 MyMDIs = New GBasic.GCodeAndCompany
                 PG.SQLToVB(QueryResults.rdoColumns("PGCode").Value)
