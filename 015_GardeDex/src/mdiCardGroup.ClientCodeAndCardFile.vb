@@ -89,7 +89,7 @@ Partial Friend Class mdiCardGroup
             ' Any edit marks the group changed and blanks the name until a full code resolves.
             modify = True
             txtClientName.Text = ""
-            ClientCodeSelected.Value = CStr(txtClientCode.Text)
+            ClientCodeSelected.Value = txtClientCode.Text
             ' A lookup is tried only at exactly seven characters. Any other length leaves the name
             ' blank.
             If Len(txtClientCode.Text) = 7 Then
@@ -103,7 +103,7 @@ Partial Friend Class mdiCardGroup
     End Sub
     Private Sub txtclientCode_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtClientCode.Enter
         ' Record the code on entry as the fallback for Leave.
-        m_oldCode = CStr(txtClientCode.Text)
+        m_oldCode = txtClientCode.Text
     End Sub
     ''' <summary>
     ''' On exit, the field holds either a code that resolves, with its name, or nothing. The typed
@@ -114,7 +114,7 @@ Partial Friend Class mdiCardGroup
         Dim ClientCodeSelected As New GBasic.GBString
 
         If Len(txtClientCode.Text) = 7 Then
-            ClientCodeSelected.Value = CStr(txtClientCode.Text)
+            ClientCodeSelected.Value = txtClientCode.Text
             If UpgradeSupport.GGCLientGGCGlobal_definst.GGC.FindClient(CardGroup.CompanyCode, ClientCodeSelected, ClientSelected) Then
                 txtClientName.Text = ClientSelected.SurName.Value & " " & ClientSelected.Name.Value
             Else
