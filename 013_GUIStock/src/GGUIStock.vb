@@ -101,13 +101,13 @@ Public Class GGUIStock
     Friend Function GetPluralObjectTypeName(ByVal ObjectType As GDeclaration.EObjectType) As String
         ' Plural and singular names come from different message groups (12 and 6), looked up with
         ' the same enum value.
-        GetPluralObjectTypeName = GGlobal.MMessage.FindMessage(12, CShort(ObjectType))
+        GetPluralObjectTypeName = GGlobal.MMessage.FindMessage(GDeclaration.EGUIStockDomain.EPluralObjectTypeName, CShort(ObjectType))
     End Function
     Friend Function GetSingleObjectTypeName(ByVal ObjectType As GDeclaration.EObjectType) As String
-        GetSingleObjectTypeName = GGlobal.MMessage.FindMessage(6, CShort(ObjectType))
+        GetSingleObjectTypeName = GGlobal.MMessage.FindMessage(GDeclaration.EGUIStockDomain.ESingleObjectTypeName, CShort(ObjectType))
     End Function
     Friend Function GetGlobalMessage(ByVal Code As GDeclaration.EGlobalMessage) As String
-        GetGlobalMessage = GGlobal.MMessage.FindMessage(9, CShort(Code))
+        GetGlobalMessage = GGlobal.MMessage.FindMessage(GDeclaration.EGUIStockDomain.EGlobalMessage, CShort(Code))
     End Function
     Friend Function GetCriteriaTypeLabel(ByVal criteriaType As GStock.GDeclaration.EReportCriteriaType) As String
         GetCriteriaTypeLabel = GStock.GGStock.MMessage.FindMessage(GStock.GDeclaration.EDomain.EFlowBookCriteria, criteriaType)

@@ -139,7 +139,7 @@ Module MReportContingent
     End Sub
 
     Private Function GetMessage(ByVal code As EContingentBook) As String
-        Return GGlobal.MMessage.FindMessage(16, CShort(code))
+        Return GGlobal.MMessage.FindMessage(GDeclaration.EGUIStockDomain.EContingentBook, CShort(code))
     End Function
     ''' <summary>
     ''' These values are the message keys in group 16, so renumbering them changes which text is

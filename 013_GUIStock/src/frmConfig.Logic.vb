@@ -93,11 +93,11 @@ Partial Friend Class frmConfig
 	Private Sub loadMessage()
 		
 		
-		cmdOK.Text = GGlobal.MMessage.FindMessage(3, EfrmConfig.EcmdOK)
-		cmdCancel.Text = GGlobal.MMessage.FindMessage(3, EfrmConfig.EcmdCancel)
-		Me.Text = GGlobal.MMessage.FindMessage(3, EfrmConfig.ETitle)
-		lblLogo.Text = GGlobal.MMessage.FindMessage(3, EfrmConfig.ElblLogo)
-        lblFlowReasonList.Text = GGlobal.MMessage.FindMessage(3, EfrmConfig.ElblFlowReasonList)
+		cmdOK.Text = GGlobal.MMessage.FindMessage(GDeclaration.EGUIStockDomain.EfrmConfig, EfrmConfig.EcmdOK)
+		cmdCancel.Text = GGlobal.MMessage.FindMessage(GDeclaration.EGUIStockDomain.EfrmConfig, EfrmConfig.EcmdCancel)
+		Me.Text = GGlobal.MMessage.FindMessage(GDeclaration.EGUIStockDomain.EfrmConfig, EfrmConfig.ETitle)
+		lblLogo.Text = GGlobal.MMessage.FindMessage(GDeclaration.EGUIStockDomain.EfrmConfig, EfrmConfig.ElblLogo)
+        lblFlowReasonList.Text = GGlobal.MMessage.FindMessage(GDeclaration.EGUIStockDomain.EfrmConfig, EfrmConfig.ElblFlowReasonList)
 		
 	End Sub
 	

@@ -190,7 +190,7 @@ Public Class frmContingent
 
     End Sub
     Private Function GetMessage(ByVal code As EContingent) As String
-        GetMessage = GGlobal.MMessage.FindMessage(14, CShort(code))
+        GetMessage = GGlobal.MMessage.FindMessage(GDeclaration.EGUIStockDomain.EfrmContingent, CShort(code))
     End Function
     Private Sub UpdateContext()
         Dim Ok As Boolean

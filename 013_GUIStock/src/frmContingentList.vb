@@ -75,7 +75,7 @@ Public Class frmContingentList
     ''' Column captions come from message group 13, keyed by the EContingentList value.
     ''' </summary>
     Private Function GetMessage(ByVal code As EContingentList) As String
-        Return GGlobal.MMessage.FindMessage(13, CShort(code))
+        Return GGlobal.MMessage.FindMessage(GDeclaration.EGUIStockDomain.EfrmContingentList, CShort(code))
     End Function
     Private Sub InitGrid()
         MyList.List = Me.TDBGrid1

@@ -112,16 +112,16 @@ Friend Class frmCriteria
         cmdCancel.Text = GGlobal.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ECancel)
 
 
-		Me.Text = GGlobal.MMessage.FindMessage(4, frmCriteria.EfrmCriteria.ETitle)
-		LabelName.Text = GGlobal.MMessage.FindMessage(4, frmCriteria.EfrmCriteria.ElblName)
-		LabelValue.Text = GGlobal.MMessage.FindMessage(4, frmCriteria.EfrmCriteria.ElblVal)
-		LabelCriteria.Text = GGlobal.MMessage.FindMessage(4, frmCriteria.EfrmCriteria.ElblCriteria)
+		Me.Text = GGlobal.MMessage.FindMessage(GDeclaration.EGUIStockDomain.EfrmCriteria, frmCriteria.EfrmCriteria.ETitle)
+		LabelName.Text = GGlobal.MMessage.FindMessage(GDeclaration.EGUIStockDomain.EfrmCriteria, frmCriteria.EfrmCriteria.ElblName)
+		LabelValue.Text = GGlobal.MMessage.FindMessage(GDeclaration.EGUIStockDomain.EfrmCriteria, frmCriteria.EfrmCriteria.ElblVal)
+		LabelCriteria.Text = GGlobal.MMessage.FindMessage(GDeclaration.EGUIStockDomain.EfrmCriteria, frmCriteria.EfrmCriteria.ElblCriteria)
 
         _trueMessage = GGlobal.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(GGlobal.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGDTrue))
         _falseMessage = GGlobal.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(GGlobal.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGDFalse))
 
-        _colCodeMessage = GGlobal.MMessage.FindMessage(4, EfrmCriteria.EColCode)
-        _colNameMessage = GGlobal.MMessage.FindMessage(4, EfrmCriteria.EColName)
+        _colCodeMessage = GGlobal.MMessage.FindMessage(GDeclaration.EGUIStockDomain.EfrmCriteria, EfrmCriteria.EColCode)
+        _colNameMessage = GGlobal.MMessage.FindMessage(GDeclaration.EGUIStockDomain.EfrmCriteria, EfrmCriteria.EColName)
 
     End Sub
 

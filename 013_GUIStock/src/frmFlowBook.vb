@@ -82,7 +82,7 @@ Public Class frmFlowBook
 
     Private Function GetMessage(ByVal code As EfrmFlowBook) As String
 
-        Return (GGlobal.MMessage.FindMessage(11, CShort(code)))
+        Return (GGlobal.MMessage.FindMessage(GDeclaration.EGUIStockDomain.EfrmFlowBook, CShort(code)))
     End Function
 
 #End Region

@@ -79,27 +79,27 @@ Friend Class frmMain
     End Sub
 
     Private Sub LoadMessage()
-        mnuMain.Text = GGlobal.MMessage.FindMessage(1, EfrmMain.EmnuMain)
-        mnuConfig.Text = GGlobal.MMessage.FindMessage(1, EfrmMain.EmnuConfig)
-        mnuExit.Text = GGlobal.MMessage.FindMessage(1, EfrmMain.EmnuExit)
-        mnuAbout.Text = GGlobal.MMessage.FindMessage(1, EfrmMain.EmnuAbout)
-        mnuHelpSummary.Text = GGlobal.MMessage.FindMessage(1, EfrmMain.EmnuHelpSummary)
+        mnuMain.Text = GGlobal.MMessage.FindMessage(GDeclaration.EGUIStockDomain.EfrmMain, EfrmMain.EmnuMain)
+        mnuConfig.Text = GGlobal.MMessage.FindMessage(GDeclaration.EGUIStockDomain.EfrmMain, EfrmMain.EmnuConfig)
+        mnuExit.Text = GGlobal.MMessage.FindMessage(GDeclaration.EGUIStockDomain.EfrmMain, EfrmMain.EmnuExit)
+        mnuAbout.Text = GGlobal.MMessage.FindMessage(GDeclaration.EGUIStockDomain.EfrmMain, EfrmMain.EmnuAbout)
+        mnuHelpSummary.Text = GGlobal.MMessage.FindMessage(GDeclaration.EGUIStockDomain.EfrmMain, EfrmMain.EmnuHelpSummary)
 
         mnuArticle.Text = GGlobal.UI.GetPluralObjectTypeName(GDeclaration.EObjectType.EArticle)
         mnuStock.Text = GGlobal.UI.GetPluralObjectTypeName(GDeclaration.EObjectType.EStock)
-        mnuReport.Text = GGlobal.MMessage.FindMessage(1, EfrmMain.EmnuReport)
-        mnuFlowBook.Text = GGlobal.MMessage.FindMessage(1, EfrmMain.EmnuFlowBook)
+        mnuReport.Text = GGlobal.MMessage.FindMessage(GDeclaration.EGUIStockDomain.EfrmMain, EfrmMain.EmnuReport)
+        mnuFlowBook.Text = GGlobal.MMessage.FindMessage(GDeclaration.EGUIStockDomain.EfrmMain, EfrmMain.EmnuFlowBook)
         ' Both report submenus share the BookModel message.
-        mnuFlowBookModel.Text = GGlobal.MMessage.FindMessage(1, EfrmMain.EmnuBookModel)
+        mnuFlowBookModel.Text = GGlobal.MMessage.FindMessage(GDeclaration.EGUIStockDomain.EfrmMain, EfrmMain.EmnuBookModel)
         mnuFlowBookNew.Text = GGlobal.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ENew)
         mnuContingent.Text = GGlobal.UI.GetPluralObjectTypeName(GDeclaration.EObjectType.EContingent)
-        mnuContingentBook.Text = GGlobal.MMessage.FindMessage(1, EfrmMain.EmnuContBook)
-        mnuContBookModel.Text = GGlobal.MMessage.FindMessage(1, EfrmMain.EmnuBookModel)
+        mnuContingentBook.Text = GGlobal.MMessage.FindMessage(GDeclaration.EGUIStockDomain.EfrmMain, EfrmMain.EmnuContBook)
+        mnuContBookModel.Text = GGlobal.MMessage.FindMessage(GDeclaration.EGUIStockDomain.EfrmMain, EfrmMain.EmnuBookModel)
         mnuContBookNew.Text = GGlobal.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.ENew)
 
         ' This is the same message as the Config menu caption, passed through GetCleanMessage
         ' before it becomes a tooltip.
-        ToolStripButtonConfig.ToolTipText = GGlobal.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(GGlobal.MMessage.FindMessage(1, EfrmMain.EmnuConfig))
+        ToolStripButtonConfig.ToolTipText = GGlobal.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(GGlobal.MMessage.FindMessage(GDeclaration.EGUIStockDomain.EfrmMain, EfrmMain.EmnuConfig))
         ToolStripButtonStock.ToolTipText = GGlobal.UI.GetPluralObjectTypeName(GDeclaration.EObjectType.EStock)
         ToolStripButtonArticle.ToolTipText = GGlobal.UI.GetPluralObjectTypeName(GDeclaration.EObjectType.EArticle)
         ToolStripButtonContingent.ToolTipText = GGlobal.UI.GetPluralObjectTypeName(GDeclaration.EObjectType.EContingent)

@@ -209,7 +209,7 @@ Public Class frmStock
     End Enum
 
     Private Function GetMessage(ByVal code As EfrmStock) As String
-        GetMessage = GGlobal.MMessage.FindMessage(7, CShort(code))
+        GetMessage = GGlobal.MMessage.FindMessage(GDeclaration.EGUIStockDomain.EfrmStock, CShort(code))
     End Function
 
     Private Sub frmPartner_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
