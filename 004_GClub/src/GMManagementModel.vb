@@ -427,23 +427,23 @@ Friend Class GMManagementModel
         ' Parameter order is type first, then company.
         Report_Renamed.ParameterFields(0) = paramType
         Report_Renamed.ParameterFields(1) = paramcompany
-        Report_Renamed.WindowTitle = MMessage.FindMessage(4, EReport.ERTitle)
-        Report_Renamed.ReportTitle = MMessage.FindMessage(4, EReport.ERTitle)
+        Report_Renamed.WindowTitle = MMessage.FindMessage(GGlobal.EGCLUBDomain.EGCLUBReportManagementModel, EReport.ERTitle)
+        Report_Renamed.ReportTitle = MMessage.FindMessage(GGlobal.EGCLUBDomain.EGCLUBReportManagementModel, EReport.ERTitle)
         ' Formula slots 0 to 12 are fixed positions in the report and must match the names given
         ' here.
-        Report_Renamed.FFormulas(ONE_KEY) = "FRHNow='" & GB.VBtoCR(MMessage.FindMessage(4, EReport.EREdit)) & " " & Now() & "'"
+        Report_Renamed.FFormulas(ONE_KEY) = "FRHNow='" & GB.VBtoCR(MMessage.FindMessage(GGlobal.EGCLUBDomain.EGCLUBReportManagementModel, EReport.EREdit)) & " " & Now() & "'"
         Report_Renamed.FFormulas(TWO_KEY) = "FPFCopyRight='" & GB.VBtoCR(GGPLApplication_definst.GetCopyright) & "'"
-        Report_Renamed.FFormulas(2) = "Day='" & GB.VBtoCR(MMessage.FindMessage(4, EReport.ERDay)) & "'"
-        Report_Renamed.FFormulas(3) = "FDIllimite='" & GB.VBtoCR(MMessage.FindMessage(4, EReport.ERFDIllimiteCMQ)) & "'"
-        Report_Renamed.FFormulas(4) = "FDMaxQuantity='" & GB.VBtoCR(MMessage.FindMessage(4, EReport.ERFDMaxQuantity)) & "'"
-        Report_Renamed.FFormulas(5) = "FDMinOperation='" & GB.VBtoCR(MMessage.FindMessage(4, EReport.ERFDMinOperation)) & "'"
-        Report_Renamed.FFormulas(6) = "FDMinPerDay='" & GB.VBtoCR(MMessage.FindMessage(4, EReport.ERFDMinPerDay)) & "'"
-        Report_Renamed.FFormulas(7) = "FDPriceGroup='" & GB.VBtoCR(MMessage.FindMessage(4, EReport.ERFDPriceGroup)) & "'"
-        Report_Renamed.FFormulas(8) = "FDSwalling='" & GB.VBtoCR(MMessage.FindMessage(4, EReport.ERFDSwalling)) & "'"
-        Report_Renamed.FFormulas(9) = "No='" & GB.VBtoCR(MMessage.FindMessage(4, EReport.ERNoCMQ)) & "'"
-        Report_Renamed.FFormulas(10) = "Yes='" & GB.VBtoCR(MMessage.FindMessage(4, EReport.ERYesCmq)) & "'"
-        Report_Renamed.FFormulas(11) = "FDDiscount='" & GB.VBtoCR(MMessage.FindMessage(4, EReport.ERFDDiscount)) & "'"
-        Report_Renamed.FFormulas(12) = "FDPassage='" & GB.VBtoCR(MMessage.FindMessage(4, EReport.ERFDPassage)) & "'"
+        Report_Renamed.FFormulas(2) = "Day='" & GB.VBtoCR(MMessage.FindMessage(GGlobal.EGCLUBDomain.EGCLUBReportManagementModel, EReport.ERDay)) & "'"
+        Report_Renamed.FFormulas(3) = "FDIllimite='" & GB.VBtoCR(MMessage.FindMessage(GGlobal.EGCLUBDomain.EGCLUBReportManagementModel, EReport.ERFDIllimiteCMQ)) & "'"
+        Report_Renamed.FFormulas(4) = "FDMaxQuantity='" & GB.VBtoCR(MMessage.FindMessage(GGlobal.EGCLUBDomain.EGCLUBReportManagementModel, EReport.ERFDMaxQuantity)) & "'"
+        Report_Renamed.FFormulas(5) = "FDMinOperation='" & GB.VBtoCR(MMessage.FindMessage(GGlobal.EGCLUBDomain.EGCLUBReportManagementModel, EReport.ERFDMinOperation)) & "'"
+        Report_Renamed.FFormulas(6) = "FDMinPerDay='" & GB.VBtoCR(MMessage.FindMessage(GGlobal.EGCLUBDomain.EGCLUBReportManagementModel, EReport.ERFDMinPerDay)) & "'"
+        Report_Renamed.FFormulas(7) = "FDPriceGroup='" & GB.VBtoCR(MMessage.FindMessage(GGlobal.EGCLUBDomain.EGCLUBReportManagementModel, EReport.ERFDPriceGroup)) & "'"
+        Report_Renamed.FFormulas(8) = "FDSwalling='" & GB.VBtoCR(MMessage.FindMessage(GGlobal.EGCLUBDomain.EGCLUBReportManagementModel, EReport.ERFDSwalling)) & "'"
+        Report_Renamed.FFormulas(9) = "No='" & GB.VBtoCR(MMessage.FindMessage(GGlobal.EGCLUBDomain.EGCLUBReportManagementModel, EReport.ERNoCMQ)) & "'"
+        Report_Renamed.FFormulas(10) = "Yes='" & GB.VBtoCR(MMessage.FindMessage(GGlobal.EGCLUBDomain.EGCLUBReportManagementModel, EReport.ERYesCmq)) & "'"
+        Report_Renamed.FFormulas(11) = "FDDiscount='" & GB.VBtoCR(MMessage.FindMessage(GGlobal.EGCLUBDomain.EGCLUBReportManagementModel, EReport.ERFDDiscount)) & "'"
+        Report_Renamed.FFormulas(12) = "FDPassage='" & GB.VBtoCR(MMessage.FindMessage(GGlobal.EGCLUBDomain.EGCLUBReportManagementModel, EReport.ERFDPassage)) & "'"
         ' The report file name comes from the Report/ManagementModel setting and is resolved under
         ' G7Path.
         rep = Config.ReadString("Report", "ManagementModel", "", reportname, False)

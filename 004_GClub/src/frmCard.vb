@@ -58,43 +58,43 @@ Friend Class frmCard
   Private Sub LoadMessage()
     ' The window title comes from the card type name and replaces the designer caption.
     Me.Text = GGlobal.GCLUBI.GetCardTypeName()
-    lblOwnerCompanyCode.Text = GGlobal.MMessage.FindMessage(1, Label.ElblOwnerCompanyCode)
-    lblCardNumber.Text = GGlobal.MMessage.FindMessage(1, Label.ElblCardNumber)
-    lblDateValidity.Text = GGlobal.MMessage.FindMessage(1, Label.ElblDateValidity)
-    fraUse.Text = GGlobal.MMessage.FindMessage(1, Label.EfraUse)
+    lblOwnerCompanyCode.Text = GGlobal.MMessage.FindMessage(GGlobal.EGCLUBDomain.EGCLUBfrmCard, Label.ElblOwnerCompanyCode)
+    lblCardNumber.Text = GGlobal.MMessage.FindMessage(GGlobal.EGCLUBDomain.EGCLUBfrmCard, Label.ElblCardNumber)
+    lblDateValidity.Text = GGlobal.MMessage.FindMessage(GGlobal.EGCLUBDomain.EGCLUBfrmCard, Label.ElblDateValidity)
+    fraUse.Text = GGlobal.MMessage.FindMessage(GGlobal.EGCLUBDomain.EGCLUBfrmCard, Label.EfraUse)
 
-    lblTotQuantity.Text = GGlobal.MMessage.FindMessage(1, Label.ElblTotQuantity)
-    lblDayQuantity.Text = GGlobal.MMessage.FindMessage(1, Label.ElblDayQuantity)
-    lblLastUse.Text = GGlobal.MMessage.FindMessage(1, Label.ElblLastUse)
-    lblPassage.Text = GGlobal.MMessage.FindMessage(1, Label.ElblPassage)
-    cmdOK.Text = GGlobal.MMessage.FindMessage(1, Label.EcmdOK)
-    cmdCancel.Text = GGlobal.MMessage.FindMessage(1, Label.EcmdCancel)
+    lblTotQuantity.Text = GGlobal.MMessage.FindMessage(GGlobal.EGCLUBDomain.EGCLUBfrmCard, Label.ElblTotQuantity)
+    lblDayQuantity.Text = GGlobal.MMessage.FindMessage(GGlobal.EGCLUBDomain.EGCLUBfrmCard, Label.ElblDayQuantity)
+    lblLastUse.Text = GGlobal.MMessage.FindMessage(GGlobal.EGCLUBDomain.EGCLUBfrmCard, Label.ElblLastUse)
+    lblPassage.Text = GGlobal.MMessage.FindMessage(GGlobal.EGCLUBDomain.EGCLUBfrmCard, Label.ElblPassage)
+    cmdOK.Text = GGlobal.MMessage.FindMessage(GGlobal.EGCLUBDomain.EGCLUBfrmCard, Label.EcmdOK)
+    cmdCancel.Text = GGlobal.MMessage.FindMessage(GGlobal.EGCLUBDomain.EGCLUBfrmCard, Label.EcmdCancel)
 
     ' Quantity Payed by the Client
     If Not ManagementModel Is Nothing Then
       If ManagementModel.IsPrivilege = True Then ' Privilege
-        fraUse.Text = GGlobal.MMessage.FindMessage(1, Label.EfraPrivilege)
+        fraUse.Text = GGlobal.MMessage.FindMessage(GGlobal.EGCLUBDomain.EGCLUBfrmCard, Label.EfraPrivilege)
         fraClub.Visible = False
       Else
-        fraUse.Text = GGlobal.MMessage.FindMessage(1, Label.EfraClub)
+        fraUse.Text = GGlobal.MMessage.FindMessage(GGlobal.EGCLUBDomain.EGCLUBfrmCard, Label.EfraClub)
         fraClub.Visible = True
       End If
 
       ' A zero maximum selects the second message and hides the number.
       If ManagementModel.MaxQuantity <> 0 Then
-        lblMMTotQuantity.Text = GGlobal.MMessage.FindMessage(1, Label.ElblMMTotQuantity1)
+        lblMMTotQuantity.Text = GGlobal.MMessage.FindMessage(GGlobal.EGCLUBDomain.EGCLUBfrmCard, Label.ElblMMTotQuantity1)
         lblMMTotQuantityValue.Text = CStr(ManagementModel.MaxQuantity)
         lblMMTotQuantityValue.Visible = True
       Else
-        lblMMTotQuantity.Text = GGlobal.MMessage.FindMessage(1, Label.ElblMMTotQuantity2)
+        lblMMTotQuantity.Text = GGlobal.MMessage.FindMessage(GGlobal.EGCLUBDomain.EGCLUBfrmCard, Label.ElblMMTotQuantity2)
         lblMMTotQuantityValue.Visible = False
       End If
       If ManagementModel.MaxPerDay <> 0 Then
-        lblMMDayQuantity.Text = GGlobal.MMessage.FindMessage(1, Label.ElblMMDayQuantity1)
+        lblMMDayQuantity.Text = GGlobal.MMessage.FindMessage(GGlobal.EGCLUBDomain.EGCLUBfrmCard, Label.ElblMMDayQuantity1)
         lblMMDayQuantityValue.Text = CStr(ManagementModel.MaxPerDay)
         lblMMDayQuantityValue.Visible = True
       Else
-        lblMMDayQuantity.Text = GGlobal.MMessage.FindMessage(1, Label.ElblMMDayQuantity2)
+        lblMMDayQuantity.Text = GGlobal.MMessage.FindMessage(GGlobal.EGCLUBDomain.EGCLUBfrmCard, Label.ElblMMDayQuantity2)
         lblMMDayQuantityValue.Visible = False
       End If
 
@@ -108,13 +108,13 @@ Friend Class frmCard
     End If
 
     fraClient.Visible = True
-    fraClient.Text = GGlobal.MMessage.FindMessage(1, Label.EfraClient)
+    fraClient.Text = GGlobal.MMessage.FindMessage(GGlobal.EGCLUBDomain.EGCLUBfrmCard, Label.EfraClient)
     If Not Client Is Nothing Then
       lblClientName.Text = Client.SurName.Value & " " & _
                            Client.Name.Value & " (" & _
                            Client.Code.Value & ")"
     Else
-      lblClientName.Text = GGlobal.MMessage.FindMessage(1, Label.ENoClient)
+      lblClientName.Text = GGlobal.MMessage.FindMessage(GGlobal.EGCLUBDomain.EGCLUBfrmCard, Label.ENoClient)
     End If
 
 
@@ -147,7 +147,7 @@ Friend Class frmCard
       Picture1.Visible = True
       If Not (ManagementModel Is Nothing) AndAlso ManagementModel.IsPrivilege = True Then
         fraClub.Visible = True
-        lblTotQuantity.Text = GGlobal.MMessage.FindMessage(1, Label.ElblMMEndValidity)
+        lblTotQuantity.Text = GGlobal.MMessage.FindMessage(GGlobal.EGCLUBDomain.EGCLUBfrmCard, Label.ElblMMEndValidity)
         lblTotQuantityValue.Text = GBCard.GCardComponent.Error.Info
         lblTotQuantity.Visible = True
         lblTotQuantityValue.Visible = True
