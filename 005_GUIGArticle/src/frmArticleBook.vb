@@ -78,24 +78,24 @@ Friend Class frmArticleBook
 	Private Sub LoadMessage()
 		
 		' The code is shown in the title only for a stored model.
-		Text = GGlobal.MMessage.FindMessage(13, EfrmArticleBook.ETitle)
+		Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADfrmArticleBook, EfrmArticleBook.ETitle)
 		If Not GCreate Then Text = Text & " - " & RCode.Value
 		
-		cmdClose.Text = GGlobal.MMessage.FindMessage(13, EfrmArticleBook.EcmdClose)
-		cmdDelete.Text = GGlobal.MMessage.FindMessage(13, EfrmArticleBook.EcmdDelete)
-		cmdNew.Text = GGlobal.MMessage.FindMessage(13, EfrmArticleBook.EcmdNew)
-		cmdSave.Text = GGlobal.MMessage.FindMessage(13, EfrmArticleBook.EcmdSave)
-		cmdReport.Text = GGlobal.MMessage.FindMessage(13, EfrmArticleBook.EcmdReport)
+		cmdClose.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADfrmArticleBook, EfrmArticleBook.EcmdClose)
+		cmdDelete.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADfrmArticleBook, EfrmArticleBook.EcmdDelete)
+		cmdNew.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADfrmArticleBook, EfrmArticleBook.EcmdNew)
+		cmdSave.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADfrmArticleBook, EfrmArticleBook.EcmdSave)
+		cmdReport.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADfrmArticleBook, EfrmArticleBook.EcmdReport)
 		
-		chkDetail.Text = GGlobal.MMessage.FindMessage(13, EfrmArticleBook.EchkDetail)
-		SSTab.TabPages(0).Text = GGlobal.MMessage.FindMessage(13, EfrmArticleBook.Etab0)
-		SSTab.TabPages(1).Text = GGlobal.MMessage.FindMessage(13, EfrmArticleBook.Etab1)
+		chkDetail.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADfrmArticleBook, EfrmArticleBook.EchkDetail)
+		SSTab.TabPages(0).Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADfrmArticleBook, EfrmArticleBook.Etab0)
+		SSTab.TabPages(1).Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADfrmArticleBook, EfrmArticleBook.Etab1)
 		
-		List.Columns(0).Caption = GGlobal.MMessage.FindMessage(13, EfrmArticleBook.Ecol1)
-		List.Columns(2).Caption = GGlobal.MMessage.FindMessage(13, EfrmArticleBook.Ecol2)
+		List.Columns(0).Caption = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADfrmArticleBook, EfrmArticleBook.Ecol1)
+		List.Columns(2).Caption = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADfrmArticleBook, EfrmArticleBook.Ecol2)
 		List.Columns(1).Caption = ""
 
-		CmdSaveTo.Text = GGlobal.MMessage.FindMessage(13, EfrmArticleBook.ECmdSaveTo)
+		CmdSaveTo.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADfrmArticleBook, EfrmArticleBook.ECmdSaveTo)
 
 	End Sub
 	
@@ -177,7 +177,7 @@ Error_Renamed:
 		Dim nbGrp As Short
 		
 		Me.Cursor = Windows.Forms.Cursors.WaitCursor
-		frmArticle.DefInstance.MyStatusBar.State(1, GGlobal.MMessage.FindMessage(13, EfrmArticleBook.EstbWorking) & "...")
+		frmArticle.DefInstance.MyStatusBar.State(1, GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADfrmArticleBook, EfrmArticleBook.EstbWorking) & "...")
 		
 		InitCollections()
 		
@@ -314,42 +314,42 @@ Error_Renamed:
 		
 		VItem = New C1.Win.C1TrueDBGrid.ValueItem
 		VItem.Value = CStr(GGArticle.GDeclaration.EReportCriteria.ERCGroup)
-		VItem.DisplayValue = GGlobal.MMessage.FindMessage(10, CInt(GGArticle.GDeclaration.EReportCriteria.ERCGroup))
+		VItem.DisplayValue = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADReportCriteria, CInt(GGArticle.GDeclaration.EReportCriteria.ERCGroup))
 		VItems.Values.Add(VItem)
 		
 		VItem = New C1.Win.C1TrueDBGrid.ValueItem
 		VItem.Value = CStr(GGArticle.GDeclaration.EReportCriteria.ERCMarque)
-		VItem.DisplayValue = GGlobal.MMessage.FindMessage(10, CInt(GGArticle.GDeclaration.EReportCriteria.ERCMarque))
+		VItem.DisplayValue = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADReportCriteria, CInt(GGArticle.GDeclaration.EReportCriteria.ERCMarque))
 		VItems.Values.Add(VItem)
 		
 		VItem = New C1.Win.C1TrueDBGrid.ValueItem
 		VItem.Value = CStr(GGArticle.GDeclaration.EReportCriteria.ERCModel)
-		VItem.DisplayValue = GGlobal.MMessage.FindMessage(10, CInt(GGArticle.GDeclaration.EReportCriteria.ERCModel))
+		VItem.DisplayValue = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADReportCriteria, CInt(GGArticle.GDeclaration.EReportCriteria.ERCModel))
 		VItems.Values.Add(VItem)
 		
 		VItem = New C1.Win.C1TrueDBGrid.ValueItem
 		VItem.Value = CStr(GGArticle.GDeclaration.EReportCriteria.ERCSite)
-		VItem.DisplayValue = GGlobal.MMessage.FindMessage(10, CInt(GGArticle.GDeclaration.EReportCriteria.ERCSite))
+		VItem.DisplayValue = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADReportCriteria, CInt(GGArticle.GDeclaration.EReportCriteria.ERCSite))
 		VItems.Values.Add(VItem)
 		
 		VItem = New C1.Win.C1TrueDBGrid.ValueItem
 		VItem.Value = CStr(GGArticle.GDeclaration.EReportCriteria.ERCSize)
-		VItem.DisplayValue = GGlobal.MMessage.FindMessage(10, CInt(GGArticle.GDeclaration.EReportCriteria.ERCSize))
+		VItem.DisplayValue = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADReportCriteria, CInt(GGArticle.GDeclaration.EReportCriteria.ERCSize))
 		VItems.Values.Add(VItem)
 		
 		VItem = New C1.Win.C1TrueDBGrid.ValueItem
 		VItem.Value = CStr(GGArticle.GDeclaration.EReportCriteria.ERCStatus)
-		VItem.DisplayValue = GGlobal.MMessage.FindMessage(10, CInt(GGArticle.GDeclaration.EReportCriteria.ERCStatus))
+		VItem.DisplayValue = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADReportCriteria, CInt(GGArticle.GDeclaration.EReportCriteria.ERCStatus))
 		VItems.Values.Add(VItem)
 		
 		VItem = New C1.Win.C1TrueDBGrid.ValueItem
 		VItem.Value = CStr(GGArticle.GDeclaration.EReportCriteria.ERCSupplier)
-		VItem.DisplayValue = GGlobal.MMessage.FindMessage(10, CInt(GGArticle.GDeclaration.EReportCriteria.ERCSupplier))
+		VItem.DisplayValue = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADReportCriteria, CInt(GGArticle.GDeclaration.EReportCriteria.ERCSupplier))
 		VItems.Values.Add(VItem)
 		
 		VItem = New C1.Win.C1TrueDBGrid.ValueItem
 		VItem.Value = CStr(GGArticle.GDeclaration.EReportCriteria.ERCType)
-		VItem.DisplayValue = GGlobal.MMessage.FindMessage(10, CInt(GGArticle.GDeclaration.EReportCriteria.ERCType))
+		VItem.DisplayValue = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADReportCriteria, CInt(GGArticle.GDeclaration.EReportCriteria.ERCType))
 		VItems.Values.Add(VItem)
 		
 		VItems.Translate = True
@@ -358,12 +358,12 @@ Error_Renamed:
 		
 		VItem = New C1.Win.C1TrueDBGrid.ValueItem
 		VItem.Value = CStr(GDeclaration.EEgalCriteria.EEgal)
-		VItem.DisplayValue = GGlobal.MMessage.FindMessage(11, CInt(GDeclaration.EEgalCriteria.EEgal))
+		VItem.DisplayValue = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADEgalCriteria, CInt(GDeclaration.EEgalCriteria.EEgal))
 		VItems.Values.Add(VItem)
 		
 		VItem = New C1.Win.C1TrueDBGrid.ValueItem
 		VItem.Value = CStr(GDeclaration.EEgalCriteria.ENoEgal)
-		VItem.DisplayValue = GGlobal.MMessage.FindMessage(11, CInt(GDeclaration.EEgalCriteria.ENoEgal))
+		VItem.DisplayValue = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADEgalCriteria, CInt(GDeclaration.EEgalCriteria.ENoEgal))
 		VItems.Values.Add(VItem)
 		
 		VItems.Translate = True
@@ -881,7 +881,7 @@ Error_Renamed:
 
         ' The title and GCreate are reset whether or not anything was written, so the next save
         ' from this form goes through Update.
-        Text = GGlobal.MMessage.FindMessage(13, EfrmArticleBook.ETitle)
+        Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADfrmArticleBook, EfrmArticleBook.ETitle)
         Text = Text & " - " & RCode.Value
         GCreate = False
 

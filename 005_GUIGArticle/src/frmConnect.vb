@@ -206,22 +206,22 @@ Friend Class frmConnect
         ' --------------
 
         ' Message du bouton num 1 "OK"
-        cmdOK.Text = GGlobal.MMessage.FindMessage(4, EfrmConnect.ELOK)
+        cmdOK.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADfrmConnect, EfrmConnect.ELOK)
 
         ' Message du bouton numéro 2 "Annuler"
-        cmdCancel.Text = GGlobal.MMessage.FindMessage(4, EfrmConnect.ELCancel)
+        cmdCancel.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADfrmConnect, EfrmConnect.ELCancel)
 
         ' Message du cadre "Utilisateur"
-        fraUser.Text = GGlobal.MMessage.FindMessage(4, EfrmConnect.ELfraUser)
+        fraUser.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADfrmConnect, EfrmConnect.ELfraUser)
 
         ' Message de l'étiquette du code utilisateur
-        lblUserCode.Text = GGlobal.MMessage.FindMessage(4, EfrmConnect.ELlblUserCode)
+        lblUserCode.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADfrmConnect, EfrmConnect.ELlblUserCode)
 
         ' Message de l'étiquette du mot de passe
-        lblPassword.Text = GGlobal.MMessage.FindMessage(4, EfrmConnect.ELlblPassword)
+        lblPassword.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADfrmConnect, EfrmConnect.ELlblPassword)
 
         ' Message de l'étiquette d'un code exploitant
-        lblCompany.Text = GGlobal.MMessage.FindMessage(4, EfrmConnect.ElblCompany)
+        lblCompany.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADfrmConnect, EfrmConnect.ElblCompany)
     End Sub
 
     Private Sub loadGcmbCompany()

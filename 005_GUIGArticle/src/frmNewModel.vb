@@ -40,12 +40,12 @@ Friend Class frmNewModel
 
     Private Sub LoadMessage()
         ' +++ Start +++
-        Text = GGlobal.MMessage.FindMessage(14, CInt(EfrmNewModel.ETitle)) & "..."
-        fraId.Text = GGlobal.MMessage.FindMessage(14, CInt(EfrmNewModel.EfraId))
-        cmdCancel.Text = GGlobal.MMessage.FindMessage(14, CInt(EfrmNewModel.EcmdCancel))
-        cmdOK.Text = GGlobal.MMessage.FindMessage(14, CInt(EfrmNewModel.EcmdOK))
-        lblCode.Text = GGlobal.MMessage.FindMessage(14, CInt(EfrmNewModel.ElblCode))
-        lblLabel.Text = GGlobal.MMessage.FindMessage(14, CInt(EfrmNewModel.ElblLabel))
+        Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADfrmNewModel, CInt(EfrmNewModel.ETitle)) & "..."
+        fraId.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADfrmNewModel, CInt(EfrmNewModel.EfraId))
+        cmdCancel.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADfrmNewModel, CInt(EfrmNewModel.EcmdCancel))
+        cmdOK.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADfrmNewModel, CInt(EfrmNewModel.EcmdOK))
+        lblCode.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADfrmNewModel, CInt(EfrmNewModel.ElblCode))
+        lblLabel.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADfrmNewModel, CInt(EfrmNewModel.ElblLabel))
 
         ' Trim turns a Nothing default into an empty string.
         mskCode.Text = Trim(RDefaultCode)

@@ -34,28 +34,28 @@ Friend Class frmValue
 	''' </summary>
 	Private Sub LoadMessage()
 
-		cmdOK.Text = GGlobal.MMessage.FindMessage(15, EfrmValue.EcmdOK)
-		cmdCancel.Text = GGlobal.MMessage.FindMessage(15, EfrmValue.EcmdCancel)
+		cmdOK.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADfrmValue, EfrmValue.EcmdOK)
+		cmdCancel.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADfrmValue, EfrmValue.EcmdCancel)
 		'UPGRADE_WARNING: Couldn't resolve default property of object GGlobal.FindMessage(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 		'UPGRADE_WARNING: Couldn't resolve default property of object TypeList. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 		Select Case TypeList
 			Case GGArticle.GDeclaration.EReportCriteria.ERCMarque
-				Text = GGlobal.MMessage.FindMessage(15, EfrmValue.ETMarque)
+				Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADfrmValue, EfrmValue.ETMarque)
 			Case GGArticle.GDeclaration.EReportCriteria.ERCModel
-				Text = GGlobal.MMessage.FindMessage(15, EfrmValue.ETModel)
+				Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADfrmValue, EfrmValue.ETModel)
 			Case GGArticle.GDeclaration.EReportCriteria.ERCSite
-				Text = GGlobal.MMessage.FindMessage(15, EfrmValue.ETSite)
+				Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADfrmValue, EfrmValue.ETSite)
 			Case GGArticle.GDeclaration.EReportCriteria.ERCSize
-				Text = GGlobal.MMessage.FindMessage(15, EfrmValue.ETSize)
+				Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADfrmValue, EfrmValue.ETSize)
 			Case GGArticle.GDeclaration.EReportCriteria.ERCStatus
-				Text = GGlobal.MMessage.FindMessage(15, EfrmValue.ETStatus)
+				Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADfrmValue, EfrmValue.ETStatus)
 			Case GGArticle.GDeclaration.EReportCriteria.ERCSupplier
-				Text = GGlobal.MMessage.FindMessage(15, EfrmValue.ETSupplier)
+				Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADfrmValue, EfrmValue.ETSupplier)
 			Case GGArticle.GDeclaration.EReportCriteria.ERCType
-				Text = GGlobal.MMessage.FindMessage(15, EfrmValue.ETType)
+				Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADfrmValue, EfrmValue.ETType)
 			' ReportCritArticleLine and any other criterion get the default title.
 			Case Else
-				Text = GGlobal.MMessage.FindMessage(15, EfrmValue.EDefaultTitle)
+				Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADfrmValue, EfrmValue.EDefaultTitle)
 		End Select
 	End Sub
 	Private Sub cmdCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdCancel.Click

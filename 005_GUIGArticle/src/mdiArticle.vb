@@ -91,53 +91,53 @@ Partial Friend Class mdiArticle
 	Private Sub LoadMessage()
 		If GCreate Then
 			If GCreateMulti Then
-				SRange = GGlobal.MMessage.FindMessage(2, EmdiArticle.Erange)
-				cmdCreate.Text = GGlobal.MMessage.FindMessage(2, EmdiArticle.EcmdCreateAll)
-				STitle = GGlobal.MMessage.FindMessage(2, EmdiArticle.EtitleCreate)
+				SRange = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADmdiArticle, EmdiArticle.Erange)
+				cmdCreate.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADmdiArticle, EmdiArticle.EcmdCreateAll)
+				STitle = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADmdiArticle, EmdiArticle.EtitleCreate)
 			Else
 				If GCreateFrom Then
-					cmdCreate.Text = GGlobal.MMessage.FindMessage(2, EmdiArticle.EcmdCreate)
-					STitle = GGlobal.MMessage.FindMessage(2, EmdiArticle.EtitleCreateFrom) & " " & CType(Articles.Item(1), GGArticle.GArticle).Code.Value
+					cmdCreate.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADmdiArticle, EmdiArticle.EcmdCreate)
+					STitle = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADmdiArticle, EmdiArticle.EtitleCreateFrom) & " " & CType(Articles.Item(1), GGArticle.GArticle).Code.Value
 					Text = STitle
 				Else
-					cmdCreate.Text = GGlobal.MMessage.FindMessage(2, EmdiArticle.EcmdCreate)
-					STitle = GGlobal.MMessage.FindMessage(2, EmdiArticle.EtitleCreate)
+					cmdCreate.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADmdiArticle, EmdiArticle.EcmdCreate)
+					STitle = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADmdiArticle, EmdiArticle.EtitleCreate)
 					Text = STitle
 				End If
 			End If
-			SNbCreate = GGlobal.MMessage.FindMessage(2, EmdiArticle.EnbCreate)
+			SNbCreate = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADmdiArticle, EmdiArticle.EnbCreate)
 		Else
-			Text = GGlobal.MMessage.FindMessage(2, EmdiArticle.EtitleOpen) & " - "
+			Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADmdiArticle, EmdiArticle.EtitleOpen) & " - "
 			If Simple Then
 				Text = Text & CType(Articles.Item(1), GGArticle.GArticle).Code.Value
 			Else
 				Text = Text & "..."
 			End If
-			cmdUpdate.Text = GGlobal.MMessage.FindMessage(2, EmdiArticle.EcmdUpdate)
+			cmdUpdate.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADmdiArticle, EmdiArticle.EcmdUpdate)
 		End If
-		cmdOK.Text = GGlobal.MMessage.FindMessage(2, EmdiArticle.EcmdOK)
-		cmdCancel.Text = GGlobal.MMessage.FindMessage(2, EmdiArticle.EcmdCancel)
+		cmdOK.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADmdiArticle, EmdiArticle.EcmdOK)
+		cmdCancel.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADmdiArticle, EmdiArticle.EcmdCancel)
 		
-		fraIdentification.Text = GGlobal.MMessage.FindMessage(2, EmdiArticle.EfraIdentification)
+		fraIdentification.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADmdiArticle, EmdiArticle.EfraIdentification)
 		
 		If GCreateMulti Then
-			lblCode.Text = GGlobal.MMessage.FindMessage(2, EmdiArticle.ElblCodeMulti)
+			lblCode.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADmdiArticle, EmdiArticle.ElblCodeMulti)
 		Else
-			lblCode.Text = GGlobal.MMessage.FindMessage(2, EmdiArticle.ElblCode)
+			lblCode.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADmdiArticle, EmdiArticle.ElblCode)
 		End If
-		lblRemain.Text = GGlobal.MMessage.FindMessage(2, EmdiArticle.ElblRemain)
-		lblLabel.Text = GGlobal.MMessage.FindMessage(2, EmdiArticle.ElblLabel)
-		lblStorageDate.Text = GGlobal.MMessage.FindMessage(2, EmdiArticle.ElblStorageDate)
-		lblStatus.Text = GGlobal.MMessage.FindMessage(2, EmdiArticle.ElblStatus)
-		lblType.Text = GGlobal.MMessage.FindMessage(2, EmdiArticle.ElblType)
-		lblModel.Text = GGlobal.MMessage.FindMessage(2, EmdiArticle.ElblModel)
-		lblMarque.Text = GGlobal.MMessage.FindMessage(2, EmdiArticle.ElblMarque)
-		lblSize.Text = GGlobal.MMessage.FindMessage(2, EmdiArticle.ElblSize)
-		lblSoleLength.Text = GGlobal.MMessage.FindMessage(2, EmdiArticle.ElblSoleLength)
-		lblSite.Text = GGlobal.MMessage.FindMessage(2, EmdiArticle.ElblSite)
-		lblSupplier.Text = GGlobal.MMessage.FindMessage(2, EmdiArticle.ElblSupplier)
-		lblPrice.Text = GGlobal.MMessage.FindMessage(2, EmdiArticle.ElblPrice)
-		lblComment.Text = GGlobal.MMessage.FindMessage(2, EmdiArticle.ElblComment)
+		lblRemain.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADmdiArticle, EmdiArticle.ElblRemain)
+		lblLabel.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADmdiArticle, EmdiArticle.ElblLabel)
+		lblStorageDate.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADmdiArticle, EmdiArticle.ElblStorageDate)
+		lblStatus.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADmdiArticle, EmdiArticle.ElblStatus)
+		lblType.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADmdiArticle, EmdiArticle.ElblType)
+		lblModel.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADmdiArticle, EmdiArticle.ElblModel)
+		lblMarque.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADmdiArticle, EmdiArticle.ElblMarque)
+		lblSize.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADmdiArticle, EmdiArticle.ElblSize)
+		lblSoleLength.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADmdiArticle, EmdiArticle.ElblSoleLength)
+		lblSite.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADmdiArticle, EmdiArticle.ElblSite)
+		lblSupplier.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADmdiArticle, EmdiArticle.ElblSupplier)
+		lblPrice.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADmdiArticle, EmdiArticle.ElblPrice)
+		lblComment.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADmdiArticle, EmdiArticle.ElblComment)
 	End Sub
 	
 	Private Sub UpdateContext()
@@ -355,7 +355,7 @@ Partial Friend Class mdiArticle
 			'Check Range
 			If rangeIsAvailable(obstacleCode) Then
 				Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
-				frmArticle.DefInstance.MyStatusBar.State((1), GGlobal.MMessage.FindMessage(2, EmdiArticle.EstbCreating) & "...")
+				frmArticle.DefInstance.MyStatusBar.State((1), GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADmdiArticle, EmdiArticle.EstbCreating) & "...")
 				
 				' Countdown of codes still to add, taken from the count field as a Short.
 				iLastCode = CShort(GNumNb.Text)
@@ -377,7 +377,7 @@ Partial Friend Class mdiArticle
 			Else
 				' Exit Sub skips the general error display below, since this message already
 				' explains the refusal.
-				MsgBox(GGlobal.MMessage.FindMessage(2, EmdiArticle.EerrRangeNotAvailable) & IIf(obstacleCode <> "", obstacleCode, "?"), MsgBoxStyle.Exclamation, GGlobal.MMessage.FindMessage(2, EmdiArticle.EtitleCreate))
+				MsgBox(GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADmdiArticle, EmdiArticle.EerrRangeNotAvailable) & IIf(obstacleCode <> "", obstacleCode, "?"), MsgBoxStyle.Exclamation, GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADmdiArticle, EmdiArticle.EtitleCreate))
 				Exit Sub
 			End If
 		Else

@@ -55,24 +55,24 @@ Friend Class mdiHeel
 
 		If GCreate Then
 			If GCreateFrom Then
-				Me.Text = GGlobal.MMessage.FindMessage(6, 2) & " " & BindingCode.Value & " " & Solelength.Value
+				Me.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADmdiHeel, 2) & " " & BindingCode.Value & " " & Solelength.Value
 			Else
-				Me.Text = GGlobal.MMessage.FindMessage(6, 1)
+				Me.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADmdiHeel, 1)
 			End If
 
 		Else
-			Me.Text = GGlobal.MMessage.FindMessage(6, 0) & " - " & BindingCode.Value & " " & Solelength.Value
+			Me.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADmdiHeel, 0) & " - " & BindingCode.Value & " " & Solelength.Value
 
 		End If
 
-		Me.cmdCreate.Text = GGlobal.MMessage.FindMessage(6, 3)
-		Me.cmdUpdate.Text = GGlobal.MMessage.FindMessage(6, 4)
-		Me.cmdCancel.Text = GGlobal.MMessage.FindMessage(6, 5)
+		Me.cmdCreate.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADmdiHeel, 3)
+		Me.cmdUpdate.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADmdiHeel, 4)
+		Me.cmdCancel.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADmdiHeel, 5)
 
-		Me.lblBindings.Text = GGlobal.MMessage.FindMessage(6, 6)
-		Me.lblHeelCode.Text = GGlobal.MMessage.FindMessage(6, 8)
+		Me.lblBindings.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADmdiHeel, 6)
+		Me.lblHeelCode.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADmdiHeel, 8)
 
-		Me.lblSoleLength.Text = GGlobal.MMessage.FindMessage(6, 7)
+		Me.lblSoleLength.Text = GGlobal.MMessage.FindMessage(GDeclaration.EUIArticleDomain.EUIADmdiHeel, 7)
 
 	End Sub
 
