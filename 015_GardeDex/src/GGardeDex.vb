@@ -126,7 +126,7 @@ Friend Module GGlobal
         Next
 
         Dim Message As String
-        Message = MMessage.FindMessage(5, 0)
+        Message = MMessage.FindMessage(EGardeDexDomain.EGWGCDChooseDSupportView, 0)
 
         Dim Sel() As Object
         Sel = GU.AskItems(Support, SelectedIndex, Message, "", SelectionMode.One, False, True, Nothing)

@@ -105,7 +105,7 @@ Friend Class frmCreate
 		status = True
 		
 		If Card.OwnerCompanyCode <> OwnerCompanyCode Then
-			UpgradeSupport.GCardGCGlobal_definst.GC.[Error].Init(GGlobal.MMessage, 4, 17, GBasic.GDeclaration.EErrorLevel.EError, "frmCreate", "ControlCard")
+			UpgradeSupport.GCardGCGlobal_definst.GC.[Error].Init(GGlobal.MMessage, EGardeDexDomain.EGWGCDfrmCreate, EfrmCreate.EOtherCompany, GBasic.GDeclaration.EErrorLevel.EError, "frmCreate", "ControlCard")
 			status = False
 		End If
 		
@@ -279,17 +279,17 @@ Friend Class frmCreate
 	
 	Private Sub LoadMessage()
 		cmdCancel.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(EGGUIDglobalMessages.ECancel)
-		cmdShow.Text = GGlobal.MMessage.FindMessage(4, EfrmCreate.EcmdShow)
-		lblCompany.Text = GGlobal.MMessage.FindMessage(4, EfrmCreate.ElblCompany)
-		lblFirstNumber.Text = GGlobal.MMessage.FindMessage(4, EfrmCreate.ElblFirstNumber)
-		lblLastNumber.Text = GGlobal.MMessage.FindMessage(4, EfrmCreate.ElblLastNumber)
-		lblEndValidity.Text = GGlobal.MMessage.FindMessage(4, EfrmCreate.ElblDate)
-		chkReset.Text = GGlobal.MMessage.FindMessage(4, EfrmCreate.EchkReset)
-		chkEndValidity.Text = GGlobal.MMessage.FindMessage(4, EfrmCreate.EchkEndValidity)
-		lblNumberOfCard.Text = GGlobal.MMessage.FindMessage(4, EfrmCreate.ElblNumberOfCard) & " :"
-		chkCreate.Text = GGlobal.MMessage.FindMessage(4, EfrmCreate.EchkCreate)
-        fraCreate.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(GGlobal.MMessage.FindMessage(4, EfrmCreate.EchkCreate))
-        chkPrintCard.Text = GGlobal.MMessage.FindMessage(4, EfrmCreate.EchkPrintCard)
+		cmdShow.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDfrmCreate, EfrmCreate.EcmdShow)
+		lblCompany.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDfrmCreate, EfrmCreate.ElblCompany)
+		lblFirstNumber.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDfrmCreate, EfrmCreate.ElblFirstNumber)
+		lblLastNumber.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDfrmCreate, EfrmCreate.ElblLastNumber)
+		lblEndValidity.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDfrmCreate, EfrmCreate.ElblDate)
+		chkReset.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDfrmCreate, EfrmCreate.EchkReset)
+		chkEndValidity.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDfrmCreate, EfrmCreate.EchkEndValidity)
+		lblNumberOfCard.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDfrmCreate, EfrmCreate.ElblNumberOfCard) & " :"
+		chkCreate.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDfrmCreate, EfrmCreate.EchkCreate)
+        fraCreate.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetCleanMessage(GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDfrmCreate, EfrmCreate.EchkCreate))
+        chkPrintCard.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDfrmCreate, EfrmCreate.EchkPrintCard)
 
 	End Sub
 	
@@ -332,7 +332,7 @@ Friend Class frmCreate
 	''' it visible must set it after calling this.
 	''' </summary>
 	Private Sub DisplayStatus(ByRef domain As EfrmCreate, Optional ByRef endMessage As String = "")
-        Me.StatusBar1.Panels.Item(EPanel.EPanelStatus).Text = GGlobal.MMessage.FindMessage(4, domain) & endMessage
+        Me.StatusBar1.Panels.Item(EPanel.EPanelStatus).Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDfrmCreate, domain) & endMessage
         Me.StatusBar1.Panels.Item(EPanel.EPanelPicture).Visible = (domain = EfrmCreate.ECoding)
 	End Sub
 
@@ -342,7 +342,7 @@ Friend Class frmCreate
 	Private Sub AddStatusMessage(ByRef domain As EfrmCreate, Optional ByRef endMessage As String = "")
 		Dim numItems As Integer
 		
-		numItems = lstStatus.Items.Add(GGlobal.MMessage.FindMessage(4, domain) & endMessage)
+		numItems = lstStatus.Items.Add(GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDfrmCreate, domain) & endMessage)
 		lstStatus.SetSelected(numItems, True)
 	End Sub
 	
@@ -444,7 +444,7 @@ Friend Class frmCreate
                 ' media on a source other than the read stacker, or on any failed read from the
                 ' plain reader. Yes retries the same card and No ends the whole run.
                 If Not (status) And (IsOutOfMedia(CType(UpgradeSupport.GCardGCGlobal_definst.GC.Error.ErrNumber, GDevice.GDeclaration.ERequestStatus)) And source <> EPaperSource.EStackerRead Or source = EPaperSource.EReader) Then
-                    If MsgBox(GGlobal.MMessage.FindMessage(4, EfrmCreate.EEndInsertMessage), MsgBoxStyle.Question Or MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2, Me.FormBasicTitle) = MsgBoxResult.No Then
+                    If MsgBox(GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDfrmCreate, EfrmCreate.EEndInsertMessage), MsgBoxStyle.Question Or MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2, Me.FormBasicTitle) = MsgBoxResult.No Then
                         Me.AddStatusMessage(EfrmCreate.EInterrupted)
                         Exit For
                     Else
@@ -466,7 +466,7 @@ Friend Class frmCreate
                 Me.CardSystem.FormatCardNumber(Out)
                 NumCardsReaded = NumCardsReaded + 1
                 Me.NumberList.Add(Out)
-                Me.AddStatusMessage(EfrmCreate.ENone, Out & " : " & GGlobal.MMessage.FindMessage(4, EfrmCreate.ESuccess))
+                Me.AddStatusMessage(EfrmCreate.ENone, Out & " : " & GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDfrmCreate, EfrmCreate.ESuccess))
             Else
                 ' Out may still hold what ReadCard returned, so a failed card is prefixed by it
                 ' when it is not empty.
@@ -529,7 +529,7 @@ Friend Class frmCreate
             Do
                 status = CardSystem.InsertCard()
                 If Not (status) Then
-                    If MsgBox(GGlobal.MMessage.FindMessage(4, EfrmCreate.EEndInsertMessage), MsgBoxStyle.Question Or MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2, FormBasicTitle & GetProgressMsg(num, CInt(GNumNumberOfCard.Text))) = MsgBoxResult.No Then
+                    If MsgBox(GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDfrmCreate, EfrmCreate.EEndInsertMessage), MsgBoxStyle.Question Or MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2, FormBasicTitle & GetProgressMsg(num, CInt(GNumNumberOfCard.Text))) = MsgBoxResult.No Then
                         AddStatusMessage(EfrmCreate.EInterrupted)
                         Exit For
                     End If
@@ -563,7 +563,7 @@ Friend Class frmCreate
                     ' Only an out-of-media failure on a source other than the reader or the read
                     ' stacker offers a retry. Other write failures are counted as errors.
                     If Not (status) And IsOutOfMedia(CType(UpgradeSupport.GCardGCGlobal_definst.GC.Error.ErrNumber, ERequestStatus)) And Not (source = EPaperSource.EReader) And Not (source = EPaperSource.EStackerRead) Then
-                        If MsgBox(GGlobal.MMessage.FindMessage(4, EfrmCreate.EEndInsertMessage), MsgBoxStyle.Question Or MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2, FormBasicTitle & GetProgressMsg(num, CInt(GNumNumberOfCard.Text))) = MsgBoxResult.No Then
+                        If MsgBox(GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDfrmCreate, EfrmCreate.EEndInsertMessage), MsgBoxStyle.Question Or MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2, FormBasicTitle & GetProgressMsg(num, CInt(GNumNumberOfCard.Text))) = MsgBoxResult.No Then
                             AddStatusMessage(EfrmCreate.EInterrupted)
                             Exit For
                         Else
@@ -577,7 +577,7 @@ Friend Class frmCreate
                 CardSystem.FormatCardNumber(CardNumber)
                 If status Then
                     NumberList.Add(CardNumber)
-                    toDisplay = CardNumber & " : " & GGlobal.MMessage.FindMessage(4, EfrmCreate.ESuccess)
+                    toDisplay = CardNumber & " : " & GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDfrmCreate, EfrmCreate.ESuccess)
                     NbCreated = NbCreated + 1
                 Else
                     toDisplay = MakeErrMessage()
@@ -654,7 +654,7 @@ Friend Class frmCreate
                 ' plain reader. No sets Abort and leaves only this inner loop, so the card is
                 ' still ejected before the outer loop ends.
                 If Not (status) And (IsOutOfMedia(CType(UpgradeSupport.GCardGCGlobal_definst.GC.Error.ErrNumber, ERequestStatus)) And Not (source = EPaperSource.EStackerRead) Or (source = EPaperSource.EReader)) Then
-                    If MsgBox(GGlobal.MMessage.FindMessage(4, EfrmCreate.EEndInsertMessage), MsgBoxStyle.Question Or MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2, FormBasicTitle) = MsgBoxResult.No Then
+                    If MsgBox(GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDfrmCreate, EfrmCreate.EEndInsertMessage), MsgBoxStyle.Question Or MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2, FormBasicTitle) = MsgBoxResult.No Then
                         AddStatusMessage(EfrmCreate.EInterrupted)
                         Abort = True
                         Exit Do
@@ -688,7 +688,7 @@ Friend Class frmCreate
 
                 End If
                 If status Then
-                    ToDisplay = Card.CardNumber & " : " & GGlobal.MMessage.FindMessage(4, EfrmCreate.ESuccess)
+                    ToDisplay = Card.CardNumber & " : " & GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDfrmCreate, EfrmCreate.ESuccess)
                     NbTreated = NbTreated + 1
                 Else
                     ToDisplay = MakeErrMessage()
@@ -717,7 +717,7 @@ Friend Class frmCreate
 
 	Private Function MakeErrMessage() As String
 
-		MakeErrMessage = GGlobal.MMessage.FindMessage(4, EfrmCreate.EFailure) & " - " & UpgradeSupport.GCardGCGlobal_definst.GC.[Error].message.Message
+		MakeErrMessage = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDfrmCreate, EfrmCreate.EFailure) & " - " & UpgradeSupport.GCardGCGlobal_definst.GC.[Error].message.Message
 
 	End Function
 	
@@ -808,17 +808,17 @@ Friend Class frmCreate
 
         Select Case mode
             Case EMode.ECreate
-                FormBasicTitle = GGlobal.MMessage.FindMessage(4, EfrmCreate.ETitleCreate)
-                cmdStart.Text = GGlobal.MMessage.FindMessage(4, EfrmCreate.EcmdCreate)
-                NbTreatedMsg = GGlobal.MMessage.FindMessage(4, EfrmCreate.ENbCreated)
+                FormBasicTitle = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDfrmCreate, EfrmCreate.ETitleCreate)
+                cmdStart.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDfrmCreate, EfrmCreate.EcmdCreate)
+                NbTreatedMsg = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDfrmCreate, EfrmCreate.ENbCreated)
             Case EMode.EReload
-                FormBasicTitle = GGlobal.MMessage.FindMessage(4, EfrmCreate.ETitleReload)
-                cmdStart.Text = GGlobal.MMessage.FindMessage(4, EfrmCreate.EcmdReload)
-                NbTreatedMsg = GGlobal.MMessage.FindMessage(4, EfrmCreate.ENbReload)
+                FormBasicTitle = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDfrmCreate, EfrmCreate.ETitleReload)
+                cmdStart.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDfrmCreate, EfrmCreate.EcmdReload)
+                NbTreatedMsg = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDfrmCreate, EfrmCreate.ENbReload)
             Case EMode.ERead
-                FormBasicTitle = GGlobal.MMessage.FindMessage(4, EfrmCreate.ETitleRead)
-                cmdStart.Text = GGlobal.MMessage.FindMessage(4, EfrmCreate.EcmdRead)
-                NbTreatedMsg = GGlobal.MMessage.FindMessage(4, EfrmCreate.ENbRead)
+                FormBasicTitle = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDfrmCreate, EfrmCreate.ETitleRead)
+                cmdStart.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDfrmCreate, EfrmCreate.EcmdRead)
+                NbTreatedMsg = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDfrmCreate, EfrmCreate.ENbRead)
         End Select
 
         Me.Text = FormBasicTitle & " - " & CardSystem.Label.Value & " - " & CardComponent.GetCardTypeName

@@ -55,18 +55,18 @@ Friend Class frmCreateFile
 	
 	Private Sub LoadMessage()
 		
-		Me.Text = GGlobal.MMessage.FindMessage(2, Label.ETitle)
+		Me.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDfrmCreateFile, Label.ETitle)
         
-        cmdOK.Text = GGlobal.MMessage.FindMessage(2, Label.EcmdOK)
-        cmdCancel.Text = GGlobal.MMessage.FindMessage(2, Label.EcmdCancel)
+        cmdOK.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDfrmCreateFile, Label.EcmdOK)
+        cmdCancel.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDfrmCreateFile, Label.EcmdCancel)
 		
-		lblType.Text = GGlobal.MMessage.FindMessage(2, Label.ElblType)
-		lblCompany.Text = GGlobal.MMessage.FindMessage(2, Label.ElblCompany)
-		lblFirstNumber.Text = GGlobal.MMessage.FindMessage(2, Label.ElblFirstNumber)
-		lblLastNumber.Text = GGlobal.MMessage.FindMessage(2, Label.ElblLastNumber)
-		lblNumberOfCard.Text = GGlobal.MMessage.FindMessage(2, Label.ElblNumberOfCard)
-		lblDate.Text = GGlobal.MMessage.FindMessage(2, Label.ElblDate)
-		lblFile.Text = GGlobal.MMessage.FindMessage(2, Label.ElblFile)
+		lblType.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDfrmCreateFile, Label.ElblType)
+		lblCompany.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDfrmCreateFile, Label.ElblCompany)
+		lblFirstNumber.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDfrmCreateFile, Label.ElblFirstNumber)
+		lblLastNumber.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDfrmCreateFile, Label.ElblLastNumber)
+		lblNumberOfCard.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDfrmCreateFile, Label.ElblNumberOfCard)
+		lblDate.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDfrmCreateFile, Label.ElblDate)
+		lblFile.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDfrmCreateFile, Label.ElblFile)
 	End Sub
 	
 	Private Function MakeInfoCard(ByRef CardNumber As String, ByRef infocard As String) As Boolean
@@ -132,7 +132,7 @@ Friend Class frmCreateFile
                 ' writes UTF-16 little-endian with a byte order mark.
                 StreamFile = New System.IO.StreamWriter(FileConfig.Path, False, System.Text.Encoding.Unicode)
 
-                StatusBar1.SimpleText = GGlobal.MMessage.FindMessage(2, 1) & "..." 'Création en cours...
+                StatusBar1.SimpleText = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDfrmCreateFile, Label.ECreateFile) & "..." 'Création en cours...
                 
                 ' Both bounds are inclusive. If the last number is below the first, the loop runs
                 ' zero times and an empty file is still reported as done.
@@ -178,7 +178,7 @@ Friend Class frmCreateFile
 
         If Ok Then
 
-            MsgBox(GGlobal.MMessage.FindMessage(2, 3), MsgBoxStyle.Information, Me.Text) 'Terminé
+            MsgBox(GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDfrmCreateFile, Label.ETerminate), MsgBoxStyle.Information, Me.Text) 'Terminé
 
         ElseIf ErrorText <> "" Then
 

@@ -7,52 +7,52 @@ Partial Friend Class mdiCardGroup
 	Private Sub LoadMessage()
 		
 		' The title depends on the group type and also shows the system label and card label.
-		Text = GGlobal.MMessage.FindMessage(0, IIf(CardGroup.CardGroupType = GCard.GDeclaration.ECardGroupType.ECGTAllowed, ELabel.ETitleCmq, ELabel.ETitleInter)) & " - " & CardSystemComponent.Label.Value & " - " & CardLabel
-		cmdHelp.Text = GGlobal.MMessage.FindMessage(0, ELabel.ELHelp)
-		cmdCancel.Text = GGlobal.MMessage.FindMessage(0, ELabel.ELCancel)
-		cmdOK.Text = GGlobal.MMessage.FindMessage(0, ELabel.ELOK)
-		fraId.Text = GGlobal.MMessage.FindMessage(0, ELabel.ELFraId)
-		lblOwnerCompany.Text = GGlobal.MMessage.FindMessage(0, ELabel.ELlblCode)
-		lblFirstNumber.Text = GGlobal.MMessage.FindMessage(0, ELabel.ELlblFirst)
-		lblLabel.Text = GGlobal.MMessage.FindMessage(0, ELabel.ELlblLabel)
-		lblCD.Text = GGlobal.MMessage.FindMessage(0, ELabel.ELlblCD)
-		lblCDIn.Text = GGlobal.MMessage.FindMessage(0, ELabel.ELlblCDIN)
-		lblCDM.Text = GGlobal.MMessage.FindMessage(0, ELabel.ELlblCDM)
-		lblCDMIn.Text = GGlobal.MMessage.FindMessage(0, ELabel.ELlblCDMIN)
-		lblManagementModel.Text = GGlobal.MMessage.FindMessage(0, ELabel.ELlblManagementModel)
-		lblCalendar.Text = GGlobal.MMessage.FindMessage(0, ELabel.ELlblCalendar)
-		lblLastNumber.Text = GGlobal.MMessage.FindMessage(0, ELabel.ELlblLastNumber)
-		cmdAddCD.Text = GGlobal.MMessage.FindMessage(0, ELabel.ELCmdADD) & " >"
-		cmdDeleteCD.Text = "< " & GGlobal.MMessage.FindMessage(0, ELabel.ELCmdDEL)
-		cmdAddCDM.Text = GGlobal.MMessage.FindMessage(0, ELabel.ELCmdADD) & " >"
-		cmdDeleteCDM.Text = "< " & GGlobal.MMessage.FindMessage(0, ELabel.ELCmdDEL)
-		FraCD.Text = GGlobal.MMessage.FindMessage(0, ELabel.ELFRACD)
-		FraCDM.Text = GGlobal.MMessage.FindMessage(0, ELabel.ELFRACDM)
-		ChkOneDebitOnly.Text = GGlobal.MMessage.FindMessage(0, ELabel.EChkOneDebitOnly)
-		lblMaxDebitForCard.Text = GGlobal.MMessage.FindMessage(0, ELabel.ElblMaxDebitForCard)
-		ChkMaxDebitForCard.Text = GGlobal.MMessage.FindMessage(0, ELabel.EChkMaxDebitForCard)
-		lblClient.Text = GGlobal.MMessage.FindMessage(0, ELabel.ELlblClient)
-		ToolTip1.SetToolTip(cmdClient, GGlobal.MMessage.FindMessage(0, ELabel.EtttcmdClient))
+		Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, IIf(CardGroup.CardGroupType = GCard.GDeclaration.ECardGroupType.ECGTAllowed, ELabel.ETitleCmq, ELabel.ETitleInter)) & " - " & CardSystemComponent.Label.Value & " - " & CardLabel
+		cmdHelp.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, ELabel.ELHelp)
+		cmdCancel.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, ELabel.ELCancel)
+		cmdOK.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, ELabel.ELOK)
+		fraId.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, ELabel.ELFraId)
+		lblOwnerCompany.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, ELabel.ELlblCode)
+		lblFirstNumber.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, ELabel.ELlblFirst)
+		lblLabel.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, ELabel.ELlblLabel)
+		lblCD.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, ELabel.ELlblCD)
+		lblCDIn.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, ELabel.ELlblCDIN)
+		lblCDM.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, ELabel.ELlblCDM)
+		lblCDMIn.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, ELabel.ELlblCDMIN)
+		lblManagementModel.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, ELabel.ELlblManagementModel)
+		lblCalendar.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, ELabel.ELlblCalendar)
+		lblLastNumber.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, ELabel.ELlblLastNumber)
+		cmdAddCD.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, ELabel.ELCmdADD) & " >"
+		cmdDeleteCD.Text = "< " & GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, ELabel.ELCmdDEL)
+		cmdAddCDM.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, ELabel.ELCmdADD) & " >"
+		cmdDeleteCDM.Text = "< " & GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, ELabel.ELCmdDEL)
+		FraCD.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, ELabel.ELFRACD)
+		FraCDM.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, ELabel.ELFRACDM)
+		ChkOneDebitOnly.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, ELabel.EChkOneDebitOnly)
+		lblMaxDebitForCard.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, ELabel.ElblMaxDebitForCard)
+		ChkMaxDebitForCard.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, ELabel.EChkMaxDebitForCard)
+		lblClient.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, ELabel.ELlblClient)
+		ToolTip1.SetToolTip(cmdClient, GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, ELabel.EtttcmdClient))
 		' When secret-code input is on, the current secret code is shown after the caption.
 		If ChkInputSecretCode.CheckState = CheckState.Checked Then
-			ChkInputSecretCode.Text = GGlobal.MMessage.FindMessage(0, ELabel.ESecretCode) & "    " & CardGroup.SecretCode.Value
+			ChkInputSecretCode.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, ELabel.ESecretCode) & "    " & CardGroup.SecretCode.Value
 		Else
-			ChkInputSecretCode.Text = GGlobal.MMessage.FindMessage(0, ELabel.ESecretCode)
+			ChkInputSecretCode.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, ELabel.ESecretCode)
 		End If
 		' The tab pages are filled by index: 0 is description, 1 is accessibility, 2 is number.
-		SSTabGroup.TabPages.Item(0).Text = GGlobal.MMessage.FindMessage(0, ELabel.ESSTabParam)
-		SSTabGroup.TabPages.Item(2).Text = GGlobal.MMessage.FindMessage(0, ELabel.ESSTabNumbering)
-		SSTabGroup.TabPages.Item(1).Text = GGlobal.MMessage.FindMessage(0, ELabel.ESSTabLimit)
-		optNumberingType(1).Text = GGlobal.MMessage.FindMessage(0, ELabel.EoptInterval)
-		optNumberingType(2).Text = GGlobal.MMessage.FindMessage(0, ELabel.EoptEnum)
-		lblcurrency.Text = GGlobal.MMessage.FindMessage(0, ELabel.Elblcurrency)
-		chkFamilyCard.Text = GGlobal.MMessage.FindMessage(0, ELabel.EchkFamilyCard)
-		lblNumberOfCard.Text = GGlobal.MMessage.FindMessage(0, ELabel.ENumberOfCard)
-		cmdAddNum.Text = GGlobal.MMessage.FindMessage(0, ELabel.EcmdAddNum)
-		cmdDeleteNum.Text = GGlobal.MMessage.FindMessage(0, ELabel.EcmdDeleteNum)
-		cmdReadNum.Text = GGlobal.MMessage.FindMessage(0, ELabel.EcmdReadNum)
-		cmdLoadFile.Text = GGlobal.MMessage.FindMessage(0, ELabel.EcmdLoadFile) & "..."
-		cmdSaveFile.Text = GGlobal.MMessage.FindMessage(0, ELabel.EcmdSaveFile) & "..."
+		SSTabGroup.TabPages.Item(0).Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, ELabel.ESSTabParam)
+		SSTabGroup.TabPages.Item(2).Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, ELabel.ESSTabNumbering)
+		SSTabGroup.TabPages.Item(1).Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, ELabel.ESSTabLimit)
+		optNumberingType(1).Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, ELabel.EoptInterval)
+		optNumberingType(2).Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, ELabel.EoptEnum)
+		lblcurrency.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, ELabel.Elblcurrency)
+		chkFamilyCard.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, ELabel.EchkFamilyCard)
+		lblNumberOfCard.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, ELabel.ENumberOfCard)
+		cmdAddNum.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, ELabel.EcmdAddNum)
+		cmdDeleteNum.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, ELabel.EcmdDeleteNum)
+		cmdReadNum.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, ELabel.EcmdReadNum)
+		cmdLoadFile.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, ELabel.EcmdLoadFile) & "..."
+		cmdSaveFile.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, ELabel.EcmdSaveFile) & "..."
 		
 		
 	End Sub

@@ -27,9 +27,9 @@ Partial Friend Class mdiCardGroup
 				' The displayed code depends on owner company, card type and first card number. It
 				' is recomputed only when this checkbox changes.
 				secret = UpgradeSupport.GCardGCGlobal_definst.GC.CalcSecret((GMaskOwnerCompany.Text), CardGroup.CardType, CInt(GNumFirstNumber.Text))
-				ChkInputSecretCode.Text = GGlobal.MMessage.FindMessage(0, 21) & "    " & CInt(secret)
+				ChkInputSecretCode.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, ELabel.ESecretCode) & "    " & CInt(secret)
 			Else
-				ChkInputSecretCode.Text = GGlobal.MMessage.FindMessage(0, 21)
+				ChkInputSecretCode.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, ELabel.ESecretCode)
 			End If
 		End If
 	End Sub
@@ -501,7 +501,7 @@ Partial Friend Class mdiCardGroup
 		
 		' Hidden debit controls are also reset to unchecked and 0, so a save from this layout
 		' stores no family card, no single debit and no limit.
-		If CardGroup.CardType = 8 Then
+		If CardGroup.CardType = GData.GDeclaration.ECardType.EGDCHobbiesCard Then
 			' A zero initial credit leaves the field empty, which GAllowEmpty permits.
 			If CardGroup.InitialCredit.Value Then
 				GNuminitialCredit.Text = CStr(CardGroup.InitialCredit.Value)
@@ -509,7 +509,7 @@ Partial Friend Class mdiCardGroup
 			
 			GNuminitialCredit.GAllowEmpty = True
 			lblinitialcredit.Visible = True
-			lblinitialcredit.Text = GGlobal.MMessage.FindMessage(0, 49)
+			lblinitialcredit.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, ELabel.ElblCoeffHobbies)
 			chkFamilyCard.Visible = False
 			ChkOneDebitOnly.Visible = False
 			lblMaxDebitForCard.Visible = False
@@ -523,7 +523,7 @@ Partial Friend Class mdiCardGroup
 				GNuminitialCredit.Text = CStr(CardGroup.InitialCredit.Value)
 				GNuminitialCredit.ViewFormat = UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.GetFormatCurr(True)
 				lblinitialcredit.Visible = True
-				lblinitialcredit.Text = GGlobal.MMessage.FindMessage(0, 25)
+				lblinitialcredit.Text = GGlobal.MMessage.FindMessage(EGardeDexDomain.EGWGCDCardGroup, ELabel.ElblInitialCredit)
 				
 				If CardGroup.MaxDebitForCard.Value = 0 Then
 					GNumMaxDebitForCard.Visible = False
