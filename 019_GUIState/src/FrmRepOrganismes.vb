@@ -284,7 +284,7 @@ nextLigneTick:
 
     Private Sub LoadMessage()
 
-        Me.Copy = GGlobal.MMessage.FindMessage(3, ELabel.Ecopyright)
+        Me.Copy = GGlobal.MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDRepOrganismes, ELabel.Ecopyright)
 
     End Sub
     Private Sub MaskDFin_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MaskDFin.KeyDown

@@ -68,12 +68,12 @@ Friend Class MDIaccueil
     Private Sub LoadMessage()
         ' Only these items are translated. MNU_JournalCA, MNU_JournalJA and MNU_Tar_Jour keep
         ' their designer captions.
-        Title = MMessage.FindMessage(1, ELabel.ETitle)
-        MNU_Repartition.Text = MMessage.FindMessage(1, ELabel.EmnuRep)
-        MNU_AssOrg.Text = MMessage.FindMessage(1, ELabel.EmnuAssOrg)
-        MNU_Tarif.Text = MMessage.FindMessage(1, ELabel.EmnuTarif)
-        MNU_TarOrg.Text = MMessage.FindMessage(1, ELabel.EmnuTarOrg)
-        MNU_Quitter.Text = MMessage.FindMessage(1, ELabel.EmnuQuitter)
+        Title = MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDAccueil, ELabel.ETitle)
+        MNU_Repartition.Text = MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDAccueil, ELabel.EmnuRep)
+        MNU_AssOrg.Text = MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDAccueil, ELabel.EmnuAssOrg)
+        MNU_Tarif.Text = MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDAccueil, ELabel.EmnuTarif)
+        MNU_TarOrg.Text = MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDAccueil, ELabel.EmnuTarOrg)
+        MNU_Quitter.Text = MMessage.FindMessage(GDeclaration.EUIDataDomain.EUIDDAccueil, ELabel.EmnuQuitter)
 
     End Sub
 
