@@ -175,7 +175,7 @@ public class GKDEncode
     /// </summary>
     /// <param name="bll">Business logic layer.</param>
     /// <param name="Request">The request to update with the info.</param>
-    /// <param name="ExtAntenna">Use of the external antenna ( [SAFEC-66] Check for incomplete layers).</param>
+    /// <param name="ExtAntenna">Use of the external antenna (check for incomplete layers).</param>
     /// <returns> TRUE if successful. If something fails, the function returns FALSE and sets a corresponding error status.</returns>
     /// <remarks></remarks>
     public static bool ReadPermission(BLLDevice bll, GRequest Request, bool ExtAntenna)
@@ -282,7 +282,7 @@ public class GKDEncode
         }
         else
         {
-            // SAFEC-186: We've got a list of permissions on the keycard.
+            // We've got a list of permissions on the keycard.
             // In order to not recycle it if someone already sold the same keycard, we need to pass them over to GATMBahn in a different manner.
             // We have already found all the existing permissions on the keycard.
             // We now want to go through all of the permissions and check which of them were sold by us.
@@ -387,7 +387,7 @@ public class GKDEncode
 
         string sNewSerialNumber = kcdir.Descriptor.ToString();
 
-        // SAFEC-203: Fabrikationsnummer im Request ungültig setzen, wenn sie sich von der Fabriknummer auf der aktuellen Data-Carrier unterscheidet, da sonst alle Folgeschritte zu Fehlern führen.
+        // Fabrikationsnummer im Request ungültig setzen, wenn sie sich von der Fabriknummer auf der aktuellen Data-Carrier unterscheidet, da sonst alle Folgeschritte zu Fehlern führen.
         if (!string.IsNullOrEmpty(Rq.MoneticSerialNumber) && Rq.MoneticSerialNumber != sNewSerialNumber)
         {
             Rq.SerialNumberToCheck.Value = Rq.MoneticSerialNumber;
@@ -629,7 +629,7 @@ public class GKDEncode
 
         Rq.SerialNumber.Value = kcdir.Descriptor.ToString();
 
-        // SAFEC-203: Fabrikationsnummer muss nicht überprüft werden, da Perso-Client immer mit TIRIS-Mini erfolgt und diese immer nur DESFire-Karten unterstützt.
+        // Fabrikationsnummer muss nicht überprüft werden, da Perso-Client immer mit TIRIS-Mini erfolgt und diese immer nur DESFire-Karten unterstützt.
 
         // Perso-Client erzeugen
         GKDLibCS.Coding.Loyalty.bm_client Client = default;
