@@ -212,7 +212,7 @@ Public Class GDrariRia
     Private Sub loadTypes()
         Dim req As String
         Dim rs As GBasic.GMDBResultSet = Nothing
-        Dim Str As GBasic.GBString
+        Dim label As GBasic.GBString
 
         Types = New Collection
 
@@ -245,11 +245,11 @@ Public Class GDrariRia
 
             If GD.ExecuteQueryWithResultNoNbr(req, rs) Then
                 Do While Not rs.EOF
-                    Str = New GBasic.GBString
-                    Str.Value = Trim$(rs.rdoColumns("SLabel").Value)
+                    label = New GBasic.GBString
+                    label.Value = Trim$(rs.rdoColumns("SLabel").Value)
                     ' Collection keys must be unique, so each code and min unit pair may appear
                     ' only once in the result.
-                    Types.Add(Str, Trim$(rs.rdoColumns("SCode").Value))
+                    Types.Add(label, Trim$(rs.rdoColumns("SCode").Value))
                     rs.MoveNext()
                 Loop
             End If
@@ -259,14 +259,14 @@ Public Class GDrariRia
     End Sub
 
     Public Function FindTicketLabel(ByRef TicketCode As String, ByRef TicketMinunit As String) As String
-        Dim str As New GBasic.GBString
+        Dim label As New GBasic.GBString
         ' An unknown code falls back to the code and min unit joined together.
-        str = GB.FindColItem(Types, TicketCode & TicketMinunit)
+        label = GB.FindColItem(Types, TicketCode & TicketMinunit)
 
-        If str Is Nothing OrElse str.Value = "" Then
+        If label Is Nothing OrElse label.Value = "" Then
             FindTicketLabel = TicketCode & TicketMinunit
         Else
-            FindTicketLabel = str.Value
+            FindTicketLabel = label.Value
         End If
 
     End Function

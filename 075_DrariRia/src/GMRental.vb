@@ -1134,7 +1134,7 @@ ERR_Renamed:
         Dim DRbyHour As Double
         Dim DRbyDay As Double
         Dim dohoursComputed As Boolean
-        Dim str As String
+        Dim discountKey As String
 
         'Init
         metok = 1
@@ -1242,8 +1242,8 @@ ERR_Renamed:
 
         ' Int truncates, so 2.5 counted days looks up discount key "2". When the configuration has
         ' no entry for that key, no discount is applied.
-        str = CStr(Int(DRbyDay))
-        If FindDR(str, tdr) Then
+        discountKey = CStr(Int(DRbyDay))
+        If FindDR(discountKey, tdr) Then
             ' The discount is applied here only for an estimate, which also records the rate. For
             ' a real price the caller works out the discount separately through CalculateDR.
             ' Example: a price of 64 with a rate of 10 gives 57.6 before any later rounding.
