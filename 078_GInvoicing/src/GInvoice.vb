@@ -523,11 +523,11 @@ Public Class GInvoice
 
     Public Function CalculatePaymentDate() As Boolean
         Dim Cc As New GContractCustomer
-        Dim IL1 As New GInfoListItem
-        Dim IL2 As New GInfoListItem
+        Dim DateOfPaymentItem As New GInfoListItem
+        Dim DateOfPaymentTypeItem As New GInfoListItem
         Dim [Error] As Boolean
         Dim PayDCalc As Short
-        Dim S1 As GDeclaration.EStartPaymentDateCalculation
+        Dim StartCalculation As GDeclaration.EStartPaymentDateCalculation
         Dim Date_Renamed As New GBDate
 
         [Error] = False
@@ -536,14 +536,14 @@ Public Class GInvoice
         CalculatePaymentDate = GDataGDGlobal_definst.GD.FindContractCustomer(mvarCompanyCode, mvarContractcustomer_Code, Cc)
         If CalculatePaymentDate Then
             If Cc.DateOfPayment.Value <> "" Then
-                If Not GDataGDGlobal_definst.GD.FindInfoListItem(mvarCompanyCode, New GBString(GDataGDGlobal_definst.GD.GetSystemInfoList(GData.GDeclaration.EInfoListType.EILTDateOfPayment).Code), Cc.DateOfPayment, IL1) Then
+                If Not GDataGDGlobal_definst.GD.FindInfoListItem(mvarCompanyCode, New GBString(GDataGDGlobal_definst.GD.GetSystemInfoList(GData.GDeclaration.EInfoListType.EILTDateOfPayment).Code), Cc.DateOfPayment, DateOfPaymentItem) Then
                     [Error] = True
                 End If
             Else
                 [Error] = True
             End If
             If Cc.DateOfPaymentType.Value <> "" Then
-                If Not GDataGDGlobal_definst.GD.FindInfoListItem(mvarCompanyCode, New GBString(GDataGDGlobal_definst.GD.GetSystemInfoList(GData.GDeclaration.EInfoListType.EILTDateOfPaymentType).Code), Cc.DateOfPaymentType, IL2) Then
+                If Not GDataGDGlobal_definst.GD.FindInfoListItem(mvarCompanyCode, New GBString(GDataGDGlobal_definst.GD.GetSystemInfoList(GData.GDeclaration.EInfoListType.EILTDateOfPaymentType).Code), Cc.DateOfPaymentType, DateOfPaymentTypeItem) Then
                     [Error] = True
                 End If
             Else
@@ -551,8 +551,8 @@ Public Class GInvoice
             End If
         End If
         If Not [Error] Then
-            If GGlobal.GII.IConfig.FindPaymentDateCalculation(IL1, PayDCalc) = False Then [Error] = True
-            If GGlobal.GII.IConfig.FindStartPaymentDateCalculation(IL2, S1) = False Then
+            If GGlobal.GII.IConfig.FindPaymentDateCalculation(DateOfPaymentItem, PayDCalc) = False Then [Error] = True
+            If GGlobal.GII.IConfig.FindStartPaymentDateCalculation(DateOfPaymentTypeItem, StartCalculation) = False Then
                 [Error] = True
             End If
         End If
@@ -561,7 +561,7 @@ Public Class GInvoice
             ' With an end-of-month start, counting begins on the last day of the invoice month.
             ' With a 30-day term, an invoice dated mid-month is due 30 days after its month's end;
             ' otherwise it is due 30 days after the invoice date.
-            If S1 = GDeclaration.EStartPaymentDateCalculation.ESPDCEndMonth Then
+            If StartCalculation = GDeclaration.EStartPaymentDateCalculation.ESPDCEndMonth Then
                 Date_Renamed = Date_Renamed.EndOfMonth
             End If
 
@@ -1128,13 +1128,13 @@ Public Class GInvoice
         Dim cc As New GContractCustomer
         Dim c As New GData.GCurrency
         Dim com As New GData.GCompany
-        Dim V_Renamed As String
+        Dim AmountText As String
         Dim EURO_Renamed As Double
         Dim IL As New GInfoListItem
         Dim P As New GPaymentType
         Dim Acc As New GData.GAccount
         Dim Solde_Renamed As New GBDouble
-        Dim P_Renamed As Integer
+        Dim QuantityPrecision As Integer
         Dim euroF As New GBDouble
         Dim ViewName As String = ""
         Dim TotalAmount As Double
@@ -1188,10 +1188,10 @@ Public Class GInvoice
         ' negative amounts are allowed. The sale detail amount is detail minus adjustment, so
         ' detail 120 with adjustment -20 shows 140.
         If (mvarAdjustmentAmount.Value <> 0) And (GGlobal.GII.IConfig.ShowNegativeAmount.Value Or (mvarAdjustmentAmount.Value >= 0)) Then
-            V_Renamed = c.FormatCurrency(mvarDetailAmount.Value - mvarAdjustmentAmount.Value, True)
+            AmountText = c.FormatCurrency(mvarDetailAmount.Value - mvarAdjustmentAmount.Value, True)
             CRP.FFormulas(17) = "FGSaleDetailAmount='" & GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(8, 38)) & "'"
-            CRP.FFormulas(18) = "FGSaleDetailAmountV='" & GBasicGBGlobal_definst.GB.VBtoCR(V_Renamed) & "'"
-            V_Renamed = c.FormatCurrency(mvarAdjustmentAmount.Value, True)
+            CRP.FFormulas(18) = "FGSaleDetailAmountV='" & GBasicGBGlobal_definst.GB.VBtoCR(AmountText) & "'"
+            AmountText = c.FormatCurrency(mvarAdjustmentAmount.Value, True)
             ' The adjustment label depends on its sign: one message for a negative amount, another
             ' for a positive one.
             If mvarAdjustmentAmount.Value < 0 Then
@@ -1199,7 +1199,7 @@ Public Class GInvoice
             Else
                 CRP.FFormulas(19) = "FGAdjAmount='" & GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(8, 40)) & "'"
             End If
-            CRP.FFormulas(20) = "FGAdjAmountV='" & GBasicGBGlobal_definst.GB.VBtoCR(V_Renamed) & "'"
+            CRP.FFormulas(20) = "FGAdjAmountV='" & GBasicGBGlobal_definst.GB.VBtoCR(AmountText) & "'"
         Else
             CRP.FFormulas(17) = "FGSaleDetailAmount=''"
             CRP.FFormulas(18) = "FGSaleDetailAmountV=''"
@@ -1212,8 +1212,8 @@ Public Class GInvoice
             If (GGlobal.GII.IConfig.ITotalsPresentation And GDeclaration.EITotalsPresentation.eitpHT) = GDeclaration.EITotalsPresentation.eitpHT Then
                 CRP.FFormulas(21) = "FGAmountHT='" & GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(8, 12)) & "'"
                 ' HT amount is detail minus tax, so 120 with 20 tax prints 100.
-                V_Renamed = c.FormatCurrency(mvarDetailAmount.Value - mvarTaxAmount.Value, True)
-                CRP.FFormulas(22) = "FGAmountHTV='" & GBasicGBGlobal_definst.GB.VBtoCR(V_Renamed) & "'"
+                AmountText = c.FormatCurrency(mvarDetailAmount.Value - mvarTaxAmount.Value, True)
+                CRP.FFormulas(22) = "FGAmountHTV='" & GBasicGBGlobal_definst.GB.VBtoCR(AmountText) & "'"
             Else
                 CRP.FFormulas(21) = "FGAmountHT=''"
                 CRP.FFormulas(22) = "FGAmountHTV=''"
@@ -1223,34 +1223,34 @@ Public Class GInvoice
         If com.UseTax.Value Then
             If (GGlobal.GII.IConfig.ITotalsPresentation And GDeclaration.EITotalsPresentation.eitpTax) = GDeclaration.EITotalsPresentation.eitpTax Then
                 CRP.FFormulas(23) = "FGTaxAmount='" & GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(8, 13)) & "'"
-                V_Renamed = c.FormatCurrency(mvarTaxAmount.Value, True)
-                CRP.FFormulas(24) = "FGTaxAmountV='" & GBasicGBGlobal_definst.GB.VBtoCR(V_Renamed) & "'"
+                AmountText = c.FormatCurrency(mvarTaxAmount.Value, True)
+                CRP.FFormulas(24) = "FGTaxAmountV='" & GBasicGBGlobal_definst.GB.VBtoCR(AmountText) & "'"
             Else
                 CRP.FFormulas(23) = "FGTaxAmount=''"
                 CRP.FFormulas(24) = "FGTaxAmountV=''"
             End If
 
         End If
-        V_Renamed = c.FormatCurrency(mvarDetailAmount.Value, True)
-        CRP.FFormulas(25) = "FGAmountTTCV='" & GBasicGBGlobal_definst.GB.VBtoCR(V_Renamed) & "'"
+        AmountText = c.FormatCurrency(mvarDetailAmount.Value, True)
+        CRP.FFormulas(25) = "FGAmountTTCV='" & GBasicGBGlobal_definst.GB.VBtoCR(AmountText) & "'"
         If mvarSaleAmount.Value <> 0 Then
-            V_Renamed = c.FormatCurrency(mvarSaleAmount.Value, True)
+            AmountText = c.FormatCurrency(mvarSaleAmount.Value, True)
             CRP.FFormulas(26) = "FGSaleAmount='" & GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(8, 15)) & "'"
         Else
-            V_Renamed = ""
+            AmountText = ""
             CRP.FFormulas(26) = "FGSaleAmount=''"
         End If
-        CRP.FFormulas(27) = "FGSaleAmountV='" & GBasicGBGlobal_definst.GB.VBtoCR(V_Renamed) & "'"
+        CRP.FFormulas(27) = "FGSaleAmountV='" & GBasicGBGlobal_definst.GB.VBtoCR(AmountText) & "'"
         CRP.FFormulas(28) = "FGRef ='" & GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(8, 28)) & "'"
         CRP.FFormulas(29) = "FGRefV ='" & mvarExternalRef.VBtoCR & "'"
         CRP.FFormulas(30) = "FGDateV ='" & mvarInvoiceDate.DateFormatString & "'"
         If (mvarTotalsPresentation And GDeclaration.EITotalsPresentation.eitptotals) = GDeclaration.EITotalsPresentation.eitptotals Then
             CRP.FFormulas(31) = "FGInvoiceAmountTotal='" & GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(8, 31)) & "'"
             CRP.FFormulas(32) = "FGPaymentAmountTotal='" & GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(8, 32)) & "'"
-            V_Renamed = c.FormatCurrency(mvarInvoiceAmountTotal.Value, True)
-            CRP.FFormulas(33) = "FGInvoiceAmountTotalV='" & GBasicGBGlobal_definst.GB.VBtoCR(V_Renamed) & "'"
-            V_Renamed = c.FormatCurrency(mvarPaymentAmountTotal.Value, True)
-            CRP.FFormulas(34) = "FGPaymentAmountTotalV='" & GBasicGBGlobal_definst.GB.VBtoCR(V_Renamed) & "'"
+            AmountText = c.FormatCurrency(mvarInvoiceAmountTotal.Value, True)
+            CRP.FFormulas(33) = "FGInvoiceAmountTotalV='" & GBasicGBGlobal_definst.GB.VBtoCR(AmountText) & "'"
+            AmountText = c.FormatCurrency(mvarPaymentAmountTotal.Value, True)
+            CRP.FFormulas(34) = "FGPaymentAmountTotalV='" & GBasicGBGlobal_definst.GB.VBtoCR(AmountText) & "'"
         Else
             CRP.FFormulas(31) = "FGInvoiceAmountTotal=''"
             CRP.FFormulas(32) = "FGPaymentAmountTotal=''"
@@ -1260,8 +1260,8 @@ Public Class GInvoice
         If GGlobal.GII.IConfig.ITotalsCarryOver.Value Then
             Solde_Renamed.Value = mvarInvoiceAmountTotal.Value - mvarPaymentAmountTotal.Value
             CRP.FFormulas(35) = "FGSolde='" & GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(8, 33)) & "'"
-            V_Renamed = c.FormatCurrency(Solde_Renamed.Value, True)
-            CRP.FFormulas(36) = "FGSoldeV='" & GBasicGBGlobal_definst.GB.VBtoCR(V_Renamed) & "'"
+            AmountText = c.FormatCurrency(Solde_Renamed.Value, True)
+            CRP.FFormulas(36) = "FGSoldeV='" & GBasicGBGlobal_definst.GB.VBtoCR(AmountText) & "'"
         Else
             ' Without carry-over the balance is 0, so TotalAmount is the invoice amount alone.
             Solde_Renamed.Value = 0
@@ -1269,9 +1269,9 @@ Public Class GInvoice
             CRP.FFormulas(36) = "FGSoldeV=''"
         End If
         If (mvarExtraDiscount.Value <> 0) And Not mvarExtraDiscount.DoubleIsNull Then
-            V_Renamed = c.FormatCurrency(mvarExtraDiscount.Value, True)
+            AmountText = c.FormatCurrency(mvarExtraDiscount.Value, True)
             CRP.FFormulas(37) = "FGExtraDiscount='" & GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(8, 16)) & "'"
-            CRP.FFormulas(38) = "FGExtraDiscountV='" & GBasicGBGlobal_definst.GB.VBtoCR(V_Renamed) & "'"
+            CRP.FFormulas(38) = "FGExtraDiscountV='" & GBasicGBGlobal_definst.GB.VBtoCR(AmountText) & "'"
             CRP.FFormulas(39) = "FGEDComment='" & mvarEDComment.VBtoCR & "'"
         Else
             CRP.FFormulas(37) = "FGExtraDiscount=''"
@@ -1279,9 +1279,9 @@ Public Class GInvoice
             CRP.FFormulas(39) = "FGEDComment=''"
         End If
         If (mvarPartialPayment.Value <> 0) And Not mvarPartialPayment.DoubleIsNull Then
-            V_Renamed = c.FormatCurrency(mvarPartialPayment.Value, True)
+            AmountText = c.FormatCurrency(mvarPartialPayment.Value, True)
             CRP.FFormulas(40) = "FGPartialPay='" & GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(8, 34)) & "'"
-            CRP.FFormulas(41) = "FGPartialPayV='" & GBasicGBGlobal_definst.GB.VBtoCR(V_Renamed) & "'"
+            CRP.FFormulas(41) = "FGPartialPayV='" & GBasicGBGlobal_definst.GB.VBtoCR(AmountText) & "'"
             CRP.FFormulas(42) = "FPPComment='" & mvarPPComment.VBtoCR & "'"
         Else
             CRP.FFormulas(40) = "FGPartialPay=''"
@@ -1307,14 +1307,14 @@ Public Class GInvoice
         Else
             PrintedAmount = TotalAmount
         End If
-        V_Renamed = c.FormatCurrency(PrintedAmount, True)
-        CRP.FFormulas(43) = "FGTotalV ='" & GBasicGBGlobal_definst.GB.VBtoCR(V_Renamed) & "'"
+        AmountText = c.FormatCurrency(PrintedAmount, True)
+        CRP.FFormulas(43) = "FGTotalV ='" & GBasicGBGlobal_definst.GB.VBtoCR(AmountText) & "'"
         If (GDataGDGlobal_definst.GD.SecondCurrency Is Nothing) = False Then
             ' The converted second-currency amount is based on the printed amount, so it is also
             ' positive when a negative total was flipped.
-            V_Renamed = c.Convert(PrintedAmount, GDataGDGlobal_definst.GD.SecondCurrency, EURO_Renamed)
-            V_Renamed = GDataGDGlobal_definst.GD.SecondCurrency.FormatCurrency(EURO_Renamed, True)
-            CRP.FFormulas(44) = "FGTotalVEuro ='" & GBasicGBGlobal_definst.GB.VBtoCR(V_Renamed) & "'"
+            AmountText = c.Convert(PrintedAmount, GDataGDGlobal_definst.GD.SecondCurrency, EURO_Renamed)
+            AmountText = GDataGDGlobal_definst.GD.SecondCurrency.FormatCurrency(EURO_Renamed, True)
+            CRP.FFormulas(44) = "FGTotalVEuro ='" & GBasicGBGlobal_definst.GB.VBtoCR(AmountText) & "'"
             ' The exchange-rate line is only written when a rate from the second currency to the
             ' main one is found.
             If GDataGDGlobal_definst.GD.SecondCurrency.FindExchangeRateIn(GDataGDGlobal_definst.GD.MainCurrency, euroF) Then
@@ -1377,11 +1377,11 @@ Public Class GInvoice
         If (mvarContractDiscount.Value <> 0) Then
             ' The pre-discount amount adds the contract discount back. For example, detail 100,
             ' adjustment 0 and discount 15 print 115.
-            V_Renamed = c.FormatCurrency(mvarDetailAmount.Value - mvarAdjustmentAmount.Value + mvarContractDiscount.Value, True)
+            AmountText = c.FormatCurrency(mvarDetailAmount.Value - mvarAdjustmentAmount.Value + mvarContractDiscount.Value, True)
             CRP.FFormulas(50) = "FGSaleDetailAmountD='" & GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(8, 38)) & "'"
-            CRP.FFormulas(51) = "FGSaleDetailAmountDV='" & GBasicGBGlobal_definst.GB.VBtoCR(V_Renamed) & "'"
-            V_Renamed = c.FormatCurrency(mvarContractDiscount.Value, True)
-            CRP.FFormulas(52) = "FGDiscountAmountV='" & GBasicGBGlobal_definst.GB.VBtoCR(V_Renamed) & "'"
+            CRP.FFormulas(51) = "FGSaleDetailAmountDV='" & GBasicGBGlobal_definst.GB.VBtoCR(AmountText) & "'"
+            AmountText = c.FormatCurrency(mvarContractDiscount.Value, True)
+            CRP.FFormulas(52) = "FGDiscountAmountV='" & GBasicGBGlobal_definst.GB.VBtoCR(AmountText) & "'"
             ' Commission contracts use a different discount label from the other contract types.
             If cc.ContractType = GData.GDeclaration.EContractCUType.EContractCUCommission Then
                 CRP.FFormulas(53) = "FGDiscountAmount='" & GBasicGBGlobal_definst.GB.VBtoCR(GGlobal.MMessage.FindMessage(8, 47)) & "'"
@@ -1394,10 +1394,10 @@ Public Class GInvoice
             CRP.FFormulas(52) = "FGDiscountAmountV=''"
             CRP.FFormulas(53) = "FGDiscountAmount=''"
         End If
-        FindQuantityPrecision(ViewName, mvarCode, P_Renamed)
-        ' With P = 2 the quantity mask becomes ###,###,##0.00; with P = 0 it is ###,###,##0 with
-        ' no decimal point.
-        CRP.FFormulas(54) = "FQFormat='###,###,##0" & CStr(IIf(P_Renamed = 0, "", "." & New String("0"c, P_Renamed))) & "'"
+        FindQuantityPrecision(ViewName, mvarCode, QuantityPrecision)
+        ' With a QuantityPrecision of 2 the quantity mask becomes ###,###,##0.00; with 0 it is
+        ' ###,###,##0 with no decimal point.
+        CRP.FFormulas(54) = "FQFormat='###,###,##0" & CStr(IIf(QuantityPrecision = 0, "", "." & New String("0"c, QuantityPrecision))) & "'"
 
         CRP.ReportFileName = GBasicGBGlobal_definst.GB.G7Path & "\" & ReportName
         CRP.Destination = destination
