@@ -43,25 +43,25 @@ Friend Class frmTicketList
     End Sub
 
     Private Sub cmdOK_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOK.Click
-        Dim tmp As String
+        Dim ticketCode As String
         Dim i As Integer
-        Dim t As Short
+        Dim selectedLine As Short
 
         With ListTicket
 
-            t = .SelectedIndex
+            selectedLine = .SelectedIndex
 
-            tmp = Microsoft.VisualBasic.Compatibility.VB6.GetItemString(ListTicket, t)
-            i = InStr(tmp, " ")
-            tmp = Mid(tmp, 1, i - 1)
+            ticketCode = Microsoft.VisualBasic.Compatibility.VB6.GetItemString(ListTicket, selectedLine)
+            i = InStr(ticketCode, " ")
+            ticketCode = Mid(ticketCode, 1, i - 1)
 
             ' "Comm" writes to Z and "SurComm" to V. Any other mode writes nothing, but the dialog
             ' still closes.
-            If t >= 0 And WindowMode = "Comm" Then
-                Z.Value(row, col) = tmp
+            If selectedLine >= 0 And WindowMode = "Comm" Then
+                Z.Value(row, col) = ticketCode
             End If
-            If t >= 0 And WindowMode = "SurComm" Then
-                V.Value(row, col) = tmp
+            If selectedLine >= 0 And WindowMode = "SurComm" Then
+                V.Value(row, col) = ticketCode
             End If
 
             Me.Close()
@@ -101,7 +101,7 @@ Friend Class frmTicketList
         ' Remplit la liste
         Dim sqlString As String
         Dim rs As GBasic.GMDBResultSet = Nothing
-        Dim NewStr, tempStr, Code As String
+        Dim ticketLabel, ticketCode, Code As String
         Dim deb, fin As Short
         Dim ret As Boolean = True
 
@@ -121,8 +121,8 @@ Friend Class frmTicketList
         If Not ret Or rs Is Nothing Then Exit Sub
 
         Do While Not rs.EOF
-            tempStr = rs.rdoColumns("TCode").Value
-            NewStr = rs.rdoColumns("TLabel").Value
+            ticketCode = rs.rdoColumns("TCode").Value
+            ticketLabel = rs.rdoColumns("TLabel").Value
             deb = rs.rdoColumns("MinUnit").Value
             fin = rs.rdoColumns("MaxUnit").Value
 
@@ -131,8 +131,8 @@ Friend Class frmTicketList
             Do While deb <= fin
                 ' The unit number is zero-padded to two digits, so "TK" with unit 5 gives "TK05".
                 ' Units above 99 come out with three digits.
-                Code = tempStr & deb.ToString("00")
-                Code = Formatlst(Code, NewStr)
+                Code = ticketCode & deb.ToString("00")
+                Code = Formatlst(Code, ticketLabel)
                 ListTicket.Items.Add(Code)
                 deb = deb + 1
             Loop
