@@ -36,19 +36,19 @@ Public Class GContractFollowup
                                      ByRef InvoiceVouchers As GBasic.GCollectionGBString, _
                                      ByRef IDateMode As GInvoicing.GDeclaration.EIDateMode, ByRef NbInvoice As Short) As Boolean
         Dim myInvoice As New GInvoicing.GInvoice
-        Dim myInvoice1 As GInvoicing.GInvoice
+        Dim myNewInvoice As GInvoicing.GInvoice
         Dim BResult As Boolean
         BResult = True
         ' And, not AndAlso, so both lookups always run, and each writes into myInvoice.
         If Not GInvoicingGIGlobal_definst.GI.FindInvoiceWithContractCustomer(ContractCustomer.CompanyCode, ContractCustomer.Code, Group, GInvoicing.GDeclaration.EInvoiceType.EITStandard, myInvoice) And _
         Not GInvoicingGIGlobal_definst.GI.FindInvoiceWithContractCustomer(ContractCustomer.CompanyCode, ContractCustomer.Code, Group, GInvoicing.GDeclaration.EInvoiceType.EITContractDiscount, myInvoice) Then
-            myInvoice1 = New GInvoicing.GInvoice
-            myInvoice1.PriceGroup.Value = GGlobal.GICCI.PriceGroup.Value
-            myInvoice1.IDateMode = IDateMode
-            myInvoice1.InvoiceVouchers = InvoiceVouchers
+            myNewInvoice = New GInvoicing.GInvoice
+            myNewInvoice.PriceGroup.Value = GGlobal.GICCI.PriceGroup.Value
+            myNewInvoice.IDateMode = IDateMode
+            myNewInvoice.InvoiceVouchers = InvoiceVouchers
             ' Without WithComm the type is left as the GInvoice constructor sets it.
-            If WithComm Then myInvoice1.IType = GInvoicing.GDeclaration.EInvoiceType.EITContractDiscount
-            BResult = GInvoicingGIGlobal_definst.GI.AddNewInvoice(StartDate, EndDate, Inv, Group, Me, False, myInvoice1, NbInvoice, Nothing)
+            If WithComm Then myNewInvoice.IType = GInvoicing.GDeclaration.EInvoiceType.EITContractDiscount
+            BResult = GInvoicingGIGlobal_definst.GI.AddNewInvoice(StartDate, EndDate, Inv, Group, Me, False, myNewInvoice, NbInvoice, Nothing)
         End If
         AddNewInvoice = BResult
     End Function
@@ -87,21 +87,21 @@ Public Class GContractFollowup
         Dim Convert As Double = Nothing
         Dim MoreDate As New GBasic.GBDate
         Dim BResult As Boolean
-        Dim BResult1 As Boolean
+        Dim ThresholdReached As Boolean
         Dim SQLstr As String
         Dim myRS As GBasic.GMDBResultSet = Nothing
         Dim NbR As Integer
         BResult = True
-        BResult1 = False
+        ThresholdReached = False
         ' Tomorrow is the inclusive upper bound, so entries accounted at any time today are
         ' counted.
         MoreDate.Value = DateAdd(Microsoft.VisualBasic.DateInterval.Day, 1, Date.Today)
 
-        BResult1 = CalculateTurnoverForMoreCom(MoreDate)
+        ThresholdReached = CalculateTurnoverForMoreCom(MoreDate)
 
         ' Extra commission is earned only once turnover reaches the contract threshold. Below it
         ' both amounts are set to zero.
-        If BResult1 Then
+        If ThresholdReached Then
             MoreCommission.Value = Math.Abs(MoreCommission.Value)
             MoreCommissionEUR.Value = Math.Abs(MoreCommissionEUR.Value)
         Else
@@ -117,13 +117,13 @@ Public Class GContractFollowup
 
         MoreCommission.Value = GDataGDGlobal_definst.GD.MainCurrency.FormatCurrWithPointDouble(MoreCommission.Value)
         MoreCommission.Value = GDataGDGlobal_definst.GD.MainCurrency.CalculateBusinessAmount(MoreCommission.Value, GData.GDeclaration.ERoundMode.ERMPrice)
-        ' Total discount already invoiced to this contract customer, on invoices in status 2.
+        ' Total discount already invoiced to this contract customer, on Valid invoices.
         SQLstr = " SELECT Sum(ContractDiscount) AS SAmount"
         SQLstr = SQLstr & " FROM Invoice"
         SQLstr = SQLstr & " WHERE CompanyCode " & ContractCustomer.CompanyCode.VBtoSQLEgal
         SQLstr = SQLstr & " AND ContractCustomer_CompanyCode " & ContractCustomer.CompanyCode.VBtoSQLEgal
         SQLstr = SQLstr & " AND ContractCustomer_Code " & ContractCustomer.Code.VBtoSQLEgal
-        SQLstr = SQLstr & " AND (Status=" & 2 & ")"
+        SQLstr = SQLstr & " AND (Status=" & GInvoicing.GDeclaration.EInvoiceStatus.EISValid & ")"
         BResult = GInvoicingGIGlobal_definst.GI.ExecuteQueryWithResult(SQLstr, myRS, NbR)
         ' Stays 0 when the query fails or the sum is NULL, since SUM over no rows returns NULL.
         MoreCommissionInvoice.Value = 0.0
@@ -144,7 +144,7 @@ Public Class GContractFollowup
     Function GenerateMonthCommission() As Boolean
         Dim Convert As Double = Nothing
         Dim myDate As New GBasic.GBDate
-        Dim Tmp As New GBasic.GBDouble
+        Dim RowCommission As New GBasic.GBDouble
         Dim BResult As Boolean
         Dim SQLstr As String
         Dim myRS As GBasic.GMDBResultSet = Nothing
@@ -153,7 +153,7 @@ Public Class GContractFollowup
         Dim mydateEnd As New GBasic.GBDate
         Dim TTurnOver As New GBasic.GBDouble
         Dim TRateDiscount As New GBasic.GBDouble
-        Dim TTurnOver1 As New GBasic.GBDouble
+        Dim ListTurnOver As New GBasic.GBDouble
         Dim NbR As Integer
         Dim Bvalidate As Boolean
         BResult = True
@@ -217,11 +217,11 @@ Public Class GContractFollowup
                 TTurnOver.Value = myRS.rdoColumns("SAmount").Value
                 ' Commission is based on list price times quantity, not on the collected amount.
                 ' Price 12.50, quantity 8 and rate 5 give 5.00.
-                TTurnOver1.Value = myRS.rdoColumns("TicketPrice").Value * myRS.rdoColumns("Quantity").Value
-                Tmp.Value = (TTurnOver1.Value * TRateDiscount.Value * 0.01)
+                ListTurnOver.Value = myRS.rdoColumns("TicketPrice").Value * myRS.rdoColumns("Quantity").Value
+                RowCommission.Value = (ListTurnOver.Value * TRateDiscount.Value * 0.01)
                 ' Each row is rounded before summing, so the total is a sum of rounded parts.
-                Tmp.Value = GDataGDGlobal_definst.GD.MainCurrency.FormatCurrWithPointDouble(Tmp.Value)
-                MonthCommission.Value = MonthCommission.Value + Tmp.Value
+                RowCommission.Value = GDataGDGlobal_definst.GD.MainCurrency.FormatCurrWithPointDouble(RowCommission.Value)
+                MonthCommission.Value = MonthCommission.Value + RowCommission.Value
             End If
 
             myRS.MoveNext()
@@ -241,7 +241,7 @@ Public Class GContractFollowup
         SQLstr = SQLstr & " WHERE CompanyCode " & ContractCustomer.CompanyCode.VBtoSQLEgal
         SQLstr = SQLstr & " AND ContractCustomer_CompanyCode " & ContractCustomer.CompanyCode.VBtoSQLEgal
         SQLstr = SQLstr & " AND ContractCustomer_Code " & ContractCustomer.Code.VBtoSQLEgal
-        SQLstr = SQLstr & " AND (Status=" & 2 & ")"
+        SQLstr = SQLstr & " AND (Status=" & GInvoicing.GDeclaration.EInvoiceStatus.EISValid & ")"
         BResult = GInvoicingGIGlobal_definst.GI.ExecuteQueryWithResult(SQLstr, myRS, NbR)
         ' Stays 0 when the query fails or the sum is NULL, since SUM over no rows returns NULL.
         MonthCommissionInvoice.Value = 0.0
@@ -388,7 +388,7 @@ Public Class GContractFollowup
         End If
         Dim myCol As New GBasic.GGenericCollection(Of Double)
         Dim RTax As Double
-        Dim Tmp As Double
+        Dim LineTax As Double
         While Not myRS.EOF
             If ContractCustomer.InvoicingWithGroup.Value Then
                 FoundGroup = GroupTicketCol.FindItem(Trim(myRS.rdoColumns("TicketCode").Value) & Trim(Str(myRS.rdoColumns("TicketMinUnit").Value)))
@@ -459,7 +459,7 @@ Public Class GContractFollowup
                     ' The amount is treated as tax-inclusive. An amount of -6 at a tax rate of 20
                     ' splits into -5 net and -1 tax.
                     TotalHTAmount = 100 * DetailInvoice.Amount.Value / (100 + DetailInvoice.TaxRate.Value)
-                    Tmp = TotalHTAmount * (DetailInvoice.TaxRate.Value * 0.01)
+                    LineTax = TotalHTAmount * (DetailInvoice.TaxRate.Value * 0.01)
 
                     ' Tax is gathered per rate and rounded once per rate after the loop, so
                     ' rounding is not repeated line by line. The key is the rate's ToString, so
@@ -467,11 +467,11 @@ Public Class GContractFollowup
                     ' because the stored Double is replaced.
                     If myCol.ExistItem(DetailInvoice.TaxRate.Value.ToString) Then
                         RTax = myCol.FindItem(DetailInvoice.TaxRate.Value.ToString)
-                        RTax = RTax + Tmp
+                        RTax = RTax + LineTax
                         myCol.Remove(DetailInvoice.TaxRate.Value.ToString)
                         myCol.Add(RTax, DetailInvoice.TaxRate.Value.ToString, Nothing, Nothing)
                     Else
-                        myCol.Add(Tmp, DetailInvoice.TaxRate.Value.ToString, Nothing, Nothing)
+                        myCol.Add(LineTax, DetailInvoice.TaxRate.Value.ToString, Nothing, Nothing)
                     End If
                     Invoice.DetailAmount.Value = Invoice.DetailAmount.Value + DetailInvoice.Amount.Value
                     Invoice.InformationDetails.Add(DetailInvoice, Trim(Str(DetailInvoice.Num)), Nothing, Nothing)
@@ -510,7 +510,7 @@ Public Class GContractFollowup
         Dim l_Note As String
         Dim l_Note1 As String
         Dim SQLstr As String
-        Dim BResult1 As Boolean
+        Dim ThresholdReached As Boolean
         Dim myCalendar As New GData.GCalendar
         Dim myPeriodType As New GData.GPeriodType
         Dim TDiscount As New GBasic.GBDouble
@@ -627,8 +627,8 @@ Public Class GContractFollowup
             TurnOverForMoreCom.Value = 0
 
             ' Records are written only when the turnover reaches Contract.Turnover.
-            BResult1 = CalculateTurnoverForMoreCom(mydateEnd)
-            If BResult1 Then
+            ThresholdReached = CalculateTurnoverForMoreCom(mydateEnd)
+            If ThresholdReached Then
                 While Not rsMoreCommission.EOF
                     Bdiscount.Value = rsMoreCommission.rdoColumns("BDiscount").Value
                     DateDetail.Value = rsMoreCommission.rdoColumns("StartValidityDate").Value
@@ -687,7 +687,7 @@ Public Class GContractFollowup
             End If
         End If
         ' mybMoreCommission holds the result of the last step taken, not of every row.
-        CalculateMoreCommission = mybMoreCommission And BResult1
+        CalculateMoreCommission = mybMoreCommission And ThresholdReached
     End Function
     ''' <summary>
     ''' Rebuilds SContractGroups on each call, leaving it empty when no S group code is set, and
