@@ -128,7 +128,7 @@ Public Class GContractFollowup
         ' end of EndDate. The invoice is stored only when it has details and passes the
         ' zero-amount rules. The return value is False only when calculation or storage fails; a
         ' skipped invoice still returns True.
-        Dim GBDate1 As New GBasic.GBDate
+        Dim NewStartDate As New GBasic.GBDate
         Dim LCCFollowup As New GInvoicing.GCCFollowUp
         Dim DMaxDate As Date
         Dim Find As Boolean
@@ -144,10 +144,10 @@ Public Class GContractFollowup
         '* On recherche ou cree un follow dans CCFollowup
         '****************************************************************************************************
         Find = UpgradeSupport.GInvoicingGIGlobal_definst.GI.FindCCFollowup(GGlobal.GICRI.Company.Code, ContractCustomer.CompanyCode, ContractCustomer.Code, GInvoicing.GDeclaration.EInvoiceType.EAcompt, LCCFollowup)
-        ' Initialisation de geBDate1
+        ' Initialisation de NewStartDate
         If Find = False Then
             ' on cree a la bonne date de debut 
-            GBDate1.Value = UpgradeSupport.GDataGDGlobal_definst.GD.GDConfig.StartDate.Value
+            NewStartDate.Value = UpgradeSupport.GDataGDGlobal_definst.GD.GDConfig.StartDate.Value
         Else
             ' si aucune facture n'avait été fait avec le ContractCustomer on prend comme date de debut la date de debut de contrat
             If LCCFollowup.LastInvoiceDate.DateIsNull Then
@@ -156,10 +156,10 @@ Public Class GContractFollowup
                 ' StartDate>=, so this extra second keeps a reservation starting exactly at the
                 ' previous end from being billed twice. For example, a previous end of 23:59:59
                 ' gives a next start of 00:00:00 on the following day.
-                GBDate1.Value = UpgradeSupport.GDataGDGlobal_definst.GD.GDConfig.StartDate.Value
+                NewStartDate.Value = UpgradeSupport.GDataGDGlobal_definst.GD.GDConfig.StartDate.Value
             Else
                 ' Sinon on cree la date de reprise majorée d'une seconde
-                GBDate1.Value = DateAdd(DateInterval.Second, 1, LCCFollowup.LastInvoiceDate.Value)
+                NewStartDate.Value = DateAdd(DateInterval.Second, 1, LCCFollowup.LastInvoiceDate.Value)
             End If
         End If
         ' a partir de la date trouve si une date de reprise imposee existe entree par l'utilisateur :
@@ -168,17 +168,17 @@ Public Class GContractFollowup
             ' A user start date later than the computed start would leave unbilled reservations in
             ' between, so no invoice is made then. An equal or earlier user start date replaces
             ' the computed start and can reach back before it.
-            If StartDate.Value > GBDate1.Value Then
+            If StartDate.Value > NewStartDate.Value Then
                 LNoInvoice = True
             Else
-                GBDate1.Value = StartDate.Value
+                NewStartDate.Value = StartDate.Value
             End If
         End If
 
         ' si la date de debut de nouvelle facture est superieur a la date de fin on stoppe la creation de cette facture
         If Not LNoInvoice Then
             Invoice.CompanyCode.Value = GGlobal.GICRI.Company.Code.Value
-            Invoice.StartDate.Value = GBDate1.Value
+            Invoice.StartDate.Value = NewStartDate.Value
 
             DMaxDate = EndDate.Value
             ' Adding a day and removing one second turns a midnight EndDate into 23:59:59 of that
@@ -327,7 +327,7 @@ Public Class GContractFollowup
         Dim RDORs As GBasic.GMDBResultSet = Nothing
         Dim SQL As String
         Dim LInvoiceDetail As GInvoicing.GInvoiceDetail
-        Dim GD As New GData.GPriceGroup
+        Dim GP As New GData.GPriceGroup
         Dim GT As New GData.GTicket
         Dim GPrice As New GBasic.GBDouble
         Dim GU As New GData.GUnit
@@ -336,8 +336,8 @@ Public Class GContractFollowup
         Dim LTicket_MinUnit As Short
         Dim LNbMinute As Integer
         Dim GDTaxRate As New GBasic.GBDouble 'Add 2008/02/28
-        Dim TaxAmount As Double
-        Dim LGDDouble2 As New GBasic.GBDouble
+        Dim NetAmount As Double
+        Dim LLineTax As New GBasic.GBDouble
         Dim lNum As Short
         Dim LFindTaxRate As Boolean
         Dim TaxTotalAmount As New GBasic.GGenericCollection(Of Double)
@@ -403,11 +403,11 @@ Public Class GContractFollowup
                     CalculateInvoiceResourceDetail = UpgradeSupport.GDataGDGlobal_definst.GD.FindTicket(Invoice.CompanyCode, LTicket_Code, LTicket_MinUnit, GT)
 
                     If CalculateInvoiceResourceDetail Then
-                        CalculateInvoiceResourceDetail = UpgradeSupport.GDataGDGlobal_definst.GD.FindPriceGroup(Contract.IPriceGroup_CompanyCode, Contract.IPriceGroup_Code, GD)
+                        CalculateInvoiceResourceDetail = UpgradeSupport.GDataGDGlobal_definst.GD.FindPriceGroup(Contract.IPriceGroup_CompanyCode, Contract.IPriceGroup_Code, GP)
                         ' The price is read for the reservation date, so a price-list change
                         ' applies from the lines on or after its date. A failed price-group or
                         ' price lookup prices the line at 0 rather than failing the invoice.
-                        If CalculateInvoiceResourceDetail Then CalculateInvoiceResourceDetail = GD.FindPriceWithDate(GT, GT.MinUnit, UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.Code, LInvoiceDetail.OperationDate, GPrice, False)
+                        If CalculateInvoiceResourceDetail Then CalculateInvoiceResourceDetail = GP.FindPriceWithDate(GT, GT.MinUnit, UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.Code, LInvoiceDetail.OperationDate, GPrice, False)
                         If Not CalculateInvoiceResourceDetail Then GPrice.Value = 0
                         LInvoiceDetail.UnitPrice.Value = GPrice.Value
                     Else
@@ -464,16 +464,16 @@ Public Class GContractFollowup
                     If Not LFindTaxRate Then GDTaxRate.Value = 0
                     LInvoiceDetail.TaxRate.Value = GDTaxRate.Value
                     ' calcul du montant HT (ligne de facture)
-                    TaxAmount = 100 * LInvoiceDetail.Amount.Value / (100 + LInvoiceDetail.TaxRate.Value)
+                    NetAmount = 100 * LInvoiceDetail.Amount.Value / (100 + LInvoiceDetail.TaxRate.Value)
                     ' calcul du montant de TVA (ligne de facture)
-                    LGDDouble2.Value = TaxAmount * (LInvoiceDetail.TaxRate.Value * 0.01)
+                    LLineTax.Value = NetAmount * (LInvoiceDetail.TaxRate.Value * 0.01)
                     ' test si taux de TVA déjà appliqué ?
                     'oui
                     If TaxTotalAmount.ExistItem(LInvoiceDetail.TaxRate.Value.ToString()) Then
                         ' recupere le montant déjà appliqué avec mêm taux de TVA
                         TaxTotalAmountItem = TaxTotalAmount.FindItem(LInvoiceDetail.TaxRate.Value.ToString())
                         ' incrémente avec le montant de la ligne
-                        TaxTotalAmountItem += LGDDouble2.Value
+                        TaxTotalAmountItem += LLineTax.Value
                         'supprimer la collection du taux de TVA concerné
                         TaxTotalAmount.Remove(LInvoiceDetail.TaxRate.Value.ToString())
                         'le remettre dans la collection avec le nouveau montant incrémenter
@@ -481,7 +481,7 @@ Public Class GContractFollowup
                         'non
                     Else
                         'ajout du montant à incrémenter dans la collection s'il n'était pas trouvé
-                        TaxTotalAmount.Add(LGDDouble2.Value, LInvoiceDetail.TaxRate.Value.ToString(), Nothing, Nothing)
+                        TaxTotalAmount.Add(LLineTax.Value, LInvoiceDetail.TaxRate.Value.ToString(), Nothing, Nothing)
                     End If
                     ' fin Ajouté le 28/02/08
 
@@ -517,8 +517,8 @@ Public Class GContractFollowup
         Dim ResourceUnit As Integer
         Dim ResourceNb As Integer
         Dim GDTaxRate As New GBasic.GBDouble 'Add 2008/02/28
-        Dim TaxAmount As Double
-        Dim LGDDouble2 As New GBasic.GBDouble
+        Dim NetAmount As Double
+        Dim LLineTax As New GBasic.GBDouble
         Dim LNum As Short
         Dim LFindTaxRate As Boolean
         Dim TaxTotalAmount As New GBasic.GGenericCollection(Of Double) ' Add 2008/02/28
@@ -603,16 +603,16 @@ Public Class GContractFollowup
                 If Not LFindTaxRate Then GDTaxRate.Value = 0
                 LInvoiceDetail.TaxRate.Value = GDTaxRate.Value
                 ' calcul du montant HT (ligne de facture)
-                TaxAmount = 100 * LInvoiceDetail.Amount.Value / (100 + LInvoiceDetail.TaxRate.Value)
+                NetAmount = 100 * LInvoiceDetail.Amount.Value / (100 + LInvoiceDetail.TaxRate.Value)
                 ' calcul du montant de TVA (ligne de facture)
-                LGDDouble2.Value = TaxAmount * (LInvoiceDetail.TaxRate.Value * 0.01)
+                LLineTax.Value = NetAmount * (LInvoiceDetail.TaxRate.Value * 0.01)
                 ' test si taux de TVA déjà appliqué ?
                 'oui
                 If TaxTotalAmount.ExistItem(LInvoiceDetail.TaxRate.Value.ToString()) Then
                     ' recupere le montant déjà appliqué avec mêm taux de TVA
                     TaxTotalAmountItem = TaxTotalAmount.FindItem(LInvoiceDetail.TaxRate.Value.ToString())
                     ' incrémente avec le montant de la ligne
-                    TaxTotalAmountItem += LGDDouble2.Value
+                    TaxTotalAmountItem += LLineTax.Value
                     'supprimer la collection du taux de TVA concerné
                     TaxTotalAmount.Remove(LInvoiceDetail.TaxRate.Value.ToString())
                     'le remettre dans la collection avec le nouveau montant incrémenter
@@ -620,7 +620,7 @@ Public Class GContractFollowup
                     'non
                 Else
                     'ajout du montant à incrémenter dans la collection s'il n'était pas trouvé
-                    TaxTotalAmount.Add(LGDDouble2.Value, LInvoiceDetail.TaxRate.Value.ToString(), Nothing, Nothing)
+                    TaxTotalAmount.Add(LLineTax.Value, LInvoiceDetail.TaxRate.Value.ToString(), Nothing, Nothing)
                 End If
                 ' fin Ajouté le 28/02/08
                 Invoice.DetailAmount.Value = Invoice.DetailAmount.Value + LInvoiceDetail.Amount.Value
