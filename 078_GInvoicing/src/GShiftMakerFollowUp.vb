@@ -22,14 +22,14 @@ Public Class GShiftMakerFollowUp
     Public Function AddNew(ByVal commit As Boolean) As Boolean
 
         Dim returnValue As Boolean = True
-        Dim str As String
+        Dim sql As String
 
         If commit Then
             returnValue = MDB.BeginTransaction()
         End If
 
         If returnValue Then
-            str = "INSERT INTO ShiftMakerFollowUp (" & _
+            sql = "INSERT INTO ShiftMakerFollowUp (" & _
                                                     "ContractCustomer_CompanyCode" & _
                                                     ", ContractCustomer_Code" & _
                                                     ", LastShiftDate" & _
@@ -38,7 +38,7 @@ Public Class GShiftMakerFollowUp
                                                     "," & ContractCustomer_Code.VBtoSQL & _
                                                     "," & LastShiftDate.DateTimeVBtoSQL(MDB.BaseType) & ")"
 
-            returnValue = MDB.ExecuteQuery(str)
+            returnValue = MDB.ExecuteQuery(sql)
 
         End If
 
@@ -56,17 +56,17 @@ Public Class GShiftMakerFollowUp
     Public Function Update(ByVal commit As Boolean) As Boolean
 
         Dim returnValue As Boolean = True
-        Dim str As String
+        Dim sql As String
 
         If commit Then
             returnValue = MDB.BeginTransaction()
         End If
 
         If returnValue Then
-            str = "UPDATE ShiftMakerFollowUp SET LastShiftDate=" & LastShiftDate.DateTimeVBtoSQL(MDB.BaseType)
-            str = str & " WHERE ContractCustomer_CompanyCode" & ContractCustomer_CompanyCode.VBtoSQLEgal
-            str = str & " AND ContractCustomer_Code" & ContractCustomer_Code.VBtoSQLEgal
-            returnValue = MDB.ExecuteQuery(str)
+            sql = "UPDATE ShiftMakerFollowUp SET LastShiftDate=" & LastShiftDate.DateTimeVBtoSQL(MDB.BaseType)
+            sql = sql & " WHERE ContractCustomer_CompanyCode" & ContractCustomer_CompanyCode.VBtoSQLEgal
+            sql = sql & " AND ContractCustomer_Code" & ContractCustomer_Code.VBtoSQLEgal
+            returnValue = MDB.ExecuteQuery(sql)
         End If
 
         If commit Then

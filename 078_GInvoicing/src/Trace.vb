@@ -25,20 +25,20 @@ Public Class Trace
         End If
     End Sub
     Public Shared Sub WriteAbortedReason(ByVal context As String, ByVal reason As AbortedReasonEnum)
-        Dim str As String = "Undefined reason"
+        Dim reasonText As String = "Undefined reason"
         Select Case reason
             Case AbortedReasonEnum.NoData
-                str = "no data found"
+                reasonText = "no data found"
             Case AbortedReasonEnum.CancellationNotAllowed
-                str = "cancellation invoices are not allowed"
+                reasonText = "cancellation invoices are not allowed"
             Case AbortedReasonEnum.CashNotAllowed
-                str = "cash invoices are not allowed"
+                reasonText = "cash invoices are not allowed"
             Case AbortedReasonEnum.FreeNotAllowed
-                str = "free product invoices are not allowed"
+                reasonText = "free product invoices are not allowed"
             Case AbortedReasonEnum.InvalidPeriod
-                str = "invalid period"
+                reasonText = "invalid period"
         End Select
-        WriteArgs(context, GBasicCS.TraceLevel.WRN, "No invoice created ({0})", str)
+        WriteArgs(context, GBasicCS.TraceLevel.WRN, "No invoice created ({0})", reasonText)
     End Sub
     Public Shared Sub WriteSectionSeparator()
         logFile.Print(GBasicCS.TraceLevel.INF, New String("="c, 80))
