@@ -1200,7 +1200,7 @@ Public Class GGInvoicing
                 ' needs ENISalePay; all lines free needs ENIFree. The first matching case
                 ' decides, and a zero invoice matching none of them is kept.
                 If Invoice.InvoiceAmount.Value = 0 Then
-                    ' Check if the invoice is about only free items or only pay in cash items (GSEV-3201)
+                    ' Check if the invoice is about only free items or only pay in cash items
                     If Invoice.IsAllDetailCancelled = True And (GII.IConfig.NullInvoice And ENullInvoice.ENICancel) <> ENullInvoice.ENICancel Then
                         AllZero = True
                         Trace.WriteAbortedReason(TracerScope, Trace.AbortedReasonEnum.CancellationNotAllowed)
@@ -1315,14 +1315,12 @@ Public Class GGInvoicing
             start = GII.GetPaymentTotal(CF.ContractCustomer, Total)
             Invoice.PaymentAmountTotal.Value = Total.Value
         End If
-        ' Begin GSEV-4741
         If start Then
             ' The payment date is computed before the invoice date. Only the payment date
             ' result decides success.
             start = Invoice.CalculatePaymentDate()
             Invoice.CalculateInvoiceDate()
         End If
-        ' End GSEV-4741
         If WithPersist = True Then
             If start Then
                 start = Invoice.AddNewAllInvoiceDetail(True)
@@ -1337,7 +1335,6 @@ Public Class GGInvoicing
             End If
         End If
 
-        ' Begin GC-281
         If Invoice.SaveSaleAmount.Value = False Then
             ' Unless the saved SaleAmount is kept, it is derived here. For order entry without
             ' a group it is Detail + ContractDiscount − Adjustment − TermPayDetail, for
@@ -1349,8 +1346,6 @@ Public Class GGInvoicing
                 Invoice.SaleAmount.Value = Invoice.SalePayDetailAmount.Value
             End If
         End If
-
-        ' End GC-281
 
         Invoice.InvoiceAmount.Value = Invoice.DetailAmount.Value - Invoice.SaleAmount.Value
         ' InvoiceAmount = Detail − Sale − ExtraDiscount − PartialPayment, then rounded. For
@@ -1477,10 +1472,8 @@ Public Class GGInvoicing
                 idSQL &= "," & GB.SQLConverter.GFormatDate(GA.BaseType, "CS.AccountingDate", "yyyy/mm/dd")
                 idSQL &= "," & GB.SQLConverter.GFormatDate(GA.BaseType, "S.OperationDate", DATEFORM)
                 idSQL &= ",S.PriceGroupCode,S.PriceGroupCompanyCode"
-                ' see GSEV-4056
                 idSQL &= " ORDER BY " & GB.SQLConverter.GFormatDate(GA.BaseType, "CS.AccountingDate", "yyyy/mm/dd")
 
-                '#### GSEV-5108
                 ' The order matters: when a ticket's sale line is reduced without MoreInfo,
                 ' reducing only the ticket would otherwise put the same ticket twice on the invoice
 
@@ -1497,7 +1490,6 @@ Public Class GGInvoicing
                     idSQL &= " WHERE OrderOperation.ContractCustomerCode IS NOT NULL "
                     idSQL &= " AND OrderOperation.ContractCustomerCode " & Invoice.ContractCustomer_Code.VBtoSQLEgal
                     Result = GA.ExecuteQuery(idSQL)
-                    ' end GSEV-4048   
                     Select Case GA.BaseType
                         ' Access takes a multi-table UPDATE while SQL Server needs UPDATE ...
                         ' FROM. The WHERE clause appended below is shared by both forms.
@@ -1517,9 +1509,7 @@ Public Class GGInvoicing
                     idSQL &= " AND OrderOperation.InternalRef = OrderMoreInfo.OrderOperation_InternalRef"
                     Result = GA.ExecuteQuery(idSQL)
                 End If
-                ' end GSEV-4048
 
-                'GSEV-5841
                 idSQL = "( SELECT S.TicketCompanyCode,S.RateTax,S.TicketCode,S.TicketMinUnit,S.TicketUsage,S.TicketPrice,S.Voucher"
                 ' First part of the union holds the more-info lines. Quantity comes from each
                 ' OrderMoreInfo row and is priced at the ticket price. The info text is
@@ -1623,7 +1613,6 @@ Public Class GGInvoicing
                 idSQL &= "," & GB.SQLConverter.GFormatDate(GA.BaseType, "S.OperationDate", DATEFORM)
                 idSQL &= ",S.PriceGroupCode,S.PriceGroupCompanyCode"
                 idSQL &= ")"
-                '#### GSEV-5108
                 ' The order matters: when a ticket's sale line is reduced without MoreInfo,
                 ' reducing only the ticket would otherwise put the same ticket twice on the invoice
                 idSQL &= " ORDER BY CSADate DESC"
@@ -1648,14 +1637,11 @@ Public Class GGInvoicing
                 idSQL &= ",S.PriceGroupCode,S.PriceGroupCompanyCode"
                 idSQL &= ",Sum(S.TicketQuantity) AS Quantity"
                 idSQL &= ",Sum(S.Amount+ S.Difference) AS SAmount"
-                ' see GSEV-4056
                 idSQL &= " FROM SaleOperation AS S, CashState as CS "
                 idSQL &= " WHERE CS.CompanyCode = S.CompanyCode"
                 idSQL &= " AND CS.InternalRef = S.CashState_InternalRef "
-                'GSBM-168 - BEGIN
                 idSQL &= " AND CS.AccountingDate >= " & Invoice.StartDate.DateTimeVBtoSQL(GA.BaseType)
                 idSQL &= " AND CS.AccountingDate <= " & Invoice.EndDate.DateTimeVBtoSQL(GA.BaseType)
-                'GSBM-168 - END 
                 idSQL &= " AND S.TicketCompanyCode " & Invoice.CompanyCode.VBtoSQLEgal
                 idSQL &= " AND S.ContractCustomerCode IS NOT NULL "
                 idSQL &= " AND S.ContractCustomerCode " & Invoice.ContractCustomer_Code.VBtoSQLEgal
@@ -1668,11 +1654,8 @@ Public Class GGInvoicing
                 idSQL &= "," & GB.SQLConverter.GFormatDate(GA.BaseType, "CS.AccountingDate", "yyyy/mm/dd")
                 idSQL &= "," & GB.SQLConverter.GFormatDate(GA.BaseType, "S.OperationDate", DATEFORM)
                 idSQL &= ",S.PriceGroupCode,S.PriceGroupCompanyCode"
-                'GSBM-279 Beginning
                 idSQL &= " ORDER BY " & GB.SQLConverter.GFormatDate(GA.BaseType, "CS.AccountingDate", "yyyy/mm/dd")
-                'GSBM-279 End
 
-                ' GSEV-4739 --------------
                 idSQL &= ",S.Voucher,S.TicketCompanyCode,S.TicketCode,S.TicketMinUnit"
 
             Else
@@ -1685,7 +1668,6 @@ Public Class GGInvoicing
                     idSQL &= " AND SaleOperation.ContractCustomerCode " & Invoice.ContractCustomer_Code.VBtoSQLEgal
                     Result = GA.ExecuteQuery(idSQL)
 
-                    ' end GSEV-4048
                     Select Case GA.BaseType
                         Case EDBDriverType.EAccess
                             idSQL = "UPDATE SaleOperation,SaleMoreInfo SET SaleOperation.BMoreInfo=" & PreviousPriceGroup.VBtoSQL(GA.BaseType)
@@ -1704,7 +1686,6 @@ Public Class GGInvoicing
                     idSQL &= " AND SaleOperation.InternalRef=SaleMoreInfo.SaleOperation_InternalRef"
                     Result = GA.ExecuteQuery(idSQL)
                 End If
-                ' end GSEV-4048
 
 
                 ' This case Is BMoreInfo
@@ -1725,7 +1706,6 @@ Public Class GGInvoicing
                 idSQL &= " AND CS.AccountingDate >= " & Invoice.StartDate.DateTimeVBtoSQL(GA.BaseType)
                 idSQL &= " AND CS.AccountingDate <= " & Invoice.EndDate.DateTimeVBtoSQL(GA.BaseType)
                 idSQL &= " AND S.TicketCompanyCode " & Invoice.CompanyCode.VBtoSQLEgal
-                'GSEV-4056
                 idSQL &= " AND S.ContractCustomerCode IS NOT NULL "
                 idSQL &= " AND S.ContractCustomerCode " & Invoice.ContractCustomer_Code.VBtoSQLEgal
                 idSQL &= " AND S.BInvoice=" & BMoreInfo.VBtoSQL(GA.BaseType)
@@ -1811,8 +1791,6 @@ Public Class GGInvoicing
                 idSQL &= "," & GB.SQLConverter.GFormatDate(GA.BaseType, "S.OperationDate", DATEFORM)
                 idSQL &= ",S.PriceGroupCode,S.PriceGroupCompanyCode"
                 idSQL &= ")"
-                ' GSEV-4739 --------------
-                '#### GSEV-5075
                 idSQL &= " ORDER BY CSADate Desc"
                 ' Newest day first, then voucher and ticket, as in the order-entry union.
                 idSQL &= ",S.Voucher,S.TicketCompanyCode,S.TicketCode,S.TicketMinUnit"
@@ -1862,7 +1840,6 @@ Public Class GGInvoicing
                 End If
             End If
 
-            ' see GSEV-4090
             If GetTicketGroup And CF.ContractCustomer.ContractType = GData.GDeclaration.EContractCUType.EGCFCUPriceGroup Then
                 ' For price-group contracts, lines whose price group appears in
                 ' ExcludedPriceGroup under the key "company-code" are left off the invoice.
@@ -1918,7 +1895,7 @@ Public Class GGInvoicing
                 InvoiceDetail.Amount.SQLToVB(rsRegroup.rdoColumns("SAmount").Value)
                 ' Each line is rounded to currency precision before tax and totals are taken,
                 ' so DetailAmount is a sum of rounded lines.
-                InvoiceDetail.Amount.Value = GD.MainCurrency.RoundCurrencyPrecision(InvoiceDetail.Amount.Value) 'GSEV-3346
+                InvoiceDetail.Amount.Value = GD.MainCurrency.RoundCurrencyPrecision(InvoiceDetail.Amount.Value)
                 '
                 '-----------------
                 tmpTVA = (100 * InvoiceDetail.Amount.Value / (100 + InvoiceDetail.TaxRate.Value)) * (InvoiceDetail.TaxRate.Value * 0.01)
@@ -2458,7 +2435,7 @@ Public Class GGInvoicing
             CAD.ContractCustomerCode.SQLToVB(RS.rdoColumns("ContractCustomer_Code").Value)
             CAD.ContractCustomerName = ColCU.FindItem(CAD.ContractCustomerCode.Value)
             CAD.Amount.Value = RS.rdoColumns("InvoiceAmount").Value
-            CAD.PaymentAmountRest.Value = RS.rdoColumns("PaymentAmountRest").Value 'GSEV-3330
+            CAD.PaymentAmountRest.Value = RS.rdoColumns("PaymentAmountRest").Value
             CAD.SaleAmount.Value = RS.rdoColumns("SaleAmount").Value
             ' An invoice goes in section 1 when its amount is zero or positive, and in section
             ' 3 when it is negative.
@@ -2491,7 +2468,7 @@ Public Class GGInvoicing
             CAD.ContractCustomerCode.SQLToVB(RS.rdoColumns("ContractCustomer_Code").Value)
             CAD.ContractCustomerName = ColCU.FindItem(CAD.ContractCustomerCode.Value)
             CAD.Amount.SQLToVB(RS.rdoColumns("Amount").Value)
-            CAD.PaymentAmountRest.Value = 0 'GSEV-3330
+            CAD.PaymentAmountRest.Value = 0
             ' PType 3 marks a guarantee: it goes in section 2 and is typed as a guarantee.
             ' Other payments go in section 1.
             CAD.Section = IIf(CInt(RS.rdoColumns("PType").Value) = 3, 2, 1)
@@ -2565,7 +2542,7 @@ Public Class GGInvoicing
                     ' Balance is payments minus invoices, so 800 − 1000 = −200 when 200 is
                     ' outstanding. Guarantees are not included, and CreditAmount is always 0
                     ' here.
-                    CA.Balance.Value = CA.PaymentAmount.Value - CA.InvoiceAmount.Value 'GSEV-3393
+                    CA.Balance.Value = CA.PaymentAmount.Value - CA.InvoiceAmount.Value
                 End If
                 If Result Then
                     Result = GII.GetGuaranteeTotal(B2B, D)
