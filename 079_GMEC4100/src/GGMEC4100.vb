@@ -453,9 +453,9 @@ Public Class GGMEC4100
             End If
         End If
         Sleep(150)
-        Dim T2Read As DateTime
-        T2Read = Now
-        While (codeError <> GDevice.GDeclaration.ERequestStatus.Ok) And (codeError <> GDevice.GDeclaration.ERequestStatus.FeedError) And (DateDiff(Microsoft.VisualBasic.DateInterval.Second, T2Read, Now) <= Printer.TimeOut)
+        Dim waitStart As DateTime
+        waitStart = Now
+        While (codeError <> GDevice.GDeclaration.ERequestStatus.Ok) And (codeError <> GDevice.GDeclaration.ERequestStatus.FeedError) And (DateDiff(Microsoft.VisualBasic.DateInterval.Second, waitStart, Now) <= Printer.TimeOut)
             If MyMsComm.InBufferCount > 0 Then
                 tab = MyMsComm.Input
                 i = tab(0)
@@ -486,7 +486,7 @@ Public Class GGMEC4100
 	Public Overloads Overrides Function Init(ByVal bBatchMode As Boolean, ByRef errorMsg As String) As Boolean
 		
 		Dim Found As Boolean
-		Dim ss As String
+		Dim iniPath As String
 		Dim sMessage As String
 		
 		sMessage = ""
@@ -503,11 +503,11 @@ Public Class GGMEC4100
 					
 					FileCopy(UpgradeSupport.GBasicGBGlobal_definst.GB.GLocalPath & "\LocalIni\GMEC4100.ini", UpgradeSupport.GBasicGBGlobal_definst.GB.GLocalPath & "\LocalIni\" & UpgradeSupport.GBasicGBGlobal_definst.GB.ActiveSeasonCode & "\GMEC4100.ini")
 				End If
-				ss = UpgradeSupport.GBasicGBGlobal_definst.GB.GLocalPath & "\LocalIni\" & UpgradeSupport.GBasicGBGlobal_definst.GB.ActiveSeasonCode & "\GMEC4100.ini"
+				iniPath = UpgradeSupport.GBasicGBGlobal_definst.GB.GLocalPath & "\LocalIni\" & UpgradeSupport.GBasicGBGlobal_definst.GB.ActiveSeasonCode & "\GMEC4100.ini"
 			Else
-				ss = UpgradeSupport.GBasicGBGlobal_definst.GB.GLocalPath & "\LocalIni\GMEC4100.ini"
+				iniPath = UpgradeSupport.GBasicGBGlobal_definst.GB.GLocalPath & "\LocalIni\GMEC4100.ini"
 			End If
-			Config.Init(ss)
+			Config.Init(iniPath)
 		End If
 		If Found Then
 			Found = Config.ReadString("Database", "Message", "", sMessage, False)
@@ -815,11 +815,11 @@ Public Class GGMEC4100
 	
 	Friend Function ParameterGet(ByRef Contrast As Short, ByRef Speed As Short, ByRef bBack As Short, ByRef BackBeforePrinting As Short, ByRef bCutter As Short, ByRef CutOffset As Short, ByRef PrintType As Short, ByRef PrintTypeValue As Short, ByRef TicketLength As Short, ByRef UpMargin As Short, ByRef DetectType As Short, ByRef ImageBand As Short) As Boolean
 		
-		Dim cc As String
+		Dim command As String
 		Dim beg2, beg1 As Short
 		Dim st As GDevice.GDeclaration.ERequestStatus
 		Dim ok As Boolean
-		Dim data1 As String
+		Dim answer As String
 		st = GetStatus()
 		ok = (st <> GDevice.GDeclaration.ERequestStatus.NoAnswer) And (st <> GDevice.GDeclaration.ERequestStatus.NoAnswer)
 		If ok Then
@@ -830,68 +830,68 @@ Public Class GGMEC4100
 			MyMsComm.InputLen = 0 
 			
 			MyMsComm.PortOpen = True
-			cc = Chr(2) & "" & Chr(27) & "p" & Chr(3)
-			Send(cc, False)
+			command = Chr(2) & "" & Chr(27) & "p" & Chr(3)
+			Send(command, False)
 			Call Sleep(1500)
-			data1 = MyMsComm.Input
+			answer = MyMsComm.Input
 			PortClose()
 			PortOpen()
-			If Len(data1) < 20 Then
+			If Len(answer) < 20 Then
 				ok = False
 			Else
 				Dim s As String
 				s = Chr(15) & "c"
-				beg1 = InStr(data1, s) + Len(s)
-				beg2 = InStr(beg1, data1, Chr(15))
-				bCutter = CShort(Mid(data1, beg1, beg2 - beg1))
+				beg1 = InStr(answer, s) + Len(s)
+				beg2 = InStr(beg1, answer, Chr(15))
+				bCutter = CShort(Mid(answer, beg1, beg2 - beg1))
 				
 				s = Chr(15) & "d"
-				beg1 = InStr(data1, s) + Len(s)
-				beg2 = InStr(beg1, data1, Chr(15))
-				Contrast = CIntNeg(Mid(data1, beg1, beg2 - beg1))
+				beg1 = InStr(answer, s) + Len(s)
+				beg2 = InStr(beg1, answer, Chr(15))
+				Contrast = CIntNeg(Mid(answer, beg1, beg2 - beg1))
 				s = Chr(15) & "F"
-				beg1 = InStr(data1, s) + Len(s)
-				beg2 = InStr(beg1, data1, Chr(15))
-				UpMargin = CIntNeg(Mid(data1, beg1, beg2 - beg1))
+				beg1 = InStr(answer, s) + Len(s)
+				beg2 = InStr(beg1, answer, Chr(15))
+				UpMargin = CIntNeg(Mid(answer, beg1, beg2 - beg1))
 				s = Chr(15) & "f"
-				beg1 = InStr(data1, s) + Len(s)
-				beg2 = InStr(beg1, data1, Chr(15))
-				CutOffset = CIntNeg(Mid(data1, beg1, beg2 - beg1))
+				beg1 = InStr(answer, s) + Len(s)
+				beg2 = InStr(beg1, answer, Chr(15))
+				CutOffset = CIntNeg(Mid(answer, beg1, beg2 - beg1))
 				s = Chr(15) & "g"
-				beg1 = InStr(data1, s) + Len(s)
-				beg2 = InStr(beg1, data1, ",")
-				PrintType = CShort(Mid(data1, beg1, beg2 - beg1))
+				beg1 = InStr(answer, s) + Len(s)
+				beg2 = InStr(beg1, answer, ",")
+				PrintType = CShort(Mid(answer, beg1, beg2 - beg1))
 				beg1 = beg2 + 1
-				beg2 = InStr(beg1, data1, Chr(15))
-				PrintTypeValue = CShort(Mid(data1, beg1, beg2 - beg1))
+				beg2 = InStr(beg1, answer, Chr(15))
+				PrintTypeValue = CShort(Mid(answer, beg1, beg2 - beg1))
 				
 				s = Chr(15) & "I"
-				beg1 = InStr(data1, s) + Len(s)
-				beg2 = InStr(beg1, data1, Chr(15))
-				ImageBand = CShort(Mid(data1, beg1, beg2 - beg1))
+				beg1 = InStr(answer, s) + Len(s)
+				beg2 = InStr(beg1, answer, Chr(15))
+				ImageBand = CShort(Mid(answer, beg1, beg2 - beg1))
 				s = Chr(15) & "L"
-				beg1 = InStr(data1, s) + Len(s)
-				beg2 = InStr(beg1, data1, Chr(15))
-				TicketLength = CShort(Mid(data1, beg1, beg2 - beg1))
+				beg1 = InStr(answer, s) + Len(s)
+				beg2 = InStr(beg1, answer, Chr(15))
+				TicketLength = CShort(Mid(answer, beg1, beg2 - beg1))
 				
 				s = Chr(15) & "R"
-				beg1 = InStr(data1, s) + Len(s)
-				beg2 = InStr(beg1, data1, Chr(15))
-				bBack = CShort(Mid(data1, beg1, beg2 - beg1))
+				beg1 = InStr(answer, s) + Len(s)
+				beg2 = InStr(beg1, answer, Chr(15))
+				bBack = CShort(Mid(answer, beg1, beg2 - beg1))
 				
 				s = Chr(15) & "r"
-				beg1 = InStr(data1, s) + Len(s)
-				beg2 = InStr(beg1, data1, Chr(15))
-				BackBeforePrinting = CShort(Mid(data1, beg1, beg2 - beg1))
+				beg1 = InStr(answer, s) + Len(s)
+				beg2 = InStr(beg1, answer, Chr(15))
+				BackBeforePrinting = CShort(Mid(answer, beg1, beg2 - beg1))
 				
 				s = Chr(15) & "S"
-				beg1 = InStr(data1, s) + Len(s)
-				beg2 = InStr(beg1, data1, Chr(15))
-				Speed = CShort(Mid(data1, beg1, beg2 - beg1))
+				beg1 = InStr(answer, s) + Len(s)
+				beg2 = InStr(beg1, answer, Chr(15))
+				Speed = CShort(Mid(answer, beg1, beg2 - beg1))
 				s = Chr(15) & "T"
-				beg1 = InStr(data1, s) + Len(s)
-				beg2 = InStr(beg1, data1, Chr(15))
-				DetectType = CShort(Mid(data1, beg1, beg2 - beg1))
+				beg1 = InStr(answer, s) + Len(s)
+				beg2 = InStr(beg1, answer, Chr(15))
+				DetectType = CShort(Mid(answer, beg1, beg2 - beg1))
 				
 			End If
 		End If
@@ -1482,13 +1482,13 @@ Public Class GGMEC4100
 	End Sub
 	
 	Friend Function Send(ByRef data As String, ByRef pause As Boolean) As Boolean
-        Dim BufTemp As String
+        Dim blockText As String
         Dim Code As GDevice.GDeclaration.ERequestStatus
         Dim oldpos, pos As Short
         Dim ok As Boolean
         Dim iblock As Short
 
-        BufTemp = ""
+        blockText = ""
         oldpos = 2
         pos = 1
         ok = True
@@ -1497,14 +1497,14 @@ Public Class GGMEC4100
         Do While pos <> 0
             pos = InStr(oldpos, data, Chr(2))
             If pos <> 0 Then
-                BufTemp = Mid(data, oldpos - 1, pos - oldpos + 1)
+                blockText = Mid(data, oldpos - 1, pos - oldpos + 1)
             Else
-                BufTemp = Mid(data, oldpos - 1)
+                blockText = Mid(data, oldpos - 1)
             End If
             iblock = iblock + 1
             ok = True
             MyMsComm.InBufferCount = 0
-            MyMsComm.Output = BufTemp
+            MyMsComm.Output = blockText
             Do While MyMsComm.OutBufferCount <> 0
                 System.Windows.Forms.Application.DoEvents()
             Loop
