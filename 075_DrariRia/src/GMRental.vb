@@ -681,22 +681,22 @@ ERR_Renamed:
         Dim query As String  'used to put the sentence
         Dim Myquery As New GGQuery.GQuery
         Dim LArticle As New GGArticle.GArticle
-        Dim query2 As String
+        Dim exchangeQuery As String
 
         metok = True 'init to true
 
         ' Rows that pointed at the old article through NewExchangeCode are pointed at the new one,
         ' so exchange chains stay linked after the code changes.
-        query2 = "UPDATE Rental SET NewExchangeCode =" & NewArticleCode.VBtoSQL
-        query2 = query2 & " WHERE CompanyCode" & CompanyCode.VBtoSQLEgal
-        query2 = query2 & " AND ClientCode" & ClientCode.VBtoSQLEgal
-        query2 = query2 & " AND BadgeNumber" & BadgeNumber.VBtoSQLEgal
+        exchangeQuery = "UPDATE Rental SET NewExchangeCode =" & NewArticleCode.VBtoSQL
+        exchangeQuery = exchangeQuery & " WHERE CompanyCode" & CompanyCode.VBtoSQLEgal
+        exchangeQuery = exchangeQuery & " AND ClientCode" & ClientCode.VBtoSQLEgal
+        exchangeQuery = exchangeQuery & " AND BadgeNumber" & BadgeNumber.VBtoSQLEgal
         If DivisionBadgeNumber.Value <> 0 Then
-            query2 = query2 & " AND DivisionBadgeNumber=" & DivisionBadgeNumber.VBtoSQL
+            exchangeQuery = exchangeQuery & " AND DivisionBadgeNumber=" & DivisionBadgeNumber.VBtoSQL
         Else
-            query2 = query2 & " AND DivisionBadgeNumber is NULL "
+            exchangeQuery = exchangeQuery & " AND DivisionBadgeNumber is NULL "
         End If
-        query2 = query2 & " AND NewExchangeCode" & articleCode.VBtoSQLEgal
+        exchangeQuery = exchangeQuery & " AND NewExchangeCode" & articleCode.VBtoSQLEgal
 
         ' When the new article is not found, only the code changes and size and model are kept.
         query = "UPDATE Rental SET ArticleCode=" & NewArticleCode.VBtoSQL
@@ -716,7 +716,7 @@ ERR_Renamed:
 
         If GRentI.ByQuery Then
             Myquery.DSN.Value = GRentI.DSN
-            Myquery.Query.Value = query2
+            Myquery.Query.Value = exchangeQuery
             metok = Myquery.AddNew(GCommit)
             Myquery.Query.Value = query
             metok = Myquery.AddNew(GCommit)
@@ -724,7 +724,7 @@ ERR_Renamed:
             If GCommit Then metok = GGlobal.MDB.BeginTransaction
 
             If metok Then
-                metok = GGlobal.MDB.ExecuteQuery(query2)
+                metok = GGlobal.MDB.ExecuteQuery(exchangeQuery)
             End If
             If metok Then
                 metok = GGlobal.MDB.ExecuteQuery((query))
@@ -753,16 +753,16 @@ ERR_Renamed:
         Dim query As String  'used to put the sentence
         Dim Myquery As New GGQuery.GQuery
         Dim myDate As New GBasic.GBDate
-        Dim mybool As New GBasic.GBBoolean
+        Dim calculate As New GBasic.GBBoolean
 
         metok = True 'init to true
         myDate.Value = Now()
-        mybool.Value = True
+        calculate.Value = True
 
         query = "UPDATE Rental SET state = " & GDeclaration.ERentState.ERSStock
         query = query & ", RealEndDate = " & myDate.DateTimeVBtoSQL(GGlobal.MDB.BaseType)
         query = query & ", RealPrice = 0"
-        query = query & ", Calculate =" & mybool.VBtoSQL(GGlobal.MDB.BaseType)
+        query = query & ", Calculate =" & calculate.VBtoSQL(GGlobal.MDB.BaseType)
         query = query & " WHERE CompanyCode" & CompanyCode.VBtoSQLEgal
         query = query & " AND ClientCode" & ClientCode.VBtoSQLEgal
         query = query & " AND BadgeNumber" & BadgeNumber.VBtoSQLEgal
@@ -1461,12 +1461,12 @@ ERR_Renamed:
     ''' start date. Only the last lookup decides the result.
     ''' </summary>
     Public Function FindDayPrice(ByRef Rental As GRental, ByRef DayPrice As GBasic.GBDouble) As Boolean
-        Dim mt As New GData.GTicket
-        Dim msg As New GData.GPriceGroup
+        Dim ticket As New GData.GTicket
+        Dim priceGroup As New GData.GPriceGroup
 
-        UpgradeSupport.GDataGDGlobal_definst.GD.FindPriceGroup(Rental.CompanyCode, Rental.PackagePriceGroup, msg)
-        UpgradeSupport.GDataGDGlobal_definst.GD.FindTicketWithoutKeyInPG(msg.Code, Rental.CompanyCode, Rental.TicketCode, Rental.TicketMinunit.Value, mt)
-        FindDayPrice = msg.FindPriceWithDate(mt, Rental.TicketMinunit.Value, UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.Code, Rental.startDate, DayPrice, False)
+        UpgradeSupport.GDataGDGlobal_definst.GD.FindPriceGroup(Rental.CompanyCode, Rental.PackagePriceGroup, priceGroup)
+        UpgradeSupport.GDataGDGlobal_definst.GD.FindTicketWithoutKeyInPG(priceGroup.Code, Rental.CompanyCode, Rental.TicketCode, Rental.TicketMinunit.Value, ticket)
+        FindDayPrice = priceGroup.FindPriceWithDate(ticket, Rental.TicketMinunit.Value, UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.Code, Rental.startDate, DayPrice, False)
     End Function
     Public Function FindArticleOnBadge2(ByVal CompanyCode As GBasic.GBString, ByVal ClientCode As GBasic.GBString, ByVal BadgeNumber As GBasic.GBString, ByVal DivisionBadgeNumber As GBasic.GBInteger, ByRef articleCode As GBasic.GBString, ByRef Rental As GRental) As Boolean
         Dim metok As Boolean 'used to know if return is OK
@@ -1864,15 +1864,15 @@ ERR_Renamed:
         Dim metok As Boolean 'used to know if return is OK
         Dim query As String  'used to put the sentence
         Dim Myquery As New GGQuery.GQuery
-        Dim mycalc As New GBasic.GBBoolean
+        Dim calculate As New GBasic.GBBoolean
 
-        mycalc.Value = True
+        calculate.Value = True
         metok = True 'init to true
 
         query = "UPDATE Rental SET RealPrice = " & Rental.realPrice.VBtoSQL
         query = query & ", RealDiscountRate = " & Rental.RealDiscountRate.VBtoSQL
         query = query & ", RealPayed = " & RealPayed.VBtoSQL(GGlobal.MDB.BaseType)
-        query = query & ", Calculate =" & mycalc.VBtoSQL(GGlobal.MDB.BaseType)
+        query = query & ", Calculate =" & calculate.VBtoSQL(GGlobal.MDB.BaseType)
         query = query & " WHERE CompanyCode" & Rental.CompanyCode.VBtoSQLEgal
         query = query & " AND ClientCode" & Rental.ClientCode.VBtoSQLEgal
         query = query & " AND BadgeNumber" & Rental.BadgeNumber.VBtoSQLEgal
@@ -2111,20 +2111,20 @@ ERR_Renamed:
                 BadgeNumber.SQLToVB(MyResult.rdoColumns("BadgeNumber"))
             Else
                 k = 1
-                Dim mys As New FrmChoiceBadge
-                mys.Allbadges = New GBasic.GCollectionString
-                mys.AllClients = New GBasic.GCollectionString
+                Dim choiceForm As New FrmChoiceBadge
+                choiceForm.Allbadges = New GBasic.GCollectionString
+                choiceForm.AllClients = New GBasic.GCollectionString
                 Do While Not MyResult.EOF
                     myclient.Value = MyResult.rdoColumns("Clientcode").Value
                     UpgradeSupport.GGCLientGGCGlobal_definst.GGC.FindClient(CompanyCode, myclient, fclient)
-                    mys.Allbadges.Add(MyResult.rdoColumns("BadgeNumber").Value, CStr(k))
+                    choiceForm.Allbadges.Add(MyResult.rdoColumns("BadgeNumber").Value, CStr(k))
 
-                    mys.AllClients.Add(fclient.Name.Value & " " & fclient.SurName.Value & " (" & myclient.Value & ")", CStr(k))
+                    choiceForm.AllClients.Add(fclient.Name.Value & " " & fclient.SurName.Value & " (" & myclient.Value & ")", CStr(k))
                     k = k + 1
                     MyResult.MoveNext()
                 Loop
-                mys.ShowDialog()
-                mys.Dispose()
+                choiceForm.ShowDialog()
+                choiceForm.Dispose()
 
                 ' The choice comes back through GRentI.SelectBadge. It is cleared after use, so a
                 ' later call cannot reuse it.
