@@ -67,11 +67,11 @@ namespace TalsaZa {
         /// </summary>
         [System.Runtime.InteropServices.DispIdAttribute(292)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        short TwainAcquire([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hWnd);
+        short TwainAcquire([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hWnd);
         
         [System.Runtime.InteropServices.DispIdAttribute(293)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        short TwainSelect([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hWnd);
+        short TwainSelect([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hWnd);
         
         [System.Runtime.InteropServices.DispIdAttribute(294)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
@@ -118,18 +118,18 @@ namespace TalsaZa {
         /// than a copy of the pixels.
         /// </summary>
         [return: System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.Interface)]
-        [return: System.Runtime.InteropServices.ComAliasNameAttribute("StdType.IPictureDisp")]
+        [return: System.Runtime.InteropServices.ComAliasNameAttribute("stdole.IPictureDisp")]
         [System.Runtime.InteropServices.DispIdAttribute(303)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        StdType.IPictureDisp GetPicture();
+        stdole.IPictureDisp GetPicture();
         
         /// <summary>
-        /// Accepts any object that implements StdType.IPictureDisp. It is marshaled as an interface
+        /// Accepts any object that implements stdole.IPictureDisp. It is marshaled as an interface
         /// pointer.
         /// </summary>
         [System.Runtime.InteropServices.DispIdAttribute(304)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        short SetPicture([System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.Interface)] [System.Runtime.InteropServices.ComAliasNameAttribute("StdType.IPictureDisp")] StdType.IPictureDisp pPicture);
+        short SetPicture([System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.Interface)] [System.Runtime.InteropServices.ComAliasNameAttribute("stdole.IPictureDisp")] stdole.IPictureDisp pPicture);
         
         /// <summary>
         /// The angle is a 32-bit int while the flags are 16-bit. crFill is an OLE_COLOR carried as
@@ -137,7 +137,7 @@ namespace TalsaZa {
         /// </summary>
         [System.Runtime.InteropServices.DispIdAttribute(305)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        short Rotate(int iAngle, short iFlags, [System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_COLOR")] uint crFill);
+        short Rotate(int iAngle, short iFlags, [System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_COLOR")] uint crFill);
         
         [System.Runtime.InteropServices.DispIdAttribute(306)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
@@ -153,7 +153,7 @@ namespace TalsaZa {
         
         [System.Runtime.InteropServices.DispIdAttribute(309)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        short Fill([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_COLOR")] uint crFill);
+        short Fill([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_COLOR")] uint crFill);
         
         [System.Runtime.InteropServices.DispIdAttribute(310)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
@@ -169,7 +169,7 @@ namespace TalsaZa {
         
         [System.Runtime.InteropServices.DispIdAttribute(313)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        short Shear(short iAngle, bool bHorizontal, [System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_COLOR")] uint crFill);
+        short Shear(short iAngle, bool bHorizontal, [System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_COLOR")] uint crFill);
         
         [System.Runtime.InteropServices.DispIdAttribute(314)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
@@ -177,13 +177,13 @@ namespace TalsaZa {
         
         [System.Runtime.InteropServices.DispIdAttribute(315)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        short Render([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hDC, float fLeft, float fTop, float fWidth, float fHeight);
+        short Render([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hDC, float fLeft, float fTop, float fWidth, float fHeight);
         
         /// <summary>
         /// The returned DC is an OLE_HANDLE. It is declared next to ReleaseBitmapDC, which takes no
         /// argument, so the control keeps track of the DC itself.
         /// </summary>
-        [return: System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")]
+        [return: System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")]
         [System.Runtime.InteropServices.DispIdAttribute(316)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         int GetBitmapDC();
@@ -214,21 +214,21 @@ namespace TalsaZa {
         
         [System.Runtime.InteropServices.DispIdAttribute(323)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        short SetDIB([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hDIB);
+        short SetDIB([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hDIB);
         
-        [return: System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")]
+        [return: System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")]
         [System.Runtime.InteropServices.DispIdAttribute(324)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         int GetDIB();
         
         [System.Runtime.InteropServices.DispIdAttribute(325)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        short SetDDB([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hDC, [System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hBitmap, [System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hPalette);
+        short SetDDB([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hDC, [System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hBitmap, [System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hPalette);
         
-        [return: System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")]
+        [return: System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")]
         [System.Runtime.InteropServices.DispIdAttribute(326)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        int GetDDB([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hDC);
+        int GetDDB([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hDC);
         
         [System.Runtime.InteropServices.DispIdAttribute(327)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
@@ -244,7 +244,7 @@ namespace TalsaZa {
         
         [System.Runtime.InteropServices.DispIdAttribute(330)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        short Capture([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hDC, float fLeft, float fTop, float fWidth, float fHeight);
+        short Capture([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hDC, float fLeft, float fTop, float fWidth, float fHeight);
         
         [System.Runtime.InteropServices.DispIdAttribute(331)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
@@ -256,11 +256,11 @@ namespace TalsaZa {
         
         [System.Runtime.InteropServices.DispIdAttribute(333)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        short Underlay([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hBitmap, short iFlags);
+        short Underlay([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hBitmap, short iFlags);
         
         [System.Runtime.InteropServices.DispIdAttribute(334)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        short Combine(float fLeft, float fTop, float fWidth, float fHeight, [System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hBitmap, float fSrcLeft, float fSrcTop, int iFlags);
+        short Combine(float fLeft, float fTop, float fWidth, float fHeight, [System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hBitmap, float fSrcLeft, float fSrcTop, int iFlags);
         
         [System.Runtime.InteropServices.DispIdAttribute(335)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
@@ -306,7 +306,7 @@ namespace TalsaZa {
         /// Returns an OLE_HANDLE DC. It is declared next to ReleaseClientDC, which takes no
         /// argument.
         /// </summary>
-        [return: System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")]
+        [return: System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")]
         [System.Runtime.InteropServices.DispIdAttribute(345)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         int GetClientDC();
@@ -351,10 +351,10 @@ namespace TalsaZa {
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         void dbClose();
         
-        [return: System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")]
+        [return: System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")]
         [System.Runtime.InteropServices.DispIdAttribute(356)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        int GetPalette([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hDC);
+        int GetPalette([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hDC);
         
         [System.Runtime.InteropServices.DispIdAttribute(357)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
@@ -376,22 +376,22 @@ namespace TalsaZa {
         /// Returns an OLE_HANDLE DC. PrintEnd takes an hDC, so the value returned here is the one
         /// to hand back.
         /// </summary>
-        [return: System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")]
+        [return: System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")]
         [System.Runtime.InteropServices.DispIdAttribute(360)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         int PrintStart();
         
         [System.Runtime.InteropServices.DispIdAttribute(361)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        void PrintEnd([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hDC);
+        void PrintEnd([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hDC);
         
         [System.Runtime.InteropServices.DispIdAttribute(362)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        short TwainRealize([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hWnd);
+        short TwainRealize([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hWnd);
         
         [System.Runtime.InteropServices.DispIdAttribute(363)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        short TwainEnumSources([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hWnd);
+        short TwainEnumSources([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hWnd);
         
         /// <summary>
         /// The key is marshaled as a BSTR. No result is returned, so IsSupportLocked is the way to
@@ -419,7 +419,7 @@ namespace TalsaZa {
         /// </summary>
         [System.Runtime.InteropServices.DispIdAttribute(368)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        short SaveMemory([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] ref int phMem, short iFormat, short iBitsPerPixel, short iQuality, ref int piSize);
+        short SaveMemory([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] ref int phMem, short iFormat, short iBitsPerPixel, short iQuality, ref int piSize);
         
         /// <summary>
         /// hMem and iSize together describe the buffer. iSize is a 32-bit int, so one buffer
@@ -427,11 +427,11 @@ namespace TalsaZa {
         /// </summary>
         [System.Runtime.InteropServices.DispIdAttribute(369)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        short LoadMemory([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hMem, short iBitsPerPixel, short iPage, short iPages, int iSize);
+        short LoadMemory([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hMem, short iBitsPerPixel, short iPage, short iPages, int iSize);
         
         [System.Runtime.InteropServices.DispIdAttribute(370)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        short GetMemoryInfo([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hMem, short iPage, int iSize);
+        short GetMemoryInfo([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hMem, short iPage, int iSize);
         
         /// <summary>
         /// vBuffer is marshaled as a VARIANT (UnmanagedType.Struct), so a managed array crosses as
@@ -447,7 +447,7 @@ namespace TalsaZa {
         /// </summary>
         [System.Runtime.InteropServices.DispIdAttribute(372)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        bool DeleteRgnHandle([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hRgn);
+        bool DeleteRgnHandle([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hRgn);
         
         [System.Runtime.InteropServices.DispIdAttribute(373)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
@@ -461,7 +461,7 @@ namespace TalsaZa {
         /// Returns a region handle as an OLE_HANDLE integer. DeleteRgnHandle takes the same handle
         /// type.
         /// </summary>
-        [return: System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")]
+        [return: System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")]
         [System.Runtime.InteropServices.DispIdAttribute(375)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         int GetRgnHandle();
@@ -480,11 +480,11 @@ namespace TalsaZa {
         /// </summary>
         [System.Runtime.InteropServices.DispIdAttribute(378)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        short SetRgnColor([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_COLOR")] uint crMatch, short iCombineMode);
+        short SetRgnColor([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_COLOR")] uint crMatch, short iCombineMode);
         
         [System.Runtime.InteropServices.DispIdAttribute(379)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        short SetRgnHandle([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hRgn, float fDx, float fDy, short iCombineMode);
+        short SetRgnHandle([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hRgn, float fDx, float fDy, short iCombineMode);
         
         [System.Runtime.InteropServices.DispIdAttribute(380)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
@@ -502,7 +502,7 @@ namespace TalsaZa {
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         bool IsPtInFloater(float fx, float fy);
         
-        [return: System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")]
+        [return: System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")]
         [System.Runtime.InteropServices.DispIdAttribute(384)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         int GetFloaterHandle();
@@ -529,15 +529,15 @@ namespace TalsaZa {
         
         [System.Runtime.InteropServices.DispIdAttribute(389)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        short AnnSetTag([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hObject, int iTag);
+        short AnnSetTag([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hObject, int iTag);
         
         [System.Runtime.InteropServices.DispIdAttribute(390)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        int AnnGetTag([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hObject);
+        int AnnGetTag([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hObject);
         
         [System.Runtime.InteropServices.DispIdAttribute(391)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        short AnnGetType([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hObject);
+        short AnnGetType([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hObject);
         
         [System.Runtime.InteropServices.DispIdAttribute(392)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
@@ -590,7 +590,7 @@ namespace TalsaZa {
         
         [System.Runtime.InteropServices.DispIdAttribute(404)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        short InsertBitmapListItem(short iIndex, [System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hBitmap);
+        short InsertBitmapListItem(short iIndex, [System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hBitmap);
         
         [System.Runtime.InteropServices.DispIdAttribute(405)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
@@ -618,7 +618,7 @@ namespace TalsaZa {
         
         [System.Runtime.InteropServices.DispIdAttribute(411)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        short AnnLoadMemory([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hMem, int iSize);
+        short AnnLoadMemory([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hMem, int iSize);
         
         /// <summary>
         /// Like SaveMemory, both the handle and the size are by-ref and written back by the
@@ -626,7 +626,7 @@ namespace TalsaZa {
         /// </summary>
         [System.Runtime.InteropServices.DispIdAttribute(412)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        short AnnSaveMemory([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] ref int phMem, short iFormat, bool bSelected, ref int piSize);
+        short AnnSaveMemory([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] ref int phMem, short iFormat, bool bSelected, ref int piSize);
         
         [System.Runtime.InteropServices.DispIdAttribute(413)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
@@ -687,7 +687,7 @@ namespace TalsaZa {
         
         [System.Runtime.InteropServices.DispIdAttribute(426)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        int AnnGetPointCount([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hObject);
+        int AnnGetPointCount([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hObject);
         
         /// <summary>
         /// Returns a VARIANT. AnnGetPointCount gives the count of points for the same hObject.
@@ -695,12 +695,12 @@ namespace TalsaZa {
         [return: System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.Struct)]
         [System.Runtime.InteropServices.DispIdAttribute(427)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        object AnnGetPointX([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hObject);
+        object AnnGetPointX([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hObject);
         
         [return: System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.Struct)]
         [System.Runtime.InteropServices.DispIdAttribute(428)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        object AnnGetPointY([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hObject);
+        object AnnGetPointY([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hObject);
         
         [System.Runtime.InteropServices.DispIdAttribute(429)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
@@ -724,11 +724,11 @@ namespace TalsaZa {
         
         [System.Runtime.InteropServices.DispIdAttribute(433)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        short DrawShape(short uShape, [System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int BackgroundImage);
+        short DrawShape(short uShape, [System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int BackgroundImage);
         
         [System.Runtime.InteropServices.DispIdAttribute(434)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        short DrawText([System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)] string szText, [System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int ForegroundImage);
+        short DrawText([System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)] string szText, [System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int ForegroundImage);
         
         [System.Runtime.InteropServices.DispIdAttribute(435)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
@@ -744,19 +744,19 @@ namespace TalsaZa {
         
         [System.Runtime.InteropServices.DispIdAttribute(438)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        short AnnLock([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hObject, [System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)] string pszKey, bool fSelected);
+        short AnnLock([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hObject, [System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)] string pszKey, bool fSelected);
         
         [System.Runtime.InteropServices.DispIdAttribute(439)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        short AnnUnlock([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hObject, [System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)] string pszKey);
+        short AnnUnlock([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hObject, [System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)] string pszKey);
         
         [System.Runtime.InteropServices.DispIdAttribute(440)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        bool AnnGetLocked([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hObject);
+        bool AnnGetLocked([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hObject);
         
         [System.Runtime.InteropServices.DispIdAttribute(441)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        short AnnUnrealize([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hObject, bool fSelected);
+        short AnnUnrealize([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hObject, bool fSelected);
         
         [System.Runtime.InteropServices.DispIdAttribute(442)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
@@ -764,24 +764,24 @@ namespace TalsaZa {
         
         [System.Runtime.InteropServices.DispIdAttribute(443)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        short AnnSetHyperlinkString([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hObject, short uType, [System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)] string pszHyperlink);
+        short AnnSetHyperlinkString([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hObject, short uType, [System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)] string pszHyperlink);
         
         [System.Runtime.InteropServices.DispIdAttribute(444)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        short AnnSetHyperlinkMsg([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hObject, short uType, int lParam1, int lParam2, int lParam3, int lParam4, int lParam5);
+        short AnnSetHyperlinkMsg([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hObject, short uType, int lParam1, int lParam2, int lParam3, int lParam4, int lParam5);
         
         [System.Runtime.InteropServices.DispIdAttribute(445)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        short AnnGetHyperlinkType([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hObject);
+        short AnnGetHyperlinkType([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hObject);
         
         [return: System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)]
         [System.Runtime.InteropServices.DispIdAttribute(446)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        string AnnGetHyperlinkString([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hObject);
+        string AnnGetHyperlinkString([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hObject);
         
         [System.Runtime.InteropServices.DispIdAttribute(447)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        int AnnGetHyperlinkParam([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hObject, short iParamIndex);
+        int AnnGetHyperlinkParam([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hObject, short iParamIndex);
         
         [System.Runtime.InteropServices.DispIdAttribute(448)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
@@ -797,7 +797,7 @@ namespace TalsaZa {
         
         [System.Runtime.InteropServices.DispIdAttribute(451)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        short TwainCloseSession([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hWnd);
+        short TwainCloseSession([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hWnd);
         
         [System.Runtime.InteropServices.DispIdAttribute(452)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
@@ -813,7 +813,7 @@ namespace TalsaZa {
         
         [System.Runtime.InteropServices.DispIdAttribute(455)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        short AnnEnumerate([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hObject, short iFlags, [System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)] string pszUserList);
+        short AnnEnumerate([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hObject, short iFlags, [System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)] string pszUserList);
         
         [System.Runtime.InteropServices.DispIdAttribute(456)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
@@ -826,32 +826,32 @@ namespace TalsaZa {
         /// </summary>
         [System.Runtime.InteropServices.DispIdAttribute(457)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        short WindowLevelFillLUT([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_COLOR")] uint crStart, [System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_COLOR")] uint crEnd, int nLow, int nHigh, short nLowBit, short nHighBit, int nMinValue, int nMaxValue, bool bInside);
+        short WindowLevelFillLUT([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_COLOR")] uint crStart, [System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_COLOR")] uint crEnd, int nLow, int nHigh, short nLowBit, short nHighBit, int nMinValue, int nMaxValue, bool bInside);
         
         [System.Runtime.InteropServices.DispIdAttribute(458)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        short AnnDestroy([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hObject, short iFlags);
+        short AnnDestroy([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hObject, short iFlags);
         
         /// <summary>
         /// Returns the new object's handle as an OLE_HANDLE. The other Ann* members take it as
         /// hObject.
         /// </summary>
-        [return: System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")]
+        [return: System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")]
         [System.Runtime.InteropServices.DispIdAttribute(459)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         int AnnCreate(short iType, bool bAutoInsert, bool bVisible);
         
         [System.Runtime.InteropServices.DispIdAttribute(460)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        short AnnInsert([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hContainer, [System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hObject, bool bStripContainer);
+        short AnnInsert([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hContainer, [System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hObject, bool bStripContainer);
         
         [System.Runtime.InteropServices.DispIdAttribute(461)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        short AnnDefine([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hObject, float x, float y, short iState);
+        short AnnDefine([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hObject, float x, float y, short iState);
         
         [System.Runtime.InteropServices.DispIdAttribute(462)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        short AnnSetAutoDefaults([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hObject, short iFlags);
+        short AnnSetAutoDefaults([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hObject, short iFlags);
         
         [System.Runtime.InteropServices.DispIdAttribute(463)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
@@ -859,40 +859,40 @@ namespace TalsaZa {
         
         [System.Runtime.InteropServices.DispIdAttribute(464)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        short AnnSetUser([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hObject, [System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)] string pOldUser, [System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)] string pNewUser, bool bSelected);
+        short AnnSetUser([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hObject, [System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)] string pOldUser, [System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)] string pNewUser, bool bSelected);
         
         [System.Runtime.InteropServices.DispIdAttribute(465)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        short AnnSetVisible([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hObject, bool bVisible, short iFlags, [System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)] string pszUserList);
+        short AnnSetVisible([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hObject, bool bVisible, short iFlags, [System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)] string pszUserList);
         
         [System.Runtime.InteropServices.DispIdAttribute(466)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        bool AnnGetVisible([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hObject);
+        bool AnnGetVisible([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hObject);
         
         [System.Runtime.InteropServices.DispIdAttribute(467)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        short AnnSetSelected([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hObject, bool bValue, bool bSelected);
+        short AnnSetSelected([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hObject, bool bValue, bool bSelected);
         
         [System.Runtime.InteropServices.DispIdAttribute(468)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        short AnnGroup([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hObject, short iFlags, [System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)] string pszUserList);
+        short AnnGroup([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hObject, short iFlags, [System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)] string pszUserList);
         
         [System.Runtime.InteropServices.DispIdAttribute(469)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        short AnnUngroup([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hObject, short iFlags, [System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)] string pszUserList);
+        short AnnUngroup([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hObject, short iFlags, [System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)] string pszUserList);
         
-        [return: System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")]
+        [return: System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")]
         [System.Runtime.InteropServices.DispIdAttribute(470)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        int AnnGetObjectFromTag([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hObject, int lTag, bool bSelected);
+        int AnnGetObjectFromTag([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hObject, int lTag, bool bSelected);
         
         [System.Runtime.InteropServices.DispIdAttribute(471)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        short AnnSetAutoMenuItemEnable([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hObject, short iType, short iItem, short iEnable, short iFlags, [System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)] string pszUserList);
+        short AnnSetAutoMenuItemEnable([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hObject, short iType, short iItem, short iEnable, short iFlags, [System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)] string pszUserList);
         
         [System.Runtime.InteropServices.DispIdAttribute(472)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        short AnnGetAutoMenuItemEnable([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hObject, short iType, short iItem);
+        short AnnGetAutoMenuItemEnable([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hObject, short iType, short iItem);
         
         /// <summary>
         /// vMem is a VARIANT, so a managed byte array crosses as a SAFEARRAY. lSize is a 32-bit
@@ -951,26 +951,26 @@ namespace TalsaZa {
         /// OLE_COLOR is returned as uint. Casting it to int flips values that have the high bit
         /// set.
         /// </summary>
-        [return: System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_COLOR")]
+        [return: System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_COLOR")]
         [System.Runtime.InteropServices.DispIdAttribute(481)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         uint get_UserPalette(short iIndex);
         
         [System.Runtime.InteropServices.DispIdAttribute(481)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        void set_UserPalette(short iIndex, [System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_COLOR")] uint p1);
+        void set_UserPalette(short iIndex, [System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_COLOR")] uint p1);
 
         /// <summary>
         /// Indexed handle property: each element is an OLE_HANDLE carried as int.
         /// </summary>
-        [return: System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")]
+        [return: System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")]
         [System.Runtime.InteropServices.DispIdAttribute(482)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         int get_ColorPlanes(short iIndex);
         
         [System.Runtime.InteropServices.DispIdAttribute(482)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        void set_ColorPlanes(short iIndex, [System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int p1);
+        void set_ColorPlanes(short iIndex, [System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int p1);
 
         /// <summary>
         /// Read-only indexed property: no set_ member exists for DispId 483.
@@ -1008,14 +1008,14 @@ namespace TalsaZa {
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         void set_PolygonY(short iIndex, float p1);
 
-        [return: System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_COLOR")]
+        [return: System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_COLOR")]
         [System.Runtime.InteropServices.DispIdAttribute(487)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         uint get_AnimationPalette(short iIndex);
         
         [System.Runtime.InteropServices.DispIdAttribute(487)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        void set_AnimationPalette(short iIndex, [System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_COLOR")] uint p1);
+        void set_AnimationPalette(short iIndex, [System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_COLOR")] uint p1);
 
         /// <summary>
         /// Read-only, like DispId 489. Both are paired by index with the resolutions read by
@@ -1045,27 +1045,27 @@ namespace TalsaZa {
         /// This indexed property takes two float coordinates as its index rather than a short
         /// index.
         /// </summary>
-        [return: System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_COLOR")]
+        [return: System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_COLOR")]
         [System.Runtime.InteropServices.DispIdAttribute(491)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         uint get_Pixel(float x, float y);
         
         [System.Runtime.InteropServices.DispIdAttribute(491)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        void set_Pixel(float x, float y, [System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_COLOR")] uint p2);
+        void set_Pixel(float x, float y, [System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_COLOR")] uint p2);
 
         /// <summary>
         /// Unlike the other indexed properties, this one takes a 32-bit index, so it can address
         /// more than 32767 entries.
         /// </summary>
-        [return: System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_COLOR")]
+        [return: System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_COLOR")]
         [System.Runtime.InteropServices.DispIdAttribute(492)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         uint get_LevelLUT(int iIndex);
 
         [System.Runtime.InteropServices.DispIdAttribute(492)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        void set_LevelLUT(int iIndex, [System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_COLOR")] uint p1);
+        void set_LevelLUT(int iIndex, [System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_COLOR")] uint p1);
 
         [System.Runtime.InteropServices.DispIdAttribute(493)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
@@ -1089,34 +1089,34 @@ namespace TalsaZa {
         /// </summary>
         [System.Runtime.InteropServices.DispIdAttribute(495)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        float get_AnnRectLeft([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hObject);
+        float get_AnnRectLeft([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hObject);
         
         [System.Runtime.InteropServices.DispIdAttribute(495)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        void set_AnnRectLeft([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hObject, float p1);
+        void set_AnnRectLeft([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hObject, float p1);
 
         [System.Runtime.InteropServices.DispIdAttribute(496)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        float get_AnnRectTop([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hObject);
+        float get_AnnRectTop([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hObject);
         
         [System.Runtime.InteropServices.DispIdAttribute(496)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        void set_AnnRectTop([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hObject, float p1);
+        void set_AnnRectTop([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hObject, float p1);
 
         [System.Runtime.InteropServices.DispIdAttribute(497)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        float get_AnnRectWidth([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hObject);
+        float get_AnnRectWidth([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hObject);
         
         [System.Runtime.InteropServices.DispIdAttribute(497)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        void set_AnnRectWidth([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hObject, float p1);
+        void set_AnnRectWidth([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hObject, float p1);
 
         [System.Runtime.InteropServices.DispIdAttribute(498)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        float get_AnnRectHeight([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hObject);
+        float get_AnnRectHeight([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hObject);
         
         [System.Runtime.InteropServices.DispIdAttribute(498)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        void set_AnnRectHeight([System.Runtime.InteropServices.ComAliasNameAttribute("StdType.OLE_HANDLE")] int hObject, float p1);
+        void set_AnnRectHeight([System.Runtime.InteropServices.ComAliasNameAttribute("stdole.OLE_HANDLE")] int hObject, float p1);
     }
 }
