@@ -339,17 +339,17 @@ Public Class GGIER512
 			End If
 			'-- decodage des champs speciaux
 			Select Case fi.FieldType
-				Case 1, 12 : EditFields = EditTextField(fi, tmpstr)
-				Case 5
+				Case GDevice.GDeclaration.EFieldType.Text, GDevice.GDeclaration.EFieldType.VariableText : EditFields = EditTextField(fi, tmpstr)
+				Case GDevice.GDeclaration.EFieldType.LoadedPicture
 					EditFields = EditLoadedPictureField(fi, tmpstr)
-				Case 2
+				Case GDevice.GDeclaration.EFieldType.Picture
 					EditFields = EditPictureField(fi, tmpstr)
-				Case 6
+				Case GDevice.GDeclaration.EFieldType.StaticPicture
 					If fi.Info <> "" Then EditFields = EditPictureField(fi, tmpstr)
-				Case 3
+				Case GDevice.GDeclaration.EFieldType.BarCode
 					EditFields = EditBarCodeField(fi, tmpstr)
-				Case 4 : fi.Info = VB6.Format(Now, fi.Info) : EditFields = EditTextField(fi, tmpstr)
-				Case GDevice.GDeclaration.EFieldType.SerialNumber, GDevice.GDeclaration.EFieldType.SerialNumberPrefix, GDevice.GDeclaration.EFieldType.SerialNumberCode, GDevice.GDeclaration.EFieldType.SerialNumberLuhnKey, GDevice.GDeclaration.EFieldType.SerialNumberWithoutKey 'RFE - 20130 - V2.30
+				Case GDevice.GDeclaration.EFieldType.Date : fi.Info = VB6.Format(Now, fi.Info) : EditFields = EditTextField(fi, tmpstr)
+				Case GDevice.GDeclaration.EFieldType.SerialNumber, GDevice.GDeclaration.EFieldType.SerialNumberPrefix, GDevice.GDeclaration.EFieldType.SerialNumberCode, GDevice.GDeclaration.EFieldType.SerialNumberLuhnKey, GDevice.GDeclaration.EFieldType.SerialNumberWithoutKey
 					'-----------------------------------------------------------------------------------------------------
 					'La variable Request.SerialNumber.Value n'etant pas renseignee en mode "specimen"
 					'on la renseigne avec le contenu du champ au cas ou on demanderait plusieurs champs
@@ -368,7 +368,7 @@ Public Class GGIER512
 						Loop While req.SerialNumber.Value = "" And DateDiff(DateInterval.Second, d, Now) < 5
 						Request.SerialNumber.Value = req.SerialNumber.Value
 					End If
-					fi.Info = GGBasic.FormatSerialNumberWithLuhnKey(Request.SerialNumber.Value, True) 'RFE 20130 (V2.30)
+					fi.Info = GGBasic.FormatSerialNumberWithLuhnKey(Request.SerialNumber.Value, True)
 					' The formatted serial is expected in three parts separated by "-". Part 0 is
 					' GTS_CODE, part 1 is CODE, part 2 is LUHN_KEY, and LICENCE_OWNER is parts 0
 					' and 1. Any other part count leaves the full string printed.
@@ -380,7 +380,7 @@ Public Class GGIER512
 						Case GDevice.GDeclaration.EFieldType.SerialNumberWithoutKey : If t.Length = 3 Then fi.Info = t(0) & "-" & t(1)
 					End Select
 					EditFields = EditTextField(fi, tmpstr)
-				Case 11 'RFE - 20130
+				Case GDevice.GDeclaration.EFieldType.PermissionSerialNumber
 					' A specimen has no ticket codes, so an entry is created and filled from the
 					' field. The collection is indexed from 1.
 					If Request.IsSpecimen Then
@@ -435,21 +435,21 @@ Public Class GGIER512
 		Select Case dir
 			' Moves the readable text 3 units away from the barcode on the side given by its
 			' writing direction.
-			Case 2 : y += 3
-			Case 1 : y -= 3
-			Case 4 : x += 3
-			Case 3 : x -= 3
+			Case GDevice.GDeclaration.EFieldWritingDirection.TopDown : y += 3
+			Case GDevice.GDeclaration.EFieldWritingDirection.BottomUp : y -= 3
+			Case GDevice.GDeclaration.EFieldWritingDirection.RightLeft : x += 3
+			Case GDevice.GDeclaration.EFieldWritingDirection.LeftRight : x -= 3
 		End Select
-		Dim renard As GDevice.GRField = New GDevice.GRField
-		renard.FieldType = 1
-		renard.Info = text
-		renard.XPos = x
-		renard.YPos = y
-		renard.XDim = 2
-		renard.YDim = 2
-		renard.WritingDirection = dir
+		Dim field As GDevice.GRField = New GDevice.GRField
+		field.FieldType = GDevice.GDeclaration.EFieldType.Text
+		field.Info = text
+		field.XPos = x
+		field.YPos = y
+		field.XDim = 2
+		field.YDim = 2
+		field.WritingDirection = dir
 		Dim str As String = ""
-		If EditTextField(renard, str) Then st = st & str & vbCrLf
+		If EditTextField(field, str) Then st = st & str & vbCrLf
 	End Sub
 
 	'------------------------------------------------------------

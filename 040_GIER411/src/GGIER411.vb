@@ -258,13 +258,13 @@ Public Class GGIER411 : Inherits GDevice.GPrinterDriver
 
         ' Directions other than 2, 3 and 4 return False and leave returnstr as it was.
         Select Case Field.WritingDirection
-            Case 2 'GDevice.GDeclaration.EFieldWritingDirection.TopDown
+            Case GDevice.GDeclaration.EFieldWritingDirection.TopDown
                 out = "^B"
 
-            Case 3 'GDevice.GDeclaration.EFieldWritingDirection.LeftRight
+            Case GDevice.GDeclaration.EFieldWritingDirection.LeftRight
                 out = "^D"
 
-            Case 4 'GDevice.GDeclaration.EFieldWritingDirection.RightLeft
+            Case GDevice.GDeclaration.EFieldWritingDirection.RightLeft
                 ' Right to left printing moves the start back by the barcode height.
                 XPos -= MmToInch(Field.YDim)
                 out = "^C"
