@@ -19,7 +19,7 @@ Public Class GManagementModel
     Private mvarCTicketCode As New GBasic.GBString
     Private mvarRTicketCode As New GBasic.GBString
     Private mvarDTicketCode As New GBasic.GBString
-    Private mvarCardType As GData.GDeclaration.ECardType = CType(8, GData.GDeclaration.ECardType)
+    Private mvarCardType As GData.GDeclaration.ECardType = GData.GDeclaration.ECardType.EGDCHobbiesCard
 
     Public Property CompanyCode() As GBasic.GBString
         Get

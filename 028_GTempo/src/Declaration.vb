@@ -523,7 +523,7 @@ Public Class GManagementModel
 	''' </summary>
 	Private Sub Class_Initialize_Renamed()
 		mvarCompanyCode.Value = ""
-		mvarCardType = 5
+		mvarCardType = GData.GDeclaration.ECardType.EGDCSkiTimeCard
 		mvarCode.Value = ""
 		mvarLabel.Value = ""
 		mvarValid.Value = True

@@ -170,7 +170,7 @@ Public Class GTicketTempo
 	''' </summary>
 	Private Sub Class_Initialize_Renamed()
         mvarCompanyCode.Value = ""
-        mvarCardType = 5
+        mvarCardType = GData.GDeclaration.ECardType.EGDCSkiTimeCard
         mvarManagementModel_Code.Value = ""
         mvarTicket_Code.Value = ""
         mvarTicket_Usage = 0
