@@ -170,12 +170,12 @@ Partial Friend Class frmCard
 				If GGlobal.WaitTime = -1 Then
 					GGlobal.WaitTime = _waitTime
 				End If
-                GNumWaitTime.Text = CStr(CStr(GGlobal.WaitTime))
+                GNumWaitTime.Text = CStr(GGlobal.WaitTime)
 				GNumWaitTime.GEnabled = True
 			Else
 				' Otherwise the model's wait time is forced and editing is disabled.
 				GGlobal.WaitTime = _waitTime
-				GNumWaitTime.Text = CStr(CStr(GGlobal.WaitTime))
+				GNumWaitTime.Text = CStr(GGlobal.WaitTime)
 				GNumWaitTime.GEnabled = False
 			End If
 		End If
@@ -396,7 +396,7 @@ Partial Friend Class frmCard
 		' within the limit are written to the configuration.
 		If GGlobal.WaitTime > MaxWaitTime Then
 			GGlobal.WaitTime = MaxWaitTime
-            GNumWaitTime.Text = CStr(CStr(GGlobal.WaitTime))
+            GNumWaitTime.Text = CStr(GGlobal.WaitTime)
 		Else 
 			Dim bRetWrite As Boolean
 			bRetWrite = GGlobal.Config.WriteInteger("Parameter", "WaitTime", GGlobal.WaitTime)

@@ -243,7 +243,7 @@ Friend Class mdiContract
 	End Sub
 
 	Private Sub cmdHelp_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdHelp.Click
-		MHelp.DisplayTopic(CInt(Me.Handle.ToInt32), "GUIData_RideContract.htm")
+		MHelp.DisplayTopic(Me.Handle.ToInt32, "GUIData_RideContract.htm")
 	End Sub
 
 	Private Sub cmdOK_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOK.Click
