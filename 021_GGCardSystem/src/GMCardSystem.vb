@@ -479,7 +479,7 @@ Friend Class GMCardSystem
 
         Dim newCardSystem As GCardSystem
         Dim ThisSystemCode As ECardSystem
-        Dim NotDone As Boolean
+        Dim Found As Boolean
         Dim Work As Boolean
 
         'Initializations
@@ -505,8 +505,8 @@ Friend Class GMCardSystem
                 ThisSystemCode = CInt(result.rdoColumns("Code").Value)
                 ' Codes in the table that the company does not allow fail here. They are skipped,
                 ' but each one records a "CardSystem not found" error.
-                NotDone = Me.GetCardSystemComponent(ThisSystemCode, newCardSystem)
-                Work = NotDone
+                Found = Me.GetCardSystemComponent(ThisSystemCode, newCardSystem)
+                Work = Found
                 If Work And Not FilterJob Is Nothing Then
                     Work = (newCardSystem.GetJob = FilterJob.Value)
                 End If

@@ -348,10 +348,10 @@ L0:
     ''' <summary>
     ''' XOR of the character codes from nStart over nLength characters.
     ''' </summary>
-    Private Function CalculeLRC(ByRef str_Renamed As String, ByRef nStart As Short, ByRef nLength As Short) As Short
+    Private Function CalculeLRC(ByRef frame As String, ByRef nStart As Short, ByRef nLength As Short) As Short
         Dim i As Short
         For i = nStart To nStart + nLength - 1
-            CalculeLRC = CalculeLRC Xor Asc(Mid$(str_Renamed, i, 1))
+            CalculeLRC = CalculeLRC Xor Asc(Mid$(frame, i, 1))
         Next i
     End Function
 

@@ -455,21 +455,21 @@ Friend Class mdiTicketTempo
 	
 	Private Sub cmdDelete_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdDelete.Click
 		'SUPPRIME UN QUARTER SUR LA GRILLE ET SUR LE MODELE
-		Dim Self As Short
+		Dim DeletedRow As Short
 		
 		Modify = True
 		' Bookmark > 1 keeps the two header rows from being deleted.
 		If nbrQuarter > 1 And TDBGrid.Bookmark > 1 Then
 			X.Redim(0, nbrQuarter - 1, 0, NbrPeriod)
 			If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.EDeleteConfirm) = MsgBoxResult.Yes Then
-				Self = TDBGrid.Bookmark
+				DeletedRow = TDBGrid.Bookmark
 				nbrQuarter = nbrQuarter - 1
 				If nbrQuarter <> 0 Then TDBGrid.Update()
-				X.Delete(1, Self)
+				X.Delete(1, DeletedRow)
 				If nbrQuarter > 0 Then
-					If Self > 0 Then
+					If DeletedRow > 0 Then
 						' Selection moves to the row above the deleted one.
-						TDBGrid.Bookmark = Self - 1
+						TDBGrid.Bookmark = DeletedRow - 1
 					Else
 						TDBGrid.Bookmark = 0
 					End If

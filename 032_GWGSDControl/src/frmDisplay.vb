@@ -413,8 +413,8 @@ Friend Class frmDisplay
                 ok = False
 
                 msg = FindMsg(ELabel.ELNoConnectionWithControlServer)
-                Dim bb As String = FindMsg(ELabel.ElBlockNotPossible)
-                GUI.GMessageBox.Exclamation(msg, bb)
+                Dim title As String = FindMsg(ELabel.ElBlockNotPossible)
+                GUI.GMessageBox.Exclamation(msg, title)
                 cmdBlock.Enabled = False
             End If
         Else

@@ -270,7 +270,7 @@ Partial Friend Class frmMain
 	End Sub
 	
 	Private Sub cmdApplyRights_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdApplyRights.Click
-		Dim Beurk As Boolean
+		Dim Recursive As Boolean
 		Dim FileName, Direcory As String
 		Dim Result As Boolean
 		
@@ -291,9 +291,9 @@ Partial Friend Class frmMain
 			If Microsoft.VisualBasic.Right(Direcory, 1) = "\" Then
 				Direcory = Microsoft.VisualBasic.Left(Direcory, Len(Direcory) - 1)
 			End If
-			Beurk = (chkRecursive.CheckState = CheckState.Checked)
+			Recursive = (chkRecursive.CheckState = CheckState.Checked)
 			Me.Cursor = System.Windows.Forms.Cursors.WaitCursor   'whait cursor
-            Result = AppliquerLesDroits(CType(IIf(Beurk, GGlobal.ETypeOfData.ETODDirectoryRecursive, GGlobal.ETypeOfData.ETODDirectory), GGlobal.ETypeOfData), Direcory, bDisplay)
+            Result = AppliquerLesDroits(CType(IIf(Recursive, GGlobal.ETypeOfData.ETODDirectoryRecursive, GGlobal.ETypeOfData.ETODDirectory), GGlobal.ETypeOfData), Direcory, bDisplay)
             Me.Cursor = System.Windows.Forms.Cursors.Default   'NO wait cursor
 			If Result Then DisplayStatus("Les droits ont été appliqués")
 		Else 

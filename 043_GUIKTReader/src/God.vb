@@ -140,7 +140,7 @@ Friend Class CMessage
 
     Private Function FindMessage(ByVal Domain As Integer, ByVal Code As Integer, ByVal Language As String) As String
         Dim strQuery As String
-        Dim atell As System.Data.Odbc.OdbcCommand
+        Dim command As System.Data.Odbc.OdbcCommand
         Dim myDataReader As System.Data.Odbc.OdbcDataReader
 
         ' The language becomes a bracketed column name, so any "]" in it is doubled to keep the
@@ -148,8 +148,8 @@ Friend Class CMessage
         strQuery = "Select [Domain],Code,[" & Replace(Language, "]", "]]") & "] From Message" & " Where [Domain]=" & CStr(Domain) & " And Code=" & CStr(Code)
 
         Try
-            atell = New System.Data.Odbc.OdbcCommand(strQuery, myConnection)
-            myDataReader = atell.ExecuteReader()
+            command = New System.Data.Odbc.OdbcCommand(strQuery, myConnection)
+            myDataReader = command.ExecuteReader()
         Catch
             FindMessage = ""
             Exit Function
