@@ -407,8 +407,7 @@ Friend Class frmConfigureAndTest
             DrawText(75, 25, VB6.Format(Now, "hh:mm:ss"))
 
 
-            ' The literal 5 matches MyDomain. Labels are drawn at y = 5, and values at y = 25 or
-            ' 37 on the same x.
+            ' Labels are drawn at y = 5, and values at y = 25 or 37 on the same x.
             DrawText(70, 5, GGlobal.MMessage.FindMessage(MyDomain, EGSD360CFG.EGCPrinterType)) '"Type Imprimante"
             If GGlobal.IsPrinterTX Then
                 DrawText(70, 25, GGlobal.MMessage.FindMessage(MyDomain, EGSD360CFG.EGCPrinterTX)) 'TX
