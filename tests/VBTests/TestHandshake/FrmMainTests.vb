@@ -100,11 +100,12 @@ Public Class TestHandshakeTests
             Thread.Sleep(100)
         Loop
         Assert.NotNull(dialog)
-        dialog.Invoke(Sub()
-                          Dim name As Control = Descendants(dialog).First(Function(c) TypeOf c Is ComboBox AndAlso c.Visible AndAlso CType(c, ComboBox).DropDownStyle = ComboBoxStyle.DropDown)
-                          name.Text = file
-                          Descendants(dialog).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
-                      End Sub)
+        ' Through the main form, whose window lasts the whole test, so that the call cannot wait on a dialog window that is gone.
+        host.Invoke(Sub()
+                        Dim name As Control = Descendants(dialog).First(Function(c) TypeOf c Is ComboBox AndAlso c.Visible AndAlso CType(c, ComboBox).DropDownStyle = ComboBoxStyle.DropDown)
+                        name.Text = file
+                        Descendants(dialog).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
+                    End Sub)
         host.WaitFor(Function() Form.txtDisplay.Text.Contains("Receive:"))
         Dim text As String = Shown()
         Assert.Contains("<Permission UPID=""0001-2024-000017"" TicketCode=""JOUR"" TicketId=""12"" Blocked=""0"" />", text.Replace("""/>", """ />"))
