@@ -28,14 +28,13 @@ namespace GDCitizen
         /// </summary>
         public override bool Init()
         {
-            bool result;
             if (this.InitOK)
             {
-                result = true;
+                return true;
             }
             else if (!UpgradeSupport.GBasicGBGlobal_definst.GB.Init(true))
             {
-                result = false;
+                return false;
             }
             else
             {
@@ -85,7 +84,6 @@ namespace GDCitizen
                     return true;
                 }
             }
-            return result;
         }
 
         /// <summary>
