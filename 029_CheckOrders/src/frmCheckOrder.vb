@@ -324,6 +324,7 @@ Public Class frmCheckOrder
         bOk = MyGGclient.GGC.BeginTransaction
         If Not bOk Then
             txtResult.AppendText("Erreur de la base de données" + vbCrLf)
+            cmdQuit.Enabled = True
             Return
         End If
 
@@ -335,6 +336,7 @@ Public Class frmCheckOrder
         Else
             txtResult.AppendText("Erreur de la base de données" + vbCrLf)
             MyGGclient.GGC.EndTransaction(False)
+            cmdQuit.Enabled = True
             Return
         End If
 
@@ -346,6 +348,7 @@ Public Class frmCheckOrder
         Else
             txtResult.AppendText("Erreur de la base de données" + vbCrLf)
             MyGGclient.GGC.EndTransaction(False)
+            cmdQuit.Enabled = True
             Return
         End If
 
@@ -356,6 +359,7 @@ Public Class frmCheckOrder
         If Not bOk Then
             txtResult.AppendText("Erreur de la base de données" + vbCrLf)
             MyGGclient.GGC.EndTransaction(False)
+            cmdQuit.Enabled = True
 
             Return
         End If

@@ -160,6 +160,31 @@ Public Class CheckOrderFormTests
     End Sub
 
     <Fact>
+    Public Sub AFailedPaymentRemoval_LetsTheOperatorQuit()
+        Client("CREATE FUNCTION co_refuse() RETURNS trigger LANGUAGE plpgsql AS 'BEGIN RAISE EXCEPTION ''refused''; END'")
+        Client("CREATE TRIGGER co_refuse BEFORE DELETE ON EncashPaymentOrder FOR EACH ROW EXECUTE FUNCTION co_refuse()")
+        Try
+            Using host As FormHost = Start()
+                ClickBegin(host)
+                ClickContinue(host)
+                host.WaitFor(Function() Result(host).Contains("Suppression des payments" & vbCrLf & "Erreur de la base de données"))
+                Dim quit As Boolean = host.Invoke(Function() CType(host.Form, frmCheckOrder).cmdQuit.Enabled)
+                ' Begin still waits for a Continue that no longer comes: the test releases it.
+                host.Invoke(Sub()
+                                Dim form As frmCheckOrder = CType(host.Form, frmCheckOrder)
+                                form.cmdContinue.Enabled = True
+                                form.cmdContinue.PerformClick()
+                            End Sub)
+                Assert.True(quit)
+                Assert.Equal(3, ClientCount("SELECT COUNT(*) FROM CurrentOrder WHERE CompanyCode='29'"))
+            End Using
+        Finally
+            Client("DROP TRIGGER co_refuse ON EncashPaymentOrder")
+            Client("DROP FUNCTION co_refuse()")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub SecondContinue_DeletesOnlyTheNewCashPositionsOfTheOrdersDesks()
         Dim before As String = Path.Combine(CashFolder, "29-U1-M1-05-1.mdb")
         File.WriteAllText(before, "")
