@@ -944,7 +944,7 @@ Public Class GMGResource
 
       Success = True
       SQLQuery = "SELECT CompanyCode,Code,MinUnit,MaxUnit,Type,Label,InsertDate,"
-      SQLQuery = SQLQuery & "UpdateDate,ProductTypeCode,CustomerType_Code,Unit_Code"
+      SQLQuery = SQLQuery & "UpdateDate,ProductType_Code,CustomerType_Code,Unit_Code"
       SQLQuery = SQLQuery & " FROM Ticket"
       ' Looked up by Code alone, with no company filter. A code present in two companies counts as
       ' two rows and is reported as not found.

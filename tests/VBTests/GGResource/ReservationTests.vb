@@ -97,4 +97,20 @@ Public Class ReservationTests
         Assert.Equal("AutorisedReservation", GGR.Error_Renamed.Method)
         Assert.True(Reserve("TCU2", 11, 12, 4, Mother))
     End Sub
+
+    ''' <summary>The ticket a resource sells, found by its code (a session table stands for the Ticket table).</summary>
+    <Fact>
+    Public Sub FindTicket_ReadsTheTicketsProductType()
+        Dim GGR As GGGResource = Start()
+        Assert.True(GGR.ExecuteQuery("CREATE TEMP TABLE Ticket (CompanyCode varchar(10), Code varchar(10), MinUnit smallint, MaxUnit smallint, Type smallint, Label varchar(50), " &
+                                     "InsertDate timestamp, UpdateDate timestamp, ProductType_Code varchar(10), CustomerType_Code varchar(10), Unit_Code varchar(10))"))
+        Try
+            Assert.True(GGR.ExecuteQuery("INSERT INTO Ticket VALUES ('1', 'TTK1', 1, 4, 0, 'Salle une heure', '2025-01-10', '2025-01-10', 'PT1', 'CT1', 'H')"))
+            Dim Ticket As New GData.GTicket
+            Assert.True(New GMGResource().FindTicket(New GBString("TTK1"), Ticket))
+            Assert.Equal("PT1", Ticket.ProductType_Code.Value)
+        Finally
+            GGR.ExecuteQuery("DROP TABLE pg_temp.Ticket")
+        End Try
+    End Sub
 End Class
