@@ -11,8 +11,8 @@ Imports GGCardSystem.GCardSystemList
 Imports GUI
 
 ''' <summary>
-''' Shared state for the whole module. InitOk makes Init run its chain once, and Cashier stays
-''' Nothing until InitAfterConnect is called.
+''' Shared state for the whole module. InitOk keeps Init from running its chain again once it
+''' has succeeded, and Cashier stays Nothing until InitAfterConnect is called.
 ''' </summary>
 Friend Module GGlobal
     Public CardSystemService As New GValteDor
@@ -28,8 +28,8 @@ Public Class GValteDor
     Public MDataBaseName As String
 
     ''' <summary>
-    ''' Each library starts only if the one before it succeeded. InitOk is set even when a step
-    ''' fails, so a later call returns True and repeats nothing.
+    ''' Each library starts only if the one before it succeeded. InitOk is set only when every
+    ''' step succeeded, so a call after a failed one runs the chain again.
     ''' </summary>
     Function Init() As Boolean
         Dim bRet As Boolean = True
@@ -54,7 +54,7 @@ Public Class GValteDor
                     If Not bRet Then GBasicGBGlobal_definst.GB.ErrorInitMessage(MessageForInit(EInitMessages.EIMDatabase) & " ValteDor", Me.GetType.Name, MethodBase.GetCurrentMethod.Name, "")
                 End If
             End If
-            InitOk = True
+            InitOk = bRet
         End If
         Init = bRet
     End Function
