@@ -130,10 +130,11 @@ Friend Class mdiManagementModel
         Dim Dummy As New GData.GCashDesk
 		
 		Done = True
-		' Runs before the Modify test. Any non-numeric number field becomes 0, so the implicit
-		' string-to-number assignments below do not throw a conversion error.
-		ZeroQuantity()
 		If Modify Then
+			' Runs only when saving, as setting a box fires its Change handler, which sets Modify. Any
+			' non-numeric number field becomes 0, so the implicit string-to-number assignments below
+			' do not throw a conversion error.
+			ZeroQuantity()
 			' When editing, mskCode is hidden but still holds the code loaded in Load, so the code
 			' is written back unchanged.
 			ManagementModel.Code.Value = mskCode.Text

@@ -25,6 +25,21 @@ Public Class GardaVanTests
         site.Main.Invoke(Sub() list.Close())
     End Sub
 
+    ''' <summary>A model whose limits are all unlimited, opened and OK'd untouched, is not written again: a suspended one stays suspended.</summary>
+    <Fact>
+    Public Sub ModelList_OpenAndOKUntouched_LeavesTheModelAsItWas()
+        CardSite.Run("GARDAVAN", "DELETE FROM ManagementModel")
+        CardSite.Run("GARDAVAN", "INSERT INTO ManagementModel (CompanyCode, CardType, Code, Label, SwallingCard, Validity, Valid, MinPerOperation, MaxQuantity, MaxPerDay, Ticket_CompanyCode, Ticket_Code, Ticket_MinUnit, PriceGroup_CompanyCode, PriceGroup_Code) VALUES ('1', 0, 'CM4', 'Suspendu', 0, 0, 0, 0, 0, 0, '1', 'TMPO', 1, '1', 'PGM3')")
+        Dim list As Form = site.OpenModelList(GUICard.GDeclaration.ETypeCard.ECMQ)
+        site.ClickLater(list, "cmdOpen")
+        Dim m As Form = site.WaitForForm("mdiManagementModel")
+        site.ClickOK(m)
+        site.WaitClosed(m)
+        Assert.Equal({"0"}, CardSite.Rows("GARDAVAN", "SELECT Valid FROM ManagementModel"))
+        site.Main.Invoke(Sub() list.Close())
+        CardSite.Run("GARDAVAN", "DELETE FROM ManagementModel")
+    End Sub
+
     ''' <summary>
     ''' A card read (Decode), used at the cash desk (IsEnabled, Update) and written back (Code): its
     ''' counts grow, and the model's daily limit refuses it once reached.
