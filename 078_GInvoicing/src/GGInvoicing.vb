@@ -1842,10 +1842,11 @@ Public Class GGInvoicing
 
             If GetTicketGroup And CF.ContractCustomer.ContractType = GData.GDeclaration.EContractCUType.EGCFCUPriceGroup Then
                 ' For price-group contracts, lines whose price group appears in
-                ' ExcludedPriceGroup under the key "company-code" are left off the invoice.
+                ' ExcludedPriceGroup under the key "company-code" are left off the invoice. With no
+                ' list (Nothing), no line is left off.
                 Code.SQLToVB(rsRegroup.rdoColumns("PriceGroupCompanyCode").Value)
                 ppc.SQLToVB(rsRegroup.rdoColumns("PriceGroupCode").Value)
-                If ExcludedPriceGroup.FindItem(Trim$(Code.Value) & "-" & Trim$(ppc.Value)) IsNot Nothing Then
+                If ExcludedPriceGroup IsNot Nothing AndAlso ExcludedPriceGroup.FindItem(Trim$(Code.Value) & "-" & Trim$(ppc.Value)) IsNot Nothing Then
                     GetTicketGroup = False
                 End If
             End If

@@ -34,9 +34,9 @@ Public Class GInvoicingTests
         Exec(GD.GDCB, "DELETE FROM Contract WHERE Code='TIS'")
     End Sub
 
-    Private Function FollowUp() As GICBlock.GContractFollowup
+    Private Function FollowUp(Optional ByVal Code As String = "TIS") As GICBlock.GContractFollowup
         Dim CF As New GICBlock.GContractFollowup()
-        Assert.True(ICB.FindContractFollowup(Company, New GBString("TIS"), CF), GBasicGlobal.GB.Error.ToString())
+        Assert.True(ICB.FindContractFollowup(Company, New GBString(Code), CF), GBasicGlobal.GB.Error.ToString())
         Assert.True(CF.Generate(), GBasicGlobal.GB.Error.ToString())
         Return CF
     End Function
@@ -70,5 +70,13 @@ Public Class GInvoicingTests
         GI.IConfig.NullInvoice = GInvoicing.GDeclaration.ENullInvoice.ENISalePay
         Assert.Equal(1, NewInvoice(FollowUp()))
         Assert.Equal({"800|800|0"}, Table(GI, "SELECT DetailAmount, SaleAmount, InvoiceAmount FROM Invoice WHERE ContractCustomer_Code='TIS'"))
+    End Sub
+
+    <Fact>
+    Public Sub APriceGroupCustomer_IsInvoicedWhenNoPriceGroupIsExcluded()
+        AddCustomer("TIP", GData.GDeclaration.EContractCUType.EGCFCUPriceGroup, "TIS")
+        AddSales("TIP1", New Date(2026, 1, 10), "TIP", "TIS1", 2, 100.0)
+        Assert.Equal(1, NewInvoice(FollowUp("TIP")))
+        Assert.Equal({"200|200"}, Table(GI, "SELECT DetailAmount, InvoiceAmount FROM Invoice WHERE ContractCustomer_Code='TIP'"))
     End Sub
 End Class
