@@ -333,7 +333,7 @@ Public Class GMPayment
 				Call InitPayment(MyResult, Payment)
 			End If
 		End If
-		MyResult.Close()
+		If MyResult IsNot Nothing Then MyResult.Close()
 		
 		FindPayment = IResult
 	End Function

@@ -79,4 +79,14 @@ Public Class GInvoicingTests
         Assert.Equal(1, NewInvoice(FollowUp("TIP")))
         Assert.Equal({"200|200"}, Table(GI, "SELECT DetailAmount, InvoiceAmount FROM Invoice WHERE ContractCustomer_Code='TIP'"))
     End Sub
+
+    <Fact>
+    Public Sub FindPayment_ReturnsFalseWhenTheLookupFails()
+        StockData.Execute("GInvoicing1", "ALTER TABLE Payment RENAME TO TIPayment")
+        Try
+            Assert.False(GI.FindPayment(Company, New GBString("TI1"), New GInvoicing.GPayment()))
+        Finally
+            StockData.Execute("GInvoicing1", "ALTER TABLE TIPayment RENAME TO Payment")
+        End Try
+    End Sub
 End Class
