@@ -107,6 +107,11 @@ Public Class GMInvoice
             SQLQy = SQLQy & " AND Invoice_Code" & OldCode.VBtoSQLEgal
             bResult = GGlobal.MDB.ExecuteQuery(SQLQy)
         End If
+        ' Ride links are moved only for ride invoices, the same condition DeleteInvoice uses for
+        ' that table.
+        If bResult And Invoice.IType = GDeclaration.EInvoiceType.EITRide Then
+            bResult = GGlobal.MDB.ExecuteParameterQuery("UPDATE InvoiceRide SET Invoice_Code = ? WHERE CompanyCode = ? AND Invoice_Code = ?", NewCode.Value, Invoice.CompanyCode.Value, OldCode.Value)
+        End If
         If bResult Then
             ' The old code is put back so the delete targets the old header row. After a
             ' successful rename the object therefore ends with OldCode, not NewCode.

@@ -88,4 +88,14 @@ Public Class GICRideTests
         Assert.Equal(1, NewInvoice(FollowUp(), New Date(2026, 2, 28)))
         Assert.Equal({"60", "30"}, Table(GI, "SELECT InvoiceAmount FROM Invoice WHERE ContractCustomer_Code='TIR' ORDER BY Code"))
     End Sub
+
+    <Fact>
+    Public Sub RenamedRideInvoice_KeepsItsRideLinks()
+        Dim CF As GICRide.GContractFollowup = FollowUp()
+        Assert.Equal(1, NewInvoice(CF, New Date(2026, 1, 31)))
+        Dim Invoice = GI.GetAllInvoices(CF.ContractCustomer).Single()
+        Dim NewCode As New GBString(Left(Invoice.Code.Value, 2) & "99999")
+        Assert.True(Invoice.ChangeCode(NewCode, True), GBasicGlobal.GB.Error.ToString())
+        Assert.Equal({"1|TISN1", "2|TISN1"}, Table(GI, "SELECT InvoiceDetail_Num, SerialNumber FROM InvoiceRide WHERE Invoice_Code='" & NewCode.Value & "' ORDER BY InvoiceDetail_Num"))
+    End Sub
 End Class
