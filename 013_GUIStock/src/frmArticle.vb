@@ -134,7 +134,7 @@ Public Partial Class frmArticle
             'Ask the user for the modification he wants to do
             If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.QuestionDiscardChanges) = MsgBoxResult.No Then
 
-                ' Only a No answer keeps the form open. Yes and Cancel let it close.
+                ' Only a No answer (the box shut counts as No) keeps the form open; Yes lets it close.
                 e.Cancel = True
 
             End If

@@ -5,9 +5,10 @@ Imports GBasic
 
 ''' <summary>The suite's questions and notices, their texts from GUI's message file.</summary>
 Public Class GMessageBox
-    ''' <summary>Asks one of the suite's questions (by default, whether to delete); Yes or No.</summary>
+    ''' <summary>Asks one of the suite's questions (by default, whether to delete); Yes or No. The box
+    ''' shut without an answer (its close box, Escape), which gives Cancel, answers No.</summary>
     Public Shared Function Display(Optional ByVal Type As ETypeMessageBox = ETypeMessageBox.EDeleteConfirm) As MsgBoxResult
-        Return MsgBox(GUIGlobal.GU.FindMessage(EGUIDomain.EGUIDMessageBox, Type), MsgBoxStyle.YesNo Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2)
+        Return If(MsgBox(GUIGlobal.GU.FindMessage(EGUIDomain.EGUIDMessageBox, Type), MsgBoxStyle.YesNo Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2) = MsgBoxResult.Yes, MsgBoxResult.Yes, MsgBoxResult.No)
     End Function
 
     ''' <summary>Asks Message with Yes and No; Style adds to them (its default button, ...).</summary>

@@ -87,6 +87,30 @@ Public Class GUIStockTests
         Assert.Equal("SKI|1|0", StockData.Scalar("GStock", "SELECT TicketCode || '|' || TicketMinUnit || '|' || SaleFlowType FROM ArticleTicket WHERE Article_Code='TA1'"))
     End Sub
 
+    ''' <summary>
+    ''' An article changed and then closed: the question whether to lose the changes, shut without
+    ''' an answer (its close box or Escape give Cancel), keeps the article open with its changes.
+    ''' </summary>
+    <Fact>
+    Public Sub Articles_TheDiscardQuestionShutWithoutAnAnswerKeepsTheArticleOpen()
+        Assert.True(Started)
+        WithForm(Function() New frmArticle(New GStock.GArticle()),
+                 Sub(host, f)
+                     host.Invoke(Sub() f.txtLabel.Text = "Skis de test")
+                     host.Form.BeginInvoke(New Action(AddressOf f.cmdCancel.PerformClick))
+                     host.WaitFor(Function() Application.OpenForms.Cast(Of Form)().Any(Function(b) b.GetType().Name = "MessageBoxForm" AndAlso FormHost.Shown(b)))
+                     host.Invoke(Sub() Application.OpenForms.Cast(Of Form)().First(Function(b) b.GetType().Name = "MessageBoxForm").Close())
+                     Dim limit As Date = Now.AddSeconds(3)
+                     Do Until host.Closed OrElse Now > limit
+                         Threading.Thread.Sleep(100)
+                     Loop
+                     Assert.False(host.Closed, "the article closed and its changes were lost")
+                     Assert.Equal("Skis de test", host.Invoke(Function() f.txtLabel.Text))
+                     StockData.ClickAndAnswerYes(host, f.cmdCancel)
+                     StockData.WaitHostClosed(host)
+                 End Sub)
+    End Sub
+
     ''' <summary>Enters an article with one ticket (SKI by default), as the article job does.</summary>
     Private Shared Sub AddArticle(ByVal code As String, Optional ByVal ticketCode As String = "SKI")
         Dim article As New GStock.GArticle
