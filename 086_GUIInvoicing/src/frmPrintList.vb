@@ -79,7 +79,7 @@ Friend Class frmPrintList
       Case GDeclaration.EUIInvoicingDomain.EUIIDStdContractList
         Me.Text = GGlobal.MMessage.FindMessage(19, ELabelTitle.ELStdContractTitle)
         GEPrintList.Domain = CStr(20)
-        mskInv.Text = d.DateFormatString()
+        If Not d Is Nothing Then mskInv.Text = d.DateFormatString()
 
       Case GDeclaration.EUIInvoicingDomain.EUIIDCustomerAccountList
         Me.Text = GGlobal.MMessage.FindMessage(19, ELabelTitle.ELCustomerAccountTitle)

@@ -135,6 +135,18 @@ Partial Public Class GUIInvoicingTests
         Assert.Contains("Formula.FPHVentil=", breakdown)
     End Sub
 
+    ''' <summary>The standard contracts' print window opened without a date shows, its date row hidden.</summary>
+    <Fact>
+    Public Sub Invoices_StandardContractPrintWindowWithoutADateShows()
+        StockData.WithForm(Function()
+                               Dim p As New frmPrintList()
+                               p.ShowDate1 = True
+                               p.PrintList = GDeclaration.EUIInvoicingDomain.EUIIDStdContractList
+                               Return p
+                           End Function,
+                           Sub(host, p) Assert.False(host.Invoke(Function() p.pnlDate.Visible)))
+    End Sub
+
     ''' <summary>Shows each report item of a list's print window (frmPrintList), one after the other.</summary>
     Private Shared Sub PrintReports(ByVal Print As Button, ByVal ParamArray Items() As String)
         For Each item As String In Items
