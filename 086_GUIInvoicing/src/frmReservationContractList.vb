@@ -347,8 +347,10 @@ Friend Class frmReservationContractList
     End Sub
 
     Private Sub List_RowColChange(ByVal sender As Object, ByVal e As C1.Win.C1TrueDBGrid.RowColChangeEventArgs) Handles List.RowColChange
-        ' Each row or column change adds the current bookmark to MyList's selection. UpdateContext
-        ' then recounts the selection to decide which buttons are enabled.
+        ' A move without Ctrl or Shift leaves the current row as the only one selected; with them the
+        ' current row is added to the selection. UpdateContext then recounts the selection to decide
+        ' which buttons are enabled.
+        If ModifierKeys = System.Windows.Forms.Keys.None Then MyList.SelBookmarks.Clear()
         MyList.SelBookmarks.Add(List.Bookmark)
         UpdateContext()
     End Sub

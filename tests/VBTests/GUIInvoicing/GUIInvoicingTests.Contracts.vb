@@ -153,6 +153,22 @@ Partial Public Class GUIInvoicingTests
     End Sub
 
     ''' <summary>
+    ''' Reservation contracts: moving down the list with the keys leaves only the row moved to
+    ''' selected, so Open stays enabled.
+    ''' </summary>
+    <Fact>
+    Public Sub Contracts_ReservationListSelectsOnlyTheRowMovedTo()
+        Exec(GD.RallaVel, "INSERT INTO Contract (CompanyCode, Code, Label, InsertDate, UpdateDate, CType, Price, Tax_CompanyCode, TaxCode, Duration, DurationUnit) VALUES ('1','TUC4','Groupes',CURRENT_TIMESTAMP,CURRENT_TIMESTAMP,1,50,'1','TI20',1,4)")
+        AddCustomer("TUC4", GData.GDeclaration.EContractCUType.ECUTRContract, "TUC4")
+        AddCustomer("TUC6", GData.GDeclaration.EContractCUType.ECUTRContract, "TUC4")
+        Dim list As frmReservationContractList = OpenList(Of frmReservationContractList)(GGlobal.mdiMainForm.mnuReservation)
+        SelectRow(list.List, 0, "TUC4")
+        Main.Invoke(Sub() list.List.Focus())
+        TypeInto(Main, "{DOWN}", list)
+        Assert.Equal({"1", "True"}, Main.Invoke(Function() {CStr(list.List.SelectedRows.Count), CStr(list.cmdOpen.Enabled)}))
+    End Sub
+
+    ''' <summary>
     ''' Ride contracts: the card the customer pays for rode on 10 and 11 January; each day is
     ''' valued at 30, so 60 is left to invoice and billed.
     ''' </summary>
