@@ -103,6 +103,7 @@ Friend Class mdiRideContract
 	Private Sub mdiRideContract_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 		
 		Dim OK As Boolean
+		Dim RideTOSecond As Double
 		
 		' Each window takes the current counter value as its key and then advances the counter, so
 		' keys stay distinct while windows are open.
@@ -154,7 +155,9 @@ Friend Class mdiRideContract
 				' This appends the second-currency rest to the text set earlier, so it must come
 				' after the main-currency assignment.
 				lblFac.Text = lblFac.Text & " (" & UpgradeSupport.GDataGDGlobal_definst.GD.SecondCurrency.FormatCurr(ContractFollowUp.InvoiceRestEUR.Value) & ")"
-				lblRideTOSecond.Text = UpgradeSupport.GDataGDGlobal_definst.GD.SecondCurrency.FormatCurr(ContractFollowUp.RTurnOver.Value)
+				' The ride turnover is held in the main currency only; Generate has already checked the rate.
+				UpgradeSupport.GDataGDGlobal_definst.GD.MainCurrency.Convert(ContractFollowUp.RTurnOver.Value, UpgradeSupport.GDataGDGlobal_definst.GD.SecondCurrency, RideTOSecond)
+				lblRideTOSecond.Text = UpgradeSupport.GDataGDGlobal_definst.GD.SecondCurrency.FormatCurr(RideTOSecond)
 			Else
 				lblTOEUR.Text = ""
 				lblSPEUR.Text = ""

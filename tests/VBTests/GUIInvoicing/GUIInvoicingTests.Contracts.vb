@@ -174,6 +174,14 @@ Partial Public Class GUIInvoicingTests
     ''' </summary>
     <Fact>
     Public Sub Contracts_RideFollowUpThenInvoice()
+        AddRideCustomer()
+        Dim mdi As mdiRideContract = OpenFollowUp(Of mdiRideContract)(GGlobal.mdiMainForm.mnuRideContract, "TUC5")
+        Assert.Equal(Amount(60), LeftToInvoice(mdi))
+        Assert.Equal({"5|1|60"}, InvoiceFrom(mdi, "TUC5"))
+    End Sub
+
+    ''' <summary>The ride contract customer TUC5, whose card rode on 10 January (twice) and 11 January, each day valued at 30.</summary>
+    Private Shared Sub AddRideCustomer()
         Exec(GD, "INSERT INTO Ticket (CompanyCode, Code, MinUnit, MaxUnit, Label, Tax_CompanyCode, TaxCode) VALUES ('1','TIUR',1,1,'Forfait jour','1','TI20')",
              "INSERT INTO TGroup (CompanyCode, GroupType_Code, Code, Label) VALUES ('1','EGTCTICKET','TUKG','Forfaits passage')",
              "INSERT INTO GroupTicket (CompanyCode, Group_CompanyCode, Group_Type, Group_Code, Ticket_CompanyCode, Ticket_Code, Ticket_MinUnit) VALUES ('1','1','EGTCTICKET','TUKG','1','TIUR',1)",
@@ -190,8 +198,28 @@ Partial Public Class GUIInvoicingTests
              "INSERT INTO ContractPriceGroupLink (CompanyCode, Contract_Code, IPriceGroup_CompanyCode, IPriceGroup_Code, RPriceGroup_CompanyCode, RPriceGroup_Code) VALUES ('1','TUC5','1','TUKS','1','TUKV')")
         AddCustomer("TUC5", GData.GDeclaration.EContractCUType.RIDE, "TUC5")
         Exec(GA, "INSERT INTO InvoicingFilter (ContractCustomerCode, SalePriceGroup_CompanyCode, SalePriceGroup_Code, TicketCompanyCode, TicketCode, Usage, Voucher, SerialNumber, PermissionId) VALUES ('TUC5','1','TUKS','1','TIUR',1,'VR1','TUSN1','TUP-1')")
-        Dim mdi As mdiRideContract = OpenFollowUp(Of mdiRideContract)(GGlobal.mdiMainForm.mnuRideContract, "TUC5")
-        Assert.Equal(Amount(60), LeftToInvoice(mdi))
-        Assert.Equal({"5|1|60"}, InvoiceFrom(mdi, "TUC5"))
+    End Sub
+
+    ''' <summary>
+    ''' Ride contracts with a second currency (one unit of the main currency worth two of it): the
+    ''' ride turnover of 60 reads 120 in the second currency.
+    ''' </summary>
+    <Fact>
+    Public Sub Contracts_RideTurnOverInTheSecondCurrency()
+        AddRideCustomer()
+        Dim readConfiguration As Reflection.MethodInfo = GetType(GData.GGData).GetMethod("ReadConfiguration", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+        Exec(GD, "INSERT INTO TCurrency (CompanyCode, Code, Label, CodeAlpha, CodeIso, Format, SymbolFirst, WithBlank, CurrencyPrecision, BusinessRound, BusinessRoundRule, CurrencyType, ExchangeRate, PrincipalCurrency, SecondCurrency) " &
+             "VALUES ('1','TUS','Seconde','TUS','TUS','#,##0.00',0,1,0.01,0.01,0,0,0.5,0,1)")
+        Try
+            ' Read again as the program's start reads it (the season set again, as the tests set it).
+            Main.Invoke(Sub() readConfiguration.Invoke(GD, Nothing))
+            SetSeason()
+            Dim mdi As mdiRideContract = OpenFollowUp(Of mdiRideContract)(GGlobal.mdiMainForm.mnuRideContract, "TUC5")
+            Assert.Equal(GD.SecondCurrency.FormatCurr(120), Main.Invoke(Function() mdi.lblRideTOSecond.Text))
+        Finally
+            Exec(GD, "DELETE FROM TCurrency WHERE Code='TUS'")
+            Main.Invoke(Sub() readConfiguration.Invoke(GD, Nothing))
+            SetSeason()
+        End Try
     End Sub
 End Class
