@@ -141,9 +141,9 @@ Public Class Form1
                             insertQuery &= tempStr.VBtoSQL
 
                         Case DataTypeEnum.dbByte, DataTypeEnum.dbInteger, DataTypeEnum.dbLong, _
-                            DataTypeEnum.dbBigInt, DataTypeEnum.dbNumeric, DataTypeEnum.dbDecimal
+                            DataTypeEnum.dbBigInt, DataTypeEnum.dbNumeric, DataTypeEnum.dbDecimal, DataTypeEnum.dbCurrency
 
-                            insertQuery &= val.ToString
+                            insertQuery &= Convert.ToString(val, Globalization.CultureInfo.InvariantCulture)
 
                         Case DataTypeEnum.dbFloat, DataTypeEnum.dbDouble, DataTypeEnum.dbSingle
                             Dim tempNum As New GBasic.GBDouble
@@ -164,7 +164,16 @@ Public Class Form1
                                 insertQuery &= tempDate.DateTimeVBtoSQL(GBasic.GDeclaration.EDBDriverType.EAccess)
                             End If
 
+                        Case DataTypeEnum.dbGUID
+                            insertQuery &= "'" & CType(val, Guid).ToString("B") & "'"
+
                         Case Else
+                            ' No SQL literal carries this type (binary): the value is reported, not lost unseen.
+                            Display("[" & tableName & "] " & fld.Name & " : " & CType(fld.Type, DataTypeEnum).ToString & " not transferred")
+                            hasErr = True
+                            If haltOnError Then
+                                Return False
+                            End If
                             insertQuery &= "NULL"
                     End Select
                 End If

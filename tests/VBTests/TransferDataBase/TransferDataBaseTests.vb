@@ -73,6 +73,50 @@ Public Class TransferDataBaseTests
         Assert.Equal({"CHILD|TOP", "TOP|"}, Rows(transferred, "SELECT Code, BPriceGroup_Code FROM PriceGroup ORDER BY Code"))
     End Sub
 
+    ''' <summary>
+    ''' On a French desk, a source's currency, decimal and GUID values reach the new database; a binary
+    ''' value, which the transfer's SQL cannot carry, is reported and the transfer ends with errors.
+    ''' </summary>
+    <Fact>
+    Public Sub Transfer_CopiesCurrencyAndGuidValues_AndReportsABinaryValue()
+        Dim root As String = NewFolder()
+        Dim table As String = "CREATE TABLE Payment (Code TEXT(5) NOT NULL, Amount CURRENCY NULL, Rate DECIMAL(5,2) NULL, Ref GUID NULL, Receipt OLEOBJECT NULL)"
+        Directory.CreateDirectory(Path.Combine(root, "ModelDB"))
+        File.WriteAllText(Path.Combine(root, "ModelDB", "CGSale.G7"), "[GSale]" & vbCrLf & "TABLE=Payment" & vbCrLf)
+        MakeDatabase(Path.Combine(root, "ModelDB", "GSale.mdb"), table)
+        Dim db As String = Path.Combine(root, "DB", "GSale.mdb")
+        MakeDatabase(db, table, "INSERT INTO Payment (Code, Amount, Rate, Ref) VALUES ('1', 12.35, 2.5, '{6F9619FF-8B86-D011-B42D-00C04FC964FF}')")
+        Dim source As DAO.Database = New DAO.DBEngine().OpenDatabase(db)
+        Dim receipts As DAO.Recordset = source.OpenRecordset("Payment")
+        receipts.AddNew()
+        receipts.Fields("Code").Value = "2"
+        receipts.Fields("Receipt").Value = New Byte() {1, 2}
+        receipts.Update()
+        receipts.Close()
+        source.Close()
+        SuiteFolders.Register()
+        Using New FrenchCulture()
+            ' The test's own command line reaches the form as Command(), which it refuses before it works interactively.
+            Dim refusal = Threading.Tasks.Task.Run(Function() Answer("OK"))
+            Try
+                Using host As New FormHost(Function() New TransferDataBase.Form1())
+                    Assert.StartsWith("Invalid parameter in command line", refusal.Result)
+                    GB.G7Path = root
+                    Dim form As TransferDataBase.Form1 = CType(host.Form, TransferDataBase.Form1)
+                    host.Invoke(Sub() form.txtPath.Text = db)
+                    host.Invoke(Sub() form.cmdTransferToNewDatabase.PerformClick())
+                    Dim result As String = host.Invoke(Function() form.txtResult.Text)
+                    Assert.Contains("[Payment] Receipt : dbLongBinary not transferred", result)
+                    Assert.Contains("Done with errors --> " & Path.ChangeExtension(db, ".new.mdb"), result)
+                End Using
+            Finally
+                GB.Init(True)
+            End Try
+        End Using
+        Assert.Equal({"1|12.35|2.5|6f9619ff-8b86-d011-b42d-00c04fc964ff", "2|||"},
+                     Rows(Path.ChangeExtension(db, ".new.mdb"), "SELECT Code, Amount, Rate, Ref FROM Payment ORDER BY Code"))
+    End Sub
+
     ''' <summary>The check of a copy of the site's general database (data's DB\gdata.mdb) against the model the suite ships (G7Path\ModelDB\gdata.mdb and Cgdata.G7, made by setup).</summary>
     <Fact>
     Public Sub BatchCheck_OfTheSitesGeneralDatabase_WithTheShippedModel()
