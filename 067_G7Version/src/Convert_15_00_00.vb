@@ -1,8 +1,9 @@
 Module Convert_15_00_00
 
     Sub Conversion_15_00_00()
-        ' The root GControlSale.MDB is not converted here. Only the season's copy is converted,
-        ' and only when a season code is set.
+        ' The root GControlSale.MDB is converted first. The season's copy follows only when a
+        ' season code is set.
+        UpdateGContolSale(String.Empty)
         If Not String.IsNullOrEmpty(MySeasonCode) Then
             UpdateGContolSale(MySeasonCode)
         End If

@@ -125,6 +125,26 @@ Public Class G7VersionTests
         Assert.True(File.Exists(Path.Combine(g7, "Admin", "GAdmin.mdb.backup")))
     End Sub
 
+    ''' <summary>The conversion to 15 of a computer without a season gives the root control-sale database (LOCALDB\GControlSale.mdb) its cash states' comment.</summary>
+    <Fact>
+    Public Sub Upgrade15_WithoutASeason_AddsTheCommentToTheRootControlSaleDatabase()
+        Dim install As New SuiteInstall()
+        Dim g7 As String = MakeG7Path(install)
+        install.WriteFolders(g7, "G7Path", "GLocalPath", "GPath", "GCurrentPath")
+        Directory.CreateDirectory(Path.Combine(g7, "LocalIni"))
+        File.WriteAllText(Path.Combine(g7, "LocalIni", "GDevice.INI"), "[Ixnorel]" & vbCrLf & "Version=14.0.0" & vbCrLf)
+        Dim controlSale As String = Path.Combine(g7, "LOCALDB", "GControlSale.mdb")
+        MakeDatabase(controlSale, "CREATE TABLE CCashState (InternalRef VARCHAR(20) NULL)", "INSERT INTO CCashState VALUES ('R1')",
+                     "CREATE TABLE IXNOREL (VersionNumber VARCHAR(20) NULL, VersionDate DATETIME NULL)", "INSERT INTO IXNOREL VALUES ('14.0.0', NULL)")
+        Directory.CreateDirectory(Path.Combine(g7, "Admin"))
+        File.Copy(Path.Combine(g7, "ModelAdmin", "GAdmin.mdb"), Path.Combine(g7, "Admin", "GAdmin.mdb"))
+
+        Assert.Equal(0, install.Run("G7Version.exe", "-admin"))
+
+        Assert.Equal({"R1|"}, Rows(controlSale, "SELECT InternalRef, Comment FROM CCashState"))
+        Assert.Equal("18.0.0", Rows(controlSale, "SELECT VersionNumber FROM IXNOREL").Single())
+    End Sub
+
     <Theory>
     <InlineData("10.0.0", "9.0.0", 1)>
     <InlineData("4.2.0", "18.0.0", -1)>
