@@ -1139,7 +1139,7 @@ Public Class GGMEC4100
 					ok = PrepareLoadedPictureField(FieldInst, returnstr)
 				Case GDevice.GDeclaration.EFieldType.BarCode
 					ok = PrepareBarCodeField(FieldInst, returnstr)
-				Case GDevice.GDeclaration.EFieldType.SerialNumber, GDevice.GDeclaration.EFieldType.SerialNumberPrefix, GDevice.GDeclaration.EFieldType.SerialNumberCode, GDevice.GDeclaration.EFieldType.SerialNumberLuhnKey
+				Case GDevice.GDeclaration.EFieldType.SerialNumber, GDevice.GDeclaration.EFieldType.SerialNumberPrefix, GDevice.GDeclaration.EFieldType.SerialNumberCode, GDevice.GDeclaration.EFieldType.SerialNumberLuhnKey, GDevice.GDeclaration.EFieldType.SerialNumberWithoutKey, GDevice.GDeclaration.EFieldType.PermissionSerialNumber
 					ok = PrepareTextField(FieldInst, returnstr)
 				Case Else
 					ok = False
