@@ -489,10 +489,11 @@ Exit_Cancel:
                             Request.Status = GDevice.GDeclaration.ERequestStatus.BadRequest
                             GoTo Exit_Edit
                     End Select
+                    Request.NumberOfPrinted = i
                 Next
 
-                ' NumberOfPrinted is only set here, after every ticket went through. Any jump to
-                ' Exit_Edit leaves it at its starting value.
+                ' NumberOfPrinted counts each ticket once it went through, so an auto-increment
+                ' field steps on and a jump to Exit_Edit leaves the tickets already done counted.
                 Request.NumberOfPrinted = Request.Quantity
 
                 If Request.IsKeycardExternal Then

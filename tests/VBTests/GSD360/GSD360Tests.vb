@@ -91,6 +91,20 @@ Public Class GSD360Tests
     End Sub
 
     <Fact>
+    Public Sub AutoIncrementField_GoesUpAStepOnEachCardOfTheRequest()
+        Configure(EPrinterType.GSD370TX, "COM21,", "GSD360.ini")
+        Dim r As GRequest = NewRequest(3, New GRField With {.FieldType = EFieldType.Text, .Info = "100", .AutoIncr = 1, .XPos = 10, .YPos = 5, .XDim = 3, .YDim = 4})
+        r.PaperSource = EPaperSource.PSNoChipOnFront
+
+        Assert.True(Print(r), GDev.Error.ToString())
+
+        Assert.Equal(3, r.NumberOfPrinted)
+        ' Each card counts the cards printed before it, as the other ticket printers do.
+        Assert.Equal({"DrawTextOld 100 50 0 4 99", "DrawTextOld 100 50 0 4 100", "DrawTextOld 100 50 0 4 101"},
+                     Commands().Where(Function(s) s.StartsWith("DrawTextOld ")))
+    End Sub
+
+    <Fact>
     Public Sub CardOtherThanTheRequestNames_IsNeitherCodedNorPrinted_AndEjected()
         Configure(EPrinterType.GSD370TX, "COM21,", "GSD360.ini")
         Dim r As GRequest = KeycardRequest()
