@@ -91,7 +91,7 @@ Public Class GGUBI401
             End Select
             ' UBI301 takes characters above 127 as they are. Other models get the substitutions
             ' below, and codes not listed pass through unchanged.
-            If Printer.PrinterTypeCode <> GDevice.GDeclaration.EPrinterType.itPrinterUBI301 Then
+            If s <> "" And Printer.PrinterTypeCode <> GDevice.GDeclaration.EPrinterType.itPrinterUBI301 Then
                 Select Case Asc(s)
                     Case 160
                         s = " "

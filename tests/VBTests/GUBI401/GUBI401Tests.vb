@@ -98,6 +98,17 @@ Public Class GUBI401Tests
     End Sub
 
     <Fact>
+    Public Sub TextWithACaret_PrintsWithoutIt()
+        Configure(EPrinterType.UBI401, "COM14,9600,n,8,1", "GUBI401.ini")
+        Dim r As GRequest = NewRequest(1, New GRField With {.FieldType = EFieldType.Text, .Info = "A^B", .XPos = 10, .YPos = 5, .XDim = 2, .YDim = 2, .WritingDirection = EFieldWritingDirection.TopDown})
+
+        Assert.True(Print(r), GDev.Error.ToString())
+
+        ' The caret starts the printer's commands, so the text goes without it.
+        Assert.Equal({"^[^%C=1^]", "^[^X10^Y20^T20101AB^z^]"}, Frames("^[", "^]"))
+    End Sub
+
+    <Fact>
     Public Sub PrinterInError_FailsTheRequest_AndPrintsNothing()
         Configure(EPrinterType.UBI401, "COM14,9600,n,8,1", "GUBI401.ini")
         Answers = Function(received) If(received.EndsWith(ENQ), ChrW(&HE), Nothing)
