@@ -73,8 +73,8 @@ Friend Class frmConfig
     End Sub
 
     Private Sub frmConfig_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        ' Asks only when the option changed and the user may update. Only No cancels the close;
-        ' Yes and Cancel both close without saving.
+        ' Asks only when the option changed and the user may update. Only No (the box shut counts as
+        ' No) cancels the close; Yes closes without saving.
         If Modify And AllowUpd Then
             Select Case GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.QuestionDiscardChanges)
                 Case MsgBoxResult.No
