@@ -317,8 +317,9 @@ Friend Class frmBedDayContractList
 		Cursor = System.Windows.Forms.Cursors.Default
 	End Sub
 	Private Sub List_RowColChange(ByVal sender As Object, ByVal e As C1.Win.C1TrueDBGrid.RowColChangeEventArgs) Handles List.RowColChange
-		' Each row move adds the current bookmark to the selection, which UpdateContext then
-		' counts.
+		' A row move without Ctrl or Shift leaves the current bookmark as the only one selected;
+		' with them it is added. UpdateContext then counts the selection.
+		If ModifierKeys = System.Windows.Forms.Keys.None Then MyList.SelBookmarks.Clear()
 		MyList.SelBookmarks.Add(List.Bookmark, Nothing, Nothing, Nothing)
 		UpdateContext()
 	End Sub

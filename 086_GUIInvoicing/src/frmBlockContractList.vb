@@ -330,8 +330,9 @@ Friend Class frmBlockContractList
     End Sub
 
     Private Sub List_RowColChange(ByVal sender As Object, ByVal e As C1.Win.C1TrueDBGrid.RowColChangeEventArgs) Handles List.RowColChange
-        ' The current row is added to the selection, so moving the cursor is enough to enable
-        ' Open.
+        ' The current row is selected, alone unless Ctrl or Shift is held, so moving the cursor is
+        ' enough to enable Open.
+        If ModifierKeys = System.Windows.Forms.Keys.None Then MyList.SelBookmarks.Clear()
         MyList.SelBookmarks.Add(List.Bookmark)
         UpdateContext()
     End Sub

@@ -425,8 +425,9 @@ Friend Class frmCommContractList
     End Sub
 
     Private Sub List_RowColChange(ByVal sender As Object, ByVal e As C1.Win.C1TrueDBGrid.RowColChangeEventArgs) Handles List.RowColChange
-        ' Every row the cursor lands on is added to MyList.SelBookmarks, and UpdateContext bases
-        ' the button state on that count.
+        ' The row the cursor lands on is put in MyList.SelBookmarks, alone unless Ctrl or Shift is
+        ' held, and UpdateContext bases the button state on that count.
+        If ModifierKeys = System.Windows.Forms.Keys.None Then MyList.SelBookmarks.Clear()
         MyList.SelBookmarks.Add(List.Bookmark)
         UpdateContext()
     End Sub

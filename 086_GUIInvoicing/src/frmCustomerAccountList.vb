@@ -428,6 +428,7 @@ Friend Class frmCustomerAccountList
     Private Sub List_RowColChange(ByVal sender As System.Object, ByVal e As C1.Win.C1TrueDBGrid.RowColChangeEventArgs) Handles List.RowColChange
         ' Adding the current row keeps SelBookmarks non-empty once the user moves in the grid.
         ' cmdPrint_Click needs at least one bookmark before it prints.
+        If ModifierKeys = System.Windows.Forms.Keys.None Then MyList.SelBookmarks.Clear()
         MyList.SelBookmarks.Add(List.Bookmark, Nothing, Nothing, Nothing)
         UpdateContext()
     End Sub

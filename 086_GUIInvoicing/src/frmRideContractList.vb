@@ -473,7 +473,8 @@ Friend Class frmRideContractList
 	
 	Private Sub List_RowColChange(ByVal sender As System.Object, ByVal e As C1.Win.C1TrueDBGrid.RowColChangeEventArgs) Handles List.RowColChange
 		
-		' Each row or column change adds the current row to the selection.
+		' Each row or column change selects the current row, alone unless Ctrl or Shift is held.
+		If ModifierKeys = System.Windows.Forms.Keys.None Then MyList.SelBookmarks.Clear()
 		MyList.SelBookmarks.Add(List.Bookmark)
 		UpdateContext()
 		
