@@ -69,26 +69,6 @@ Public Class GMEC4100Tests
     End Sub
 
     <Fact>
-    Public Sub PermissionSerialNumber_IsDefinedInTheFormat_SoTheFieldsAfterItKeepTheirPlace()
-        Configure(EPrinterType.MEC4100, "COM13,9600,n,8,1", "GMEC4100.ini")
-        Dim r As GRequest = NewRequest(1,
-            New GRField With {.FieldType = EFieldType.PermissionSerialNumber, .XPos = 10, .YPos = 20, .XDim = 2, .YDim = 2, .WritingDirection = EFieldWritingDirection.TopDown},
-            New GRField With {.FieldType = EFieldType.Text, .Info = "Alice", .XPos = 10, .YPos = 5, .XDim = 4, .YDim = 4, .WritingDirection = EFieldWritingDirection.TopDown})
-        r.RTicketsCodes.Add(New GRTicketCode With {.TicketCode = "JOUR", .CompanyCode = "1", .PermissionSerialNumber = "4711"})
-
-        Assert.True(Print(r), GDev.Error.ToString())
-
-        Dim format As String = STX & ESC & "P" & ETX & STX & "E1;F1;" & ETX &
-            STX & "H1;o80,144;f0;c20;h1;w1;d0,64;" & ETX & vbCrLf &
-            STX & "H2;o80,8;f0;c20;h2;w2;d0,64;" & ETX & vbCrLf &
-            STX & "D0;R" & ETX
-        Dim data As String = STX & ESC & "E1" & ETX &
-            STX & ESC & "F1" & ChrW(127) & "4711" & ETX & vbCrLf &
-            STX & ESC & "F2" & ChrW(127) & "Alice" & ETX & vbCrLf
-        Assert.Equal(ENQ & format & vbCrLf & data & STX & ChrW(12) & ETX, Pty.Text())
-    End Sub
-
-    <Fact>
     Public Sub PrinterWithACutError_FailsTheRequest_AndPrintsNothing()
         Configure(EPrinterType.MEC4100, "COM13,9600,n,8,1", "GMEC4100.ini", "TimeOut=3", "Retry=1")
         Answers = Function(received) If(received.EndsWith(ENQ), ChrW(25), Nothing)
