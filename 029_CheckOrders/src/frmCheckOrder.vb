@@ -10,7 +10,7 @@ Public Class frmCheckOrder
     Friend MyGGclient As New GGCGlobal
 
     Private _step As Integer
-    Private companyCode As String
+    Private companyCode As String = String.Empty
 
 
 #Region "Form traitements"

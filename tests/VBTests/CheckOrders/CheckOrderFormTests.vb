@@ -185,6 +185,22 @@ Public Class CheckOrderFormTests
     End Sub
 
     <Fact>
+    Public Sub Continue_WithOrdersOfAPartnerUnknownToTheBackOffice_StillRestoresThem_AndDeletesNoCashPosition()
+        Dta("DELETE FROM Partner")
+        Using host As FormHost = Start()
+            ClickBegin(host)
+            ClickContinue(host)
+            host.WaitFor(Function() Result(host).Contains("Intégrez les commandes en attente"))
+            Assert.Equal("W1,W2", UnflaggedOrders())
+            Dim replayed As String = Path.Combine(CashFolder, "29-U1-M1-05-2.mdb")
+            File.WriteAllText(replayed, "")
+            ClickContinue(host)
+            host.WaitFor(Function() CType(host.Form, frmCheckOrder).cmdQuit.Enabled)
+            Assert.True(File.Exists(replayed))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SecondContinue_DeletesOnlyTheNewCashPositionsOfTheOrdersDesks()
         Dim before As String = Path.Combine(CashFolder, "29-U1-M1-05-1.mdb")
         File.WriteAllText(before, "")
