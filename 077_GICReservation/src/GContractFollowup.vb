@@ -383,7 +383,7 @@ Public Class GContractFollowup
         '****************************************************************************************************
         If CalculateInvoiceResourceDetail Then
             lNum = 1
-            Do While Not RDORs.EOF
+            Do While CalculateInvoiceResourceDetail And Not RDORs.EOF
                 LReference.Value = Trim(RDORs.rdoColumns("Ref").Value)
                 ' Reservations whose resource has no ticket code are skipped completely. They
                 ' produce no detail and no amount, and lNum does not advance.
@@ -417,8 +417,8 @@ Public Class GContractFollowup
                     ' the booked minutes, and dividing by LNbMinute gives the billed quantity.
                     ' Example: EUnitHour with NumberOfRefUnit 1 gives 60, so a 90-minute booking
                     ' gives quantity 1.5, and at a price of 20 the amount is 30. A zero LNbMinute
-                    ' gives quantity 0 instead of dividing. When the unit lookup fails, the
-                    ' quantity stays in minutes.
+                    ' gives quantity 0 instead of dividing. A failed unit lookup ends the loop
+                    ' and fails the calculation, so no line is billed in minutes.
                     CalculateInvoiceResourceDetail = UpgradeSupport.GDataGDGlobal_definst.GD.FindUnit(GT.CompanyCode, GT.Unit_Code, GU)
                     If CalculateInvoiceResourceDetail Then
                         Select Case GU.RefUnit
@@ -847,7 +847,7 @@ Public Class GContractFollowup
         '* pour chaque enregistrement on initialise les autres ligne de detail
         '****************************************************************************************************
         If GenerateResourceTurnOver Then
-            Do While Not RDORs.EOF
+            Do While GenerateResourceTurnOver And Not RDORs.EOF
                 If Trim(RDORs.rdoColumns("Ticket_Code").Value) <> "" Then
                     LTicket_Code.Value = Trim(RDORs.rdoColumns("Ticket_Code").Value)
                     LTicket_MinUnit = RDORs.rdoColumns("Ticket_MinUnit").Value
@@ -919,9 +919,9 @@ Public Class GContractFollowup
         SQL = SQL & " AND R.Invoice_Code IS NOT NULL"
         SQL = SQL & " ORDER BY " & UpgradeSupport.GBasicGBGlobal_definst.GB.SQLConverter.GFormatDate(GBasic.GDeclaration.EDBDriverType.ESQLServer, "R.StartDate", GGlobal.DATEFORM)
 
-        GenerateResourceTurnOver = UpgradeSupport.GGResourceGGRGlobal_definst.GGR.ExecuteQueryWithResult(SQL, RDORs, 0)
+        If GenerateResourceTurnOver Then GenerateResourceTurnOver = UpgradeSupport.GGResourceGGRGlobal_definst.GGR.ExecuteQueryWithResult(SQL, RDORs, 0)
         If GenerateResourceTurnOver Then
-            Do While Not RDORs.EOF
+            Do While GenerateResourceTurnOver And Not RDORs.EOF
                 '****************************************************************************************************
                 '* pour chaque enregistrement on initialise les autres ligne de detail
                 '****************************************************************************************************

@@ -37,6 +37,8 @@ Public Class GICReservationTests
         Clean()
         Exec(GGR, "DELETE FROM Reservation WHERE Customer_Code='TIV'")
         Exec(GD.RallaVel, "DELETE FROM Contract WHERE Code='TIV'")
+        Exec(GGR, "DELETE FROM ResourceReservation WHERE Resource_Code LIKE 'TI%'", "DELETE FROM Resource WHERE Code LIKE 'TI%'")
+        Exec(GD, "DELETE FROM Unit WHERE Code='TIH'")
     End Sub
 
     Private Function FollowUp() As GICReservation.GContractFollowup
@@ -72,5 +74,21 @@ Public Class GICReservationTests
         Dim nb As Short = 0
         Assert.True(CF.AddNewInvoice(New GBDate(), New GBDate(New Date(2026, 1, 31)), New GBDate(New Date(2026, 1, 31)), Nothing, New GCollectionGBString(), GInvoicing.GDeclaration.EIDateMode.EIDMFixedDate, nb), GBasicGlobal.GB.Error.ToString())
         Assert.Equal({"20|50|1000", "6|50|300"}, Table(GI, "SELECT Quantity, UnitPrice, Amount FROM InvoiceDetail WHERE Invoice_Code IN (SELECT Code FROM Invoice WHERE ContractCustomer_Code='TIV') ORDER BY Num"))
+    End Sub
+
+    <Fact>
+    Public Sub AResourceContract_WhoseFirstReservationsTicketHasNoUnit_FailsItsFollowUpAndItsInvoice()
+        Exec(GD.RallaVel, "UPDATE Contract SET CType=0 WHERE Code='TIV'")
+        Exec(GD, "INSERT INTO Unit (CompanyCode, Code, Label, RefUnit, NumberOfRefUnit) VALUES ('1','TIH','Heure',4,1)",
+             "INSERT INTO Ticket (CompanyCode, Code, MinUnit, Label, Unit_CompanyCode, Unit_Code, Tax_CompanyCode, TaxCode) VALUES ('1','TIR1',1,'Salle','1','TIH','1','TI20'), ('1','TIR2',1,'Court',NULL,NULL,'1','TI20')")
+        Exec(GGR, "INSERT INTO Resource (CompanyCode, Code, Label, Ticket_Code, Ticket_MinUnit) VALUES ('1','TIR1','Salle','TIR1',1), ('1','TIR2','Court','TIR2',1)",
+             "INSERT INTO ResourceReservation (CompanyCode, Resource_Code, Reservation_InternalRef) VALUES ('1','TIR2',99001), ('1','TIR1',99002)")
+        Dim CF As New GICReservation.GContractFollowup()
+        Assert.True(ICV.FindContractFollowup(Company, New GBString("TIV"), CF), GBasicGlobal.GB.Error.ToString())
+        Assert.False(CF.Generate())
+        Dim nb As Short = 0
+        Assert.False(CF.AddNewInvoice(New GBDate(), New GBDate(New Date(2026, 1, 31)), New GBDate(New Date(2026, 1, 31)), Nothing, New GCollectionGBString(), GInvoicing.GDeclaration.EIDateMode.EIDMFixedDate, nb))
+        Assert.Equal(0, nb)
+        Assert.Empty(Table(GI, "SELECT Code FROM Invoice WHERE ContractCustomer_Code='TIV'"))
     End Sub
 End Class
