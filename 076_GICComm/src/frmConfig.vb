@@ -80,7 +80,7 @@ Friend Class frmConfig
     ' All stored rows of both types are deleted before the grids are written back, so the save
     ' replaces them rather than merging.
     b = GI.IConfig.DeleteAllAdjAccount(GInvoicing.GDeclaration.ECommissionType.ECTMonthCom, True)
-    b = GI.IConfig.DeleteAllAdjAccount(GInvoicing.GDeclaration.ECommissionType.ECTMoreCom, True)
+    If b Then b = GI.IConfig.DeleteAllAdjAccount(GInvoicing.GDeclaration.ECommissionType.ECTMoreCom, True)
 
     If b Then
       For i = 0 To NbrTicket - 1
