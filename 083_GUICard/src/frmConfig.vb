@@ -77,8 +77,8 @@ Friend Class frmConfig
     End Sub
     Private Sub cmdSearch_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdSearch.Click
 
-        ' The browser's result replaces Modify, so it can clear an earlier True.
-        Modify = GUI.GGUI.PicBrowser(mskLogo.Text)
+        ' A chosen file sets Modify; a cancelled browser leaves it as it was.
+        If GUI.GGUI.PicBrowser(mskLogo.Text) Then Modify = True
     End Sub
 
 #End Region

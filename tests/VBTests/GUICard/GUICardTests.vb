@@ -115,4 +115,35 @@ Public Class GUICardTests
         site.Main.Invoke(Sub() create.cmdCancel.PerformClick())
         site.WaitClosed(create)
     End Sub
+
+    <Fact>
+    Public Sub Settings_PathTypedInTheBox_IsSavedOnOK_AfterTheBrowserIsCancelled()
+        Dim f As GUICard.frmCard = CType(site.Main.Form, GUICard.frmCard)
+        Dim before As String = GUICard.GGlobal.UI.PictureName
+        Dim config As GUICard.frmConfig = site.ClickFor(Of GUICard.frmConfig)(Sub() f.mnuCardConfig.PerformClick())
+        Try
+            site.Main.Invoke(Sub()
+                                 GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(config.mskLogo, {EventArgs.Empty})
+                                 config.mskLogo.Text = "Picture\fond.jpg"
+                             End Sub)
+            site.Main.Form.BeginInvoke(New Action(Sub() config.cmdSearch.PerformClick()))
+            Dim browser As Form = Nothing
+            Dim limit As Date = Now.AddSeconds(20)
+            Do While browser Is Nothing AndAlso Now < limit
+                Threading.Thread.Sleep(100)
+                browser = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(d) FormHost.Shown(d) AndAlso d.GetType().FullName = "System.Windows.Forms.CommonDialog+DialogForm")
+            Loop
+            Assert.NotNull(browser)
+            site.Main.Invoke(Sub() browser.CancelButton.PerformClick())
+            site.WaitClosed(browser)
+            site.Main.Invoke(Sub() config.cmdOK.PerformClick())
+            site.WaitClosed(config)
+            Dim saved As String = Nothing
+            GUICard.GGlobal.Config.ReadString("Parameters", "Picture", "", saved)
+            Assert.Equal("Picture\fond.jpg", saved)
+        Finally
+            GUICard.GGlobal.Config.WriteString("Parameters", "Picture", before)
+            GUICard.GGlobal.UI.PictureName = before
+        End Try
+    End Sub
 End Class
