@@ -738,10 +738,10 @@ Friend Class GMCardGroup
             mssql = mssql & " WHERE CG2.CompanyCode" & CardGroup.CompanyCode.VBtoSQLEgal
             mssql = mssql & " AND CG2.InternalRef=" & CardGroup.InternalRef.Value
             mssql = mssql & " AND CG2.InternalRef=CGCN.CardGroup_InternalRef"
-            mssql = mssql & " AND LEFT(" & ZeroString.VBtoSQL & ", 32 - " & GBasicGBGlobal_definst.GB.SQLConverter.GLen(MDB.BaseType, "CGCN.CardNumber") & ")"
-            mssql = mssql & " <= LEFT(" & ZeroString.VBtoSQL & ", 32 - " & GBasicGBGlobal_definst.GB.SQLConverter.GLen(MDB.BaseType, "CG.LastCardNumber") & ")"
-            mssql = mssql & " AND LEFT(" & ZeroString.VBtoSQL & ", 32 - " & GBasicGBGlobal_definst.GB.SQLConverter.GLen(MDB.BaseType, "CGCN.CardNumber") & ")"
-            mssql = mssql & " >= LEFT(" & ZeroString.VBtoSQL & ", 32 - " & GBasicGBGlobal_definst.GB.SQLConverter.GLen(MDB.BaseType, "CG.FirstCardNumber") & ")"
+            mssql = mssql & " AND LEFT(" & ZeroString.VBtoSQL & ", 32 - " & GBasicGBGlobal_definst.GB.SQLConverter.GLen(MDB.BaseType, "CGCN.CardNumber") & ") + CGCN.CardNumber"
+            mssql = mssql & " <= LEFT(" & ZeroString.VBtoSQL & ", 32 - " & GBasicGBGlobal_definst.GB.SQLConverter.GLen(MDB.BaseType, "CG.LastCardNumber") & ") + " & GBasicGBGlobal_definst.GB.SQLConverter.GCStr(MDB.BaseType, "CG.LastCardNumber")
+            mssql = mssql & " AND LEFT(" & ZeroString.VBtoSQL & ", 32 - " & GBasicGBGlobal_definst.GB.SQLConverter.GLen(MDB.BaseType, "CGCN.CardNumber") & ") + CGCN.CardNumber"
+            mssql = mssql & " >= LEFT(" & ZeroString.VBtoSQL & ", 32 - " & GBasicGBGlobal_definst.GB.SQLConverter.GLen(MDB.BaseType, "CG.FirstCardNumber") & ") + " & GBasicGBGlobal_definst.GB.SQLConverter.GCStr(MDB.BaseType, "CG.FirstCardNumber")
             mssql = mssql & ")"
             mStat = MDB.ExecuteQueryWithResult(mssql, mRst, mCount)
             If mStat Then
@@ -818,9 +818,9 @@ Friend Class GMCardGroup
             ' This second check looks only at listed numbers of groups with NumberingType 2, and
             ' runs only if no range overlapped.
             mssql = mssql & " AND CG.NumberingType=" & 2
-            mssql = mssql & " AND LEFT(" & ZeroString.VBtoSQL & ", 32 - " & GBasicGBGlobal_definst.GB.SQLConverter.GLen(MDB.BaseType, "CGCN.CardNumber") & ")"
+            mssql = mssql & " AND LEFT(" & ZeroString.VBtoSQL & ", 32 - " & GBasicGBGlobal_definst.GB.SQLConverter.GLen(MDB.BaseType, "CGCN.CardNumber") & ") + CGCN.CardNumber"
             mssql = mssql & " <= " & LastCardNumber.VBtoSQL
-            mssql = mssql & " AND LEFT(" & ZeroString.VBtoSQL & ", 32 - " & GBasicGBGlobal_definst.GB.SQLConverter.GLen(MDB.BaseType, "CGCN.CardNumber") & ")"
+            mssql = mssql & " AND LEFT(" & ZeroString.VBtoSQL & ", 32 - " & GBasicGBGlobal_definst.GB.SQLConverter.GLen(MDB.BaseType, "CGCN.CardNumber") & ") + CGCN.CardNumber"
             mssql = mssql & " >= " & FirstCardNumber.VBtoSQL
             mStat = MDB.ExecuteQueryWithResult(mssql, mRst, mCount)
         End If
