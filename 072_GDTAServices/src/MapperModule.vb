@@ -297,7 +297,7 @@ Friend Module MapperModule
             Return New SalesService.DateAttributeValue With {.Value = CDate(strval)}
         End If
         If TypeOf (type) Is InventoryService.DateTimeAttributeType Then
-            Return New SalesService.DateAttributeValue With {.Value = CDate(strval)}
+            Return New SalesService.DateTimeAttributeValue With {.Value = CDate(strval)}
         End If
         If TypeOf (type) Is InventoryService.IntAttributeType Then
             Return New SalesService.IntAttributeValue With {.Value = CInt(strval)}
