@@ -271,8 +271,8 @@ Public Class GGMEC4100
 		IndChamp = 0
 		ok = Request.FindFirstField(FieldInst)
 		Do While ok
-			If (FieldInst.AutoIncr <> 0) And (Request.NumberOfPrinted <> 1) Then
-				val_Renamed = Val(FieldInst.Info) + (FieldInst.AutoIncr * (Request.NumberOfPrinted - 1))
+			If (FieldInst.AutoIncr <> 0) And (Request.NumberOfPrinted <> 0) Then
+				val_Renamed = Val(FieldInst.Info) + (FieldInst.AutoIncr * Request.NumberOfPrinted)
 				FieldInst.Info = Trim(Str(val_Renamed))
 			End If
 			IndChamp = IndChamp + 1

@@ -1419,10 +1419,10 @@ Exit_GetSN:
 
         Do While bStop
             ' This computes an auto-increment field for the current ticket as Info + AutoIncr *
-            ' (NumberOfPrinted - 1). Example: "100" with AutoIncr 5 and NumberOfPrinted 3 gives
-            ' 110. Non-numeric text counts as 0.
-            If RField.AutoIncr <> 0 And Request.NumberOfPrinted <> 1 Then
-                Dim newValue As Integer = CInt(Val(RField.Info) + RField.AutoIncr * (Request.NumberOfPrinted - 1))
+            ' NumberOfPrinted, the tickets printed before it. Example: "100" with AutoIncr 5 and
+            ' NumberOfPrinted 2 gives 110. Non-numeric text counts as 0.
+            If RField.AutoIncr <> 0 And Request.NumberOfPrinted <> 0 Then
+                Dim newValue As Integer = CInt(Val(RField.Info) + RField.AutoIncr * Request.NumberOfPrinted)
                 RField.Info = Trim(Str(newValue))
             End If
 

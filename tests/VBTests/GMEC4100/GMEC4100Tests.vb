@@ -49,6 +49,19 @@ Public Class GMEC4100Tests
     End Sub
 
     <Fact>
+    Public Sub AutoIncrementField_PrintsItsValueOnTheFirstCopy_ThenGoesUpAStepACopy()
+        Configure(EPrinterType.MEC4100, "COM13,9600,n,8,1", "GMEC4100.ini")
+        Dim r As GRequest = NewRequest(3, New GRField With {.FieldType = EFieldType.Text, .Info = "100", .AutoIncr = 1, .XPos = 10, .YPos = 5, .XDim = 4, .YDim = 4, .WritingDirection = EFieldWritingDirection.TopDown})
+
+        Assert.True(Print(r), GDev.Error.ToString())
+
+        Assert.Equal(3, r.NumberOfPrinted)
+        ' Each copy's data sends the field's text.
+        Assert.Equal({"100", "101", "102"},
+                     Text.RegularExpressions.Regex.Matches(Pty.Text(), ESC & "F1" & ChrW(127) & "(\d+)").Cast(Of Text.RegularExpressions.Match)().Select(Function(m) m.Groups(1).Value))
+    End Sub
+
+    <Fact>
     Public Sub SerialNumberWithoutKey_IsDefinedInTheFormat_SoTheFieldsAfterItKeepTheirPlace()
         Configure(EPrinterType.MEC4100, "COM13,9600,n,8,1", "GMEC4100.ini")
         Dim r As GRequest = NewRequest(1,

@@ -99,8 +99,8 @@ Public Class GSD360Tests
         Assert.True(Print(r), GDev.Error.ToString())
 
         Assert.Equal(3, r.NumberOfPrinted)
-        ' Each card counts the cards printed before it, as the other ticket printers do.
-        Assert.Equal({"DrawTextOld 100 50 0 4 99", "DrawTextOld 100 50 0 4 100", "DrawTextOld 100 50 0 4 101"},
+        ' The first card prints the field's value, each card after it a step more.
+        Assert.Equal({"DrawTextOld 100 50 0 4 100", "DrawTextOld 100 50 0 4 101", "DrawTextOld 100 50 0 4 102"},
                      Commands().Where(Function(s) s.StartsWith("DrawTextOld ")))
     End Sub
 
