@@ -738,15 +738,15 @@ Public Class GGIER411 : Inherits GDevice.GPrinterDriver
     End Function
     '------------------------------------------------------------------
     Private Function MmToInch(ByRef mm As Short) As Integer
-        Dim A As Integer
-        Dim B As Integer
+        Dim A As Double
+        Dim B As Double
 
-        ' mm * 10 / 25.4 is the length in tenths of an inch. Assigning it to an Integer rounds it,
-        ' so 25.4 mm gives A = 10.
+        ' mm * 10 / 25.4 is the length in tenths of an inch, rounded to the nearest: 10 mm gives
+        ' 3.94, so 4.
         A = mm * 10 / 25.4
-        B = CInt(A - Int(A))
+        B = A - Int(A)
         MmToInch = Int(A)
-        If B < 0.5 Then
+        If B >= 0.5 Then
             MmToInch += 1
         End If
     End Function

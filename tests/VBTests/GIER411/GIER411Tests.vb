@@ -29,11 +29,11 @@ Public Class GIER411Tests
 
         Assert.Equal(ERequestStatus.Ok, r.Status)
         Assert.Equal(2, r.NumberOfPrinted)
-        ' Sizes in tenths of an inch plus one, big text in capitals, accents dropped, the reversed text between ^R.
+        ' Positions in tenths of an inch, big text in capitals, accents dropped, the reversed text between ^R.
         Dim ticket As String = ChrW(2) & "^K0^?03" &
-            "^T005^J03^E0604ALICE" & vbCrLf &
-            "^T013^J03^E0101^REte^R" & vbCrLf &
-            "^T005^J09^E0101345678" & vbCrLf & "^," & ChrW(3)
+            "^T004^J02^E0604ALICE" & vbCrLf &
+            "^T012^J02^E0101^REte^R" & vbCrLf &
+            "^T004^J08^E0101345678" & vbCrLf & "^," & ChrW(3)
         Assert.Equal({ticket, ticket}, Frames(ChrW(2), ChrW(3)))
     End Sub
 
@@ -50,9 +50,9 @@ Public Class GIER411Tests
         Assert.NotEqual("", r.BarcodeData)
         Dim readable As String = InFours(r.BarcodeData)
         ' The interleaved 2 of 5 barcode left to right, its text 3 mm before it.
-        Assert.Equal({ChrW(2) & "^K0" & "^T005^J03^E0202ALICE" & vbCrLf &
-                      "^T009^J13^D05ND" & r.BarcodeData & "^G" & vbCrLf &
-                      "^T008^J13^V0101" & readable & vbCrLf & "^," & ChrW(3)}, Frames(ChrW(2), ChrW(3)))
+        Assert.Equal({ChrW(2) & "^K0" & "^T004^J02^E0202ALICE" & vbCrLf &
+                      "^T008^J12^D04ND" & r.BarcodeData & "^G" & vbCrLf &
+                      "^T007^J12^V0101" & readable & vbCrLf & "^," & ChrW(3)}, Frames(ChrW(2), ChrW(3)))
     End Sub
 
     <Fact>
