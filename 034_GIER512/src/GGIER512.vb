@@ -411,7 +411,7 @@ Public Class GGIER512
 		Loop
 		' This is the only path that makes EditFields return False: the access control asked to
 		' cancel the request. Field formatting results never abort the ticket.
-		If Not EditAccessControlBarCode(Request, st) Then Return False
+		If Not EditAccessControlBarCode(Request, st) Then statusError = ERequestStatus.SystemError : Return False
 		Return True
 	End Function
 

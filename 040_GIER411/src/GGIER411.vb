@@ -445,6 +445,7 @@ Public Class GGIER411 : Inherits GDevice.GPrinterDriver
             FindField = Request.FindNextField(Field)
         End While
         If Not EditAccessControlBarCode(Request, st) Then
+            statusError = GDevice.GDeclaration.ERequestStatus.SystemError
             Return False
         End If
         Return True

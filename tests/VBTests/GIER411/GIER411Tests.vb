@@ -56,6 +56,19 @@ Public Class GIER411Tests
     End Sub
 
     <Fact>
+    Public Sub AccessControlWithoutItsDatabase_FailsTheRequest_AndPrintsNothing()
+        Configure(EPrinterType.IER411, "COM11,9600,n,8,1", "GIER411.ini")
+        Answers = Function(received) If(received.EndsWith(ChrW(5)), FREE, Nothing)
+        PrintAccessControlBarcodes(20, 30)
+        LoseAccessControlDatabase()
+        Dim r As GRequest = NewRequest(1, New GRField With {.FieldType = EFieldType.Text, .Info = "ALICE", .XPos = 10, .YPos = 5, .XDim = 4, .YDim = 4, .WritingDirection = EFieldWritingDirection.TopDown})
+        r.RTicketsCodes.Add(New GRTicketCode With {.TicketCode = "JOUR", .CompanyCode = "1", .StartValidity = Today, .EndValidity = Today})
+
+        AssertNotPrinted(r, ERequestStatus.SystemError)
+        Assert.Empty(Frames(ChrW(2), ChrW(3)))
+    End Sub
+
+    <Fact>
     Public Sub PrinterWithoutPaper_FailsTheRequest_AndPrintsNothing()
         Configure(EPrinterType.IER411, "COM11,9600,n,8,1", "GIER411.ini", "TimeOut=3")
         ' Bits 1 (ready) and 6 (no roll).

@@ -23,6 +23,7 @@ Public MustInherit Class TicketPrinterTest
     Private ReadOnly listener As Thread
     Private stopping As Boolean
     Private siteAccessControl As GConfig
+    Private siteAccessControlDatabase As GMDB
 
     Public Sub New()
         listener = New Thread(AddressOf Listen) With {.IsBackground = True}
@@ -161,6 +162,15 @@ Public MustInherit Class TicketPrinterTest
         sd.Config = New GConfig(ini)
     End Sub
 
+    ''' <summary>
+    ''' The access control's database is out of reach (a connection never opened), so the permissions
+    ''' of a ticket can't be recorded; the site's comes back at Dispose.
+    ''' </summary>
+    Protected Sub LoseAccessControlDatabase()
+        siteAccessControlDatabase = GSDControl.GGSDControl.Instance.MDB
+        GSDControl.GGSDControl.Instance.MDB = New GMDB()
+    End Sub
+
     ''' <summary>The frames the driver sent: each text from Start to End (both kept).</summary>
     Protected Function Frames(ByVal Start As String, ByVal [End] As String) As List(Of String)
         Dim list As New List(Of String)
@@ -178,6 +188,7 @@ Public MustInherit Class TicketPrinterTest
     Public Overridable Sub Dispose() Implements IDisposable.Dispose
         GTskPrinting.StopTskPrinting(True)
         If siteAccessControl IsNot Nothing Then GSDControl.GGSDControl.Instance.Config = siteAccessControl
+        If siteAccessControlDatabase IsNot Nothing Then GSDControl.GGSDControl.Instance.MDB = siteAccessControlDatabase
         ' The permissions the access control made for this machine's requests.
         CardSite.Run("GData", "DELETE FROM AccessPermission WHERE CashDeskCode='T1'")
         stopping = True

@@ -53,6 +53,18 @@ Public Class GIER512Tests
     End Sub
 
     <Fact>
+    Public Sub AccessControlWithoutItsDatabase_FailsTheRequest_AndPrintsNothing()
+        Configure(EPrinterType.IER512, "COM12,9600,n,8,1", "GIER512.ini")
+        PrintAccessControlBarcodes(20, 30)
+        LoseAccessControlDatabase()
+        Dim r As GRequest = NewRequest(1, New GRField With {.FieldType = EFieldType.Text, .Info = "ALICE", .XPos = 10, .YPos = 5, .XDim = 4, .YDim = 4, .WritingDirection = EFieldWritingDirection.TopDown})
+        r.RTicketsCodes.Add(New GRTicketCode With {.TicketCode = "JOUR", .CompanyCode = "1", .StartValidity = Today, .EndValidity = Today})
+
+        AssertNotPrinted(r, ERequestStatus.SystemError)
+        Assert.Empty(Frames(ChrW(2), ChrW(3)))
+    End Sub
+
+    <Fact>
     Public Sub PrinterWithItsDoorOpen_FailsTheRequest_AndPrintsNothing()
         Configure(EPrinterType.IER512, "COM12,9600,n,8,1", "GIER512.ini")
         ' Bits 1 (ready) and 5 (door open).
