@@ -498,8 +498,8 @@ Public Class GGIER512
 		If InStr(filename, ".") = 0 Then filename = filename + ".JPG"
 		filename = UpgradeSupport.GBasicGBGlobal_definst.GB.GLocalPath & "\PRINT\PHOTO\" & filename
 
-		' A missing file is not an error. It returns 0 without building a picture command.
-		If Dir(filename) = "" Then Return 0
+		' A missing file is not an error. It returns 0 with an empty picture command.
+		If Dir(filename) = "" Then returnstr = "" : Return 0
 
 		' Explicit size is used only when both XDim and YDim are non-zero. Otherwise the printer
 		' type's default picture size applies.

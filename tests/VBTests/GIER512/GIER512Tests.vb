@@ -65,6 +65,19 @@ Public Class GIER512Tests
     End Sub
 
     <Fact>
+    Public Sub PhotoNotFound_LeavesItsLineEmpty()
+        Configure(EPrinterType.IER512, "COM12,9600,n,8,1", "GIER512.ini")
+        Dim r As GRequest = NewRequest(1,
+            New GRField With {.FieldType = EFieldType.Text, .Info = "ALICE", .XPos = 10, .YPos = 5, .XDim = 4, .YDim = 4, .WritingDirection = EFieldWritingDirection.TopDown},
+            New GRField With {.FieldType = EFieldType.Picture, .Info = "PHOTO1", .XPos = 10, .YPos = 20, .XDim = 20, .YDim = 10})
+
+        Assert.True(Print(r), GDev.Error.ToString())
+
+        ' No PRINT\PHOTO\PHOTO1.JPG here: nothing is printed in the photo's place.
+        Assert.Equal({ChrW(2) & "^K0" & "^t0080^j040^e0404ALICE" & vbCrLf & vbCrLf & "^," & ChrW(3)}, Frames(ChrW(2), ChrW(3)))
+    End Sub
+
+    <Fact>
     Public Sub PrinterWithItsDoorOpen_FailsTheRequest_AndPrintsNothing()
         Configure(EPrinterType.IER512, "COM12,9600,n,8,1", "GIER512.ini")
         ' Bits 1 (ready) and 5 (door open).
