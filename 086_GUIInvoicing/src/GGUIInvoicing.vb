@@ -1070,7 +1070,7 @@ Partial Friend Class GGUIInvoicing
         For Each ltr In LateLetterItems
             cpt = cpt + 1
             ltr.LetterInternalRef.Value = Letter.InternalRef.Value
-            Ok = ltr.AddNew(False)
+            Ok = Ok AndAlso ltr.AddNew(False)
             If Not Ok Then Exit For
             If cpt = 8 Then Exit For
         Next
@@ -1078,7 +1078,7 @@ Partial Friend Class GGUIInvoicing
         For Each ltr In CurrentLetterItems
             cpt = cpt + 1
             ltr.LetterInternalRef.Value = Letter.InternalRef.Value
-            Ok = ltr.AddNew(False)
+            Ok = Ok AndAlso ltr.AddNew(False)
             If Not Ok Then Exit For
             If cpt = 8 Then Exit For
         Next

@@ -34,6 +34,26 @@ Partial Public Class GUIInvoicingTests
     End Sub
 
     ''' <summary>
+    ''' Dunning letters: a letter that cannot be stored (the customer's nationality is longer than a
+    ''' letter keeps) leaves none of its lines either, and Generate says that it failed.
+    ''' </summary>
+    <Fact>
+    Public Sub Letters_ALetterNotStoredLeavesNoneOfItsLines()
+        AddStandardCustomer("TUL3")
+        Exec(GD, "UPDATE ContractCustomer SET Nationality='Saint-Vincentaise et Grenadinienne' WHERE Code='TUL3'")
+        Dim code As String = MakeInvoice("TUL3", True)
+        Try
+            Dim list As FrmLetterList = OpenList(Of FrmLetterList)(GGlobal.mdiMainForm.mnuLetter)
+            Click(list.cmdGenerate)
+            Main.WaitFor(Function() Application.OpenForms.Cast(Of Form)().Any(Function(f) f.GetType().Name = "MessageBoxForm") OrElse Table(GI, "SELECT ItemCode FROM LetterDetail WHERE ItemCode='" & code & "'").Count > 0, 30000)
+            Assert.Empty(Table(GI, "SELECT ItemCode FROM LetterDetail WHERE ItemCode='" & code & "'"))
+            Assert.Equal("Les lettres de relance n'ont pas pu être générées.", StockData.AnswerBox(Main))
+        Finally
+            Exec(GI, "DELETE FROM LetterDetail WHERE ItemCode='" & code & "'")
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Mailed invoices: a validated invoice sent by mail as the validated invoices' list sends it (its
     ''' edition to Mail) is listed in the mailed-invoice history with its customer and date.
     ''' </summary>
