@@ -1704,7 +1704,7 @@ L0:
             SQLQuery = SQLQuery & " FROM Invoice"
             SQLQuery = SQLQuery & " WHERE CompanyCode" & UI.Company.Code.VBtoSQLEgal
             SQLQuery = SQLQuery & " AND Status=" & GInvoicing.GDeclaration.EInvoiceStatus.EISControl
-            SQLQuery = SQLQuery & " ORDER BY LEFT(Code,2) ASC, right(Code,len(Code) - 2) ASC"
+            SQLQuery = SQLQuery & " ORDER BY LEFT(Code,2) ASC, " & GBasicGBGlobal_definst.GB.SQLConverter.GCLng(GInvoicingGIGlobal_definst.GI.BaseType, "right(Code,len(Code) - 2)") & " ASC"
             bEnabled = GInvoicingGIGlobal_definst.GI.ExecuteQueryWithResultNoNbr(SQLQuery, Rs)
         End If
         If bEnabled Then

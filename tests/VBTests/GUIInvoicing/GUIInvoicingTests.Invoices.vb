@@ -60,6 +60,40 @@ Partial Public Class GUIInvoicingTests
         Main.WaitFor(Function() Table(GI, "SELECT ContractCustomer_Code, Code FROM Invoice WHERE ContractCustomer_Code LIKE 'TUI%'").SequenceEqual({"TUI2|" & first}))
     End Sub
 
+    ''' <summary>
+    ''' Invoices under control: renumbering after a delete goes by the numbers, also across a digit
+    ''' more: with FA98 deleted, FA99 becomes FA98 and FA100 becomes FA99.
+    ''' </summary>
+    <Fact>
+    Public Sub Invoices_RenumberGoesByTheNumbersAcrossADigitMore()
+        Dim counter As String = GI.IConfig.IInvoiceCode.Value
+        Try
+            GI.IConfig.IInvoiceCode.Value = "FA98"
+            For Each customer As String In {"TUI1", "TUI2", "TUI3"}
+                AddStandardCustomer(customer)
+                MakeInvoice(customer, False)
+            Next
+            Dim list As frmInvoiceList = OpenList(Of frmInvoiceList)(GGlobal.mdiMainForm.mnuControl)
+            ListInvoice("FA98", list.GMaskFrom, list.GMaskTo, list.GMaskInvoice, list.cmdList, list.TDBGrid1)
+            Click(list.cmdDelete)
+            Dim ask As frmDeleteInvoice = StockData.WaitForForm(Of frmDeleteInvoice)(Main)
+            For i As Integer = 1 To 5
+                Main.Invoke(Sub()
+                                ask.chkAutoPackInvoices.CheckState = CheckState.Checked
+                                ask.cmdOK.PerformClick()
+                            End Sub)
+                Threading.Thread.Sleep(2000)
+                If Main.Invoke(Function() FormHost.Gone(ask)) Then Exit For
+            Next
+            Main.WaitFor(Function() Application.OpenForms.OfType(Of frmDeleteInvoice)().Any(Function(f) f.Visible AndAlso f.list.Visible), 60000)
+            Main.Invoke(Sub() Application.OpenForms.OfType(Of frmDeleteInvoice)().First(Function(f) f.list.Visible).cmdOK.PerformClick())
+            Main.WaitFor(Function() Table(GI, "SELECT ContractCustomer_Code FROM Invoice WHERE ContractCustomer_Code LIKE 'TUI%'").Count = 2)
+            Assert.Equal({"TUI2|FA98", "TUI3|FA99"}, Table(GI, "SELECT ContractCustomer_Code, Code FROM Invoice WHERE ContractCustomer_Code LIKE 'TUI%' ORDER BY ContractCustomer_Code"))
+        Finally
+            GI.IConfig.IInvoiceCode.Value = counter
+        End Try
+    End Sub
+
     ''' <summary>Invoices under control: printing the one selected prints it (the report of its detail presentation, its lines).</summary>
     <Fact>
     Public Sub Invoices_PrintTheSelectedInvoice()
