@@ -12,7 +12,7 @@ Friend Class frmInvoiceList
     Inherits GGlobal.GAbstractFormList
 
     ''' <summary>
-    ''' These values are positions in cmbInvoicePeriod, in the order LoadMessage adds its items.
+    ''' These values are positions in cmbInvoicePeriod, in the order Load adds its items.
     ''' </summary>
     Private Enum ComboValue
         CtrlPeriodDate = 0
@@ -686,7 +686,8 @@ L0:
 	End Sub
 	
     ''' <summary>
-    ''' The comparison and mail combos must be filled before the saved indexes are set on them.
+    ''' The comparison, mail and period combos must be filled before the saved indexes are set on
+    ''' them, and the period's order must stay period, invoicing, payment to match ComboValue.
     ''' Errors while restoring are ignored so the form still opens when a saved value does not fit
     ''' the current lists.
     ''' </summary>
@@ -701,6 +702,10 @@ L0:
 
         loadCmbIAmountComparison()
         loadCmbMail()
+        cmbInvoicePeriod.Items.Add(MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.ELPeriodDate))
+        cmbInvoicePeriod.Items.Add(MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.ELInvoicingDate))
+        cmbInvoicePeriod.Items.Add(MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.ELPaymentDate))
+        cmbInvoicePeriod.SelectedIndex = 0
 
         MyForm.Frm = Me
         MyForm.CenterScreen()
@@ -805,10 +810,6 @@ L0:
 
     End Sub
 	
-    ''' <summary>
-    ''' Also fills cmbInvoicePeriod. The order of the items added must stay period, invoicing,
-    ''' payment to match ComboValue.
-    ''' </summary>
     Private Sub LoadMessage()
 		
         TL.Columns(CCODE).Caption = MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.EColCode)
@@ -842,10 +843,6 @@ L0:
         cmdcontrol.Text = MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.EcmdControl)
         lblType.Text = MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.ElblType)
         lblIAmount.Text = MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.ElblIAmount)
-        cmbInvoicePeriod.Items.Add(MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.ELPeriodDate))
-        cmbInvoicePeriod.Items.Add(MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.ELInvoicingDate))
-        cmbInvoicePeriod.Items.Add(MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.ELPaymentDate))
-        cmbInvoicePeriod.SelectedIndex = 0
         lblMail.Text = MMessage.FindMessage(EUIInvoicingDomain.EUIIDInvoicelist, ELabel.ElblMail)
 
 

@@ -94,6 +94,35 @@ Partial Public Class GUIInvoicingTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Invoices under control: the list opened again keeps the period type it was listed with
+    ''' (the invoicing date) with its dates.
+    ''' </summary>
+    <Fact>
+    Public Sub Invoices_ListOpenedAgainKeepsItsPeriodType()
+        Dim list As frmInvoiceList = OpenList(Of frmInvoiceList)(GGlobal.mdiMainForm.mnuControl)
+        Try
+            Main.Invoke(Sub()
+                            list.GMaskInvoice.Text = ""
+                            list.cmbInvoicePeriod.SelectedIndex = 1
+                            list.GMaskFrom.Text = "01/02/2026"
+                            list.GMaskTo.Text = "28/02/2026"
+                            list.cmdList.PerformClick()
+                            list.cmdClose.PerformClick()
+                        End Sub)
+            StockData.WaitClosed(Of frmInvoiceList)(Main)
+            list = OpenList(Of frmInvoiceList)(GGlobal.mdiMainForm.mnuControl)
+            Assert.Equal({"1", "01/02/2026", "28/02/2026"}, Main.Invoke(Function() New String() {CStr(list.cmbInvoicePeriod.SelectedIndex), list.GMaskFrom.Text, list.GMaskTo.Text}))
+        Finally
+            Main.Invoke(Sub()
+                            list.cmbInvoicePeriod.SelectedIndex = 0
+                            list.cmdReset.PerformClick()
+                            list.cmdClose.PerformClick()
+                        End Sub)
+            StockData.WaitClosed(Of frmInvoiceList)(Main)
+        End Try
+    End Sub
+
     ''' <summary>Invoices under control: printing the one selected prints it (the report of its detail presentation, its lines).</summary>
     <Fact>
     Public Sub Invoices_PrintTheSelectedInvoice()
