@@ -204,8 +204,8 @@ namespace Torvozo.ConfiguratorPresentationLayer
                     break;
 
                 case "SelectedNode":
-                    // Throws when SelectedNode is null, which the default manager always returns.
-                    groupBox1.Text = Manager.SelectedNode.Text;
+                    // No title while no node is selected, e.g. before the manager has any root node.
+                    groupBox1.Text = null != Manager.SelectedNode ? Manager.SelectedNode.Text : string.Empty;
                     break;
 
                 case "TaskPad":

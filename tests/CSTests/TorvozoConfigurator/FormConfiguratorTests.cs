@@ -1,3 +1,4 @@
+using System.ComponentModel;
 using System.Linq;
 using System.Windows.Forms;
 using ConfiguratorExample;
@@ -59,6 +60,26 @@ namespace CSTests.TorvozoConfigurator
                 // The task pad, hidden under the modal sheet, is back.
                 ui.WaitFor(() => taskPad.Visible);
             }
+        }
+
+        [Fact]
+        public void AManagerWhoseTopicsAreNotThereYetOpensTheWindowWithNoTopicSelected()
+        {
+            NoTopicsWindowManager manager = new NoTopicsWindowManager();
+            using (UiThread ui = new UiThread())
+            {
+                FormConfigurator form = ui.Invoke(() => { FormConfigurator f = new FormConfigurator(manager); f.Show(); return f; });
+                // No topic to select: the group box has no title, and the wait cursor is lifted.
+                Assert.Equal("", ui.Invoke(() => UiThread.Find<TorvoZo.Windows.Forms.GroupBox>(form).Text));
+                Assert.Equal(Cursors.Default, ui.Invoke(() => form.Cursor));
+            }
+        }
+
+        /// <summary>A host whose topics are not loaded yet: no root node, none selected.</summary>
+        private class NoTopicsWindowManager : ConfiguratorWindowManager
+        {
+            private readonly BindingList<TreeNode> _rootNodes = new BindingList<TreeNode>();
+            public override BindingList<TreeNode> RootNodes { get { return _rootNodes; } }
         }
     }
 }
