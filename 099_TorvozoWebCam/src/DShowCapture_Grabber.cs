@@ -46,8 +46,9 @@ namespace Torvozo.WebCam
 
                 m_videoWidth = videoInfoHeader.BmiHeader.Width;
                 m_videoHeight = videoInfoHeader.BmiHeader.Height;
-                // Bytes per row. For example, 640 wide at 24 bits gives 640 * 3 = 1920.
-                m_stride = m_videoWidth * (videoInfoHeader.BmiHeader.BitCount / 8);
+                // Bytes per row, padded to a multiple of four as in any DIB. For example, 640 wide
+                // at 24 bits gives 640 * 3 = 1920, and 322 wide gives 966 padded to 968.
+                m_stride = (m_videoWidth * videoInfoHeader.BmiHeader.BitCount + 31) / 32 * 4;
 
                 DShowCapture.OnTrace("SaveGrabberVideoSizeInfo : Width={0} Height={1} BitCount={2} ImageSize={3} Compression={4}",
                     videoInfoHeader.BmiHeader.Width,

@@ -6,6 +6,7 @@ using System.Linq;
 using System.Threading;
 using System.Windows.Forms;
 using GBasicCS;
+using Torvozo.WebCam;
 using Xunit;
 
 namespace CSTests.TorvozoWebCamTests
@@ -73,6 +74,62 @@ namespace CSTests.TorvozoWebCamTests
                 for (int y = 0; y < camera.Height; y += 7)
                     for (int x = 0; x < camera.Width; x += 7)
                         Assert.Equal(camera.GetPixel(x, y).ToArgb(), frame.GetPixel(x, y).ToArgb());
+            }
+        }
+
+        [Fact]
+        public void AFrameWhoseRowsArePaddedToFourBytes_IsCapturedAsTheCameraShowsIt()
+        {
+            Bitmap frame = null;
+            Exception failure = null;
+            var ui = new Thread(() =>
+            {
+                try
+                {
+                    using (var form = new Form())
+                    using (var picture = new PictureBox { Size = new Size(210, 240) })
+                    {
+                        form.Controls.Add(picture);
+                        form.Shown += (s, e) =>
+                        {
+                            try
+                            {
+                                // 322 pixels of 3 bytes make 966 bytes, a row of 968 in the frame.
+                                using (IWebCam webcam = DShowDevice.GetAllDevices().First().CreateWebCam(picture))
+                                {
+                                    webcam.FrameSize = new Size(322, 240);
+                                    webcam.StartPreview();
+                                    frame = webcam.CaptureBitmap();
+                                }
+                            }
+                            catch (Exception ex)
+                            {
+                                failure = ex;
+                            }
+                            form.Close();
+                        };
+                        Application.Run(form);
+                    }
+                }
+                catch (Exception ex)
+                {
+                    failure = ex;
+                }
+            });
+            ui.SetApartmentState(ApartmentState.STA);
+            ui.Start();
+            Assert.True(ui.Join(30000), "the form never closed");
+
+            Assert.Null(failure);
+            string dll = typeof(DirectShowLib.DsDevice).Assembly.Location;
+            string image = ConfigurationManager.OpenExeConfiguration(dll).AppSettings.Settings["CameraImage"].Value;
+            using (var camera = new Bitmap(Path.Combine(Path.GetDirectoryName(dll), image)))
+            using (frame)
+            {
+                Assert.Equal(new Size(322, 240), frame.Size);
+                // Inside the picture's three blocks (green top left, orange, blue below), top to bottom.
+                foreach (Point p in new[] { new Point(20, 20), new Point(300, 20), new Point(20, 100), new Point(300, 100), new Point(20, 230), new Point(300, 230) })
+                    Assert.Equal(camera.GetPixel(p.X * camera.Width / frame.Width, p.Y * camera.Height / frame.Height).ToArgb(), frame.GetPixel(p.X, p.Y).ToArgb());
             }
         }
     }
