@@ -902,7 +902,7 @@ Public Class GMGResource
       Success = MDB.ExecuteQueryWithResult(SQLQuery, MyResult, ReturnValue)
       If Success Then
          ' A resource with no children takes this branch, so the recursive call for every leaf
-         ' fills the EFindMotherResource record and returns False.
+         ' fills the EFindMotherResource record and returns False, which the calling loop leaves aside.
          If ReturnValue = 0 Then
             Call GGRI.Error_Renamed.Init(MMessage, 4, Error_Renamed.EFindMotherResource, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GMGResource", "FindMotherResource", CompanyCode.Value, "", 0, "")
             Success = False
@@ -923,7 +923,7 @@ Public Class GMGResource
                ' The recursion runs before Add, so every resource's descendants land in the
                ' collection ahead of it. Example: root A with child B and grandchild C yields C,
                ' B, A. Mother links must not form a cycle, or the recursion never ends.
-               Success = FindMotherResources(MyResource.CompanyCode, MyResource.Code, MotherResources)
+               Call FindMotherResources(MyResource.CompanyCode, MyResource.Code, MotherResources)
                MotherResources.Add(MyResource)
                MyResource = Nothing
                MyResult.MoveNext()

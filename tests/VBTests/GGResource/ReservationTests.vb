@@ -33,7 +33,7 @@ Public Class ReservationTests
         For Each q As String In {"DELETE FROM ResourceReservation WHERE CompanyCode='1' AND Resource_Code='TRS1'",
                                  "DELETE FROM Reservation WHERE CompanyCode='1' AND Customer_Code LIKE 'TCU%'",
                                  "DELETE FROM Customer WHERE CompanyCode='1' AND Code LIKE 'TCU%'",
-                                 "DELETE FROM Resource WHERE CompanyCode='1' AND Code='TRS1'"}
+                                 "DELETE FROM Resource WHERE CompanyCode='1' AND Code IN ('TRS1','TRS2')"}
             Assert.True(GGR.ExecuteQuery(q), q)
         Next
     End Sub
@@ -96,6 +96,22 @@ Public Class ReservationTests
         Assert.False(Reserve("TCU2", 11, 12, 5, Mother))
         Assert.Equal("AutorisedReservation", GGR.Error_Renamed.Method)
         Assert.True(Reserve("TCU2", 11, 12, 4, Mother))
+    End Sub
+
+    <Fact>
+    Public Sub FindMotherResources_ListsTheResourcesUnderAResource_AndReportsSuccess()
+        Start()
+        Dim Child As New GResource
+        Child.CompanyCode.Value = "1"
+        Child.Code.Value = "TRS2"
+        Child.Label.Value = "Table"
+        Child.MaxSize = 4
+        Child.MotherResource_CompanyCode.Value = "1"
+        Child.MotherResource_Code.Value = "TRS1"
+        Assert.True(Child.AddNew(True))
+        Dim Found As New Collection
+        Assert.True(New GMGResource().FindMotherResources(New GBString("1"), New GBString("TRS1"), Found))
+        Assert.Equal("TRS2", CType(Found(1), GResource).Code.Value)
     End Sub
 
     ''' <summary>The ticket a resource sells, found by its code (a session table stands for the Ticket table).</summary>
