@@ -318,7 +318,7 @@ Public Class GGInvoicing
 
 
     ''' <summary>
-    ''' Runs the startup sequence once per process, guarded by GGlobal.InitOK. The order is
+    ''' Runs the startup sequence until it succeeds, guarded by GGlobal.InitOK. The order is
     ''' base, data and account modules, message file, database, then the invoicing config row.
     ''' Each step runs only if the previous one succeeded.
     ''' </summary>
@@ -365,7 +365,7 @@ Public Class GGInvoicing
                 End If
             End If
 
-            GGlobal.InitOK = True
+            GGlobal.InitOK = start
         End If
 
         Init = start
@@ -452,7 +452,7 @@ Public Class GGInvoicing
                 End Select
             End If
 
-            GGlobal.InitOK = True
+            GGlobal.InitOK = start
         End If
 
         InitForInventory = start

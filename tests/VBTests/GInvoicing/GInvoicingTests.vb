@@ -89,4 +89,18 @@ Public Class GInvoicingTests
             StockData.Execute("GInvoicing1", "ALTER TABLE TIPayment RENAME TO Payment")
         End Try
     End Sub
+
+    <Fact>
+    Public Sub Init_CalledAgainAfterItFailed_FailsAgain()
+        StockData.Execute("GInvoicing1", "ALTER TABLE Config RENAME TO TIConfigOff")
+        Try
+            GInvoicing.GGlobal.InitOK = False
+            Assert.False(GI.Init(Company))
+            Assert.False(GI.Init(Company))
+        Finally
+            StockData.Execute("GInvoicing1", "ALTER TABLE TIConfigOff RENAME TO Config")
+            GInvoicing.GGlobal.InitOK = False
+            Assert.True(GI.Init(Company), GBasicGlobal.GB.Error.ToString())
+        End Try
+    End Sub
 End Class
