@@ -64,18 +64,15 @@ Public Class GMInvoice
             Invoice.Code.Value = NewCode.Value
 
             ' The group is looked up only when the invoice carries a group code. With no group
-            ' code, AddNewInvoice gets Nothing and advances the company-wide counter instead of a
-            ' group's.
+            ' code, AddNewInvoice gets Nothing.
             If Invoice.Group_Code.Value <> "" Then
                 group = New GData.GGroup
                 GDataGDGlobal_definst.GD.FindGroup(Invoice.CompanyCode, GDataGDGlobal_definst.GD.GetGroupTypeCode(GData.GDeclaration.EGroupTypeCode.EGTCInvoice), Invoice.Group_Code, group)
             End If
 
-            ' AddNewInvoice joins this transaction (GCommit False). Because withNumberManagement
-            ' keeps its default of True, the rename also moves the numbering counter to the number
-            ' after NewCode. That is the group's counter when a group was found, otherwise the
-            ' company-wide one.
-            bResult = AddNewInvoice(Invoice, group, False)
+            ' AddNewInvoice joins this transaction (GCommit False). withNumberManagement is False:
+            ' NewCode is the caller's own, so the numbering counters stay as they are.
+            bResult = AddNewInvoice(Invoice, group, False, False)
 
         End If
 

@@ -103,4 +103,18 @@ Public Class GInvoicingTests
             Assert.True(GI.Init(Company), GBasicGlobal.GB.Error.ToString())
         End Try
     End Sub
+
+    <Fact>
+    Public Sub RenamingAnInvoiceToAFreeCodeBelowTheCounter_LeavesTheCounterAsItIs()
+        AddCustomer("TIP", GData.GDeclaration.EContractCUType.EGCFCUPriceGroup, "TIS")
+        AddSales("TIS1", New Date(2026, 1, 10), "TIS", "TIS1", 8, 100.0)
+        AddSales("TIP1", New Date(2026, 1, 10), "TIP", "TIS1", 2, 100.0)
+        Assert.Equal(1, NewInvoice(FollowUp()))
+        Dim CF As GICBlock.GContractFollowup = FollowUp("TIP")
+        Assert.Equal(1, NewInvoice(CF))
+        Dim Counter As String = GI.IConfig.IInvoiceCode.Value
+        Dim Invoice As GInvoicing.GInvoice = GI.GetAllInvoices(CF.ContractCustomer).Single()
+        Assert.True(Invoice.ChangeCode(New GBString(Left(Invoice.Code.Value, 2) & "999"), True), GBasicGlobal.GB.Error.ToString())
+        Assert.Equal({Counter}, Table(GI, "SELECT IInvoiceCode FROM Config WHERE CompanyCode='1'"))
+    End Sub
 End Class
