@@ -883,8 +883,9 @@ Public Class GMInvoice
 		SQLQy = SQLQy & ", TaxCode=" & AdjAccount.TaxCode.VBtoSQL
 		SQLQy = SQLQy & ", TicketCode=" & AdjAccount.TicketCode.VBtoSQL
 		SQLQy = SQLQy & " WHERE CompanyCode " & AdjAccount.CompanyCode.VBtoSQLEgal
+		SQLQy = SQLQy & " AND CType = ? AND TaxCode = ?"
 		If GCommit Then bResult = GGlobal.MDB.BeginTransaction
-		If bResult Then bResult = GGlobal.MDB.ExecuteQuery(SQLQy)
+		If bResult Then bResult = GGlobal.MDB.ExecuteParameterQuery(SQLQy, CInt(AdjAccount.CType_Renamed), AdjAccount.TaxCode.Value)
 		
 		If GCommit Then Call GGlobal.MDB.EndTransaction(bResult)
 		If Not bResult Then

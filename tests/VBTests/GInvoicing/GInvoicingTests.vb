@@ -117,4 +117,22 @@ Public Class GInvoicingTests
         Assert.True(Invoice.ChangeCode(New GBString(Left(Invoice.Code.Value, 2) & "999"), True), GBasicGlobal.GB.Error.ToString())
         Assert.Equal({Counter}, Table(GI, "SELECT IInvoiceCode FROM Config WHERE CompanyCode='1'"))
     End Sub
+
+    <Fact>
+    Public Sub UpdatingOneAdjustmentAccount_LeavesTheCompanysOtherAccounts()
+        Dim Accounts As New List(Of GInvoicing.GAdjAccount)
+        For Each TaxCode As String In {"TIA1", "TIA2"}
+            Dim Account As New GInvoicing.GAdjAccount
+            Account.CompanyCode.Value = "1"
+            Account.CType_Renamed = GInvoicing.GDeclaration.ECommissionType.ECTMonthCom
+            Account.TaxCode.Value = TaxCode
+            Account.TicketCode.Value = "TIK" & Right(TaxCode, 1)
+            Account.TicketMinUnit = 1
+            Assert.True(Account.AddNew(True), GBasicGlobal.GB.Error.ToString())
+            Accounts.Add(Account)
+        Next
+        Accounts(0).TicketCode.Value = "TIK3"
+        Assert.True(GI.IConfig.UpdateAdjAccount(Accounts(0), True), GBasicGlobal.GB.Error.ToString())
+        Assert.Equal({"TIA1|TIK3", "TIA2|TIK2"}, Table(GI, "SELECT TaxCode, TicketCode FROM AdjAccount WHERE TaxCode LIKE 'TIA%' ORDER BY TaxCode"))
+    End Sub
 End Class
