@@ -331,10 +331,10 @@ Public Class GGIER512
 			'----------------------------------------------------------
 			'--Gestion de l'auto increment
 			'----------------------------------------------------------
-			If fi.AutoIncr <> 0 And Request.NumberOfPrinted <> 1 Then
+			If fi.AutoIncr <> 0 And Request.NumberOfPrinted <> 0 Then
 				' ti is Short, so a result outside -32768..32767 raises an overflow. Example: Info
-				' "100", AutoIncr 2 and NumberOfPrinted 3 give 104.
-				ti = Val(fi.Info) + fi.AutoIncr * (Request.NumberOfPrinted - 1)
+				' "100", AutoIncr 2 and NumberOfPrinted 2 give 104.
+				ti = Val(fi.Info) + fi.AutoIncr * Request.NumberOfPrinted
 				fi.Info = Trim(Str(ti))
 			End If
 			'-- decodage des champs speciaux

@@ -333,10 +333,10 @@ Public Class GGIER411 : Inherits GDevice.GPrinterDriver
         FindField = Request.FindFirstField(Field)
         While FindField
             ' NumberOfPrinted is the count before this copy. For example Info "100", AutoIncr 2
-            ' and NumberOfPrinted 3 give 104. copy is a Short, so a result over 32767 throws
+            ' and NumberOfPrinted 2 give 104. copy is a Short, so a result over 32767 throws
             ' OverflowException.
-            If Field.AutoIncr <> 0 And Request.NumberOfPrinted <> 1 Then
-                copy = Val(Field.Info) + Field.AutoIncr * (Request.NumberOfPrinted - 1)
+            If Field.AutoIncr <> 0 And Request.NumberOfPrinted <> 0 Then
+                copy = Val(Field.Info) + Field.AutoIncr * Request.NumberOfPrinted
                 Field.Info = Trim(Str(copy))
             End If
             Select Case Field.FieldType

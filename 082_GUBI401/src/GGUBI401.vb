@@ -582,11 +582,11 @@ Public Class GGUBI401
         While b
 
             ' Auto incrementation field  added in version 3.1
-            If Field.AutoIncr <> 0 And Request.NumberOfPrinted <> 1 Then
+            If Field.AutoIncr <> 0 And Request.NumberOfPrinted <> 0 Then
                 ' NumberOfPrinted here is the count before this ticket. Example: Info "100",
-                ' AutoIncr 2 and NumberOfPrinted 3 give 104. When NumberOfPrinted is 1, Info is
+                ' AutoIncr 2 and NumberOfPrinted 2 give 104. When NumberOfPrinted is 0, Info is
                 ' left as is. The result must fit a Short, or CShort raises an overflow.
-                j = CShort(Val(Field.Info) + Field.AutoIncr * ((Request.NumberOfPrinted - 1)))
+                j = CShort(Val(Field.Info) + Field.AutoIncr * Request.NumberOfPrinted)
                 Field.Info = Trim(Str(j))
             End If
 
@@ -649,7 +649,7 @@ Public Class GGUBI401
 
         ' Only a barcode that cannot be created fails the ticket. No access control or no barcode
         ' configured counts as success.
-        If Not EditAccessControlBarCode(Request, st) Then Return False
+        If Not EditAccessControlBarCode(Request, st) Then statusError = GDevice.GDeclaration.ERequestStatus.SystemError : Return False
 
         EditFields = True
 

@@ -56,6 +56,17 @@ Public Class GIER411Tests
     End Sub
 
     <Fact>
+    Public Sub AutoIncrementField_PrintsItsValueOnTheFirstCopy_ThenGoesUpAStepACopy()
+        Configure(EPrinterType.IER411, "COM11,9600,n,8,1", "GIER411.ini")
+        Answers = Function(received) If(received.EndsWith(ChrW(5)), FREE, Nothing)
+        Dim r As GRequest = NewRequest(3, New GRField With {.FieldType = EFieldType.Text, .Info = "100", .AutoIncr = 1, .XPos = 10, .YPos = 5, .XDim = 2, .YDim = 2, .WritingDirection = EFieldWritingDirection.TopDown})
+
+        Assert.True(Print(r), GDev.Error.ToString())
+
+        Assert.Equal({"100", "101", "102"}, Frames(ChrW(2), ChrW(3)).Select(Function(f) Text.RegularExpressions.Regex.Match(f, "\^E0101(\d+)").Groups(1).Value))
+    End Sub
+
+    <Fact>
     Public Sub AccessControlWithoutItsDatabase_FailsTheRequest_AndPrintsNothing()
         Configure(EPrinterType.IER411, "COM11,9600,n,8,1", "GIER411.ini")
         Answers = Function(received) If(received.EndsWith(ChrW(5)), FREE, Nothing)

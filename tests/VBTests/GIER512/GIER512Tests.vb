@@ -36,6 +36,16 @@ Public Class GIER512Tests
     End Sub
 
     <Fact>
+    Public Sub AutoIncrementField_PrintsItsValueOnTheFirstCopy_ThenGoesUpAStepACopy()
+        Configure(EPrinterType.IER512, "COM12,9600,n,8,1", "GIER512.ini")
+        Dim r As GRequest = NewRequest(3, New GRField With {.FieldType = EFieldType.Text, .Info = "100", .AutoIncr = 1, .XPos = 10, .YPos = 5, .XDim = 2, .YDim = 2, .WritingDirection = EFieldWritingDirection.TopDown})
+
+        Assert.True(Print(r), GDev.Error.ToString())
+
+        Assert.Equal({"100", "101", "102"}, Frames(ChrW(2), ChrW(3)).Select(Function(f) Text.RegularExpressions.Regex.Match(f, "\^e0202(\d+)").Groups(1).Value))
+    End Sub
+
+    <Fact>
     Public Sub TicketSellingPermissions_CarriesTheAccessControlBarcode()
         Configure(EPrinterType.IER512, "COM12,9600,n,8,1", "GIER512.ini")
         PrintAccessControlBarcodes(20, 30)

@@ -39,6 +39,28 @@ Public Class GUBI401Tests
         Assert.Equal({"^[^%C=1^]", ticket, ticket}, Frames("^[", "^]"))
     End Sub
 
+    <Fact>
+    Public Sub AutoIncrementField_PrintsItsValueOnTheFirstCopy_ThenGoesUpAStepACopy()
+        Configure(EPrinterType.UBI401, "COM14,9600,n,8,1", "GUBI401.ini")
+        Dim r As GRequest = NewRequest(3, New GRField With {.FieldType = EFieldType.Text, .Info = "100", .AutoIncr = 1, .XPos = 10, .YPos = 5, .XDim = 2, .YDim = 2, .WritingDirection = EFieldWritingDirection.TopDown})
+
+        Assert.True(Print(r), GDev.Error.ToString())
+
+        Assert.Equal({"100", "101", "102"}, Frames("^[", "^]").Skip(1).Select(Function(f) Text.RegularExpressions.Regex.Match(f, "\^T20101(\d+)").Groups(1).Value))
+    End Sub
+
+    <Fact>
+    Public Sub AccessControlWithoutItsDatabase_FailsTheRequest_AndPrintsNothing()
+        Configure(EPrinterType.UBI401, "COM14,9600,n,8,1", "GUBI401.ini")
+        PrintAccessControlBarcodes(20, 30)
+        LoseAccessControlDatabase()
+        Dim r As GRequest = NewRequest(1, New GRField With {.FieldType = EFieldType.Text, .Info = "ALICE", .XPos = 10, .YPos = 5, .XDim = 2, .YDim = 2, .WritingDirection = EFieldWritingDirection.TopDown})
+        r.RTicketsCodes.Add(New GRTicketCode With {.TicketCode = "JOUR", .CompanyCode = "1", .StartValidity = Today, .EndValidity = Today})
+
+        AssertNotPrinted(r, ERequestStatus.SystemError)
+        Assert.DoesNotContain(Frames("^[", "^]"), Function(f) f.Contains("ALICE"))
+    End Sub
+
     ''' <summary>
     ''' A customer's photo (GLocalPath\PRINT\PHOTO, its left half dark) in a picture field of 20 x 10
     ''' mm at 0°, which the UBI turns 90°: the printer gets it as a monochrome PCX of 40 x 20 dots,
