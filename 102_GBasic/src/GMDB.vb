@@ -325,9 +325,13 @@ Public Class GMDB
         End Try
     End Function
 
-    ''' <summary>Marks the query's text literals as Unicode (N'...') on a Unicode SQL Server database.</summary>
+    ''' <summary>
+    ''' Marks the query's text literals as Unicode (N'...') on a Unicode SQL Server database. On
+    ''' PostgreSQL, whose text is Unicode, they stay plain: an N'...' literal there is a char that a
+    ''' date column does not compare with.
+    ''' </summary>
     Public Function MakeQueryUnicode(ByVal Query As String) As String
-        If Not IsSQLServerUnicode OrElse Query Is Nothing Then Return Query
+        If Not IsSQLServerUnicode OrElse mvarPostgreSQL OrElse Query Is Nothing Then Return Query
         Dim r As New System.Text.StringBuilder(Query.Length + 8)
         Dim inText As Boolean = False
         For i As Integer = 0 To Query.Length - 1

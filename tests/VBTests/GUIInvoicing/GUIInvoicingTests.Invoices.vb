@@ -123,6 +123,31 @@ Partial Public Class GUIInvoicingTests
         End Try
     End Sub
 
+    ''' <summary>Invoices under control: a filter on the invoicing date lists the invoices of those dates.</summary>
+    <Fact>
+    Public Sub Invoices_ListedByTheirInvoicingDate()
+        AddStandardCustomer("TUI1")
+        Dim code As String = MakeInvoice("TUI1", False)
+        Dim list As frmInvoiceList = OpenList(Of frmInvoiceList)(GGlobal.mdiMainForm.mnuControl)
+        Try
+            Main.Invoke(Sub()
+                            list.GMaskInvoice.Text = code
+                            list.cmbInvoicePeriod.SelectedIndex = 1
+                            list.GMaskFrom.Text = "31/01/2026"
+                            list.GMaskTo.Text = "31/01/2026"
+                            list.cmdList.PerformClick()
+                        End Sub)
+            SelectRow(list.TDBGrid1, 0, code)
+        Finally
+            Main.Invoke(Sub()
+                            list.cmbInvoicePeriod.SelectedIndex = 0
+                            list.cmdReset.PerformClick()
+                            list.cmdClose.PerformClick()
+                        End Sub)
+            StockData.WaitClosed(Of frmInvoiceList)(Main)
+        End Try
+    End Sub
+
     ''' <summary>Invoices under control: printing the one selected prints it (the report of its detail presentation, its lines).</summary>
     <Fact>
     Public Sub Invoices_PrintTheSelectedInvoice()
