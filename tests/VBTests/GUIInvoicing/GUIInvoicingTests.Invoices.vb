@@ -96,36 +96,10 @@ Partial Public Class GUIInvoicingTests
 
     ''' <summary>
     ''' Invoices under control: the list opened again keeps the period type it was listed with
-    ''' (the invoicing date) with its dates.
+    ''' (the invoicing date) with its dates, and lists the invoices of those dates.
     ''' </summary>
     <Fact>
     Public Sub Invoices_ListOpenedAgainKeepsItsPeriodType()
-        Dim list As frmInvoiceList = OpenList(Of frmInvoiceList)(GGlobal.mdiMainForm.mnuControl)
-        Try
-            Main.Invoke(Sub()
-                            list.GMaskInvoice.Text = ""
-                            list.cmbInvoicePeriod.SelectedIndex = 1
-                            list.GMaskFrom.Text = "01/02/2026"
-                            list.GMaskTo.Text = "28/02/2026"
-                            list.cmdList.PerformClick()
-                            list.cmdClose.PerformClick()
-                        End Sub)
-            StockData.WaitClosed(Of frmInvoiceList)(Main)
-            list = OpenList(Of frmInvoiceList)(GGlobal.mdiMainForm.mnuControl)
-            Assert.Equal({"1", "01/02/2026", "28/02/2026"}, Main.Invoke(Function() New String() {CStr(list.cmbInvoicePeriod.SelectedIndex), list.GMaskFrom.Text, list.GMaskTo.Text}))
-        Finally
-            Main.Invoke(Sub()
-                            list.cmbInvoicePeriod.SelectedIndex = 0
-                            list.cmdReset.PerformClick()
-                            list.cmdClose.PerformClick()
-                        End Sub)
-            StockData.WaitClosed(Of frmInvoiceList)(Main)
-        End Try
-    End Sub
-
-    ''' <summary>Invoices under control: a filter on the invoicing date lists the invoices of those dates.</summary>
-    <Fact>
-    Public Sub Invoices_ListedByTheirInvoicingDate()
         AddStandardCustomer("TUI1")
         Dim code As String = MakeInvoice("TUI1", False)
         Dim list As frmInvoiceList = OpenList(Of frmInvoiceList)(GGlobal.mdiMainForm.mnuControl)
@@ -136,7 +110,12 @@ Partial Public Class GUIInvoicingTests
                             list.GMaskFrom.Text = "31/01/2026"
                             list.GMaskTo.Text = "31/01/2026"
                             list.cmdList.PerformClick()
+                            list.cmdClose.PerformClick()
                         End Sub)
+            StockData.WaitClosed(Of frmInvoiceList)(Main)
+            list = OpenList(Of frmInvoiceList)(GGlobal.mdiMainForm.mnuControl)
+            Assert.Equal({"1", "31/01/2026", "31/01/2026"}, Main.Invoke(Function() New String() {CStr(list.cmbInvoicePeriod.SelectedIndex), list.GMaskFrom.Text, list.GMaskTo.Text}))
+            ' The invoice of that invoicing date is listed.
             SelectRow(list.TDBGrid1, 0, code)
         Finally
             Main.Invoke(Sub()
