@@ -86,13 +86,7 @@ Public Class ForbiddenLotTests
     <Fact>
     Public Sub NewForbiddenLot_ShowsItsNumberingAndIsWritten()
         Dim list As GUICard.frmCardGroupList = OpenForbiddenLots()
-        Dim group As GardeDex.mdiCardGroup = NewLot(list)
-        site.Main.Invoke(Sub()
-                             group.mskLabel.Text = "Lot interdit"
-                             group._optNumberingType_2.Checked = True
-                             group.mskCardNumber.Text = "12345"
-                             group.cmdAddNum.PerformClick()
-                         End Sub)
+        Dim group As GardeDex.mdiCardGroup = ListedLot(list, "Lot interdit", "12345")
         Assert.True(site.Main.Invoke(Function() group.lstCardNumbers.Visible AndAlso group.lstCardNumbers.Items.Count = 1))
         site.Main.Form.BeginInvoke(New Action(Sub() group.cmdOK.PerformClick()))
         site.WaitClosed(group)
