@@ -169,6 +169,21 @@ Partial Public Class GUIInvoicingTests
     End Sub
 
     ''' <summary>
+    ''' Reservation contracts: the invoice column lists the invoices to validate of the company's
+    ''' customer once searched, not those of another company's customer of the same code.
+    ''' </summary>
+    <Fact>
+    Public Sub Contracts_ReservationListShowsTheCompanysInvoicesOnly()
+        Exec(GD.RallaVel, "INSERT INTO Contract (CompanyCode, Code, Label, InsertDate, UpdateDate, CType, Price, Tax_CompanyCode, TaxCode, Duration, DurationUnit) VALUES ('1','TUC4','Groupes',CURRENT_TIMESTAMP,CURRENT_TIMESTAMP,1,50,'1','TI20',1,4)")
+        AddCustomer("TUC4", GData.GDeclaration.EContractCUType.ECUTRContract, "TUC4")
+        Exec(GI, "INSERT INTO Invoice (CompanyCode, Code, IType, Status, ContractCustomer_CompanyCode, ContractCustomer_Code) VALUES ('1','TUF1',0,0,'1','TUC4'), ('2','TUF2',0,0,'2','TUC4')")
+        Dim list As frmReservationContractList = OpenList(Of frmReservationContractList)(GGlobal.mdiMainForm.mnuReservation)
+        Main.Invoke(Sub() list.CommandReset.PerformClick())
+        SelectRow(list.List, 0, "TUC4")
+        Assert.Equal("TUF1", Main.Invoke(Function() list.List.Columns(3).CellText(list.List.Bookmark).Trim()))
+    End Sub
+
+    ''' <summary>
     ''' Ride contracts: the card the customer pays for rode on 10 and 11 January; each day is
     ''' valued at 30, so 60 is left to invoice and billed.
     ''' </summary>

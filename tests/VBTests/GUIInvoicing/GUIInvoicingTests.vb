@@ -398,4 +398,20 @@ Public Class GUIInvoicingTests
         Click(mdi.cmdClose)
         StockData.WaitForForm(Of frmStdContractList)(Main)
     End Sub
+
+    ''' <summary>
+    ''' Standard contracts: moving down the list with the keys leaves only the row moved to
+    ''' selected, so Open stays enabled.
+    ''' </summary>
+    <Fact>
+    Public Sub StandardContract_ListSelectsOnlyTheRowMovedTo()
+        AddStandardCustomer("TU1")
+        AddStandardCustomer("TU2")
+        Dim list As frmStdContractList = OpenList(Of frmStdContractList)(GGlobal.mdiMainForm.mnuStdContrat)
+        Main.Invoke(Sub() list.CommandReset.PerformClick())
+        SelectRow(list.List, 0, "TU1")
+        Main.Invoke(Sub() list.List.Focus())
+        TypeInto(Main, "{DOWN}", list)
+        Assert.Equal({"1", "True"}, Main.Invoke(Function() {CStr(list.List.SelectedRows.Count), CStr(list.cmdOpen.Enabled)}))
+    End Sub
 End Class
