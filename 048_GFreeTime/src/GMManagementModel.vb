@@ -435,11 +435,10 @@ Public Class GMManagementModel
 					.PriceGroup_CompanyCode.SQLToVB(rdoResultSet_Renamed.rdoColumns("PriceGroup_CompanyCode").Value)
 					.PriceGroup_Code.SQLToVB(rdoResultSet_Renamed.rdoColumns("PriceGroup_Code").Value)
 				End With
-				' The entries are keyed by PriceGroup_Code, and Collection.Add throws on a
-				' duplicate key. Two linked rows with the same code but different
-				' PriceGroup_CompanyCode would raise an exception here. Entries are stored in
+				' The entries are keyed by PriceGroup_CompanyCode and PriceGroup_Code, so the same
+				' code linked in two companies gives two entries. Entries are stored in
 				' PriceGroup_Code order.
-				ManagementModel.ContractPriceGroups.Add(ContractPriceGroup, ContractPriceGroup.PriceGroup_Code.Value)
+				ManagementModel.ContractPriceGroups.Add(ContractPriceGroup, ContractPriceGroup.PriceGroup_CompanyCode.Value & "|" & ContractPriceGroup.PriceGroup_Code.Value)
 				rdoResultSet_Renamed.MoveNext()
 			Loop 
 		End If

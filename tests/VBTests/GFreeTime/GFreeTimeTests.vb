@@ -58,6 +58,23 @@ Public Class GFreeTimeTests
         Assert.Equal(GFreeTime.GDeclaration.EShowAction.EcmdAddOnDay_Click, action)
     End Sub
 
+    ''' <summary>A model linked to the same price group code of two companies is found with both links.</summary>
+    <Fact>
+    Public Sub FindManagementModel_LoadsTheSameGroupCodeOfTwoCompanies()
+        CardSite.Run("GFREETIME", "DELETE FROM ManagementModel WHERE Code='FT3'")
+        CardSite.Run("GFREETIME", "DELETE FROM ContractPriceGroup WHERE Code='FT3'")
+        CardSite.Run("GFREETIME", "INSERT INTO ManagementModel (CompanyCode, CardType, Code, Label, Insurance, InsertDate, UpdateDate) VALUES ('1', 1, 'FT3', 'Libre trois', 0, '2025-01-10', '2025-01-10')")
+        CardSite.Run("GFREETIME", "INSERT INTO ContractPriceGroup VALUES ('1', 1, 'FT3', '1', 'PGFT'), ('1', 1, 'FT3', '2', 'PGFT')")
+        Try
+            Dim model As GBCard.GCardManagementModel = Nothing
+            Assert.True(GCard.GGlobal.GCI.FindManagementModel("1", GData.GDeclaration.ECardType.EGDCFreeTimeCard, "FT3", model))
+            Assert.Equal(2, CType(model, GFreeTime.GManagementModel).ContractPriceGroups.Count)
+        Finally
+            CardSite.Run("GFREETIME", "DELETE FROM ManagementModel WHERE Code='FT3'")
+            CardSite.Run("GFREETIME", "DELETE FROM ContractPriceGroup WHERE Code='FT3'")
+        End Try
+    End Sub
+
     ''' <summary>Print in the model list: the report FreeTimeModel.rpt shows the company's free-time models.</summary>
     <Fact>
     Public Sub ModelList_Print_ShowsTheModelsReport()
