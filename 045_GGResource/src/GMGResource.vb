@@ -1054,6 +1054,7 @@ Public Class GMGResource
             Call GGRI.Error_Renamed.Init(MMessage, 4, Error_Renamed.EResourceOccupedWithCapacity, GBasic.GDeclaration.EErrorLevel.EErrorFatal, "GMGResource", "ResourceOccupedWithCapacity", RefCustomerCode.Value, "", 0, "")
             Success = False
          End If
+         MyResult.Close()
       End If
       ResourceOccupedWithCapacity = Success
 
@@ -1128,6 +1129,7 @@ Public Class GMGResource
                Next
             End If
          End If
+         MyResult.Close()
       End If
       ResourceOccuped = Success
 
