@@ -683,7 +683,7 @@ Public Class GMInvoice
 				bResult = False
 			Else
                 InvoiceConfig.CompanyCode.SQLToVB((MyResult.rdoColumns("CompanyCode").Value))
-                InvoiceConfig.IInvoiceCode.SQLToVB(MyResult.rdoColumns("IInvoiceCode").Value)
+                InvoiceConfig.IInvoiceModel.SQLToVB(MyResult.rdoColumns("IInvoiceModel").Value)
                 InvoiceConfig.ICompanyPresentation = MyResult.rdoColumns("ICompanyPresentation").Value
                 InvoiceConfig.IContractCustomerPresentation = MyResult.rdoColumns("IContractCustomerPresentation").Value
                 InvoiceConfig.IDetailPresentation = MyResult.rdoColumns("IDetailPresentation").Value

@@ -135,4 +135,13 @@ Public Class GInvoicingTests
         Assert.True(GI.IConfig.UpdateAdjAccount(Accounts(0), True), GBasicGlobal.GB.Error.ToString())
         Assert.Equal({"TIA1|TIK3", "TIA2|TIK2"}, Table(GI, "SELECT TaxCode, TicketCode FROM AdjAccount WHERE TaxCode LIKE 'TIA%' ORDER BY TaxCode"))
     End Sub
+
+    <Fact>
+    Public Sub SavingTheLoadedSettings_KeepsTheInvoiceModel()
+        StockData.Execute("GInvoicing1", "UPDATE Config SET IInvoiceModel='TIM'")
+        Assert.True(GI.FindConfig(Company, GI.IConfig), GBasicGlobal.GB.Error.ToString())
+        Assert.True(GI.IConfig.Update(True), GBasicGlobal.GB.Error.ToString())
+        Assert.Equal({"TIM"}, Table(GI, "SELECT IInvoiceModel FROM Config WHERE CompanyCode='1'"))
+        GI.IConfig.IInvoiceModel.Value = ""
+    End Sub
 End Class
