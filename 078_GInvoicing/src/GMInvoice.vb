@@ -1709,7 +1709,7 @@ Public Class GMInvoice
         SQLQy = SQLQy & " AND Invoice_Code IS NULL "
         SQLQy = SQLQy & " AND GroupCode " & Invoice.Group_Code.VBtoSQLEgal
         bResult = GGlobal.MDB.ExecuteQueryWithResult(SQLQy, MyResult, NbLines)
-		If GCommit Then bResult = GGlobal.MDB.BeginTransaction()
+		If GCommit Then bResult = GGlobal.MDB.BeginTransaction() And bResult
 		
         ' Each selected operation is stamped with this invoice's code and company. The next call
         ' therefore will not pick them again.
@@ -1723,6 +1723,7 @@ Public Class GMInvoice
             If bResult Then bResult = GGlobal.MDB.ExecuteQuery(SQLQy)
             MyResult.MoveNext()
         Next
+        If MyResult IsNot Nothing Then MyResult.Close()
         If GCommit Then Call GGlobal.MDB.EndTransaction(bResult)
         InvoicingAdjustmentOperation = bResult
     End Function

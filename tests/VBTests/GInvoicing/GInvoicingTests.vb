@@ -144,4 +144,16 @@ Public Class GInvoicingTests
         Assert.Equal({"TIM"}, Table(GI, "SELECT IInvoiceModel FROM Config WHERE CompanyCode='1'"))
         GI.IConfig.IInvoiceModel.Value = ""
     End Sub
+
+    <Fact>
+    Public Sub InvoicingAdjustmentOperationsInItsOwnTransaction_ReturnsFalseWhenTheLookupFails()
+        Dim Invoice As New GInvoicing.GInvoice()
+        Invoice.CompanyCode.Value = "1"
+        StockData.Execute("GInvoicing1", "ALTER TABLE AdjustmentOperation RENAME TO TIAdjustmentOperation")
+        Try
+            Assert.False(GInvoicing.GGlobal.MInvoice.InvoicingAdjustmentOperation(Invoice, True))
+        Finally
+            StockData.Execute("GInvoicing1", "ALTER TABLE TIAdjustmentOperation RENAME TO AdjustmentOperation")
+        End Try
+    End Sub
 End Class
