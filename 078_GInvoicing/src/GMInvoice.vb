@@ -1042,7 +1042,7 @@ Public Class GMInvoice
         SQLQy = SQLQy & " AND ContractCustomer_CompanyCode" & New GBasic.GBString(B2B.CompanyCode).VBtoSQLEgal
         SQLQy = SQLQy & " AND (Status<>" & GDeclaration.EInvoiceStatus.EISStandard & ")"
         SQLQy = SQLQy & ")"
-        SQLQy = SQLQy & " UNION "
+        SQLQy = SQLQy & " UNION ALL "
         SQLQy = SQLQy & "(SELECT Amount as MAmount, PaymentDate as MDate, 2 as MType"
         SQLQy = SQLQy & " FROM Payment"
         SQLQy = SQLQy & " WHERE ContractCustomer_Code" & New GBasic.GBString(B2B.Code).VBtoSQLEgal

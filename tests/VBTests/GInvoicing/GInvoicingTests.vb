@@ -156,4 +156,13 @@ Public Class GInvoicingTests
             StockData.Execute("GInvoicing1", "ALTER TABLE TIAdjustmentOperation RENAME TO AdjustmentOperation")
         End Try
     End Sub
+
+    <Fact>
+    Public Sub TwoInvoicesOfTheSameAmountAndDay_BothCountInTheHighestBalance()
+        Exec(GI, "INSERT INTO Invoice (CompanyCode, Code, Status, InvoiceAmount, ValidationDate, ContractCustomer_CompanyCode, ContractCustomer_Code) VALUES ('1','TI1',2,100,'2026-01-31','1','TIS')",
+             "INSERT INTO Invoice (CompanyCode, Code, Status, InvoiceAmount, ValidationDate, ContractCustomer_CompanyCode, ContractCustomer_Code) VALUES ('1','TI2',2,100,'2026-01-31','1','TIS')")
+        Dim RemainMax As New GBDouble
+        Assert.True(GI.GetRemainMax(New GCodeAndCompany("TIS", "1"), RemainMax), GBasicGlobal.GB.Error.ToString())
+        Assert.Equal(200.0, RemainMax.Value)
+    End Sub
 End Class
