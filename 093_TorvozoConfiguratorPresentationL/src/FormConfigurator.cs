@@ -187,8 +187,8 @@ namespace Torvozo.ConfiguratorPresentationLayer
                     break;
 
                 case "RootNodes":
-                    // Nodes are appended without clearing, so raising RootNodes twice adds the
-                    // same nodes again.
+                    // The nodes shown before, maybe of a previous manager, are replaced.
+                    topicTreeView.Nodes.Clear();
                     foreach (TreeNode node in Manager.RootNodes)
                     {
                         topicTreeView.Nodes.Add(node);
@@ -301,9 +301,8 @@ namespace Torvozo.ConfiguratorPresentationLayer
             Cursor pStateOld = this.Cursor;
             this.Cursor = Cursors.WaitCursor;
 
-            // Compares by text, so selecting a different node with the same caption does not
-            // notify the manager.
-            if (_curentNode.Text != e.Node.Text)
+            // Compares the nodes themselves, so a different node with the same caption is told too.
+            if (_curentNode != e.Node)
             {
                 _curentNode = e.Node;
                 Manager.SelectedNode = e.Node;

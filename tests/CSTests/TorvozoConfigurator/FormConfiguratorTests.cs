@@ -75,6 +75,41 @@ namespace CSTests.TorvozoConfigurator
             }
         }
 
+        [Fact]
+        public void AnotherManagerReplacesTheTopicsOfTheFirst()
+        {
+            using (UiThread ui = new UiThread())
+            {
+                FormConfigurator form = ui.Invoke(() => { FormConfigurator f = new FormConfigurator(new ExampleWindowManager()); f.Show(); return f; });
+                ExampleWindowManager manager = new ExampleWindowManager();
+                ui.Invoke(() => form.Manager = manager);
+                Assert.Equal(manager.RootNodes, ui.Invoke(() => UiThread.Find<TopicTreeView>(form).Nodes.Cast<TreeNode>().ToList()));
+                Assert.Same(manager.RootNodes[0], manager.SelectedNode);
+            }
+        }
+
+        [Fact]
+        public void ATopicWithTheCaptionOfTheSelectedOneIsSelectedToo()
+        {
+            PricesWindowManager manager = new PricesWindowManager();
+            using (UiThread ui = new UiThread())
+            {
+                FormConfigurator form = ui.Invoke(() => { FormConfigurator f = new FormConfigurator(manager); f.Show(); return f; });
+                ui.Invoke(() => UiThread.Find<TopicTreeView>(form).SelectNodeFromPath("Articles/Prices", "/"));
+                Assert.Same(manager.RootNodes[0].Nodes[0], manager.SelectedNode);
+                ui.Invoke(() => UiThread.Find<TopicTreeView>(form).SelectNodeFromPath("Passes/Prices", "/"));
+                Assert.Same(manager.RootNodes[1].Nodes[0], manager.SelectedNode);
+            }
+        }
+
+        /// <summary>A host whose two topics each have a "Prices" topic.</summary>
+        private class PricesWindowManager : ConfiguratorWindowManager
+        {
+            private readonly BindingList<TreeNode> _rootNodes = new BindingList<TreeNode> { new TreeNode("Articles", new[] { new TreeNode("Prices") }), new TreeNode("Passes", new[] { new TreeNode("Prices") }) };
+            public override BindingList<TreeNode> RootNodes { get { return _rootNodes; } }
+            public override TreeNode SelectedNode { get; set; }
+        }
+
         /// <summary>A host whose topics are not loaded yet: no root node, none selected.</summary>
         private class NoTopicsWindowManager : ConfiguratorWindowManager
         {
