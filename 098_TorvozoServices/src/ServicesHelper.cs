@@ -318,13 +318,22 @@ namespace Torvozo.Services
                 {
                     if (methodBase is MethodInfo)
                     {
-                        // The array is typed from the declared return type. For T[] the element
-                        // type T is used; for a non-array return type, the array itself has that
-                        // type.
+                        // The result takes the declared return type. For T[] the element type T
+                        // is used; a method declared to return one object gets the first one, and
+                        // one declared to return a generic list gets a list of them.
                         Type elementType = (methodBase as MethodInfo).ReturnType;
                         if (elementType.IsArray)
                         {
                             elementType = elementType.GetElementType();
+                        }
+                        else if (elementType != typeof(object) && elementType.IsInstanceOfType(resultUnion[0]))
+                        {
+                            return resultUnion[0];
+                        }
+                        else if (elementType.IsGenericType)
+                        {
+                            Array elements = resultUnion.ToArray(elementType.GetGenericArguments()[0]);
+                            return elementType.IsInstanceOfType(elements) ? elements : Activator.CreateInstance(elementType, new object[] { elements });
                         }
                         // ToArray with a type throws InvalidCastException if a gathered element is
                         // not assignable to that type.
@@ -459,6 +468,8 @@ namespace Torvozo.Services
                             if (resultUnion == null)
                             {
                                 resultUnion = new ArrayList((result as ICollection));
+                                // Null elements are dropped, as the union version skips them.
+                                while (resultUnion.Contains(null)) resultUnion.Remove(null);
                                 if (resultUnion.Count == 0 || (resultUnion.Count == 1 && resultUnion[0] == null))
                                 {
                                     resultUnion.Clear();
@@ -471,6 +482,7 @@ namespace Torvozo.Services
                             }
 
                             ArrayList resultCollection = new ArrayList((result as ICollection));
+                            while (resultCollection.Contains(null)) resultCollection.Remove(null);
                             // if there are no objects - stop intersecting, nothing is left
                             if (resultCollection.Count == 0 || (resultCollection.Count == 1 && resultCollection[0] == null))
                             {
@@ -561,10 +573,20 @@ namespace Torvozo.Services
                 {
                     if (methodBase is MethodInfo)
                     {
+                        // As in the union version, the result takes the declared return type.
                         Type elementType = (methodBase as MethodInfo).ReturnType;
                         if (elementType.IsArray)
                         {
                             elementType = elementType.GetElementType();
+                        }
+                        else if (elementType != typeof(object) && elementType.IsInstanceOfType(resultUnion[0]))
+                        {
+                            return resultUnion[0];
+                        }
+                        else if (elementType.IsGenericType)
+                        {
+                            Array elements = resultUnion.ToArray(elementType.GetGenericArguments()[0]);
+                            return elementType.IsInstanceOfType(elements) ? elements : Activator.CreateInstance(elementType, new object[] { elements });
                         }
                         return resultUnion.ToArray(elementType);
                     }

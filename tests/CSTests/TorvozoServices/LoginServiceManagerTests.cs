@@ -1,3 +1,4 @@
+using System.Collections.Generic;
 using System.Linq;
 using Torvozo.Services;
 using Xunit;
@@ -20,8 +21,11 @@ namespace CSTests.TorvozoServices
 
             public override CompanyView[] GetCompanies()
             {
-                return _companyIds.Select(id => new CompanyView(id, "Company " + id)).ToArray();
+                return _companyIds.Select(id => id == null ? null : new CompanyView(id, "Company " + id)).ToArray();
             }
+
+            public List<CompanyView> GetCompanyList() { return GetCompanies().ToList(); }
+            public CompanyView GetHomeCompany() { return GetCompanies()[0]; }
 
             public override LoginValidationView ValidateLogin(CompanyView company, UserView user, string userPassword)
             {
@@ -55,6 +59,25 @@ namespace CSTests.TorvozoServices
             var manager = Register(new CompanyLoginService("A", "B"), new CompanyLoginService("B", "C"));
             Assert.Equal(new[] { "B" }, manager.GetCompanies().Select(c => c.Id));
             Assert.Empty(Register(new CompanyLoginService("A"), new CompanyLoginService("C")).GetCompanies() ?? new CompanyView[0]);
+        }
+
+        /// <summary>A provider's list with a null among its companies is intersected as the others.</summary>
+        [Fact]
+        public void ANullAmongTheCompaniesIsSkipped()
+        {
+            Assert.Equal(new[] { "B" }, Register(new CompanyLoginService("A", "B"), new CompanyLoginService("B", null, "C")).GetCompanies().Select(c => c.Id));
+            Assert.Equal(new[] { "B" }, Register(new CompanyLoginService("A", null, "B"), new CompanyLoginService("B", "C")).GetCompanies().Select(c => c.Id));
+        }
+
+        /// <summary>The merged answers come back as the method declares them: a list, or one company.</summary>
+        [Fact]
+        public void MergedCompaniesComeBackAsTheDeclaredType()
+        {
+            object[] services = { new CompanyLoginService("A", "B"), new CompanyLoginService("B", "C") };
+            List<CompanyView> union = (List<CompanyView>)ServicesHelper.CallMethodWithUnion(services, typeof(CompanyLoginService).GetMethod("GetCompanyList"), null);
+            Assert.Equal(new[] { "A", "B", "C" }, union.Select(c => c.Id));
+            services = new object[] { new CompanyLoginService("B", "A"), new CompanyLoginService("B") };
+            Assert.Equal("B", ((CompanyView)ServicesHelper.CallMethodWithIntersection(services, typeof(CompanyLoginService).GetMethod("GetHomeCompany"), null)).Id);
         }
     }
 }
