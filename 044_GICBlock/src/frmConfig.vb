@@ -91,7 +91,7 @@ Friend Class frmConfig
 							AdjAcc.TicketCode.Value = TUC.Code
 							AdjAcc.TicketMinUnit = TUC.Usage
 							TUC = Nothing
-							OK = AdjAcc.AddNew(True)
+							If OK Then OK = AdjAcc.AddNew(True)
 						End If
 					End With
 				End If

@@ -68,7 +68,7 @@ Public Class GICBlockTests
         Assert.Equal(1000 * 0.05 + 500 * 0.1, CF.Discount.Value, 6)
     End Sub
 
-    Private Shared Function WaitForm(Of T As Form)() As T
+    Friend Shared Function WaitForm(Of T As Form)() As T
         Dim limit As Date = Now.AddSeconds(20)
         Do
             Dim f As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) FormHost.Shown(x))
@@ -107,5 +107,53 @@ Public Class GICBlockTests
         config.Invoke(Sub() config.cmdOK.PerformClick())
         Assert.True(dialog.Join(10000))
         Assert.Equal({"1|TI20|TIBR|1"}, Table(GI, "SELECT CType, TaxCode, TicketCode, TicketMinUnit FROM AdjAccount WHERE CompanyCode='1' AND CType=1"))
+    End Sub
+
+    ''' <summary>The cashier types Text in the ticket cell of the row of tax Tax.</summary>
+    Friend Shared Sub TypeTicket(ByVal Grid As C1.Win.C1TrueDBGrid.C1TrueDBGrid, ByVal Tax As String, ByVal Text As String)
+        For row As Integer = 0 To 99
+            If Grid.Columns(0).CellText(row) = Tax Then Grid.Bookmark = row : Exit For
+        Next
+        Grid.Columns(1).Text = Text
+        Grid.Update()
+    End Sub
+
+    ''' <summary>Clicks OK on the settings, then answers the error box it shows; False when it shows none, closing instead.</summary>
+    Friend Shared Function OKShowsAnError(ByVal Config As Form, ByVal OK As Button, ByVal Dialog As Threading.Thread) As Boolean
+        Config.BeginInvoke(Sub() OK.PerformClick())
+        Dim box As Form = Nothing, limit As Date = Now.AddSeconds(20)
+        Do While box Is Nothing AndAlso Dialog.IsAlive AndAlso Now < limit
+            Threading.Thread.Sleep(50)
+            box = Application.OpenForms.OfType(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm" AndAlso FormHost.Shown(f))
+        Loop
+        If box Is Nothing Then Return False
+        box.Invoke(Sub() box.Controls.OfType(Of Button)().First().PerformClick())
+        Do Until FormHost.Gone(box) OrElse Now > limit.AddSeconds(20)
+            Threading.Thread.Sleep(50)
+        Loop
+        Return True
+    End Function
+
+    ''' <summary>A ticket typed too long to store fails its row: the error shows and the dialog stays open, even though a later row's ticket was stored.</summary>
+    <Fact>
+    Public Sub Settings_ATicketTooLongToStore_IsShownAsAnError_AndTheCorrectedOneIsSaved()
+        Exec(GD, "INSERT INTO Tax (CompanyCode, Code, Label) VALUES ('1','TI10','TVA 10')")
+        Dim Cashier As GData.GCashier = Nothing, Desk As GData.GCashDesk = Nothing
+        Assert.True(GD.Connect(Company, New GBString("ADMIN"), New GBString("ADMIN"), True, Cashier, Desk), GD.Error.ToString())
+        Dim dialog As New Threading.Thread(Sub() ICB.ShowConfig(Cashier))
+        dialog.SetApartmentState(Threading.ApartmentState.STA)
+        dialog.Start()
+        Dim config As GICBlock.frmConfig = WaitForm(Of GICBlock.frmConfig)()
+        config.Invoke(Sub()
+                          TypeTicket(config.ListBlock, "TI20", "TIREMISEBLOC01")
+                          TypeTicket(config.ListBlock, "TI10", "TIBR01")
+                      End Sub)
+        Assert.True(OKShowsAnError(config, config.cmdOK, dialog))
+        config.Invoke(Sub()
+                          TypeTicket(config.ListBlock, "TI20", "TIBR01")
+                          config.cmdOK.PerformClick()
+                      End Sub)
+        Assert.True(dialog.Join(10000))
+        Assert.Equal({"TI10|TIBR|1", "TI20|TIBR|1"}, Table(GI, "SELECT TaxCode, TicketCode, TicketMinUnit FROM AdjAccount WHERE CompanyCode='1' AND CType=1 ORDER BY TaxCode"))
     End Sub
 End Class
