@@ -98,7 +98,7 @@ Friend Class frmConfig
           Adj.TicketMinUnit = TTicketCode.Usage
           TTicketCode = Nothing
           ' Adj is reused, so every field it needs is set on each pass before AddNew.
-          b = Adj.AddNew(True)
+          If b Then b = Adj.AddNew(True)
         End If
       Next i
 
@@ -113,7 +113,7 @@ Friend Class frmConfig
           Adj.TicketCode.Value = TTicketCode.Code
           Adj.TicketMinUnit = TTicketCode.Usage
           TTicketCode = Nothing
-          b = Adj.AddNew(True)
+          If b Then b = Adj.AddNew(True)
         End If
       Next i
     End If

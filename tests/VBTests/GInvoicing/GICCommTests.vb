@@ -67,4 +67,26 @@ Public Class GICCommTests
         Assert.False(CF.CalculateInvoice(Invoice, True, False))
         Assert.Equal(2, Table(GI, "SELECT Num FROM InvoiceDetail WHERE Invoice_Code='" & Invoice.Code.Value & "'").Count)
     End Sub
+
+    ''' <summary>A commission ticket typed too long to store fails: the error shows and the dialog stays open, even though the surcommission ticket after it was stored.</summary>
+    <Fact>
+    Public Sub Settings_ACommissionTicketTooLongToStore_IsShownAsAnError_AndTheCorrectedOneIsSaved()
+        Dim Cashier As GData.GCashier = Nothing, Desk As GData.GCashDesk = Nothing
+        Assert.True(GD.Connect(Company, New GBString("ADMIN"), New GBString("ADMIN"), True, Cashier, Desk), GD.Error.ToString())
+        Dim dialog As New Threading.Thread(Sub() ICC.ShowConfig(Cashier))
+        dialog.SetApartmentState(Threading.ApartmentState.STA)
+        dialog.Start()
+        Dim config As GICComm.frmConfig = GICBlockTests.WaitForm(Of GICComm.frmConfig)()
+        config.Invoke(Sub()
+                          GICBlockTests.TypeTicket(config.ListCom, "TI20", "TICOMMISSION01")
+                          GICBlockTests.TypeTicket(config.ListSurCom, "TI20", "TIC02")
+                      End Sub)
+        Assert.True(GICBlockTests.OKShowsAnError(config, config.cmdOK, dialog))
+        config.Invoke(Sub()
+                          GICBlockTests.TypeTicket(config.ListCom, "TI20", "TIC01")
+                          config.cmdOK.PerformClick()
+                      End Sub)
+        Assert.True(dialog.Join(10000))
+        Assert.Equal({"2|TIC|1", "3|TIC|2"}, Table(GI, "SELECT CType, TicketCode, TicketMinUnit FROM AdjAccount WHERE CompanyCode='1' AND TaxCode='TI20' ORDER BY CType"))
+    End Sub
 End Class
