@@ -84,6 +84,12 @@ Public Class frmCheckOrder
 
         '3 - on les corrèle avec les caisses existantes
         Dim cashDeskCodes As List(Of String) = getCashDeskCode(orders)
+        ' Nothing means the order query failed: nothing has been changed yet, so the repair stops.
+        If cashDeskCodes Is Nothing Then
+            txtResult.AppendText("Erreur de la base de données" + vbCrLf)
+            cmdQuit.Enabled = True
+            Exit Sub
+        End If
         ' Taken before RestoreOrders on purpose: files already on disk now are kept later, so only
         ' state files produced by the replay get deleted.
         Dim cashStates As List(Of String) = getCashStates()
@@ -159,7 +165,7 @@ Public Class frmCheckOrder
         Next
         query += ")"
 
-        GDta.GGDta.ExecuteQueryWithResultNoNbr(query, OResult)
+        If Not GDta.GGDta.ExecuteQueryWithResultNoNbr(query, OResult) Then Return Nothing
 
         Dim Orders As New List(Of GOrder)
 
