@@ -256,6 +256,7 @@ Exit_Cancel:
             End If
         End If
         _bll.Disconnect()
+        Return True
     End Function
 
     ''' <summary>
@@ -326,6 +327,7 @@ Exit_Cancel:
             ' Verification d'existence tickets
             If Not GetStatusInternal(Request) Then
                 Request.LogMessage = "GSD360.Edit (1) : " & Request.NumberOfPrinted & "/" & Request.Quantity & " (" & Request.Status & " - " & Request.StatusText & ")"
+                _bll.Disconnect()
                 Request.UpdateInProcess()
                 Return Request.Status
             Else
@@ -2108,6 +2110,7 @@ Exit_TreatMonetic:
         Catch ex As Exception
             Trace(GBasicCS.TraceLevel.TL_ERR, "Error Update firmware {0} : {1}", firmwareUpdate.Filename, ex)
             _bll.Disconnect()
+            Return False
         End Try
 
         ' Waits 10 s before reading back the version; the new version is only logged.

@@ -103,18 +103,20 @@ Public MustInherit Class TicketPrinterTest
 
     ''' <summary>
     ''' Opens printer 1's configure-and-test window as the device settings do (its driver from
-    ''' GDriverFactory, then ConfigureAndTest), runs Test on it once it shows, and closes it.
+    ''' GDriverFactory, then ConfigureAndTest), runs Test on it once it shows, and closes it; what
+    ''' ConfigureAndTest returned.
     ''' </summary>
-    Protected Sub ConfigureAndTest(Of TForm As Form)(ByVal Test As Action(Of TForm))
+    Protected Function ConfigureAndTest(Of TForm As Form)(ByVal Test As Action(Of TForm)) As Boolean
         Dim printer As GPrinter = GPrinter.GetPrinter(1)
         Assert.True(GDriverFactory.GPrinterFactory.InitPrinterDriver(printer), GDev.Error.ToString())
         Dim failure As Exception = Nothing
+        Dim result As Boolean
         ' The window's thread goes idle once the window has loaded and shows.
         Dim idle As New ManualResetEventSlim()
         Dim dialog As New Thread(Sub()
                                      AddHandler Application.Idle, Sub() idle.Set()
                                      Try
-                                         printer.PrinterDriver.ConfigureAndTest(True)
+                                         result = printer.PrinterDriver.ConfigureAndTest(True)
                                      Catch ex As Exception
                                          failure = ex
                                      End Try
@@ -138,7 +140,8 @@ Public MustInherit Class TicketPrinterTest
         Finally
             printer.PrinterDriver.Dispose()
         End Try
-    End Sub
+        Return result
+    End Function
 
     ''' <summary>In the IER printers' test window: the fifth harlequin ("Arlequin 5") is chosen and Test clicked.</summary>
     Protected Shared Sub TestHarlequin5(ByVal List As ComboBox, ByVal Test As Button)

@@ -17,6 +17,8 @@ Public Class GSD360Tests
     ''' <summary>The data of the card's layers by number, in hexadecimal (none: an empty layer).</summary>
     Private ReadOnly layerData As New Dictionary(Of String, String)
     Private cardInside As Boolean
+    ''' <summary>The command the coder answers with its error 3 (none: "").</summary>
+    Private failing As String = ""
 
     Public Sub New()
         Environment.SetEnvironmentVariable("COM21", Pty.PortName)
@@ -31,6 +33,7 @@ Public Class GSD360Tests
         If Not pending.EndsWith(vbCr) Then Return Nothing
         Dim c() As String = pending.TrimEnd(ChrW(13)).Split(" "c)
         pending = ""
+        If c(0) = failing Then Return "3" & vbCr
         Select Case c(0)
             Case "GetTicket", "SelectTray" : cardInside = True
             Case "ExitTicket" : cardInside = False
@@ -135,6 +138,19 @@ Public Class GSD360Tests
     End Sub
 
     <Fact>
+    Public Sub CoderInError_FailsTheRequest_AndLetsGoOfTheCoder()
+        Configure(EPrinterType.GSD370TX, "COM21,", "GSD360.ini")
+        failing = "GetErrorStatus"
+
+        AssertNotPrinted(KeycardRequest(), ERequestStatus.DeviceError)
+
+        ' The line was closed: connecting opens it again, and greets the coder.
+        GSD360.GGlobal._bll.Connect()
+        GSD360.GGlobal._bll.Disconnect()
+        Assert.Equal("Connect", Commands().Last())
+    End Sub
+
+    <Fact>
     Public Sub ReadPermissionRequest_GivesTheCardsNumberAndItsLoyaltyCustomer()
         Configure(EPrinterType.GSD370TX, "COM21,", "GSD360.ini")
         ' The loyalty layer (27) of company 1's number on the cards (1): customer 4711, card type 2, contract "C1".
@@ -194,6 +210,13 @@ Public Class GSD360Tests
         Assert.Equal("ExitTicket", Commands().Last())
     End Sub
 
+    <Fact>
+    Public Sub ConfigureAndTest_ClosedAfterUse_ReportsDone()
+        Configure(EPrinterType.GSD370TX, "COM21,", "GSD360.ini")
+
+        Assert.True(ConfigureAndTest(Of GSD360.frmConfigureAndTest)(Sub(form) Assert.True(form.Visible)))
+    End Sub
+
     ''' <summary>The coder's driver as the device settings open it, its coder connected (as ConfigureAndTest does).</summary>
     Private Function ConnectedDriver() As GSD360.GGSD360
         Dim printer As GPrinter = GPrinter.GetPrinter(1)
@@ -218,9 +241,8 @@ Public Class GSD360Tests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub FirmwareUpdate_LoadsTheFileIntoTheCoder()
-        Configure(EPrinterType.GSD370TX, "COM21,", "GSD360.ini")
+    ''' <summary>Loads a firmware file of three bytes into the coder through the firmware window; True when it was loaded.</summary>
+    Private Function UpdateFirmware() As Boolean
         Dim driver As GSD360.GGSD360 = ConnectedDriver()
         GSD360.GGlobal._bll.Disconnect()
         Dim file As String = IO.Path.Combine(LocalPath, "TX010300.x70")
@@ -231,7 +253,22 @@ Public Class GSD360Tests
         window.Start()
 
         Assert.True(window.Join(60000))
-        Assert.True(updated)
+        Return updated
+    End Function
+
+    <Fact>
+    Public Sub FirmwareUpdate_LoadsTheFileIntoTheCoder()
+        Configure(EPrinterType.GSD370TX, "COM21,", "GSD360.ini")
+
+        Assert.True(UpdateFirmware())
         Assert.Contains("UpdateFirmware TX010300.x70 3 0102FE", Commands())
+    End Sub
+
+    <Fact>
+    Public Sub FirmwareRefusedByTheCoder_IsReportedFailed()
+        Configure(EPrinterType.GSD370TX, "COM21,", "GSD360.ini")
+        failing = "UpdateFirmware"
+
+        Assert.False(UpdateFirmware())
     End Sub
 End Class
