@@ -732,9 +732,11 @@ Public Class GGIER411 : Inherits GDevice.GPrinterDriver
             ret = PortOpen()
         End If
 
-        ' Both buffers are cleared whether or not the port opened.
-        MyMsComm.InBufferCount = 0
-        MyMsComm.OutBufferCount = 0
+        ' Both buffers are cleared once the port is open.
+        If ret Then
+            MyMsComm.InBufferCount = 0
+            MyMsComm.OutBufferCount = 0
+        End If
         Init = ret
     End Function
     '------------------------------------------------------------------

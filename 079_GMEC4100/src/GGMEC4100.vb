@@ -528,8 +528,10 @@ Public Class GGMEC4100
 			PortOpen()
         End If
 
-        MyMsComm.InBufferCount = 0
-        MyMsComm.OutBufferCount = 0
+        If Found Then
+            MyMsComm.InBufferCount = 0
+            MyMsComm.OutBufferCount = 0
+        End If
 
         'DEVIS 8D/2015 Introduction de ces tableaux pour une mise en place de 2 arlequin qui partent et arrivent de biais sur l'hologramme
         'Bizarement le risque a partir du 2 dans les etiquettes

@@ -91,6 +91,15 @@ Public Class GIER411Tests
     End Sub
 
     <Fact>
+    Public Sub SettingsNamingNoMessageFile_TheDriverDoesNotOpen_AndSaysWhy()
+        Configure(EPrinterType.IER411, "COM11,9600,n,8,1", "")
+        IO.File.WriteAllLines(IO.Path.Combine(LocalPath, "LocalIni", "GIER411.ini"), {"[Param]"})
+
+        Assert.False(GDriverFactory.GPrinterFactory.InitPrinterDriver(GPrinter.GetPrinter(1)))
+        Assert.Contains("GIER411.ini", GDev.Error.ToString())
+    End Sub
+
+    <Fact>
     Public Sub ConfigureAndTest_PrintsTheHarlequinChosen()
         Configure(EPrinterType.IER411, "COM11,9600,n,8,1", "GIER411.ini")
 

@@ -92,6 +92,15 @@ Public Class GMEC4100Tests
     End Sub
 
     <Fact>
+    Public Sub SettingsNamingNoMessageFile_TheDriverDoesNotOpen_AndSaysWhy()
+        Configure(EPrinterType.MEC4100, "COM13,9600,n,8,1", "")
+        IO.File.WriteAllLines(IO.Path.Combine(LocalPath, "LocalIni", "GMEC4100.ini"), {"[Param]"})
+
+        Assert.False(GDriverFactory.GPrinterFactory.InitPrinterDriver(GPrinter.GetPrinter(1)))
+        Assert.Contains("GMEC4100.ini", GDev.Error.ToString())
+    End Sub
+
+    <Fact>
     Public Sub ConfigureAndTest_ShowsThePrintersParameters_AndPrintsItsSelfTest()
         Configure(EPrinterType.MEC4100, "COM13,9600,n,8,1", "GMEC4100.ini")
         Dim separator As String = ChrW(15)
