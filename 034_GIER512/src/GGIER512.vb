@@ -112,6 +112,7 @@ Public Class GGIER512
 			.ObjPr = Me
 			.ShowDialog()
 		End With
+		ConfigureAndTest = True
 	End Function
 
 	'------------------------------------------------------------

@@ -112,6 +112,7 @@ Public Class GGIER411 : Inherits GDevice.GPrinterDriver
             .ObjPr = Me
             .ShowDialog()
         End With
+        ConfigureAndTest = True
     End Function
 
 

@@ -103,7 +103,7 @@ Public Class GIER411Tests
     Public Sub ConfigureAndTest_PrintsTheHarlequinChosen()
         Configure(EPrinterType.IER411, "COM11,9600,n,8,1", "GIER411.ini")
 
-        ConfigureAndTest(Of GIER411.frmConfigureAndTest)(Sub(form) TestHarlequin5(form.cmbTest, form.cmdTest))
+        Assert.True(ConfigureAndTest(Of GIER411.frmConfigureAndTest)(Sub(form) TestHarlequin5(form.cmbTest, form.cmdTest)))
 
         Pty.WaitFor(ChrW(2) & "^K0^?05^," & ChrW(3))
     End Sub

@@ -102,7 +102,7 @@ Public Class GIER512Tests
     Public Sub ConfigureAndTest_PrintsTheHarlequinChosen()
         Configure(EPrinterType.IER512, "COM12,9600,n,8,1", "GIER512.ini")
 
-        ConfigureAndTest(Of GIER512.frmConfigureAndTest)(Sub(form) TestHarlequin5(form.cmbTest, form.cmdTest))
+        Assert.True(ConfigureAndTest(Of GIER512.frmConfigureAndTest)(Sub(form) TestHarlequin5(form.cmbTest, form.cmdTest)))
 
         Pty.WaitFor(ChrW(2) & "^K0^?05^," & ChrW(3))
     End Sub
