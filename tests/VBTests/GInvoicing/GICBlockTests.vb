@@ -68,7 +68,7 @@ Public Class GICBlockTests
         Assert.Equal(1000 * 0.05 + 500 * 0.1, CF.Discount.Value, 6)
     End Sub
 
-    Friend Shared Function WaitForm(Of T As Form)() As T
+    Private Shared Function WaitForm(Of T As Form)() As T
         Dim limit As Date = Now.AddSeconds(20)
         Do
             Dim f As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) FormHost.Shown(x))
@@ -78,15 +78,21 @@ Public Class GICBlockTests
         Loop
     End Function
 
+    ''' <summary>Logs ADMIN in and opens the settings dialog that Show shows, on a thread of its own.</summary>
+    Friend Shared Function OpenSettings(Of T As Form)(ByVal Show As Action(Of GData.GCashier), ByRef Dialog As Threading.Thread) As T
+        Dim Cashier As GData.GCashier = Nothing, Desk As GData.GCashDesk = Nothing
+        Assert.True(GD.Connect(Company, New GBString("ADMIN"), New GBString("ADMIN"), True, Cashier, Desk), GD.Error.ToString())
+        Dialog = New Threading.Thread(Sub() Show(Cashier))
+        Dialog.SetApartmentState(Threading.ApartmentState.STA)
+        Dialog.Start()
+        Return WaitForm(Of T)()
+    End Function
+
     <Fact>
     Public Sub Settings_BookTheDiscountOfATax_OnTheTicketChosenInTheList()
         Exec(GD, "INSERT INTO Ticket (CompanyCode, Code, MinUnit, MaxUnit, Label, Tax_CompanyCode, TaxCode) VALUES ('1','TIBR',1,1,'Remise bloc','1','TI20')")
-        Dim Cashier As GData.GCashier = Nothing, Desk As GData.GCashDesk = Nothing
-        Assert.True(GD.Connect(Company, New GBString("ADMIN"), New GBString("ADMIN"), True, Cashier, Desk), GD.Error.ToString())
-        Dim dialog As New Threading.Thread(Sub() ICB.ShowConfig(Cashier))
-        dialog.SetApartmentState(Threading.ApartmentState.STA)
-        dialog.Start()
-        Dim config As GICBlock.frmConfig = WaitForm(Of GICBlock.frmConfig)()
+        Dim dialog As Threading.Thread = Nothing
+        Dim config As GICBlock.frmConfig = OpenSettings(Of GICBlock.frmConfig)(Sub(Cashier) ICB.ShowConfig(Cashier), dialog)
         ' The cashier clicks the ticket cell's button on the row of tax TI20.
         config.BeginInvoke(Sub()
                                Dim grid As C1.Win.C1TrueDBGrid.C1TrueDBGrid = config.ListBlock
@@ -138,12 +144,8 @@ Public Class GICBlockTests
     <Fact>
     Public Sub Settings_ATicketTooLongToStore_IsShownAsAnError_AndTheCorrectedOneIsSaved()
         Exec(GD, "INSERT INTO Tax (CompanyCode, Code, Label) VALUES ('1','TI10','TVA 10')")
-        Dim Cashier As GData.GCashier = Nothing, Desk As GData.GCashDesk = Nothing
-        Assert.True(GD.Connect(Company, New GBString("ADMIN"), New GBString("ADMIN"), True, Cashier, Desk), GD.Error.ToString())
-        Dim dialog As New Threading.Thread(Sub() ICB.ShowConfig(Cashier))
-        dialog.SetApartmentState(Threading.ApartmentState.STA)
-        dialog.Start()
-        Dim config As GICBlock.frmConfig = WaitForm(Of GICBlock.frmConfig)()
+        Dim dialog As Threading.Thread = Nothing
+        Dim config As GICBlock.frmConfig = OpenSettings(Of GICBlock.frmConfig)(Sub(Cashier) ICB.ShowConfig(Cashier), dialog)
         config.Invoke(Sub()
                           TypeTicket(config.ListBlock, "TI20", "TIREMISEBLOC01")
                           TypeTicket(config.ListBlock, "TI10", "TIBR01")

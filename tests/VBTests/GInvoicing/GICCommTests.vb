@@ -71,12 +71,8 @@ Public Class GICCommTests
     ''' <summary>A commission ticket typed too long to store fails: the error shows and the dialog stays open, even though the surcommission ticket after it was stored.</summary>
     <Fact>
     Public Sub Settings_ACommissionTicketTooLongToStore_IsShownAsAnError_AndTheCorrectedOneIsSaved()
-        Dim Cashier As GData.GCashier = Nothing, Desk As GData.GCashDesk = Nothing
-        Assert.True(GD.Connect(Company, New GBString("ADMIN"), New GBString("ADMIN"), True, Cashier, Desk), GD.Error.ToString())
-        Dim dialog As New Threading.Thread(Sub() ICC.ShowConfig(Cashier))
-        dialog.SetApartmentState(Threading.ApartmentState.STA)
-        dialog.Start()
-        Dim config As GICComm.frmConfig = GICBlockTests.WaitForm(Of GICComm.frmConfig)()
+        Dim dialog As Threading.Thread = Nothing
+        Dim config As GICComm.frmConfig = GICBlockTests.OpenSettings(Of GICComm.frmConfig)(Sub(Cashier) ICC.ShowConfig(Cashier), dialog)
         config.Invoke(Sub()
                           GICBlockTests.TypeTicket(config.ListCom, "TI20", "TICOMMISSION01")
                           GICBlockTests.TypeTicket(config.ListSurCom, "TI20", "TIC02")
