@@ -46,8 +46,8 @@ Public Class TempoEntryTests
     End Sub
 
     ''' <summary>
-    ''' A ticket of today (barcode number 97) returned from 00:00: its 40.00 less its rule's half hour
-    ''' used (a quarter at 0.50 until 00:15, one at 0.40 until its end at 00:30; run after 00:30).
+    ''' A ticket of yesterday (barcode number 97) returned from 00:00: its 40.00 less its rule's half hour
+    ''' used (a quarter at 0.50 until 00:15, one at 0.40 until its end at 00:30), whatever the hour of the run.
     ''' </summary>
     <Fact>
     Public Sub Credit_AddsTheScannedTicketsUnusedPriceToTheCardInTheReader_AndWritesItBack()
@@ -60,8 +60,8 @@ Public Class TempoEntryTests
         CardSite.Run("GTEMPO", "INSERT INTO QuarterTempo (CompanyCode, CardType, ManagementModel_Code, Ticket_Code, Ticket_Usage, PeriodType_CalType, PeriodType_CalCode, PeriodType_Code, Hour, AmountQuarterHour) " &
                      "VALUES ('1', 5, 'TPL', 'DTAP1', 1, 3, 'TPL', 'HIGH', '1899-12-30 00:15:00', 0.5), ('1', 5, 'TPL', 'DTAP1', 1, 3, 'TPL', 'HIGH', '1899-12-30 00:30:00', 0.4)")
         CardSite.Run("GTEMPO", "INSERT INTO Barcode (Ticket_Code, Ticket_Usage, Ticket_BarCode) VALUES ('DTAP1', 1, 97)")
-        ' Cash desk 01, today, ticket 97, quarter 01 (00:00), second 000, and the check digit.
-        Dim code As String = "01" & GGBasic.ConvertDateToAJJJ(Today) & "97" & "01" & "000"
+        ' Cash desk 01, yesterday, ticket 97, quarter 01 (00:00), second 000, and the check digit.
+        Dim code As String = "01" & GGBasic.ConvertDateToAJJJ(Today.AddDays(-1)) & "97" & "01" & "000"
         code &= CStr((10 - code.Select(Function(c, i) Val(c) * If(i Mod 2 = 0, 3, 1)).Sum() Mod 10) Mod 10)
         Dim track As String = InReader({"Card", "credit"},
             Sub(window)
