@@ -316,30 +316,7 @@ namespace Torvozo.Services
                 // was also collected is not returned.
                 if (resultUnion != null && resultUnion.Count > 0)
                 {
-                    if (methodBase is MethodInfo)
-                    {
-                        // The result takes the declared return type. For T[] the element type T
-                        // is used; a method declared to return one object gets the first one, and
-                        // one declared to return a generic list gets a list of them.
-                        Type elementType = (methodBase as MethodInfo).ReturnType;
-                        if (elementType.IsArray)
-                        {
-                            elementType = elementType.GetElementType();
-                        }
-                        else if (elementType != typeof(object) && elementType.IsInstanceOfType(resultUnion[0]))
-                        {
-                            return resultUnion[0];
-                        }
-                        else if (elementType.IsGenericType)
-                        {
-                            Array elements = resultUnion.ToArray(elementType.GetGenericArguments()[0]);
-                            return elementType.IsInstanceOfType(elements) ? elements : Activator.CreateInstance(elementType, new object[] { elements });
-                        }
-                        // ToArray with a type throws InvalidCastException if a gathered element is
-                        // not assignable to that type.
-                        return resultUnion.ToArray(elementType);
-                    }
-                    return resultUnion.ToArray();
+                    return ResultOfDeclaredType(methodBase, resultUnion);
                 }
 
                 if (resultValidation != null) return resultValidation;
@@ -571,26 +548,7 @@ namespace Torvozo.Services
                 // ValidationView.
                 if (resultUnion != null && resultUnion.Count > 0)
                 {
-                    if (methodBase is MethodInfo)
-                    {
-                        // As in the union version, the result takes the declared return type.
-                        Type elementType = (methodBase as MethodInfo).ReturnType;
-                        if (elementType.IsArray)
-                        {
-                            elementType = elementType.GetElementType();
-                        }
-                        else if (elementType != typeof(object) && elementType.IsInstanceOfType(resultUnion[0]))
-                        {
-                            return resultUnion[0];
-                        }
-                        else if (elementType.IsGenericType)
-                        {
-                            Array elements = resultUnion.ToArray(elementType.GetGenericArguments()[0]);
-                            return elementType.IsInstanceOfType(elements) ? elements : Activator.CreateInstance(elementType, new object[] { elements });
-                        }
-                        return resultUnion.ToArray(elementType);
-                    }
-                    return resultUnion.ToArray();
+                    return ResultOfDeclaredType(methodBase, resultUnion);
                 }
 
                 if (resultValidation != null) return resultValidation;
@@ -604,6 +562,35 @@ namespace Torvozo.Services
                     Torvozo.Helpers.TraceHelper.TraceMethodLeft(MethodBase.GetCurrentMethod(), methodBase.Name);
                 }
             }
+        }
+
+        /// <summary>The gathered objects (at least one) as the method's declared return type.</summary>
+        static private object ResultOfDeclaredType(MethodBase methodBase, ArrayList results)
+        {
+            if (methodBase is MethodInfo)
+            {
+                // The result takes the declared return type. For T[] the element type T
+                // is used; a method declared to return one object gets the first one, and
+                // one declared to return a generic list gets a list of them.
+                Type elementType = (methodBase as MethodInfo).ReturnType;
+                if (elementType.IsArray)
+                {
+                    elementType = elementType.GetElementType();
+                }
+                else if (elementType != typeof(object) && elementType.IsInstanceOfType(results[0]))
+                {
+                    return results[0];
+                }
+                else if (elementType.IsGenericType)
+                {
+                    Array elements = results.ToArray(elementType.GetGenericArguments()[0]);
+                    return elementType.IsInstanceOfType(elements) ? elements : Activator.CreateInstance(elementType, new object[] { elements });
+                }
+                // ToArray with a type throws InvalidCastException if a gathered element is
+                // not assignable to that type.
+                return results.ToArray(elementType);
+            }
+            return results.ToArray();
         }
 
         /// <summary>
