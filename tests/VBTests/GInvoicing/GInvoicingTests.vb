@@ -80,25 +80,30 @@ Public Class GInvoicingTests
         Assert.Equal({"200|200"}, Table(GI, "SELECT DetailAmount, InvoiceAmount FROM Invoice WHERE ContractCustomer_Code='TIP'"))
     End Sub
 
-    <Fact>
-    Public Sub FindPayment_ReturnsFalseWhenTheLookupFails()
-        StockData.Execute("GInvoicing1", "ALTER TABLE Payment RENAME TO TIPayment")
+    ''' <summary>Runs Work with GInvoicing1's table Name out of the way (renamed TIOff and Name), so that its queries fail.</summary>
+    Private Shared Sub WithoutTable(ByVal Name As String, ByVal Work As Action)
+        StockData.Execute("GInvoicing1", "ALTER TABLE " & Name & " RENAME TO TIOff" & Name)
         Try
-            Assert.False(GI.FindPayment(Company, New GBString("TI1"), New GInvoicing.GPayment()))
+            Work()
         Finally
-            StockData.Execute("GInvoicing1", "ALTER TABLE TIPayment RENAME TO Payment")
+            StockData.Execute("GInvoicing1", "ALTER TABLE TIOff" & Name & " RENAME TO " & Name)
         End Try
     End Sub
 
     <Fact>
+    Public Sub FindPayment_ReturnsFalseWhenTheLookupFails()
+        WithoutTable("Payment", Sub() Assert.False(GI.FindPayment(Company, New GBString("TI1"), New GInvoicing.GPayment())))
+    End Sub
+
+    <Fact>
     Public Sub Init_CalledAgainAfterItFailed_FailsAgain()
-        StockData.Execute("GInvoicing1", "ALTER TABLE Config RENAME TO TIConfigOff")
         Try
-            GInvoicing.GGlobal.InitOK = False
-            Assert.False(GI.Init(Company))
-            Assert.False(GI.Init(Company))
+            WithoutTable("Config", Sub()
+                                       GInvoicing.GGlobal.InitOK = False
+                                       Assert.False(GI.Init(Company))
+                                       Assert.False(GI.Init(Company))
+                                   End Sub)
         Finally
-            StockData.Execute("GInvoicing1", "ALTER TABLE TIConfigOff RENAME TO Config")
             GInvoicing.GGlobal.InitOK = False
             Assert.True(GI.Init(Company), GBasicGlobal.GB.Error.ToString())
         End Try
@@ -149,12 +154,7 @@ Public Class GInvoicingTests
     Public Sub InvoicingAdjustmentOperationsInItsOwnTransaction_ReturnsFalseWhenTheLookupFails()
         Dim Invoice As New GInvoicing.GInvoice()
         Invoice.CompanyCode.Value = "1"
-        StockData.Execute("GInvoicing1", "ALTER TABLE AdjustmentOperation RENAME TO TIAdjustmentOperation")
-        Try
-            Assert.False(GInvoicing.GGlobal.MInvoice.InvoicingAdjustmentOperation(Invoice, True))
-        Finally
-            StockData.Execute("GInvoicing1", "ALTER TABLE TIAdjustmentOperation RENAME TO AdjustmentOperation")
-        End Try
+        WithoutTable("AdjustmentOperation", Sub() Assert.False(GInvoicing.GGlobal.MInvoice.InvoicingAdjustmentOperation(Invoice, True)))
     End Sub
 
     <Fact>
