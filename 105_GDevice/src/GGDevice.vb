@@ -181,7 +181,7 @@ Public Class GGDevice
 
     ''' <summary>
     ''' Writes the request: queued (InProcess False, Queue True: a new row, or the same request
-    ''' queued again) or in process (its status and data).
+    ''' queued again) or in process (its status and data; nothing once its cash desk has removed it).
     ''' </summary>
     Friend Function SaveRequest(ByVal Request As GRequest, ByVal InProcess As Boolean, ByVal Queue As Boolean) As Boolean
         Dim db As GMDB = MDB()
@@ -191,6 +191,8 @@ Public Class GGDevice
         If Not db.ExecuteParameterQueryWithResult("SELECT Done FROM DeviceRequest" & KEY_CONDITION, rs, keys) Then CopyError("SaveRequest") : Return False
         Dim done As Integer = If(IsSuccess(Request.Status), 1, 0)
         Dim ok As Boolean
+        ' The cash desk has read the end and removed the request: written again, it would hold its printer (IsPaused).
+        If rs.EOF AndAlso Not Queue Then Return True
         If rs.EOF Then
             ok = db.ExecuteParameterQuery("INSERT INTO DeviceRequest (CashDeskCode, Code, LocalPrinterCode, DistantPrinterCode, InProcess, Done, Status, RequestData, CreationDate) VALUES (?,?,?,?,?,?,?,?,?)", _
                 keys(0), keys(1), keys(2), keys(3), If(InProcess, 1, 0), done, CInt(Request.Status), Request.ToXml(), Now)

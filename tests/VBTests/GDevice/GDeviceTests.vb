@@ -106,6 +106,21 @@ Public Class GDeviceTests
     End Sub
 
     <Fact>
+    Public Sub FailedEndWrittenAfterItsCashDeskRemovedTheRequest_DoesNotHoldUpThePrinter()
+        Configure(EPrinterType.XML)
+        ' The device writes the failed end once more just after the cash desk has read it and removed it.
+        Dim removed As New GRequest()
+        removed.Code.Value = "T" & GB.InternalRef()
+        removed.CashDeskCode.Value = "T1"
+        removed.LocalPrinterCode = 1
+        removed.Status = ERequestStatus.InvalidSerialNumber
+        removed.UpdateInProcess()
+
+        Dim r As GRequest = NewRequest(1, GGDevice.MakeSerialNumberWithCheckDigit(CType(12, EChipType), "345678"))
+        Assert.True(r.WaitingStatus("Ticket", "Tickets", 1), GDev.Error.ToString())
+    End Sub
+
+    <Fact>
     Public Sub PrinterOfNoKnownType_GetsNoDriver_AndItsRequestFails()
         Configure(EPrinterType.XML)
         Dim r As GRequest = NewRequest(2, "")
