@@ -1800,6 +1800,7 @@ Public Class GMInvoice
         End If
         SQLQy = SQLQy & "))"
         bResult = GGlobal.MDB.ExecuteQueryWithResult(SQLQy, MyResult, NbLines)
+        If bResult Then bResult = NbLines > 0
         If bResult Then
             Code.SQLToVB(MyResult.rdoColumns("Code").Value)
             LDate.Value = (MyResult.rdoColumns("StartDate").Value)
@@ -1897,6 +1898,7 @@ Public Class GMInvoice
 		SQLQy = SQLQy & "ID.Voucher,ID.Adjustment,I.ContractCustomer_Code"
 		SQLQy = SQLQy & " FROM InformationDetail AS ID,Invoice AS I"
 		SQLQy = SQLQy & " WHERE ID.CompanyCode " & CompanyCode.VBtoSQLEgal
+		SQLQy = SQLQy & " AND ID.CompanyCode = I.CompanyCode"
 		SQLQy = SQLQy & " AND ID.Invoice_Code = I.Code"
 		SQLQy = SQLQy & " AND ID.Adjustment = " & Adj.VBtoSQL(GGlobal.MDB.BaseType)
 		SQLQy = SQLQy & " ORDER BY I.ContractCustomer_Code,ID.TaxRate"
@@ -1991,6 +1993,7 @@ Public Class GMInvoice
         SQLQy = SQLQy & "ID.Voucher,I.Adjustment,ID.PriceGroup_Code,ID.PriceGroup_CompanyCode,I.ContractCustomer_Code"
         SQLQy = SQLQy & " FROM InvoiceDetail AS ID,Invoice AS I"
         SQLQy = SQLQy & " WHERE ID.CompanyCode " & CompanyCode.VBtoSQLEgal
+        SQLQy = SQLQy & " AND ID.CompanyCode = I.CompanyCode"
         SQLQy = SQLQy & " AND ID.Invoice_Code = I.Code"
         ' The adjustment flag tested here is the invoice's, not the line's. UpdateInvoiceAdjust on
         ' one line therefore removes every line of that invoice from the next walk.
@@ -2286,7 +2289,8 @@ Public Class GMInvoice
             If MyResult Is Nothing Then
                 bResult = False
             Else
-                bResult = True
+                bResult = MyResult.EOF
+                MyResult.Close()
             End If
 
         End If

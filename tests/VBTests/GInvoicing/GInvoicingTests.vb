@@ -165,4 +165,36 @@ Public Class GInvoicingTests
         Assert.True(GI.GetRemainMax(New GCodeAndCompany("TIS", "1"), RemainMax), GBasicGlobal.GB.Error.ToString())
         Assert.Equal(200.0, RemainMax.Value)
     End Sub
+
+    <Fact>
+    Public Sub TheDetailWalks_JoinEachLineToItsOwnCompanysInvoice()
+        Exec(GI, "INSERT INTO Invoice (CompanyCode, Code, IType, Status, Adjustment, ContractCustomer_CompanyCode, ContractCustomer_Code) VALUES ('1','TIW',0,2,0,'1','TIS'),('2','TIW',0,2,0,'2','TIW')",
+             "INSERT INTO InvoiceDetail (CompanyCode, Invoice_Code, Num, Quantity, UnitPrice, TaxRate, Amount, IDType) VALUES ('1','TIW',1,1,10,20,10,0)",
+             "INSERT INTO InformationDetail (CompanyCode, Invoice_Code, IDType, Num, Quantity, UnitPrice, TaxRate, Amount, Adjustment) VALUES ('1','TIW',0,1,1,10,20,10,0)")
+        Dim Detail As New GInvoicing.GInvoiceDetail, Information As New GInvoicing.GInformationDetail, Customer As New GBString, Customers As New List(Of String)
+        Dim found As Boolean = GI.FindFirstInvoiceDetailByCustomer(Company, Detail, Customer, True)
+        While found
+            If Detail.Invoice_Code.Value = "TIW" Then Customers.Add(Customer.Value)
+            found = GI.FindNextInvoiceDetailByCustomer(Detail, Customer)
+        End While
+        found = GI.FindFirstInformationDetailByCustomer(Company, Information, Customer)
+        While found
+            If Information.Invoice_Code.Value = "TIW" Then Customers.Add(Customer.Value)
+            found = GI.FindNextInformationDetailByCustomer(Information, Customer)
+        End While
+        Assert.Equal({"TIS", "TIS"}, Customers)
+    End Sub
+
+    <Fact>
+    Public Sub ACustomerWithoutAValidatedInvoice_HasNoLastInvoice()
+        Assert.False(GI.FindLastInvoiceDateBeforeMe(Company, New GBString("TIS"), New GBString("TI1"), Nothing, GInvoicing.GDeclaration.EInvoiceType.EITStandard, New GBString, New GBDate))
+    End Sub
+
+    <Fact>
+    Public Sub MoreCommissionIsEmpty_OnlyWithoutLinesToAdjust()
+        Dim Other As New GBString("TI")
+        Assert.True(GI.MoreCommissionIsEmpty(Other))
+        Exec(GI, "INSERT INTO MoreCommission (CompanyCode, InternalRef, ContractCustomerCode, TaxRate, Amount, Adjustment) VALUES ('TI',9002,'TIS',20,10,0)")
+        Assert.False(GI.MoreCommissionIsEmpty(Other))
+    End Sub
 End Class

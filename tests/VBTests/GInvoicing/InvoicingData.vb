@@ -58,6 +58,7 @@ Friend NotInheritable Class InvoicingData
     Public Shared Sub Clean()
         Exec(GI, "DELETE FROM InvoiceDetail WHERE Invoice_Code IN (SELECT Code FROM Invoice WHERE ContractCustomer_Code LIKE 'TI%')",
              "DELETE FROM SalePaymentDetail WHERE Invoice_Code IN (SELECT Code FROM Invoice WHERE ContractCustomer_Code LIKE 'TI%')",
+             "DELETE FROM InformationDetail WHERE Invoice_Code IN (SELECT Code FROM Invoice WHERE ContractCustomer_Code LIKE 'TI%')",
              "DELETE FROM InvoiceRide WHERE Invoice_Code IN (SELECT Code FROM Invoice WHERE ContractCustomer_Code LIKE 'TI%')",
              "DELETE FROM Invoice WHERE ContractCustomer_Code LIKE 'TI%'", "DELETE FROM ContractCustomerFollowUp WHERE ContractCustomer_Code LIKE 'TI%'",
              "DELETE FROM CCFollowUpGroup WHERE CCFollowUp_CCCode LIKE 'TI%'", "DELETE FROM InvoiceRide WHERE SerialNumber LIKE 'TI%'", "DELETE FROM AdjAccount WHERE TicketCode LIKE 'TI%'",
