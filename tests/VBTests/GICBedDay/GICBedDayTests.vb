@@ -17,6 +17,7 @@ Public Class GICBedDayTests
 
     Public Sub New()
         SuiteFolders.Register()
+        KeepConfig()
         Assert.True(ICBD.Init(Company), GBasicGlobal.GB.Error.ToString())
         SetSeason()
         Clean()
@@ -35,6 +36,7 @@ Public Class GICBedDayTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        RestoreConfig()
         Clean()
         CleanGroups()
         Exec(GD.BraleDor, "DELETE FROM Contract WHERE Code='TIBD'")
