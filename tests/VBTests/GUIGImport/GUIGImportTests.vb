@@ -98,6 +98,7 @@ Public Class GUIGImportTests
 
     ''' <summary>Closes the main window, answering its question with Yes.</summary>
     Private Shared Sub Quit(ByVal main As FormHost)
+        main.WaitFor(Function() FormHost.Closable(main.Form))
         main.Form.BeginInvoke(New Action(AddressOf main.Form.Close))
         Dim limit As Date = Now.AddSeconds(20)
         Do Until main.Closed

@@ -64,12 +64,13 @@ Public NotInheritable Class FormHost
     End Function
 
     ''' <summary>
-    ''' False while another modal window is the active one and F is not inside it: Mono then ignores
+    ''' False while another modal window is the active one and F is not inside it, or while F is
+    ''' disabled (a modal loop that has just ended enables it again as it returns): Mono then ignores
     ''' a Close of F (so an OK that closes F is lost), until the window manager activates the next.
     ''' </summary>
     Public Shared Function Closable(ByVal f As Form) As Boolean
         Dim active As Form = Form.ActiveForm
-        Return active Is Nothing OrElse active Is f.TopLevelControl OrElse Not active.Modal
+        Return f.Enabled AndAlso (active Is Nothing OrElse active Is f.TopLevelControl OrElse Not active.Modal)
     End Function
 
     ''' <summary>True once the form has closed and, if it was modal, its ShowDialog has returned.</summary>
