@@ -32,6 +32,9 @@ csharp -e "var k = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(@\"Softwar
 k.SetValue(\"DBQ\", \"$mdb\"); k.SetValue(\"Driver\", \"SQLite3\"); k.Close();"
 awk '/^\[/{skip=($0=="[GReportRental]")} !skip' "$ini" > "$ini.tmp" && mv "$ini.tmp" "$ini"
 printf '[GReportRental]\nDriver=SQLite3\nDatabase=%s\n' "$mdb" >> "$ini"
+# GState (065) and Report17 (060) register their data source on first start when it is missing: one that
+# another copy of the suite registered would keep them on that copy's files, so it goes.
+awk '/^\[/{skip=($0=="[GState]" || $0=="[Report17]")} !skip' "$ini" > "$ini.tmp" && mv "$ini.tmp" "$ini"
 sed -i "s|^path_db=.*|path_db=$here/specific/interfac|" "$here/specific/interfac/facvt.ini"
 # Word (the stand-in stubs/Microsoft.Office.Interop.Word) as an install registers it: App Paths\winword.exe
 # names its file, whose file version (11) is the Word version the invoicing program's letters ask for.
