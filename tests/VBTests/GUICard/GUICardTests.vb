@@ -121,6 +121,9 @@ Public Class GUICardTests
         Dim f As GUICard.frmCard = CType(site.Main.Form, GUICard.frmCard)
         Dim before As String = GUICard.GGlobal.UI.PictureName
         Dim config As GUICard.frmConfig = site.ClickFor(Of GUICard.frmConfig)(Sub() f.mnuCardConfig.PerformClick())
+        ' The browser opens in an empty folder (FormHost.FileDialogFolder).
+        Dim folder As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "browser-" & Guid.NewGuid().ToString("N"))).FullName
+        Dim folderBefore As String = FormHost.FileDialogFolder(folder)
         Try
             site.Main.Invoke(Sub()
                                  GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(config.mskLogo, {EventArgs.Empty})
@@ -144,6 +147,8 @@ Public Class GUICardTests
         Finally
             GUICard.GGlobal.Config.WriteString("Parameters", "Picture", before)
             GUICard.GGlobal.UI.PictureName = before
+            FormHost.FileDialogFolder(folderBefore)
+            IO.Directory.Delete(folder)
         End Try
     End Sub
 End Class

@@ -73,6 +73,23 @@ Public NotInheritable Class FormHost
         Return f.Enabled AndAlso (active Is Nothing OrElse active Is f.TopLevelControl OrElse Not active.Modal)
     End Function
 
+    ''' <summary>
+    ''' Makes Mono's file dialogs open in Folder (Nothing: where they open by default) and gives back
+    ''' the folder they opened in before. Mono's dialog makes the thumbnails of its folder's pictures on
+    ''' a thread that, under a lock, waits on the window, while its Open and Cancel take that lock on the
+    ''' window's thread, so that a click can hang for ever; a folder without pictures has none to make.
+    ''' </summary>
+    Public Shared Function FileDialogFolder(ByVal folder As String) As String
+        Dim config As Type = GetType(Form).Assembly.GetType("System.Windows.Forms.MWFConfig")
+        Dim before As String = CStr(config.GetMethod("GetValue").Invoke(Nothing, {"FileDialog", "LastFolder"}))
+        If folder Is Nothing Then
+            config.GetMethod("RemoveClassValue").Invoke(Nothing, {"FileDialog", "LastFolder"})
+        Else
+            config.GetMethod("SetValue").Invoke(Nothing, {"FileDialog", "LastFolder", folder})
+        End If
+        Return before
+    End Function
+
     ''' <summary>True once the form has closed and, if it was modal, its ShowDialog has returned.</summary>
     Public Shared Function Gone(ByVal f As Form) As Boolean
         Return f.IsDisposed OrElse Not (f.Visible OrElse f.Modal)

@@ -90,7 +90,10 @@ Public Class TestHandshakeTests
 
     <Fact>
     Public Sub RequestFile_IsSentAsItIs_AndTheAnswerShown()
-        Dim file As String = Path.Combine(Path.GetTempPath(), "hs2request-" & Guid.NewGuid().ToString("N") & ".xml")
+        ' The dialog opens in a folder of the test's own that holds the request alone (FormHost.FileDialogFolder).
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "hs2request-" & Guid.NewGuid().ToString("N"))
+        Dim file As String = Path.Combine(Directory.CreateDirectory(folder).FullName, "request.xml")
+        Dim before As String = FormHost.FileDialogFolder(folder)
         IO.File.WriteAllText(file, "<HSHRequest Type=""Inquiry"" IssuerID=""1"" ReceiverID=""1""><Inquiry Type=""GetPermissions"" Options=""3"" Coding=""1"" UTID=""1-345678-5"" PermissionStatus=""Valid"" /></HSHRequest>")
         host.Form.BeginInvoke(Sub() Form.cmdSendRequest.PerformClick())
         Dim dialog As Form = Nothing
@@ -110,7 +113,8 @@ Public Class TestHandshakeTests
         Dim text As String = Shown()
         Assert.Contains("<Permission UPID=""0001-2024-000017"" TicketCode=""JOUR"" TicketId=""12"" Blocked=""0"" />", text.Replace("""/>", """ />"))
         Assert.DoesNotContain("SAISON", text)
-        IO.File.Delete(file)
+        FormHost.FileDialogFolder(before)
+        Directory.Delete(folder, True)
     End Sub
 
     <Fact>
